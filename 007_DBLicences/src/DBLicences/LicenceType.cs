@@ -1,0 +1,10 @@
+namespace DBLicences
+{
+  public enum LicenceType
+  {
+    /// <summary>
+    /// Invalid is the fallback for unlicensed modules and unknown type letters.
+    /// </summary>
+    Evaluation, Standard, Education, Student, Payg, Invalid
+  }
+}

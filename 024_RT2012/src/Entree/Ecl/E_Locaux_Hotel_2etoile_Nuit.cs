@@ -1,0 +1,23 @@
+using System.Xml.Serialization;
+using RentaRo;
+
+namespace RT2012.Entree.Ecl
+{
+    /// <summary>
+    /// Matches the 1, 3 and 4 star night lists code for code, as a separate type.
+    /// </summary>
+    public enum E_Locaux_Hotel_2etoile_Nuit
+    {
+        /// <summary>
+        /// Default for an unset field.
+        /// </summary>
+        [XmlEnum("0"), RentaRo_EnumAttribute("Chambre sans cuisine avec salle de bain")]
+        Chambre, // 0
+        [XmlEnum("1"), RentaRo_EnumAttribute("Sanitaires collectifs")]
+        Sanitaires_Collectifs, // 1
+        [XmlEnum("2"), RentaRo_EnumAttribute("Local de service")]
+        Service, // 2
+        [XmlEnum("3"), RentaRo_EnumAttribute("Circulation")]
+        Circulation, // 3
+    }
+}

@@ -1,0 +1,10 @@
+namespace RT2012.Extensions.Distribution_Intergroupe_Chaud
+{
+    /// <summary>
+    /// Metadata naming the DataType the extension handles.
+    /// </summary>
+    public interface IMoteur_Distribution_Intergroupe_Chaud_Extension_Metadata
+    {
+        string DataType { get; }
+    }
+}

@@ -1,0 +1,12 @@
+namespace RT2012.Extensions.Distribution_Intergroupe_Mixte
+{
+    /// <summary>
+    /// Metadata naming the DataType the extension handles.
+    /// </summary>
+    public interface IMoteur_Distribution_Intergroupe_Mixte_Extension_Metadata 
+    {
+        string DataType { get; }
+    }
+
+   
+}

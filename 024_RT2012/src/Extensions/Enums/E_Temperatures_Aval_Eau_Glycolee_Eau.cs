@@ -1,0 +1,35 @@
+using System.Runtime.Serialization;
+using System.Xml.Serialization;
+using RentaRo;
+
+namespace RT2012.Extensions.Enums
+{
+    /// <summary>
+    /// This list has the same codes and labels as E_Temperatures_Aval_Eau_De_Nappe_Eau, but it is a
+    /// separate type.
+    /// </summary>
+    [DataContract]
+    public enum E_Temperatures_Aval_Eau_Glycolee_Eau
+    {
+        [XmlEnum("0")]
+        Sans_objet,
+        [RentaRo_Enum("32.5°C")]
+        [XmlEnum("1")]
+        TrenteDeux_Point_Cinq_celsius,
+        /// <summary>
+        /// This label uses "et" where the longer labels use commas.
+        /// </summary>
+        [RentaRo_Enum("32.5°C et 42.5°C")]
+        [XmlEnum("2")]
+        TrenteDeux_Point_Cinq_Quarante_Deux_Point_Cinq_celsius,
+        [RentaRo_Enum("32.5°C, 42.5°C, 51°C")]
+        [XmlEnum("3")]
+        TrenteDeux_Point_Cinq_Quarante_Deux_Point_Cinq_Cinquante_Un_celsius,
+        [RentaRo_Enum("23.5°C, 32.5°C, 42.5°C, 51°C")]
+        [XmlEnum("4")]
+        VingtTrois_Point_Cinq_TrenteDeux_Point_Cinq_Quarante_Deux_Point_Cinq_Cinquante_Un_celsius,
+        [RentaRo_Enum("23.5°C, 32.5°C, 42.5°C, 51°C, 60°C")]
+        [XmlEnum("5")]
+        VingtTrois_Point_Cinq_TrenteDeux_Point_Cinq_Quarante_Deux_Point_Cinq_Cinquante_Un_Soixante_celsius
+    }
+}

@@ -1,0 +1,44 @@
+using c_Produitbase;
+using System.CodeDom.Compiler;
+using System.ComponentModel.Composition;
+using System.Runtime.Serialization;
+using System.ServiceModel;
+using System.Xml.Linq;
+using System.Xml.Serialization;
+using c_Project;
+using RentaRo;
+using c_IfcStructureExtention;
+using c_IfcStructureExtention.Attributes;
+using pb.ToHTML;
+using RT_Extensions_Collection;
+
+namespace RT2012.Extensions
+{
+    /// <summary>
+    /// RT_Gestion_Pompe_Captage
+    /// </summary>
+    [DataContract]
+    public enum RT_Gestion_Pompe_Captage
+    {
+        /// <summary>
+        /// Sans objet
+        /// </summary>
+        [XmlEnum("0")]
+        Sans_objet = 0,
+
+        /// <summary>
+        /// "Fonctionnement tout ou rien",
+        /// </summary>
+        [XmlEnum("1")]
+        [RentaRo.RentaRo_Enum("Fonctionnement tout ou rien")]
+        Fonctionnement_Tout_Rien = 1,
+
+        /// <summary>
+        /// "Fonctionnement à vitesse variable"
+        /// </summary>
+        [XmlEnum("2")]
+        [RentaRo.RentaRo_Enum("Fonctionnement à vitesse variable")]
+        Fonctionnement_Vitesse_Variable = 2,
+
+    }
+}

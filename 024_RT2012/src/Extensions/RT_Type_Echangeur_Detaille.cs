@@ -1,0 +1,50 @@
+using c_Produitbase;
+using System;
+using System.CodeDom.Compiler;
+using System.ComponentModel.Composition;
+using System.Runtime.Serialization;
+using System.ServiceModel;
+using System.Xml.Linq;
+using System.Xml.Serialization;
+using c_Project;
+using RentaRo;
+using c_IfcStructureExtention;
+using c_IfcStructureExtention.Attributes;
+using pb.ToHTML;
+using RT_Extensions_Collection;
+
+namespace RT2012.Extensions
+{
+    /// <summary>
+    /// RT_Type_Echangeur_Detaille
+    ///  Heat exchanger
+    ///  392 : Type de l’échangeur détaillé
+    /// </summary>
+    [DataContract]
+    public enum RT_Type_Echangeur_Detaille
+    {
+        /// <summary>
+        /// Echangeur de type écoulements à contre courant
+        /// </summary>
+        [XmlEnum("0")]
+        [RentaRo.RentaRo_Enum("Echangeur de type écoulements à contre courant")]
+        Ecoulements_A_Contre_Courant = 0,
+
+        /// <summary>
+        /// Echangeur de type écoulements à courants parallèles
+        /// </summary>
+        [XmlEnum("1")]
+        [RentaRo.RentaRo_Enum("Echangeur de type écoulements à courants parallèles")]
+        Ecoulements_A_Courants_Paralleles = 1,
+
+        /// <summary>
+        /// Echangeur de type écoulements à courants croisés avec les deux fluides brassés
+        /// </summary>
+        [XmlEnum("2")]
+        [RentaRo.RentaRo_Enum("Echangeur de type écoulements à courants croisés avec les deux fluides brassés")]
+        Ecoulements_A_Courants_Croises_Avec_Les_Deux_Fluides_Brasses = 2,
+
+
+
+    }
+}

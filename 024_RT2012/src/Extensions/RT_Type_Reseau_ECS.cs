@@ -1,0 +1,45 @@
+using c_Produitbase;
+using System.CodeDom.Compiler;
+using System.ComponentModel.Composition;
+using System.Runtime.Serialization;
+using System.ServiceModel;
+using System.Xml.Linq;
+using System.Xml.Serialization;
+using c_Project;
+using RentaRo;
+using c_IfcStructureExtention;
+using c_IfcStructureExtention.Attributes;
+using pb.ToHTML;
+using RT_Extensions_Collection;
+
+namespace RT2012.Extensions
+{
+    /// <summary>
+    /// RT_Type_Reseau_ECS
+    /// </summary>
+    [DataContract]
+    public enum RT_Type_Reseau_ECS
+    {
+        /// <summary>
+        /// Pas_De_Reseau
+        /// </summary>
+        [XmlEnum("0")]
+        [RentaRo.RentaRo_Enum("Pas de réseau intergroupe")]
+        Pas_De_Reseau = 0,
+
+        /// <summary>
+        /// "Bouclé",
+        /// </summary>
+        [XmlEnum("1")]
+        [RentaRo.RentaRo_Enum("Bouclé")]
+        Boucle = 1,
+
+        /// <summary>
+        /// "Tracé"
+        /// </summary>
+        [XmlEnum("2")]
+        [RentaRo.RentaRo_Enum("Tracé")]
+        Trace = 2,
+
+    }
+}

@@ -1,0 +1,59 @@
+using c_Produitbase;
+using System.CodeDom.Compiler;
+using System.ComponentModel.Composition;
+using System.Runtime.Serialization;
+using System.ServiceModel;
+using System.Xml.Linq;
+using System.Xml.Serialization;
+using c_Project;
+using RentaRo;
+using c_IfcStructureExtention;
+using c_IfcStructureExtention.Attributes;
+using pb.ToHTML;
+using RT_Extensions_Collection;
+
+namespace RT2012.Extensions
+{
+    /// <summary>
+    /// RT_Types_Fonctionnements_Generateur
+    /// </summary>
+    [DataContract]
+    public enum RT_Types_Fonctionnements_Generateur
+    {
+        /// <summary>
+        /// Sans objet
+        /// </summary>
+        [XmlEnum("0")]
+        Sans_objet = 0,
+        /// <summary>
+        /// Chauffage
+        /// </summary>
+        [XmlEnum("1")]
+        Chauffage = 1,
+        /// <summary>
+        /// Refroidissement
+        /// </summary>
+        [XmlEnum("2")]
+        Refroidissement = 2,
+        /// <summary>
+        /// ECS
+        /// </summary>
+        [XmlEnum("3")]
+        ECS = 3,
+        /// <summary>
+        /// Chauffage et ECS
+        /// </summary>
+        [XmlEnum("4")]
+        Chauffage_et_ECS = 4,
+        /// <summary>
+        /// Chauffage et Refroidissement
+        /// </summary>
+        [XmlEnum("5")]
+        Chauffage_et_Refroidissement = 5,
+        /// <summary>
+        /// Chauffage et Refroidissement et ECS
+        /// </summary>
+        [XmlEnum("6")]
+        Chauffage_et_Refroidissement_et_ECS = 6,
+    }
+}

@@ -1,0 +1,9 @@
+using RE2020.Core.Engine;
+
+namespace RE2020.Core {
+    /// <summary>
+    /// Adds no members of its own, so only the base collection behaviour applies.
+    /// </summary>
+    class COMETH_Capteur_PV_Collection : COMETH_Collection_Base<COMETH_Capteur_PV> {
+    }
+}

@@ -1,0 +1,34 @@
+using RE2020.Core.Engine;
+
+namespace RE2020.Core {
+    /// <summary>
+    /// The downstream temperature passes through unchanged. m_Q_req and aPmax_Rdim are ignored.
+    /// </summary>
+    internal class COMETH_Connexion_Hydraulique_Directe : COMETH_Echangeur_Ballon {
+        #region Methods (1) 
+
+        // Public Methods (1) 
+
+        public override double CalculThetaAval(double m_Q_req, double m_Theta_aval,
+            double aPmax_Rdim) {
+            return m_Theta_aval;
+        }
+        #endregion Methods 
+    }
+
+    /// <summary>
+    /// Returns m_Theta_aval as given, leaving the other arguments unused, the same as the direct
+    /// connection.
+    /// </summary>
+    internal class COMETH_Connexion_Injection : COMETH_Echangeur_Ballon {
+        #region Methods (1) 
+
+        // Public Methods (1) 
+
+        public override double CalculThetaAval(double m_Q_req, double m_Theta_aval,
+            double aPmax_Rdim) {
+            return m_Theta_aval;
+        }
+        #endregion Methods 
+    }
+}

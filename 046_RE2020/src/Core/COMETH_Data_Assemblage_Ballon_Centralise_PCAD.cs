@@ -1,0 +1,74 @@
+using System.Collections.Generic;
+
+namespace RE2020.Core
+{
+    /// <summary>
+    /// Centralised variant that also owns a list of inter-group distributions. The constructor
+    /// creates the list empty, so it is non-null until the setter replaces it.
+    /// </summary>
+    class COMETH_Data_Assemblage_Ballon_Centralise_PCAD : COMETH_Data_Assemblage_Ballon_Generateur
+    {
+        #region champs
+        private COMETH_Data_Distribution_Intergroupe_ECS_Collection m_Distribution_Intergroupe_ECS_Collection;
+        #endregion
+
+        #region proprietes
+        public int nb_sto_b { get; set; }
+        public COMETH_Data_Distribution_Intergroupe_ECS_Collection Distribution_Intergroupe_ECS_Collection
+        {
+            get
+            {
+                return m_Distribution_Intergroupe_ECS_Collection;
+            }
+            set
+            {
+                m_Distribution_Intergroupe_ECS_Collection = value;
+            }
+        }
+
+        #region NORBEMEX_Data_Assemblage_Ballon_Centralise_PCAD Members
+
+        /// <summary>
+        /// Builds a new list on every read, so the enumerator walks a snapshot and later changes to
+        /// the collection do not disturb it. A null collection yields an empty enumeration.
+        /// </summary>
+        public IEnumerator<NORBEMEX_Data_Distribution_Intergroupe_ECS> IDist_Primaire_ECS_iterator
+        {
+            get
+            {
+                List<NORBEMEX_Data_Distribution_Intergroupe_ECS> wList = new();
+
+                if (m_Distribution_Intergroupe_ECS_Collection != null)
+                {
+                    for (int i = 0; i < m_Distribution_Intergroupe_ECS_Collection.Count; i++)
+                    {
+                        wList.Add(m_Distribution_Intergroupe_ECS_Collection[i]);
+                    }
+                }
+
+                return wList.GetEnumerator();
+            }
+        }
+        #endregion
+
+        public COMETH_Data_Assemblage_Ballon IAssemblage_Ballon
+        {
+            get
+            {
+                return m_Assemblage_Ballon;
+            }
+        }
+
+        #endregion
+
+        #region constructeurs
+        public COMETH_Data_Assemblage_Ballon_Centralise_PCAD()
+            : base()
+        {
+            m_Name = "Assemblage_Ballon_Centralise_PCAD";
+
+            m_Distribution_Intergroupe_ECS_Collection = new COMETH_Data_Distribution_Intergroupe_ECS_Collection();
+        }
+        #endregion
+    }
+}

@@ -1,0 +1,35 @@
+using RE2020.Core.Engine;
+using static RE2020.Core.COMETH_Emetteur.COMETH_Sys_Emetteur_Ecs;
+
+namespace RE2020.Core
+{
+    internal class COMETH_Data_Emetteur_ECS : COMETH_Data_Input_Base, NORBEMEX_Emetteur_ECS
+    {
+        /// <summary>
+        /// These arrays are not allocated here and stay null until they are assigned.
+        /// </summary>
+        public double[] V40_h { get; set; }
+        public double Agr_em_e { get; set; }
+        public double Corr_em_e { get; set; }
+        public double[,] Index_semaine_ecs { get; set; }
+        public double[] Index_generation_ecs { get; set; }
+        public double Rat_douches_bains { get; set; }
+
+        public int Nb_douches_bains_relies { get; set; }
+        public int Nb_douches_bains_non_relies { get; set; }
+        /// <summary>
+        /// The total is stored as given, not computed from the linked and unlinked counts.
+        /// </summary>
+        public int Nb_total_douches_bains { get; set; }
+
+        /// <summary>
+        /// Null until a recovery record is attached.
+        /// </summary>
+        public COMETH_Data_Recuperateur_EG Evacuation_eg { get; set; } = null;
+
+        public COMETH_Data_Emetteur_ECS()
+        {
+            m_Name = "emetteur_ecs";
+        }
+    }
+}

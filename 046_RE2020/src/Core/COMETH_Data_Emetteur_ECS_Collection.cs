@@ -1,0 +1,14 @@
+using RE2020.Core.Engine;
+
+namespace RE2020.Core
+{
+    /// <summary>
+    /// Typed collection of hot-water emitters. It adds nothing to the base collection.
+    /// </summary>
+    internal class COMETH_Data_Emetteur_ECS_Collection : COMETH_Data_Base_Collection<COMETH_Data_Emetteur_ECS>
+    {
+        public COMETH_Data_Emetteur_ECS_Collection()
+        {
+        }
+    }
+}

@@ -1,0 +1,38 @@
+namespace RE2020.Core
+{
+    /// <summary>
+    /// Classe décrivant un générateur de type "poêle  inserts" dans RE2020
+    /// </summary>
+    internal class COMETH_Data_Generateur_Poele_Insert : COMETH_Data_Generateur
+    {
+        // ------------------------------------------------------------------
+        // Constructeur
+        // ------------------------------------------------------------------
+        /// <summary>
+        /// Constructeur
+        /// </summary>
+        public COMETH_Data_Generateur_Poele_Insert() 
+        {
+
+        }
+
+        // ------------------------------------------------------------------
+        // Propriétés
+        // ------------------------------------------------------------------
+        /// <summary>
+        /// Rendement du le rendement nominal
+        /// </summary>
+        public double Eta_H_sys_N { get; set; }
+
+        /// <summary>
+        /// Puissance aux auxiliaires de ventilation
+        /// </summary>
+        public double Pauxvent { get; set; }
+        /// <summary>
+        /// The wood fuel type is declared on this class, not inherited from the combustion
+        /// generator. The constructor sets no record name or defaults, so every numeric field
+        /// starts at 0.
+        /// </summary>
+        public RT_TypesCombustiblesBois TypeCombustibleBois { get; set; }
+    }
+}

@@ -1,0 +1,45 @@
+using RE2020.Core.Engine;
+
+namespace RE2020.Core
+{
+    /// <summary>
+    /// Description of COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Chauffage.
+    /// </summary>
+    internal class COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Chauffage : COMETH_Data_Generateur_Thermodynamique_AbsoGaz_MonoPoste
+    {
+        #region debut
+
+        /// <summary>
+        /// Theta_Max_Av
+        /// </summary>
+        public double Theta_Max_Av { get; set; }
+
+        /// <summary>
+        /// Theta_Min_Am
+        /// </summary>
+
+        public double Theta_Min_Am { get; set; }
+
+        /// <summary>
+        /// Temperatures_Max_Admissible_en_Entree_Unite_Exterieure
+        /// </summary>
+        public override double Theta_max_av_IGen
+        {
+            get
+            {
+                // When Type_Lim_T is Non_limitee the fixed value 100 is returned and Theta_Max_Av
+                // is ignored. Any other limit type returns Theta_Max_Av as stored, with no range
+                // check.
+                if (this.Type_Lim_T == E_Type_Lim_T.Non_limitee)
+                {
+                    return 100;
+                }
+                else
+                {
+                    return this.Theta_Max_Av;
+                }
+            }
+        }
+        #endregion
+    }
+}

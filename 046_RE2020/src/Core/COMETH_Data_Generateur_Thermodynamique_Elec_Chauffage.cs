@@ -1,0 +1,44 @@
+using RE2020.Core.Engine;
+
+namespace RE2020.Core
+{
+    /// <summary>
+    /// Description of COMETH_Data_Generateur_Thermodynamique_Elec_Chauffage.
+    /// </summary>
+    internal class COMETH_Data_Generateur_Thermodynamique_Elec_Chauffage : COMETH_Data_Generateur_Thermodynamique_Elec_MonoPoste
+    {
+        #region debut
+
+        /// <summary>
+        /// Theta_Max_Av
+        /// </summary>
+        public double Theta_Max_Av { get ;set; }
+
+        /// <summary>
+        /// Theta_Min_Am
+        /// </summary>
+
+        public double Theta_Min_Am { get; set; }
+
+        /// <summary>
+        /// Temperatures_Max_Admissible_en_Entree_Unite_Exterieure
+        /// </summary>
+        public override double Theta_max_av_IGen
+        {
+            get
+            {
+                // For Non_limitee the fixed value 100 is returned and Theta_Max_Av is ignored.
+                // Other limit types return Theta_Max_Av unchecked.
+                if (this.Type_Lim_T == E_Type_Lim_T.Non_limitee)
+                {
+                    return 100;
+                }
+                else
+                {
+                    return this.Theta_Max_Av;
+                }
+            }
+        }
+        #endregion
+    }
+}

@@ -1,0 +1,22 @@
+using RE2020.Core.Engine;
+
+namespace RE2020.Core
+{
+    /// <summary>
+    /// Hot-water electric unit that adds the Theta_Max_Av and Theta_Min_Am limits.
+    /// </summary>
+    class COMETH_Data_Generateur_Thermodynamique_Elec_ECS :
+      COMETH_Data_Generateur_Thermodynamique_Elec_MonoPoste
+    {
+        #region Accesseurs
+        public double Theta_Max_Av { get; set; }
+        public double Theta_Min_Am { get; set; }
+        #endregion
+        public COMETH_Data_Generateur_Thermodynamique_Elec_ECS() :
+      base()
+        {
+          
+        }
+
+    }
+}

@@ -1,0 +1,15 @@
+using RE2020.Core.Engine;
+
+namespace RE2020.Core
+{
+    /// <summary>
+    /// Typed collection of CTA cooling distributions. All of its behaviour comes from
+    /// COMETH_Collection_Base.
+    /// </summary>
+    internal class COMETH_Distribution_CTA_Froid_Collection : COMETH_Collection_Base<COMETH_Distribution_CTA_Froid>
+    {
+        public COMETH_Distribution_CTA_Froid_Collection() : base()
+        {
+        }
+    }
+}

@@ -1,0 +1,33 @@
+namespace RE2020.Core.Engine
+{
+  internal class COMETH_Flux_sl 
+  {
+    private COMETH_Baie_Collection m_Baie_Collection;
+
+    public COMETH_Flux_sl()
+    {
+    }
+
+    public COMETH_Baie_Collection Baie_Collection
+    { 
+      get { return m_Baie_Collection; }
+      set { m_Baie_Collection = value; }
+    }
+
+    /// <summary>
+    /// Sums Calcul_Flux_sl_baie over every bay, giving 0 for none. COMETH_Temp_es uses the total as
+    /// its outdoor temperature correction.
+    /// </summary>
+    public double Calcul_Flux_sl()
+    {
+      double sigmaphi_i_s_l_t = 0;
+      foreach(COMETH_Baie b in Baie_Collection)
+      {
+        sigmaphi_i_s_l_t+= b.Calcul_Flux_sl_baie();
+      }
+      return sigmaphi_i_s_l_t;
+    }
+
+
+  }
+}

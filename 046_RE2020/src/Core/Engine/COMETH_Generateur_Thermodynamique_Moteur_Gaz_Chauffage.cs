@@ -1,0 +1,153 @@
+using RE2020.Containers;
+using System;
+
+namespace RE2020.Core.Engine
+{
+    /// <summary>
+    /// Gas-engine heat pump for space heating only.
+    /// </summary>
+    internal class COMETH_Generateur_Thermodynamique_Moteur_Gaz_Chauffage : COMETH_Generateur_Thermodynamique_Moteur_Gaz_MonoPoste, IMoteur_Service_Chauffage
+    {
+        private double m_Theta_Max_Av = 0;
+        private double m_Theta_Min_Am = 0;
+
+        public COMETH_Generateur_Thermodynamique_Moteur_Gaz_Chauffage(
+            COMETH_Data_Generateur_Thermodynamique_Moteur_Gaz_Chauffage aGenerateur_Thermodynamique_Moteur_Gaz_Chauffage,
+            COMETH_Data_Sortie_Generateur aData_Sortie_Generateur,
+            int aPos_Gen,
+              int aId_raccord_gnr) : base(aGenerateur_Thermodynamique_Moteur_Gaz_Chauffage, aData_Sortie_Generateur, aPos_Gen, aId_raccord_gnr)
+        {
+            Copy(aGenerateur_Thermodynamique_Moteur_Gaz_Chauffage);
+            Id_Parent_Production_Stockage = aGenerateur_Thermodynamique_Moteur_Gaz_Chauffage.Id_Parent_Production_Stockage;
+            Q_Cef_Ch = new RT_Consommations_Energies();
+        }
+        public double Theta_Max_Av
+        {
+            get
+            {
+                return m_Theta_Max_Av;
+            }
+        }
+
+        public double Theta_Min_Am
+        {
+            get
+            {
+                return m_Theta_Min_Am;
+            }
+        }
+
+        public double Pn_Gen_Ch
+        {
+            get
+            {
+                return m_Pn_Gen;
+            }
+        }
+        public RT_Consommations_Energies Q_Cef_Ch { get; private set; }
+
+        private void Copy(COMETH_Data_Generateur_Thermodynamique_Moteur_Gaz_Chauffage aGenerateur_Thermodynamique_Moteur_Gaz)
+        {
+            m_Theta_Max_Av = aGenerateur_Thermodynamique_Moteur_Gaz.Theta_Max_Av;
+            m_Theta_Min_Am = aGenerateur_Thermodynamique_Moteur_Gaz.Theta_Min_Am;
+        }
+
+        public double Run_Ch(double aQreq, double aTheta_aval, double aRat_puiDispo)
+        {
+            Q_Cef_Ch.Clear();
+
+            Init_Variables();
+
+            // Off when there is no demand or no available power. Auxiliaries still follow
+            // aRat_puiDispo: with a ratio of 0.5 and zero demand, m_Paux = 0.5 * m_Paux0.
+            if (aQreq == 0 || aRat_puiDispo == 0)
+            {
+                m_LR = 0;
+                m_Pgaz_Cons_LR = 0;
+                m_Pfou_LR = 0;
+                m_Paux = m_Paux0 * aRat_puiDispo;
+            }
+            else
+            {
+                Calcul_Differencie(aQreq, aTheta_aval, aRat_puiDispo);
+            }
+
+            Calcul_Final_Donnees_Sortie(aQreq);
+
+            // Gas per unit times Rdim plus auxiliary electricity, assigned after Clear so nothing
+            // carries over between steps.
+            Q_Cef_Ch[Id_En_Gen] = m_Pgaz_Cons_LR * Data.Rdim;
+            Q_Cef_Ch[E_Id_En_Gen.Electricite] = Waux_Pro;
+
+            int tick = Cadenceur.T_Simul.Valeur;
+            // Assigned per tick, so a repeated call replaces these values; delivered heat below is
+            // accumulated instead.
+            m_Data_Sortie_Generateur.O_Waux_Pro[tick] = Waux_Pro;
+            m_Data_Sortie_Generateur.O_Taux_Charge_Ch[tick] = m_Taux_Charge;
+            m_Data_Sortie_Generateur.O_Phi_Rejet[tick] = m_Phi_Rejet;
+            m_Data_Sortie_Generateur.O_Q_Cef[tick].Add(E_Fonction_Generateur.Chauffage, Q_Cef_Ch);
+            m_Data_Sortie_Generateur.O_Q_fou_Ch[tick] += m_Q_fou;
+
+            return m_Q_fou;
+        }
+
+        protected override void Calcul_Puissance_Fournie_Pleine_Charge(double aQreq, double aTheta_aval, double aRat_puiDispo = 1)
+        {
+            // INITIALISATION
+            m_Pfou_pc_Brut = m_Pgaz_pc * m_GUE_pc;
+
+            // Without temperature control, unmet demand is what exceeds aRat_puiDispo * m_Pfou_pc,
+            // never below zero. Demand 50, ratio 0.5 and power 60 leave 20.
+            if (m_Type_Lim_T == E_Type_Lim_T.Pas_de_pilotage_par_temp)
+            {
+                m_Pfou_pc = m_Pfou_pc_Brut;
+                m_Q_rest = Math.Max(0d, aQreq - aRat_puiDispo * m_Pfou_pc);
+                return;
+            }
+
+            if (m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_ou_Tmin)
+            {
+                // Either bound violated stops the generator and leaves the whole demand unmet.
+                if (m_Theta_amont < m_Theta_Min_Am || aTheta_aval > m_Theta_Max_Av)
+                {
+                    m_Q_rest = aQreq;
+                    m_Pfou_pc = 0d;
+                }
+                else
+                {
+                    m_Pfou_pc = m_Pfou_pc_Brut;
+                }
+                return;
+            }
+
+            if (m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_et_Tmin)
+            {
+                // Only both bounds violated together stop the generator.
+                if (m_Theta_amont < m_Theta_Min_Am && aTheta_aval > m_Theta_Max_Av)
+                {
+                    // fonctionnement interdit
+                    m_Q_rest = aQreq;
+                    m_Pfou_pc = 0d;
+                    return;
+                }
+                else
+                {
+                    m_Pfou_pc = m_Pfou_pc_Brut;
+                }
+                return;
+            }
+
+        }
+
+        protected override void Calcul_Rejet()
+        {
+            // Math.Min keeps rejection at zero or below. Gas 10 and delivered 14 give -4 * Rdim.
+            m_Phi_Rejet = Math.Min(0d, m_Pgaz_Cons_LR - m_Pfou_LR) * Data.Rdim;
+        }
+
+        internal override void Calcul_Rat_Fonct_ECS()
+        {
+            m_Rat_Fonct_ECS = 0d;
+        }
+    }
+}

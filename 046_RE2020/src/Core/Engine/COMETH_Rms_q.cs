@@ -1,0 +1,41 @@
+namespace RE2020.Core.Engine
+{
+  internal class COMETH_Rms_q : COMETH_Objet, COMETH_IResistance
+  {
+    #region COMETH_IResistance Membres
+    private COMETH_Inertie m_COMETH_Inertie;
+    private double m_Rms_q; 
+    
+    public double R
+    {
+      get { return m_Rms_q; }
+    }
+
+    public COMETH_Inertie Inertie
+    { 
+      get { return m_COMETH_Inertie; }
+      set { m_COMETH_Inertie = value; }
+    }
+
+    public double Calculer_H(I_COMETH_Enveloppe aEnveloppe)
+    {
+      // H = Amq × 9.1. Example: Amq 200 gives 1820, and R ≈ 0.000549. COMETH_Rem and
+      // COMETH_Temp_em read this R.
+      return m_COMETH_Inertie.Amq * 9.1;
+    }
+
+    public double Calculer_R(I_COMETH_Enveloppe aEnveloppe)
+    {
+       m_Rms_q = 1.0 / ( m_COMETH_Inertie.Amq * 9.1);
+       return m_Rms_q;
+    }
+
+
+    #endregion COMETH_IResistance Membres
+
+
+    public COMETH_Rms_q()
+    {
+    }
+  }
+}

@@ -1,0 +1,21 @@
+#pragma warning disable CA1069, CS8981
+namespace RE2020.Core.Engine
+{
+    /// <summary>
+    /// Défini l'interface de calcul d'un module de cogénération
+    /// </summary>
+    interface NORBEMEX_Module_Cogeneration
+    {
+        /// <summary>
+        /// All members are get-only, and the interface does not derive from IObjetBase.
+        /// </summary>
+        double Pn_th_coge { get; }
+        double Taux_Ch_Activ_Coge { get; }
+        double Pn_Prelec { get; }
+        double R_Prelec { get; }
+        double R_activ_Prelec { get; }
+
+        E_Type_Appoint Id_app_inte { get; }
+        double Taux_activ_coge { get; }
+    }
+}

@@ -1,0 +1,18 @@
+using System.Xml.Serialization;
+using RE2020.CSTBDecoration;
+
+namespace RE2020 {
+
+
+    /// <summary>
+    /// <inheritdoc cref="RE2020.E_Id_FouGen" path="/info/example"/>
+    /// </summary>
+    public enum E_Id_FouGen_Mode13 {
+        /// <summary>
+        /// Only two functions, coded 1 and 2; XmlEnum text equals each value.
+        /// </summary>
+        [XmlEnum("0")] Sans_objet = 0,
+        [XmlEnum("1"), RentaRo_Enum("Chauffage")] Chauffage = 1,
+        [XmlEnum("2"), RentaRo_Enum("Chauffage_et_Refroidissement")] Chauffage_et_Refroidissement = 2,
+    }
+}

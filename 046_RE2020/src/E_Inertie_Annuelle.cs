@@ -1,0 +1,23 @@
+using RE2020.CSTBDecoration;
+using System.Xml.Serialization;
+
+namespace RE2020
+{
+    public enum E_Inertie_Annuelle
+    {
+        [XmlEnum("0"), RentaRo_Enum("Personnalisée")]
+        Custom = 0,
+        /// <summary>
+        /// ParDefaut takes code 1, so the classes start at 2 here but at 1 in
+        /// E_Inertie_Quotidienne.
+        /// </summary>
+        [XmlEnum("1"), RentaRo_Enum("Par défaut")]
+        ParDefaut = 1,
+        [XmlEnum("2"), RentaRo_Enum("Très légère")]
+        Tres_Legere = 2,
+        [XmlEnum("3"), RentaRo_Enum("Légère")]
+        Legere = 3,
+        [XmlEnum("4"), RentaRo_Enum("Moyenne")]
+        Moyenne = 4
+    }
+}

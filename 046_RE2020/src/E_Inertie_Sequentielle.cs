@@ -1,0 +1,25 @@
+using RE2020.CSTBDecoration;
+using System.Xml.Serialization;
+
+namespace RE2020
+{
+    /// <summary>
+    /// Codes 0 to 4 match E_Inertie_Annuelle. An unset field holds 0, which is Custom, not
+    /// ParDefaut.
+    /// </summary>
+    public enum E_Inertie_Sequentielle
+    {
+        [XmlEnum("0"), RentaRo_Enum("Personnalisée")]
+        Custom = 0,
+        [XmlEnum("1"), RentaRo_Enum("Par défaut")]
+        ParDefaut = 1,
+        [XmlEnum("2"), RentaRo_Enum("Très légère")]
+        Tres_Legere = 2,
+        [XmlEnum("3"), RentaRo_Enum("Légère")]
+        Legere = 3,
+        [XmlEnum("4"), RentaRo_Enum("Moyenne")]
+        Moyenne = 4,
+        [XmlEnum("5"), RentaRo_Enum("Lourde")]
+        Lourde = 5
+    }
+}

@@ -1,0 +1,19 @@
+using RE2020.CSTBDecoration;
+using System.Xml.Serialization;
+
+namespace RE2020
+{
+    public enum E_Lim_T
+    {
+        [XmlEnum("0"), RentaRo_Enum("Pas de limite des températures de sources")]
+        Pas_de_limite = 0,
+        /// <summary>
+        /// Code 1 stops only when both source limits are reached, while code 2 stops as soon as
+        /// either one is.
+        /// </summary>
+        [XmlEnum("1"), RentaRo_Enum("Arrêt sur les limites des deux température de source simultanément")]
+        Limite_sur_Tmax_et_Tmin = 1,
+        [XmlEnum("2"), RentaRo_Enum("Arrêt sur la limite de l'une ou l'autre température de source")]
+        Limite_sur_Tmax_ou_Tmin = 2,
+    }
+}

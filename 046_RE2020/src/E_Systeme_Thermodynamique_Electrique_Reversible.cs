@@ -1,0 +1,48 @@
+using RE2020.GARTARADecoration;
+using RE2020.LexiqueEnumeration;
+using System.Xml.Serialization;
+
+namespace RE2020
+{
+	/// <summary>
+	/// Enumeration repertoriant les types de systeme thermodynamiques électrique réversibles autorisables dans la règle RE2020 pour le heat_cool.
+	/// </summary>
+	public enum E_Systeme_Thermodynamique_Electrique_Reversible
+	{
+		/// <summary>
+		/// This list has no Sans_objet and no 0 member. An unset field therefore holds a value with
+		/// no name and no XmlEnum code.
+		/// </summary>
+		[XmlEnum("1")]
+		[RentaRo_Enum("Machine reversible air / eau")]
+		Machine_air_eau = 1,
+
+		[XmlEnum("2")]
+		[RentaRo_Enum("Machine reversible air extérieur / air recyclé")]
+		Machine_air_exterieur_air_recycle = 2,
+
+		[XmlEnum("3")]
+		[RentaRo_Enum("Machine reversible air extrait / air neuf")]
+		Machine_air_extrait_air_neuf = 3,
+
+		[XmlEnum("4")]
+		[RentaRo_Enum("Machine reversible eau glycolée / eau")]
+		Machine_eau_glycolee_eau = 4,
+
+		[XmlEnum("5")]
+		[RentaRo_Enum("Machine reversible eau de boucle / air")]
+		Machine_eau_de_boucle_air = 5,
+
+		[XmlEnum("6")]
+		[RentaRo_Enum("Machine reversible eau de nappe / air")]
+		Machine_eau_de_nappe_air = 6,
+
+		/// <summary>
+		/// Codes run from 1 to 7 with no gap.
+		/// </summary>
+		[XmlEnum("7")]
+		[RentaRo_Enum("Machine reversible eau de nappe / eau")]
+		Machine_eau_de_nappe_eau = 7,
+
+	};
+}

@@ -1,0 +1,27 @@
+using System.Xml.Serialization;
+using RE2020.GARTARADecoration;
+using System.Runtime.Serialization;
+
+namespace RE2020
+{
+    /// <summary>
+    /// Codes and labels per choice match E_Temperatures_Aval_Air_Exterieur_Eau_Ch, but the member
+    /// names differ. Code lookups carry over; name lookups do not.
+    /// </summary>
+    [DataContract]
+    public enum E_Temperatures_Aval_Air_Extrait_Air_Exterieur_Eau_Ch
+    {
+        [XmlEnum("0")]
+        Sans_Objet,
+        [XmlEnum("1")]
+        [RentaRo_Enum("32.5°C")] Trente_deux_et_demi_Celsius,
+        [XmlEnum("2")]
+        [RentaRo_Enum("32.5°C, 42.5°C")] Trente_deux_et_demi_Quarante_deux_et_demi_Celsius,
+        [XmlEnum("3")]
+        [RentaRo_Enum("32.5°C, 42.5°C, 51°C")] Trente_deux_et_demi_Quarante_deux_et_demi_Cinquante_un_Celsius,
+        [XmlEnum("4")]
+        [RentaRo_Enum("23.5°C, 32.5°C, 42.5°C, 51°C")] Vingt_trois_et_demi_Trente_deux_et_demi_Quarante_deux_et_demi_Cinquante_un_Celsius,
+        [XmlEnum("5")]
+        [RentaRo_Enum("23.5°C, 32.5°C, 42.5°C, 51°C, 60°C")] Vingt_trois_et_demi_Trente_deux_et_demi_Quarante_deux_et_demi_Cinquante_un_Soixante_Celsius
+    }
+};

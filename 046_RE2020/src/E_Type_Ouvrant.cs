@@ -1,0 +1,28 @@
+using RE2020.GARTARADecoration;
+using System.Xml.Serialization;
+
+namespace RE2020
+{
+    /// <summary>
+    /// Labels give opening angles: 90° for code 0, 15° for code 1 and 7° for code 2. Coulissant
+    /// gives no angle.
+    /// </summary>
+    public enum E_Type_Ouvrant
+    {
+        [XmlEnum("0")]
+        [RentaRo_Enum("Française ou Anglaise (angle d'ouverture de 90°)")]
+        Francaise_Anglaise = 0,
+
+        [XmlEnum("1")]
+        [RentaRo_Enum("Italienne et soufflet (angle d'ouverture de 15°)")]
+        Italienne_Soufflet = 1,
+
+        [XmlEnum("2")]
+        [RentaRo_Enum("Soufflet d'oscillo-battant (angle d'ouverture de 7°)")]
+        Soufflet_Auto_Oscillant = 2,
+
+        [XmlEnum("3")]
+        [RentaRo_Enum("Coulissant")]
+        Coulissant = 3
+    }
+}

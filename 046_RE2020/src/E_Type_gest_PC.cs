@@ -1,0 +1,22 @@
+using System.Xml.Serialization;
+using RE2020.CSTBDecoration;
+namespace RE2020
+    {
+    /// <summary>
+    /// Type de gestion de PC ou PCo
+    /// </summary>
+    public enum E_Type_gest_PC
+        {
+        /// <summary>
+        /// Code 0 uses the outdoor temperature alone. Code 1 adds the indoor air temperature to the
+        /// bypass decision.
+        /// </summary>
+        [XmlEnum("0")]
+        [RentaRo_Enum("Gestion du bypass en fonction de la température extérieure")]
+        ByPass_via_Text,
+
+        [XmlEnum("1")]
+        [RentaRo_Enum("Gestion du bypass en fonction de la température extérieure et de la température d’air intérieur")]
+        ByPass_via_Text_et_Tint
+        }
+    }

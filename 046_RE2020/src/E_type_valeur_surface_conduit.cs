@@ -1,0 +1,24 @@
+using System;
+using System.Xml.Serialization;
+using RE2020.GARTARADecoration;
+
+namespace RE2020
+{
+
+    /// <summary>
+    /// "0" means the value is computed by default; "1" means the user entered it.
+    /// </summary>
+    [Serializable()]
+    public enum E_type_valeur_surface_conduit
+    {
+        /// <remarks/>
+        [XmlEnum(value = "0")]
+        [RentaRo_Enum("Valeur par défaut => valeur calculée")]
+        Valeur_par_defaut,
+
+        /// <remarks/>
+        [XmlEnum(value = "1")]
+        [RentaRo_Enum("valeur saisie par l'utilisateur")]
+        Valeur_saisie
+    }
+}

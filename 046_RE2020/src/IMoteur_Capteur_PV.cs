@@ -1,0 +1,15 @@
+using COMETH.Moteur;
+using RE2020.GARTARADecoration;
+using RE2020_Serializer;
+
+namespace RE2020
+{
+    /// <summary>
+    /// Orientation is an int code, the same type as Id_Ori on windows and solar loops.
+    /// </summary>
+    public interface IMoteur_Capteur_PV
+    {
+        //Orientation
+        int Id_Ori { get; set; }
+    }
+}

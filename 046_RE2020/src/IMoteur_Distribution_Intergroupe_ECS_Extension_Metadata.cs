@@ -1,0 +1,13 @@
+using RE2020.GARTARADecoration;
+using COMETH.Moteur;
+
+namespace RE2020
+{
+    /// <summary>
+    /// Exposes only the read-only DataType string.
+    /// </summary>
+    public interface IMoteur_Distribution_Intergroupe_ECS_Extension_Metadata
+    {
+        string DataType { get; }
+    }
+}

@@ -1,0 +1,12 @@
+using COMETH.Moteur;
+
+namespace RE2020
+{
+    public interface IMoteur_Distribution_Intergroupe_Mixte_Extension_Metadata
+    {
+        /// <summary>
+        /// Exposes only the read-only DataType string.
+        /// </summary>
+        string DataType { get; }
+    }
+}

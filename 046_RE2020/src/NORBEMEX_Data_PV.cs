@@ -1,0 +1,24 @@
+using RE2020.GARTARADecoration;
+using RE2020_Serializer;
+
+namespace RE2020
+{
+    /// <summary>
+    /// Nb_capteurs_PV is an int count. The other inputs are doubles with no range set here.
+    /// </summary>
+    public interface NORBEMEX_Data_PV
+    {   
+
+        double Mu { get; set; }
+        double NOCT { get; set; }
+
+
+        double Pc { get; set; }
+
+        double Fm { get; set; }
+
+        int Nb_capteurs_PV { get; set; }
+
+
+    }
+}

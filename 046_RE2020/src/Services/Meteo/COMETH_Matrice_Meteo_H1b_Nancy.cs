@@ -1,0 +1,16 @@
+namespace RE2020.Services.Meteo;
+
+internal class COMETH_Matrice_Meteo_H1b_Nancy : NORBEMEX_Matrice_Meteo
+{
+    private double[,] m_Matrice_Meteo;
+
+    /// <summary>
+    /// Hands out the stored array itself; caller writes alter it.
+    /// </summary>
+    public double[,] Matrice_Meteo => m_Matrice_Meteo;
+
+    ~COMETH_Matrice_Meteo_H1b_Nancy()
+    {
+        m_Matrice_Meteo = null;
+    }
+}

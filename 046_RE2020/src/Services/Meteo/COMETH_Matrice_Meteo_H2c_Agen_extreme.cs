@@ -1,0 +1,16 @@
+namespace RE2020.Services.Meteo;
+
+internal class COMETH_Matrice_Meteo_H2c_Agen_extreme : NORBEMEX_Matrice_Meteo
+{
+    private double[,] m_Matrice_Meteo;
+
+    /// <summary>
+    /// Hands out the stored array itself; caller writes alter it.
+    /// </summary>
+    public double[,] Matrice_Meteo => m_Matrice_Meteo;
+
+    ~COMETH_Matrice_Meteo_H2c_Agen_extreme()
+    {
+        m_Matrice_Meteo = null;
+    }
+}

@@ -1,0 +1,56 @@
+Partial Class frmFanSelection
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+    Friend WithEvents Bar1 As DevExpress.XtraBars.Bar
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents btnBack As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents btnSelect As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents btnShowTech As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents trResults As DevExpress.XtraTreeList.TreeList
+    Friend WithEvents colModel As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents colSize As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents colVelocity As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents colPower As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents colTotalEfficiency As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents colStaticEfficiency As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents colSoundLevel As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents colSpeed As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents colRating As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents btnSelectDefault As System.Windows.Forms.Button
+    Friend WithEvents colPitch As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents btnAddToProject As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents pnlSelectingFans As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents LabelControl7 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LoadingCircle1 As MRG.Controls.UI.LoadingCircle
+    Friend WithEvents pnlInput As System.Windows.Forms.Panel
+    Friend WithEvents calAltitude As DevExpress.XtraEditors.CalcEdit
+    Friend WithEvents calTemp As DevExpress.XtraEditors.CalcEdit
+    Friend WithEvents lblAltitudeUnit As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblAltitude As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblTemperatureUnit As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblTemperature As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents grpProducts As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents grpMotor As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents cmbHertz As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents grpDutyPoint As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents calPressure As DevExpress.XtraEditors.CalcEdit
+    Friend WithEvents calVolume As DevExpress.XtraEditors.CalcEdit
+    Friend WithEvents lblPressure As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblVolume As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cmbVolumeUnit As DevExpress.XtraEditors.LookUpEdit
+    Friend WithEvents cmbPressureUnit As DevExpress.XtraEditors.LookUpEdit
+    Friend WithEvents colSFP As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents lblTwoSpeed As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cmbVoltage As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cmbPhase As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents lblElectricalSupply As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents calDensity As DevExpress.XtraEditors.CalcEdit
+    Friend WithEvents LabelControl4 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents btnSelect2 As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents navFanGroups As DevExpress.XtraNavBar.NavBarControl
+End Class

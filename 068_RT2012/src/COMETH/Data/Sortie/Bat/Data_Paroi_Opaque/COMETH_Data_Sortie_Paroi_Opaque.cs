@@ -1,0 +1,19 @@
+using RT2012.General.Adapters;
+using CSTB.Data;
+using COMETH.Moteur.Bat.Systeme;
+
+namespace COMETH.Data.Sortie.Bat.Data_Paroi_Opaque
+{
+    /// <summary>
+    /// Opaque wall output holding a single value that is not hourly.
+    /// </summary>
+    public class COMETH_Data_Sortie_Paroi_Opaque
+        : COMETH.Data.Objet.COMETH_Data_Objet_Base
+    {
+        public COMETH_Data_Sortie_Paroi_Opaque()
+        {
+            int aDuree_Simul = Cadenceur.Duree_Simul.Valeur;
+        }
+        public double O_Bther { get; set; }
+    }
+}

@@ -1,0 +1,24 @@
+using RT2012.Extensions;
+
+namespace COMETH.Data.Sortie.Dis.Data_Distribution
+{
+    /// <summary>
+    /// Réprésentation d'une collection de groupe de distribution
+    /// </summary>
+    internal class COMETH_Data_Sortie_Distribution_Groupe_Collection : COMETH_Data_Base_Collection<COMETH_Data_Sortie_Distribution_Groupe>
+    {
+        ///<summary>
+        /// Constucteur sans paramètre
+        ///</summary>
+        public COMETH_Data_Sortie_Distribution_Groupe_Collection()
+        {
+        }
+        /// <summary>
+        /// The empty finalizer makes each instance go through the finalization queue before it is
+        /// reclaimed.
+        /// </summary>
+        ~COMETH_Data_Sortie_Distribution_Groupe_Collection()
+        {
+        }
+    }
+}

@@ -1,0 +1,4 @@
+namespace COMETH.Data.Sortie.Pv.Data_Onduleur
+{
+
+}

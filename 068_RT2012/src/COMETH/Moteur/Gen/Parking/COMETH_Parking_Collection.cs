@@ -1,0 +1,18 @@
+#region
+
+using COMETH.Data;
+using RT2012.Extensions;
+using COMETH.Exceptions;
+
+#endregion
+
+namespace COMETH.Moteur.Gen.Parking
+{
+    /// <summary>
+    /// Cette classe permet de stocker les parkings. 
+    /// Cette classe herite de la classe COMETH_Collection_Base.
+    /// </summary>
+    internal class COMETH_Parking_Collection : COMETH_Collection_Base<COMETH_Parking>
+    {
+    }
+}

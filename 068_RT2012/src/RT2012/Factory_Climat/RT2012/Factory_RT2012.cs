@@ -1,0 +1,217 @@
+using RT2012.Entree.Eex;
+using RT2012.Extensions;
+
+
+namespace RT2012.Factory_Climat.RT2012
+{
+    using COMETH.Moteur.Eex.Meteo;
+
+    /// <summary>
+    /// Base for the climate factories. Construction fixes the Th-BC climate zone from the
+    /// department and the annual temperatures from zone and altitude class. SetUpClimat then fills
+    /// the shared Climat settings, which subclasses extend with weather data.
+    /// </summary>
+    abstract class Factory_RT2012 : COMETH.Moteur.COMETH_Objet, COMETH_IFactory_climat
+    {
+        #region Attributes
+        /// <summary>
+        /// Read-only simulation inputs. Every climate value in this class and its subclasses is
+        /// derived from them.
+        /// </summary>
+        protected readonly RT_Data_Simu m_RT_Data_Simu;
+        #endregion Attributes
+        #region Properties
+        /// <summary>
+        /// Climate zone derived from the department alone. Both the temperature tables here and the
+        /// weather-file choice in the Th-BC factory branch on it.
+        /// </summary>
+        public E_Zone_Climatique Zone_Climatique_Th_BC { get; private set; }
+        #endregion Properties
+
+        /// <summary>
+        /// Fills the altitude correction, calculation mode, Cven and summer zone. Overrides call
+        /// this first because they read Climat.Mode and Climat.Zone_Ete_Int_Lit, which are set
+        /// here.
+        /// </summary>
+        public virtual void SetUpClimat()
+        {
+            // Each altitude class maps to one fixed correction value. Any other class is rejected
+            // with an InputDataException naming the Altitude field.
+            if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.De_0_a_400_m)
+                Climat.CorrAlt = 100;
+            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.De_400_a_800_m)
+                Climat.CorrAlt = 500;
+            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.Superieure_a_800_m)
+                Climat.CorrAlt = 900;
+            else
+                throw new InputDataException("La classe d'altitude choisie n'est pas valable du point de vu de la RT2012", m_RT_Data_Simu, "Altitude");
+
+            // The mode is copied before any override runs, so the Th-BC factory can choose the H3
+            // weather file from it.
+            Climat.Mode.Valeur = m_RT_Data_Simu.Mode_Calcul_RT;
+            Climat.Cven = 0.9;
+            Climat.Zone_Ete_Int_Lit = m_RT_Data_Simu.Zone_Ete_Int_Lit;
+        }
+        protected void SetZoneClimatique()
+        {
+            // The department enum is passed as its integer value.
+            Zone_Climatique_Th_BC = Outil_Climat.GetZoneClimatique((int)m_RT_Data_Simu.Departement);
+        }
+
+        /// <summary>
+        /// Sets TAM and Delta_Ta from the altitude class and the Th-BC zone, so the zone must be
+        /// set before this runs. Within a zone, TAM drops by 2 per altitude class, e.g. H3:
+        /// 15.4455, 13.4455, 11.4455. Delta_Ta stays the same up to rounding in the last digits.
+        /// </summary>
+        protected virtual void SetTemperatureAnnuelleMoyenne()
+        {
+            #region Température annuelle et moyenne
+            // In the first two altitude classes, a zone outside the eight listed ones throws.
+            if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.De_0_a_400_m)
+            {
+                if (Zone_Climatique_Th_BC == E_Zone_Climatique.H3)
+                {
+                    Climat.TAM = 15.445505968382;
+                    Climat.Delta_Ta = 8.11809811827951;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2b)
+                {
+                    Climat.TAM = 12.7316880440348;
+                    Climat.Delta_Ta = 6.80039122503844;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2a)
+                {
+                    Climat.TAM = 11.8047234623016;
+                    Climat.Delta_Ta = 6.51070564516131;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2c)
+                {
+                    Climat.TAM = 12.9603096091483;
+                    Climat.Delta_Ta = 8.33844086021509;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1b)
+                {
+                    Climat.TAM = 11.2521580687831;
+                    Climat.Delta_Ta = 8.36602150537632;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1c)
+                {
+                    Climat.TAM = 12.3779680432881;
+                    Climat.Delta_Ta = 9.06666666666662;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1a)
+                {
+                    Climat.TAM = 11.5523767067759;
+                    Climat.Delta_Ta = 7.17149865591396;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2d)
+                {
+                    Climat.TAM = 14.2442620781064;
+                    Climat.Delta_Ta = 9.13399193548389;
+                }
+                else throw new InputDataException("Vous n'avez pas choisi une zone météorologique de France métropolitaine.\nVeuillez au préalable charger votre fichier météo *.Ray");
+            }
+            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.De_400_a_800_m)
+            {
+                if (Zone_Climatique_Th_BC == E_Zone_Climatique.H3)
+                {
+                    Climat.TAM = 13.445505968382;
+                    Climat.Delta_Ta = 8.11809811827953;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2b)
+                {
+                    Climat.TAM = 10.7316880440348;
+                    Climat.Delta_Ta = 6.80039122503844;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2a)
+                {
+                    Climat.TAM = 9.8047234623016;
+                    Climat.Delta_Ta = 6.51070564516131;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2c)
+                {
+                    Climat.TAM = 10.9603096091483;
+                    Climat.Delta_Ta = 8.33844086021508;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1b)
+                {
+                    Climat.TAM = 9.25215806878306;
+                    Climat.Delta_Ta = 8.36602150537633;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1c)
+                {
+                    Climat.TAM = 10.3779680432881;
+                    Climat.Delta_Ta = 9.06666666666663;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1a)
+                {
+                    Climat.TAM = 9.5523767067759;
+                    Climat.Delta_Ta = 7.17149865591397;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2d)
+                {
+                    Climat.TAM = 12.2442620781064;
+                    Climat.Delta_Ta = 9.1339919354839;
+                }
+                else throw new InputDataException("Vous n'avez pas choisi une zone météorologique de France métropolitaine.\nVeuillez au préalable charger votre fichier météo *.Ray");
+            }
+            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.Superieure_a_800_m)
+            {
+                if (Zone_Climatique_Th_BC == E_Zone_Climatique.H3)
+                {
+                    Climat.TAM = 11.445505968382;
+                    Climat.Delta_Ta = 8.11809811827953;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2b)
+                {
+                    Climat.TAM = 8.73168804403481;
+                    Climat.Delta_Ta = 6.80039122503841;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2a)
+                {
+                    Climat.TAM = 7.8047234623016;
+                    Climat.Delta_Ta = 6.51070564516131;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2c)
+                {
+                    Climat.TAM = 8.96030960914832;
+                    Climat.Delta_Ta = 8.33844086021507;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1b)
+                {
+                    Climat.TAM = 7.25215806878307;
+                    Climat.Delta_Ta = 8.36602150537634;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1c)
+                {
+                    Climat.TAM = 8.37796804328809;
+                    Climat.Delta_Ta = 9.06666666666663;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1a)
+                {
+                    Climat.TAM = 7.55237670677591;
+                    Climat.Delta_Ta = 7.17149865591398;
+                }
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2d)
+                {
+                    Climat.TAM = 10.2442620781064;
+                    Climat.Delta_Ta = 9.13399193548389;
+                }
+            }
+            #endregion Température annuelle et moyenne
+
+        }
+
+        /// <summary>
+        /// The order matters: SetZoneClimatique must run before SetTemperatureAnnuelleMoyenne,
+        /// which reads Zone_Climatique_Th_BC. A subclass override of SetTemperatureAnnuelleMoyenne
+        /// runs from here, before the subclass constructor body.
+        /// </summary>
+        protected Factory_RT2012(RT_Data_Simu aRT_Data_Simu)
+        {
+            m_RT_Data_Simu = aRT_Data_Simu;
+            SetZoneClimatique();
+            SetTemperatureAnnuelleMoyenne();
+        }
+    }
+}

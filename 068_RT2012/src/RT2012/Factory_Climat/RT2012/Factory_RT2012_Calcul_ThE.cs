@@ -1,0 +1,103 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using RT2012.Meteo;
+using RT2012.Entree.Eex;
+using RT2012.Extensions;
+using COMETH.Moteur.Eex.Meteo;
+using RT2012.Extensions.Enums;
+
+namespace RT2012.Factory_Climat.RT2012
+{
+    /// <summary>
+    /// Th-E calculation: picks the weather set from the department's Ea to Ed group and the summer
+    /// zone, rather than from the Th-BC zone.
+    /// </summary>
+    class Factory_RT2012_Calcul_ThE : Factory_RT2012
+    {
+        public Factory_RT2012_Calcul_ThE(RT_Data_Simu aRT_Data_Simu)
+            : base(aRT_Data_Simu)
+        {
+        }
+        #region Attributes
+        /// <summary>
+        /// Never assigned in this class, so it keeps its default value.
+        /// </summary>
+        public E_Zone_Climatique Zone_Climatique_Th_E { get; private set; }
+
+        /// <summary>
+        /// Department numbers for each summer group. The groups are checked in the order Ea, Eb,
+        /// Ec, Ed, so a number listed twice would take the first match. A number in no list throws.
+        /// </summary>
+        List<Int32> mDepartementDeEa = new List<Int32>() { 2, 14, 27, 59, 60, 61, 62, 76, 80, 22, 29, 35, 50, 56 };
+        List<Int32> mDepartementDeEb = new List<Int32>() { 8, 10, 45, 51, 52, 54, 55, 57, 58, 67, 68, 70, 89, 90, 18, 36, 37, 41, 44, 49, 53, 72, 79, 85, 86, 28, 75, 77, 78, 91, 92, 93, 94, 95, 88 };
+        List<Int32> mDepartementDeEc = new List<Int32>() { 1, 3, 15, 19, 16, 17, 21, 23, 25, 38, 39, 42, 43, 63, 69, 71, 73, 74, 87, 9, 12, 24, 31, 32, 33, 40, 46, 47, 64, 65, 81, 82 };
+        List<Int32> mDepartementDeEd = new List<Int32>() { 6, 11, 13, 30, 34, 66, 83, 99, 100, 4, 7, 26, 48, 84, 5 };
+        #endregion Attributes
+
+        public override void SetUpClimat()
+        {
+            // Runs first because Climat.Zone_Ete_Int_Lit, read below, is set there.
+            base.SetUpClimat();
+
+            COMETH_Matrice_Meteo lMatrice_Meteo = Climat.Matrice_Meteo;
+            // Construction de la météo
+            if (mDepartementDeEa.Contains((int)m_RT_Data_Simu.Departement))
+            {
+                // Zone Ea
+                if (Climat.Zone_Ete_Int_Lit == E_Zone_Ete.Interieur)
+                    lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Ea_interieur().Matrice_Meteo;
+                else
+                    lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Ea_littoral().Matrice_Meteo;
+                // Ea, Eb and Ec share 4 for both the base temperature and Eseq; Ed uses 3 for
+                // both.
+                Climat.Temp_Base.Valeur = 4;
+                Climat.Eseq = 4.0;
+            }
+            else if (mDepartementDeEb.Contains((int)m_RT_Data_Simu.Departement))
+            {
+                // Zone Eb
+                if (Climat.Zone_Ete_Int_Lit == E_Zone_Ete.Interieur)
+                    lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Eb_interieur().Matrice_Meteo;
+                else
+                    lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Eb_littoral().Matrice_Meteo;
+                Climat.Temp_Base.Valeur = 4;
+                Climat.Eseq = 4.0;
+            }
+            else if (mDepartementDeEc.Contains((int)m_RT_Data_Simu.Departement))
+            {
+                // Zone Ec
+                if (Climat.Zone_Ete_Int_Lit == E_Zone_Ete.Interieur)
+                    if (m_RT_Data_Simu.Departement == RT_Departement.Gers ||
+                        m_RT_Data_Simu.Departement == RT_Departement.Landes ||
+                        m_RT_Data_Simu.Departement == RT_Departement.Lot_et_Garonne ||
+                        m_RT_Data_Simu.Departement == RT_Departement.Pyrénées_Atlantiques ||
+                        m_RT_Data_Simu.Departement == RT_Departement.Tarn_et_Garonne)
+                        lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Ec_interieur_O().Matrice_Meteo;
+                    else
+                        lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Ec_interieur_E().Matrice_Meteo;
+                else
+                    lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Ec_littoral().Matrice_Meteo;
+                Climat.Temp_Base.Valeur = 4;
+                Climat.Eseq = 4.0;
+            }
+            else if (mDepartementDeEd.Contains((int)m_RT_Data_Simu.Departement))
+            {
+                // Zone Ed
+                if (Climat.Zone_Ete_Int_Lit == E_Zone_Ete.Littoral)
+                    if (m_RT_Data_Simu.Departement == RT_Departement.Alpes_Maritimes ||
+                        m_RT_Data_Simu.Departement == RT_Departement.Var ||
+                        m_RT_Data_Simu.Departement == RT_Departement.Corse_du_Sud ||
+                        m_RT_Data_Simu.Departement == RT_Departement.Haute_Corse)
+                        lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Ed_littoral_E().Matrice_Meteo;
+                    else
+                        lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Ed_littoral_O().Matrice_Meteo;
+                else
+                    lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Ed_interieur().Matrice_Meteo;
+                Climat.Temp_Base.Valeur = 3;
+                Climat.Eseq = 3.0;
+            }
+            else throw new InputDataException("Vous n'avez pas choisi une zone météorologique de France métropolitaine.\nVeuillez au préalable charger votre fichier météo *.Ray");
+        }
+    }
+}

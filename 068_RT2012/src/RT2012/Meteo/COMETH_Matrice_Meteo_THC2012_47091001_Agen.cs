@@ -1,0 +1,26 @@
+using RT2012.Extensions;
+using CSTB.Data.Lib.Interface;
+using CSTB.Data.Lib;
+
+namespace RT2012.Meteo
+{
+    class COMETH_Matrice_Meteo_THC2012_47091001_Agen : NORBEMEX_Matrice_Meteo
+    {
+        private double[,] m_Matrice_Meteo;
+        public double[,] Matrice_Meteo
+        {
+            // Returns the stored array itself, not a copy, so writes through this property change
+            // the table every other reader of this station sees.
+            get
+            {
+                return m_Matrice_Meteo;
+            }
+        }
+        //------------------------------------------
+        ~COMETH_Matrice_Meteo_THC2012_47091001_Agen()
+        {
+            m_Matrice_Meteo = null;
+        }
+        //------------------------------------------    
+    }
+}

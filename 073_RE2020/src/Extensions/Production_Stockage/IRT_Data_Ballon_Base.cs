@@ -1,0 +1,35 @@
+using System;
+using ANO_Createur_Acteur;
+using ANO_Createur_Acteur_WPF;
+using ANO_Dimelec;
+using ANO_DimElec_Network;
+using ANO_DimElec_Network_WPF;
+using ANO_Outils;
+using ANO_Outils_WPF;
+using ANO_Projet;
+using ANO_Projet_WPF;
+using ANO_Range;
+using ANO_Range_WPF;
+using System.Xml.Serialization;
+using RentaRo;
+using RentaRoWPF;
+using CSTB_Generic_CalculationService_WPF;
+using RE2020.Extensions.Base;
+using RE2020.Extensions.Enums;
+using RE2020.Extensions.Interfaces_Extension.Production_Stockage;
+
+namespace RE2020.Extensions.Production_Stockage
+{
+    /// <summary>
+    /// Common members of the tank data types. Index and Name can only be read through this
+    /// interface.
+    /// </summary>
+    public interface IRT_Data_Ballon_Base
+    {
+        int Index { get; }
+        string Name { get; }
+
+        // Les ballons sont désormais des géneraleurs virtuels
+        RT_Id_FouGen_Mode1 Id_Fou_Sto { get; }
+    }
+}

@@ -1,0 +1,6 @@
+''' <summary>
+''' Wait notice shown by SubmitReport during service calls. It has no close box.
+''' </summary>
+Class frmExceptionReporterPleaseWait
+
+End Class
