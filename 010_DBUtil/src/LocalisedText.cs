@@ -25,7 +25,7 @@ namespace DBUtil
 			if (!string.IsNullOrEmpty(currentLanguage))
 				language = currentLanguage.Substring(0,currentLanguage.IndexOf('-'));
 
-			var streamReader = new StreamReader(Util.UserApplicationPath + "\\Data\\LocalisedText_" + language + ".txt", Encoding.Default);
+			var streamReader = new StreamReader(Path.Combine(Util.UserApplicationPath, "Data", "LocalisedText_" + language + ".txt"), Encoding.Default);
             while (!streamReader.EndOfStream)
             {
                 var line = streamReader.ReadLine();

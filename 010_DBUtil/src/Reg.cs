@@ -22,7 +22,7 @@ namespace DBUtil
 
         public Reg()
         {
-            var streamReader = new StreamReader(Util.CommonApplicationPath + @"\MachReg2.dat");
+            var streamReader = new StreamReader(Path.Combine(Util.CommonApplicationPath, "MachReg2.dat"));
             while (!streamReader.EndOfStream)
             {
                 var line = Decrypt("DECRYPTION_PASSWORD_PLACEHOLDER", streamReader.ReadLine());

@@ -97,7 +97,7 @@ namespace DBUtil
         private SystemSettings()
         {
 
-            _settings = new Settings(Util.CommonApplicationPath + "\\DBSystemSettings.txt");
+            _settings = new Settings(Path.Combine(Util.CommonApplicationPath, "DBSystemSettings.txt"));
         }
 
         #endregion constructor
@@ -130,7 +130,7 @@ namespace DBUtil
 
         private UserSettings()
         {
-            _settings = new Settings(Util.UserApplicationPath + "\\DBUserSettings.txt");
+            _settings = new Settings(Path.Combine(Util.UserApplicationPath, "DBUserSettings.txt"));
         }        
 
         #endregion constructor

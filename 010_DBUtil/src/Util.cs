@@ -35,12 +35,12 @@ namespace DBUtil
             {
                 FileInfo info = new FileInfo(Assembly.GetExecutingAssembly().Location);
                 var syratixFolder = info.DirectoryName;
-                const string fileToLookFor = @"\SyraTix.vbg";
+                var fileToLookFor = Path.DirectorySeparatorChar + "SyraTix.vbg";
                 var folder = @"";
                 var filename = syratixFolder + folder + fileToLookFor;
                 while (!FileExists(filename))
                 {
-                    folder = @"\.." + folder;
+                    folder = Path.DirectorySeparatorChar + ".." + folder;
                     filename = syratixFolder + folder + fileToLookFor;
                 }
                 return new FileInfo(syratixFolder + folder).FullName;
@@ -56,7 +56,7 @@ namespace DBUtil
         {
             get
             {
-                return Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\\SyraTix";
+                return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SyraTix");
             }
         }
 
@@ -67,7 +67,7 @@ namespace DBUtil
                 //only for development rights, redirect user stuff to SyraTix folder
                 var path = DevRights 
                     ? SyraTixFolder 
-                    : Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) + "\\SyraTix";
+                    : Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "SyraTix");
                 return path;
             }
         }
