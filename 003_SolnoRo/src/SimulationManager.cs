@@ -29,10 +29,14 @@ namespace SolnoRo {
                 InitializeComponent();
                 viewer1.AutoSize = false;
                 viewer1.Anchor = AnchorStyles.Top | AnchorStyles.Bottom | AnchorStyles.Left | AnchorStyles.Right; ;
+                // The form's font scaling leaves viewer1's size as designed, so it fills the space
+                // between the strips instead (brought to the front so that it docks last).
+                viewer1.Dock = DockStyle.Fill;
+                viewer1.BringToFront();
                 // The button stays hidden until EnableGetJobFiles is called.
                 toolStripButtonGetJobFiles.Visible = false;
             } catch (Exception ex) {
-                MyMessageBox(ex.Message + @"\n" + ex.StackTrace);
+                MyMessageBox(ex.Message + "\n" + ex.StackTrace);
             }
         }
 
@@ -66,7 +70,7 @@ namespace SolnoRo {
         }
 
         void ProcessException(Exception exception) {
-            MyMessageBox(exception.Message + @"\n" + exception.StackTrace);
+            MyMessageBox(exception.Message + "\n" + exception.StackTrace);
         }
         /// <summary>
         /// UseWaitCursor doubles as the busy flag, so every control here is disabled while it is
@@ -96,7 +100,7 @@ namespace SolnoRo {
 
         void SetJobServerFolder() {
             try {
-                _jobServerFolder = Util.UserApplicationPath + @"\JobServer";
+                _jobServerFolder = Path.Combine(Util.UserApplicationPath, "JobServer");
             } catch (Exception e) {
                 ProcessException(e);
             }
@@ -111,7 +115,7 @@ namespace SolnoRo {
                     InitialiseLocalisationStrings();
                 }
                 SetJobServerFolder();
-                viewer1.JobServerFile = _jobServerFolder + @"\JobServers.txt";
+                viewer1.JobServerFile = Path.Combine(_jobServerFolder, "JobServers.txt");
                 viewer1.ViewJobs(_type, _parameter);
                 EnableDisable();
             } catch (Exception ex) {
@@ -149,7 +153,7 @@ namespace SolnoRo {
                 foreach(string file in files) {
                     if(regEx.Match(file).Success) {
                         sourceFiles.Add(file);
-                        destFiles.Add(_destFolder + @"\" + file);
+                        destFiles.Add(Path.Combine(_destFolder, file));
                     }
                 }
                 viewer1.GetJobFiles(curJob, sourceFiles, destFiles);
@@ -177,6 +181,7 @@ namespace SolnoRo {
             // Any status other than exactly "OK" gets the error icon.
             ToolStripStatusLabel statusIcon = new ToolStripStatusLabel() { Text = "", Image = (status == "OK") ? global::SolnoRo.Properties.Resources.Network___Checkmark_16_n_p : global::SolnoRo.Properties.Resources.Network___Error_16_n_p, AutoSize = true, Margin = new Padding(0, 0, 15, 0) };
             StatusStrip.Items.AddRange(new ToolStripItem[] { serverLabel, statusIcon });
+            StatusStrip.PerformLayout();
         }
 
         delegate void Del1(string s);
@@ -378,7 +383,7 @@ namespace SolnoRo {
             // The notify path is always the last argument.
             sb.Append(" \"" + notifyMessageFileName + "\"");
 
-            Process.Start("\"" + progFullName + "\"", sb.ToString());
+            Process.Start(progFullName, sb.ToString());
 
             // The UI thread waits here, checking every 200 ms, and leaves only once the viewer has
             // created the notify file.

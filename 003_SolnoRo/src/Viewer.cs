@@ -165,6 +165,7 @@ namespace SolnoRo
             ViewerGrid.CellValuePushed += ViewerGrid_CellValuePushed;
             ViewerGrid.ColumnHeaderMouseClick += ViewerGrid_ColumnHeaderMouseClick;
             ViewerGrid.CurrentCellDirtyStateChanged += ViewerGrid_CurrentCellDirtyStateChanged;
+            ViewerGrid.CellContentClick += ViewerGrid_CellContentClick;
             ViewerGrid.SelectionChanged += ViewerGrid_SelectionChanged;
             ViewerGrid.DoubleClick += ViewerGrid_DoubleClick;
             // 
@@ -1183,14 +1184,19 @@ namespace SolnoRo
                 {
                     // The tick count is kept in step here; GetSelectedJobs returns nothing while
                     // it is 0.
-                    this._jobs[index].Selected = (bool)e.Value;
-                    if (this._jobs[index].Selected)
+                    // Mono also pushes a tick that did not change when the current cell moves, so
+                    // only a change is counted.
+                    if (this._jobs[index].Selected != (bool)e.Value)
                     {
-                        this._selectedJobs++;
-                    }
-                    else
-                    {
-                        this._selectedJobs--;
+                        this._jobs[index].Selected = (bool)e.Value;
+                        if (this._jobs[index].Selected)
+                        {
+                            this._selectedJobs++;
+                        }
+                        else
+                        {
+                            this._selectedJobs--;
+                        }
                     }
                 }
                 this.RaiseChanged();
@@ -1202,6 +1208,13 @@ namespace SolnoRo
             // Commits a checkbox click at once, so CellValuePushed updates the tick count without
             // waiting for the cell to lose focus.
             ViewerGrid.CommitEdit(DataGridViewDataErrorContexts.Commit);
+        }
+
+        private void ViewerGrid_CellContentClick(object sender, DataGridViewCellEventArgs e)
+        {
+            // Mono raises no CurrentCellDirtyStateChanged for a check box click, so the click is
+            // committed here as well, ending the edit so that no stale tick is pushed later.
+            ViewerGrid.EndEdit();
         }
 
         private void ViewerGrid_ColumnHeaderMouseClick(object sender, DataGridViewCellMouseEventArgs e)

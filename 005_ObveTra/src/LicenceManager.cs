@@ -16,7 +16,7 @@ if(handler!=null)handler(value0);
 }internal LicenceManager(string modulesString,string moduleNames,string version,string activationUrl){version_=version;proxy_=null;
 modules_=null;
 activationUrl_=activationUrl;
-source_=DBUtil.Util.CommonApplicationPath+"\\Licences";
+source_=Path.Combine(DBUtil.Util.CommonApplicationPath,"Licences");
 if(!Directory.Exists(source_))Directory.CreateDirectory(source_);
 SetProxyServer();
 moduleCodes_=modulesString.Split(',');
@@ -202,7 +202,7 @@ return modules_[moduleCode];
 }}internal string StatusText{get{return proxy_.StatusText;
 }}internal void AddFile(string path){FileInfo fileInfo=new FileInfo(path);
 // File.Copy without overwrite throws if a file of that name already exists.
-System.IO.File.Copy(path,source_+"\\"+fileInfo.Name);
+System.IO.File.Copy(path,Path.Combine(source_,fileInfo.Name));
 }internal void Activate(string key,UserDetails userDetails){var args=new List<Object>{key,userDetails};
 new System.Threading.Thread(DoActivate).Start(args);
 }internal void Revoke(string key){var args=new List<Object>{key};

@@ -11,3 +11,6 @@ using System.Runtime.CompilerServices;
 [assembly: AssemblyTrademark("DBS.net")]
 [assembly: AssemblyCulture("")]
 [assembly: AssemblyFileVersion(Version.VersionString)]
+
+// ModuleLicenceClass is internal; its option-letter rule is tested.
+[assembly: InternalsVisibleTo("DBLicences.Tests")]

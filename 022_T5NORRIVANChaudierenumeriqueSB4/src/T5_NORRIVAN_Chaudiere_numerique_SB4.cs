@@ -68,7 +68,7 @@ namespace T5_NORRIVAN_Chaudiere_numerique_SB4
   // Attention la ligne suivante doit comporter le nom de l'assembly, le type de la classe SB4_Data.
   [Export(typeof(IMoteur_Generateur_Extension))]
   [ExportMetadata("DataType", "T5_NORRIVAN_Chaudiere_numerique_SB4.SB4_Data")]
-  public class SB4_Moteur : IMoteur_Service_ECS
+  public class SB4_Moteur : IMoteur_Service_ECS, IMoteur_Generateur_Extension
   {
     /// <summary>
     /// Données d'entrée spécifiques aux chaudières numériques
@@ -83,7 +83,7 @@ namespace T5_NORRIVAN_Chaudiere_numerique_SB4
       get; set;
     }
 
-    [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Mois)]
+    [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
     public ISortieMoteur<RT_Mois> IMOIS
     {
       get; set;
@@ -160,7 +160,7 @@ namespace T5_NORRIVAN_Chaudiere_numerique_SB4
       double Waux = _Data.Paux_delestage * (1.0 - Trpn) + _Data.Paux_chaudiere * _Data.Rdim;
 
       // Recopie des données vers l'interface
-      Q_Cef_Ecs[RT_Types_Energies.Elec] = 0.0;        // Gestion des sorties du calcul (non avancé sur le génerateur mais à préciser pour le service ECS)
+      Q_Cef_Ecs[RT_Types_Energies.Electricite] = 0.0;        // Gestion des sorties du calcul (non avancé sur le génerateur mais à préciser pour le service ECS)
       // Trpn = Pn / Pnmax, where Pnmax = Rdim × Pnom_chaudiere × 1000 is in W. Initialise requires
       // Rdim ≥ 1 and Pnom_chaudiere > 0, so it must run before Run_Ecs to keep this division
       // finite. With Best ≥ 0, Trpn lies in [0, 1]. Example: Best = 750 W against Pnmax = 500 W
@@ -217,7 +217,7 @@ namespace T5_NORRIVAN_Chaudiere_numerique_SB4
 
     public RT_Types_Energies Id_En_Gen
     {
-      get { return RT_Types_Energies.Elec; }
+      get { return RT_Types_Energies.Electricite; }
     }
 
     public Double Phi_vc

@@ -19,6 +19,19 @@ namespace RentaRo
 
         public string Title { get; set; }
 
+        /// <summary>
+        /// The attribute's other spelling, RentaRo_Enum(Data = "..."): the same display title.
+        /// </summary>
+        public string Data
+        {
+            get { return Title; }
+            set { Title = value; }
+        }
+
+        public RentaRo_EnumAttribute()
+        {
+        }
+
         public RentaRo_EnumAttribute(string aTitle)
 
         {

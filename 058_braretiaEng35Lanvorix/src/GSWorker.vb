@@ -22,7 +22,7 @@ Friend Class GSWorker
 
     ''=============================================================================
 
-    Public Function Calculate() As Integer
+    Public Function Calculate(Optional ByVal oData As IDatasetGS = Nothing) As Integer
         Dim iError As Integer = 0 ''error 
         Dim mSing As Singleton = Singleton.GetInstance() ''pointer to cache
         mCol = mSing.Col

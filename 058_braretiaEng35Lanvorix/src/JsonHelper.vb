@@ -110,7 +110,7 @@ Friend Class JsonHelper
     ''' <param name="oDataset">current IDataset</param>
     ''' <param name="oPropToIgnore">filed to ignore for overwrite</param>
     ''' <returns>name of property to fail</returns>
-    Friend Function WriteJsonInputToDataset(ByVal oRequest As Linq.JObject, ByRef oDataset As Object, ByVal oPropToIgnore As String()) As String
+    Friend Function WriteJsonInputToDataset(ByVal oRequest As Linq.JObject, ByRef oDataset As Object, ByVal ParamArray oPropToIgnore As String()) As String
 
         ' Declared outside the Try so the Catch can report which property failed.
         Dim sProp As String = ""
@@ -264,6 +264,13 @@ Friend Class JsonHelper
         ' Returns a complete object, start and end included.
         Return oHelper.GetAndClose()
 
+    End Function
+
+    ''' <summary>
+    ''' Short forms: the error type defaults to RSERR and the text to the message store's.
+    ''' </summary>
+    Public Shared Function SetRSTate(ByVal sRState As String, Optional ByVal iRType As Integer = RSType.RSERR) As String
+        Return SetRSTate(sRState, iRType, String.Empty)
     End Function
 
     ''' <summary>

@@ -9,7 +9,6 @@ Imports Newtonsoft.Json
 Partial Friend Class PTInterface
 
     Private moCyvelin As Object
-    Private moResult As Object
 
     ''' <summary>
     ''' Appends one block per call to the debug file: error codes, numbered results, then the eleven

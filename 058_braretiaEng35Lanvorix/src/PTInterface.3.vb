@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports System.Math
 Imports SpreadsheetGear
-Imports braretia.Eng35.Lanvorix.ptResults
 
 Partial Friend Class PTInterface
     Inherits SharedCalculations

@@ -10,8 +10,6 @@ Partial Friend Class PTInterface
     ''' fails only at run time.
     ''' </summary>
     Private moDef As Object
-    Private moCtrl As Object
-    Private moAir As Object
 
 #End Region
 

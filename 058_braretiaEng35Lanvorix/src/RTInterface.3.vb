@@ -1,6 +1,5 @@
 #Region "Import"
 Imports System.Math
-Imports braretia.General.Services
 #End Region
 
 Partial Friend Class RTInterface

@@ -1,4 +1,3 @@
-Imports braretia.Eng35.Lanvorix.SensorData
 
 Friend Partial Class RTInterface
     ' Reference to calculation- and result module

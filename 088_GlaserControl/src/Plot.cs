@@ -68,6 +68,9 @@ namespace GlaserControl {
 			double yMin = yMax;
 			
 			foreach (CPoint p in myCoordinates) {
+				if (p.myParameter > xMax) {
+					xMax = p.myParameter;
+				}
 				if (p.myVariable > yMax) {
 					yMax = p.myVariable;
 				} else {

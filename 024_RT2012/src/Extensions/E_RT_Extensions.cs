@@ -1,15 +1,7 @@
 using RentaRo;
-using RT2012.Extensions.Calcul_Matrice_Climat_Sous_Sol;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
-using RT2012.Extensions.Echangeur_Interne;
-using RT2012.Extensions.Gestion_Genie_Climatique_PAC_Sous_Sol;
-using RT2012.Extensions.Gestion_Regulation_Boucle_Chauffage_SSC;
-using RT2012.Extensions.Generateur_Ballon_Thermodynamique;
-using RT2012.Extensions.Generateur_Bivalent_Ballon_Thermodynamique;
 using RT2012.Extensions.Production_Stockage;
-using RT2012.Extensions.Sorbonne;
-using RT2012.Extensions.Ventilation_Mecanique;
 using System;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;
@@ -454,7 +446,7 @@ namespace RT2012.Extensions
         /// <summary>
         /// Builds the climate matrix for the given département.
         /// </summary>
-        double[,] SetMatriceClimat(RT_Departement aDepartement);
+        double[,] SetMatriceClimat(Enums.RT_Departement aDepartement);
     }
 
     /// <summary>

@@ -3,9 +3,7 @@ using System.Collections.Generic;
 using System.Globalization;
 using System.Linq;
 using System.Text;
-using System.Windows.Forms;
 using Microsoft.Win32;
-using RentaRo_Lib;
 using System.ComponentModel.Design;
 
 namespace RT2012.Extensions

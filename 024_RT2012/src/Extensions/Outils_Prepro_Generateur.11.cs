@@ -7,7 +7,7 @@ namespace RT2012.Extensions
     /// performance matrix against those temperatures. Every extractTemps method returns a new array
     /// on each call, so callers may sort or change it freely.
     /// </summary>
-    public class Outils_Prepro_Generateur
+    public partial class Outils_Prepro_Generateur
     {
 
         /// <summary>

@@ -1,7 +1,5 @@
-using GARTARA_Environment;
 using System;
 using System.Linq;
-using RentaRo_Lib;
 namespace RT2012.Extensions
 {
     public partial class Outils_Prepro_Generateur

@@ -2,12 +2,7 @@ using System;
 using System.Linq;
 using System.Xml.Serialization;
 
-using RT2012.Enumerators;
-using RT2012.Reglementation;
-using RT2012.Donnees;
 
-using CSTB.RT2012.PhysicEngines;
-using CSTB.RT2012.Utilities.Exceptions;
 
 namespace RT2012.Extensions
 {

@@ -1,8 +1,6 @@
-using GARTARA.RT2012.ClassesImpl.ImportExportCsv.Batiment;
 using System;
 using System.Linq;
 using System.Linq.Expressions;
-using System.ComponentModel.DataAnnotations;
 
 namespace RT2012.Extensions
 {

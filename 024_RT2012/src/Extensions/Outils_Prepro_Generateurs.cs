@@ -1,12 +1,7 @@
 using System;
 using System.Collections.Generic;
 
-using CSTB.RT2012.Moteur.Library;
-using CSTB.RT2012.Moteur.Library.Database;
-using CSTB.RT2012.Moteur.Library.Enums;
 using ParseReturn = System.Collections.Generic.IDictionary<string, dynamic>;
-using CSTB.Plugin;
-using CollectionsSDF;
 
 namespace RT2012.Extensions
 {

@@ -8,7 +8,7 @@ using System.ComponentModel.Composition.Hosting;
 using System.IO;
 using System.Xml.Serialization;
 
-namespace RT2012.Extensions
+namespace RT2012.Extensions.PlugOut
 {
     /// <summary>
     /// Singleton that collects MEF exports of data types and resolves them by the XmlRoot element

@@ -1,16 +1,9 @@
-using c_Produitbase;
 using System.CodeDom.Compiler;
 using System.ComponentModel.Composition;
 using System.Runtime.Serialization;
-using System.ServiceModel;
 using System.Xml.Linq;
 using System.Xml.Serialization;
-using c_Project;
 using RentaRo;
-using c_IfcStructureExtention;
-using c_IfcStructureExtention.Attributes;
-using pb.ToHTML;
-using RT_Extensions_Collection;
 
 namespace RT2012.Extensions
 {

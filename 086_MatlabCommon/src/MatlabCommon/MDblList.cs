@@ -110,7 +110,7 @@ namespace MatlabCommon
         /// </summary>
         /// <param name="values">Einzugebende Werte</param>
         /// <created>08.12.2011</created>
-        public void SetValues(double[] values)
+        public void SetValues(params double[] values)
         {
             // Es wird gezielt ab i = 1 gesetzt, da in einer MDblList bei i = 0 stets ein Dummy-Wert liegt!
             for (int i = 0; i < this.innerLength; i++)

@@ -1,4 +1,4 @@
-using MatlabCommon.ExchangerDefinitions;
+using static MatlabCommon.ExchangerDefinitions;
 
 namespace MatlabPWT {
 	/// <summary>

@@ -1,4 +1,3 @@
-using c_Project;
 using RentaRo;
 using RT2012.Extensions.PlugOut;
 

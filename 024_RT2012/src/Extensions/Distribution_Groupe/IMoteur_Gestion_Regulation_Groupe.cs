@@ -1,4 +1,3 @@
-using c_IfcStructureExtention.Attributes;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 

@@ -6,7 +6,6 @@ using RT2012.Extensions.Distribution_Intergroupe;
 using RT2012.Extensions.Emetteur_ECS;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions.Groupe;
-using RT2012.Extensions.Reseau_distribution;
 
 namespace RT2012.Extensions.Distribution_Groupe_ECS
 {

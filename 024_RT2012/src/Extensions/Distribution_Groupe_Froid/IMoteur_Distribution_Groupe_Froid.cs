@@ -3,7 +3,6 @@ using RT2012.Extensions.EspaceTampon;
 
 
 using RT2012.Extensions.Distribution_Intergroupe;
-using RT2012.Extensions.Reseau_distribution;
 
 namespace RT2012.Extensions.Distribution_Groupe_Froid
 {

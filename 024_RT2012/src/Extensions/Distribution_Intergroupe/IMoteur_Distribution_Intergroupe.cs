@@ -1,9 +1,6 @@
 using System.Collections.Generic;
-using RT2012.Extensions.Controleur;
-using RT2012.Extensions.Controleur_Reglage;
 using RT2012.Extensions.Distribution_Groupe;
 using RT2012.Extensions.EspaceTampon;
-using RT2012.Extensions.Reseau_distribution;
 
 namespace RT2012.Extensions.Distribution_Intergroupe
 {

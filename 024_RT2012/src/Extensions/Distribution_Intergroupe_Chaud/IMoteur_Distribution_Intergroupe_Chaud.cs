@@ -1,10 +1,7 @@
-using RT2012.Extensions.Controleur;
 
 
 
-using RT2012.Extensions.Controleur_Reglage;
 using RT2012.Extensions.Distribution_Groupe;
-using RT2012.Extensions._Component;
 
 namespace RT2012.Extensions.Distribution_Intergroupe_Chaud
 {

@@ -2,7 +2,6 @@ using System.Collections.Generic;
 using RT2012.Extensions.Distribution_Groupe;
 using RT2012.Extensions.Distribution_Groupe_ECS;
 using RT2012.Extensions.EspaceTampon;
-using RT2012.Extensions.Reseau_distribution;
 
 namespace RT2012.Extensions.Distribution_Intergroupe_ECS
 {

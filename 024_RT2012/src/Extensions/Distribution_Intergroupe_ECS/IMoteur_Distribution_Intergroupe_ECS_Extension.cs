@@ -1,7 +1,3 @@
-using RT2012.Extensions.Controleur_Reglage;
-using RT2012.Simulation;
-using RT2012.Simulation.Temporaire;
-using RT2012.Extensions._Component;
 using RT2012.Extensions.Distribution_Groupe;
 
 namespace RT2012.Extensions.Distribution_Intergroupe_ECS

@@ -1,4 +1,3 @@
-using RT2012.Simulation;
 
 namespace RT2012.Extensions.Distribution_Intergroupe_Mixte
 {

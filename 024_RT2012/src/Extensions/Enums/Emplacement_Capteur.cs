@@ -1,7 +1,6 @@
 using System;
 
 using RentaRo;
-using RentaRo.RentaRo_DataAccess;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;
 namespace RT2012.Extensions.Enums

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.ComponentModel.Composition;
 using System.ComponentModel.Composition.Hosting;
 
-using GARTARA.LibrairieSauvegarde;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Extensions.Distribution_Intergroupe_Mixte;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;

@@ -1,0 +1,18 @@
+namespace RT2012.Extensions
+{
+    /// <summary>
+    /// Data of a mechanical ventilation exported by a plug-in.
+    /// </summary>
+    public interface IData_Ventilation_Mecanique_Extension : IRT_Data_Ventilation_Mecanique, NORBEMEX_Data_Ventilation_Mecanique, IData_Extension
+    {
+    }
+
+    /// <summary>
+    /// Export metadata; the data exports carry none, so DataType defaults to null.
+    /// </summary>
+    public interface IData_Ventilation_Mecanique_Extension_Metadata
+    {
+        [System.ComponentModel.DefaultValue(null)]
+        string DataType { get; }
+    }
+}
