@@ -91,11 +91,19 @@ namespace SimulationManagerExample
 
             // The results viewer stand-in beside this program opens .eso files, unless one is registered.
             var viewer = SimulationManager.TryGetRegisteredApplication(".eso");
-            if (viewer == null || !File.Exists(viewer))
+            try
             {
-                Registry.ClassesRoot.CreateSubKey(".eso").SetValue(null, "DBResults.eso");
-                Registry.ClassesRoot.CreateSubKey(@"DBResults.eso\shell\open\command").SetValue(null,
-                    "\"" + Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DBResults.exe") + "\" \"%1\"");
+                if (viewer == null || !File.Exists(viewer))
+                {
+                    Registry.ClassesRoot.CreateSubKey(".eso").SetValue(null, "DBResults.eso");
+                    Registry.ClassesRoot.CreateSubKey(@"DBResults.eso\shell\open\command").SetValue(null,
+                        "\"" + Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DBResults.exe") + "\" \"%1\"");
+                }
+            }
+            catch (Exception e)
+            {
+                // Mono keeps HKEY_CLASSES_ROOT under /etc/mono/registry, which only root may write.
+                Console.Error.WriteLine("The results viewer could not be registered for .eso files: " + e.Message);
             }
         }
 

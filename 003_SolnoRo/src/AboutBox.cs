@@ -6,7 +6,7 @@ using DBUtil;
 namespace SolnoRo
 {
     /// <summary>
-    /// Names the program and the version of this library.
+    /// Names the program.
     /// </summary>
     public class AboutBox : Form
     {
@@ -17,8 +17,7 @@ namespace SolnoRo
         {
             InitializeComponent();
             Text = LocalisedText.Current["7171"];
-            ProductLabel.Text = SimulationManager.MessageBoxTitle + "\n" + LocalisedText.Current["7122"] +
-                "\nVersion " + typeof(AboutBox).Assembly.GetName().Version;
+            ProductLabel.Text = SimulationManager.MessageBoxTitle + "\n" + LocalisedText.Current["7122"];
         }
 
         private void InitializeComponent()
