@@ -3,7 +3,7 @@ Imports System.Text
 Public Class DataLayer
     Public Event OnFanData(ByVal Fan As ElteDorFan, ByRef Cancel As Boolean)
 
-    Public Sub GetDrawingAndDimensions(ByVal Conn As OleDb.OleDbConnection, Fan As ElteDorFan)
+    Public Sub GetDrawingAndDimensions(ByVal Conn As SqliteConnection, Fan As ElteDorFan)
         Dim SQL As New StringBuilder
 
         'set fan.DrawingEMF
@@ -14,7 +14,7 @@ Public Class DataLayer
         SQL.AppendLine("FROM tDimensionDetails")
         SQL.AppendLine("WHERE tDimensionDetails.fDimensionID = ?")
 
-        Using oDa As New OleDb.OleDbDataAdapter(SQL.ToString, Conn)
+        Using oDa As New SqliteDataAdapter(SQL.ToString, Conn)
             ' OLE DB binds the ? placeholder by position, so the drabetecer name has no effect.
             oDa.SelectCommand.Parameters.AddWithValue("@DimensionID", CStr(Fan.FanDimensionId))
             oDa.Fill(dtDim)
@@ -48,7 +48,7 @@ Public Class DataLayer
         End If
     End Sub
 
-    Public Sub GetPerformanceData(Connection As OleDb.OleDbConnection, ByVal Fan As ElteDorFan, ByVal PowerInput As Boolean)
+    Public Sub GetPerformanceData(Connection As SqliteConnection, ByVal Fan As ElteDorFan, ByVal PowerInput As Boolean)
         Fan.Curves.Clear()
 
         Dim dblPressureArray() As Double
@@ -449,7 +449,7 @@ Public Class DataLayer
                                                           SoundRow.f8000Hz)
     End Sub
 
-    Public Sub SoundSelection(Fan As ElteDorFan, Conn As OleDb.OleDbConnection)
+    Public Sub SoundSelection(Fan As ElteDorFan, Conn As SqliteConnection)
         ' All three spectra are cleared first so that early exits leave no stale data. Only
         ' BreakoutSpectrum is set by this method.
         Fan.InletSpectrum = Nothing
@@ -576,7 +576,7 @@ Public Class DataLayer
         End Select
     End Function
 
-    Function GetData(ByVal Info As ElteDorSelectionInformation, ByVal Accessories As Accessories, ByVal Conn As OleDb.OleDbConnection, Optional ByVal GetPerformanceData As Boolean = True) As ElteDorFan
+    Function GetData(ByVal Info As ElteDorSelectionInformation, ByVal Accessories As Accessories, ByVal Conn As SqliteConnection, Optional ByVal GetPerformanceData As Boolean = True) As ElteDorFan
         Try
             'get them from the database
             Dim dt As New ElteDorDataSet.tFanSelectionDataTable
@@ -628,9 +628,10 @@ Public Class DataLayer
                 End If
             End If
 
-            Dim oDa As New OleDb.OleDbDataAdapter(SQL.ToString, Conn)
+            Dim oDa As New SqliteDataAdapter(SQL.ToString, Conn)
             For Each FanGroupId As String In FanGroupIds
-                oDa.SelectCommand.Parameters.AddWithValue("?", FanGroupId)
+                ' Unnamed, so that several groups bind in order (same-named parameters clash in SQLite).
+                oDa.SelectCommand.Parameters.AddWithValue("", FanGroupId)
             Next
             oDa.Fill(dt)
 
@@ -765,7 +766,7 @@ Public Class DataLayer
         End Try
     End Function
 
-    Sub GetAccessories(Fan As ElteDorFan, Accessories As Accessories, ByVal Connection As OleDb.OleDbConnection)
+    Sub GetAccessories(Fan As ElteDorFan, Accessories As Accessories, ByVal Connection As SqliteConnection)
         If Accessories IsNot Nothing Then
             Using ota As New ElteDorDataSetTableAdapters.tAccessoryTableAdapter()
                 Using ods As New ElteDorDataSet.tAccessoryDataTable()
@@ -807,7 +808,7 @@ Public Class DataLayer
         End If
     End Sub
 
-    Function MotorSelection(ByVal Fan As ElteDorFan, ByVal Connection As OleDb.OleDbConnection) As Integer
+    Function MotorSelection(ByVal Fan As ElteDorFan, ByVal Connection As SqliteConnection) As Integer
         Fan.Motors.Clear()
 
         Dim Info As ElteDorSelectionInformation = CType(Fan.SelectionInformation, ElteDorSelectionInformation)
@@ -997,7 +998,7 @@ Public Class DataLayer
         Return YArray(Low) + ((YArray(High) - YArray(Low)) * Fraction)
     End Function
 
-    Function CheckMotorCurve(ByVal Fan As ElteDorFan, ByVal Connection As OleDb.OleDbConnection) As Boolean
+    Function CheckMotorCurve(ByVal Fan As ElteDorFan, ByVal Connection As SqliteConnection) As Boolean
         Using ota As New ElteDorDataSetTableAdapters.tMotorCurveTableAdapter
             ota.Connection = Connection
             'get their data

@@ -1,4 +1,4 @@
-Imports Drabetec.Cheetah2.ElteDor.Constants
+Imports Drabetec.Cheetah2.Constants
 
 ''' <summary>
 ''' Handles each candidate fan that DataLayer raises during Selection, then raises OnFanSelected or
@@ -7,7 +7,7 @@ Imports Drabetec.Cheetah2.ElteDor.Constants
 Public Class Selection
 
     Private WithEvents DataLayer As New DataLayer
-    Public Connection As New Data.OleDb.OleDbConnection(My.Settings.ElteDorConnectionString)
+    Public Connection As New SqliteConnection(My.Settings.ElteDorConnectionString)
 
     Public Event OnFanSelected(ByVal Fan As ElteDorFan, ByRef Cancel As Boolean)
     Public Event OnFanUnSelected(ByVal Fan As ElteDorFan, ByRef Cancel As Boolean)

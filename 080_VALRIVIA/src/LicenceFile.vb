@@ -36,10 +36,38 @@ Public Class LicenceFile
 #Region "Constants"
 
     Private Const LicenceFileVersion As String = "9.15"
-    Private Const LicenceValidationServer As String = "http://licencing.vendor.example/validation.aspx"
-    Private Const LicenceDistributionServer As String = "http://licencing.vendor.example/distribution.aspx"
-    Private Const LicenceChangesServer As String = "http://licencing.vendor.example/changes.aspx"
-    Private Const LSHostname As String = "licencing.vendor.example"
+
+    ' The licence server's address comes from setting LF_ServerURL (default http://licencing.vendor.example/).
+    Private ReadOnly Property LicenceServer As String
+        Get
+            If SettingExists("LF_ServerURL") AndAlso Not String.IsNullOrEmpty(_Settings("LF_ServerURL")) Then Return _Settings("LF_ServerURL")
+            Return My.Settings.LF_ServerURL
+        End Get
+    End Property
+
+    Private ReadOnly Property LicenceValidationServer As String
+        Get
+            Return New Uri(New Uri(LicenceServer), "validation.aspx").ToString()
+        End Get
+    End Property
+
+    Private ReadOnly Property LicenceDistributionServer As String
+        Get
+            Return New Uri(New Uri(LicenceServer), "distribution.aspx").ToString()
+        End Get
+    End Property
+
+    Private ReadOnly Property LicenceChangesServer As String
+        Get
+            Return New Uri(New Uri(LicenceServer), "changes.aspx").ToString()
+        End Get
+    End Property
+
+    Private ReadOnly Property LSHostname As String
+        Get
+            Return New Uri(LicenceServer).Host
+        End Get
+    End Property
 
 #End Region
 
@@ -653,7 +681,7 @@ Public Class LicenceFile
 
                     Using n As New System.Net.WebClient()
 
-                        Using n.OpenRead("http://licencing.vendor.example")
+                        Using n.OpenRead(LicenceServer)
 
                             networkAvailable = True
 

@@ -62,6 +62,7 @@ Public Class clsExceptionReporter
         ' instead of opening the dialog.
         If Not Debugger.IsAttached Then
             AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf ExceptionHandler
+            AddHandler Application.ThreadException, AddressOf ThreadExceptionHandler
         End If
 
     End Sub
@@ -173,6 +174,10 @@ Public Class clsExceptionReporter
                 ' follow block the UI thread.
                 pw.Show()
                 pw.Refresh()
+                ' Under Mono the service calls, made on the UI thread, wait on callbacks posted to its
+                ' (then blocked) synchronization context and time out; they go without it.
+                Dim uiContext As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+                Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
                 Try
                     ' Example: an untouched exception report loses the whole prompt block, leaving
                     ' only the system details and stack trace.
@@ -184,11 +189,13 @@ Public Class clsExceptionReporter
 
 
 
-                    ' Transport security means HTTPS, so the endpoint address must use https.
-                    Dim binding As New BasicHttpBinding(BasicHttpSecurityMode.Transport)
+                    ' The address comes from setting ER_ServiceURL. Transport security means HTTPS,
+                    ' so an https address uses it; a plain http address (a local stand-in) goes without.
+                    Dim serviceURL As New Uri(My.Settings.ER_ServiceURL)
+                    Dim binding As New BasicHttpBinding(If(serviceURL.Scheme = Uri.UriSchemeHttps, BasicHttpSecurityMode.Transport, BasicHttpSecurityMode.None))
                     binding.UseDefaultWebProxy = True
 
-                    Using client As New APIClient(binding, New EndpointAddress("https://support.example/api.svc"))
+                    Using client As New APIClient(binding, New EndpointAddress(serviceURL))
                         ' The token is passed to every later call on this client.
                         Dim token As String = client.GetToken(_username, _password)
 
@@ -228,6 +235,7 @@ Public Class clsExceptionReporter
                     End Using
                 Catch ex As Exception
                 End Try
+                Threading.SynchronizationContext.SetSynchronizationContext(uiContext)
 
                 pw.Close()
             End Using

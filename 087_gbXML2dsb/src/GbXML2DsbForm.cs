@@ -894,6 +894,7 @@ namespace gbXML2dsb
             ((ISketchDSite)sketchControl.GetSite()).AddAttribute("SourceApplication", "Revit");
             var postProcessor = new PostProcessor(gbXMLFile, _gbXMLFile, site, building);
             postProcessor.Process();
+            ModelReport = postProcessor.ModelReport;
             sketchControl.FitWindow();
             if (sketchControl.SetCommand("ORBITVIEW") == 0)
             {

@@ -1418,15 +1418,41 @@ namespace SKETCHLib
         }
 
         /// <summary>
-        /// Runs Finalize directly, then suppresses finalization so the collector does not run it a
-        /// second time. This method removes no listed handlers itself.
+        /// Ends every subscription and releases the connection point, then suppresses finalization
+        /// so the collector does not run it a second time.
         /// </summary>
         public void Dispose()
         {
-            this.Finalize();
-            // This comes after Finalize, so if Finalize throws, the object stays queued for
+            this.ReleaseSinks();
+            // This comes after ReleaseSinks, so if it throws, the object stays queued for
             // finalization.
             GC.SuppressFinalize(this);
+        }
+
+        ~_DSketchEvents_EventProvider()
+        {
+            this.ReleaseSinks();
+        }
+
+        /// <summary>
+        /// Unadvises every helper still listed and drops the connection point, as the finalizer of
+        /// the imported provider does.
+        /// </summary>
+        private void ReleaseSinks()
+        {
+            lock (this)
+            {
+                if (this.m_ConnectionPoint != null)
+                {
+                    foreach (_DSketchEvents_SinkHelper helper in this.m_aEventSinkHelpers)
+                    {
+                        this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
         }
 
         /// <summary>
