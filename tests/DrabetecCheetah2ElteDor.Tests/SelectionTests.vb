@@ -1,0 +1,169 @@
+Imports System.IO
+Imports Units = Drabetec.Cheetah2.Constants
+
+''' <summary>Fan selection on the shipped ElteDor database (fans EDA 315, 400 and 500 at 1400 rpm).</summary>
+Public Class SelectionTests
+
+    Private ReadOnly Selected As New List(Of ElteDorFan)
+    Private ReadOnly Rejected As New List(Of ElteDorFan)
+    Private Completed As Integer = -1
+
+    Private Sub FanSelected(ByVal Fan As ElteDorFan, ByRef Cancel As Boolean)
+        Selected.Add(Fan)
+    End Sub
+
+    Private Sub FanUnSelected(ByVal Fan As ElteDorFan, ByRef Cancel As Boolean)
+        Rejected.Add(Fan)
+    End Sub
+
+    Private Sub SelectionComplete(ByVal ResultCount As Integer)
+        Completed = ResultCount
+    End Sub
+
+    Private Function RunSelection(ByVal VolumeM3h As Double, ByVal PressurePa As Double, Optional ByVal ServiceFactor As Double = 0.15, Optional ByVal FanGroups As ArrayList = Nothing) As Selection
+        Dim Info As New ElteDorSelectionInformation With {.ServiceFactor = ServiceFactor, .FanGroups = FanGroups}
+        Info.VolumeUnit = Units.VolumeUnit.CubicMetresPerHour
+        Info.PressureUnit = Units.PressureUnit.Pascal
+        Info.PowerUnit = Units.PowerUnit.kW
+        Info.Volume = VolumeM3h
+        Info.Pressure = PressurePa
+        Dim Selection As New Selection
+        AddHandler Selection.OnFanSelected, AddressOf FanSelected
+        AddHandler Selection.OnFanUnSelected, AddressOf FanUnSelected
+        AddHandler Selection.OnFanSelectionComplete, AddressOf SelectionComplete
+        Selection.Selection(Info, Nothing)
+        Return Selection
+    End Function
+
+    <Fact>
+    Public Sub SelectsTheFansWhoseCurvesReachTheDutyPoint()
+        RunSelection(5000, 150)
+
+        Assert.Equal({"EDA 400/4", "EDA 500/4"}, Selected.Select(Function(f) f.Description).ToArray())
+        Assert.Equal(2, Completed)
+        Dim Fan400 = Selected(0)
+        ' On the system curve through 5000 m3/h and 150 Pa the 400 meets its curve beyond the duty.
+        Assert.InRange(Fan400.SelectionVolume, 5000.0, 6000.0)
+        Assert.Equal(150 / 5000.0 ^ 2, Fan400.SelectionStaticPressure / Fan400.SelectionVolume ^ 2, 6)
+        ' About 430 W shaft power plus 15 % service factor: the 750 W motor is the smallest that fits.
+        Assert.Equal(0.75, Fan400.Motors.ActiveMotor.RatedPower)
+        Assert.Equal(76.0, Fan400.BreakoutSpectrum.dB(Units.OctaveBand.Octave63))
+        ' About 50 % overall efficiency at about 0.54 kW input: grade N 58 passes the 2015 axial target (N 40).
+        Assert.Equal("2015 - FMEG 58", Fan400.ERP)
+
+        Dim Fan315 = Rejected.Single()
+        Assert.Equal("EDA 315/4", Fan315.Description)
+        Assert.Equal(1000, Fan315.RejectionResult)
+    End Sub
+
+    <Fact>
+    Public Sub DutyPointNoFanReachesCompletesWithNoSelection()
+        RunSelection(20000, 500)
+
+        Assert.Empty(Selected)
+        Assert.Equal(3, Rejected.Count)
+        Assert.Equal(0, Completed)
+    End Sub
+
+    <Fact>
+    Public Sub FanGroupFilterTakesSeveralGroups()
+        RunSelection(5000, 150, FanGroups:=New ArrayList From {"OTHER", "EDA"})
+
+        Assert.Equal(2, Completed)
+        Assert.Equal(3, Selected.Count + Rejected.Count)
+    End Sub
+
+    <Fact>
+    Public Sub DrawingAndDimensionsComeFromTheFanDimensionId()
+        Dim Fan As New ElteDorFan With {.FanDimensionId = "D400"}
+        Using Connection = New Selection().Connection
+            Connection.Open()
+            Call New DataLayer().GetDrawingAndDimensions(Connection, Fan)
+        End Using
+
+        Assert.Equal("eda400.wmf", Fan.DrawingEMF)
+        Assert.Equal("eda400.dxf", Fan.DrawingDXF)
+        ' Dimension C has no value and is left out.
+        Assert.Equal({"A=400", "B=460"}, Fan.DrawingDimensions.Select(Function(d) d.Key & "=" & d.Value).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub FanWithoutAMotorLargeEnoughIsRejected()
+        ' A service factor of 2 asks for three times the shaft power: the 400 (about 0.43 kW) still gets the
+        ' 1.5 kW motor, the 500 (about 1 kW) finds no motor that large.
+        RunSelection(5000, 150, 2)
+
+        Assert.Equal({"EDA 400/4"}, Selected.Select(Function(f) f.Description).ToArray())
+        Dim Fan500 = Rejected.Single(Function(f) f.Description = "EDA 500/4")
+        Assert.Equal(7000, Fan500.RejectionResult)
+    End Sub
+
+    <Fact>
+    Public Sub PerformanceDataIsResampledToThirtyPoints()
+        Dim Fan As New ElteDorFan With {.CurveSetId = "CS400", .SelectionSpeed = 1400, .Diameter = 400}
+        Using Connection = New Selection().Connection
+            Connection.Open()
+            Call New DataLayer().GetPerformanceData(Connection, Fan, False)
+        End Using
+
+        Dim Curve = Fan.Curves.Curves.Single()
+        Assert.Equal(30, Curve.Volume.Length)
+        Assert.Equal(0.0, Curve.Volume(0))
+        Assert.Equal(8500 / 3600.0, Curve.Volume(29), 9)
+        Assert.Equal(300.0, Curve.Pressure(0), 9)
+        Assert.Equal(0.0, Curve.Pressure(29), 9)
+        Assert.Equal(6, Curve.TestVolume.Length)
+        Assert.Equal(430.0, Curve.TestPower(3))
+    End Sub
+
+    <Fact>
+    Public Sub DriveLossFollowsThePoleTable()
+        Dim Fan As New ElteDorFan With {.SelectionPower = 3}
+        Fan.SelectionInformation.PowerUnit = Units.PowerUnit.kW
+
+        ' 3 kW: 6 % on the 2-pole table, 9.2 % on the 4-pole one.
+        Assert.Equal(0.18, SelectionTools.CalculateDriveLoss(Fan, 2), 9)
+        Assert.Equal(0.276, SelectionTools.CalculateDriveLoss(Fan, 4), 9)
+    End Sub
+
+    <Fact>
+    Public Sub SoundPowerBecomesAWeightedPressureAtADistance()
+        Dim Spectrum As New SoundSpectrum(Units.SoundUnit.Lw) With {.Speed = 1400}
+        For Band = 0 To 7
+            Spectrum.dB(Band) = 80
+        Next
+
+        Dim Result = Spectrum.CalculateSpectrum(Units.SoundUnit.LpA, 2800, 2, Units.DistanceUnit.Metre, SoundSpectrum.eDirectivityConstant.Hemispherical)
+
+        ' +50·log10(2) for the doubled speed, 10·log10(2 / (4π·2²)) for 2 m hemispherical, A-weighting per band.
+        Dim Expected = 80 + 50 * Math.Log10(2) + 10 * Math.Log10(2 / (4 * Math.PI * 4))
+        Assert.Equal(Expected - 26.2, Result.dB(Units.OctaveBand.Octave63), 6)
+        Assert.Equal(Expected, Result.dB(Units.OctaveBand.Octave1000), 6)
+        Assert.Equal(Units.SoundUnit.LpA, Result.Unit)
+    End Sub
+
+    <Fact>
+    Public Sub ProjectIsSavedAndReopenedWithOldCodesUpgraded()
+        RunSelection(5000, 150)
+        Dim Fan = Selected(0)
+        CType(Fan.Motors.ActiveMotor, ElteDorMotor).StartTypeId = "1"
+        Dim Project As New Project With {.Name = "School"}
+        Project.Add(Fan)
+        Dim File = Path.GetTempFileName()
+        Try
+            Helpers.SerializeToFile(Project, File, True, True)
+            Dim Reopened As Object = Nothing
+            Helpers.DeserializeFromPath(File, Reopened, True)
+            Dim Loaded = CType(Reopened, Project)
+            Loaded.UpgradeProject()
+
+            Dim LoadedFan = CType(Loaded.FindByGuid(Fan.Guid), ElteDorFan)
+            Assert.Equal("School", Loaded.Name)
+            Assert.Equal("EDA 400/4", LoadedFan.Description)
+            Assert.Equal(Fan.SelectionVolume, LoadedFan.SelectionVolume)
+            Assert.Equal("msDOL", CType(LoadedFan.Motors.ActiveMotor, ElteDorMotor).StartTypeId)
+        Finally
+            IO.File.Delete(File)
+        End Try
+    End Sub
+End Class
