@@ -15,4 +15,12 @@ namespace RT2012.Extensions
         [System.ComponentModel.DefaultValue(null)]
         string DataType { get; }
     }
+
+    /// <summary>
+    /// Marks the data of a variable air flow (DAV) ventilation, whose supply fans are
+    /// IMoteur_Ventil_Specifique_Souffle_DAV.
+    /// </summary>
+    public interface IData_Ventilation_Mecanique_DAV
+    {
+    }
 }

@@ -37,6 +37,13 @@ namespace RT2012.Extensions
         [RentaRo.RentaRo_Enum("Echangeur de type écoulements à courants croisés avec les deux fluides brassés")]
         Ecoulements_A_Courants_Croises_Avec_Les_Deux_Fluides_Brasses = 2,
 
+        /// <summary>
+        /// Echangeurs individuels d'une ventilation double flux (plug-in BRAROTO_VMC_Double_Flux_Ech_Indiv)
+        /// </summary>
+        [XmlEnum("3")]
+        [RentaRo.RentaRo_Enum("Echangeurs double flux individuels")]
+        Ech_Double_Flux_Indiv = 3,
+
 
 
     }
