@@ -1,6 +1,5 @@
 using System.Xml.Serialization;
 using RentaRo;
-using RT2012_Extensions;
 
 namespace T5_LORMEVEX_PAC_TS
 {
