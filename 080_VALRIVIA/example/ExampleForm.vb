@@ -41,8 +41,8 @@ Public Class ExampleForm
     Private Sub ExampleForm_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Log("Stand-ins: licence server " & LicenceServerAddress & ", update service " & UpdateServiceAddress & ", tracker " & TrackerAddress)
 
-        ' 1. Licence: an example licence that expired yesterday, checked against the licence server.
-        Dim lic As New LicenceFile(ExampleKey, LicenceFile.LockLevels.MACHINE) With {.ValidUntil = Date.UtcNow.Date.AddDays(-1)}
+        ' 1. Licence: an example licence that expired on 13 January 2020, checked against the licence server.
+        Dim lic As New LicenceFile(ExampleKey, LicenceFile.LockLevels.MACHINE) With {.ValidUntil = New Date(2020, 1, 13)}
         lic.Items.Add("Feature", New LicenceFile.ItemObject("Example"))
         lic.LoadLicenceFile(lic.GenerateLicenceFile())
         Log(String.Format("Licence {0}: file valid {1}, expired {2}, IsValid {3}", lic.LicenceGUID, lic.IsFileValid(), lic.IsExpired(), lic.IsValid()))
@@ -56,8 +56,8 @@ Public Class ExampleForm
         File.WriteAllText(Path.Combine(My.Application.Info.DirectoryPath, "example-data.txt"), "VALRIVIA example data, version 1 (installed)" & vbLf)
         _WU = New clsWU()
         _Banner.WU = _WU
-        AddHandler _WU.OnRequestRestart, Sub() BeginInvoke(New MethodInvoker(Sub() Log("Update: downloaded " & String.Join(", ", UpdatedFilesText()) & "; restart banner shown")))
-        AddHandler _WU.OnComplete, Sub(updated) BeginInvoke(New MethodInvoker(Sub() Log("Update run complete, updated: " & updated)))
+        AddHandler _WU.OnRequestRestart, Sub() _Pending.Enqueue("Update: downloaded " & String.Join(", ", UpdatedFilesText()) & "; restart banner shown")
+        AddHandler _WU.OnComplete, Sub(updated) _Pending.Enqueue("Update run complete, updated: " & updated)
         _WU.Update("", False)
 
         ' 3. Exception: three seconds later the status line's next paint throws, so no Try catches
@@ -100,7 +100,7 @@ Public Class ExampleForm
     End Sub
 
     ' Called on the tracker's service thread while the reporter waits for its answer: the line
-    ' is queued and the window's timer writes it.
+    ' is queued and the window's timer writes it (as are the update's lines, from its worker).
     Private Sub Tracker_IssueChanged(issue As SupportTracker.Issue)
         Dim attachments As String = String.Join(", ", issue.Attachments.Select(Function(a) String.Format("{0} ({1} bytes)", a.Key, a.Value.Length)))
         _Pending.Enqueue(String.Format("Tracker received issue {0} ""{1}"" from {2}: tags [{3}], {4} comment(s), attachments [{5}]", issue.Id, issue.Title, issue.ReportedBy, String.Join(", ", issue.Tags), issue.Comments.Count, attachments))

@@ -17,6 +17,11 @@ Module Program
     Sub Main(args() As String)
         Dim folder As String = My.Application.Info.DirectoryPath
 
+        ' After the restart button the previous instance may still hold the ports for a moment.
+        For attempt As Integer = 1 To 20
+            If Net.NetworkInformation.IPGlobalProperties.GetIPGlobalProperties().GetActiveTcpListeners().All(Function(ep) ep.Port < 8781 OrElse ep.Port > 8783) Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
         LicenceServer = New LicenceServer.LicenceServer(LicenceServerAddress)
         LicenceServer.Start()
         Dim updates As New WebUpdateService.UpdateService(UpdateServiceAddress, Path.Combine(folder, "updates"))

@@ -296,6 +296,11 @@ Public Class LicenceFile
         If String.IsNullOrEmpty(LicenceGUID) Then LicenceGUID = Guid.NewGuid().ToString()
         If GeneratedDate = Date.MinValue Then GeneratedDate = Date.Parse(Date.UtcNow.ToString(culture), culture)
 
+        ' A previous run left its reserved items in Items: drop them, so they are added once.
+        For Each s As String In {"_KEYHASH", "_VERSION", "_PROFILE", "_GUID", "_DATE", "_SERVERVALIDATION", "_SERVERVALIDATIONREQUIRED", "_VALIDFROM", "_VALIDUNTIL", "_UNIQUEID", "_MACHINEID", "_USERID", "__IDENTITY", "_LOCKID"}
+            Items.Remove(s)
+        Next
+
         Items.Add("_KEYHASH", New ItemObject(KeyHash))
         Items.Add("_VERSION", New ItemObject(Version))
         Items.Add("_PROFILE", New ItemObject(ProfileGUID))
@@ -1434,13 +1439,15 @@ Public Class LicenceFile
 
         Public Function AsDate(Optional FailValue As Date = Nothing) As Date
             Try
+                ' en-GB first, the form GenerateLicenceFile writes: read first in another culture
+                ' (en-US, invariant) 05/02 would become 2 May.
+                Dim culture As New System.Globalization.CultureInfo("en-GB")
                 Try
-                    Return CDate(Item)
+                    Return Date.Parse(Item, culture.DateTimeFormat)
                 Catch
                 End Try
-                Dim culture As New System.Globalization.CultureInfo("en-GB")
 
-                Return Date.Parse(Item, culture.DateTimeFormat)
+                Return CDate(Item)
             Catch ex As Exception
                 Return FailValue
             End Try

@@ -82,8 +82,8 @@ Public Class Automation
             File.Copy(Path.Combine(_StagingDirectory, name), target, True)
         Next
         If Directory.Exists(_StagingDirectory) Then Directory.Delete(_StagingDirectory, True)
+        If Not String.IsNullOrEmpty(RestartPath) Then Process.Start(New ProcessStartInfo(RestartPath, Arguments) With {.UseShellExecute = False})
         RaiseEvent OnClose()
-        If Not String.IsNullOrEmpty(RestartPath) Then Process.Start(RestartPath, Arguments)
     End Sub
 
     Private Shared Function Sha1Hex(bytes() As Byte) As String
