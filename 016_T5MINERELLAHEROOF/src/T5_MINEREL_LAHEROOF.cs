@@ -15,17 +15,17 @@ namespace T5_MINEREL_LAHEROOF
     /// </summary>
     [Export(typeof(IMoteur_Espace_Tampon_Extension))]
     [ExportMetadata("DataType", "T5_MINEREL_LAHEROOF.T5_MINEREL_LAHEROOF_Data")]
-    public class T5_MINEREL_LAHEROOF : IMoteur_Espace_Tampon_Extension
+    public class T5_MINEREL_LAHEROOF : IMoteur_Espace_Tampon_Extension, IMoteur_Espace_Tampon_Solarise
     {
         private T5_MINEREL_LAHEROOF_Data _Data;
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.v_vent)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Vent)]
         public ISortieMoteur<double> V_vent_c { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.t_ext)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> theta_ext { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.t_ciel)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Temp_Ciel)]
         public ISortieMoteur<double> theta_ciel { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.tsimulation)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> tsimulation { get; set; }
 
         internal const double M_tuiles = 44;
@@ -413,7 +413,7 @@ namespace T5_MINEREL_LAHEROOF
 
     [Export(typeof(IData_Espace_Tampon_Extension))]
     [XmlRoot("T5_MINEREL_LAHEROOF")]
-    public class T5_MINEREL_LAHEROOF_Data : IData_Espace_Tampon_Extension
+    public class T5_MINEREL_LAHEROOF_Data : IData_Espace_Tampon_Extension, IRT_Data_Espace_Tampon_Solarise, NORBEMEX_Data_Espace_Tampon_Solarise
     {
         public T5_MINEREL_LAHEROOF_Data()
         {

@@ -223,9 +223,9 @@ namespace BRIROTO
         {
             get 
             {
-                // Fixed value: this storage plugin always reports itself as a base generator on
+                // Fixed value: this storage plugin always reports itself as a hot-water
                 // storage.
-                return RT2012.Extensions.Enums.RT_Id_FouGen_Mode1.Generateur_de_base_sur_stockage; 
+                return RT2012.Extensions.Enums.RT_Id_FouGen_Mode1.ECS; 
             }
         }
 
@@ -285,7 +285,7 @@ namespace BRIROTO
             get 
             { 
                 // The downstream fluid is always domestic hot water for this plugin.
-                return RT2012.Extensions.E_Id_Fluide.ECS;
+                return RT2012.Extensions.E_Id_Fluide.Eau;
             }
         }
 
@@ -296,8 +296,8 @@ namespace BRIROTO
         public RT2012.Extensions.RT_Types_Fonctionnements_Generateur Id_Fou_Gen 
         { 
             get {
-                // Fixed operating type: storage and distribution.
-                return RT2012.Extensions.RT_Types_Fonctionnements_Generateur.Stockage_et_Distribution;
+                // Fixed operating type: hot water (storage and distribution).
+                return RT2012.Extensions.RT_Types_Fonctionnements_Generateur.ECS;
             }
         }
 

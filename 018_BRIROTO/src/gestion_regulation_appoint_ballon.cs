@@ -1,10 +1,8 @@
 using System;
 using System.Linq;
-using CSTB.Hydra;
 using System.ComponentModel.Composition;
-using CSTB.Util.Logging;
 using System.Xml.Serialization;
-using BRIROTO_Data;
+using static BRIROTO.BRIROTO_Data;
 using BRIROTO;
 
 namespace BRIROTO

@@ -1,9 +1,7 @@
 using System;
 using System.Linq;
-using CSTB.Hydra;
 using System.ComponentModel.Composition;
-using CSTB.Util.Logging;
-using BRIROTO_Data;
+using static BRIROTO.BRIROTO_Data;
 using System.Xml.Serialization;
 using BRIROTO;
 

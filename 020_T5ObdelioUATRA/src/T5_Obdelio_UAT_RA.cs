@@ -56,14 +56,14 @@ namespace T5_Obdelio_UAT_RA
             set { m_Sortie_Rho_ext = value; }
         }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Tsimul)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> Tsimul
         {
             get { return m_Sortie_Tsimul; }
             set { m_Sortie_Tsimul = value; }
         }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Wext)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Wesite)]
         public ISortieMoteur<double> Wext
         {
             get { return m_Sortie_Wext; }
@@ -142,8 +142,8 @@ namespace T5_Obdelio_UAT_RA
 
 
             // Calcul C.E.E
-            if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Type_A) { m_Epsilon_ini = pData.Epsilon; }
-            else if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Type_B) { m_Epsilon_ini = pData.Epsilon * 0.9; }
+            if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee) { m_Epsilon_ini = pData.Epsilon; }
+            else if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee) { m_Epsilon_ini = pData.Epsilon * 0.9; }
             else { m_Epsilon_ini = Math.Min(pData.Epsilon * 0.8, 0.5); }
 
 
@@ -160,19 +160,19 @@ namespace T5_Obdelio_UAT_RA
             else Calcul_Ind_Epsilon = new DCalcul_Epsilon(Calcul_Ind_Epsilon_Avec_Bypass_h);
 
             // Choix entre les déffirentes méthode de calcul de l'epsilon sans bypass
-            if (pData.Type_Echangeur == RT_Type_Echangeur_Ventilation.Simplifie)
+            if (pData.Type_Echangeur == RT_Type_Echangeur_Ventilation.Echangeur_Ventilation_Simplifie)
                 Calcul_Epsilon_Sans_ByPass = new DCalcul_Epsilon(Calcul_Epsilon_Echangeur_Simplifie);
             else
             {
-                if (pData.Type_Echangeur == RT_Type_Echangeur_Ventilation.Sans_Echangeur)
+                if (pData.Type_Echangeur == RT_Type_Echangeur_Ventilation.Aucun)
                 { Calcul_Epsilon_Sans_ByPass = new DCalcul_Epsilon(Calcul_Epsilon_Nul); }
                 else
                 {
-                    if (pData.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Courant_Contraire)
+                    if (pData.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Contre_Courant)
                         Calcul_Epsilon_Sans_ByPass = new DCalcul_Epsilon(Calcul_Epsilon_Echangeur_Contre_Courant);
                     else
                     {
-                        if (pData.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Courant_Parallele)
+                        if (pData.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Courants_Paralleles)
                             Calcul_Epsilon_Sans_ByPass = new DCalcul_Epsilon(Calcul_Epsilon_Echangeur_Courants_Parallèles);
                         else
                             Calcul_Epsilon_Sans_ByPass = new DCalcul_Epsilon(Calcul_Epsilon_Echangeur_Courants_Croises);

@@ -4,7 +4,6 @@ using System.ComponentModel.Composition;
 using System.Xml.Serialization;
 using RentaRo;
 using RT2012.Extensions;
-using RT2012.Extensions.Ventilation_Mecanique;
 
 namespace T5_Obdelio_UAT_RA
 {
@@ -58,13 +57,13 @@ namespace T5_Obdelio_UAT_RA
         public double Pvent_rep_ZN_inocc { get; set; }
 
         /// <summary>
-        /// Always reports V1 and has no setter; XmlIgnore keeps this fixed value out of the saved
+        /// Always reports Oui and has no setter; XmlIgnore keeps this fixed value out of the saved
         /// XML, so it cannot be overridden from a file.
         /// </summary>
         [RentaRo_Property(Title = "Présence d'un système de rafraichissement adiabatique", Value = "0", Min = "0", Max = "1"), XmlIgnore]
         public RT_Oui_Non Is_adiab
         {
-            get { return RT_Oui_Non.V1; }
+            get { return RT_Oui_Non.Oui; }
         }
 
         [RentaRo_Group("Paramètrage de la fonction de rafraichissement adiabatique"), RentaRo_Property(Title = "Type de rafraichissement adiabatique ", Value="0", Min = "0", Max = "1")]
@@ -228,7 +227,7 @@ namespace T5_Obdelio_UAT_RA
         [XmlIgnore]
         public RT_Type_Ven_Meca Type_Ventilation_Mecanique
         {
-            get { return RT_Type_Ven_Meca.Echangeur_CH_UAT_UAT_DF_Rebouclage_2_F; }
+            get { return RT_Type_Ven_Meca.CTA_DAV; }
         }
 
         /// <summary>
@@ -248,6 +247,18 @@ namespace T5_Obdelio_UAT_RA
         /// </summary>
         [XmlIgnore]
         public int Id_Puits_Climatique
+        {
+            get
+            {
+                return 0;
+            }
+        }
+
+        /// <summary>
+        /// Always 0 (no hydraulic well) and not serialized.
+        /// </summary>
+        [XmlIgnore]
+        public int Id_Puits_Hydraulique
         {
             get
             {

@@ -41,12 +41,12 @@ namespace WELVILIN
         /// <summary>
         /// Climat -> Température de l'eau wc [°C]
         /// </summary>
-        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_cw)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<Double> theta_cw { get; set; }
         /// <summary>
         /// Calendrier -> Heure légale
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.h_leg)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<Int32> h_leg { get; set; }
 
 #endregion

@@ -1,10 +1,8 @@
 using RT2012.Extensions;
 using System;
 using System.Linq;
-using WELVILIN_Data;
+using static WELVILIN.WELVILIN_Data;
 using System.Xml.Serialization;
-using CSTB.STD_LOCALISATION;
-using RT2012.NonReg;
 
 namespace WELVILIN
 {
@@ -248,7 +246,7 @@ namespace WELVILIN
                 // A justified value is penalised by 10 % relative to a certified one.
                 UA_s = 1.1 * UA_s;
             }
-            else if (Valeur_Certifiee_Justifiee_Defaut == E_Valeur_Certifiee_Justifiee_Def_Ballon.Valeur_Defaut_Ballon)
+            else if (Valeur_Certifiee_Justifiee_Defaut == E_Valeur_Certifiee_Justifiee_Def_Ballon.Valeur_Par_Defaut_Ballon)
             {
                 // Default loss coefficient grows with volume to the power 0.55. Example: V_tot =
                 // 0.2 gives UA40 ≈ 0.189 × 0.413 ≈ 0.078, U ≈ 1000 × 0.078 / 9 ≈ 8.7, UA_s ≈ 24 ×

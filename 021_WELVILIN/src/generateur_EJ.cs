@@ -1,7 +1,6 @@
 using RT2012.Extensions;
-using RT2012.NonReg;
 using System;
-using WELVILIN_Data;
+using static WELVILIN.WELVILIN_Data;
 using System.Xml.Serialization;
 
 namespace WELVILIN
@@ -93,7 +92,7 @@ namespace WELVILIN
             Rfonctecs = Tcharge;
             // Consumption equals delivered energy, so the direct electric heater is treated as
             // having an efficiency of one.
-            Q_Cef_Ecs[RT_Types_Energies.PAC] = Qcons;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] = Qcons;
         }
 
         #endregion

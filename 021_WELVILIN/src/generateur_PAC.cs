@@ -2,7 +2,7 @@ using System;
 using RT2012.Extensions;
 using RentaRo;
 using System.Linq;
-using WELVILIN_Data;
+using static WELVILIN.WELVILIN_Data;
 
 namespace WELVILIN
 {
@@ -35,7 +35,7 @@ public class generateur_PAC
     {
         get
         {
-            return RT_Types_Fonctionnements_Generateur.T5_ECS;
+            return RT_Types_Fonctionnements_Generateur.ECS;
         }
     }
     /// <summary>

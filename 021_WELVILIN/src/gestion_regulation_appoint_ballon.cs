@@ -2,7 +2,7 @@ using RT2012.Extensions;
 using RentaRo;
 using System;
 using System.Linq;
-using WELVILIN_Data;
+using static WELVILIN.WELVILIN_Data;
 
 namespace WELVILIN
 {

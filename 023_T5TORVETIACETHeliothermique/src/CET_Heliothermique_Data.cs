@@ -123,7 +123,7 @@ namespace T5_TORVETIA_CET_Heliothermique
 		[XmlIgnore, RentaRo_Property(Title = "Fonction du générateur. Doit valoir ECS (3)", Min = "3", Max = "3")]
 		public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
 		{
-			get { return RT_Types_Fonctionnements_Generateur.EcsSeul; }
+			get { return RT_Types_Fonctionnements_Generateur.ECS; }
 			// Domestic hot water only, matching the 3 bounds of the attribute.
 			private set
 			{

@@ -30,25 +30,25 @@ namespace T5_TORVETIA_CET_Heliothermique
 			Q_Cef_Ecs = null;
 		}
 
-		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.HeureLegal)]
+		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
 		public ISortieMoteur<int> Heure_Legal { get; set; }
 
-		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.MOIS)]
+		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
 		public ISortieMoteur<RT_Mois> IMOIS { get; set; }
 
 		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
 		public ISortieMoteur<RT_Jour> Jsem { get; set; }
 
-		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jmois)]
+		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
 		public ISortieMoteur<int> Jmois { get; set; }
 
-		[RT_SortieClimat(RT_Types_SortiesClimat.ThetaExt)]
+		[RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
 		public ISortieMoteur<double> Theta_ext { get; set; }
 
 		[RT_SortieClimat(RT_Types_SortiesClimat.Hs)]
 		public ISortieMoteur<double> Hs { get; set; }
 
-		[RT_SortieClimat(RT_Types_SortiesClimat.TeCiel)]
+		[RT_SortieClimat(RT_Types_SortiesClimat.Temp_Ciel)]
 		public ISortieMoteur<double> Te_ciel { get; set; }
 
 		#region IMoteur_Source_Amont Membres
@@ -299,7 +299,7 @@ namespace T5_TORVETIA_CET_Heliothermique
 
 		public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
 		{
-			get { return RT_Types_Fonctionnements_Generateur.EcsSeul; }
+			get { return RT_Types_Fonctionnements_Generateur.ECS; }
 		}
 
 		public double Qprelec { get; internal set; }

@@ -5,7 +5,7 @@ using System.Xml.Serialization;
 using System.ComponentModel.Composition;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
-using RT2012.Extensions.Outils_Data;
+using static RT2012.Extensions.Outils_Data;
 using RT2012.Extensions.EspaceTampon;
 using RT2012.Extensions.Enums;
 
@@ -42,7 +42,7 @@ namespace T5_BELTEREL_hydroejecteur
 
         // sortie du climat
         RT2012.Extensions.ISortieMoteur<double> _Theta_ext;
-        [RT_SortieClimat(RT_Types_SortiesClimat.Climatique_Exterieur_Ambiance)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public RT2012.Extensions.ISortieMoteur<double> Theta_ext
         {
             get { return _Theta_ext; }
@@ -99,8 +99,8 @@ namespace T5_BELTEREL_hydroejecteur
         public T5_BELTEREL_hydroejecteur()
         {
             Ges_Reg_Primaire = new T5_BELTEREL_gestion_intergroupe();
-            // The management object is created by the engine itself and marked as a collector.
-            Ges_Reg_Primaire.Type_Prim = RT_Type_2nd.Collecteur;
+            // The management object is created by the engine itself, on a hydraulic network.
+            Ges_Reg_Primaire.Type_Prim = RT_Type_2nd.Reseau_Distribution_Hydraulique;
         }
 
         #endregion

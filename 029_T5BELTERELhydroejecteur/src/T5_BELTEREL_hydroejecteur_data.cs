@@ -3,9 +3,8 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Xml.Serialization;
 using RentaRo;
-using RentaRo.StructuredProperties;
 using RT2012.Extensions.Enums;
-using RT2012.Extensions.Outils_Data;
+using static RT2012.Extensions.Outils_Data;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using System.ComponentModel.Composition;
 using System.ComponentModel;
@@ -92,8 +91,8 @@ namespace T5_BELTEREL_hydroejecteur
         [XmlIgnore()]
         public RT_Type_Prim Type_Prim
         {
-            // Fixed value: this extension always reports itself as a terminal primary network.
-            get { return RT_Type_Prim.Terminal; }
+            // Fixed value: this extension always reports itself as a hydraulic primary network.
+            get { return RT_Type_Prim.Reseau_Distribution_Hydraulique; }
         }
 
 

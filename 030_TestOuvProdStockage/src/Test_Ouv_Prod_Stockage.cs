@@ -29,7 +29,7 @@ namespace Test_Ouv_Prod_Stockage
         #endregion RT_Data_In_Data_Generateur
 
         #region ConsommationsGen
-        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Auxiliaire; } }
+        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Electricite; } }
         #endregion ConsommationsGen
 
         #region Données_Calcul
@@ -108,9 +108,9 @@ namespace Test_Ouv_Prod_Stockage
                 lQ_Fourni = lQ_Fourni + Generateur_Ballon[0].Generateur_Pour_Stockage.Q_fou;
                 Q_cons = Q_cons + Generateur_Ballon[0].Generateur_Pour_Stockage.Q_cons;
                 // Final energy is summed under each generator's own energy type. Auxiliary use is
-                // added on the next line even when that type is also Auxiliaire.
+                // added on the next line even when that type is also Electricite.
                 Q_Cef_Ch[Generateur_Ballon[0].Generateur_Pour_Stockage.Id_En_Gen] = Q_Cef_Ch[Generateur_Ballon[0].Generateur_Pour_Stockage.Id_En_Gen] + Generateur_Ballon[0].Generateur_Pour_Stockage.Q_cons;
-                Q_Cef_Ch[RT_Types_Energies.Auxiliaire] = Q_Cef_Ch[RT_Types_Energies.Auxiliaire] + Generateur_Ballon[0].Generateur_Pour_Stockage.Waux_Pro;
+                Q_Cef_Ch[RT_Types_Energies.Electricite] = Q_Cef_Ch[RT_Types_Energies.Electricite] + Generateur_Ballon[0].Generateur_Pour_Stockage.Waux_Pro;
 
                 lQ_obt_Gen = lQrest;
             }
@@ -130,7 +130,7 @@ namespace Test_Ouv_Prod_Stockage
                 lQ_Fourni = lQ_Fourni + Generateur_Ballon[1].Generateur_Pour_Stockage.Q_fou;
                 Q_cons = Q_cons + Generateur_Ballon[1].Generateur_Pour_Stockage.Q_cons;
                 Q_Cef_Ch[Generateur_Ballon[1].Generateur_Pour_Stockage.Id_En_Gen] = Q_Cef_Ch[Generateur_Ballon[1].Generateur_Pour_Stockage.Id_En_Gen] + Generateur_Ballon[1].Generateur_Pour_Stockage.Q_cons;
-                Q_Cef_Ch[RT_Types_Energies.Auxiliaire] = Q_Cef_Ch[RT_Types_Energies.Auxiliaire] + Generateur_Ballon[1].Generateur_Pour_Stockage.Waux_Pro;
+                Q_Cef_Ch[RT_Types_Energies.Electricite] = Q_Cef_Ch[RT_Types_Energies.Electricite] + Generateur_Ballon[1].Generateur_Pour_Stockage.Waux_Pro;
             }
             // Q_fou and Q_cons build up over every heating and DHW call within the hour, while
             // Qrest holds only this call's remainder.
@@ -164,7 +164,7 @@ namespace Test_Ouv_Prod_Stockage
                 lQ_Fourni = lQ_Fourni + Generateur_Ballon[0].Generateur_Pour_Stockage.Q_fou;
                 Q_cons = Q_cons + Generateur_Ballon[0].Generateur_Pour_Stockage.Q_cons;
                 Q_Cef_Ecs[Generateur_Ballon[0].Generateur_Pour_Stockage.Id_En_Gen] = Q_Cef_Ecs[Generateur_Ballon[0].Generateur_Pour_Stockage.Id_En_Gen] + Generateur_Ballon[0].Generateur_Pour_Stockage.Q_cons;
-                Q_Cef_Ecs[RT_Types_Energies.Auxiliaire] = Q_Cef_Ecs[RT_Types_Energies.Auxiliaire] + Generateur_Ballon[0].Generateur_Pour_Stockage.Waux_Pro;
+                Q_Cef_Ecs[RT_Types_Energies.Electricite] = Q_Cef_Ecs[RT_Types_Energies.Electricite] + Generateur_Ballon[0].Generateur_Pour_Stockage.Waux_Pro;
 
                 lQ_obt_Gen = lQrest;
             }
@@ -180,7 +180,7 @@ namespace Test_Ouv_Prod_Stockage
                 lQ_Fourni = lQ_Fourni + Generateur_Ballon[1].Generateur_Pour_Stockage.Q_fou;
                 Q_cons = Q_cons + Generateur_Ballon[1].Generateur_Pour_Stockage.Q_cons;
                 Q_Cef_Ecs[Generateur_Ballon[1].Generateur_Pour_Stockage.Id_En_Gen] = Q_Cef_Ecs[Generateur_Ballon[1].Generateur_Pour_Stockage.Id_En_Gen] + Generateur_Ballon[1].Generateur_Pour_Stockage.Q_cons;
-                Q_Cef_Ecs[RT_Types_Energies.Auxiliaire] = Q_Cef_Ecs[RT_Types_Energies.Auxiliaire] + Generateur_Ballon[1].Generateur_Pour_Stockage.Waux_Pro;
+                Q_Cef_Ecs[RT_Types_Energies.Electricite] = Q_Cef_Ecs[RT_Types_Energies.Electricite] + Generateur_Ballon[1].Generateur_Pour_Stockage.Waux_Pro;
             }
             // Shares Q_fou and Q_cons with Run_Ch; both services add into the same hourly totals.
             Q_fou = Q_fou + lQ_Fourni;

@@ -36,7 +36,7 @@ namespace Test_Ouv_Prod_Stockage
         /// Alias over Id_Fou_Sto, left out of XML so the mode is written once, under Id_Fou_Sto.
         /// </summary>
         [XmlIgnore]
-        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return Id_Fou_Sto; } set { Id_Fou_Sto = value; } }
+        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return (RT_Types_Fonctionnements_Generateur)Id_Fou_Sto; } set { Id_Fou_Sto = (RT_Id_FouGen_Mode1)value; } }
 
         /// <summary>
         /// Not serialized; this list has to be rebuilt after loading from XML.
@@ -49,7 +49,7 @@ namespace Test_Ouv_Prod_Stockage
         public int Rdim { get; set; }
         // Fluide aval du générateurRT2012BR-5.1.2
         [XmlIgnore]
-        public E_Id_Fluide Id_Fl_Aval { get { return E_Id_Fluide.Eau_Chaude; } }
+        public E_Id_Fluide Id_Fl_Aval { get { return E_Id_Fluide.Eau; } }
 
         //Temp de sortie max
         public double Theta_max_av_IGen { get {return 85.0;} }

@@ -13,7 +13,7 @@ namespace Test_Ouv_Source_Ballon_Appoint
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "Test_Ouv_Source_Ballon_Appoint.Test_Source_Ballon_Appoint_Data")]
     [XmlRoot("Test_Source_Ballon_Appoint")]
-    public class Test_Source_Ballon_Appoint : IMoteur_Generateur_Extension
+    public class Test_Source_Ballon_Appoint : IMoteur_Generateur_Extension, IMoteur_Generateur_Thermodynamique, IMoteur_Service_ECS, IMoteur_Service_Chauffage
     {
         /// <summary>
         /// Both consumption sets are created here because Run_Ch and Run_Ecs write into them
@@ -32,7 +32,7 @@ namespace Test_Ouv_Source_Ballon_Appoint
         {
             get
             {
-                return RT_Types_Energies.Nd;
+                return RT_Types_Energies.Electricite;
             }
         }
 
@@ -40,7 +40,7 @@ namespace Test_Ouv_Source_Ballon_Appoint
         {
             get
             {
-                return RT_Types_Fonctionnements_Generateur.Source;
+                return RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS;
             }
         }
 

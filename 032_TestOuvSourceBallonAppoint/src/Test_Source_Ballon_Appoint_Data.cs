@@ -44,7 +44,7 @@ namespace Test_Ouv_Source_Ballon_Appoint
         public E_Id_Fluide Id_Fl_Aval
         {
             // Read-only: the downstream fluid is always hot water, whatever the entered value.
-            get { return E_Id_Fluide.Eau_Chaude; }
+            get { return E_Id_Fluide.Eau; }
         }
 
         [RentaRo_Property(
@@ -54,10 +54,10 @@ namespace Test_Ouv_Source_Ballon_Appoint
             )]
         public RT2012.Extensions.RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            // Read-only and always Source, the same value the engine class reports.
+            // Read-only and always heating and hot water, the same value the engine class reports.
             get
             {
-                return RT_Types_Fonctionnements_Generateur.Source;
+                return RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS;
             }
         }
 
@@ -83,8 +83,8 @@ namespace Test_Ouv_Source_Ballon_Appoint
             )]
         public RT_Id_Fl_Amont Id_Fl_Amont
         {
-            // The upstream fluid is always the short-circuit case here.
-            get { return RT_Id_Fl_Amont.Court_Circuit; }
+            // No upstream fluid here (short-circuit case).
+            get { return RT_Id_Fl_Amont.Sans_objet; }
         }
         /// <summary>
         /// Parametre d'entree de type indice de priorité en Ecs

@@ -1,5 +1,4 @@
 using System;
-using RT2012.CSTB.Calcul;
 using RentaRo;
 
 namespace BRAROTO_GenerateurThermodynamiqueDoubleService

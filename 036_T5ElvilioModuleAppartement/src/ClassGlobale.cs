@@ -1,8 +1,3 @@
-using RT2012_Batiment;
-using RT2012_Conducts;
-using RT2012_Stations;
-using RT2012_Zone;
-using RT2012_OPAQUE;
 
 namespace T5_Elvilio_ModuleAppartement
 {

@@ -4,20 +4,13 @@ using RT2012.Extensions.Base;
 using RT2012.Extensions.Distribution_Groupe;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Extensions.Emetteur;
-using RT2012.Extensions.ELS;
 using RT2012.Extensions.EspaceTampon;
-using RT2012.Extensions.FileInterface;
 using RT2012.Extensions.Distribution_Groupe_Chaud;
-using RT2012.Extensions.Utils;
 using RT2012.Extensions.Distribution_Intergroupe;
-using CSTB.RT.Common.DataAccess.Enums;
 using System;
-using RT2012.Extensions.Calcul_ECS;
 using System.Collections.Generic;
 using System.Diagnostics;
 using System.Xml.Linq;
-using CSTB.RT.Common.Transverses.Enums;
-using T5_Elvilio_ModuleAppartement.Properties;
 using System.Globalization;
 using System.IO;
 using RT2012.Extensions.Distribution_Groupe_ECS;
@@ -60,7 +53,7 @@ namespace T5_Elvilio_ModuleAppartement
 			// The regulation engine starts with no network type. The caller is expected to fill
 			// its secondary collections before Init or the hourly step run.
 			m_Ges_Reg_Primaire_Chaud = new ModuleAppartementRT2012ChaudMoteurGestRegDistribInterGpe();
-			m_Ges_Reg_Primaire_Chaud.Type_Prim = RT_Type_2nd.PAS_DE_RESEAU;
+			m_Ges_Reg_Primaire_Chaud.Type_Prim = RT_Type_2nd.Reseau_Distribution_Fictif;
 			DansUneDistribMixte = bMixte;
 			if (bMixte)
 			{
@@ -177,7 +170,7 @@ namespace T5_Elvilio_ModuleAppartement
 		public ModuleAppartementRT2012ChaudMoteur()
 		{
 			m_Ges_Reg_Primaire_Chaud = new ModuleAppartementRT2012ChaudMoteurGestRegDistribInterGpe();
-			m_Ges_Reg_Primaire_Chaud.Type_Prim = RT_Type_2nd.PAS_DE_RESEAU;
+			m_Ges_Reg_Primaire_Chaud.Type_Prim = RT_Type_2nd.Reseau_Distribution_Fictif;
 		}
 
 		/// <summary>
@@ -334,7 +327,7 @@ namespace T5_Elvilio_ModuleAppartement
 				#region Echangeur ECS
 				// The default exchanger curve also raises the nominal primary inlet to at least 75
 				// °C. Declared data keeps the user inlet, but it is still clamped to 50 °C below.
-				if (data_gen.Statut_Donnees_Echangeur_ECS == ModuleAppartementRT2012MixteData.E_Statut_Donnees_Echangeur_ECS.Par_defaut)
+				if (data_gen.Statut_Donnees_Echangeur_ECS == ModuleAppartementRT2012MixteData.E_Statut_Donnees_Echangeur_ECS.Par_Defaut)
 				{
 					//Coefficients de la puissance fournie à l'eau froide en fonction de l'écart moyen en température entre température de l'eau et température de départ du réseau intergpe mixte direct
 					a_ecs = -0.000000955020;
@@ -573,7 +566,7 @@ namespace T5_Elvilio_ModuleAppartement
 				// For sequential production, heating time excludes hot water time and the two
 				// never overlap. If neither production option matches, the times keep last hour's
 				// values.
-				if (data_gen.Is_prod_ECS_CH == ModuleAppartementRT2012MixteData.E_Production_ECS_Et_CH.Production_ECS_Puis_CH)
+				if (data_gen.Is_prod_ECS_CH == ModuleAppartementRT2012MixteData.E_Production_ECS_Et_CH.Pas_De_Production_ECS_Et_CH)
 				{
 					Temps_CH = 0;
 					foreach (var gp in monMoteur.Dist_Second_Chaud_Collection)
@@ -675,7 +668,7 @@ namespace T5_Elvilio_ModuleAppartement
 
 				(MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_pertes_mixte = 1;
 
-				if (data_gen.Id_Regulation_Circ == ModuleAppartementRT2012MixteData.E_Mode_Regulation_Circulateur.Pas_De_Calcul) (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_circ = 0;
+				if (data_gen.Id_Regulation_Circ == ModuleAppartementRT2012MixteData.E_Mode_Regulation_Circulateur.Sans_Circulateur) (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_circ = 0;
 				if (data_gen.Id_Regulation_Circ == ModuleAppartementRT2012MixteData.E_Mode_Regulation_Circulateur.Regulation_Circulateur_Vitesse_Cste) (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_circ = (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_pertes_mixte;
 				// Variable-speed circulators scale with the flow ratio to the power 0.66. For
 				// example, half the nominal flow gives about 0.63.
@@ -690,7 +683,7 @@ namespace T5_Elvilio_ModuleAppartement
 			if (data_gen.Id_Fonction == ModuleAppartementRT2012MixteData.E_Fonctionnement_Reseau_Intergroupe_Mixte.Fonctionnement_ECS_Chauffage_Indirect)
 			{
 				#region Echangeur ECS
-				if (data_gen.Statut_Donnees_Echangeur_ECS == ModuleAppartementRT2012MixteData.E_Statut_Donnees_Echangeur_ECS.Par_defaut)
+				if (data_gen.Statut_Donnees_Echangeur_ECS == ModuleAppartementRT2012MixteData.E_Statut_Donnees_Echangeur_ECS.Par_Defaut)
 				{
 					//Coefficients de la puissance fournie à l'eau froide en fonction de l'écart moyen en température entre température de l'eau et température de départ du réseau intergpe mixte direct
 					a_ecs = -0.000000955020;
@@ -707,7 +700,7 @@ namespace T5_Elvilio_ModuleAppartement
 				}
 
 				//Coefficients de la puissance fournie à l'eau froide en fonction de l'écart moyen en température entre température de l'eau et température de départ du réseau intergpe mixte indirect
-				if (data_gen.Statut_Donnees_Echangeur_CH == ModuleAppartementRT2012MixteData.E_Statut_Donnees_Echangeur_CH.Par_defaut)
+				if (data_gen.Statut_Donnees_Echangeur_CH == ModuleAppartementRT2012MixteData.E_Statut_Donnees_Echangeur_CH.Par_Defaut)
 				{
 					a_ecs = -0.000000955020;
 					b_ecs = 0.079436630;
@@ -992,7 +985,7 @@ namespace T5_Elvilio_ModuleAppartement
 					else Temps_CH = 0;
 					Temps_ECS_CH = Math.Min(Temps_ECS, Temps_CH);
 				}
-				if (data_gen.Is_prod_ECS_CH == ModuleAppartementRT2012MixteData.E_Production_ECS_Et_CH.Production_ECS_Puis_CH)
+				if (data_gen.Is_prod_ECS_CH == ModuleAppartementRT2012MixteData.E_Production_ECS_Et_CH.Pas_De_Production_ECS_Et_CH)
 				{
 					Temps_CH = 0;
 					foreach (var gp in monMoteur.Dist_Second_Chaud_Collection)
@@ -1074,7 +1067,7 @@ namespace T5_Elvilio_ModuleAppartement
 
 				(MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_pertes_mixte = 1;
 
-				if (data_gen.Id_Regulation_Circ == ModuleAppartementRT2012MixteData.E_Mode_Regulation_Circulateur.Pas_De_Calcul) (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_circ = 0;
+				if (data_gen.Id_Regulation_Circ == ModuleAppartementRT2012MixteData.E_Mode_Regulation_Circulateur.Sans_Circulateur) (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_circ = 0;
 				if (data_gen.Id_Regulation_Circ == ModuleAppartementRT2012MixteData.E_Mode_Regulation_Circulateur.Regulation_Circulateur_Vitesse_Cste) (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_circ = (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_pertes_mixte;
 				if (data_gen.Id_Regulation_Circ == ModuleAppartementRT2012MixteData.E_Mode_Regulation_Circulateur.Regulation_Circulateur_Vitesse_Var_Res_Press_Diff_Cste) (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_circ = (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_pertes_mixte * Math.Pow(q_moyen / data_gen.q_Nom, 0.66);
 				if (data_gen.Id_Regulation_Circ == ModuleAppartementRT2012MixteData.E_Mode_Regulation_Circulateur.Regulation_Circulateur_Vitesse_Var_Res_Press_Diff_Var) (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_circ = (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_pertes_mixte * Math.Pow((0.5 * q_moyen / data_gen.q_Nom + 0.5 * Math.Pow(q_moyen / data_gen.q_Nom, 2)), 0.66);
@@ -1643,7 +1636,7 @@ namespace T5_Elvilio_ModuleAppartement
 			// This reassignment drops the fields built above, which keeps the line aligned with
 			// the truncated header.
 			leContenu = Debogage.ConvertirChaineNan(Convert.ToString(monMoteur.Theta_Max_Ch, CultureInfo.InvariantCulture)); //Theta_Max_Ch Température maximale de la distribution intergroupes en chauffage °C double 0 100
-			leContenu = leContenu + "\t" + Debogage.ConvertirChaineNan(Convert.ToString(data.Type_Prim, CultureInfo.InvariantCulture)); //Type_Prim_Chaud Type de réseau de distribution primaire 0 : réseau de distribution virtuel sans pertes,1 : réseau de distribution physique 1 - RT_Type_2nd 0 3
+			leContenu = leContenu + "\t" + Debogage.ConvertirChaineNan(Convert.ToString(monMoteur.Type_Prim, CultureInfo.InvariantCulture)); //Type_Prim_Chaud Type de réseau de distribution primaire 0 : réseau de distribution virtuel sans pertes,1 : réseau de distribution physique 1 - RT_Type_2nd 0 3
 
 			leContenu = leContenu + "\t" + Debogage.ConvertirChaineNan(Convert.ToString((MonObjetParent as ModuleAppartementRT2012MixteMoteur).TempsSimulation.Valeur, CultureInfo.InvariantCulture));
 			leContenu = leContenu + "\t" + Debogage.ConvertirChaineNan(Convert.ToString(monMoteur.Adess, CultureInfo.InvariantCulture)); //Adess Ratio de la surface desservie dans le groupe gr sur la surface totale desservie par la distribution primaire, en refroidissement. - double 0 1

@@ -4,16 +4,10 @@ using RT2012.Extensions.Base;
 using RentaRo;
 
 using RT2012.Extensions;
-using RT2012.Extensions.References;
-using RT2012.Extensions.Evenements;
-using RT2012.Extensions.Chauffage;
-using RT2012.Extensions.ECS;
-using RT2012.Extensions.Calculs;
 
 using RT2012.Extensions.Enums;
 
 
-using RT2012.Extensions.TypeTrios;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Extensions.Distribution_Intergroupe;
 

@@ -5,12 +5,7 @@ using RT2012.Extensions.Base;
 using RentaRo;
 
 using RT2012.Extensions;
-using RT2012.Extensions.References;
-using RT2012.Extensions.Evenements;
-using RT2012.Extensions.Chauffage;
-using RT2012.Extensions.Calculs;
 
-using RT2012.Extensions.ECS;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
 
 

@@ -6,7 +6,6 @@ using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
 using RT2012.Extensions.Distribution_Groupe_ECS;
 using RT2012.Extensions.Enums;
-using RT2012.Extensions.Classeur;
 using System.Xml;        // for classes XmlTextWriter.
 using System.Xml.Linq;   // for classes XDocument XElement dans CreerCelluleXML debut
 
@@ -298,7 +297,7 @@ namespace T5_Elvilio_ModuleAppartement
 
             if (P_ECS > 0)
             {
-                if (_ModuleAppartementRT2012ECSData.Statut_Donnees_Echangeur_ECS == ModuleAppartementRT2012ECSData.E_Statut_Donnees_Echangeur_ECS.Defaut)
+                if (_ModuleAppartementRT2012ECSData.Statut_Donnees_Echangeur_ECS == ModuleAppartementRT2012ECSData.E_Statut_Donnees_Echangeur_ECS.Par_Defaut)
                 {
                     a = -0.00000095502;
                     b = 0.07943663;
@@ -986,25 +985,25 @@ namespace T5_Elvilio_ModuleAppartement
 
         #region calendrier
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.TempsSimulation)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<Int32> TempsSimulation { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.NumeroMois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> NumMois { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.NumeroJour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<Int32> NumJour { get; set; }
 
         #endregion
         #region Climat
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Temp_Eau)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> Temp_Eau { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Temp_Ext)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Temp_Ext { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Mode_Calcul)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Mode)]
         public ISortieMoteur<E_Mode_de_calcul> Mode_Calcul { get; set; }
         #endregion
 

@@ -8,7 +8,6 @@ using System.Xml.Serialization;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 
-using RT2012.Extensions.TypeTrios;
 
 using RT2012.Extensions.Distribution_Intergroupe_Mixte;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;

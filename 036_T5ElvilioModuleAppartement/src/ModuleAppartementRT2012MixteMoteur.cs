@@ -5,16 +5,10 @@ using RT2012.Extensions.Base;
 using RentaRo;
 
 using RT2012.Extensions;
-using RT2012.Extensions.References;
-using RT2012.Extensions.Evenements;
-using RT2012.Extensions.Chauffage;
-using RT2012.Extensions.ECS;
-using RT2012.Extensions.Calculs;
 
 using RT2012.Extensions.Enums;
 
 
-using RT2012.Extensions.TypeTrios;
 using RT2012.Extensions.Distribution_Intergroupe_Mixte;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
@@ -112,42 +106,42 @@ public int Index
         /// The attributes mark which climate or calendar output the host should bind. Nothing in
         /// this class assigns them.
         /// </summary>
-        [RT_SortieClimat(RT_Types_SortiesClimat.Temp_Eau)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> Temp_Eau
         {
             get;
             set;
         }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Temp_Ext)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Temp_Ext
         {
             get;
             set;
         }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Mode_Calcul)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Mode)]
         public ISortieMoteur<E_Mode_de_calcul> Mode_Calcul
         {
             get;
             set;
         }
  
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.temps_simulation)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> TempsSimulation
         {
             get;
             set;
         }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.mois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> NumMois
         {
             get;
             set;
         }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.jour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<int> NumJour
         {
             get;

@@ -8,7 +8,6 @@ using System;
 namespace Test_Ouv_Distri_Intergp_Chaud
 {
     using RT2012.Extensions.Distribution_Intergroupe_Chaud;
-    using RT2012.Extensions.Distribution_Intergroupe_Froid;
     using RT2012.Extensions.EspaceTampon;
     using RT2012.Extensions.Enums;
     using RT2012.Extensions.Distribution_Groupe_Chaud;

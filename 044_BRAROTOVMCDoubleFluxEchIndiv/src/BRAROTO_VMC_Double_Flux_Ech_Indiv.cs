@@ -77,21 +77,21 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv
 
         public NORBEMEX_Data_Ventilation_Mecanique Data { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Temperature_Ext)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Theta_ext { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Masse_Vol_Ext)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Rho_ext)]
         public ISortieMoteur<double> Rho_ext { get; set; }
 
         [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> Tsimul { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Hum_Spe_Air)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Wesite)]
         public ISortieMoteur<double> Wext { get; set; }
 
 
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.T_Eau_Froide)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> Teau { get; set; }
 
         public List<IMoteur_Ventil_Specifique_Repris> Ventil_Specifique_Repris_Collection
@@ -284,7 +284,7 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv
 
 
             m_Epsilon_h = pData.Epsilon_eq;
-            if (pData.Is_ByPass == RT_Oui_Non.OUI)
+            if (pData.Is_ByPass == RT_Oui_Non.Oui)
             {
                 Calcul_Epsilon_h = Calcul_Epsilon_avec_ByPass;
             }
@@ -548,7 +548,7 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv
             Calcul_T_air_extrait_et_souffle_amont();
             // Antifreeze is skipped under bypass (ε = 0), which also avoids dividing by zero in
             // the limit formula. When skipped, m_Conso_ag keeps its last computed value.
-            if (pData.Is_Antigel == RT_Oui_Non.OUI && Aut_Ch == 1 && m_Epsilon_h != 0)
+            if (pData.Is_Antigel == RT_Oui_Non.Oui && Aut_Ch == 1 && m_Epsilon_h != 0)
             {
                 Calcul_T_Antigel();
             }

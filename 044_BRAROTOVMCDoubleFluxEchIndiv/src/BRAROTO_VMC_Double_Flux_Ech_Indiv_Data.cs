@@ -200,7 +200,7 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv
         [XmlIgnore()]
         public RT_Type_Echangeur_Ventilation Type_Echangeur
         {
-            get { return RT_Type_Echangeur_Ventilation.Ech_Indiv; }
+            get { return RT_Type_Echangeur_Ventilation.Echangeur_Ventilation_Simplifie; }
         }
 
         [XmlIgnore()]
@@ -218,7 +218,7 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv
         [XmlIgnore()]
         public RT_Type_Ven_Meca Type_Ventilation_Mecanique
         {
-            get {return RT_Type_Ven_Meca.VMC_DF_INDIV; }
+            get {return RT_Type_Ven_Meca.VMC_Double_Flux; }
         }
 
         [XmlIgnore()]
@@ -229,6 +229,12 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv
 
         [XmlIgnore()]
         public int Id_Puits_Climatique
+        {
+            get { return 0; }
+        }
+
+        [XmlIgnore()]
+        public int Id_Puits_Hydraulique
         {
             get { return 0; }
         }

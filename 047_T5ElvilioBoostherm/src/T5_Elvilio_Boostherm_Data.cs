@@ -34,7 +34,7 @@ namespace T5_Elvilio_Boostherm
             // Always reports hot water downstream, whatever was set.
             get
             {
-                return E_Id_Fluide.Eau_Chaude;
+                return E_Id_Fluide.Eau;
             }
             private set
             {
@@ -49,7 +49,7 @@ namespace T5_Elvilio_Boostherm
             // Id_Fou_Gen.
             get
             {
-                return RT_Types_Fonctionnements_Generateur.GEF_Ecs;
+                return RT_Types_Fonctionnements_Generateur.ECS;
             }
             private set
             {

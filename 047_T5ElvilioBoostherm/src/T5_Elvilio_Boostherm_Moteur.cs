@@ -95,7 +95,7 @@ namespace T5_Elvilio_Boostherm
         {
             get
             {
-                return RT_Types_Energies.ELECTRICITE;
+                return RT_Types_Energies.Electricite;
             }
         }
 
@@ -126,18 +126,18 @@ namespace T5_Elvilio_Boostherm
         [XmlIgnore]
         public T5_Elvilio_Boostherm_Data.EType_BOOSTHERM Type_recuperation_Boostherm { get; set; }
 
-        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.MOIS)]
+        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.IMOIS)]
         public RT2012.Extensions.ISortieMoteur<RT2012.Extensions.RT_Mois> NumMois { get; set; }
 
         public RT2012.Extensions.RT_Consommations_Energies Q_Cef_Ecs { get; set; }
 
-        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.JOUR)]
+        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.Jour_Mois)]
         public RT2012.Extensions.ISortieMoteur<int> NumJour { get; set; }
 
-        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.ANNEE)]
+        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.T_Simul)]
         public RT2012.Extensions.ISortieMoteur<int> Pastemps { get; set; }
 
-        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.HEURE)]
+        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.Heure_Legal)]
         public RT2012.Extensions.ISortieMoteur<int> HeureLeg { get; set; }
 
         /// <summary>

@@ -78,7 +78,7 @@ namespace T5_BRINETIX_Generateur_Echangeur_Geocooling
     /// </summary>
     [XmlRoot("T5_BRINETIX_Gen_Echangeur_Geocooling")]
     [Export(typeof(IData_Generateur_Instantane_Extension))]
-    public class T5_BRINETIX_Generateur_Echangeur_Geocooling_Data : Data_Object_Base, IData_Generateur_Instantane_Extension
+    public class T5_BRINETIX_Generateur_Echangeur_Geocooling_Data : Data_Object_Base, IData_Generateur_Instantane_Extension, IData_Generateur_Thermodynamique
     {
         #region Constructeur
         public T5_BRINETIX_Generateur_Echangeur_Geocooling_Data()
@@ -184,12 +184,12 @@ namespace T5_BRINETIX_Generateur_Echangeur_Geocooling
         #endregion Systeme
         public E_Id_Fluide Id_Fl_Aval
         {
-            get { return E_Id_Fluide.Eau_Pure; }
+            get { return E_Id_Fluide.Eau; }
         }
 
         public RT_Id_Fl_Amont Id_Fl_Amont
         {
-            get { return RT_Id_Fl_Amont.Eau_Pure; }
+            get { return RT_Id_Fl_Amont.Eau; }
         }
 
         /// <summary>
@@ -199,9 +199,8 @@ namespace T5_BRINETIX_Generateur_Echangeur_Geocooling
 
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            // Fixed mode: how this generator combines with the others is decided by the engine's
-            // association logic, not by the user.
-            get { return RT_Types_Fonctionnements_Generateur.Association_A_Judgee; }
+            // Fixed mode: the geocooling exchanger supplies cooling only, not set by the user.
+            get { return RT_Types_Fonctionnements_Generateur.Refroidissement; }
         }
 
         /// <summary>

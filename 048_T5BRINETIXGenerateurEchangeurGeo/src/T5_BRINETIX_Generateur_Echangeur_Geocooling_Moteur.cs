@@ -10,7 +10,7 @@ namespace T5_BRINETIX_Generateur_Echangeur_Geocooling
     #region générateur
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "T5_BRINETIX_Generateur_Echangeur_Geocooling.T5_BRINETIX_Generateur_Echangeur_Geocooling_Data")]
-    class T5_BRINETIX_Generateur_Echangeur_Geocooling : Moteur_Object_Base, IMoteur_Generateur_Extension
+    class T5_BRINETIX_Generateur_Echangeur_Geocooling : Moteur_Object_Base, IMoteur_Generateur_Extension, IMoteur_Service_Refroidissement, IMoteur_Generateur_Thermodynamique
     {
         #region Constantes
         /// <summary>

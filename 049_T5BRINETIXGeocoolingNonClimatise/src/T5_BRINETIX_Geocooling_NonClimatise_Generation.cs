@@ -81,7 +81,7 @@ namespace T5_BRINETIX_Geocooling_NonClimatise
 
         #region membres de IMoteur_Distribution_Extension
 
-        [RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.T_simul)]
+        [RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> T_simul { get; set; }
 
         [RT_SortieClimat(RT2012.Extensions.RT_Types_SortiesClimat.Theta_ext)]

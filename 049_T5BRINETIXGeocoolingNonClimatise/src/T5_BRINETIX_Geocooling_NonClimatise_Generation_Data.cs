@@ -36,7 +36,7 @@ namespace T5_BRINETIX_Geocooling_NonClimatise
         {
             get
             {
-                return RT2012.Extensions.RT_Id_Fl_Amont.frigo;
+                return RT2012.Extensions.RT_Id_Fl_Amont.Eau;
             }
         }
 

@@ -28,15 +28,15 @@ namespace T5_Minerel_Gestion_PAC_Jour
         public RT_Gestion_Thermostat_Ballon_Extension Type_gestion_th_appoint { get; set; }
 
         /// <summary>PCM valeur du type de gestion de la base</summary>
-        private RT_Gestion_Thermostat_Ballon_Extension m_Type_gestion_th_base = RT_Gestion_Thermostat_Ballon_Extension.BALLON_CHAUFFE;
+        private RT_Gestion_Thermostat_Ballon_Extension m_Type_gestion_th_base = RT_Gestion_Thermostat_Ballon_Extension.Autre;
         /// <summary>PCM valeur du type de gestion de la base</summary>
         [XmlIgnore]
         public RT_Gestion_Thermostat_Ballon_Extension Type_gestion_th_base
         {
             get { return m_Type_gestion_th_base; }
             // The assigned value is discarded, so the base tank thermostat mode always stays
-            // BALLON_CHAUFFE, including after XML deserialization.
-            set { m_Type_gestion_th_base = RT_Gestion_Thermostat_Ballon_Extension.BALLON_CHAUFFE; }
+            // Autre, including after XML deserialization.
+            set { m_Type_gestion_th_base = RT_Gestion_Thermostat_Ballon_Extension.Autre; }
         }
 
         public T5_Minerel_Gestion_PAC_Jour_Data()
@@ -74,7 +74,7 @@ namespace T5_Minerel_Gestion_PAC_Jour
         public int Calcul_de_f_p()
         {
             int f_p;
-            // Both bounds are inclusive, so hours 10 through 19 return 1, which is seven hours;
+            // Both bounds are inclusive, so hours 10 through 19 return 1, which is ten hours;
             // hour 19 counts even though the summary places it in off-peak hours.
             if(Heure_Legal.Valeur >= 10 && Heure_Legal.Valeur <= 19 )
             {

@@ -1,7 +1,5 @@
 using System;
 using System.ComponentModel.Composition;
-using CSTB.RT2000.Building;
-using CSTB.RT2000.Moteur;
 
 // RentaRo_PropertyAttribute : Permet de créer des paramétrages spécifiques pour les propriétés 
 namespace T5_Obdelio_Ballon_Tampon

@@ -1,5 +1,4 @@
 using System;
-using CSTB.RT2000.Moteur;
 
 namespace T5_Obdelio_Ballon_Tampon
 {

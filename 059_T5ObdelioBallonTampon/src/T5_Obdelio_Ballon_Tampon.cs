@@ -3,8 +3,6 @@ using System.ComponentModel.Composition;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions.Production_Stockage;
-using RT2012.Extensions.RT_Evenement_Simulation;
-using RT2012.Extensions.RT_Variable;
 
 namespace T5_Obdelio_Ballon_Tampon
 {
@@ -115,7 +113,7 @@ namespace T5_Obdelio_Ballon_Tampon
             set;
         }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.hour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<Int32> Tsimul
         {
             get;
@@ -129,7 +127,7 @@ namespace T5_Obdelio_Ballon_Tampon
             set;
         }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Tef)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<Double> Tef
         {
             get;
@@ -150,7 +148,7 @@ namespace T5_Obdelio_Ballon_Tampon
 
         public RT_Types_Energies Id_En_Gen
         {
-            get { return RT_Types_Energies.GAZ_NATUREL; }
+            get { return RT_Types_Energies.Gaz; }
         }
         
         public RT_Consommations_Energies Q_Cef_Ecs
@@ -294,8 +292,8 @@ namespace T5_Obdelio_Ballon_Tampon
 
             Int32 i = 0;
             //Affecte la valeur de la UA du ballon ou le calcul forfaitaire suivant la certification ou non
-            if (Data_Sto.Statut_UA == RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_justifiee_ou_déclarée) { m_UA_ballon = Data_Sto.UA; }
-            else if (Data_Sto.Statut_UA == RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Certifiée) { m_UA_ballon = 1.1 * Data_Sto.UA; }
+            if (Data_Sto.Statut_UA == RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Justifiee_Ballon) { m_UA_ballon = Data_Sto.UA; }
+            else if (Data_Sto.Statut_UA == RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Certifiee_Ballon) { m_UA_ballon = 1.1 * Data_Sto.UA; }
             else { m_UA_ballon = 1.0 / 1.08 * (0.189 * Math.Pow(Data_Sto.V_tot, 0.55)); }
             for (i = 0; i <= N_zone - 1; i++)
             {
@@ -568,7 +566,7 @@ namespace T5_Obdelio_Ballon_Tampon
             Qfou_base_ecs = (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_ECS).Run_Ecs(Qreq_base_ecs, Tbase, 1.0);
             Taux_Charge_Gen = Generateur_Ballon[0].Generateur_Pour_Stockage.Taux_Charge;
             Q_Cef_Ecs[Id_En_Gen_Base] += (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_ECS).Q_Cef_Ecs[Id_En_Gen_Base];
-            if (Id_En_Gen_Base != RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION) { Q_Cef_Ecs[RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION] += (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION]; }
+            if (Id_En_Gen_Base != RT_Types_Energies.Reseau_de_fourniture) { Q_Cef_Ecs[RT_Types_Energies.Reseau_de_fourniture] += (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.Reseau_de_fourniture]; }
 
             // Heating may only use the load fraction that the hot water call left free. It is
             // skipped in hot-water-only mode.
@@ -578,7 +576,7 @@ namespace T5_Obdelio_Ballon_Tampon
 
                 Qfou_base_ch = (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_Chauffage).Run_Ch(Qreq_base_ch, Tbase, Math.Max(0.0, Irecupch));
                 Q_Cef_Ch[Id_En_Gen_Base] += (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_Chauffage).Q_Cef_Ch[Id_En_Gen_Base];
-                if (Id_En_Gen_Base != RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION) { Q_Cef_Ch[RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION] += (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION]; }
+                if (Id_En_Gen_Base != RT_Types_Energies.Reseau_de_fourniture) { Q_Cef_Ch[RT_Types_Energies.Reseau_de_fourniture] += (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.Reseau_de_fourniture]; }
             }
             Q_cons += Generateur_Ballon[0].Generateur_Pour_Stockage.Q_cons;
             Qprelec += Generateur_Ballon[0].Generateur_Pour_Stockage.Qprelec;
@@ -687,14 +685,14 @@ namespace T5_Obdelio_Ballon_Tampon
             Qfou_app_ecs = (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).Run_Ecs(Qreq_app_ecs, Tapp, 1.0);
             Taux_Charge_Gen = Generateur_Ballon[1].Generateur_Pour_Stockage.Taux_Charge;
             Q_Cef_Ecs[Id_En_Gen_App] += (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).Q_Cef_Ecs[Id_En_Gen_App];
-            if (Id_En_Gen_App != RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION) { Q_Cef_Ecs[RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION] += (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION]; }
+            if (Id_En_Gen_App != RT_Types_Energies.Reseau_de_fourniture) { Q_Cef_Ecs[RT_Types_Energies.Reseau_de_fourniture] += (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.Reseau_de_fourniture]; }
 
             if (IdEcs_Seul == 0)
             {
 
                 Qfou_app_ch = (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_Chauffage).Run_Ch(Qreq_app_ch, Tapp, 1.0 - Taux_Charge_Gen);
                 Q_Cef_Ch[Id_En_Gen_App] += (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_Chauffage).Q_Cef_Ch[Id_En_Gen_App];
-                if (Id_En_Gen_App != RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION) { Q_Cef_Ch[RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION] += (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.RESEAU_ENERGIE_RECUPERATION]; }
+                if (Id_En_Gen_App != RT_Types_Energies.Reseau_de_fourniture) { Q_Cef_Ch[RT_Types_Energies.Reseau_de_fourniture] += (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.Reseau_de_fourniture]; }
             }
             Q_cons += Generateur_Ballon[1].Generateur_Pour_Stockage.Q_cons;
             Qprelec += Generateur_Ballon[1].Generateur_Pour_Stockage.Qprelec;

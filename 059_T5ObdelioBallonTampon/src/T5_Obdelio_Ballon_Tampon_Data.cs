@@ -98,7 +98,7 @@ namespace T5_Obdelio_Ballon_Tampon
 			{
 				// Always the same value as Id_Fou_Sto, converted to the generator type, so
 				// changing Id_Fou_Sto changes both.
-				return Id_Fou_Sto;
+				return (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)Id_Fou_Sto;
 			}
 		}
 

@@ -20,38 +20,38 @@ namespace T5_Elvilio_IxneRa_Source_am
         private RT_Type_Fluide _Id_Fl_Amont;
 
         /// <summary>
-        /// Not serialized. The getter always returns Gaz and ignores the backing field, so this
+        /// Not serialized. The getter always returns Air and ignores the backing field, so this
         /// component's upstream fluid is fixed.
         /// </summary>
         [XmlIgnore]
         public RT_Type_Fluide Id_Fl_Amont
         {
-            get { return RT_Type_Fluide.Gaz; }
+            get { return RT_Type_Fluide.Air; }
             private set { this._Id_Fl_Amont = value; }
         }
 
         private RT_Types_Source_Amont_Air _Source_Amont_Air;
 
         /// <summary>
-        /// Not serialized. It always reports AVF as the upstream air source type, whatever the
+        /// Not serialized. It always reports Air_Extrait (extract air) as the upstream air source type, whatever the
         /// backing field holds.
         /// </summary>
         [XmlIgnore]
         public RT_Types_Source_Amont_Air Source_Amont_Air
         {
-            get { return RT_Types_Source_Amont_Air.AVF; }
+            get { return RT_Types_Source_Amont_Air.Air_Extrait; }
             private set { this._Source_Amont_Air = value; }
         }
 
         private RT_Source_Amont_Eau _Source_Amont_Eau;
 
         /// <summary>
-        /// Not serialized. It always reports Non_precisee as the water source type.
+        /// Not serialized. It always reports Sans_objet as the water source type.
         /// </summary>
         [XmlIgnore]
         public RT_Source_Amont_Eau Source_Amont_Eau
         {
-            get { return RT_Source_Amont_Eau.Non_precisee; }
+            get { return RT_Source_Amont_Eau.Sans_objet; }
             private set { this._Source_Amont_Eau = value; }
         }
 

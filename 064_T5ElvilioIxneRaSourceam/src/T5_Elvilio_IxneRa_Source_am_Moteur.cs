@@ -52,24 +52,24 @@ namespace T5_Elvilio_IxneRa_Source_am
 
 
         /// <summary>
-        /// This maps the fluid to the engine's integer code: Electricite 1, Gaz 2,
-        /// Combustible_liquide 3, anything else 0. The data getter always returns Gaz, so this
+        /// This maps the fluid to the engine's integer code: Eau 1, Air 2,
+        /// Sol 3, anything else 0. The data getter always returns Air, so this
         /// always yields 2.
         /// </summary>
         public Int32 Id_Fl_Amont {
             get
             {
-                if (this._Data.Id_Fl_Amont == RT_Type_Fluide.Electricite)
+                if (this._Data.Id_Fl_Amont == RT_Type_Fluide.Eau)
                 {
                     return 1;
                 }
 
-                if (this._Data.Id_Fl_Amont == RT_Type_Fluide.Gaz)
+                if (this._Data.Id_Fl_Amont == RT_Type_Fluide.Air)
                 {
                     return 2;
                 }
 
-                if (this._Data.Id_Fl_Amont == RT_Type_Fluide.Combustible_liquide)
+                if (this._Data.Id_Fl_Amont == RT_Type_Fluide.Sol)
                 {
                     return 3;
                 }
@@ -93,25 +93,25 @@ namespace T5_Elvilio_IxneRa_Source_am
 
         public Double Ppompes_Tour { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.temper_ext)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<Double> Text { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Hum_sp)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Wesite)]
         public ISortieMoteur<Double> Wext { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.heure_legal)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<Int32> Heure_legal { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Qmois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> NumMois { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.num_jour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<Int32> NumJour { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.jrjsem)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
         public ISortieMoteur<RT_Jour> NumJour_sem { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.pas_temps_actualise)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<Int32> Pastemps { get; set; }
 
         public void Initialise()

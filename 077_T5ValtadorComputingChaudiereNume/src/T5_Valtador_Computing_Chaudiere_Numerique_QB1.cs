@@ -12,7 +12,7 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1
     /// </summary>
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "T5_Valtador_Computing_Chaudiere_Numerique_QB1.T5_Valtador_Computing_Chaudiere_Numerique_QB1_Data")]
-    internal class T5_Valtador_Computing_Chaudiere_Numerique_QB1 : Moteur_Object_Base, IMoteur_Generateur_Extension
+    internal class T5_Valtador_Computing_Chaudiere_Numerique_QB1 : Moteur_Object_Base, IMoteur_Generateur_Extension, IMoteur_Service_ECS
     {
         #region Constructeur - Destructeur
         public T5_Valtador_Computing_Chaudiere_Numerique_QB1() : base()
@@ -28,7 +28,7 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1
 
         #region IMoteur_Generateur_Extension a rajouter
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Obligatoire)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<Int32> T_simul { get; set; }
 
         /// <summary>
@@ -41,7 +41,7 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1
 
         public NORBEMEX_Data_Generateur Data { get; set; }
 
-        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.ELEC; } }
+        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Electricite; } }
 
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return pData.Id_Fou_Gen; } }
 

@@ -82,7 +82,7 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1
         {
             get
             {
-                return RT_Types_Fonctionnements_Generateur.Rejet;
+                return RT_Types_Fonctionnements_Generateur.ECS;
             }
         }
 

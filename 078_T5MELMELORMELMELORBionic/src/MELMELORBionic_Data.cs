@@ -455,7 +455,7 @@ namespace T5_MELMELOR_MELMELORBionic
         {
             // The value is constant heating plus hot water, which matches Min = Max = 4 in the
             // attribute. Being XmlIgnore'd, it is never read from input.
-            get {return RT_Types_Fonctionnements_Generateur.ECS_Ch;}
+            get {return RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS;}
         }
 
         /// <summary>

@@ -6,7 +6,7 @@ namespace T5_MELMELOR_MELMELORBionic
 {
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "T5_MELMELOR_MELMELORBionic.MELMELORBionic_Data")]
-    public class MELMELORBionic_Moteur : IMoteur_Service_Chauffage, IMoteur_Service_ECS
+    public class MELMELORBionic_Moteur : IMoteur_Generateur_Extension, IMoteur_Service_Chauffage, IMoteur_Service_ECS
     {
 
         public MELMELORBionic_Moteur()
@@ -29,7 +29,7 @@ namespace T5_MELMELOR_MELMELORBionic
         public void Initialise()
         {
             // The two tank and pump steps read _Data, so Data must be set before Initialise.
-            Id_En_Gen = RT_Types_Energies.PAC_Elec;
+            Id_En_Gen = RT_Types_Energies.Electricite;
             Initialise_Ballon_Stockage();
             Initialise_PAC();
         }
@@ -90,7 +90,7 @@ namespace T5_MELMELOR_MELMELORBionic
         /// <summary>
         /// Sortie Type de calendrier : Heure_Legal
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IHLGL)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> Heure_Legal { get; set; }
 
         /// <summary>
@@ -108,7 +108,7 @@ namespace T5_MELMELOR_MELMELORBionic
         /// <summary>
         /// Sortie Type de calendrier : Jmois
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jmois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<int> Jmois { get; set; }
 
         /// <summary>
@@ -120,13 +120,13 @@ namespace T5_MELMELOR_MELMELORBionic
         /// <summary>
         /// Sortie Type de climat : Theta_ext
         /// </summary>
-        [RT_SortieClimat(RT_Types_SortiesClimat.THGRD)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Theta_ext { get; set; }
 
         /// <summary>
         /// Sortie Type de climat : Teau
         /// </summary>
-        [RT_SortieClimat(RT_Types_SortiesClimat.THCDE)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> Teau { get; set; }
 
         /// <summary>

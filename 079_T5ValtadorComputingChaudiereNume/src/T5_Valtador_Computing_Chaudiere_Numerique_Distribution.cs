@@ -2,6 +2,7 @@ using RentaRo;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Groupe_ECS;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
+using RT2012.Extensions.Enums;
 using RT2012.Extensions.EspaceTampon;
 using System;
 using System.Collections.Generic;
@@ -42,7 +43,7 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_Distribution
         #region COMETH_Data_Distribution_Intergroupe_ECS
 
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.TempExterieurEau)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Theta_ext { get; set; }
         public Double Phi_Sys_Prim_Ecs { get; private set; }
 
@@ -136,9 +137,9 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_Distribution
         private void Calcul_Consommation_Electrique_Circulateurs()
         {
 
-            // With intermittent control the pumps only draw power while the network is switched
-            // on; otherwise they run every hour.
-            if ((pData.Type_gest_circ_e == E_Type_Gestion_Circulateurs.Intermittente))
+            // With the circulators stopped in holidays the pumps only draw power while the network
+            // is switched on; otherwise they run every hour.
+            if ((pData.Type_gest_circ_e == E_Type_Gestion_Circulateurs.Arret_Circulateurs_En_Vacances))
             {
                 if (m_id_encl_e == 1)
                 {

@@ -25,7 +25,7 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_Distribution
         public RT_Type_Reseau_ECS Type_Reseau_Intergroupe_ECS { 
             // The network is always reported as looped, whatever the input values are.
             get {
-                return RT_Type_Reseau_ECS.Bouclee;
+                return RT_Type_Reseau_ECS.Boucle;
             }
         }
 

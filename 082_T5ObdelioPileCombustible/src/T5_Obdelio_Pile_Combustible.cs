@@ -14,7 +14,7 @@ namespace T5_Obdelio_Pile_Combustible
     /// </summary>
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "T5_Obdelio_Pile_Combustible.T5_Obdelio_Pile_Combustible_Data")]
-    class T5_Obdelio_Pile_Combustible : Moteur_Object_Base, IMoteur_Generateur_Extension
+    class T5_Obdelio_Pile_Combustible : Moteur_Object_Base, IMoteur_Generateur_Extension, IMoteur_Service_ECS, IMoteur_Service_Chauffage
     {
         #region "Attributs"
         internal double PCSI = 1.11;
@@ -100,13 +100,13 @@ namespace T5_Obdelio_Pile_Combustible
             set;
         }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> Tsimul
         {
             get;
             set;
         }
-		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.Mois)]
+		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> IMOIS
         {
             get;
@@ -275,7 +275,7 @@ namespace T5_Obdelio_Pile_Combustible
         public void Initialise()
         {
 			// These factors are applied to the nominal efficiencies according to the data status:
-			// 1 for certified, 0.9 for justified.
+			// 1 for certified, 0.9 for justified, 0.8 for declared.
 			const double va1 = 1; const double va2 = 0.9; const double va3 = 0.8;
 			// Default temperature sensitivities, in percent per degree, used when no second test
 			// point is given.
@@ -293,7 +293,7 @@ namespace T5_Obdelio_Pile_Combustible
             { ftaval = va1; }
             else if (pData.Statut_nom == E_Valeur_Certifie_Justifiee_Declaree.Valeur_Justifiee)
             { ftaval = va2; }
-            else if (pData.Statut_nom == E_Valeur_Certifie_Justifiee_Declaree.Valeur_Justifiee)
+            else if (pData.Statut_nom == E_Valeur_Certifie_Justifiee_Declaree.Valeur_Declaree)
             { ftaval = va3; }
             else { throw new Exception("Titre V Pile à combustible: statut de donnée non reconnu. Modifier la valeur du paramètre Statut_nom"); }
 			m_P_th_nom = pData.P_th_nom;
@@ -313,7 +313,7 @@ namespace T5_Obdelio_Pile_Combustible
 				{ ftaval = va1; }
 				else if (pData.Statut_Autre_Point == E_Valeur_Certifie_Justifiee_Declaree.Valeur_Justifiee)
 				{ ftaval = va2; }
-				else if (pData.Statut_Autre_Point == E_Valeur_Certifie_Justifiee_Declaree.Valeur_Justifiee)
+				else if (pData.Statut_Autre_Point == E_Valeur_Certifie_Justifiee_Declaree.Valeur_Declaree)
 				{ ftaval = va3; }
 				else { throw new Exception("Titre V Pile à combustible: statut de donnée non reconnu. Modifier la valeur du paramètre Statut_autre"); }
 				p_th_autre = pData.P_th_autre; R_th_autre = pData.R_th_autre * ftaval; R_elec_autre = pData.R_elec_autre * ftaval;

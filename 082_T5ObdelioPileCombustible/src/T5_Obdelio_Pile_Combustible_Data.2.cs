@@ -35,7 +35,7 @@ namespace T5_Obdelio_Pile_Combustible
 
     /// <summary>
     /// Initialise maps this status to a factor on the nominal efficiencies: certified keeps them,
-    /// justified scales them by 0.9.
+    /// justified scales them by 0.9, declared by 0.8.
     /// </summary>
     public enum E_Valeur_Certifie_Justifiee_Declaree
     {
@@ -44,7 +44,7 @@ namespace T5_Obdelio_Pile_Combustible
         [RentaRo_EnumAttribute("Valeur justifiée")]
         [XmlEnum("1")] Valeur_Justifiee,
         [RentaRo_EnumAttribute("Valeur declarée")]
-        [XmlEnum("2")] Valeur_Declaree = 1
+        [XmlEnum("2")] Valeur_Declaree
     }
 
     /// <summary>

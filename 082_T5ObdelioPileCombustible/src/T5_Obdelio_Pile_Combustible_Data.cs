@@ -98,7 +98,7 @@ namespace T5_Obdelio_Pile_Combustible
         {
             get
             {
-                return E_Id_Fluide.EAU_LIQUIDE;
+                return E_Id_Fluide.Eau;
             }
         }
         [XmlIgnore]
@@ -106,7 +106,7 @@ namespace T5_Obdelio_Pile_Combustible
         {
             get
             {
-                return RT_Types_Energies.GAZ;
+                return RT_Types_Energies.Gaz;
             }
         }
         /// <summary>

@@ -97,7 +97,7 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere
         }
 
         // CallBack to compute the maximum power delivered by an service_echangeur (to a terminal)
-        private double Calcul_Puissance_Fournie_Maximale_(double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.CHAUFFAGE)
+        private double Calcul_Puissance_Fournie_Maximale_(double Rdim, double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.Chauffage)
         {
 
             // This source imposes no power limit of its own; the callback always reports 0.
@@ -310,19 +310,19 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere
                 if (Generateur.Taux_Charge > 0.0)
                 {
                     if (Generateur is IMoteur_Service_Chauffage)
-                        (Generateur as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.EPaux] = (Generateur as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.EPaux] + (1 - R_fonctecs / Generateur.Taux_Charge) * m_Qcef_rdc[Generateur];
+                        (Generateur as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.Electricite] = (Generateur as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.Electricite] + (1 - R_fonctecs / Generateur.Taux_Charge) * m_Qcef_rdc[Generateur];
                     if (Generateur is IMoteur_Service_ECS)
-                        (Generateur as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.EPaux] = (Generateur as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.EPaux] + R_fonctecs / Generateur.Taux_Charge * m_Qcef_rdc[Generateur];
+                        (Generateur as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.Electricite] = (Generateur as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.Electricite] + R_fonctecs / Generateur.Taux_Charge * m_Qcef_rdc[Generateur];
                 }
                 else
                 {
                     // Idle generators put their whole share on hot water only in hot-water-only
                     // mode; a generator that also heats adds the same share to heating as well.
                     if (Generateur is IMoteur_Service_ECS && IdEcs_seul == 1) 
-                        (Generateur as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.EPaux] = (Generateur as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.EPaux] + m_Qcef_rdc[Generateur];
+                        (Generateur as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.Electricite] = (Generateur as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.Electricite] + m_Qcef_rdc[Generateur];
 
                     if (Generateur is IMoteur_Service_Chauffage) 
-                         (Generateur as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.EPaux] = (Generateur as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.EPaux] + m_Qcef_rdc[Generateur];
+                         (Generateur as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.Electricite] = (Generateur as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.Electricite] + m_Qcef_rdc[Generateur];
                 }
                 // Auxiliary use is booked in the energy tables above, so the generator's own
                 // upstream auxiliary term is cleared.

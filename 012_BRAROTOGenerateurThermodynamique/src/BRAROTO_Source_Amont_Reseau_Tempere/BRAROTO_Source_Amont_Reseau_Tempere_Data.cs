@@ -49,7 +49,7 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere
         {
             get
             {
-                return RT_Type_Fluide.EAU;
+                return RT_Type_Fluide.Eau;
             }
         }
 
@@ -121,31 +121,12 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere
 
         public RT_Types_Source_Amont_Air Source_Amont_Air
 		{
-			get { return RT_Types_Source_Amont_Air.SANS_OBJET; }
+			get { return RT_Types_Source_Amont_Air.Sans_objet; }
 		}
 
         public RT_Source_Amont_Eau Source_Amont_Eau
         {
-            get { return RT_Source_Amont_Eau.RESEAU_TEMPERE; }
-        }
-
-        #endregion
-
-
-        #region IRT_Data_Source_Amont Membres
-
-        /// <summary>
-        /// Explicit interface members forward to the base-class properties so both views report the
-        /// same values.
-        /// </summary>
-        int IRT_Data_Source_Amont.Index
-        {
-            get { return Index; }
-        }
-
-        string IRT_Data_Source_Amont.Name
-        {
-            get { return Name; }
+            get { return RT_Source_Amont_Eau.Boucle_Eau; }
         }
 
         #endregion

@@ -14,12 +14,12 @@ namespace T5_VALTADOR_Radiateur_Numerique
     /// </summary>
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "T5_VALTADOR_Radiateur_Numerique.T5_VALTADOR_Radiateur_Numerique_Data")]
-    internal class T5_VALTADOR_Radiateur_Numerique : Moteur_Object_Base, IMoteur_Generateur_Extension
+    internal class T5_VALTADOR_Radiateur_Numerique : Moteur_Object_Base, IMoteur_Generateur_Extension, IMoteur_Service_Chauffage
     {
         #region Attributes
 
         // 0 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Chauffage)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> T_simul { get; set; }
 
         #endregion
@@ -85,7 +85,7 @@ namespace T5_VALTADOR_Radiateur_Numerique
 
         public RT_Types_Energies Id_En_Gen
         {
-            get { return RT_Types_Energies.ElectriciteReseau; }
+            get { return RT_Types_Energies.Electricite; }
         }
 
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen

@@ -59,7 +59,7 @@ namespace T5_VALTADOR_Radiateur_Numerique {
         public E_Id_Fluide Id_Fl_Aval
         {
             // Fixed: the heater always feeds the space-heating hot water loop.
-            get { return E_Id_Fluide.EauChaude_Chauffage; }
+            get { return E_Id_Fluide.Eau; }
         }
 
         public double Theta_max_av_IGen
@@ -69,8 +69,8 @@ namespace T5_VALTADOR_Radiateur_Numerique {
 
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            // Declared instantaneous, so no storage is tracked between hours.
-            get { return RT_Types_Fonctionnements_Generateur.Instantanne_RT; }
+            // Declared for space heating only.
+            get { return RT_Types_Fonctionnements_Generateur.Chauffage; }
         }
 
         int IRT_Data_Generateur.Index

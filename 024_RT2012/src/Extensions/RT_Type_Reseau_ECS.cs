@@ -34,5 +34,12 @@ namespace RT2012.Extensions
         [RentaRo.RentaRo_Enum("Tracé")]
         Trace = 2,
 
+        /// <summary>
+        /// Réseau intergroupe de l'extension T5_ATLANTIC_Distribution_RBT (021, WELVILIN)
+        /// </summary>
+        [XmlEnum("3")]
+        [RentaRo.RentaRo_Enum("T5_ATLANTIC_Distribution_RBT")]
+        T5_ATLANTIC_Distribution_RBT = 3,
+
     }
 }

@@ -48,5 +48,14 @@ namespace RT2012.Extensions
         /// </summary>
         [XmlEnum("6")]
         Chauffage_et_Refroidissement_et_ECS = 6,
+        /// <summary>Pompe à chaleur (059, tank type check of its base generator)</summary>
+        [XmlEnum("7")]
+        PAC = 7,
+        /// <summary>Chaudière (059)</summary>
+        [XmlEnum("8")]
+        CHAUDIERE = 8,
+        /// <summary>Chaudières d'appoint non traitées séparément (082, fuel cell)</summary>
+        [XmlEnum("9")]
+        CHAUDIERES_D_APPOINT_NON_TRAITEES_SEPAREMENT = 9,
     }
 }
