@@ -367,9 +367,9 @@ namespace RE2020
             get
             {
                 double result = 100;
-                if (this.Lim_Theta_Ch != E_Lim_T.Sans)
+                if (this.Lim_Theta_Ch != E_Lim_T.Pas_de_limite)
                     result = Math.Min(result, this.Theta_Max_Av_Ch);
-                if (this.Lim_Theta_Ecs != E_Lim_T.Sans)
+                if (this.Lim_Theta_Ecs != E_Lim_T.Pas_de_limite)
                     result = Math.Min(result, this.Theta_Max_Av_Ecs);
                 return result;
             }

@@ -11,7 +11,6 @@ using System.Text;
 using System.Xml;
 using System.Xml.Serialization;
 
-using RE2020.Core.Computing;
 using RE2020.Core.Enums;
 
 namespace RE2020
@@ -719,7 +718,7 @@ namespace RE2020
                 // The upper limit starts at 100 °C. A declared maximum only lowers it when
                 // temperature limits are active, so it can never rise above 100.
                 double Theta_max_av_IGen = 100.0;
-                if (this.Lim_Theta_Ecs != E_Lim_T.Non)
+                if (this.Lim_Theta_Ecs != E_Lim_T.Pas_de_limite)
                 {
                     // For example, Theta_Max_Av_Ecs = 65 gives 65, while 120 still gives 100. When
                     // Lim_Theta_Ecs is Non, the declared value is ignored.

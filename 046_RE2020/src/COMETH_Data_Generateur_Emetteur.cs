@@ -135,7 +135,10 @@ namespace RE2020
         /// </summary>
         [XmlEnum("6")]
         [RentaRo_Enum("Valeur par défaut de la variation spatiale pour les poeles et les inserts")]
-        Valeur_Par_defaut_Poele_Ou_Insert = 6
+        Valeur_Par_defaut_Poele_Ou_Insert = 6,
+
+        // default value for central systems
+        Valeur_Par_defaut_Classe_Centrale
     }
     
     public enum E_Classe_Spatiale_Fr
@@ -156,6 +159,9 @@ namespace RE2020
         [XmlEnum("3")]
         [RentaRo_Enum("Classe C")]
         Classe_C = 3,
+
+        // default value for fan coils and cooling floors
+        Valeur_Par_défaut_Classe_Ventilo_Et_Plancher_Rayo_Froid
     }
 
     //-------------------------------------------------------------------------//

@@ -163,17 +163,17 @@ namespace RE2020
 
                 #region events et délégués
 
-                internal delegate void Broadcast_Qreq(int aId_Site, int aId_Cepou, int aKidcol, double aQ_nec);
+                internal delegate void Broadcast_Qreq(Dictionary<int, double> aQreq);
 
                 internal event Broadcast_Qreq Broadcast_Qreq_Ch;
 
                 internal event Broadcast_Qreq Broadcast_Qreq_Fr;
 
-                internal delegate void Broadcast_Qprelec();
+                internal delegate void Broadcast_Qprelec(Dictionary<int, double> aQprelec);
                 internal event Broadcast_Qprelec Broadcast_Qprelec_Groupes;
 
 
-                internal delegate void Broadcast_Qrep_Ch_Fr(int aPos_generateur);
+                internal delegate void Broadcast_Qrep_Ch_Fr(double aQrep_Ch, double aQrep_Fr);
 
                 internal event Broadcast_Qrep_Ch_Fr Broadcast_Qrep;
 

@@ -38,7 +38,7 @@ namespace RE2020
     public virtual string Name { set; get; } = string.Empty;
 
     [DataMember]
-    [RentaRo_Property(Visible = RentaRo_Property.PropertyVisible.No)]
+    [RentaRo_Property(Visible = 0)]
     public string Description { set; get; } = string.Empty;
 
 

@@ -6,7 +6,6 @@ namespace RE2020 {
   using System.Xml;
   using System.Xml.Serialization;
   using System.Xml.Schema;
-  using DataObjectManager;
   /// <summary>
   /// Items are found by their own Index property, not by list position. The indexer and Get_At use
   /// the list position and do not check Index.
@@ -83,7 +82,7 @@ namespace RE2020 {
         Type t = null;
         // The shared factory is asked first, so an extension registered under the same element
         // name is never used.
-        t = Out.OutObjectFactory.InstancePartagee.ObtientTypeDataSourceBallonAppoint(reader.Name);
+        t = OutObjectFactory.InstancePartagee.ObtientTypeDataSourceBallonAppoint(reader.Name);
         if (t == null) {
           t = ObjectManager.Pool_ObjectFactory.ExtensionsManager.ObtientTypeDataSourceBallonAppoint(reader.Name);
           if (t == null) {
@@ -115,7 +114,7 @@ namespace RE2020 {
     /// </summary>
     public Dictionary<Type, string> GetCollectionTypes() {
       Dictionary<Type, string> types = new Dictionary<Type, string>();
-      foreach(var item in Out.OutObjectFactory.InstancePartagee.ObtientTypesDataSourceBallonAppoint()) {
+      foreach(var item in OutObjectFactory.InstancePartagee.ObtientTypesDataSourceBallonAppoint()) {
         types.Add(item.Key, item.Value);
       }
       foreach (var item in ObjectManager.Pool_ObjectFactory.ExtensionsManager.ObtientTypesDataSourceBallonAppoint()) {

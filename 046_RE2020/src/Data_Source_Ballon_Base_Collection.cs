@@ -3,11 +3,9 @@ namespace RE2020 {
   using System.Collections.Generic;
 
   using GARTARADecoration;
-  using Out;
   using System.Xml;
   using System.Xml.Serialization;
   using System.Xml.Schema;
-  using DataObjectManager;
 
   /// <summary>
   /// Look-ups go by each item's Index property. The indexer and Get_At use the list position

@@ -1,4 +1,4 @@
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 using System.Xml.Serialization;
 
 namespace RE2020
@@ -21,5 +21,8 @@ namespace RE2020
         Lourde = 4,
         [XmlEnum("5"), RentaRo_Enum("Très lourde")]
         Tres_Lourde = 5,
+
+        // default value, as in E_Inertie_Sequentielle
+        ParDefaut
     }
 }

@@ -1,6 +1,5 @@
 using System.Xml.Serialization;
 using RE2020.GARTARADecoration;
-using RE2020.LexiqueEnumeration;
 
 namespace RE2020
 {

@@ -1,5 +1,4 @@
 using RE2020.GARTARADecoration;
-using RE2020.LexiqueEnumeration;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;
 

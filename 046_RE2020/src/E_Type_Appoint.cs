@@ -6,6 +6,9 @@ namespace RE2020
     public enum E_Type_Appoint
     {
         Appoint_integre,
-        Appoint_separe
+        Appoint_separe,
+
+        // no backup
+        Pas_d_appoint
     }
 }

@@ -18,6 +18,9 @@ namespace RE2020
 
         [XmlEnum("2")]
         [RentaRo_Enum("Groupe de type CE2")]
-        CE2 = 2
+        CE2 = 2,
+
+        // establishment open to the public
+        ERP
     }
 }

@@ -14,6 +14,9 @@ namespace RE2020
 
         [XmlEnum("1")]
         [RentaRo_Enum("CESCAI (Chauffe-Eau Solaire Collectif à Appoint Individuel)")]
-        CESCAI = 1
+        CESCAI = 1,
+
+        // combined solar heating and hot water
+        CEFICHAUD
     }
 }

@@ -1,7 +1,6 @@
-using System.ComponentModel.DataAnnotations;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 
 
 namespace RE2020

@@ -35,6 +35,9 @@ namespace RE2020
         H2D,
 
         [XmlEnum("7")]
-        H3
+        H3,
+
+        // no zone yet
+        SansObjet
     }
 }

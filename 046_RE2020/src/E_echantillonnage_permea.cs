@@ -12,12 +12,12 @@ namespace RE2020
     {
 
         /// <remarks/>
-        [XmlEnum(value = "0")]
+        [XmlEnum(Name = "0")]
         [RentaRo_Enum("Oui")]
         Oui,
 
         /// <remarks/>
-        [XmlEnum(value = "1")]
+        [XmlEnum(Name = "1")]
         [RentaRo_Enum("Non")]
         Non
     }

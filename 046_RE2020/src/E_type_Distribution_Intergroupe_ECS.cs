@@ -13,15 +13,15 @@ namespace RE2020
     public enum E_type_Distribution_Intergroupe_ECS
     {
         /// <remarks/>
-        [XmlEnum(value = "0")]
+        [XmlEnum(Name = "0")]
         ECS,
 
         /// <remarks/>
-        [XmlEnum(value = "1")]
+        [XmlEnum(Name = "1")]
         ECS_MTA,
 
         /// <remarks/>
-        [XmlEnum(value = "2")]
+        [XmlEnum(Name = "2")]
         Mixte_MTA
     }
 }

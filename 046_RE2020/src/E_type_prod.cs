@@ -12,23 +12,23 @@ namespace RE2020
     public enum E_type_prod
     {
         /// <remarks/>
-        [XmlEnum(value = "0")]
+        [XmlEnum(Name = "0")]
         [RentaRo_Enum("Sans objet")]
         sans_objet,
 
-        [XmlEnum(value = "1")]
+        [XmlEnum(Name = "1")]
         [RentaRo_Enum("1 : Ballon base sans appoint")]
         ballon_base_sans_appoint,
 
-        [XmlEnum(value = "2")]
+        [XmlEnum(Name = "2")]
         [RentaRo_Enum("2 : Ballon base plus appoint intégré")]
         ballon_base_plus_appoint_integre,
 
-        [XmlEnum(value = "3")]
+        [XmlEnum(Name = "3")]
         [RentaRo_Enum("3 : Ballon base plus appoint dans stockage séparé")]
         ballon_base_plus_appoint_dans_stockage_separe,
 
-        [XmlEnum(value = "4")]
+        [XmlEnum(Name = "4")]
         [RentaRo_Enum("4 : Ballon base plus appoint séparé instantané")]
         ballon_base_plus_appoint_separe_instantane,
 
@@ -40,7 +40,7 @@ namespace RE2020
         /// Its underlying int is 6 only because the member above takes 5 by position. Inserting a
         /// member earlier shifts the int, while the file code stays "6".
         /// </summary>
-        [XmlEnum(value = "6")]
+        [XmlEnum(Name = "6")]
         [RentaRo_Enum("6 : SSC avec appoint chauffage raccordé à l’assemblage")]
         SSC_appoint_chauffage_raccorde,
     }

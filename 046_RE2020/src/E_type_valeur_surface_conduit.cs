@@ -12,12 +12,12 @@ namespace RE2020
     public enum E_type_valeur_surface_conduit
     {
         /// <remarks/>
-        [XmlEnum(value = "0")]
+        [XmlEnum(Name = "0")]
         [RentaRo_Enum("Valeur par défaut => valeur calculée")]
         Valeur_par_defaut,
 
         /// <remarks/>
-        [XmlEnum(value = "1")]
+        [XmlEnum(Name = "1")]
         [RentaRo_Enum("valeur saisie par l'utilisateur")]
         Valeur_saisie
     }

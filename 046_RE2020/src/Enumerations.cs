@@ -1592,7 +1592,10 @@ namespace RE2020
 		/// </summary>
 		[XmlEnum("3")]
 		[GARTARADecoration.RentaRo_Enum("Vapeur haute pression")]
-		vapeur_haute_pression = 3
+		vapeur_haute_pression = 3,
+
+		// network type not given: default values
+		defaut
 	}
 
 	/// <summary>

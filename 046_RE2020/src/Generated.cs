@@ -74,6 +74,9 @@
 			[System.Xml.Serialization.XmlEnum("3")] Base_plus_appoint_separe_instantanne = 3,
 			[System.Xml.Serialization.XmlEnum("4")] SSC_avec_appoint_chauffage_par_systeme_independant = 4,
 			[System.Xml.Serialization.XmlEnum("5")] [RE2020.GARTARADecoration.RentaRo_Enum("SSC avec appoint chauffage raccordé (mettre l'IdFouGen du générateur d'appoint à 4)")] SSC_avec_appoint_chauffage_raccorde = 5,
+
+			// base source with a solar loop
+			Base_plus_boucle_solaire
 		}
 
 		enum RT_Type_Calcul_Rouv_Manuel : int {
@@ -206,6 +209,9 @@
 			[System.Xml.Serialization.XmlEnum("0")] [RE2020.GARTARADecoration.RentaRo_Enum("Pas d'horloge (fonctionnement permanent)")] Sans_Horloge = 0,
 			[System.Xml.Serialization.XmlEnum("1")] [RE2020.GARTARADecoration.RentaRo_Enum("Horloge à heure fixe")] Horloge_Heure_Fixe = 1,
 			[System.Xml.Serialization.XmlEnum("2")] [RE2020.GARTARADecoration.RentaRo_Enum("Horloge à heure fixe associée à un contrôle d’ambiance")] Horloge_Heure_Fixe_Avec_Controle_Ambiance = 2,
+
+			// optimiser, as in RT_Type_Pgrm_Ch
+			Optimiseur
 		}
 
 		/// <summary>
@@ -396,6 +402,9 @@
 			[System.Xml.Serialization.XmlEnum("26")] [RE2020.GARTARADecoration.RentaRo_Enum("26 Restauration scolaire - 1 repas/jour, 5j/7")] Restauration_Scolaire_1_Repas_Jour_5_7 = 26,
 			[System.Xml.Serialization.XmlEnum("27")] [RE2020.GARTARADecoration.RentaRo_Enum("27 Restauration scolaire - 3 repas/jour, 5j/7")] Restauration_Scolaire_3_Repas_Jour_5_7 = 27,
 			[System.Xml.Serialization.XmlEnum("28")] [RE2020.GARTARADecoration.RentaRo_Enum("28 Etablissement sportif privé")] Gymnase_salle_de_sport_prive = 28,
+
+			// usage not given
+			Undefined
 		}
 
 		/// <summary>

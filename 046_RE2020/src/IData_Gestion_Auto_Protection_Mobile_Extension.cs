@@ -1,7 +1,5 @@
 using System;
-using COMETH.Moteur;
 using RE2020.GARTARADecoration;
-using RE2020_Serializer;
 
 
 namespace RE2020

@@ -1,4 +1,3 @@
-using COMETH.Moteur;
 using RE2020.GARTARADecoration;
 
 

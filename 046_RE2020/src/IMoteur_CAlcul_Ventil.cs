@@ -1,5 +1,3 @@
-using COMETH.Data.Interface;
-using COMETH.Moteur;
 using RE2020.GARTARADecoration;
 
 namespace RE2020

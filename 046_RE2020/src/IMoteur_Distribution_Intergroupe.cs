@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using COMETH.Moteur;
 
 namespace RE2020
 {

@@ -1,5 +1,4 @@
 using RE2020.GARTARADecoration;
-using COMETH.Moteur;
 
 namespace RE2020
 {

@@ -1,4 +1,3 @@
-using COMETH.Moteur;
 
 namespace RE2020
 {

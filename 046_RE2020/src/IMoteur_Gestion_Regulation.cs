@@ -37,6 +37,13 @@ namespace RE2020
     }
 
     /// <summary>
+    /// Objet de gestion des caracteristiques de regulation du bloc (froid)
+    /// </summary>
+    public interface IMoteur_Gestion_Regulation_Groupe_Froid : IMoteur_Gestion_Regulation_Groupe
+    {
+    }
+
+    /// <summary>
     /// Objet de gestion des caracteristiques de regulation du bloc 
     /// </summary>
     public interface IMoteur_Gestion_Regulation_Intergroupe

@@ -10,6 +10,7 @@ namespace RE2020
     public interface IMoteur_Paroi_Opaque: IMoteur_Element_Enveloppe_Connecte_EspaceTampon
     {
         NORBEMEX_Data_Paroi_Opaque Data { get; set; }
+        int Id_Et { get; }
 
         double Drp { get; set; }
         double Dfp { get; set; }

@@ -5,6 +5,14 @@ namespace RE2020
     public interface IRT_Data_Double_Flux : IRT_Data_Ventil_Meca_Partie_I
     {
         int Id_Et { get; }
+        int Index { get; }
+        string Name { get; }
+        int Id_Puits_Climatique { get; }
+        int Id_Puits_Hydraulique { get; }
+        double Pch { get; }
+        double Pfr { get; }
+        RT_Type_Surventilation_Puits Synchro_Surventil_Puits { get; }
+        RT_Type_Efficacite_Echangeur Type_eff_echangeur { get; }
         /// <summary>
         /// Rafnoc data is spread over Is_Raf_noc, the two parameter arrays and the two rafnoc fan
         /// powers.

@@ -1,7 +1,6 @@
 using System;
-using CSTB_Extension_Helpers;
 using System.Xml.Serialization;
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 
 namespace RE2020
 {

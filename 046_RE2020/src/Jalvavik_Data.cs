@@ -1,5 +1,4 @@
-using CSTB_Extension_Helpers;
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 using System.Collections.Generic;
 using System.Xml.Serialization;
 

@@ -1,7 +1,7 @@
 using System.Collections.Generic;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 
 namespace RE2020
 {

@@ -1,4 +1,4 @@
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 using System;
 using System.Collections.Generic;
 using System.Xml.Serialization;
@@ -25,26 +25,26 @@ namespace RE2020
         public enum E_Fonctionnement_Reseau_Intergroupe_Mixte
         {
             [XmlEnum("1")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Fonctionnement en ECS seule")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Fonctionnement en ECS seule")]
             Fonctionnement_ECS_Seule = 1,
 
             [XmlEnum("2")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Fonctionnement en ECS et Chauffage direct")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Fonctionnement en ECS et Chauffage direct")]
             Fonctionnement_ECS_Chauffage_Direct = 2,
 
             [XmlEnum("3")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Fonctionnement en ECS et Chauffage indirect")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Fonctionnement en ECS et Chauffage indirect")]
             Fonctionnement_ECS_Chauffage_Indirect = 3
         }
 
         public enum E_Maintenir_Reseau_En_Temperature
         {
             [XmlEnum("0")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Pas de maintien en température du réseau intergroupe")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Pas de maintien en température du réseau intergroupe")]
             Pas_De_Maintien_En_Temperature_Reseau = 0,
 
             [XmlEnum("1")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Maintien en température du réseau intergroupe")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Maintien en température du réseau intergroupe")]
             Maintien_En_Temperature_Reseau = 1
         }
 
@@ -55,30 +55,30 @@ namespace RE2020
         public enum E_Mode_Regulation_Circulateur
         {
             [XmlEnum("0")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Pas de circulateur")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Pas de circulateur")]
             Sans_Circulateur = 0,
 
             [XmlEnum("1")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Régulation du circulateur à vitesse constante")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Régulation du circulateur à vitesse constante")]
             Regulation_Circulateur_Vitesse_Cste = 1,
 
             [XmlEnum("2")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Régulation du circulateur à vitesse variable et maintien du réseau à une pression différentielle")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Régulation du circulateur à vitesse variable et maintien du réseau à une pression différentielle")]
             Regulation_Circulateur_Vitesse_Var_Res_Press_Diff_Cste = 2,
 
             [XmlEnum("3")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Régulation du circulateur à vitesse variable et variation de la pression différentielle du réseau")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Régulation du circulateur à vitesse variable et variation de la pression différentielle du réseau")]
             Regulation_Circulateur_Vitesse_Var_Res_Press_Diff_Var = 3,
         }
 
         public enum E_Position_Module
         {
             [XmlEnum("0")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Hors volume chauffé")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Hors volume chauffé")]
             Hors_Volume_Chauffe = 0,
 
             [XmlEnum("1")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Dans volume chauffé")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Dans volume chauffé")]
             Dans_Volume_Chauffe = 1,
         }
 
@@ -88,11 +88,11 @@ namespace RE2020
         public enum E_Statut_Donnees_Echangeur_ECS
         {
             [XmlEnum("0")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Par défaut")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Par défaut")]
             Par_Defaut = 0,
 
             [XmlEnum("1")]
-            [RE2020.CSTBDecoration.RentaRo_Enum("Déclaré")]
+            [RE2020.GARTARADecoration.RentaRo_Enum("Déclaré")]
             Declare = 1,
         };
 

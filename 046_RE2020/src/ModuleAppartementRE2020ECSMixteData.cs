@@ -1,4 +1,4 @@
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 using System;
 using System.Collections.Generic;
 using System.Xml.Serialization;

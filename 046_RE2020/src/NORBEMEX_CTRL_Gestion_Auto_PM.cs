@@ -1,4 +1,3 @@
-using COMETH.Data.Interface;
 
 namespace RE2020
 {

@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using COMETH.Data;
 
 namespace RE2020
 {

@@ -1,5 +1,4 @@
 using RE2020.GARTARADecoration;
-using RE2020_Serializer;
 
 namespace RE2020
 {

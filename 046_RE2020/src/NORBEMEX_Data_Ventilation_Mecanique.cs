@@ -1,5 +1,4 @@
 using System;
-using RE2020_Serializer;
 
 
 namespace RE2020

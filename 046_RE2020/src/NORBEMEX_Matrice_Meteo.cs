@@ -1,5 +1,4 @@
 using RE2020.GARTARADecoration;
-using COMETH.Data.Interface;
 
 namespace RE2020
 {

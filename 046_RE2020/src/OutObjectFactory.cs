@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 
-using RE2020.Core.COMETH_Status;
+using static RE2020.Core.COMETH_Status;
 
 namespace RE2020
 {

@@ -4,7 +4,7 @@ namespace RE2020
   /// Standard temperature points for heat pump performance tables, and a check that a table holds
   /// values only at those points. Upstream points are "Amont" and downstream points are "Aval".
   /// </summary>
-  class Outils_Prepro_Generateur
+  partial class Outils_Prepro_Generateur
   {
     /// <summary>
     /// Returns the first ltempAval standard downstream points. The array is not sorted, so callers

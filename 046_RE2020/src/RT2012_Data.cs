@@ -21,7 +21,7 @@ namespace RE2020
         /// **Max** -
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Indicateur de fonctions du système", Value = "1")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Indicateur de fonctions du système", Value = "1")]
         public E_Type_Fonct Id_fonction { get; set; }
 
         /// <summary>
@@ -36,7 +36,7 @@ namespace RE2020
         /// **Max** -
         /// **Sensibility** 0.0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Type de mode chauffage boost", Value = "1")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Type de mode chauffage boost", Value = "1")]
         public E_Type_Mode_Boost Id_mode_CH { get; set; }
 
         /// <summary>
@@ -51,7 +51,7 @@ namespace RE2020
         /// **Max** -
         /// **Sensibility** 0.0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Type de mode refroidissement boost", Value = "1")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Type de mode refroidissement boost", Value = "1")]
         public E_Type_Mode_Boost Id_mode_FR { get; set; }
 
         /// <summary>
@@ -66,7 +66,7 @@ namespace RE2020
         /// **Max** -
         /// **Sensibility** 0.0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Type de mode ECS boost", Value = "1")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Type de mode ECS boost", Value = "1")]
         public E_Type_Mode_Boost Id_mode_ECS { get; set; }
 
         /// <summary>
@@ -80,8 +80,8 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Puissance du système de ventilation mécanique")]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance électrique totale du ou des ventilateurs de soufflage en residentiel en base", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Puissance du système de ventilation mécanique")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance électrique totale du ou des ventilateurs de soufflage en residentiel en base", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_base_souf { get; set; }
 
         /// <summary>
@@ -95,7 +95,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance électrique totale du ou des ventilateurs de soufflage en residentiel en pointe", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance électrique totale du ou des ventilateurs de soufflage en residentiel en pointe", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_pointe_souf { get; set; }
 
         /// <summary>
@@ -109,7 +109,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance électrique totale du ou des ventilateurs de reprise en residentiel en base", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance électrique totale du ou des ventilateurs de reprise en residentiel en base", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_base_rep { get; set; }
 
         /// <summary>
@@ -123,7 +123,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance électrique totale du ou des ventilateurs de reprise en residentiel en pointe", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance électrique totale du ou des ventilateurs de reprise en residentiel en pointe", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_pointe_rep { get; set; }
 
         /// <summary>
@@ -137,7 +137,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance électrique nominale des ventilateurs de soufflage en non résidentiel en occupation", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance électrique nominale des ventilateurs de soufflage en non résidentiel en occupation", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_souf_occ { get; set; }
 
         /// <summary>
@@ -151,7 +151,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance électrique nominale des ventilateurs de soufflage en non résidentiel en inoccupation", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance électrique nominale des ventilateurs de soufflage en non résidentiel en inoccupation", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_souf_inocc { get; set; }
 
         /// <summary>
@@ -165,7 +165,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance électrique nominale des ventilateurs de reprise en non résidentiel en occupation", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance électrique nominale des ventilateurs de reprise en non résidentiel en occupation", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_rep_occ { get; set; }
 
         /// <summary>
@@ -179,7 +179,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance électrique nominale des ventilateurs de reprise en non résidentiel en inoccupation", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance électrique nominale des ventilateurs de reprise en non résidentiel en inoccupation", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_rep_inocc { get; set; }
 
         /// <summary>
@@ -193,7 +193,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance du ventilateur en reprise en mode chauffage boost", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance du ventilateur en reprise en mode chauffage boost", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_modeCH_rep { get; set; }
 
         /// <summary>
@@ -207,7 +207,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance du ventilateur en soufflage en mode chauffage boost", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance du ventilateur en soufflage en mode chauffage boost", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_modeCH_souf { get; set; }
 
         /// <summary>
@@ -221,7 +221,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance du ventilateur en reprise en mode Refroidissement boost", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance du ventilateur en reprise en mode Refroidissement boost", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_modeFR_rep { get; set; }
 
         /// <summary>
@@ -235,7 +235,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance du ventilateur en soufflage en mode Refroidissement boost", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance du ventilateur en soufflage en mode Refroidissement boost", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_modeFR_souf { get; set; }
 
         /// <summary>
@@ -249,7 +249,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance du ventilateur en reprise en mode ECS boost", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance du ventilateur en reprise en mode ECS boost", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_modeECS_rep { get; set; }
 
         /// <summary>
@@ -263,7 +263,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance du ventilateur en soufflage en mode ECS boost", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance du ventilateur en soufflage en mode ECS boost", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_modeECS_souf { get; set; }
 
         #endregion BRAROTO VMC Double Flux 2 Fonctions
@@ -279,8 +279,8 @@ namespace RE2020
         /// <summary>
         /// Efficacité de l'échangeur (T4.10 ou CSTB ou Eurovent ou maison passive)
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Caractéristiques de l\'échangeur")]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Certification de l'efficacité de l'échangeur en mode ventilation seule.", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Caractéristiques de l\'échangeur")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Certification de l'efficacité de l'échangeur en mode ventilation seule.", Value = "0")]
         public RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur {
             get;
             set;
@@ -289,7 +289,7 @@ namespace RE2020
         /// <summary>
         /// Efficacité de l'échangeur
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Efficacite de l'echangeur pour une représentation simple en mode ventilation seule", Value = "0", Min = "0", Max = "1")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Efficacite de l'echangeur pour une représentation simple en mode ventilation seule", Value = "0", Min = "0", Max = "1")]
         public double Epsilon
         {
             // The 0 to 1 range sits only in the attribute, and the setter stores any double. A
@@ -302,7 +302,7 @@ namespace RE2020
         /// <summary>
         /// Efficacité de l'échangeur (T4.10 ou CSTB ou Eurovent ou maison passive)
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Certification de l'efficacité de l'échangeur en mode chauffage.", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Certification de l'efficacité de l'échangeur en mode chauffage.", Value = "0")]
         public RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur_Ch
         {
             get;
@@ -313,7 +313,7 @@ namespace RE2020
         /// Exchanger efficiency entered for heating boost, kept apart from Epsilon, which covers
         /// ventilation only. It has the same declared 0 to 1 range and is not clamped.
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Efficacite de l'echangeur pour une représentation simple en mode chauffage boost", Value = "0", Min = "0", Max = "1")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Efficacite de l'echangeur pour une représentation simple en mode chauffage boost", Value = "0", Min = "0", Max = "1")]
         public double Epsilon_CH_saisi
         {
             get;
@@ -323,7 +323,7 @@ namespace RE2020
         /// <summary>
         /// Efficacité de l'échangeur (T4.10 ou CSTB ou Eurovent ou maison passive)
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Certification de l'efficacité de l'échangeur en mode Refroidissement.", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Certification de l'efficacité de l'échangeur en mode Refroidissement.", Value = "0")]
         public RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur_Fr
         {
             get;
@@ -334,7 +334,7 @@ namespace RE2020
         /// Exchanger efficiency entered for cooling boost, with the same declared 0 to 1 range,
         /// which is likewise not enforced by the setter.
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Efficacite de l'echangeur pour une représentation simple en mode Refroidissement boost", Value = "0", Min = "0", Max = "1")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Efficacite de l'echangeur pour une représentation simple en mode Refroidissement boost", Value = "0", Min = "0", Max = "1")]
         public double Epsilon_FR_saisi
         {
             get;
@@ -344,7 +344,7 @@ namespace RE2020
         /// <summary>
         /// Efficacité de l'échangeur (T4.10 ou CSTB ou Eurovent ou maison passive)
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Certification de l'efficacité de l'échangeur en mode ECS.", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Certification de l'efficacité de l'échangeur en mode ECS.", Value = "0")]
         public RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur_ECS
         {
             get;
@@ -355,7 +355,7 @@ namespace RE2020
         /// Exchanger efficiency entered for hot-water boost, with the same declared 0 to 1 range
         /// and no clamping.
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Efficacite de l'echangeur pour une représentation simple en mode ECS boost", Value = "0", Min = "0", Max = "1")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Efficacite de l'echangeur pour une représentation simple en mode ECS boost", Value = "0", Min = "0", Max = "1")]
         public double Epsilon_ECS_saisi
         {
             get;
@@ -377,8 +377,8 @@ namespace RE2020
         /// <summary>
         /// Présence / absence du by-pass
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Presence d'un by-pass", Value = "0")]
-        [RE2020.CSTBDecoration.RentaRo_Group("Caractéristiques du ByPass")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Presence d'un by-pass", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Caractéristiques du ByPass")]
         public RT_Oui_Non Is_ByPass {
             get;
             set;
@@ -387,7 +387,7 @@ namespace RE2020
         /// <summary>
         /// Temperature de consigne exterieure si l'on a un bypass controle en hiver
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Température extérieure de consigne au dessus de laquelle l’échangeur peut être by-passé en période de chauffage", Unit = "°C", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Température extérieure de consigne au dessus de laquelle l’échangeur peut être by-passé en période de chauffage", Unit = "°C", Value = "0")]
         public double T_ext_bp_hiver {
             // Per the title, the exchanger may be bypassed in the heating period when the outdoor
             // temperature is above this value, in °C. The declared default is 0.
@@ -398,7 +398,7 @@ namespace RE2020
         /// <summary>
         /// Temperature de consigne interieure si l'on a un bypass controle en hiver
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Température intérieure de consigne au dessus de laquelle l’échangeur peut être by-passé en période de chauffage", Unit = "°C", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Température intérieure de consigne au dessus de laquelle l’échangeur peut être by-passé en période de chauffage", Unit = "°C", Value = "0")]
         public double T_int_bp_hiver {
             get;
             set;
@@ -407,7 +407,7 @@ namespace RE2020
         /// <summary>
         /// Temperature de consigne exterieure si l'on a un bypass hors période de chauffage
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Température extérieure de consigne au dessus de laquelle l’échangeur peut être by-passé hors période de chauffage", Unit = "°C", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Température extérieure de consigne au dessus de laquelle l’échangeur peut être by-passé hors période de chauffage", Unit = "°C", Value = "0")]
         public double T_ext_bp_ete {
             // Same threshold as the winter one but outside the heating period. It is kept separate
             // so summer and winter bypass can start at different outdoor temperatures.
@@ -418,7 +418,7 @@ namespace RE2020
         /// <summary>
         /// Temperature de consigne interieure si l'on a un bypass hors période de chauffage
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Température intérieure de consigne au dessus de laquelle l’échangeur peut être by-passé hors période de chauffage", Unit = "°C", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Température intérieure de consigne au dessus de laquelle l’échangeur peut être by-passé hors période de chauffage", Unit = "°C", Value = "0")]
         public double T_int_bp_ete {
             get;
             set;
@@ -428,8 +428,8 @@ namespace RE2020
         /// Id du puit climatique associé
         /// Uniquement air dans cette version RE2020
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Puits climatique (aéraulique ou hydraulique)")]
-        [RE2020.CSTBDecoration.RentaRo_Link(Title = "Identifiant du puit climatique associé", Link = "projet/batiment/zone/puits_climatique")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Puits climatique (aéraulique ou hydraulique)")]
+        [RE2020.GARTARADecoration.RentaRo_Link(Title = "Identifiant du puit climatique associé", Link = "projet/batiment/zone/puits_climatique")]
         public int Id_Puits_Climatique {
             get;
             set;
@@ -438,7 +438,7 @@ namespace RE2020
         /// <summary>
         /// Id du puit hydraulique associé
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Link(Title = "Identifiant du puit hydraulique associé", Link = "projet/batiment/zone/puits_hydraulique")]
+        [RE2020.GARTARADecoration.RentaRo_Link(Title = "Identifiant du puit hydraulique associé", Link = "projet/batiment/zone/puits_hydraulique")]
         public int Id_Puits_Hydraulique {
             get;
             set;
@@ -447,8 +447,8 @@ namespace RE2020
         /// <summary>
         /// Type d'efficacité de l'échangeur eau-air (0=description complète du rendement pour toutes les températures ; 1=efficacité simplifiée en température)
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Caractéristiques de la batterie eau-air du puits hydraulique")]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Type de description de l'efficacité de l'échangeur eau-air", Min = "0", Max = "1", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Caractéristiques de la batterie eau-air du puits hydraulique")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Type de description de l'efficacité de l'échangeur eau-air", Min = "0", Max = "1", Value = "0")]
         public RT_Type_Efficacite_Echangeur Type_eff_echangeur {
             get;
             set;
@@ -457,7 +457,7 @@ namespace RE2020
         /// <summary>
         /// Puissance nominale de préchauffage de l'air neuf (à une température d'air et d'eau encrés en froid, débits nominaux)
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance d'échangeur en préchauffage de l'air neuf (à -10°C air, 10°C eau et débits nominaux)", Unit = "kW", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance d'échangeur en préchauffage de l'air neuf (à -10°C air, 10°C eau et débits nominaux)", Unit = "kW", Min = "0", Value = "0")]
         public double Pch
         {
             // Rated at -10 °C air, 10 °C water and nominal flows. This value is in kW, while the
@@ -469,7 +469,7 @@ namespace RE2020
         /// <summary>
         /// Puissance nominale de prérefroidissement de l'air neuf (à une température d'air et d'eau encrés en chaud )
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance d'échangeur en prérefroidissement de l'air neuf (à 30°C air, 10°C eau et débits nominaux)", Unit = "kW", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance d'échangeur en prérefroidissement de l'air neuf (à 30°C air, 10°C eau et débits nominaux)", Unit = "kW", Min = "0", Value = "0")]
         public double Pfr
         {
             // Rated at 30 °C air and 10 °C water. Like Pch it is in kW, not W.
@@ -480,7 +480,7 @@ namespace RE2020
         /// <summary>
         /// Synchro surventil_puits
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Synchronisation entre passage dans le puits climatique et surventilation d'été", Min = "0", Max = "1", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Synchronisation entre passage dans le puits climatique et surventilation d'été", Min = "0", Max = "1", Value = "0")]
         public RT_Type_Surventilation_Puits Synchro_Surventil_Puits
         {
             get;
@@ -490,8 +490,8 @@ namespace RE2020
         /// <summary>
         /// Id de l'espace tampon associé
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Espace tampon")]
-        [RE2020.CSTBDecoration.RentaRo_Link(Link = "projet/batiment/espace_tampon", Title = "Identifiant de l'espace tampon associé")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Espace tampon")]
+        [RE2020.GARTARADecoration.RentaRo_Link(Link = "projet/batiment/espace_tampon", Title = "Identifiant de l'espace tampon associé")]
         public int Id_Et {
             get;
             set;
@@ -500,8 +500,8 @@ namespace RE2020
         /// <summary>
         /// Fonction de rafraichissement nocturne associé au bouche-conduit
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Rafraichissement nocturne")]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Présence d'une fonction de rafraichissement nocturne associée au bouche-conduit (0 : Pas de rafnoc, 1 : rafnoc seulement en été, 2 : rafnoc toute l'année", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Rafraichissement nocturne")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Présence d'une fonction de rafraichissement nocturne associée au bouche-conduit (0 : Pas de rafnoc, 1 : rafnoc seulement en été, 2 : rafnoc toute l'année", Value = "0")]
         public RT_Type_Rafnoc Is_Raf_noc
         {
             get;
@@ -520,6 +520,10 @@ namespace RE2020
                 // year. It is not serialized and is recomputed on every read, so it can never
                 // disagree with Is_Raf_noc.
                 return (int)Is_Raf_noc;
+            }
+            set
+            {
+                Is_Raf_noc = (RT_Type_Rafnoc)value;
             }
         }
 
@@ -547,9 +551,9 @@ namespace RE2020
         /// <summary>
         /// Paramètre pour le rafraichissement nocturne en Mi Saison
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Matrix(RowsNumber = 6, RowsHeader = "Hleg_deb_tafnoc Hleg_fin_rafnoc Theta_sd_dec_rafnoc Theta_sd_arr_rafnoc Delta_Theta_lim_rafnoc Theta_ext_rafnoc")]
+        [RE2020.GARTARADecoration.RentaRo_Matrix(RowsNumber = 6, RowsHeader = "Hleg_deb_tafnoc Hleg_fin_rafnoc Theta_sd_dec_rafnoc Theta_sd_arr_rafnoc Delta_Theta_lim_rafnoc Theta_ext_rafnoc")]
         [System.Xml.Serialization.XmlIgnore]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Paramètre pour le rafraichissement nocturne en Mi Saison", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Paramètre pour le rafraichissement nocturne en Mi Saison", Value = "0")]
         public double[] Param_Rafnoc_MiSaison { get; set; }
 
         /// <summary>
@@ -572,9 +576,9 @@ namespace RE2020
         /// <summary>
         /// Paramètre pour le rafraichissement nocturne en été
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Matrix(RowsNumber = 6, RowsHeader = "Hleg_deb_tafnoc Hleg_fin_rafnoc Theta_sd_dec_rafnoc Theta_sd_arr_rafnoc Delta_Theta_lim_rafnoc Theta_ext_rafnoc")]
+        [RE2020.GARTARADecoration.RentaRo_Matrix(RowsNumber = 6, RowsHeader = "Hleg_deb_tafnoc Hleg_fin_rafnoc Theta_sd_dec_rafnoc Theta_sd_arr_rafnoc Delta_Theta_lim_rafnoc Theta_ext_rafnoc")]
         [System.Xml.Serialization.XmlIgnore]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Paramètre pour le rafraichissement nocturne en été", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Paramètre pour le rafraichissement nocturne en été", Value = "0")]
         public double[] Param_Rafnoc_Ete { get; set; }
 
         /// <summary>
@@ -588,7 +592,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance électrique du ventilateur de reprise en rafraichissement nocturne", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance électrique du ventilateur de reprise en rafraichissement nocturne", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_rafnoc_rep { get; set; }
 
         /// <summary>
@@ -602,7 +606,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Puissance électrique du ventilateur de soufflage en rafraichissement nocturne", Unit = "W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance électrique du ventilateur de soufflage en rafraichissement nocturne", Unit = "W", Min = "0", Value = "0")]
         public double Pvent_rafnoc_souf { get; set; }
 
         /// <summary>
@@ -616,8 +620,8 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Caractéristiques du mode chauffage boost par surdebits d\'air neuf")]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique repris en mode chauffage boost par surdebits d'air repris", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Caractéristiques du mode chauffage boost par surdebits d\'air neuf")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique repris en mode chauffage boost par surdebits d'air repris", Unit = "m3/h", Min = "0", Value = "0")]
         public double Qrep_modeCH_dep_saisi {
             // Entered extracted-air flow for heating boost in m3/h. It pairs with the supply flow
             // below, and the cooling and hot-water boost modes each repeat the same pair.
@@ -636,7 +640,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique soufflé en mode chauffage boost par surdebits d'air neuf", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique soufflé en mode chauffage boost par surdebits d'air neuf", Unit = "m3/h", Min = "0", Value = "0")]
         public double Qsouf_modeCH_dep_saisi {
             get;
             set;
@@ -653,8 +657,8 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le chauffage boost par recyclage d'air interieur", Unit = "m3/h", Min = "0", Value = "0")]
-        [RE2020.CSTBDecoration.RentaRo_Group("Caractéristiques du mode chauffage boost par recyclage d\'air interieur")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le chauffage boost par recyclage d'air interieur", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Caractéristiques du mode chauffage boost par recyclage d\'air interieur")]
         public double Qrecycle_CH {
             // Recirculation flow for heating boost in m3/h. Qrecycle_CH_ext below gives the flow
             // recirculated on the extraction side of the unit for the same mode.
@@ -673,7 +677,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le chauffage boost coté extraction de la centrale", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le chauffage boost coté extraction de la centrale", Unit = "m3/h", Min = "0", Value = "0")]
         public double Qrecycle_CH_ext {
             get;
             set;
@@ -690,8 +694,8 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Caractéristiques du mode Refroidissement boost par surdebits d\'air neuf")]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique repris en mode Refroidissement boost par surdebits d'air repris", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Caractéristiques du mode Refroidissement boost par surdebits d\'air neuf")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique repris en mode Refroidissement boost par surdebits d'air repris", Unit = "m3/h", Min = "0", Value = "0")]
         public double Qrep_modeFR_dep_saisi {
             get;
             set;
@@ -708,7 +712,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique soufflé en mode Refroidissement boost par surdebits d'air neuf", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique soufflé en mode Refroidissement boost par surdebits d'air neuf", Unit = "m3/h", Min = "0", Value = "0")]
         public double Qsouf_modeFR_dep_saisi {
             get;
             set;
@@ -725,8 +729,8 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Caractéristiques du mode Refroidissement boost par recyclage d\'air interieur")]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le Refroidissement boost par recyclage d'air interieur", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Caractéristiques du mode Refroidissement boost par recyclage d\'air interieur")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le Refroidissement boost par recyclage d'air interieur", Unit = "m3/h", Min = "0", Value = "0")]
         public double Qrecycle_FR {
             get;
             set;
@@ -743,7 +747,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le Refroidissement boost coté extraction de la centrale", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le Refroidissement boost coté extraction de la centrale", Unit = "m3/h", Min = "0", Value = "0")]
         public double Qrecycle_FR_ext {
             get;
             set;
@@ -760,8 +764,8 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Caractéristiques du mode ECS boost par surdebits d\'air neuf")]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique repris en mode ECS boost par surdebits d'air repris", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Caractéristiques du mode ECS boost par surdebits d\'air neuf")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique repris en mode ECS boost par surdebits d'air repris", Unit = "m3/h", Min = "0", Value = "0")]
         public double Qrep_modeECS_dep_saisi {
             get;
             set;
@@ -778,7 +782,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique soufflé en mode ECS boost par surdebits d'air neuf", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique soufflé en mode ECS boost par surdebits d'air neuf", Unit = "m3/h", Min = "0", Value = "0")]
         public double Qsouf_modeECS_dep_saisi {
             get;
             set;
@@ -795,8 +799,8 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Caractéristiques du mode ECS boost par recyclage d\'air interieur")]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le ECS boost par recyclage d'air interieur", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Caractéristiques du mode ECS boost par recyclage d\'air interieur")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le ECS boost par recyclage d'air interieur", Unit = "m3/h", Min = "0", Value = "0")]
         public double Qrecycle_ECS {
             get;
             set;
@@ -813,7 +817,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le ECS boost coté extraction de la centrale", Unit = "m3/h", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Débit volumique recyclé pour le ECS boost coté extraction de la centrale", Unit = "m3/h", Min = "0", Value = "0")]
         public double Qrecycle_ECS_ext {
             get;
             set;
@@ -830,8 +834,8 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Group("Caractéristiques du mode chauffage boost par recyclage d\'air interieur")]
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Résistance thermique de la partie des réseaux de recyclage d'air intérieur située hors volume chauffé", Unit = "m2.K/W", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Group("Caractéristiques du mode chauffage boost par recyclage d\'air interieur")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Résistance thermique de la partie des réseaux de recyclage d'air intérieur située hors volume chauffé", Unit = "m2.K/W", Min = "0", Value = "0")]
         public double Rrecyclage {
             // Thermal resistance in m2.K/W, covering only the duct length outside the heated
             // volume. A higher value means lower heat loss from that part of the recirculation
@@ -851,7 +855,7 @@ namespace RE2020
         /// **Max** +infini
         /// **Sensibility** 0,0001
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Ratio de surface des conduits de recyclage en volume chauffé", Unit = "-", Min = "0", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Ratio de surface des conduits de recyclage en volume chauffé", Unit = "-", Min = "0", Value = "0")]
         public double Rat_vc_recyclage {
             // Surface of recirculation ducts inside the heated volume divided by the surface
             // outside it. For example, 3 means three square metres inside for every square metre
@@ -867,7 +871,7 @@ namespace RE2020
         /// Etanchéité Normale : 2, IIC nor
         /// Etanchéité Non Etanche : 3, IIC NE
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Classe d'étanchéité du conduit de recyclage d'air intérieur", Value = "0")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Classe d'étanchéité du conduit de recyclage d'air intérieur", Value = "0")]
         public E_Classe_Etancheite Classe_Etancheite_Recyclage {
             get;
             set;
@@ -964,7 +968,7 @@ namespace RE2020
         /// <summary>
         /// Type de gestion de base
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Type de gestion de la base", Value = "0", Min = "0", Max = "1", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Type de gestion de la base", Value = "0", Min = "0", Max = "1", Unit = "-")]
         public RT_Gestion_Thermostat_Ballon Type_gestion_base {
             get {
                 return m_Type_gestion;
@@ -1085,7 +1089,7 @@ namespace RE2020
         /// Identifiant du fluide amont
         /// Doit valoir Air(2)
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Identificateur du fluide amont. Doit valoir Air(2)", Min = "2", Max = "2")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Identificateur du fluide amont. Doit valoir Air(2)", Min = "2", Max = "2")]
         [System.Xml.Serialization.XmlIgnore]
         public RT_Id_Fl_Amont Id_Fl_Amont {
             get {
@@ -1107,8 +1111,8 @@ namespace RE2020
         /// Identifiant de la source amont
         /// Fonction de l'environnement
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Identifiant de la source amont")]
-		[RE2020.CSTBDecoration.RentaRo_Link( Title = "Identifiant de la source amont", Link = "projet/generation/source_amont")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Identifiant de la source amont")]
+		[RE2020.GARTARADecoration.RentaRo_Link( Title = "Identifiant de la source amont", Link = "projet/generation/source_amont")]
         public int Id_Source_Amont {
             get;
             set;
@@ -1118,7 +1122,7 @@ namespace RE2020
         /// Getter : Setter : Indice interne du générateur au sein de sa classe
         /// Fonction de l'ordre de saisie des générateurs
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Index")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Index")]
         public int Index {
             get;
             set;
@@ -1128,7 +1132,7 @@ namespace RE2020
         /// Getter : Setter : Nom du générateur
         /// Fonction du type
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Nom")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Nom")]
         public string Name {
             // Also used in the error messages of the fixed setters above, so an unset Name yields
             // a message with a blank generator name.
@@ -1140,7 +1144,7 @@ namespace RE2020
         /// Getter : Setter : Nombre d'appareils identiques
         /// Fonction de la valeur saisie
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Nombre de générateurs identiques", Min = "1", Max = "+infini")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Nombre de générateurs identiques", Min = "1", Max = "+infini")]
         public int Rdim {
             // The minimum of 1 lives only in the attribute. The setter keeps any int, and a new
             // instance starts at 0 until a value is set or read from XML.
@@ -1152,7 +1156,7 @@ namespace RE2020
         /// Identificateur du fluide aval
         /// Doit valoir Eau(1)
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Identificateur du fluide aval. Doit valoir Eau(1)", Min = "1", Max = "1")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Identificateur du fluide aval. Doit valoir Eau(1)", Min = "1", Max = "1")]
         [System.Xml.Serialization.XmlIgnore]
         public E_Id_Fluide Id_Fl_Aval {
             get {
@@ -1171,7 +1175,7 @@ namespace RE2020
         /// Identificateur de la fonction de la génération
         /// Doit valoir ECS (3)
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Fonction du générateur. Doit valoir ECS (3)", Min = "3", Max = "3")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Fonction du générateur. Doit valoir ECS (3)", Min = "3", Max = "3")]
         [System.Xml.Serialization.XmlIgnore]
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen {
             get {
@@ -1190,7 +1194,7 @@ namespace RE2020
         /// Indice de priorité du générateur en ECS
         /// Doit valoir 1
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Indice de priorité du générateur en ECS")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Indice de priorité du générateur en ECS")]
         [System.Xml.Serialization.XmlIgnore]
         public int Idpriorite_Ecs {
             get {
@@ -1226,7 +1230,7 @@ namespace RE2020
         /// Matrice des performances (COP)
         /// Doit avoir 4 lignes et 9 colonnes
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Matrice des performances (COP)", Min = "0", Max = "+infini", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Matrice des performances (COP)", Min = "0", Max = "+infini", Unit = "-")]
         public string Performance {
             // Held as raw text. The 4 by 9 shape stated in the summary is neither parsed nor
             // checked in this class, and the same holds for Pabs and COR.
@@ -1238,7 +1242,7 @@ namespace RE2020
         /// Matrice des puissances électriques absorbées
         /// Doit avoir 4 lignes et 9 colonnes
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Matrice des puissances électriques absorbées", Min = "0", Max = "+infini", Unit = "kW")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Matrice des puissances électriques absorbées", Min = "0", Max = "+infini", Unit = "kW")]
         public string Pabs {
             // Stored as text like Performance. Entries are in kW per the attribute, while
             // Performance entries are dimensionless COP values.
@@ -1251,7 +1255,7 @@ namespace RE2020
         /// 
         /// Doit avoir 4 lignes et 9 colonnes
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Matrice des indicateurs de certification (1) ou de justification (2)", Min = "0", Max = "2", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Matrice des indicateurs de certification (1) ou de justification (2)", Min = "0", Max = "2", Unit = "-")]
         public string COR {
             // Entries are meant to be 1 for certified or 2 for justified. The declared range also
             // admits 0, and nothing in this class enforces either.
@@ -1262,7 +1266,7 @@ namespace RE2020
         /// <summary>
         /// Valeurs des températures aval
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Valeurs des températures aval", Min = "0", Max = "5", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Valeurs des températures aval", Min = "0", Max = "5", Unit = "-")]
         public E_Temperatures_Aval Theta_Aval {
             get;
             set;
@@ -1271,7 +1275,7 @@ namespace RE2020
 		/// <summary>
 		/// Valeurs des températures amont
 		/// </summary>
-		[RE2020.CSTBDecoration.RentaRo_Property(Title = "Valeurs des températures amont", Min = "0", Max = "5", Unit = "-")]
+		[RE2020.GARTARADecoration.RentaRo_Property(Title = "Valeurs des températures amont", Min = "0", Max = "5", Unit = "-")]
 		public E_Temperatures_Amont Theta_Amont {
             get;
             set;
@@ -1280,7 +1284,7 @@ namespace RE2020
         /// <summary>
         /// Statut des données concernant l'existence de valeurs de performances certifiées ou mesurées
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Statut des données concernant l'existence de valeurs de performances certifiées ou mesurées", Min = "1", Max = "2", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Statut des données concernant l'existence de valeurs de performances certifiées ou mesurées", Min = "1", Max = "2", Unit = "-")]
         public E_Existe_Valeur_Certifiee_Mesuree Statut_Donnee {
             get;
             set;
@@ -1289,7 +1293,7 @@ namespace RE2020
         /// <summary>
         /// Valeur pivot déclarée de la performance (COP) lorsqu’il n’y a pas de performance certifiée ou justifiée 
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Valeur pivot déclarée de la performance (COP) lorsqu’il n’y a pas de performance certifiée ou justifiée", Min = "0", Max = "+infini", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Valeur pivot déclarée de la performance (COP) lorsqu’il n’y a pas de performance certifiée ou justifiée", Min = "0", Max = "+infini", Unit = "-")]
         public double Val_Cop {
             // Declared pivot COP for the case with no certified or justified performance, per the
             // title. Its range from 0 upward is declared only in the attribute.
@@ -1300,7 +1304,7 @@ namespace RE2020
         /// <summary>
         /// Valeur pivot déclarée de la puissance électrique absorbée lorsqu’il n’y a pas de performance certifiée ou justifiée
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Valeur pivot déclarée de la puissance électrique absorbée lorsqu’il n’y a pas de performance certifiée ou justifiée", Min = "0", Max = "+infini", Unit = "kW")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Valeur pivot déclarée de la puissance électrique absorbée lorsqu’il n’y a pas de performance certifiée ou justifiée", Min = "0", Max = "+infini", Unit = "kW")]
         public double Val_Pabs {
             // Pivot absorbed electrical power in kW, the counterpart of Val_Cop for the same case
             // without certified or justified performance.
@@ -1311,7 +1315,7 @@ namespace RE2020
         /// <summary>
         /// Statut de la valeur pivot en mode ECS (1: Valeur déclarée, 2: Valeur par défaut)
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Statut de la valeur pivot en mode ECS (1: Valeur déclarée, 2: Valeur par défaut)", Min = "0", Max = "2", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Statut de la valeur pivot en mode ECS (1: Valeur déclarée, 2: Valeur par défaut)", Min = "0", Max = "2", Unit = "-")]
         public E_Valeur_Declaree_Defaut_CO2 Statut_Val_Pivot {
             get;
             set;
@@ -1320,7 +1324,7 @@ namespace RE2020
         /// <summary>
         /// Statut de la valeur de Taux
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Statut de la valeur de Taux", Min = "0", Max = "2")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Statut de la valeur de Taux", Min = "0", Max = "2")]
         public E_Valeur_Certifie_Justifiee_Defaut Statut_Taux {
             get;
             set;
@@ -1329,7 +1333,7 @@ namespace RE2020
         /// <summary>
         /// Valeur pivot déclarée du taux. Part de puissance des auxiliaires par rapport au puissance électrique hors auxiliaires.
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Part de puissance des auxiliaires", Min = "0", Max = "1")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Part de puissance des auxiliaires", Min = "0", Max = "1")]
         public double Taux {
             // Ratio of auxiliary power to electrical power without auxiliaries, declared between 0
             // and 1. For example, 0.05 with 2 kW of electrical power means 0.1 kW of auxiliaries.
@@ -1340,7 +1344,7 @@ namespace RE2020
         /// <summary>
         /// Type de fonctionnement du compresseur en mode chauffage.
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Type de fonctionnement du compresseur en mode chauffage", Min = "1", Max = "2", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Type de fonctionnement du compresseur en mode chauffage", Min = "1", Max = "2", Unit = "-")]
         public E_Fonctionnement_Compresseur_CO2 Fonctionnement_Compresseur {
             get;
             set;
@@ -1349,7 +1353,7 @@ namespace RE2020
         /// <summary>
         /// Statut de la définition des performances à charge partielle
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Statut de la définition des performances à charge partielle", Min = "0", Max = "1", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Statut de la définition des performances à charge partielle", Min = "0", Max = "1", Unit = "-")]
         public E_Valeur_Declaree_Defaut_CO2 Statut_Fonct_Part {
             get;
             set;
@@ -1358,7 +1362,7 @@ namespace RE2020
         /// <summary>
         /// Statuts des valeurs utilisées pour paramétrer le fonctionnement continu
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Statuts des valeurs utilisées pour paramétrer le fonctionnement continu", Min = "0", Max = "2", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Statuts des valeurs utilisées pour paramétrer le fonctionnement continu", Min = "0", Max = "2", Unit = "-")]
         public E_Valeur_Certifie_Justifiee_Defaut Statut_Fonctionnement_Continu {
             get;
             set;
@@ -1367,7 +1371,7 @@ namespace RE2020
         /// <summary>
         /// Taux minimal de charge en fonctionnement continu
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Taux minimal de charge en fonctionnement continu", Min = "0", Max = "1", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Taux minimal de charge en fonctionnement continu", Min = "0", Max = "1", Unit = "-")]
         public double LRContmin {
             // Declared between 0 and 1. For example, 0.3 stands for a minimum load of 30 % in
             // continuous operation. The setter does not clamp it.
@@ -1378,7 +1382,7 @@ namespace RE2020
         /// <summary>
         /// Correction de performance en fonction de la charge à LRcontmin
         /// </summary>
-        [RE2020.CSTBDecoration.RentaRo_Property(Title = "Correction de performance en fonction de la charge à LRcontmin", Min = "0", Max = "2", Unit = "-")]
+        [RE2020.GARTARADecoration.RentaRo_Property(Title = "Correction de performance en fonction de la charge à LRcontmin", Min = "0", Max = "2", Unit = "-")]
         public double CCP_LRcontmin {
             get;
             set;

@@ -7,7 +7,7 @@ namespace RE2020
   /// <summary>
   /// Les données génériques des objets Ballons
   /// </summary>
-  public class RT_Data_Ballon_Base : RT_Data_Objet_Base, IRT_Data_Ballon_Base
+  public class RT_Data_Ballon_Base : RT_Data_Objet_Base, IRT_Data_Ballon_Base, IRT_Data_Ballon
   {
     /// <summary>
     /// Virtual so derived tanks can change the default. The production-storage tank uses 1 instead

@@ -2,10 +2,7 @@ namespace RE2020
 {
     using System;
     using System.Collections.Generic;
-    using GARTARA.RE2020.ExchangeData;
     using GARTARADecoration;
-    using Interfaces;
-    using Garravio.Core.Outils;
     using RE2020.ObjectManager;
 
     /// <summary>

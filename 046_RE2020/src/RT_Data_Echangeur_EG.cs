@@ -2,7 +2,6 @@ namespace RE2020
 {
     using System.Runtime.Serialization;
     using System.Xml.Serialization;
-    using GARTARA.RE2020.ExchangeData;
     using RE2020.GARTARADecoration;
 
     /// <summary>

@@ -5,7 +5,6 @@ namespace RE2020
     using System.Runtime.Serialization;
     using System.Xml.Schema;
     using System.Xml.Serialization;
-    using GARTARA.RE2020.ExchangeData;
     using RE2020.GARTARADecoration;
     using RE2020.ObjectManager;
 

@@ -1,3 +1,4 @@
+using RE2020.Entree.Gen;
 using RE2020.GARTARADecoration;
 using RE2020.ObjectManager;
 using System;

@@ -1,5 +1,4 @@
 using RE2020.GARTARADecoration;
-using RE2020.Shared;
 using System;
 using System.Xml.Serialization;
 using System.Runtime.Serialization;

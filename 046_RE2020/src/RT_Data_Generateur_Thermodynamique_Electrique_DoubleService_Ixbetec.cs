@@ -130,7 +130,7 @@ namespace RE2020
                     Generateur_Thermodynamique_Electrique_Ecs.Sys_Thermo_Ecs = E_Systeme_Thermodynamique_Ecs.Pac_air_extrait_eau;
                 }
                 else
-                    throw new GARTARA.RE2020.Exception.InputDataException("Le type de pompe à chaleur double service ixbetec " + m_Sys_Thermo.ToString() + " n'est pas reconnu", this, "Sys_Thermo_ds");
+                    throw new InputDataException("Le type de pompe à chaleur double service ixbetec " + m_Sys_Thermo.ToString() + " n'est pas reconnu", this, "Sys_Thermo_ds");
             }
         }
 

@@ -1,3 +1,4 @@
+using RE2020.Entree.Gen;
 using System;
 using System.ComponentModel;
 using System.Runtime.Serialization;

@@ -1,10 +1,6 @@
 #region Using
-using RE2020.Core.COMETH_Status;
+using static RE2020.Core.COMETH_Status;
 using RE2020.Services;
-using RE2020.Services.Common.Utils;
-using RE2020.Services.Generation.Data_In;
-using RE2020.Services.Generation.Data_Out;
-using RE2020.Services.Generation.Management;
 using System.Collections.Generic;
 #endregion
 

@@ -2,7 +2,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
-using RE2020.Core.COMETH_Status;
+using static RE2020.Core.COMETH_Status;
 using RE2020.Services.Output;
 #endregion
 

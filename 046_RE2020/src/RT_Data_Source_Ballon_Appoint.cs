@@ -1,6 +1,5 @@
 namespace RE2020
 {
-    using GARTARA.RE2020.ExchangeData;
 
     /// <summary>
     /// Abstract, so only concrete backup storage source types can be created.

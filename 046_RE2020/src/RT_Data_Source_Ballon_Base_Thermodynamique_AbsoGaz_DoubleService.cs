@@ -1,3 +1,4 @@
+using RE2020.Entree.Gen;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;
 using System.ComponentModel;

@@ -1,7 +1,7 @@
 using System;
 using System.Xml.Serialization;
 using System.Runtime.Serialization;
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 using System.ComponentModel;
 
 namespace RE2020

@@ -1,6 +1,4 @@
 using System.ComponentModel;
-using GARTARA_Tools;
-using GARTARA_RP;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;//Nécessaire pour utiliser [XmlIgnore] pour les Data_Property
 

@@ -1,5 +1,5 @@
 using RE2020.Core;
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 using System.Xml.Serialization;
 using System.ComponentModel;
 

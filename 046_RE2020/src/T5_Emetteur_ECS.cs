@@ -4,7 +4,6 @@
 
 using System.Xml.Serialization;
 
-using RE2020.Core.Computing;
 using RE2020.Core.Enums;
 
 namespace RE2020

@@ -6,7 +6,6 @@ using System;
 using System.Collections.Generic;
 using System.Xml.Serialization;
 
-using RE2020.Core.Models;
 
 namespace RE2020
 {

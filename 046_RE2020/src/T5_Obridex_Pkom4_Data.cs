@@ -9,7 +9,7 @@ namespace RE2020
     /// setter and no XmlIgnore are written to XML; the fixed ones are rebuilt from constants.
     /// </summary>
     [XmlRoot("T5_OBRIDEX_PKOM4_CLASSIC")]
-    public class T5_Obridex_Pkom4_Data : Data_Object_Base, IData_Generateur_Thermodynamique
+    public class T5_Obridex_Pkom4_Data : Data_Object_Base, IData_Generateur_Thermodynamique, IData_Source_Ballon_Base_Extension, IData_Service_ECS, IData_Service_Chauffage, IData_Service_Refroidissement
     {
         /// <summary>
         /// Dictionnaire (fonction, générateur) associé

@@ -1,5 +1,4 @@
 using RE2020.GARTARADecoration;
-using RE2020.Outils;
 using System;
 using System.Collections.Generic;
 using System.Xml.Serialization;

@@ -1,4 +1,3 @@
-using NorlaNix.ErrorHandling;
 using RE2020.Core.Engine;
 using System.Collections;
 using System.Collections.Generic;
@@ -11,7 +10,7 @@ namespace RE2020.Core
     /// generator-to-tank exchanger links, a heating-loop regulation, and external and internal
     /// hot-water exchangers.
     /// </summary>
-    class COMETH_Data_Assemblage_Ballon : COMETH_Data_Generateur, NORBEMEX_Data_Assemblage_Ballon
+    class COMETH_Data_Assemblage_Ballon : COMETH_Data_Generateur, NORBEMEX_Data_Assemblage_Ballon, NORBEMEX_Assemblage_Ballon
     {
         private COMETH_Data_Base_Collection<NORBEMEX_Data_Ballon_Stockage> m_Ballon_Stockage_Collection;
         private COMETH_Data_Base_Collection<NORBEMEX_Gestion_Regulation_Thermostat_Ballon>

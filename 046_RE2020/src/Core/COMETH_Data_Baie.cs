@@ -1,8 +1,6 @@
 using System.Collections.Generic;
 using RE2020.Core.Enums;
 using RE2020.Core.Engine;
-using RE2020.Core.Interface;
-using RE2020.GRS2003;
 using System.Collections;
 
 namespace RE2020.Core

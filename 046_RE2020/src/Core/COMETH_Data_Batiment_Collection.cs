@@ -1,5 +1,4 @@
 using System.Xml.Serialization;
-using RE2020.Core.Interface;
 using RE2020.Core.Enums;
 using RE2020.Core.Engine;
 

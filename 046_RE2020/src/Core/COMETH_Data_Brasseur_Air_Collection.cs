@@ -1,5 +1,4 @@
 using System.Xml.Serialization;
-using RE2020.Core.Interface;
 
 namespace RE2020.Core
 {

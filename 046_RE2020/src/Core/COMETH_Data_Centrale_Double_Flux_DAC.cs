@@ -164,7 +164,7 @@ namespace RE2020.Core
 		/// The enum's value 0 is Certifie_ou_Regle_Mode_Operatoire. An instance whose certificate
 		/// was never assigned therefore reads as certified.
 		/// </summary>
-		public RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur
+		public RE2020.RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur
 		{
 			set;
 			get;
@@ -172,7 +172,7 @@ namespace RE2020.Core
 		/// <summary>
 		/// An unassigned status reads as Dimensionne_Repris_Pour_Normalisation, the enum's value 0.
 		/// </summary>
-		public RT_Statut_Regulation_Antigel Statut_Regulation_Antigel
+		public RE2020.RT_Statut_Regulation_Antigel Statut_Regulation_Antigel
 		{
 			set;
 			get;

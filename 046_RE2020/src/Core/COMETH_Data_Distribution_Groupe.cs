@@ -82,7 +82,7 @@ namespace RE2020.Core
     /// Heating variant. The constructor fixes the name and creates the regulation settings, so
     /// Gestion_Regulation_Chaud is not null unless a caller assigns null.
     /// </summary>
-    class COMETH_Data_Distribution_Groupe_Chaud : RE2020.Core.COMETH_Data_Distribution_Groupe, RE2020.Core.NORBEMEX_Data_Distribution_Groupe_Chaud
+    class COMETH_Data_Distribution_Groupe_Chaud : RE2020.Core.COMETH_Data_Distribution_Groupe, RE2020.NORBEMEX_Data_Distribution_Groupe_Chaud
     {
         public COMETH_Data_Distribution_Groupe_Chaud()
 
@@ -121,7 +121,7 @@ namespace RE2020.Core
     /// Cooling variant. It exposes its regulation both as the concrete type and, through
     /// IGestion_Regulation_Froid, as the engine interface.
     /// </summary>
-    class COMETH_Data_Distribution_Groupe_Froid : RE2020.Core.COMETH_Data_Distribution_Groupe, RE2020.Core.Engine.NORBEMEX_Distribution_Groupe_Froid, RE2020.Core.NORBEMEX_Data_Distribution_Groupe
+    class COMETH_Data_Distribution_Groupe_Froid : RE2020.Core.COMETH_Data_Distribution_Groupe, RE2020.Core.Engine.NORBEMEX_Distribution_Groupe_Froid, RE2020.NORBEMEX_Data_Distribution_Groupe
     {
         public COMETH_Data_Distribution_Groupe_Froid()
 
@@ -267,7 +267,7 @@ namespace RE2020.Core
     /// Hot-water group network, held as plain auto-properties. No name is set and nothing is
     /// created in a constructor.
     /// </summary>
-    class COMETH_Data_Distribution_Groupe_ECS : RE2020.Core.COMETH_Data_Input_Base, RE2020.Core.NORBEMEX_Data_Distribution_Groupe_ECS
+    class COMETH_Data_Distribution_Groupe_ECS : RE2020.Core.COMETH_Data_Input_Base, RE2020.NORBEMEX_Data_Distribution_Groupe_ECS
     {
         public double nb_bouc { get; set; }
         public double d_int_2nd_e { get; set; }

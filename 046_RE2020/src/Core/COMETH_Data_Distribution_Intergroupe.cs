@@ -7,7 +7,7 @@ namespace RE2020.Core
     /// Shared data for a network that links several group networks. The heating and cooling
     /// variants add their regulation settings on top of it.
     /// </summary>
-    class COMETH_Data_Distribution_Intergroupe : RE2020.Core.COMETH_Data_Input_Base, RE2020.Core.NORBEMEX_Distribution_Intergroupe
+    class COMETH_Data_Distribution_Intergroupe : RE2020.Core.COMETH_Data_Input_Base, RE2020.NORBEMEX_Distribution_Intergroupe
     {
         double m_Lvc_Prim;
         public double Lvc_Prim
@@ -77,7 +77,7 @@ namespace RE2020.Core
     /// Heating variant. The constructor fixes the name and creates the regulation object, which
     /// holds the list of group networks it serves.
     /// </summary>
-    class COMETH_Data_Distribution_Intergroupe_Chaud : RE2020.Core.COMETH_Data_Distribution_Intergroupe, RE2020.Core.NORBEMEX_Distribution_Intergroupe_Chaud, RE2020.Core.NORBEMEX_Data_Distribution_Intergroupe_Chaud
+    class COMETH_Data_Distribution_Intergroupe_Chaud : RE2020.Core.COMETH_Data_Distribution_Intergroupe, RE2020.NORBEMEX_Distribution_Intergroupe_Chaud, RE2020.NORBEMEX_Data_Distribution_Intergroupe_Chaud
     {
         public COMETH_Data_Distribution_Intergroupe_Chaud()
             : base()
@@ -188,7 +188,7 @@ namespace RE2020.Core
         }
     }
 
-    class COMETH_Data_Gestion_Regulation_Intergroupe_Chaud : RE2020.Core.COMETH_Data_Gestion_Regulation_Intergroupe, RE2020.Core.NORBEMEX_Data_Gestion_Regulation_Intergroupe_Chaud
+    class COMETH_Data_Gestion_Regulation_Intergroupe_Chaud : RE2020.Core.COMETH_Data_Gestion_Regulation_Intergroupe, RE2020.NORBEMEX_Data_Gestion_Regulation_Intergroupe_Chaud
     {
         public COMETH_Data_Gestion_Regulation_Intergroupe_Chaud()
             : base()
@@ -279,7 +279,7 @@ namespace RE2020.Core
     /// Hot-water intergroup network. The group hot-water networks it serves are kept in a list that
     /// the constructor creates empty.
     /// </summary>
-    class COMETH_Data_Distribution_Intergroupe_ECS : RE2020.Core.COMETH_Data_Input_Base, RE2020.Core.NORBEMEX_Data_Distribution_Intergroupe_ECS, RE2020.Core.NORBEMEX_Distribution_Intergroupe_ECS
+    class COMETH_Data_Distribution_Intergroupe_ECS : RE2020.Core.COMETH_Data_Input_Base, RE2020.NORBEMEX_Data_Distribution_Intergroupe_ECS, RE2020.NORBEMEX_Distribution_Intergroupe_ECS
     {
         public COMETH_Data_Distribution_Intergroupe_ECS()
             : base()

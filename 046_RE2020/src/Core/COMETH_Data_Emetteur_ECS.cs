@@ -1,5 +1,4 @@
 using RE2020.Core.Engine;
-using static RE2020.Core.COMETH_Emetteur.COMETH_Sys_Emetteur_Ecs;
 
 namespace RE2020.Core
 {

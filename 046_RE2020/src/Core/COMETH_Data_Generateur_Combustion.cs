@@ -1,3 +1,4 @@
+using RE2020.Core.Engine;
 namespace RE2020.Core
 {
     internal class COMETH_Data_Generateur_Combustion : COMETH_Data_Generateur

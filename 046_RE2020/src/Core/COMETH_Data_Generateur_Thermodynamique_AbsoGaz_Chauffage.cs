@@ -30,7 +30,7 @@ namespace RE2020.Core
                 // When Type_Lim_T is Non_limitee the fixed value 100 is returned and Theta_Max_Av
                 // is ignored. Any other limit type returns Theta_Max_Av as stored, with no range
                 // check.
-                if (this.Type_Lim_T == E_Type_Lim_T.Non_limitee)
+                if (this.Type_Lim_T == E_Type_Lim_T.Pas_de_limite)
                 {
                     return 100;
                 }

@@ -35,7 +35,7 @@ namespace RE2020.Core
             {
                 // For Non_limitee the fixed value is 99 here, not 100 as in the absorption and
                 // electric heating classes. Otherwise Theta_Max_Av is returned unchecked.
-                if (this.Type_Lim_T == E_Type_Lim_T.Non_limitee)
+                if (this.Type_Lim_T == E_Type_Lim_T.Pas_de_limite)
                 {
                     return 99;
                 }

@@ -1,6 +1,5 @@
 using RE2020.Core;
 using RE2020.Core.Engine;
-using NorlaNix.ErrorHandling;
 
 namespace RE2020.Core
 {

@@ -29,7 +29,7 @@ namespace RE2020.Core
             {
                 // For Non_limitee the fixed value 99 is returned and Theta_Max_Av is ignored.
                 // Other limit types return Theta_Max_Av as stored.
-                if (this.Type_Lim_T == E_Type_Lim_T.Non_limitee)
+                if (this.Type_Lim_T == E_Type_Lim_T.Pas_de_limite)
                 {
                     return 99;
                 }

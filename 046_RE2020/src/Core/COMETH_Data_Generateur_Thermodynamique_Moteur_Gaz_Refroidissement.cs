@@ -1,4 +1,3 @@
-using NorlaNix.ErrorHandling;
 using RE2020.Core;
 using RE2020.Core.Engine;
 using System.Xml.Serialization;

@@ -1,4 +1,3 @@
-using NorlaNix.ErrorHandling;
 using RE2020.Core.Engine;
 using RE2020.Core;
 namespace RE2020.Core

@@ -1,7 +1,5 @@
 using RE2020.Core.Enums;
 using RE2020.Core.Engine;
-using RE2020.Core.Interface;
-using System.Runtime.Intrinsics.X86;
 
 namespace RE2020.Core
 {

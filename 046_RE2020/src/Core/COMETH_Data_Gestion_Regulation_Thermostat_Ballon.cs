@@ -30,7 +30,7 @@ namespace RE2020.Core
     /// <summary>
     /// Adds no members and keeps the base Name; it differs from the base only by runtime type.
     /// </summary>
-    class COMETH_Data_Gestion_Regulation_Thermostat_Ballon_AS_Instantane : COMETH_Data_Gestion_Regulation_Thermostat_Ballon
+    class COMETH_Data_Gestion_Regulation_Thermostat_Ballon_AS_Instantane : COMETH_Data_Gestion_Regulation_Thermostat_Ballon, NORBEMEX_Gestion_Regulation_Thermostat_Ballon_AS_Instantane
     {
         #region constructeurs
         public COMETH_Data_Gestion_Regulation_Thermostat_Ballon_AS_Instantane()

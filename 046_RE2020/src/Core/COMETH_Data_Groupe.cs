@@ -1,7 +1,5 @@
 using System.Collections.Generic;
 using RE2020.Core.Engine;
-using RE2020.Core.Engine.ConsoTot.Interfaces;
-using RE2020.Core.Engine.Interfaces.Emetteur;
 
 namespace RE2020.Core
 {

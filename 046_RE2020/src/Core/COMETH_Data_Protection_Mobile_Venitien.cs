@@ -1,4 +1,3 @@
-using RE2020.Core.Interface;
 using RE2020.Core.Engine;
 using RE2020.Core.Enums;
 

@@ -1,5 +1,4 @@
 using RE2020.Core.Engine;
-using static RE2020.Baies_2016;
 
 namespace RE2020.Core
 {

@@ -1,6 +1,5 @@
 using RE2020.Core.Enums;
 using RE2020.Core.Engine;
-using RE2020.Core.Interface;
 
 namespace RE2020.Core
 {

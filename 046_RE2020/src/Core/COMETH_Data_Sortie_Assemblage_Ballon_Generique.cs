@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using System.Reflection.PortableExecutable;
 using System.Runtime.ExceptionServices;
 
 namespace RE2020.Core

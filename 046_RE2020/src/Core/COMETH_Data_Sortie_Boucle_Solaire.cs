@@ -1,7 +1,4 @@
 using System;
-using System.Reflection.PortableExecutable;
-using System.Reflection.Metadata.Ecma335;
-using System.Runtime.Intrinsics.X86;
 
 namespace RE2020.Core
 {

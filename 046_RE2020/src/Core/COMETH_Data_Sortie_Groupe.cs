@@ -1,6 +1,4 @@
 using System.Collections.Generic;
-using System.Text.Json.Serialization;
-using GARTARA.RE2020.ValidationTool.Json;
 using RE2020.GARTARADecoration;
 using RE2020.Core.Engine;
 

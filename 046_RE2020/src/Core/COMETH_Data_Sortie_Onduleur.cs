@@ -1,6 +1,4 @@
 using System.ComponentModel.Design;
-using System.Runtime.InteropServices.JavaScript;
-using System.Runtime.InteropServices.Marshalling;
 
 
 namespace RE2020.Core

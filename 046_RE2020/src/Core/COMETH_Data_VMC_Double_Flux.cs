@@ -169,7 +169,7 @@ namespace RE2020.Core
 		/// <summary>
 		/// Unassigned, this reads as certified, the enum's value 0.
 		/// </summary>
-		public RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur
+		public RE2020.RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur
 		{
 			set;
 			get;
@@ -177,7 +177,7 @@ namespace RE2020.Core
 		/// <summary>
 		/// Unassigned, this reads as Dimensionne_Repris_Pour_Normalisation.
 		/// </summary>
-		public RT_Statut_Regulation_Antigel Statut_Regulation_Antigel
+		public RE2020.RT_Statut_Regulation_Antigel Statut_Regulation_Antigel
 		{
 			set;
 			get;

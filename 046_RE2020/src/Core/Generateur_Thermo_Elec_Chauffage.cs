@@ -106,7 +106,7 @@ namespace RE2020.Core
 
             // A compressor blocked by default is always treated as on/off cycling, whatever mode
             // is declared.
-            if (pData.Statut_Fonct_Part == E_Statut_Fonctionement_Compresseur.Bloque_Par_Defaut)
+            if (pData.Statut_Fonct_Part == E_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
             {
                 Fonctionnement_Compresseur = E_Fonctionnement_Compresseur.Fonctionnement_cycle_marche_arret_compresseur;
             }

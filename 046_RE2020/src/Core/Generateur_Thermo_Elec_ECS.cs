@@ -85,9 +85,9 @@ namespace RE2020.Core
             Deq = Deq_conventionnel;                //  0.5;
             Dfou0 = Dfou0_conventionnel;            //  26;
     
-            // A certified part-load status forces on/off cycling whatever mode is declared. The
-            // continuous-mode values below therefore apply only to non-certified data.
-            if (pData.Statut_Fonct_Part == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Certifiee)
+            // A default part-load status forces on/off cycling whatever mode is declared. The
+            // continuous-mode values below therefore apply only to declared data.
+            if (pData.Statut_Fonct_Part == E_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
             {
                 Fonctionnement_Compresseur = E_Fonctionnement_Compresseur.Fonctionnement_cycle_marche_arret_compresseur;
             }

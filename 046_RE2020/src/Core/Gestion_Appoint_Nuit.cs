@@ -85,7 +85,7 @@ namespace RE2020.Core
         public int Calcul_de_f_p()
         {
             // Type_1_PAC_HPHC always runs. Every other type runs only for legal hours 0 to 4.
-            if (_Data.Type_gestion_base == E_SousType_Gestion_Base.Type_1_PAC_HPHC ||
+            if (_Data.Type_gestion_base == RT_Gestion_Thermostat_Ballon.Chauffage_Permanent ||
                 Heure_Legale.Valeur < 5) //==> 0h à 5h sont les heures creuses HPHC + les heures jours pour les ECS
             {
                 return 1;

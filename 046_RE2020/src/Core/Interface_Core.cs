@@ -1,7 +1,5 @@
-using RE2020.Core.Data;
 using RE2020.Core.Engine;
 using RE2020.GARTARADecoration;
-using Vertigo.Decoration;
 
 
 

@@ -403,7 +403,7 @@ namespace RE2020.Core
 
             switch ((int)_Data.Statut_UA_stock)
             {
-                case (int)E_Statut_UA_stock_Jalvavik.Declaree:
+                case (int)E_Statut_UA_stock_Jalvavik.Certifiee:
                     UA_stock_utile = _Data.UA_stock;
                     break;
                 case (int)E_Statut_UA_stock_Jalvavik.Justifiee:
@@ -421,7 +421,7 @@ namespace RE2020.Core
 
             switch ((int)_Data.Statut_UA_strat)
             {
-                case (int)E_Statut_UA_strat_Jalvavik.Declaree:
+                case (int)E_Statut_UA_strat_Jalvavik.Certifiee:
                     UA_strat_utile = _Data.UA_strat;
                     break;
                 case (int)E_Statut_UA_strat_Jalvavik.Justifiee:

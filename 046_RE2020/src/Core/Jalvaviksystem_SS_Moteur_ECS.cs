@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using RE2020.Core.Engine;
-using RE2020.Core.Interfaces;
 
 namespace RE2020.Core
 {
@@ -139,7 +138,7 @@ namespace RE2020.Core
             // run.
             switch (_Data.Statut_UA_stock)
             {
-                case E_Statut_UA_stock_Jalvavik.Validee_Opposable:
+                case E_Statut_UA_stock_Jalvavik.Certifiee:
                     UA_stock_utile = _Data.UA_stock;
                     break;
                 case E_Statut_UA_stock_Jalvavik.Justifiee:
@@ -157,7 +156,7 @@ namespace RE2020.Core
 
             switch (_Data.Statut_UA_strat)
             {
-                case E_Statut_UA_strat_Jalvavik.Validee_Opposable:
+                case E_Statut_UA_strat_Jalvavik.Certifiee:
                     UA_strat_utile = _Data.UA_strat;
                     break;
                 case E_Statut_UA_strat_Jalvavik.Justifiee:
@@ -1403,8 +1402,8 @@ namespace RE2020.Core
 
             T_Simul = this.Cadenceur.T_Simul.Valeur;
 
-            int lMois = this.Cadenceur.IMOIS;
-            int lHeure = this.Cadenceur.Heure_Legal;
+            int lMois = (int)this.Cadenceur.IMOIS.Valeur;
+            int lHeure = this.Cadenceur.Heure_Legal.Valeur;
         }
 
         ~Jalvaviksystem_SS_Moteur_ECS()

@@ -2,30 +2,9 @@ using System;
 using System.Linq;
 using RE2020.ObjectManager.MelmelorBionic;
 using RE2020.Core.Engine;
-using RE2020.Core.Engine.Logger;
-using RE2020.Global.Collections;
-using RE2020.Core.Global.Slots;
-using RE2020.Core.BD;
-using RE2020.Core.ObjectManager;
-using RE2020.ObjectManager.Climat;
-using RE2020.ObjectManager.Dimensionnement;
-using RE2020.ObjectManager.Generateur;
-using RE2020.Core.Object.Ventilo_convecteur;
-using RE2020.Core.Object.Radiateur;
-using RE2020.Core.Object.HORSPour10;
-using RE2020.ObjectManager.Donnees_Generales;
-using RE2020.ObjectManager.EchangeUtilisateur;
-using RE2020.ObjectManager.Logement;
-using RE2020.ObjectManager.MethodesCalcul.NumberTreatments;
-using RE2020.ObjectManager.Usages.ECS;
-using RE2020.ObjectManager.Usages.Data;
-using RE2020.Core.Global.JsonReadWrite;
-using RE2020.ObjectManager.Usages.Eclairage;
-using RE2020.Core.Engine.Component;
-using RE2020.ObjectManager.Installations.Froid;
 
 namespace RE2020.Core {
-    class MELMELORBionic_Moteur : COMETH_Objet, IMoteur_Service_Chauffage, IMoteur_Service_ECS {
+    class MELMELORBionic_Moteur : COMETH_Objet, IMoteur_Service_Chauffage, IMoteur_Service_ECS, IMoteur_Generateur_Extension {
         public E_Id_Saisonnier_ECS Id_Saisonnier_ECS { get; set; } = E_Id_Saisonnier_ECS.Annuel;
 
         public MELMELORBionic_Moteur() {

@@ -285,7 +285,7 @@ namespace RE2020.Core
             {
                 #region cas 1 fonctionnement ecs prioritaire
 
-                if (TmpData.Statut_Donnees_Echangeur_ECS == E_Statut_Donnees_Echangeur_ECS.Module_Specifique_Calcul_Coefficients_Reglementaire)
+                if (TmpData.Statut_Donnees_Echangeur_ECS == E_Statut_Donnees_Echangeur_ECS.Par_Defaut)
                 {
                     a_ecs = -9.5502E-07;
                     b_ecs = 0.07943663;
@@ -567,7 +567,7 @@ namespace RE2020.Core
                 // ===========================================================================
                 // Production ECS
                 // ===========================================================================
-                if (TmpData.Is_prod_ECS_CH == E_Production_ECS_Et_CH.Production_ECS_Seule)
+                if (TmpData.Is_prod_ECS_CH == E_Production_ECS_Et_CH.Pas_De_Production_ECS_Et_CH)
                 {
                     foreach (IMoteur_Distribution_Groupe_Chaud TmpDistSec in TmpGesReg.Dist_Second_Chaud_Collection)
                     {
@@ -706,7 +706,7 @@ namespace RE2020.Core
                 ((ModuleAppartementRE2020MixteMoteur)MonObjetParent).Mod_pertes_mixte = 1;
                 // If Id_Regulation_Circ matches none of the four modes, Mod_circ keeps the
                 // parent's previous value.
-                if (TmpData.Id_Regulation_Circ == E_Mode_Regulation_Circulateur.Aucune_Regulation_Circulateur)
+                if (TmpData.Id_Regulation_Circ == E_Mode_Regulation_Circulateur.Sans_Circulateur)
                 {
                     ((ModuleAppartementRE2020MixteMoteur)MonObjetParent).Mod_circ = 0;
                 }
@@ -732,7 +732,7 @@ namespace RE2020.Core
             else if (TmpData.Id_Fonction == E_Fonctionnement_Reseau_Intergroupe_Mixte.Fonctionnement_ECS_Chauffage_Indirect)
             {
                 #region cas 2 chauffage prioritaire
-                if (TmpData.Statut_Donnees_Echangeur_ECS == E_Statut_Donnees_Echangeur_ECS.Module_Specifique_Calcul_Coefficients_Reglementaire)
+                if (TmpData.Statut_Donnees_Echangeur_ECS == E_Statut_Donnees_Echangeur_ECS.Par_Defaut)
                 {
                     a_ecs = -9.5502E-07;
                     b_ecs = 0.07943663;
@@ -745,7 +745,7 @@ namespace RE2020.Core
                     b_ecs = TmpData.b * 0.8;
                     c_ecs = TmpData.c * 0.8;
                 }
-                if (TmpData.Statut_Donnees_Echangeur_CH == E_Statut_Donnees_Echangeur_CH.Module_Specifique_Calcul_Coefficients_Reglementaire)
+                if (TmpData.Statut_Donnees_Echangeur_CH == E_Statut_Donnees_Echangeur_CH.Par_Defaut)
                 {
                     a_ecs = -9.5502E-07;
                     b_ecs = 0.07943663;
@@ -1085,7 +1085,7 @@ namespace RE2020.Core
                     // ===========================================================================
                     // Production ECS
                     // ===========================================================================
-                    if (TmpData.Is_prod_ECS_CH == E_Production_ECS_Et_CH.Production_ECS_Seule)
+                    if (TmpData.Is_prod_ECS_CH == E_Production_ECS_Et_CH.Pas_De_Production_ECS_Et_CH)
                     {
                         foreach (IMoteur_Distribution_Groupe_Chaud TmpDistSec in TmpGesReg.Dist_Second_Chaud_Collection)
                         {
@@ -1183,7 +1183,7 @@ namespace RE2020.Core
                     }
 
                     ((ModuleAppartementRE2020MixteMoteur)MonObjetParent).Mod_pertes_mixte = 1;
-                    if (TmpData.Id_Regulation_Circ == E_Mode_Regulation_Circulateur.Aucune_Regulation_Circulateur)
+                    if (TmpData.Id_Regulation_Circ == E_Mode_Regulation_Circulateur.Sans_Circulateur)
                     {
                         ((ModuleAppartementRE2020MixteMoteur)MonObjetParent).Mod_circ = 0;
                     }

@@ -328,7 +328,7 @@ namespace RE2020.Core
             if (P_ECS > 0d)
             {
                 // coefficients polynomiaux du module ECS
-                if (_ModuleAppartementRE2020ECSData.Statut_Donnees_Echangeur_ECS == ModuleAppartementRE2020ECSData.E_Statut_Donnees_Echangeur_ECS.Reference)
+                if (_ModuleAppartementRE2020ECSData.Statut_Donnees_Echangeur_ECS == ModuleAppartementRE2020ECSData.E_Statut_Donnees_Echangeur_ECS.Par_Defaut)
                 {
                     // Valeur par defaut
                     a = -9.5502e-07;

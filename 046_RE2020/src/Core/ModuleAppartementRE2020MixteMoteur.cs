@@ -1,4 +1,4 @@
-using ClassLocaux;
+using RE2020.T5_Elvilio;
 
 namespace RE2020.Core
 {

@@ -2,7 +2,6 @@ using System;
 using System.Linq;
 using System.Threading;
 using RE2020.Core.Engine;
-using RE2020.Core.Namespace_enum;
 
 namespace RE2020.Core
 {

@@ -153,7 +153,7 @@ namespace RE2020.Core
                 // Gas and oil boilers must supply a measured Q_aux_nom. The default status is
                 // rejected here, because W_aux_nom is later copied from Q_aux_nom without any
                 // default formula for these types.
-                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.Valeur_Defaut)
+                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                     throw new InputDataException("Chaudière gaz ou fioul : le Q_aux_nom (puissance d'auxiliaire à charge nominale) ne peut pas être définie par défaut. Rentrer une valeur", a_RT_Data_Generateur_combustion, "Valeur_Mesuree_Defaut_Q_aux_nom");
             }
             // Only the three gas boiler types go on to build a dataset. Every other Generateur
@@ -174,7 +174,7 @@ namespace RE2020.Core
 
                 // These two values feed only the local default Q_po_30 formula. The dataset's
                 // P_abs_veilleuse is set to 0 further down.
-                if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation_Generateur_Combustion.Cheminee_avec_conduit_raccorde_a_l_exterieur_sans_dispositif)
+                if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation_Generateur_Combustion.Clapet)
                 {
                     P_abs_veilleuse = 2.5;
                     P_fonc = -0.8;
@@ -493,7 +493,7 @@ namespace RE2020.Core
 
                     // In this appoint mode, the module's thermal power may equal Pn_gen but not
                     // exceed it. In every other mode, the module is given the whole Pn_gen.
-                    if (a_RT_Data_Generateur_combustion.Id_app_inte == RT_Id_app_inte.Groupe_ECS__Pn_diff_pac_gen)
+                    if (a_RT_Data_Generateur_combustion.Id_app_inte == E_Cogeneration_Appoint_Separe_Integre.Appoint_separe)
                     {
                         // Appoint
                         if (a_RT_Data_Generateur_combustion.Pn_th_coge > a_RT_Data_Generateur_combustion.Pn_gen)
@@ -560,7 +560,7 @@ namespace RE2020.Core
         /// </summary>
         private double Get_PCSI_Gaz(E_Combustible_Gaz aGaz)
         {
-            if (aGaz == E_Combustible_Gaz.Gaz_Naturel)
+            if (aGaz == E_Combustible_Gaz.Gaz_naturel)
             {
                 return 1.11;
             }
@@ -576,7 +576,7 @@ namespace RE2020.Core
         /// </summary>
         private double Get_P_Qp_g(E_Ventilation_Generateur_Combustion aVentilation)
         {
-            if (aVentilation == E_Ventilation_Generateur_Combustion.Cheminee_avec_conduit_raccorde_a_l_exterieur_sans_dispositif)
+            if (aVentilation == E_Ventilation_Generateur_Combustion.Clapet)
             {
                 return 0.5;
             }

@@ -154,7 +154,7 @@ namespace RE2020.Core
 			Pn_Gen_Ch = pData.Pmax * 1000;
 			// The generator is built from aData_gen_ch, then given a second description built from
 			// the same input. Data is then pointed at the generator's description.
-			m_Generateur_Ch = new RE2020.Core.Engine.COMETH_Generateur_Electrique(aData_gen_ch, aData_Sortie_Generateur, pData.generationParentData.Pos_Gen, pData.generationParentData.Idraccord_Gnr);
+			m_Generateur_Ch = new RE2020.Core.Engine.COMETH_Generateur_Electrique(aData_gen_ch, aData_Sortie_Generateur, (int)pData.generationParentData.Pos_Gen, (int)pData.generationParentData.Idraccord_Gnr);
 			m_Generateur_Ch.Data = Create_Generateur_Generique_Electrique(pData);
 			Data = m_Generateur_Ch.Data;
 		}
@@ -190,7 +190,7 @@ namespace RE2020.Core
 				Theta_min_av_IGen = -273,
 			};
 			// Déterminer Id_Fl_Aval
-			Data_Generateur.Id_Fl_Aval = Data_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS ? E_Id_Fluide.EauChaude : E_Id_Fluide.Eau_PCouPFr;
+			Data_Generateur.Id_Fl_Aval = Data_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS ? E_Id_Fluide.Eau : E_Id_Fluide.Eau;
 			// The heating and hot water priorities are copied outside the initializer but before
 			// the description is returned.
 			Data_Generateur.Idpriorite_Ch = Data__Generateur.Idpriorite_Ch;

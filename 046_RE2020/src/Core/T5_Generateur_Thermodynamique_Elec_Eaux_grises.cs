@@ -240,7 +240,7 @@ namespace RE2020.Core {
             Deq = 0.5;                          // résistance supplémentaire 50%
             Dfou0 = 26;                           // PAC électrique 3,4%/°C pour PABS eq(converionnage % / °C )
                                                   // Fonctionnement par cycle ou continu
-            if (_Data.Statut_Fonct_Part == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Par_Defaut) {
+            if (_Data.Statut_Fonct_Part == E_Valeur_Declaree_Defaut.Valeur_Par_Defaut) {
                 // A default status ignores the declared mode and always assumes start/stop
                 // cycling.
                 Fonctionnement_Compresseur = E_Fonctionnement_Compresseur.Fonctionnement_cycle_marche_arret_compresseur;
@@ -415,7 +415,7 @@ namespace RE2020.Core {
             calcul_PAC(lQreq, aTheta_aval);           // Calcul de la PAC simplifié
 
             // Le label relais doit être fournit à 100 % pour être rentable
-            if (_Data.Lim_Theta == E_Lim_T.Pas_de_limitation_T) {
+            if (_Data.Lim_Theta == E_Lim_T.Pas_de_limite) {
                 m_Pfou_LR = m_Pfou_LR;
                 aQrest = lQreq - m_Pfou_LR;
                 Phi_Rejet = Math.Min(0.0, (m_Pabs_LR - m_Pfou_LR)) * _Data.Rdim;

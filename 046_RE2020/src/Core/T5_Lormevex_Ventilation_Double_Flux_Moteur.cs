@@ -1,3 +1,4 @@
+using System.Collections.Generic;
 using System;
 using RE2020.Core;
 using RE2020.Core.Engine;
@@ -123,7 +124,7 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
                 // unclassified 27e-6, class B 9e-6, class C 3e-6, any other value 67.5e-6. The
                 // same table is repeated for cooling and hot water and all three write the same
                 // field, so the three copies must stay identical.
-                if (pData.Classe_Etancheite_Recyclage == E_Classe_Etancheite.Non_classe)
+                if (pData.Classe_Etancheite_Recyclage == E_Classe_Etancheite.Defaut)
                 {
                     m_Kres_recyclage = 27e-6;
                 }
@@ -293,7 +294,7 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
                 }
                 else if (pData.Id_mode_FR == E_Type_Mode_Boost.Recyclage_air_interieur)
                 {
-                    if (pData.Classe_Etancheite_Recyclage == E_Classe_Etancheite.Non_classe)
+                    if (pData.Classe_Etancheite_Recyclage == E_Classe_Etancheite.Defaut)
                     {
                         m_Kres_recyclage = 27e-6;
                     }
@@ -454,7 +455,7 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
             }
             else if (pData.Id_mode_ECS == E_Type_Mode_Boost.Recyclage_air_interieur)
             {
-                if (pData.Classe_Etancheite_Recyclage == E_Classe_Etancheite.Non_classe)
+                if (pData.Classe_Etancheite_Recyclage == E_Classe_Etancheite.Defaut)
                 {
                     m_Kres_recyclage = 27e-6;
                 }
@@ -568,11 +569,11 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
         if (pData.Id_mode_CH == E_Type_Mode_Boost.Recyclage_air_interieur
         && (pData.Qsouf_modeCH_dep_saisi.Equals(0) || pData.Qrep_modeCH_dep_saisi.Equals(0)))
         {
-            if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
+            if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 m_Epsilon_CH = pData.Epsilon;
             }
-            else if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
+            else if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
             {
                 m_Epsilon_CH = pData.Epsilon * 0.9;
             }
@@ -588,25 +589,25 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
             // flow correction. Only when none of the three mode-specific statuses matches does the
             // generic Epsilon apply, scaled by min(1, 1 − 0.4 ln r). Here r is the entered boost
             // flow over the ventilation-only flow: m3/h set against 3600 × m3/s.
-            if (pData.Certificat_Efficacite_Echangeur_Ch == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
+            if (pData.Certificat_Efficacite_Echangeur_Ch == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 m_Epsilon_CH = pData.Epsilon_CH_saisi;
             }
-            else if (pData.Certificat_Efficacite_Echangeur_Ch == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
+            else if (pData.Certificat_Efficacite_Echangeur_Ch == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
             {
                 m_Epsilon_CH = pData.Epsilon_CH_saisi * 0.9;
             }
-            else if (pData.Certificat_Efficacite_Echangeur_Ch == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Conforme)
+            else if (pData.Certificat_Efficacite_Echangeur_Ch == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 m_Epsilon_CH = Math.Min(pData.Epsilon_CH_saisi * 0.8, 0.5);
             }
-            else if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
+            else if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 // Example: 720 m3/h against 0.1 m3/s gives r = 2 and a factor of 1 − 0.4 × 0.693 ≈
                 // 0.72. Any r at or below 1 leaves the factor at 1.
                 m_Epsilon_CH = pData.Epsilon * Math.Min(1, 1 - 0.4 * Math.Log(pData.Qsouf_modeCH_dep_saisi / (3600 * Qv_soufflage_vent_seule)));
             }
-            else if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
+            else if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
             {
                 m_Epsilon_CH = pData.Epsilon * 0.9 * Math.Min(1, 1 - 0.4 * Math.Log(pData.Qsouf_modeCH_dep_saisi / (3600 * Qv_soufflage_vent_seule)));
             }
@@ -620,11 +621,11 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
         if (pData.Id_mode_FR == E_Type_Mode_Boost.Recyclage_air_interieur
         && (pData.Qsouf_modeFR_dep_saisi.Equals(0) || pData.Qrep_modeFR_dep_saisi.Equals(0)))
         {
-            if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
+            if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 m_Epsilon_FR = pData.Epsilon;
             }
-            else if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
+            else if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
             {
                 m_Epsilon_FR = pData.Epsilon * 0.9;
             }
@@ -636,23 +637,23 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
         else if (pData.Id_fonction == E_Type_Fonct.Chauffage_Refroidissement
         || pData.Id_fonction == E_Type_Fonct.Chauffage_Refroidissement_ECS)
         {
-            if (pData.Certificat_Efficacite_Echangeur_Fr == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
+            if (pData.Certificat_Efficacite_Echangeur_Fr == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 m_Epsilon_FR = pData.Epsilon_FR_saisi;
             }
-            else if (pData.Certificat_Efficacite_Echangeur_Fr == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
+            else if (pData.Certificat_Efficacite_Echangeur_Fr == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
             {
                 m_Epsilon_FR = pData.Epsilon_FR_saisi * 0.9;
             }
-            else if (pData.Certificat_Efficacite_Echangeur_Fr == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Conforme)
+            else if (pData.Certificat_Efficacite_Echangeur_Fr == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 m_Epsilon_FR = Math.Min(pData.Epsilon_FR_saisi * 0.8, 0.5);
             }
-            else if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
+            else if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 m_Epsilon_FR = pData.Epsilon * Math.Min(1, 1 - 0.4 * Math.Log(pData.Qsouf_modeFR_dep_saisi / (3600 * Qv_soufflage_vent_seule)));
             }
-            else if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
+            else if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
             {
                 m_Epsilon_FR = pData.Epsilon * 0.9 * Math.Min(1, 1 - 0.4 * Math.Log(pData.Qsouf_modeFR_dep_saisi / (3600 * Qv_soufflage_vent_seule)));
             }
@@ -666,11 +667,11 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
         if (pData.Id_mode_ECS == E_Type_Mode_Boost.Recyclage_air_interieur
         && (pData.Qsouf_modeECS_dep_saisi.Equals(0) || pData.Qrep_modeECS_dep_saisi.Equals(0)))
         {
-            if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
+            if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 m_Epsilon_ECS = pData.Epsilon;
             }
-            else if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
+            else if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
             {
                 m_Epsilon_ECS = pData.Epsilon * 0.9;
             }
@@ -683,23 +684,23 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
         || pData.Id_fonction == E_Type_Fonct.Chauffage_ECS
         || pData.Id_fonction == E_Type_Fonct.Chauffage_Refroidissement_ECS)
         {
-            if (pData.Certificat_Efficacite_Echangeur_ECS == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
+            if (pData.Certificat_Efficacite_Echangeur_ECS == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 m_Epsilon_ECS = pData.Epsilon_ECS_saisi;
             }
-            else if (pData.Certificat_Efficacite_Echangeur_ECS == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
+            else if (pData.Certificat_Efficacite_Echangeur_ECS == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
             {
                 m_Epsilon_ECS = pData.Epsilon_ECS_saisi * 0.9;
             }
-            else if (pData.Certificat_Efficacite_Echangeur_ECS == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Conforme)
+            else if (pData.Certificat_Efficacite_Echangeur_ECS == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 m_Epsilon_ECS = Math.Min(pData.Epsilon_ECS_saisi * 0.8, 0.5);
             }
-            else if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
+            else if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Certifiee)
             {
                 m_Epsilon_ECS = pData.Epsilon * Math.Min(1, 1 - 0.4 * Math.Log(pData.Qsouf_modeECS_dep_saisi / (3600 * Qv_soufflage_vent_seule)));
             }
-            else if (pData.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
+            else if (pData.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
             {
                 m_Epsilon_ECS = pData.Epsilon * 0.9 * Math.Min(1, 1 - 0.4 * Math.Log(pData.Qsouf_modeECS_dep_saisi / (3600 * Qv_soufflage_vent_seule)));
             }

@@ -1,4 +1,3 @@
-using RE2020.Climatiques;
 using System;
 using System.Collections.Generic;
 using System.IO;

@@ -1,11 +1,9 @@
+using static RE2020.T5_SelberaX_Data;
 using System;
 using System.Linq;
 
 using RE2020.Core.Engine;
-using RE2020.Core.Logger;
 using static System.Net.Mime.MediaTypeNames;
-using RE2020.Core.Moteur_Housing;
-using static RE2020.Core.T5_SelberaX_Data;
 
 namespace RE2020.Core
 {
@@ -513,7 +511,7 @@ namespace RE2020.Core
             Phi_vc = Pe;
             // Otherwise Tz is written at the end of Run_Ch, once the heating step of the hour is
             // done.
-            if (IdEcs_Seul == 1 || _Data.Fonct_Systeme == RT_Types_Fonctionnements_Generateur.Autonome)
+            if (IdEcs_Seul == 1 || _Data.Fonct_Systeme == T5_SelberaX_Data.E_Fonct_Systeme.ECS)
             {
                 for (int a1 = 1; a1 < 5; a1++)
                     Tz[a1] = Tz_i[a1, i];

@@ -508,7 +508,7 @@ namespace RE2020.Core
             {
                 Calcul_Perf_Charge_Partielle = Calcul_Perf_Charge_Partielle_En_Fonctionnement_Cycle_Marche_Arret;
             }
-            else if (this._Data.Fonctionnement_Compresseur == E_Fonctionnement_Compresseur_Teldatia.Fonctionnement_non_defini)
+            else if (this._Data.Fonctionnement_Compresseur == E_Fonctionnement_Compresseur_Teldatia.Valeur_Par_Defaut)
             {
                 // An undefined compressor mode is simulated as an on-off cycle.
                 Calcul_Perf_Charge_Partielle = Calcul_Perf_Charge_Partielle_En_Fonctionnement_Cycle_Marche_Arret;

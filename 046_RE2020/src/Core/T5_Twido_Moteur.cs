@@ -1,8 +1,6 @@
 using System;
 using System.Collections.Generic;
 using RE2020.Core.Engine;
-using static RE2020.Core.EnvironnementCommuneAuProjet;
-using static RE2020.Core.EnvironnementProcheDuProjet;
 
 namespace RE2020.Core
 {
@@ -275,12 +273,12 @@ namespace RE2020.Core
             double theta_Dfp = 0;
             // Beta is the tilt in degrees for this orientation. With beta 30, theta_Dfp = 59.7 -
             // 4.166 + 1.347 = 56.88 and theta_Rrp = 90 - 17.364 + 2.424 = 75.06.
-            double beta = Beta[pdata.Id_Ori];
+            double beta = EnvironnementProcheDuProjet.Beta[pdata.Id_Ori];
             theta_Dfp = 59.7 - 0.13888 * beta + 0.001497 * beta * beta;
             theta_Rrp = 90.0 - 0.5788 * beta + 0.002693 * beta * beta;
             m_Fopt_Dfp = Fopt(theta_Dfp);
             m_Fopt_Rrp = Fopt(theta_Rrp);
-            m_Fopt_Drp = Fopt(Get_Theta(pdata.Id_Ori));
+            m_Fopt_Drp = Fopt(EnvironnementProcheDuProjet.Get_Theta(pdata.Id_Ori));
         }
 
         /// <summary>
@@ -301,7 +299,7 @@ namespace RE2020.Core
             Fopts();
             // Sums the direct, diffuse and reflected irradiance on the wall, each weighted by its
             // incidence factor. Only direct and diffuse are scaled by FfDir and FfDiff.
-            G = (m_Fopt_Drp * Get_R_Direct_Paroi(pdata.Id_Ori)) * this.FfDir + (m_Fopt_Dfp * Get_R_Diffus_Paroi(pdata.Id_Ori)) * this.FfDiff + (m_Fopt_Rrp * Get_R_Reflechi_Paroi(pdata.Id_Ori));
+            G = (m_Fopt_Drp * EnvironnementProcheDuProjet.Get_R_Direct_Paroi(pdata.Id_Ori)) * this.FfDir + (m_Fopt_Dfp * EnvironnementProcheDuProjet.Get_R_Diffus_Paroi(pdata.Id_Ori)) * this.FfDiff + (m_Fopt_Rrp * EnvironnementProcheDuProjet.Get_R_Reflechi_Paroi(pdata.Id_Ori));
             return G;
         }
 

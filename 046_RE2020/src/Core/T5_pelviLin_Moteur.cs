@@ -1,13 +1,7 @@
-using COMETH_Helper;
-using static COMETH_Helper.MathPRO;
-using static COMETH_Helper.Helper;
 using System;
 using System.Linq;
 using System.Collections.Generic;
-using RE2020.Containers.Calcul_Scenario;
 using RE2020.Services.PreProcessing;
-using RE2020.DataObject;
-using RE2020.Containers.PreProcessing;
 
 namespace RE2020.Core
 {

@@ -114,8 +114,8 @@ namespace RE2020.Core
 		/// <summary>
 		/// Unassigned, this reads as Certifie_ou_Regle_Mode_Operatoire, value 0.
 		/// </summary>
-		public RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur { set; get; }
-		public RT_Statut_Regulation_Antigel Statut_Regulation_Antigel { set; get; }
+		public RE2020.RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur { set; get; }
+		public RE2020.RT_Statut_Regulation_Antigel Statut_Regulation_Antigel { set; get; }
 		public RT_Type_Efficacite_Echangeur Type_eff_echangeur { set; get; }
 		public RT_Type_Surventilation_Puits Synchro_Surventil_Puits { set; get; }
 

@@ -54,6 +54,21 @@ namespace RE2020.GARTARADecoration
         }
     }
 
+    /// <summary>
+    /// Title and unit of a whole data type (the output classes carry it), as RentaRo_Property gives them for a property.
+    /// </summary>
+    [AttributeUsage(AttributeTargets.Class)]
+    public class RentaRo_TypeAttribute : Attribute
+    {
+        public string Title { get; set; } = "";
+        public string Unit { get; set; } = "-";
+
+        public RentaRo_TypeAttribute()
+        {
+
+        }
+    }
+
     [AttributeUsage(AttributeTargets.Property)]
     public class RentaRo_PropertyAttribute : Attribute
     {

@@ -1,3 +1,5 @@
+using System;
+using System.Collections.Generic;
 namespace RE2020.Math_GARTARA ;
 
 /// <summary>

@@ -1,3 +1,4 @@
+using System;
 using RE2020.Core.Exceptions ;
 
 namespace RE2020.Math_GARTARA ;

@@ -1,4 +1,3 @@
-using RE2020.Core.GLOBALE_Message ;
 
 namespace RE2020.Math_GARTARA ;
 

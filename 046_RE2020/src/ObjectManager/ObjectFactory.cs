@@ -1,4 +1,6 @@
-using RE2020.Core.COMETH_Status;
+using System;
+using System.Collections.Generic;
+using static RE2020.Core.COMETH_Status;
 
 namespace RE2020.ObjectManager ;
 

@@ -1,3 +1,4 @@
+using System.Collections.Generic;
 namespace RE2020.ObjectManager ;
 
     /// <summary>

@@ -10,8 +10,8 @@
 /// </summary>
 namespace RE2020.T5_Elvilio
 {
-    using CSTBDecoration;
-    using RE2020.CSTBDecoration;
+    using RE2020.GARTARADecoration;
+    using RE2020.GARTARADecoration;
     using System.Xml.Serialization;
 
     #region TAS Module

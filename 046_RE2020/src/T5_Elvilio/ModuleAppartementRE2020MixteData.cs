@@ -1,113 +1,13 @@
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 using System;
 using System.Collections.Generic;
 using System.Xml.Serialization;
+using RE2020.T5_Elvilio;
 
-namespace RE2020.T5_Elvilio
+// TitreVList resolves registered data types as "RE2020." + name, so the class stands in namespace RE2020.
+namespace RE2020
 {
-    /// <summary>
-    /// Namespace-level enums of RE2020.T5_Elvilio. They are separate types from the ones nested in
-    /// ModuleAppartementRE2020ECSData, even where members and XmlEnum numbers match. Moving a value
-    /// across needs a cast, which keeps its meaning only while the numbers stay aligned.
-    /// </summary>
-    public enum E_Fonctionnement_Reseau_Intergroupe_Mixte
-    {
-        [XmlEnum("1")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Fonctionnement en ECS seule")]
-        Fonctionnement_ECS_Seule = 1,
-
-        [XmlEnum("2")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Fonctionnement en ECS et Chauffage direct")]
-        Fonctionnement_ECS_Chauffage_Direct = 2,
-
-        [XmlEnum("3")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Fonctionnement en ECS et Chauffage indirect")]
-        Fonctionnement_ECS_Chauffage_Indirect = 3
-    }
-
-    /// <summary>
-    /// Applies to the ECS exchanger in both direct and indirect modes.
-    /// </summary>
-    public enum E_Maintenir_Reseau_En_Temperature_ECS
-    {
-        [XmlEnum("0")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Pas de maintien en température du réseau intergroupe pour ECS (mode direct et indirect)")]
-        Pas_De_Maintien_En_Temperature_Reseau = 0,
-
-        [XmlEnum("1")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Maintien en température du réseau intergroupe pour l'ECS (mode direct et indirect)")]
-        Maintien_En_Temperature_Reseau_ECS = 1
-    }
-    /// <summary>
-    /// Per its labels, this flag only has meaning when Id_Fonction is
-    /// Fonctionnement_ECS_Chauffage_Direct (2).
-    /// </summary>
-    public enum E_Maintenir_Reseau_En_Temperature_CH
-    {
-        [XmlEnum("0")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Pas de maintien en température du réseau intergroupe pour CH (mode direct UNIQUEMENT)")]
-        Pas_De_Maintien_En_Temperature_Reseau = 0,
-
-        [XmlEnum("1")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Maintien en température du réseau intergroupe pour CH (mode direct UNIQUEMENT)")]
-        Maintien_En_Temperature_Reseau_CH = 1
-    }
-
-    public enum E_Position_Module
-    {
-        [XmlEnum("0")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Hors volume chauffé")]
-        Hors_Volume_Chauffe = 0,
-
-        [XmlEnum("1")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Dans volume chauffé")]
-        Dans_Volume_Chauffe = 1,
-    }
-
-    public enum E_Mode_Regulation_Circulateur
-    {
-        [XmlEnum("0")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Pas de circulateur")]
-        Sans_Circulateur = 0,
-
-        [XmlEnum("1")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Régulation du circulateur à vitesse constante")]
-        Regulation_Circulateur_Vitesse_Cste = 1,
-
-        [XmlEnum("2")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Régulation du circulateur à vitesse variable et maintien du réseau à une pression différentielle")]
-        Regulation_Circulateur_Vitesse_Var_Res_Press_Diff_Cste = 2,
-
-        [XmlEnum("3")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Régulation du circulateur à vitesse variable et variation de la pression différentielle du réseau")]
-        Regulation_Circulateur_Vitesse_Var_Res_Press_Diff_Var = 3,
-    }
-
-    /// <summary>
-    /// The ECS and CH exchangers each have their own status enum, so one can be declared while the
-    /// other stays at default. Both use 0 for default and 1 for declared.
-    /// </summary>
-    public enum E_Statut_Donnees_Echangeur_ECS
-    {
-        [XmlEnum("0")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Par défaut")]
-        Par_Defaut = 0,
-
-        [XmlEnum("1")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Déclaré")]
-        Declare = 1,
-    };
-
-    public enum E_Statut_Donnees_Echangeur_CH
-    {
-        [XmlEnum("0")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Par défaut")]
-        Par_Defaut = 0,
-
-        [XmlEnum("1")]
-        [RE2020.CSTBDecoration.RentaRo_Enum("Déclaré")]
-        Declare = 1
-    };
+    // The enums of this module stand in 01_Tas_Logements.cs, whose member names the engines use.
 
     /// <summary>
     /// Root element for mixed module files. Unlike ModuleAppartementRE2020ECSData, this class has

@@ -4,8 +4,8 @@
 /// </summary>
 namespace RE2020.TitreVEnums
 {
-    using CSTBDecoration;
-    using RE2020.CSTBDecoration;
+    using RE2020.GARTARADecoration;
+    using RE2020.GARTARADecoration;
     using System.Xml.Serialization;
 
     #region Enumerations

@@ -1,6 +1,5 @@
 using System;
 using System.Text;
-using System.Security.Cryptography.Xml;
 using System.Security.Cryptography;
 
 namespace RE2020.ToolBox

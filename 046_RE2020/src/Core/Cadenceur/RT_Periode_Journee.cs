@@ -1,7 +1,6 @@
 using RE2020.GARTARADecoration;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;
-using Vertigo.Decoration;
 
 namespace RE2020.Core.Cadenceur
 {

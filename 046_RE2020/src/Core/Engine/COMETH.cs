@@ -21,7 +21,7 @@ internal class COMETH_Assemblage_Ballon_SSC_ap_ch_Independant : COMETH_Assemblag
 		Q_Cef_Ch = new RT_Consommations_Energies();
 		Q_Cef_Ecs = new RT_Consommations_Energies();
 		m_Data_Sortie_Assemblage_Ballon_Autre = aData_Sortie_Assemblage_Ballon_Autre;
-		m_Assemblage_Ballon_Generique = new COMETH_Assemblage_Ballon_Generique(aAssemblage_Ballon.IAssemblage_Ballon, m_Data_Sortie_Assemblage_Ballon_Autre.Data_Sortie_Assemblage_Ballon_Generique, aPos_Gen, aId_raccord_gnr, af_bouclage_vase_expansion: false);
+		m_Assemblage_Ballon_Generique = new COMETH_Assemblage_Ballon_Generique(aAssemblage_Ballon.IAssemblage_Ballon, m_Data_Sortie_Assemblage_Ballon_Autre.Data_Sortie_Assemblage_Ballon_Generique, aPos_Gen, aId_raccord_gnr);
 		// The base is shared between heating and hot water, while the backup is single-service.
 		// This pairing is what separates this class from the Raccorde variant.
 		m_Assemblage_Ballon_Generique.Attribution_Consommations_Base = m_Assemblage_Ballon_Generique.Attribution_Consommations_Base_Multiposte;
@@ -145,7 +145,7 @@ internal class COMETH_Assemblage_Ballon_SSC_ap_ch_Raccorde : COMETH_Assemblage_B
 		Q_Cef_Ch = new RT_Consommations_Energies();
 		Q_Cef_Ecs = new RT_Consommations_Energies();
 		m_Data_Sortie_Assemblage_Ballon_Autre = aData_Sortie_Assemblage_Ballon_Autre;
-		m_Assemblage_Ballon_Generique = new COMETH_Assemblage_Ballon_Generique(aAssemblage_Ballon.IAssemblage_Ballon, m_Data_Sortie_Assemblage_Ballon_Autre.Data_Sortie_Assemblage_Ballon_Generique, aPos_Gen, aId_raccord_gnr, af_bouclage_vase_expansion: false);
+		m_Assemblage_Ballon_Generique = new COMETH_Assemblage_Ballon_Generique(aAssemblage_Ballon.IAssemblage_Ballon, m_Data_Sortie_Assemblage_Ballon_Autre.Data_Sortie_Assemblage_Ballon_Generique, aPos_Gen, aId_raccord_gnr);
 		m_Assemblage_Ballon_Generique.Attribution_Consommations_Base = m_Assemblage_Ballon_Generique.Attribution_Consommations_Base_Multiposte;
 		m_Assemblage_Ballon_Generique.Attribution_Consommations_Appoint = m_Assemblage_Ballon_Generique.Attribution_Consommations_Appoint_Multiposte;
 		m_Assemblage_Ballon_Generique.Gestion_Regulation_Boucle_Chauffage_pour_SSC.Calcul_Energie_Puise_et_Restante = m_Assemblage_Ballon_Generique.Gestion_Regulation_Boucle_Chauffage_pour_SSC.Calcul_Energie_Puise_et_Restante_ap_ch_Raccorde;

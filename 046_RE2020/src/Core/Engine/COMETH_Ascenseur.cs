@@ -2,8 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using RE2020.Core.Cadenceur;
-using RE2020.Core.Climat;
-using RE2020.Core.Energie;
 using RE2020.Core.Exceptions;
 
 namespace RE2020.Core.Engine {

@@ -1,6 +1,6 @@
+using RE2020.Core.Outils;
 using System;
 using RE2020.Core.Exceptions;
-using RE2020.Core.Engine.AssemblageBallon;
 
 namespace RE2020.Core.Engine
 {

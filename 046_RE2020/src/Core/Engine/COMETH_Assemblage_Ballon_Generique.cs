@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using Rt2012;
 using RE2020.Core.Engine;
 using RE2020.Core.Enums;
 using RE2020.Core.Exceptions;

@@ -1,4 +1,3 @@
-using System.Text.Json.Serialization;
 
 namespace RE2020.Core.Engine
 {

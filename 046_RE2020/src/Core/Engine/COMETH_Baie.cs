@@ -1,6 +1,4 @@
-using RE2020.Core.Engine.Outils;
 using RE2020.Core.Enums;
-using RE2020.Core.Utilities;
 using System;
 using System.Linq;
 
@@ -871,7 +869,7 @@ namespace RE2020.Core.Engine
             m_Rprot2_b = 0;
             if (m_Gestion_Protection_Mobile != null)
             {
-                if (m_Gestion_Protection_Mobile.Type_PM != E_Type_PM.Aucun && m_Protection_Mobile_Collection.Count != 0)
+                if (m_Gestion_Protection_Mobile.Type_PM != E_Type_PM.Pas_PM && m_Protection_Mobile_Collection.Count != 0)
                 {
                     m_Part_PM1_100_Pourcent = 1;
                     m_Rprot1_b = 1;
@@ -914,7 +912,7 @@ namespace RE2020.Core.Engine
         {
             // Uap is reported as 0 only when a controller exists with no protection type. Without
             // a controller, m_Uap is reported.
-            if (m_Gestion_Protection_Mobile != null && m_Gestion_Protection_Mobile.Type_PM == E_Type_PM.Aucun)
+            if (m_Gestion_Protection_Mobile != null && m_Gestion_Protection_Mobile.Type_PM == E_Type_PM.Pas_PM)
             {
                 m_Data_Sortie_Baie.O_Uap = 0;
             }

@@ -118,7 +118,7 @@ namespace RE2020.Core.Engine
 
             foreach (COMETH_Baie lBaie in this)
             {
-                if (lBaie.Type_Baie == E_Type_Baie.Baie_Vitree)
+                if (lBaie.Type_Baie == E_Type_Baie.GV)
                 {
                     flt1_GV_collection.Add(lBaie);
                     flt2_GV_collection.Add(lBaie);
@@ -346,7 +346,7 @@ namespace RE2020.Core.Engine
             {
                 return 1;
             }
-            if (aSaisonGroupe == E_Saison.Ete)
+            if (aSaisonGroupe == E_Saison.Refroidissement)
             {
                 return 2;
             }
@@ -360,7 +360,7 @@ namespace RE2020.Core.Engine
         protected bool Calcul_Jour(double aEtp, E_Saison aSaisonGroupe)
         {
             int column = 0;
-            if (m_Type_Horl == E_Type_Horl.Pas_de_plage_GPM)
+            if (m_Type_Horl == E_Type_Horl.Pas_Dist_Jour_Nuit)
             {
                 m_Is_Jour_GPM = true;
             }
@@ -413,7 +413,7 @@ namespace RE2020.Core.Engine
                 {
                     return 1;
                 }
-                if (aSaisonGroupe == E_Saison.Ete)
+                if (aSaisonGroupe == E_Saison.Refroidissement)
                 {
                     return 2;
                 }
@@ -428,7 +428,7 @@ namespace RE2020.Core.Engine
                 {
                     return 4;
                 }
-                if (aSaisonGroupe == E_Saison.Ete)
+                if (aSaisonGroupe == E_Saison.Refroidissement)
                 {
                     return 5;
                 }
@@ -521,7 +521,7 @@ namespace RE2020.Core.Engine
 
             // Modes in this group recompute the position each step; the Th_E group below always
             // sets 1; every other mode throws, so no instance exists without a mode delegate.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.NR || Climat.Mode.Valeur == E_Mode_de_calcul.Th_C || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_B || Climat.Mode.Valeur == E_Mode_de_calcul.Th_C || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
             {
                 Calcul_Position_Protection_Mobile_Mode = Calcul_Position_Protection_Mobile_ThBC;
                 return;
@@ -625,7 +625,7 @@ namespace RE2020.Core.Engine
             Copy(aCOMETH_CTRL_Gestion_Auto_PM_V);
             m_CTRL_Gestion_PM_Service = new COMETH_CTRL_Gestion_PM_Service();
             // Same mode dispatch as the SV class; an unknown mode throws here.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.NR || Climat.Mode.Valeur == E_Mode_de_calcul.Th_C || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_B || Climat.Mode.Valeur == E_Mode_de_calcul.Th_C || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
             {
                 Calcul_Position_Protection_Mobile_Mode = Calcul_Position_Protection_Mobile_ThBC;
                 return;

@@ -1,11 +1,5 @@
 using System;
 using System.Collections.Generic;
-using RE2020.Core.Engine.AssemblageBallon;
-using RE2020.Core.Engine.Climatisation;
-using RE2020.Core.Engine.Distribution.CollectionGroupesDistribution;
-using RE2020.Core.Engine.Distribution.DistributionIntergroupe;
-using RE2020.Core.Engine.Distribution.DistributionIntergroupeChaud;
-using RE2020.Core.Engine.Generateur;
 using RE2020.Core.Exceptions;
 
 namespace RE2020.Core.Engine

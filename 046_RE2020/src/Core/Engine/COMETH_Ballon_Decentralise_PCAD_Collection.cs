@@ -1,4 +1,3 @@
-using RE2020.Core.Engine.SortiePCAD;
 using System;
 
 namespace RE2020.Core.Engine

@@ -1,4 +1,3 @@
-using RE2020.Core.Engine.Generateur;
 
 namespace RE2020.Core.Engine
 {

@@ -1,6 +1,4 @@
-using RE2020.BilanRE.Assemblages.GestionEntreesSorties;
 using RE2020.Core.Engine;
-using RE2020.Utils;
 using RE2020.Core.Exceptions;
 using System;
 using System.Collections.Generic;

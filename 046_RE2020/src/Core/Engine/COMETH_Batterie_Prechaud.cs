@@ -1,8 +1,4 @@
-using RE2020.Common;
-using RE2020.Common.Interface.Engine;
 using RE2020.Core.Engine;
-using RE2020.Core.Engine.Interface;
-using RE2020.Core.Engine.DataManagement;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -22,6 +22,9 @@ namespace RE2020.Core.Engine
         private double m_theta_comp;
         private IMoteur_Masque_Collection m_Masque_Collection;
         private bool Aut_ch;
+        // A solar loop has no nominal power; only generators on a water loop are asked for one.
+        public double Pn_Gen_Ch => throw new NotSupportedException();
+        public double Pn_Gen_Ecs => throw new NotSupportedException();
 
         private double m_a;
         private double m_nu_0;

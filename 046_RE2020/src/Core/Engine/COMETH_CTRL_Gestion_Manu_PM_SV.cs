@@ -48,7 +48,7 @@ namespace RE2020.Core.Engine
 			    m_Alpha_manu = 90;
 			}
             // The calculation mode picks the hourly routine. Any mode not listed here throws.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_BC || Climat.Mode.Valeur == E_Mode_de_calcul.Th_C || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_B || Climat.Mode.Valeur == E_Mode_de_calcul.Th_C || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
             {
                 // The second protection can be active only in these modes. The Th-E modes force it
                 // off.

@@ -1,8 +1,6 @@
 using System;
-using RE2020.Core.Climats;
 using RE2020.Core.Engine;
 using RE2020.Core.Exceptions;
-using RE2020.Core.Grandeurs;
 
 namespace RE2020.Core.Engine
 {
@@ -259,7 +257,7 @@ namespace RE2020.Core.Engine
                 case E_Type_GPM_Manu_SE_V.Auto_Avec_Derogaion_et_Detecteur_Presence:
                     if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 12; }
                     else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 13; }
-                    else if (m_Saison == E_Saison.Rafraichissement)
+                    else if (m_Saison == E_Saison.Refroidissement)
                     {
                         // Strict comparison: a previous-day maximum equal to the limit selects the
                         // at-or-above row.
@@ -270,7 +268,7 @@ namespace RE2020.Core.Engine
                 case E_Type_GPM_Manu_SE_V.Auto_Avec_Derogation_Sans_Detecteur_Presence:
                     if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 8; }
                     else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 9; }
-                    else if (m_Saison == E_Saison.Rafraichissement)
+                    else if (m_Saison == E_Saison.Refroidissement)
                     {
                         if (m_Topj_1_max < m_Temp_Op_Lim_Manu) { return 10; }
                         else { return 11; }
@@ -279,7 +277,7 @@ namespace RE2020.Core.Engine
                 case E_Type_GPM_Manu_SE_V.Manuelle_non_Motorise:
                     if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 0; }
                     else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 1; }
-                    else if (m_Saison == E_Saison.Rafraichissement)
+                    else if (m_Saison == E_Saison.Refroidissement)
                     {
                         if (m_Topj_1_max < m_Temp_Op_Lim_Manu) { return 2; }
                         else { return 3; }
@@ -288,7 +286,7 @@ namespace RE2020.Core.Engine
                 case E_Type_GPM_Manu_SE_V.Manuelle_Motorisee:
                     if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 4; }
                     else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 5; }
-                    else if (m_Saison == E_Saison.Rafraichissement)
+                    else if (m_Saison == E_Saison.Refroidissement)
                     {
                         if (m_Topj_1_max < m_Temp_Op_Lim_Manu) { return 6; }
                         else { return 7; }
@@ -358,19 +356,19 @@ namespace RE2020.Core.Engine
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 0; }
                 else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 1; }
-                else if (m_Saison == E_Saison.Rafraichissement) { return 2; }
+                else if (m_Saison == E_Saison.Refroidissement) { return 2; }
             }
             else if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Manuel_Motorisee)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 3; }
                 else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 4; }
-                else if (m_Saison == E_Saison.Rafraichissement) { return 5; }
+                else if (m_Saison == E_Saison.Refroidissement) { return 5; }
             }
             else if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Automatique)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 6; }
                 else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 7; }
-                else if (m_Saison == E_Saison.Rafraichissement) { return 8; }
+                else if (m_Saison == E_Saison.Refroidissement) { return 8; }
             }
             throw new SimulationException("Gestion Protection mobile PM2 :Cas non prévu");
         }

@@ -305,7 +305,7 @@ namespace RE2020.Core.Engine
         /// </summary>
         public void Load_Data_Cadenceur(E_Mode_de_calcul aMode)
         {
-            if (aMode == E_Mode_de_calcul.RT2012 || aMode == E_Mode_de_calcul.Th_C || 
+            if (aMode == E_Mode_de_calcul.Th_B || aMode == E_Mode_de_calcul.Th_C || 
                 aMode == E_Mode_de_calcul.Th_DB || aMode == E_Mode_de_calcul.Th_DC) 
             {
                 m_Data_Cadenceur = (new COMETH_Matrice_Cadenceur_Fr_Metro()).Matrice_Cadenceur;

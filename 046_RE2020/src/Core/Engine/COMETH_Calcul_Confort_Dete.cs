@@ -1,6 +1,4 @@
 using System;
-using RE2020.Core.Engine.Context;
-using RE2020.Utils;
 namespace RE2020.Core.Engine
 {
 	/// <summary>

@@ -1,4 +1,3 @@
-using RE2020.Core.Services;
 using RE2020.Math_GARTARA;
 using System;
 using System.Collections.Generic;

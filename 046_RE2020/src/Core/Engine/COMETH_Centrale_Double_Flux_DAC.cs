@@ -1,3 +1,4 @@
+using COMETH.Moteur.Ven.Ventilation_Mecanique;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -111,7 +112,7 @@ namespace RE2020.Core.Engine
             m_Ventilateur_Extraction = new COMETH_Ventilateur_Extraction();
 
             // choix de l'équation de calcul de la température de l'air neuf en aval de l'échangeur de sécurité antigel (direct ou indirect)
-            if (aCentrale_Double_Flux_DAC.Type_Echangeur == RT_Type_Echangeur_Ventilation.Echangeur_NonReglementaire)
+            if (aCentrale_Double_Flux_DAC.Type_Echangeur == RT_Type_Echangeur_Ventilation.Echangeur_Ventilation_Detaille)
             {
                 Set_Data_Echangeur = Set_Data_Echangeur_Ven_Equilibree;
                 // A non-regulatory exchanger is modelled as one that recovers nothing.
@@ -204,7 +205,7 @@ namespace RE2020.Core.Engine
             m_Batterie_Prechaud = new COMETH_Batterie_Prechaud();
 
             // Humidificateur
-            if (aCentrale_Double_Flux_DAC.Type_Humidification == E_Type_Humidification.Humidificateur_Vapeur)
+            if (aCentrale_Double_Flux_DAC.Type_Humidification == E_Type_Humidification.Humidification_Vapeur)
             {
                 m_Humidificateur = new COMETH_Humidificateur_Vapeur();
             }
@@ -225,9 +226,17 @@ namespace RE2020.Core.Engine
             m_Ventilateur_Extraction.Set_System(this);
 
 
-            if (aCentrale_Double_Flux_DAC.Type_Humidification_Ete != E_Type_Humidification_Ete.Pas_Humidification_Ete)
+            if (aCentrale_Double_Flux_DAC.Type_Humidification_Ete != E_Type_Humidification_Ete.Aucun_Humidificateur_Ete)
             {
-                m_Humidificateur_Ete = new COMETH_Humidificateur_Ete(aCentrale_Double_Flux_DAC);
+                // The summer humidifier (shared with 068_RT2012) takes its settings as properties.
+                m_Humidificateur_Ete = new COMETH_Humidificateur_Ete
+                {
+                    Type_Humidification_Ete = aCentrale_Double_Flux_DAC.Type_Humidification_Ete,
+                    Theta_i_base = aCentrale_Double_Flux_DAC.Theta_i_base,
+                    Delta_Theta_i_1 = aCentrale_Double_Flux_DAC.Delta_Theta_i_1,
+                    Delta_Theta_i_2 = aCentrale_Double_Flux_DAC.Delta_Theta_i_2,
+                    Rendement_Humidificateur_Ete = aCentrale_Double_Flux_DAC.Rendement_Humidificateur_Ete
+                };
             }
 
             // An indirect summer humidifier sits on the extract side, between the extraction fan
@@ -250,7 +259,7 @@ namespace RE2020.Core.Engine
             m_Ventilateur_Soufflage.Set_System(m_Boite_Melange);
             m_Batterie_Prechaud.Set_System(m_Ventilateur_Soufflage);
 
-            if (aCentrale_Double_Flux_DAC.Type_Humidification_Ete != E_Type_Humidification_Ete.Pas_Humidification_Ete)
+            if (aCentrale_Double_Flux_DAC.Type_Humidification_Ete != E_Type_Humidification_Ete.Aucun_Humidificateur_Ete)
             {
                 // A direct summer humidifier follows pre-heating on the supply side and becomes
                 // the last stage.
@@ -298,7 +307,7 @@ namespace RE2020.Core.Engine
             Copy(aCentrale_Double_Flux_DAC);
 
 
-            if (aCentrale_Double_Flux_DAC.Type_CTA_DAC == E_Type_CTA_DAC.SimpleFlux_ExtractionRecyclage)
+            if (aCentrale_Double_Flux_DAC.Type_CTA_DAC == E_Type_CTA_DAC.CTA_DAC_Sans_Recyclage)
             {
                 Calcul_Taux_DAC_Regulation = Calcul_Taux_CTA_DF_Hygienique;
             }
@@ -761,7 +770,7 @@ namespace RE2020.Core.Engine
             if (m_Humidificateur_Ete != null)
             {
                 m_Humidificateur_Ete.T_air_int_moy = m_T_air_int_moy;
-                m_Humidificateur_Ete.Set_Aut_Fr(Math.Max(Aut_Fr_pro, m_Aut_Fr_pro));
+                // The shared summer humidifier (068_RT2012 source) takes no cooling authorisation.
             }
 
         }
@@ -1210,7 +1219,7 @@ namespace RE2020.Core.Engine
             // Heating hours or no over-ventilation use the conditioned supply flows. Otherwise the
             // larger of base and over-ventilation flow counts, and only
             // COMETH_Ventil_Specifique_Souffle terminals contribute.
-            if (Aut_Ch > 0 || Synchro_Surventil_Puits == RT_Type_Surventilation_Puits.Sans_Surventilation)
+            if (Aut_Ch > 0 || Synchro_Surventil_Puits == RT_Type_Surventilation_Puits.Pas_de_Surventilation)
             {
                 // The total starts at 1e-6 kg/s, so Qm_air_neuf is never zero even with no
                 // terminals.

@@ -1,5 +1,4 @@
 #region Using_directives
-using RE2020.Enums;
 #endregion
 
 namespace RE2020.Core.Engine

@@ -170,7 +170,7 @@ namespace RE2020.Core.Engine
             #region Assignation delegue mode calcule
             // The mode is fixed here. Setting Type_2nd afterwards does not switch between the
             // fictitious and hydraulic paths.
-            if (m_Type_2nd == RT_Type_2nd.Aucun)
+            if (m_Type_2nd == RT_Type_2nd.Reseau_Distribution_Fictif)
             {
                 // The delegate is bound to a virtual method, so the derived override runs,
                 // including its regulation calls.
@@ -393,7 +393,7 @@ namespace RE2020.Core.Engine
 
             m_Pcirc_Vc = aDist_CTA.Pcirc_Vc;
 
-            this.m_Index = aDist_CTA.Index;
+            this.Index = aDist_CTA.Index;
 
             m_Type_2nd = aDist_CTA.Type_2nd;
 

@@ -69,7 +69,7 @@ namespace RE2020.Core.Engine
         {
             // Reads the regulation object's Type_2nd, not this object's own copy. With constant
             // return, Theta_Ret_Dim 30 and Delta_Theta_Em_Dim 10 give 40.
-            if (m_Gestion_Regulation_CTA_Chaud.Type_2nd == RT_Type_2nd.Aucun)
+            if (m_Gestion_Regulation_CTA_Chaud.Type_2nd == RT_Type_2nd.Reseau_Distribution_Fictif)
             {
                 m_Theta_Max_Ch = 0;
             }

@@ -65,7 +65,7 @@ namespace RE2020.Core.Engine
         {
             // No network gives a fixed 100. Otherwise the value comes from design temperatures:
             // with constant return, Theta_Ret_Dim 12 and Delta_Theta_Em_Dim 5 give 17.
-            if (m_Gestion_Regulation_CTA_Froid.Type_2nd == RT_Type_2nd.Aucun)
+            if (m_Gestion_Regulation_CTA_Froid.Type_2nd == RT_Type_2nd.Reseau_Distribution_Fictif)
             {
                 m_Theta_Min_Fr = 100;
             }

@@ -197,7 +197,7 @@ namespace RE2020.Core.Engine
 			this.Copy(aDist_Second);
 			// The mode is chosen once, here. Air insufflation or extraction uses the fictitious
 			// network with no pipe losses.
-			if (this.m_Type_2nd == RT_Type_2nd.Insufflation_ou_extraction)
+			if (this.m_Type_2nd == RT_Type_2nd.Reseau_Distribution_Fictif)
 			{
 				this.m_Mode_Calcul = new COMETH_Distribution_Groupe.Mode_Calcul(this.Mode_Calcul_Reseau_Fictif);
 			}

@@ -1,3 +1,4 @@
+using System;
 using System.Collections.Generic;
 using System.Linq;
 namespace RE2020.Core.Engine
@@ -27,7 +28,7 @@ namespace RE2020.Core.Engine
                 var lRes = this[0].Theta_moy;
                 foreach (var lDistrib in this)
                 {
-                    lRes = double.Max(lDistrib.Theta_moy, lRes);
+                    lRes = Math.Max(lDistrib.Theta_moy, lRes);
                 }
                 return lRes;
             }
@@ -43,7 +44,7 @@ namespace RE2020.Core.Engine
                 var lRes = this[0].Ges_Reg_Primaire_Chaud.Theta_Max_Ch;
                 foreach (var lDistrib in this)
                 {
-                    lRes = double.Max(lDistrib.Ges_Reg_Primaire_Chaud.Theta_Max_Ch, lRes);
+                    lRes = Math.Max(lDistrib.Ges_Reg_Primaire_Chaud.Theta_Max_Ch, lRes);
                 }
                 return lRes;
             }

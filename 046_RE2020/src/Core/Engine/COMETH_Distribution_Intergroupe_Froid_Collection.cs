@@ -1,3 +1,4 @@
+using System;
 using System.Collections.Generic;
 using System.Linq;
 namespace RE2020.Core.Engine
@@ -27,7 +28,7 @@ namespace RE2020.Core.Engine
                 var lRes = this[0].Theta_moy;
                 foreach (var lDistrib in this)
                 {
-                    lRes = double.Min(lDistrib.Theta_moy, lRes);
+                    lRes = Math.Min(lDistrib.Theta_moy, lRes);
                 }
                 return lRes;
             }
@@ -43,7 +44,7 @@ namespace RE2020.Core.Engine
                 var lRes = this[0].Ges_Reg_Primaire_Froid.Theta_Min_Fr;
                 foreach (var lDistrib in this)
                 {
-                    lRes = double.Min(lDistrib.Ges_Reg_Primaire_Froid.Theta_Min_Fr, lRes);
+                    lRes = Math.Min(lDistrib.Ges_Reg_Primaire_Froid.Theta_Min_Fr, lRes);
                 }
                 return lRes;
             }

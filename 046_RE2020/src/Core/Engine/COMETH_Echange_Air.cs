@@ -1,4 +1,3 @@
-using RE2020.Core.Envelope;
 using System;
 using System.Xml.Serialization;
 

@@ -1,6 +1,5 @@
 using RE2020;
 using System;
-using System.Net.Http.Headers;
 
 namespace RE2020.Core.Engine
 {

@@ -80,7 +80,7 @@ namespace RE2020.Core.Engine
             ((NORBEMEX_Solveur_Zero_Brent)m_Solveur_Zero).xinit = m_UAech;
             aSolution = m_Solveur_Zero.Solve(this);
             m_UAech = aSolution.Solution;
-            int NbIt = aSolution.NIterations;
+            int NbIt = (int)aSolution.NIterations;
 
         }
 

@@ -1,7 +1,6 @@
 using RE2020;
 using System;
 using System.Collections.Generic;
-using System.Net.Http.Headers;
 
 namespace RE2020.Core.Engine
 {

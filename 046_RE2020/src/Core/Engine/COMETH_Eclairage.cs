@@ -523,14 +523,14 @@ namespace RE2020.Core.Engine
             Calcul_Aeclnat_baie(m_Types_baies); // Un type_baie peut ętre instanciéde maničre multiple dans la liste Types_Baies.
 
             // Cas zone mono-volume avec GVU
-            if (this.Type_volume == E_Type_volume.VolumeGV && nbBaiesGVU > 0)
+            if (this.Type_volume == E_Type_volume.GrandVolume && nbBaiesGVU > 0)
             {
                 // When the zone has any GVU window, this branch applies whatever Nb_Gest_Ecl says.
                 Calcul_C2 = Calcul_C2__Grand_Volume_GVU;
             }
 
             // Cas zone mono-volume sans GVU et avec au moins une ouverture en toiture (i.e. GV)
-            else if (this.Type_volume == E_Type_volume.VolumeGV && nbBaiesGVU == 0 && nbBaiesGV >0)
+            else if (this.Type_volume == E_Type_volume.GrandVolume && nbBaiesGVU == 0 && nbBaiesGV >0)
             {
                 if (aEclairage.Nb_Gest_Ecl == E_Fr_Grad_ecl.Gestion_non_fractionnee)
                 {
@@ -544,7 +544,7 @@ namespace RE2020.Core.Engine
             }
 
             // Cas zone mono-volume sans GVU ni GV
-            else if (this.Type_volume == E_Type_volume.VolumeGV && nbBaiesGVU == 0 && nbBaiesGV  == 0)
+            else if (this.Type_volume == E_Type_volume.GrandVolume && nbBaiesGVU == 0 && nbBaiesGV  == 0)
             {
                 // Nb_gest est ŕ 2 (ou 3) qq soit la valeur affectée dans Eclairage[Index Nb_Gest_Ecl], car le C2 par défaut se recupčre ŕ partir des formes non fractionnées (et valeur ŕ 2)
                 Calcul_C2 = Calcul_C2_Gestion_non_fractionnee_Grand_Volume_GV;
@@ -894,7 +894,7 @@ namespace RE2020.Core.Engine
                 Einat = Einat_2;
             }
 
-            if (Type_volume == E_Type_volume.VolumeGV)
+            if (Type_volume == E_Type_volume.GrandVolume)
             {
                 Einat_01 = Ratio_ecl_nat / aAeclNat01 * aEinat_GV_GVU;
                 Einat = Einat_01;

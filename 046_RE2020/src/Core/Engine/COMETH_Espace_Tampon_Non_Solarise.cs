@@ -57,7 +57,7 @@ namespace RE2020.Core.Engine
         /// <param name="aEspace_Tampon_Non_Solarise">objet issu de la lecture de la base de données</param>
         private void Copy(COMETH_Data_Espace_Tampon_Non_Solarise aEspace_Tampon_Non_Solarise)
         {
-            fq_idbase = aEspace_Tampon_Non_Solarise.Index;
+            Index = aEspace_Tampon_Non_Solarise.Index;
             m_b_et_ns = aEspace_Tampon_Non_Solarise.b_et_ns;
         }
         /// <summary>

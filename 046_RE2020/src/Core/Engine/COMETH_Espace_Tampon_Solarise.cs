@@ -136,7 +136,7 @@ namespace RE2020.Core.Engine
         /// <param name="aEspace_Tampon_Solarise">objet issu de la lecture de la base de données</param>
         private void Copy( COMETH_Data_Espace_Tampon_Solarise aEspace_Tampon_Solarise )
         {
-            fq_idbase = aEspace_Tampon_Solarise.Index;
+            Index = aEspace_Tampon_Solarise.Index;
             m_A_et = aEspace_Tampon_Solarise.A_et;
             m_Cm_et_surf = aEspace_Tampon_Solarise.Cm_et_surf;
             m_Httfet = aEspace_Tampon_Solarise.Httfet;

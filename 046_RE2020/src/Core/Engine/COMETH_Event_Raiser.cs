@@ -1,5 +1,4 @@
 using System;
-using RE2020.Core.Moteur_Objet_COMETH;
 
 namespace RE2020.Core.Engine
 {

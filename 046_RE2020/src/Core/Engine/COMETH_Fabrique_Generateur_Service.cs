@@ -1,4 +1,3 @@
-using RE2020.Core.Types_Reglementaires;
 using System;
 
 

@@ -1,4 +1,3 @@
-using ErreurRT;
 using System;
 
 namespace RE2020.Core.Engine
@@ -18,6 +17,8 @@ namespace RE2020.Core.Engine
         protected int m_IdEcs_Seul;
         protected int m_IdGnr_ecs_saisonnier;
         protected int m_Id_Refroidi;
+        // Extra inputs handed to a cooling generator before it runs (IMoteur_Service_Refroidissement).
+        public System.Collections.Generic.List<double> parameters { get; set; }
         protected double m_Q_fou;
         protected double m_Q_rest;
         protected double m_Phi_vc;

@@ -1,4 +1,3 @@
-using RE2020.Core.Moteur_Objet_COMETH;
 using System;
 namespace RE2020.Core.Engine
 {

@@ -1,5 +1,4 @@
 using System;
-using ErreurRT;
 
 namespace RE2020.Core.Engine
 {

@@ -1,9 +1,6 @@
 using System;
 using System.Linq;
 using RE2020;
-using RE2020.Core.Configuration;
-using RE2020.Core.Data;
-using RE2020.Core.Report;
 
 namespace RE2020.Core.Engine
 {

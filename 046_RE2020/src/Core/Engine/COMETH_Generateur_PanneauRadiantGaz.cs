@@ -1,4 +1,3 @@
-using C3P.Runtime;
 using System;
 using System.Linq;
 

@@ -1,5 +1,3 @@
-using RE2020.Enums;
-using RE2020.Helpers;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -27,7 +27,7 @@ namespace RE2020.Core.Engine
         /// connection id both 0.
         /// </summary>
         public COMETH_Generateur_Sur_Boucle_Eau(COMETH_Generateur_Thermodynamique_Reversible aGenerateur) 
-            : base(aGenerateur.Data, aGenerateur.m_Data_Sortie_Generateur,0,0)
+            : base((COMETH_Data_Generateur_Thermodynamique_Reversible)aGenerateur.Data, aGenerateur.m_Data_Sortie_Generateur,0,0)
         {
             m_generateur_boucle_eau = aGenerateur;
             // Data is assigned again after the base constructor, so it always refers to the

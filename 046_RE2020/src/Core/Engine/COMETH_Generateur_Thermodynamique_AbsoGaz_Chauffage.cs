@@ -1,4 +1,3 @@
-using RE2020.Containers;
 using System;
 
 namespace RE2020.Core.Engine
@@ -86,7 +85,7 @@ namespace RE2020.Core.Engine
             // Without temperature control, full power is available. Unmet demand is what exceeds
             // aRat_puiDispo * m_Pfou_pc, floored at zero: demand 50, ratio 0.5 and power 60 give
             // 50 - 30 = 20.
-            if (m_Type_Lim_T == E_Type_Lim_T.Pas_de_pilotage_par_temp)
+            if (m_Type_Lim_T == E_Type_Lim_T.Pas_de_limite)
             {
                 m_Pfou_pc = m_Pfou_pc_Brut;
                 m_Q_rest = Math.Max(0d, aQreq - aRat_puiDispo * m_Pfou_pc);

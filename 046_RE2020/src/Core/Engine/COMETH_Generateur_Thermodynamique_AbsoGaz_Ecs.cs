@@ -93,7 +93,7 @@ namespace RE2020.Core.Engine
             m_Pfou_pc_Brut = m_Pgaz_Cons_pc * m_GUE_pc;
             // With no temperature limit, the unmet need is never negative. Example: Qreq 10, ratio
             // 0.5 and Pfou_pc 12 give 10 - 6 = 4.
-            if (m_Type_Lim_T == E_Type_Lim_T.AucuneLimite)
+            if (m_Type_Lim_T == E_Type_Lim_T.Pas_de_limite)
             {
                 m_Pfou_pc = m_Pfou_pc_Brut;
                 m_Q_rest = Math.Max(0, aQreq - aRat_puiDispo * m_Pfou_pc);

@@ -1,5 +1,3 @@
-using RE2020.Core.Algo;
-using RE2020.Core.DataAccess;
 using System;
 using static System.Math;
 
@@ -69,7 +67,7 @@ namespace RE2020.Core.Engine
         {
             m_Pfou_pc_Brut = m_Pgaz_Cons_pc * m_GUE_pc;
 
-            if (m_Type_Lim_T == E_Type_Lim_T.Limite_sur_T1_ou_T2)
+            if (m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_ou_Tmin)
             {
                 m_Pfou_pc = m_Pfou_pc_Brut;
                 // With aQreq 100, ratio 0.5 and Pfou 150, the remaining need is Max(0, 100 - 75) =

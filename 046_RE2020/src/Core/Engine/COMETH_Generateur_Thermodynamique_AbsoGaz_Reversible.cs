@@ -73,7 +73,7 @@ namespace RE2020.Core.Engine
             Q_Cef_Ch.Clear();
             Q_Cef_Fr.Clear();
             Init_Variables();
-            m_Generateur_Thermo_Chauffage.Run_Ch(aQreq, aTheta_aval);
+            m_Generateur_Thermo_Chauffage.Run_Ch(aQreq, aTheta_aval, aRat_puiDispo);
 
             // Must follow the sub-generator run and precede the final calculation, which reads
             // this post.
@@ -97,7 +97,7 @@ namespace RE2020.Core.Engine
             Q_Cef_Ch.Clear();
             Q_Cef_Fr.Clear();
             Init_Variables();
-            m_Generateur_Thermo_Refroidissement.Run_Fr(aQreq, aTheta_aval);
+            m_Generateur_Thermo_Refroidissement.Run_Fr(aQreq, aTheta_aval, aRat_puiDispo);
 
             m_Poste_Utilise_En_Dernier = m_Generateur_Thermo_Refroidissement;
 

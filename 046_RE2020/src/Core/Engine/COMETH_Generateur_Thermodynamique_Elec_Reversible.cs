@@ -82,7 +82,7 @@ namespace RE2020.Core.Engine
             Q_Cef_Ch.Clear();
             Q_Cef_Fr.Clear();
             Init_Variables();
-            m_Generateur_Thermo_Chauffage.Run_Ch(aQreq, aTheta_aval);
+            m_Generateur_Thermo_Chauffage.Run_Ch(aQreq, aTheta_aval, aRat_puiDispo);
 
             // Set after the sub-generator runs and before the final calculation, which reads it.
             m_Poste_Utilise_En_Dernier = m_Generateur_Thermo_Chauffage;
@@ -104,7 +104,7 @@ namespace RE2020.Core.Engine
             Q_Cef_Ch.Clear();
             Q_Cef_Fr.Clear();
             Init_Variables();
-            m_Generateur_Thermo_Refroidissement.Run_Fr(aQreq, aTheta_aval);
+            m_Generateur_Thermo_Refroidissement.Run_Fr(aQreq, aTheta_aval, aRat_puiDispo);
 
            
             m_Poste_Utilise_En_Dernier = m_Generateur_Thermo_Refroidissement;

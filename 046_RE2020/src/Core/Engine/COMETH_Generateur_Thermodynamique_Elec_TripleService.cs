@@ -1,5 +1,5 @@
+using System.Collections.Generic;
 using RE2020.Core.Exceptions;
-using RE2020.Data;
 
 namespace RE2020.Core.Engine;
 

@@ -1,4 +1,3 @@
-using RE2020.Containers;
 using System;
 
 namespace RE2020.Core.Engine
@@ -124,7 +123,7 @@ namespace RE2020.Core.Engine
             // Hot water comes wholly from the indirect producer; only its pump electricity is
             // charged here.
             Q_fou_from_vase_ECS = m_Production_Indirecte_ECS.Run_Ecs(aQreq, aTheta_aval, aRat_puiDispo);
-            Waux_Pro = m_Production_Indirecte_ECS.Wpompe_ecs;
+            gk = m_Production_Indirecte_ECS.Wpompe_ecs;
             Q_Cef_Ecs[E_Id_En_Gen.Electricite] = m_Production_Indirecte_ECS.Wpompe_ecs;
 
             int tick = Cadenceur.T_Simul.Valeur;
@@ -139,7 +138,7 @@ namespace RE2020.Core.Engine
 
             // Same three temperature-limit modes as for heating: no control, "or" (either bound
             // stops it), and "and" (both bounds needed).
-            if (m_Type_Lim_T == E_Type_Lim_T.Pas_de_pilotage_par_temp)
+            if (m_Type_Lim_T == E_Type_Lim_T.Pas_de_limite)
             {
                 m_Pfou_pc = m_Pfou_pc_Brut;
                 m_Q_rest = Math.Max(0d, aQreq - aRat_puiDispo * m_Pfou_pc);

@@ -269,7 +269,7 @@ namespace RE2020.Core.Engine
 			Copy(aGenerateur_Thermodynamique_Moteur_Gaz_Avec_ECS_MonoService);
 			if (m_Fonctionnement_Moteur == E_Fonctionnement_Moteur.Vitesse_variable)
 				m_Calcul_Performance_Charge_Non_Nulle_Partielle = Calcul_Performance_Charge_Non_Nulle_Partielle_Mode_Continu;
-			else if (m_Fonctionnement_Moteur == E_Fonctionnement_Moteur.Rendement_variable)
+			else if (m_Fonctionnement_Moteur == E_Fonctionnement_Moteur.Vitesse_variable)
 				m_Calcul_Performance_Charge_Non_Nulle_Partielle = Calcul_Performance_Charge_Non_Nulle_Partielle_En_Fonctionnement_Cycle_Marche_Arret;
 			else throw new System.NotSupportedException("Ce type de fonctionnement du moteur n'est pas supporté.");
 		}

@@ -1,5 +1,3 @@
-using RE2020.Core.Algo;
-using RE2020.Core.DataAccess;
 using System;
 using System.Linq;
 

@@ -1,5 +1,3 @@
-using RE2020.Core.Algo;
-using RE2020.Core.DataAccess;
 using static System.Math;
 
 namespace RE2020.Core.Engine
@@ -133,7 +131,7 @@ namespace RE2020.Core.Engine
             m_Pfou_pc_Brut = m_Pgaz_pc * m_GUE_pc;
 
 
-            if (m_Type_Lim_T == E_Type_Lim_T.Limite_sur_T1_ou_T2)
+            if (m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_ou_Tmin)
             {
                 m_Pfou_pc = m_Pfou_pc_Brut;
                 m_Q_rest = Max(0, aQreq - aRat_puiDispo * m_Pfou_pc);

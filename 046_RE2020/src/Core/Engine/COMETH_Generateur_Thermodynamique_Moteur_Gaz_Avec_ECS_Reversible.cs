@@ -1,4 +1,4 @@
-using RE2020.Data;
+using System.Collections.Generic;
 
 namespace RE2020.Core.Engine;
 

@@ -93,7 +93,7 @@ namespace RE2020.Core.Engine
             // mode also sets the remaining request here, scaled by availability: request 20 with
             // ratio 0.5 gives max(0, 20 − 6) = 14.
             m_Pfou_pc_Brut = m_Pgaz_pc * m_GUE_pc;
-            if (m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_et_Tmin_Uniquement)
+            if (m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_et_Tmin)
             {
                 m_Pfou_pc = m_Pfou_pc_Brut;
                 m_Q_rest = Math.Max(0, aQreq - aRat_puiDispo * m_Pfou_pc);

@@ -3,10 +3,7 @@ using System.Linq;
 
 namespace RE2020.Core.Engine
 {
-    using RE2020.Constantes;
     using RE2020.Core.Engine;
-    using RE2020.Enums;
-    using RE2020.Helpers;
 
     /// <summary>
     /// Cooling tower on a water loop. It delivers cooling from the upstream loop and consumes only
@@ -22,6 +19,10 @@ namespace RE2020.Core.Engine
         #region Properties
 
         public RT_Consommations_Energies Q_Cef_Fr { get; private set; }
+        /// <summary>
+        /// Nominal cooling power of the tower: the power it can give this hour.
+        /// </summary>
+        public double Pn_Gen_Fr => m_Pmax;
         #endregion
         #region Methodes
         /// <summary>

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using ExtensionsManager;
 
 namespace RE2020.Core.Engine
 {
@@ -112,7 +111,7 @@ namespace RE2020.Core.Engine
             // Création du moteur de distribution
             if (aCOMETH_Generation.Dist_Raf_Direct != null)
             {
-                Dist_Raf_Direct = ExtensionsManager.ExtensionsManager.AjouteDistributionRafraichissementDirectAuMoteur(aCOMETH_Generation.Dist_Raf_Direct as IData_Distribution_Rafraichissement_Direct_Extension);
+                Dist_Raf_Direct = ExtensionsManager.AjouteDistributionRafraichissementDirectAuMoteur(aCOMETH_Generation.Dist_Raf_Direct as IData_Distribution_Rafraichissement_Direct_Extension);
                 // Ajout de l'interaction avec la(es) source(s) amont
                 foreach (IMoteur_Source_Amont lSourceAmont in Gestion_Regulation_Generation.Source_Amont_Collection)
                 {

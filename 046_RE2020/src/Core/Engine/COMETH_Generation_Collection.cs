@@ -1,5 +1,4 @@
 using System;
-using ExtensionsManager;
 
 namespace RE2020.Core.Engine
 {

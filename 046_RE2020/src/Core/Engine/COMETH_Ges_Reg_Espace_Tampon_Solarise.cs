@@ -1,9 +1,6 @@
 using System;
 using System.Collections.Generic;
 using RE2020.Core.Exceptions;
-using RE2020.Core.Engine.Context;
-using RE2020.Engine;
-using RE2020.Engine.Context;
 namespace RE2020.Core.Engine
 {
 	/// <summary>

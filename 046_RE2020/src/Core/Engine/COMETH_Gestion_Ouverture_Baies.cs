@@ -115,15 +115,15 @@ namespace RE2020.Core.Engine
             {
                 int TypeMG = (int)m_Mode_Gestion[i];
 
-                if (TypeMG == (int)RT_Type_Gestion_Ouverture_Baie.PasOuv)
+                if (TypeMG == (int)RT_Type_Gestion_Ouverture_Baie.Pas_Ouverture)
                 {
                     D_Calcul_Rouv_Saison[i] = Calcul_Rouv_Final_Pas_Ouverture;
                 }
-                else if (TypeMG == (int)RT_Type_Gestion_Ouverture_Baie.Aut)
+                else if (TypeMG == (int)RT_Type_Gestion_Ouverture_Baie.Gestion_Auto)
                 {
                     D_Calcul_Rouv_Saison[i] = Calcul_Rouv_Final_Gestion_Auto;
                 }
-                else if (TypeMG == (int)RT_Type_Gestion_Ouverture_Baie.Manu)
+                else if (TypeMG == (int)RT_Type_Gestion_Ouverture_Baie.Gestion_Manuelle)
                 {
                     D_Calcul_Rouv_Saison[i] = Calcul_Rouv_Final_Gestion_Manuelle;                                       
                 }
@@ -338,7 +338,7 @@ namespace RE2020.Core.Engine
         {
             int i = 0;                                                                      // manuelle
 
-            if ((int)Climat.Mode.Valeur == (int)E_Mode_Systeme.SansClim && m_Ind_occ[m_T_simul] == 0)
+            if ((int)Climat.Mode.Valeur == (int)E_Mode_de_calcul.Th_DB && m_Ind_occ[m_T_simul] == 0)
             {
                 m_Rouv_Theta_op[i] = 0;                                                      //On ne peut pas ouvrir s'il n'y a pas la clim
             }
@@ -405,7 +405,7 @@ namespace RE2020.Core.Engine
         {
             // A climatised home in a real cooling season keeps the windows closed in hours flagged
             // 1 in m_Pfr_s.
-            if (m_Saison_Réelle == E_Saison.Climatisation || m_Saison_Réelle == E_Saison.Chauffage_Avec_Refroidissement)
+            if (m_Saison_Réelle == E_Saison.Refroidissement || m_Saison_Réelle == E_Saison.Chauffage_Avec_Refroidissement)
             {
                 if (m_Pfr_s[m_T_simul] == 1 && m_Is_climatise)
                 {
@@ -441,7 +441,7 @@ namespace RE2020.Core.Engine
                 // With Auth_Fr and no cooling system, the ramp and full-opening limits are also
                 // capped at m_Theta_iifr - 1. The divisor keeps the uncapped high threshold, so
                 // the ramp never exceeds 1.
-                if ((int)Climat.Mode.Valeur == (int)E_Mode_Systeme.SansClim && m_Auth_Fr)
+                if ((int)Climat.Mode.Valeur == (int)E_Mode_de_calcul.Th_DB && m_Auth_Fr)
                 {                                                                                   // Activation des FR
                     if (theta_ext <= m_Theta_ei_Seuil_Bas[i, (int)m_Saison])
                     {

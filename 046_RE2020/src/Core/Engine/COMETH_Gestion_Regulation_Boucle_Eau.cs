@@ -199,7 +199,7 @@ namespace RE2020.Core.Engine
 
             // A tower type is required. Autre_Generateur_Froid means the cooling generators serve
             // the loop, and every other type uses the fictitious tower.
-            if (m_Source_Amont_Boucle_Eau.IdTour_Refroidissement == RT_Type_Generateur_Fr.Sans_Objet)
+            if (m_Source_Amont_Boucle_Eau.IdTour_Refroidissement == RT_Type_Generateur_Fr.Sans_objet)
             {
                 throw new SimulationException("IdTour_Refroidissement doit être different de Sans_Objet");
             }

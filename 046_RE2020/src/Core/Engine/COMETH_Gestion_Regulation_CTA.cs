@@ -179,7 +179,7 @@ namespace RE2020.Core.Engine
 
             // An unmatched Gest_Circ_2nd leaves Gestion_Circulateur null, and
             // Calcul_Reseau_Hydraulique calls it on every run.
-            if (m_Gest_Circ_2nd == RT_Gest_Circ_2nd.Aucun)
+            if (m_Gest_Circ_2nd == RT_Gest_Circ_2nd.Pas_De_Circulateurs)
             {
                 Gestion_Circulateur = Gestion_Circ_Pas_De_Circulateurs;
             }

@@ -1,5 +1,4 @@
 using RE2020.Core.Exceptions;
-using RE2020.Core.Serialization;
 
 namespace RE2020.Core.Engine
 {

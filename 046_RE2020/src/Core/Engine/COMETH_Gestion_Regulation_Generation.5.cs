@@ -50,7 +50,7 @@ namespace RE2020.Core.Engine
 
                 // The last distribution in the collection decides, for the whole collection,
                 // whether the fictitious or the hydraulic temperature method is used.
-                if(m_Dist_Primaire_Chaud_Collection[m_Dist_Primaire_Chaud_Collection.Count-1].Ges_Reg_Primaire_Chaud.Type_Prim == E_Type_Dist_Primaire.Sans_Reseau) 
+                if(m_Dist_Primaire_Chaud_Collection[m_Dist_Primaire_Chaud_Collection.Count-1].Ges_Reg_Primaire_Chaud.Type_Prim == RT_Type_2nd.Reseau_Distribution_Fictif) 
                 { 
                     m_Calcul_Temperatures_Fonctionnement_Generation_Chaud = Calcul_Temperatures_Fonctionnement_Generation_Fictif_Chaud;
                 }
@@ -92,7 +92,7 @@ namespace RE2020.Core.Engine
 
                 m_Theta_Min_Fr_dp = m_Dist_Primaire_Froid_Collection.Theta_Min_Fr;
 
-                if (m_Dist_Primaire_Froid_Collection[m_Dist_Primaire_Froid_Collection.Count - 1].Ges_Reg_Primaire_Froid.Type_Prim == E_Type_Dist_Primaire.Sans_Reseau)
+                if (m_Dist_Primaire_Froid_Collection[m_Dist_Primaire_Froid_Collection.Count - 1].Ges_Reg_Primaire_Froid.Type_Prim == RT_Type_2nd.Reseau_Distribution_Fictif)
                 {
                     m_Calcul_Temperatures_Fonctionnement_Generation_Froid = Calcul_Temperatures_Fonctionnement_Generation_Fictif_Froid;
                 }

@@ -1,22 +1,6 @@
 using RE2020;
-using RE2020.CommonTypes;
 using RE2020.Core;
-using RE2020.Core.Context;
-using RE2020.Core.Context.RawDtos;
 using RE2020.Core.Engine;
-using RE2020.Core.Engine.ContextTemperature;
-using RE2020.Core.Engine.GenSim;
-using RE2020.Core.Engine.ReferentielRTEx;
-using RE2020.Core.Engine.Saison_Generation;
-using RE2020.Core.Engine.Types.Generateur;
-using RE2020.Core.Enumerations;
-using RE2020.General;
-using RE2020.Optimisation;
-using RE2020.Tables;
-using RE2020.WthRegulationEngine.Core.Engine.GenSim;
-using RE2020.WthRegulationEngine.Core.Engine.ReferentielRTEx;
-using RE2020.WthRegulationEngine.Core.Engine.Services.Generiques;
-using RE2020.WthRegulationEngine.Core.Engine.Types.Generateur;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -28,43 +12,7 @@ namespace RE2020.Core.Engine
     {
         internal delegate void Broadcast_Matrice_Conso(Dictionary<int, COMETH_Matrice_Consommation> aQ_cef);
 
-        internal delegate void Broadcast_Qrep_Ch_Fr(double aQrep_Ch, double aQrep_Fr);
-
-        protected delegate void Calcul_Ratio_Besoins_Chaud();
-        public delegate void Calcul_Ratio_Besoins_Ecs();
-        protected delegate void Calcul_Ratio_Besoins_Froid();
-        protected delegate void Calcul_Temperatures_Fonctionnement_Generation_Chaud();
-        protected delegate void Calcul_Temperatures_Fonctionnement_Generation_Froid();
-        public delegate void Gestion_Priorite_Fonctionnement_Generateur();
-        protected delegate void Run_Dist_Primaire_Chaud();
-        public delegate void Run_Dist_Primaire_ECS();
-        protected delegate void Run_Dist_Primaire_Froid();
-
-        private delegate void Gestion_Alterne_Avec_Sans_Chauffage_Mono_Poste();
-
-        private delegate void Gestion_Alterne_Avec_Sans_Ecs_Mono_Poste();
-
-        private delegate void Gestion_Alterne_Avec_Sans_Refroidissement_Mono_Poste();
-
-        private delegate void Gestion_Cascade_Avec_Sans_Chauffage();
-
-        private delegate void Gestion_Cascade_Avec_Sans_Ecs();
-
-        private delegate void Gestion_Cascade_Avec_Sans_Refroidissement();
-
-        private delegate void Gestion_Sans_Priorite_Avec_Sans_Chauffage();
-
-        private delegate void Gestion_Sans_Priorite_Avec_Sans_Ecs();
-
-        private delegate void Gestion_Sans_Priorite_Avec_Sans_Refroidissement();
-
-        internal delegate void Calcul_Demande_energie_par_groupe();
-
         internal delegate void Broadcast_Variables_Distribution(double aT1, double aT2, double aqv, double aVef, double aQw_rechauboucle);
-
-        internal delegate void Broadcast_Qprelec(Dictionary<int, double> aQprelec);
-
-        internal delegate void Broadcast_Qreq(Dictionary<int, double> aQreq);
 
         private void Ajout_Consos_Generateurs_Dans_Generation()
         {

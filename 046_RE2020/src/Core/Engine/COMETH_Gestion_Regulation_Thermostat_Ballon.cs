@@ -1,6 +1,5 @@
 using System;
 using System.Linq;
-using System.Text.Json.Serialization;
 
 namespace RE2020.Core.Engine
 {

@@ -1,14 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using RE2020.Core.Extensions;
-using static RE2020.Core.Data.COMETH_Enums_Base;
-using static RE2020.Core.Data.COMETH_Enums;
-using RE2020.Core.Data.COMETH_Data.Enums;
 using RE2020.Core.Exceptions;
-using RE2020.Core.Data.COMETH_Data;
-using RE2020.Core.Data;
-using RE2020.Core.Data.Extension;
 using RE2020.Core.Enums;
 using RE2020.Core.Typologie;
 
@@ -396,7 +389,7 @@ namespace RE2020.Core.Engine
             // Starting authorisations per mode: Th_E, Th_DB, Th_C and Th_DC start with heating
             // effective and cooling not. Th_EB, Th_ERef and Th_EC start with neither effective and
             // cooling allowed in prospect. Any other mode throws.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_E || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB)
             {
                 m_Aut_Ch_Eff = 1;
                 m_Aut_Fr_Eff = 0;

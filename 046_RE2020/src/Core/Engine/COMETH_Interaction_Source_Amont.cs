@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using RE2020.Core.Moteur_Objet_COMETH;
 
 namespace RE2020.Core.Engine
 {

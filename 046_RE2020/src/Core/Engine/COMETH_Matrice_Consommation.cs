@@ -1,4 +1,3 @@
-using ExtensionsManager;
 
 namespace RE2020.Core.Engine
 {

@@ -1,9 +1,6 @@
 using System;
 using System.Collections;
 using System.Collections.Generic;
-using RE2020.Core.Entities;
-using RE2020.Core.Entities.Equipment;
-using RE2020.Core.Entities.Equipment.Baseline;
 using RE2020.Core.Exceptions;
 namespace RE2020.Core.Engine;
 
@@ -556,7 +553,7 @@ internal abstract class COMETH_PCAD : COMETH_Objet
 			}
 			// Radiator primaries use the demand-weighted equivalent downstream air temperature and
 			// leave the previous-hour value unchanged.
-			if (ballon.Distribution_Intergroupe_Chaud_Collection[0].Ges_Reg_Primaire_Chaud.Type_Prim == E_ProdCAD_Type_Primaire.Radiateur)
+			if (ballon.Distribution_Intergroupe_Chaud_Collection[0].Ges_Reg_Primaire_Chaud.Type_Prim == RT_Type_2nd.Reseau_Distribution_Hydraulique)
 			{
 				ballon.Theta_Aval_Ch = 0.0;
 				foreach (IMoteur_Distribution_Intergroupe_Chaud distribution in ballon.Distribution_Intergroupe_Chaud_Collection)

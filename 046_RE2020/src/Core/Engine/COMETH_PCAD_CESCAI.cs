@@ -1,7 +1,5 @@
 using System;
 using System.Collections.Generic;
-using RE2020.Core.Entities;
-using RE2020.Core.Entities.Equipment.Baseline;
 using RE2020.Core.Exceptions;
 
 namespace RE2020.Core.Engine;

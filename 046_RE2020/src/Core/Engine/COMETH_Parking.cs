@@ -78,11 +78,11 @@ namespace RE2020.Core.Engine
             // any combination not listed, draw no fan power.
             if (this.m_Type_Parking == E_Type_Parking.Exterieur || !aParking.IsVent)
                 this.m_Calcul_Wvent_parking = new COMETH_Parking.Calcul_Consommation_Horaire_Ventilateur(this.Calcul_Pvent_Nul);
-            else if (this.m_Type_Parking == E_Type_Parking.Ferme && (this.m_Type_Usage == E_Typologie_Parking.Hors_habitat || this.m_Type_Usage == E_Typologie_Parking.Commerce))
+            else if (this.m_Type_Parking == E_Type_Parking.Interieur && (this.m_Type_Usage == E_Typologie_Parking.Bureau || this.m_Type_Usage == E_Typologie_Parking.Commerce))
                 this.m_Calcul_Wvent_parking = new COMETH_Parking.Calcul_Consommation_Horaire_Ventilateur(this.Calcul_Pvent_Parking_Ferme_Hors_Habitat);
-            else if (this.m_Type_Parking == E_Type_Parking.Ferme && this.m_Type_Usage == E_Typologie_Parking.Habitat && this.m_Reg == 1)
+            else if (this.m_Type_Parking == E_Type_Parking.Interieur && this.m_Type_Usage == E_Typologie_Parking.Habitat && this.m_Reg == 1)
                 this.m_Calcul_Wvent_parking = new COMETH_Parking.Calcul_Consommation_Horaire_Ventilateur(this.Calcul_Pvent_Parking_Ferme_Habitat_Regule);
-            else if (this.m_Type_Parking == E_Type_Parking.Ferme && this.m_Type_Usage == E_Typologie_Parking.Habitat && this.m_Reg == 0)
+            else if (this.m_Type_Parking == E_Type_Parking.Interieur && this.m_Type_Usage == E_Typologie_Parking.Habitat && this.m_Reg == 0)
                 this.m_Calcul_Wvent_parking = new COMETH_Parking.Calcul_Consommation_Horaire_Ventilateur(this.Calcul_Pvent_Parking_Ferme_Habitat_Non_Regule);
             else
                 this.m_Calcul_Wvent_parking = new COMETH_Parking.Calcul_Consommation_Horaire_Ventilateur(this.Calcul_Pvent_Nul);
@@ -118,7 +118,7 @@ namespace RE2020.Core.Engine
                 this.m_PlagOse = new int[2] { 0, 25 };
                 this.m_PlagOwe = new int[2] { 0, 25 };
             }
-            else if (this.Entree_Parking.Type_Usage == E_Typologie_Parking.Hors_habitat)
+            else if (this.Entree_Parking.Type_Usage == E_Typologie_Parking.Bureau)
             {
                 this.m_NbjO = Enumerable.Range(0, 365).Select(n => 1).ToArray();
                 int num1 = 10;
@@ -148,7 +148,7 @@ namespace RE2020.Core.Engine
             {
                 // Default installed lighting is per parking space, e.g. 20 closed spaces give 20 *
                 // 75 = 1500.
-                if (this.m_Type_Parking == E_Type_Parking.Ferme)
+                if (this.m_Type_Parking == E_Type_Parking.Interieur)
                     this.m_Pec_ins = this.m_Npl * 75.0;
                 else if (this.m_Type_Parking == E_Type_Parking.Exterieur)
                     this.m_Pec_ins = this.m_Npl * 8.0;
@@ -157,7 +157,7 @@ namespace RE2020.Core.Engine
             }
             // Ventilation defaults, including Pvent600, are applied only to closed, ventilated car
             // parks.
-            if (this.m_Type_Parking != E_Type_Parking.Ferme || !this.Entree_Parking.IsVent)
+            if (this.m_Type_Parking != E_Type_Parking.Interieur || !this.Entree_Parking.IsVent)
                 return;
             if (this.Entree_Parking.IsParamVentilationDefaut)
             {
@@ -175,7 +175,7 @@ namespace RE2020.Core.Engine
         {
             // Lighting hour factor: closed car parks are fully lit, while open ones are unlit from
             // 10 to 16 inclusive and ramp at dawn and dusk.
-            if (typeParking == E_Type_Parking.Ferme)
+            if (typeParking == E_Type_Parking.Interieur)
             {
                 for (int index = 0; index < 24; ++index)
                     this.m_Fh[index] = 1.0;
@@ -201,7 +201,7 @@ namespace RE2020.Core.Engine
         /// </summary>
         private void Calcul_Rmvtpl(E_Typologie_Parking type_usage)
         {
-            if (type_usage == E_Typologie_Parking.Hors_habitat)
+            if (type_usage == E_Typologie_Parking.Bureau)
             {
                 for (int index = 0; index < 24; ++index)
                 {

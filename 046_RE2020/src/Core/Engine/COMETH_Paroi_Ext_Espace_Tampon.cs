@@ -1,4 +1,3 @@
-using RE2020.Core.Engine.Context;
 namespace RE2020.Core.Engine
 {
 	/// <summary>

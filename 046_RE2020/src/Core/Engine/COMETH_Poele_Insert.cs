@@ -1,8 +1,5 @@
 using System;
-using RE2020.Constantes;
 using RE2020.Core.Engine;
-using RE2020.Enums;
-using RE2020.Helpers;
 
 namespace RE2020.Core.Engine
 {

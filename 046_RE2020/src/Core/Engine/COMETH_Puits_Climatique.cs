@@ -228,7 +228,7 @@ internal class COMETH_Puits_Climatique : COMETH_Puits
             // the air, or always in Controle mode.
             if (Climat.Theta_ext.Valeur < mPuits_Climatique.Theta_ext_arret_PC_hiver)
             {
-                if (mPuits_Climatique.Type_gest_PC == E_Type_gest_PC.Controle || Climat.Theta_ext.Valeur < m_T_air_out)
+                if (mPuits_Climatique.Type_gest_PC == E_Type_gest_PC.ByPass_via_Text || Climat.Theta_ext.Valeur < m_T_air_out)
                 {
                     Iactivation_PC = E_activation_PC.Active;
                 }
@@ -249,7 +249,7 @@ internal class COMETH_Puits_Climatique : COMETH_Puits
             // is set to 1.
             if (Climat.Theta_ext.Valeur > mPuits_Climatique.Theta_ext_arret_PC_ete)
             {
-                if (mPuits_Climatique.Type_gest_PC == E_Type_gest_PC.Controle || Climat.Theta_ext.Valeur > m_T_air_out)
+                if (mPuits_Climatique.Type_gest_PC == E_Type_gest_PC.ByPass_via_Text || Climat.Theta_ext.Valeur > m_T_air_out)
                 {
                     Iactivation_PC = E_activation_PC.Active;
                     is_survent_Puits_active = 1;
@@ -282,6 +282,6 @@ internal class COMETH_Puits_Climatique : COMETH_Puits
         m_Data_Sortie_Puits_Climatique.O_T_sol[_Heure] = m_Tsol;
         m_Data_Sortie_Puits_Climatique.O_T_air_out[_Heure] = m_T_air_out;
         m_Data_Sortie_Puits_Climatique.O_Qm_air_in[_Heure] = m_m_air;
-        m_Data_Sortie_Puits_Climatique.O_Active_Puits[_Heure] = (double)Iactivation_PC;
+        m_Data_Sortie_Puits_Climatique.O_Active_Puits[_Heure] = (int)Iactivation_PC;
     }
 }

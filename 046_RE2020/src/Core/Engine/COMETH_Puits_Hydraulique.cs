@@ -1,4 +1,3 @@
-using RE2020.Systeme2026;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -222,13 +221,13 @@ namespace RE2020.Core.Engine
                 if (l_is_chaud == 1)
                 {
                     // ajout du  Theta_ext < Theta_eau_out_PH
-                    if (Theta_ext < Theta_ext_arret_PH_hiver && (this.Type_gestion_PH == RT_Type_Gestion_PH.Permanent || Theta_ext < Theta_eau_out_PH)) m_Q_PH = m_Q_PH_max;
+                    if (Theta_ext < Theta_ext_arret_PH_hiver && (this.Type_gestion_PH == RT_Type_Gestion_PH.Gestion_Text || Theta_ext < Theta_eau_out_PH)) m_Q_PH = m_Q_PH_max;
                     else m_Q_PH = 0;
                 }
                 else
                 {
                     // ajout du Theta_ext > Theta_eau_out_PH
-                    if (Theta_ext > Theta_ext_arret_PH_ete && (this.Type_gestion_PH == RT_Type_Gestion_PH.Permanent || Theta_ext > Theta_eau_out_PH)) m_Q_PH = m_Q_PH_max;
+                    if (Theta_ext > Theta_ext_arret_PH_ete && (this.Type_gestion_PH == RT_Type_Gestion_PH.Gestion_Text || Theta_ext > Theta_eau_out_PH)) m_Q_PH = m_Q_PH_max;
                     else m_Q_PH = 0;
                 }
 

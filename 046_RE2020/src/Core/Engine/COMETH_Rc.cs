@@ -1,4 +1,3 @@
-using RE2020.Calcul;
 using RE2020.Core.Exceptions;
 using System.Linq;
 using System.Timers;

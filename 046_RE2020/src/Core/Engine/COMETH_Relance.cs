@@ -57,13 +57,13 @@ namespace RE2020.Core.Engine
 
 			switch (m_Type_Pgrm_Ch)
 			{
-				case RT_Type_Pgrm_Ch.Vide:
+				case RT_Type_Pgrm_Ch.Sans_Horloge:
 					Calcul_Duree_Relance_Chaud = Calcul_Duree_Relance_Vide;
 					break;
-				case RT_Type_Pgrm_Ch.Horloge_heure_fixe:
+				case RT_Type_Pgrm_Ch.Horloge_Heure_Fixe:
 					Calcul_Duree_Relance_Chaud = Calcul_Duree_Relance_Chaud_Horloge_Heure_Fixe;
 					break;
-				case RT_Type_Pgrm_Ch.Horloge_Heure_Fixe_Et_Controlleur_Ambiance:
+				case RT_Type_Pgrm_Ch.Horloge_Heure_Fixe_Avec_Controle_Ambiance:
 					Calcul_Duree_Relance_Chaud = Calcul_Duree_Relance_Chaud_Horloge_Heure_Fixe_Et_Controlleur_Ambiance;
 					break;
 				case RT_Type_Pgrm_Ch.Optimiseur:
@@ -73,13 +73,13 @@ namespace RE2020.Core.Engine
 
 			switch (m_Type_Pgrm_Fr)
 			{
-				case RT_Type_Pgrm_Fr.Vide:
+				case RT_Type_Pgrm_Fr.Sans_Horloge:
 					Calcul_Duree_Relance_Froid = Calcul_Duree_Relance_Vide;
 					break;
-				case RT_Type_Pgrm_Fr.Horloge_heure_fixe:
+				case RT_Type_Pgrm_Fr.Horloge_Heure_Fixe:
 					Calcul_Duree_Relance_Froid = Calcul_Duree_Relance_Froid_Horloge_Heure_Fixe;
 					break;
-				case RT_Type_Pgrm_Fr.Horloge_Heure_Fixe_et_controleur_ambiance:
+				case RT_Type_Pgrm_Fr.Horloge_Heure_Fixe_Avec_Controle_Ambiance:
 					Calcul_Duree_Relance_Froid = Calcul_Duree_Relance_Froid_Horloge_Heure_Fixe_Et_Controlleur_Ambiance;
 					break;
 				case RT_Type_Pgrm_Fr.Optimiseur:
@@ -312,7 +312,7 @@ namespace RE2020.Core.Engine
 		/// </summary>
 		private void Determination_Indicateur_Relance()
 		{
-			if ((m_Theta_iich_re > 0) || (m_Theta_iifr_re < 100 && m_Type_Pgrm_Fr > RT_Type_Pgrm_Fr.Vide))
+			if ((m_Theta_iich_re > 0) || (m_Theta_iifr_re < 100 && m_Type_Pgrm_Fr > RT_Type_Pgrm_Fr.Sans_Horloge))
 			{
 				m_Irelance = true;
 			}
@@ -369,7 +369,7 @@ namespace RE2020.Core.Engine
 				// m_TSimul + m_Delta_re_ch stays inside the array.
 				if ((m_IndChaud[m_TSimul] < 1) && (m_TSimul < Cadenceur.Duree_Simul.Valeur - 8))
 				{
-					if (m_Type_Pgrm_Ch == RT_Type_Pgrm_Ch.Vide)
+					if (m_Type_Pgrm_Ch == RT_Type_Pgrm_Ch.Sans_Horloge)
 					{
 						m_Theta_iich_re = m_Theta_iich;
 					}
@@ -412,7 +412,7 @@ namespace RE2020.Core.Engine
 
 				if ((m_IndFroid[m_TSimul] < 1) && (m_TSimul < Cadenceur.Duree_Simul.Valeur - 8))
 				{
-					if (m_Type_Pgrm_Fr == RT_Type_Pgrm_Fr.Vide)
+					if (m_Type_Pgrm_Fr == RT_Type_Pgrm_Fr.Sans_Horloge)
 					{
 						m_Theta_iifr_re = m_Theta_iifr;
 					}

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using RE2020.Containers;
 
 namespace RE2020.Core.Engine
 {

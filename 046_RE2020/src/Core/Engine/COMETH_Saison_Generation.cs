@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 
-using RE2020.Presentation;
 
 
 namespace RE2020.Core.Engine

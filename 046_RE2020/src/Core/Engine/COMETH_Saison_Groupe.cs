@@ -1,4 +1,3 @@
-using RE2020.Engine;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -1065,7 +1065,7 @@ namespace RE2020.Core.Engine
             ((NORBEMEX_Solveur_Zero_Brent)this.m_Solveur_Zero).xinit = m_Wsat;
             solution = m_Solveur_Zero.Solve(this);
             m_Wsat = solution.Solution;
-            int nombreIterations = solution.NIterations;
+            int nombreIterations = (int)solution.NIterations;
         }
 
         private void Calcul_Theta_As()

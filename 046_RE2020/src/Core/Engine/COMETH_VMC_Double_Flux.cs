@@ -1,3 +1,4 @@
+using COMETH.Moteur.Ven.Ventilation_Mecanique;
 using System.Collections.Generic;
 using RE2020.Core.Exceptions;
 using System;
@@ -156,7 +157,7 @@ namespace RE2020.Core.Engine
             m_Ventilateur_Extraction.Set_System(this);
             switch (aVMC_Double_Flux.Type_Echangeur)
             {
-                case RT_Type_Echangeur_Ventilation.Echangeur_Ventilation_Simple:
+                case RT_Type_Echangeur_Ventilation.Aucun:
                     {
                         Set_Echangeur_Data = new D_Load_Echangeur_Data(Set_Data_Echangeur_Ven_Equilibree);
                         m_Echangeur = new COMETH_Echangeur_Simple();
@@ -186,7 +187,7 @@ namespace RE2020.Core.Engine
                             m_Echangeur = new COMETH_Echangeur_Detaille_ByPass();
                             switch (aVMC_Double_Flux.Type_Echangeur_Detaille)
                             {
-                                case RT_Type_Echangeur_Detaille.Ecoulements_A_Courants_Contraires:
+                                case RT_Type_Echangeur_Detaille.Ecoulements_A_Contre_Courant:
                                     {
                                         ((COMETH_Echangeur_Detaille_ByPass)m_Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)m_Echangeur).Calcul_Epsilon_Echangeur_Contre_Courant;
                                         break;
@@ -214,7 +215,7 @@ namespace RE2020.Core.Engine
                             m_Echangeur = new COMETH_Echangeur_Detaille();
                             switch (aVMC_Double_Flux.Type_Echangeur_Detaille)
                             {
-                                case RT_Type_Echangeur_Detaille.Ecoulements_A_Courants_Contraires:
+                                case RT_Type_Echangeur_Detaille.Ecoulements_A_Contre_Courant:
                                     {
                                         ((COMETH_Echangeur_Detaille)m_Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)m_Echangeur).Calcul_Epsilon_Echangeur_Contre_Courant;
                                         break;
@@ -257,7 +258,15 @@ namespace RE2020.Core.Engine
 
             if (aVMC_Double_Flux.Type_Humidification_Ete != E_Type_Humidification_Ete.Aucun_Humidificateur_Ete)
             {
-                m_Humidificateur_Ete = new COMETH_Humidificateur_Ete(aVMC_Double_Flux);
+                // The summer humidifier (shared with 068_RT2012) takes its settings as properties.
+                m_Humidificateur_Ete = new COMETH_Humidificateur_Ete
+                {
+                    Type_Humidification_Ete = aVMC_Double_Flux.Type_Humidification_Ete,
+                    Theta_i_base = aVMC_Double_Flux.Theta_i_base,
+                    Delta_Theta_i_1 = aVMC_Double_Flux.Delta_Theta_i_1,
+                    Delta_Theta_i_2 = aVMC_Double_Flux.Delta_Theta_i_2,
+                    Rendement_Humidificateur_Ete = aVMC_Double_Flux.Rendement_Humidificateur_Ete
+                };
                 if (aVMC_Double_Flux.Type_Humidification_Ete == E_Type_Humidification_Ete.Humidificateur_Ete_Direct)
                 {
                     // A direct humidifier is placed between the exchanger and the supply fan,
@@ -838,7 +847,7 @@ namespace RE2020.Core.Engine
             if (m_Humidificateur_Ete != null)
             {
                 m_Humidificateur_Ete.T_air_int_moy = m_T_air_int_moy;
-                m_Humidificateur_Ete.Set_Aut_Fr(Aut_Fr_pro);
+                // The shared summer humidifier (068_RT2012 source) takes no cooling authorisation.
             }
 
         }
@@ -1010,7 +1019,7 @@ namespace RE2020.Core.Engine
                 Theta_air_out_batt_fr = 30 - Pfr * 1000 / (1004 * Qm_AN_occ_ete);
                 E_batt_fr = Math.Min(0.99, (30 - Theta_air_out_batt_fr) / (20));
             }
-            else if (Type_eff_echangeur == RT_Type_Efficacite_Echangeur.Par_Defaut)
+            else if (Type_eff_echangeur == RT_Type_Efficacite_Echangeur.Valeur_Par_Defaut)
             {
                 E_batt_ch = 0.65;
                 E_batt_fr = 0.65;
@@ -1065,7 +1074,7 @@ namespace RE2020.Core.Engine
             // The plain supply flow is used when heating is authorised or no overventilation is
             // synchronised. Otherwise each zone counts the larger of its base and overventilation
             // flows, and only zones of type COMETH_Ventil_Specifique_Souffle are counted.
-            if ((Aut_Ch > 0) || (Synchro_Surventil_Puits == RT_Type_Surventilation_Puits.Non_Surventilation_Puits))
+            if ((Aut_Ch > 0) || (Synchro_Surventil_Puits == RT_Type_Surventilation_Puits.Pas_de_Surventilation))
             {
                 foreach (var aVSS in Ventil_Specifique_Soufflage_Collection)
                 {

@@ -1,8 +1,5 @@
-using RE2020.Common;
-using RE2020.Common.Interface.Engine;
+using COMETH.Moteur.Ven.Ventilation_Mecanique;
 using RE2020.Core.Engine;
-using RE2020.Core.Engine.Interface;
-using RE2020.Core.Engine.DataManagement;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -40,6 +37,9 @@ namespace RE2020.Core.Engine
         }
 
         #region /* PREMIERE_PARTIE */
+        // Weight of the outdoor temperature on the duct surroundings (B2nd); 1 until the building sets it.
+        private double B_nonvoid = 1;
+
         public override double B2nd
         {
             get => B_nonvoid;
@@ -216,7 +216,7 @@ namespace RE2020.Core.Engine
             // value for this step.
             if (i_rafnoc_active == 1)
             {
-                m_Ventilateur_Extraction.C_vent = Pvent_rafnoc_rep;
+                m_Ventilateur_Extraction.C_vent = m_Pvent_rafnoc_rep;
             }
             else
             {

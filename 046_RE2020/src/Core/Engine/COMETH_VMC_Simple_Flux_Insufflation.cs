@@ -1,8 +1,5 @@
-using RE2020.Common;
-using RE2020.Common.Interface.Engine;
+using COMETH.Moteur.Ven.Ventilation_Mecanique;
 using RE2020.Core.Engine;
-using RE2020.Core.Engine.DataManagement;
-using RE2020.Core.Engine.Interface;
 using RE2020.Core.Exceptions;
 using System;
 using System.Collections.Generic;
@@ -112,6 +109,9 @@ namespace RE2020.Core.Engine
                 InitPuitsHydraulique();
             }
         }
+        // Weight of the outdoor temperature on the duct surroundings (B2nd); 1 until the building sets it.
+        private double B_nonvoid = 1;
+
         public override double B2nd
         {
             get => B_nonvoid;
@@ -342,7 +342,7 @@ namespace RE2020.Core.Engine
             }
             if (i_rafnoc_active == 1)
             {
-                m_Ventilateur_Soufflage.C_vent = Pvent_rafnoc_souf;
+                m_Ventilateur_Soufflage.C_vent = m_Pvent_rafnoc_souf;
             }
             else
             {
@@ -468,7 +468,7 @@ namespace RE2020.Core.Engine
             // If heating is allowed or the well runs in plain ventilation mode, conditioned flows
             // are summed. Otherwise each terminal contributes the larger of its conditioned and
             // overventilation flows.
-            if (Aut_Ch > 0 || Synchro_Surventil_Puits == RT_Type_Surventilation_Puits.Ventilation_Puits)
+            if (Aut_Ch > 0 || Synchro_Surventil_Puits == RT_Type_Surventilation_Puits.Surventilation_Puits)
             {
                 foreach (IMoteur_Ventil_Specifique_Souffle aMoteur in Ventil_Specifique_Soufflage_Collection)
                 {

@@ -60,14 +60,14 @@ namespace RE2020.Core.Engine
             m_Qv_rep_avec_rafnoc = aBouche_Conduit.Qrep_rafnoc + m_Ratfuitevc * aBouche_Conduit.Qv_rep_fuites;
             m_Qv_rep_cond_avec_rafnoc = aBouche_Conduit.Qrep_rafnoc + aBouche_Conduit.Qv_rep_fuites;
      
-            m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Fonctionnement_Reduit] = aBouche_Conduit.Qv_rep_dep_inocc + m_Ratfuitevc * aBouche_Conduit.Qv_rep_fuites;
-            m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Fonctionnement_Nominal] = aBouche_Conduit.Qv_rep_dep_occ + m_Ratfuitevc * aBouche_Conduit.Qv_rep_fuites;
+            m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Inoccupation] = aBouche_Conduit.Qv_rep_dep_inocc + m_Ratfuitevc * aBouche_Conduit.Qv_rep_fuites;
+            m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Occupation] = aBouche_Conduit.Qv_rep_dep_occ + m_Ratfuitevc * aBouche_Conduit.Qv_rep_fuites;
             // Taken from the raw occupied flow, before leakage is added and before the zero
             // replacement below.
             Qv_rep_max = aBouche_Conduit.Qv_rep_dep_occ;
 
-            m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Fonctionnement_Reduit] = aBouche_Conduit.Qv_rep_dep_inocc + aBouche_Conduit.Qv_rep_fuites;
-            m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Fonctionnement_Nominal] = aBouche_Conduit.Qv_rep_dep_occ + aBouche_Conduit.Qv_rep_fuites;
+            m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Inoccupation] = aBouche_Conduit.Qv_rep_dep_inocc + aBouche_Conduit.Qv_rep_fuites;
+            m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Occupation] = aBouche_Conduit.Qv_rep_dep_occ + aBouche_Conduit.Qv_rep_fuites;
 
             // When the demand flow is zero, the leakage term is dropped and the slot holds -1e-6
             // (times Ratfuitevc when that is nonzero), so the mode flow is never exactly zero.
@@ -75,26 +75,26 @@ namespace RE2020.Core.Engine
             {
                 if (m_Ratfuitevc != 0)
                 {
-                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Fonctionnement_Reduit] = m_Ratfuitevc * -Math.Pow(10, -6);
+                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Inoccupation] = m_Ratfuitevc * -Math.Pow(10, -6);
                 }
                 else
                 {
-                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Fonctionnement_Reduit] = -Math.Pow(10, -6);
+                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Inoccupation] = -Math.Pow(10, -6);
                 }
-                m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Fonctionnement_Reduit] = -Math.Pow(10, -6);
+                m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Inoccupation] = -Math.Pow(10, -6);
             }
 
             if (aBouche_Conduit.Qv_rep_dep_occ == 0)
             {
                 if (m_Ratfuitevc != 0)
                 {
-                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Fonctionnement_Nominal] = m_Ratfuitevc * -Math.Pow(10, -6);
+                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Occupation] = m_Ratfuitevc * -Math.Pow(10, -6);
                 }
                 else
                 {
-                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Fonctionnement_Nominal] = -Math.Pow(10, -6);
+                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Occupation] = -Math.Pow(10, -6);
                 }
-                m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Fonctionnement_Nominal] = -Math.Pow(10, -6);
+                m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Occupation] = -Math.Pow(10, -6);
             }
 
             m_Index_Systeme_Mecanique = aBouche_Conduit.Index_Systeme_Mecanique;

@@ -1,4 +1,3 @@
-using RE2020.Core.Constante;
 
 namespace RE2020.Core.Engine;
 

@@ -10,11 +10,18 @@ namespace RE2020.Core.Engine
         protected double m_Qv_souf_dep;
         protected double m_Qv_souf_fuite;
         protected double m_C_vent_Qv;
+        protected double m_Qv_souf_max;
 
 
         // constructeur
         public COMETH_Ventil_Specifique_Souffle_Ven_Nat()
         { }
+
+        public double Qv_souf_max
+        {
+            get => m_Qv_souf_max;
+            set => m_Qv_souf_max = value;
+        }
 
         public double Qv_souf_dep
         {

@@ -1,7 +1,5 @@
 using System;
 using System.Collections.Generic;
-using RE2020.Core.Toolboxes.Base;
-using static RE2020.Core.Toolboxes.BaseAlgorithmDataTable;
 
 namespace RE2020.Core.Engine
 {
@@ -229,9 +227,9 @@ namespace RE2020.Core.Engine
         double T_ext_bp_ete { get; set; }                // Température au dessus de laquelle l'enclenchement du by-pass en été est forcé
         double T_int_bp_ete { get; set; }                // Température au dessus de laquelle l'enclenchement du by-pass en été est forcé
 
-        RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur { get; set; }     // Certificat d'éfficacité de l'échangeur air-air
+        RE2020.RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur { get; set; }     // Certificat d'éfficacité de l'échangeur air-air
 
-        public RT_Statut_Regulation_Antigel Statut_Regulation_Antigel { get; set; }     // Statut de régulation de l'antigel
+        public RE2020.RT_Statut_Regulation_Antigel Statut_Regulation_Antigel { get; set; }     // Statut de régulation de l'antigel
         public double T_sec_h_rep_LIM { get; set; }      // Période pendant laquelle on a pu observer 3°C pendant un temps cumul de 6h (°C)
         protected double Epsilon_t { get; set; }         // Efficacité thermique de l'échnageur air/air
         protected double UA { get; set; }      // Données produit d'échangeur pour le cas détaillé échangeur double flux (W/K)
@@ -678,14 +676,14 @@ namespace RE2020.Core.Engine
             #endregion
 
             #region Bloc de calcul de la correction de l'efficacité de l'échangeur
-            if (Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
+            if (Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Justifiee)
             {
                 // A justified effectiveness keeps 90 % of the entered value. Example: 0.85 becomes
                 // 0.765. Prepro_Data_VMC runs first and reloads the entered value, so the factor
                 // is applied once per pass.
                 Epsilon_t = 0.9 * Epsilon_t;
             }
-            else if (Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_NonJustifiee)
+            else if (Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Declaree)
             {
                 double eps_ut_max = m_Epsilon_util_max;
                 // An unjustified effectiveness becomes 0.8 times the entered value, capped at
@@ -755,7 +753,7 @@ namespace RE2020.Core.Engine
                 double Temp_souf_ete = 30 - (Pfr * 1000) / (1004 * (sumVentillesDAVC));// On utilise les conditions de dimensionnement 
                 E_batt_fr = (30 - Temp_souf_ete) / m_Theta_ref;
             }
-            else if (Type_eff_echangeur == RT_Type_Efficacite_Echangeur.Valeur_Imposee_AICVF)
+            else if (Type_eff_echangeur == RT_Type_Efficacite_Echangeur.Valeur_Par_Defaut)
             {
                 E_batt_ch = 0.65;
                 E_batt_fr = 0.65;
@@ -1092,7 +1090,7 @@ namespace RE2020.Core.Engine
                     // T_ENF 20 °C, T_AN 15 °C, minimum 0.3 and supply 1.0 kg/s give 0.65 kg/s.
                     Qm_air_neuf_tot = (Qm_air_neuf_tot_min + (Qm_souf_cond_tot - Qm_air_neuf_tot_min) * (T_AN - m_T_ENC) / (m_T_ENF - m_T_ENC));
                 }
-                else if (m_Type_Regul_AN == E_Type_Regulation.Basee_Sur_Un_bloc_de_Temperature)
+                else if (m_Type_Regul_AN == E_Type_Regulation.Regulation_standard)
                 {
                     Qm_air_neuf_tot = Qm_air_neuf_tot_min;
                 }
@@ -1549,7 +1547,7 @@ namespace RE2020.Core.Engine
             // Effectiveness and exchanger power are zero when bypassed, when there is no
             // exchanger, or when there is no supply flow. The frost-protection step below relies
             // on this zero to skip its division.
-            if (Activation_Bypass == 1 || Type_Echangeur == RT_Type_Echangeur_Ventilation.Aucun_Echangeur_Ventilation || Qm_souf_cond_tot < System.Math.Pow(10, -5))
+            if (Activation_Bypass == 1 || Type_Echangeur == RT_Type_Echangeur_Ventilation.Aucun || Qm_souf_cond_tot < System.Math.Pow(10, -5))
             {
                 Efficacite_Echangeur = 0;
                 W_ech = 0;
@@ -1572,7 +1570,7 @@ namespace RE2020.Core.Engine
                     // NTU = UA / Cmin. Example: UA = 1500 W/K with Cmin = 402.4 W/K gives NTU ≈
                     // 3.73.
                     double NTU = UA / System.Math.Min(System.Math.Abs(Cp_Qadd_Introduce), System.Math.Abs(Cp_Qadd_Extract));
-                    if (Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Contre_Courants) // Équation suivante valable pour un échangeur à contre-courant
+                    if (Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Contre_Courant) // Équation suivante valable pour un échangeur à contre-courant
                     {
                         if (Rcm == 1)
                         {
@@ -1614,20 +1612,20 @@ namespace RE2020.Core.Engine
             }
 
 
-            if (Statut_Regulation_Antigel != RT_Statut_Regulation_Antigel.Aucun_Defaut_Antigel)
+            if (Statut_Regulation_Antigel != RE2020.RT_Statut_Regulation_Antigel.ValeurConnue)
             {
-                if (Statut_Regulation_Antigel == RT_Statut_Regulation_Antigel.DefautRotatif)
+                if (Statut_Regulation_Antigel == RE2020.RT_Statut_Regulation_Antigel.DefautRotatif)
                 {
                     // These fixed limits replace the value of T_sec_h_rep_LIM read from input,
                     // until Prepro_Data_VMC reloads it. Aucun_Defaut_Antigel keeps the entered
                     // limit.
                     T_sec_h_rep_LIM = -5;// Valeurs issues de la méthode de Th-
                 }
-                else if (Statut_Regulation_Antigel == RT_Statut_Regulation_Antigel.DefautNonRotatif)
+                else if (Statut_Regulation_Antigel == RE2020.RT_Statut_Regulation_Antigel.DefautNonRotatif)
                 {
                     T_sec_h_rep_LIM = 0;// Valeurs issues de la méthode de Th-
                 }
-                else if (Statut_Regulation_Antigel == RT_Statut_Regulation_Antigel.DefautHabitation)
+                else if (Statut_Regulation_Antigel == RE2020.RT_Statut_Regulation_Antigel.DefautHabitation)
                 {
                     T_sec_h_rep_LIM = 5;// Valeurs issues de la méthode de Th-
                 }
@@ -1736,7 +1734,7 @@ namespace RE2020.Core.Engine
                     }
                     if (m_Aut_ch == 1 && Is_ChaudHR == true && Qm_souf_cond_tot > 0.00001)
                     {
-                        if (Type_Humidification == E_Type_Humidification.Humidification_Adiabatique)
+                        if (Type_Humidification == E_Type_Humidification.Humidification_Pulverisation_Ruissellement)
                         {
                             double A_HR_Base = 18.8161;
                             double B_HR_Base = 4110.34;
@@ -2086,7 +2084,7 @@ namespace RE2020.Core.Engine
                 {
                     Qm_air_neuf_tot_recalc = (Qm_air_neuf_tot_min_recalc + (Qm_souf_cond_tot_recalc - Qm_air_neuf_tot_min_recalc) * (T_AN - m_T_ENC) / (m_T_ENF - m_T_ENC));
                 }
-                else if (m_Type_Regul_AN == E_Type_Regulation.Basee_Sur_Un_bloc_de_Temperature)
+                else if (m_Type_Regul_AN == E_Type_Regulation.Regulation_standard)
                 {
                     Qm_air_neuf_tot_recalc = Qm_air_neuf_tot_min_recalc;
                 }
@@ -2276,7 +2274,7 @@ namespace RE2020.Core.Engine
                     }
                 }
             }
-            if (Activation_Bypass_recalc == 1 || Type_Echangeur == RT_Type_Echangeur_Ventilation.Aucun_Echangeur_Ventilation || Qm_souf_cond_tot_recalc < System.Math.Pow(10, -5))
+            if (Activation_Bypass_recalc == 1 || Type_Echangeur == RT_Type_Echangeur_Ventilation.Aucun || Qm_souf_cond_tot_recalc < System.Math.Pow(10, -5))
             {
                 Efficacite_Echangeur_recalc = 0;
                 W_ech_recalc = 0;
@@ -2294,7 +2292,7 @@ namespace RE2020.Core.Engine
                     double Cp_Qadd_Introduce = Cpa * Qm_air_neuf_tot_recalc;
                     double Rcm = System.Math.Min(System.Math.Abs(Cp_Qadd_Introduce), System.Math.Abs(Cp_Qadd_Extract)) / System.Math.Max(System.Math.Abs(Cp_Qadd_Introduce), System.Math.Abs(Cp_Qadd_Extract));
                     double NTU = UA / System.Math.Min(System.Math.Abs(Cp_Qadd_Introduce), System.Math.Abs(Cp_Qadd_Extract));
-                    if (Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Contre_Courants) // Équation suivante valable pour un échangeur à contre-courant
+                    if (Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Contre_Courant) // Équation suivante valable pour un échangeur à contre-courant
                     {
                         if (Rcm == 1)
                         {
@@ -2325,18 +2323,18 @@ namespace RE2020.Core.Engine
             }
 
 
-            if (Statut_Regulation_Antigel != RT_Statut_Regulation_Antigel.Aucun_Defaut_Antigel)
+            if (Statut_Regulation_Antigel != RE2020.RT_Statut_Regulation_Antigel.ValeurConnue)
             {
-                if (Statut_Regulation_Antigel == RT_Statut_Regulation_Antigel.DefautRotatif)
+                if (Statut_Regulation_Antigel == RE2020.RT_Statut_Regulation_Antigel.DefautRotatif)
                 {
                     // Same replacement of T_sec_h_rep_LIM as in Part I.
                     T_sec_h_rep_LIM = -5;// Valeurs issues de la méthode de Th-
                 }
-                else if (Statut_Regulation_Antigel == RT_Statut_Regulation_Antigel.DefautNonRotatif)
+                else if (Statut_Regulation_Antigel == RE2020.RT_Statut_Regulation_Antigel.DefautNonRotatif)
                 {
                     T_sec_h_rep_LIM = 0;// Valeurs issues de la méthode de Th-
                 }
-                else if (Statut_Regulation_Antigel == RT_Statut_Regulation_Antigel.DefautHabitation)
+                else if (Statut_Regulation_Antigel == RE2020.RT_Statut_Regulation_Antigel.DefautHabitation)
                 {
                     T_sec_h_rep_LIM = 5;// Valeurs issues de la méthode de Th-
                 }
@@ -2419,7 +2417,7 @@ namespace RE2020.Core.Engine
             }
             if (Is_ChaudHR)
             {
-                if (Type_Humidification == E_Type_Humidification.Humidification_Adiabatique)
+                if (Type_Humidification == E_Type_Humidification.Humidification_Pulverisation_Ruissellement)
                 {
                     double A_HR_Base = 18.8161;
                     double B_HR_Base = 4110.34;
@@ -2629,7 +2627,7 @@ namespace RE2020.Core.Engine
                 return;
             }
 
-            if (Type_Humidification == E_Type_Humidification.Humidification_Adiabatique)
+            if (Type_Humidification == E_Type_Humidification.Humidification_Pulverisation_Ruissellement)
             {
                 double A_HR_Base = 18.8161;
                 double B_HR_Base = 4110.34;
@@ -3086,12 +3084,12 @@ namespace RE2020.Core.Engine
             Calcul_Rafnoc(); // Fonction générique qui permet de savoir si une bouche de soufflage ou de reprise d'un groupe est en mode Rafnoc
 
             // Étape 1 du COMETH simplifié
-            foreach (COMETH_Ventil_Specifique_Base_Repris Vent_Spec_Rep in Ventil_Specifique_Repris_connectes)
+            foreach (IMoteur_Ventil_Specifique_Repris Vent_Spec_Rep in Ventil_Specifique_Repris_connectes)
             {
                 Vent_Spec_Rep.Calcul_Debits_Volumiques();
                 Vent_Spec_Rep.Calcul_Massique_Specifique();
             }
-            foreach (COMETH_Ventil_Specifique_Base_Souffle Vent_Spec_Souf in Ventil_Specifique_Souffle_connectes)
+            foreach (IMoteur_Ventil_Specifique_Souffle Vent_Spec_Souf in Ventil_Specifique_Souffle_connectes)
             {
                 Vent_Spec_Souf.Calcul_Debits_Volumiques();
                 Vent_Spec_Souf.Calcul_Massique_Specifique();

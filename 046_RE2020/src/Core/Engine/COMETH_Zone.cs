@@ -4,9 +4,6 @@ using System.Collections.Generic;
 using System.Linq;
 
 using RE2020.Core.Typologie;
-using RE2020.Core.Engine.Ventilation_Naturelle_Hybride;
-using RE2020.Core.Engine.Ventilation_Mecanique;
-using RE2020.Core.Engine.Spatial_Parois;
 
 
 namespace RE2020.Core.Engine
@@ -1295,11 +1292,11 @@ namespace RE2020.Core.Engine
 
             double lValeurA = 0;
             //Récupération des débits volumes provenant de la ventilation naturelle hybride.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Euca || Climat.Mode.Valeur == E_Mode_de_calcul.Th_C)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_B || Climat.Mode.Valeur == E_Mode_de_calcul.Th_C)
             {
                 // The comparison uses the month enum's order: only months at or before Fevrier,
                 // and only in Euca or Th_C mode, add to H_vent and H_v_def.
-                if (Cadenceur.IMOIS.Valeur <= E_Format_de_l_annee_pour_les_calculs_annuels.Fevrier)
+                if (Cadenceur.IMOIS.Valeur <= RT_Mois.Fevrier)
                 {
                     foreach (IMoteur_Ventilation_Mecanique lVentilation_Mecanique in m_Ventilation_Mecanique_Collection)
                     {

@@ -1,4 +1,3 @@
-using RE2020.Core.Cadenceur;
 using System.Collections.Generic;
 
 namespace RE2020.Core.Engine

@@ -1,11 +1,7 @@
 using System;
 using System.Collections.Generic;
 using RE2020.Core.Cadenceur;
-using RE2020.Core.Data;
 using RE2020.GARTARADecoration;
-using RE2020.Moteur.Inertie;
-using Vertigo.Decoration;
-using Vertigo.Library;
 
 namespace RE2020.Core.Engine
 {
@@ -132,6 +128,13 @@ namespace RE2020.Core.Engine
     }
     #endregion
 
+    /// <summary>
+    /// Internal gains of a group; the engine fills their hourly series from the typology.
+    /// </summary>
+    interface NORBEMEX_Apport_Interne : IObjetBase
+    {
+    }
+
     #region Gestion des protections mobiles
     #region Gestion Manuelle 
     interface NORBEMEX_CTRL_Gestion_Manu_PM
@@ -177,6 +180,12 @@ namespace RE2020.Core.Engine
         bool Detec_Pres { get; set; }
         double Temp_Op_Lim_Manu { get; set; }
     }
+    /// <summary>
+    /// Manual control of roller blinds: the vertical (V) control data.
+    /// </summary>
+    interface NORBEMEX_CTRL_Gestion_Manu_PM_SE : NORBEMEX_CTRL_Gestion_Manu_PM_V
+    {
+    }
     #endregion
     #region Gestion Automatique 
     /// <summary>
@@ -207,6 +216,12 @@ namespace RE2020.Core.Engine
         double[,] M_Rprot1_Auto { get; set; }
         double Temp_Op_Limb { get; set; }
         double Temp_Op_Limh { get; set; }
+    }
+    /// <summary>
+    /// Automatic control of roller blinds: the vertical (V) control data.
+    /// </summary>
+    interface NORBEMEX_CTRL_Gestion_Auto_PM_SE : NORBEMEX_CTRL_Gestion_Auto_PM_V
+    {
     }
     #endregion
     #endregion
@@ -295,8 +310,8 @@ namespace RE2020.Core.Engine
         double Theta_ex_prefroid { get; set; }
         bool Is_Antigel { get; set; }
         bool Is_ChaudHR { get; set; }
-        RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur { get; set; }
-        RT_Statut_Regulation_Antigel Statut_Regulation_Antigel { get; set; }
+        RE2020.RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur { get; set; }
+        RE2020.RT_Statut_Regulation_Antigel Statut_Regulation_Antigel { get; set; }
         /// <summary>
         /// Epsilon is a separate property from Efficacite_Echangeur_saisie, so writing the entered
         /// efficiency does not change Epsilon here.
@@ -372,8 +387,8 @@ namespace RE2020.Core.Engine
         double Theta_ex_prefroid { get; set; }
         bool Is_Antigel { get; set; }
         bool Is_ChaudHR { get; set; }
-        RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur { get; set; }
-        RT_Statut_Regulation_Antigel Statut_Regulation_Antigel { get; set; }
+        RE2020.RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur { get; set; }
+        RE2020.RT_Statut_Regulation_Antigel Statut_Regulation_Antigel { get; set; }
         E_Type_Regulation Type_Regulation { get; set; }
         double T_ENF { get; set; }
         double Theta_i_base { get; set; }

@@ -1,5 +1,4 @@
 using System;
-using RE2020.Core.Data;
 
 namespace RE2020.Core.Engine
 {

@@ -56,9 +56,9 @@ namespace RE2020.Core.Engine
         //FIN_210110
 
         //DEBUT_210810
-        RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur {get;set;}
+        RE2020.RT_Certificat_Efficacite_Echangeur Certificat_Efficacite_Echangeur {get;set;}
 
-        RT_Statut_Regulation_Antigel Statut_Regulation_Antigel {get;set;}
+        RE2020.RT_Statut_Regulation_Antigel Statut_Regulation_Antigel {get;set;}
         //FIN_210810
 
         // XZb14

@@ -1,3 +1,4 @@
+using COMETH.Moteur.Ven.Ventilation_Mecanique;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -74,7 +75,7 @@ namespace RE2020.Core.Engine
             m_Batterie_Prechaud = new COMETH_Batterie_Prechaud();
 
             // Sélection du type d'humidificateur
-            if (E_Type_Humidificateur_DAV.Humidificateur_Vapeur == aCentrale_Double_Flux_DAV.Type_Humidification)
+            if (E_Type_Humidification.Humidification_Vapeur == aCentrale_Double_Flux_DAV.Type_Humidification)
             {
                 m_Humidificateur = new COMETH_Humidificateur_Vapeur();
             }

@@ -9,7 +9,7 @@ namespace RE2020.Core.Enums
     /// "Non motorisé"
     /// "Variation automatique"
     /// </summary>
-    internal enum E_Type_GPM
+    public enum E_Type_GPM
     {
         /// <summary>
         /// Surtout ne jamais utiliser cette valeur, elle est là pour definir l'absence d'objet

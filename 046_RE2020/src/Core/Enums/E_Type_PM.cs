@@ -8,7 +8,7 @@ namespace RE2020.Core.Enums
     /// "Store Venitien"
     /// "Volet"
     /// </summary>
-    internal enum E_Type_PM
+    public enum E_Type_PM
     {
         /// <summary>
         /// Surtout ne jamais utiliser cette valeur, elle est là pour definir l'absence d'objet

@@ -60,89 +60,89 @@ namespace RE2020.Core.Outils
             switch (aUsage)
             {
                 case RT_Usage.Residentiel_collectif:
-                    Scenario = Properties.Resources.scenario_logements_collectifs;
+                    Scenario = RE2020.Resources.scenario_logements_collectifs;
                     break;
                 case RT_Usage.Maison_individuelle:
-                    Scenario = Properties.Resources.scenario_maison_individuelle;
+                    Scenario = RE2020.Resources.scenario_maison_individuelle;
                     break;
                 case RT_Usage.Aerogare:
-                    Scenario = Properties.Resources.scenario_Transport_Aerogare;
+                    Scenario = RE2020.Resources.scenario_Transport_Aerogare;
                     break;
                 case RT_Usage.Centre_commercial_Magasin_ZI:
-                    Scenario = Properties.Resources.scenario_Centre_commercial_Magasin_ZI;
+                    Scenario = RE2020.Resources.scenario_Centre_commercial_Magasin_ZI;
                     break;
                 case RT_Usage.Creche_garderie_pouponniere:
-                    Scenario = Properties.Resources.scenario_Creche_Garderie;
+                    Scenario = RE2020.Resources.scenario_Creche_Garderie;
                     break;
                 case RT_Usage.Gymnase_municipal_scolaire:
-                    Scenario = Properties.Resources.scenario_Gymnase_municipal_scolaire;
+                    Scenario = RE2020.Resources.scenario_Gymnase_municipal_scolaire;
                     break;
                 case RT_Usage.Gymnase_salle_de_sport_prive:
-                    Scenario = Properties.Resources.scenario_Gymnase_salle_de_sport_prive;
+                    Scenario = RE2020.Resources.scenario_Gymnase_salle_de_sport_prive;
                     break;
                 case RT_Usage.Hopital_partie_nuit:
-                    Scenario = Properties.Resources.scenario_Hopital_partie_nuit;
+                    Scenario = RE2020.Resources.scenario_Hopital_partie_nuit;
                     break;
                 case RT_Usage.Hopital_partie_jour:
-                    Scenario = Properties.Resources.scenario_Hopital_partie_jour;
+                    Scenario = RE2020.Resources.scenario_Hopital_partie_jour;
                     break;
                 case RT_Usage.Hotel_0_1_2_etoile_partie_nuit:
-                    Scenario = Properties.Resources.scenario_Hotel_0et_1et_2et_nuit;
+                    Scenario = RE2020.Resources.scenario_Hotel_0et_1et_2et_nuit;
                     break;
                 case RT_Usage.Hotel_3_4_5_etoile_partie_nuit:
-                    Scenario = Properties.Resources.scenario_Hotel_3et_4et_5et_nuit;
+                    Scenario = RE2020.Resources.scenario_Hotel_3et_4et_5et_nuit;
                     break;
                 case RT_Usage.Hotel_0_1_2_etoile_partie_jour:
-                    Scenario = Properties.Resources.scenario_Hotel_0et_1et_2et_jour;
+                    Scenario = RE2020.Resources.scenario_Hotel_0et_1et_2et_jour;
                     break;
                 case RT_Usage.Hotel_3_4_5_etoile_partie_jour:
-                    Scenario = Properties.Resources.scenario_Hotel_3et_4et_5et_jour;
+                    Scenario = RE2020.Resources.scenario_Hotel_3et_4et_5et_jour;
                     break;
                 case RT_Usage.Bureaux:
-                    Scenario = Properties.Resources.scenario_Immeuble_de_bureaux;
+                    Scenario = RE2020.Resources.scenario_Immeuble_de_bureaux;
                     break;
                 case RT_Usage.Ecole_Primaire:
-                    Scenario = Properties.Resources.scenario_Enseignement_Primaire;
+                    Scenario = RE2020.Resources.scenario_Enseignement_Primaire;
                     break;
                 case RT_Usage.Restauration_continue:
-                    Scenario = Properties.Resources.scenario_Restauration_en_continue__18h_par_j_7j_sur_7_;
+                    Scenario = RE2020.Resources.scenario_Restauration_en_continue__18h_par_j_7j_sur_7_;
                     break;
                 case RT_Usage.Restauration_1_Repas_Jour_5_7:
-                    Scenario = Properties.Resources.scenario_Restaurant_1repas_par_jour_5j_sur_7;
+                    Scenario = RE2020.Resources.scenario_Restaurant_1repas_par_jour_5j_sur_7;
                     break;
                 case RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
-                    Scenario = Properties.Resources.scenario_Restaurant_scolaire_1repas_par_jour_5j7;
+                    Scenario = RE2020.Resources.scenario_Restaurant_scolaire_1repas_par_jour_5j7;
                     break;
                 case RT_Usage.Restauration_2_repas_Jour_7_7:
-                    Scenario = Properties.Resources.scenario_Restaurant_2repas_par_jour_7j_sur_7;
+                    Scenario = RE2020.Resources.scenario_Restaurant_2repas_par_jour_7j_sur_7;
                     break;
                 case RT_Usage.Restauration_2_Repas_Jour_6_7:
-                    Scenario = Properties.Resources.scenario_Restaurant_2repas_par_jour_6j_sur_7;
+                    Scenario = RE2020.Resources.scenario_Restaurant_2repas_par_jour_6j_sur_7;
                     break;
                 case RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
-                    Scenario = Properties.Resources.scenario_Restaurant_scolaire_3_repas_par_jour_5j_sur_7;
+                    Scenario = RE2020.Resources.scenario_Restaurant_scolaire_3_repas_par_jour_5j_sur_7;
                     break;
 
                 case RT_Usage.Secondaire_partie_jour:
-                    Scenario = Properties.Resources.scenario_Enseignement_Secondaire_partie_jour;
+                    Scenario = RE2020.Resources.scenario_Enseignement_Secondaire_partie_jour;
                     break;
                 case RT_Usage.Universite:
-                    Scenario = Properties.Resources.scenario_Universite_Atypique;
+                    Scenario = RE2020.Resources.scenario_Universite_Atypique;
                     break;
                 case RT_Usage.Mediatheque:
-                    Scenario = Properties.Resources.scenario_Mediatheque;
+                    Scenario = RE2020.Resources.scenario_Mediatheque;
                     break;
                 case RT_Usage.Residence_Medicalisee:
-                    Scenario = Properties.Resources.scenario_EHPAD;
+                    Scenario = RE2020.Resources.scenario_EHPAD;
                     break;
                 case RT_Usage.Vestiaires:
-                    Scenario = Properties.Resources.scenario_Vestiaires;
+                    Scenario = RE2020.Resources.scenario_Vestiaires;
                     break;
                 case RT_Usage.Industrie_3_87j_7j:
-                    Scenario = Properties.Resources.scenario_Industrie_3_8h_7j_7;
+                    Scenario = RE2020.Resources.scenario_Industrie_3_8h_7j_7;
                     break;
                 case RT_Usage.Industrie_8_18:
-                    Scenario = Properties.Resources.scenario_Industrie;
+                    Scenario = RE2020.Resources.scenario_Industrie;
                     break;
 
 

@@ -2,8 +2,6 @@ using System;
 using System.ComponentModel;
 using System.Xml.Serialization;
 using RentaRo;
-using RE2020.Extensions;
-using RE2020.Extensions.Enums;
 using System.Runtime.Serialization;
 using System.Runtime.InteropServices;
 
@@ -57,7 +55,7 @@ namespace RE2020.Entree.Gen
             m_Generateur_Thermo_Chauffage = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
             m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = E_Id_FouGen_Mode7.Chauffage;
             m_Generateur_Thermo_ECS = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
-            m_Generateur_Thermo_ECS.Id_FouGen_Mod = E_Id_FouGen_Mode7.Ecs;
+            m_Generateur_Thermo_ECS.Id_FouGen_Mod = E_Id_FouGen_Mode7.ECS;
         }
 
         /// <summary>
@@ -192,10 +190,10 @@ namespace RE2020.Entree.Gen
                 // AbsoDsGazExtEauDsECSEauChFr gives Eau_de_nappe.
                 switch (m_Sys_Thermo)
                 {
-                    case E_Systeme_Thermodynamique_AbsoGaz_Double_Service.AbsoDsGazExtEauDsECSEauChFr: return RT_Id_Fl_Amont.Eau_de_nappe;
-                    case E_Systeme_Thermodynamique_AbsoGaz_Double_Service.AbsoDsGazFrEauChExtEauDsECS: return RT_Id_Fl_Amont.Air_Exterieur;
-                    case E_Systeme_Thermodynamique_AbsoGaz_Double_Service.AbsoDsGazFrEauChExtEauDsECSx: return RT_Id_Fl_Amont.Air_Exterieur;
-                    default: return RT_Id_Fl_Amont.NONE;
+                    case E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_eau_eau: return RT_Id_Fl_Amont.Eau;
+                    case E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_air_eau_haute_temperature: return RT_Id_Fl_Amont.Air;
+                    case E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_eau_glycolee_eau_haute_temperature: return RT_Id_Fl_Amont.Air;
+                    default: return RT_Id_Fl_Amont.Sans_objet;
                 }
             }
         }
@@ -226,20 +224,20 @@ namespace RE2020.Entree.Gen
                 // system with the same name as the double-service value. A new double-service
                 // value needs a branch here and a case in Id_Fl_Amont. Without both, this setter
                 // throws and Id_Fl_Amont returns NONE.
-                if (m_Sys_Thermo == E_Systeme_Thermodynamique_AbsoGaz_Double_Service.AbsoDsGazExtEauDsECSEauChFr)
+                if (m_Sys_Thermo == E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_eau_eau)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = E_Systeme_Thermodynamique_Absorption_Chauffage.AbsoNrGazFrEauChExt;
-                    m_Generateur_Thermo_ECS.Sys_Thermo_Abso_Ecs = E_Systeme_Thermodynamique_Absorption_Ecs.AbsoDsGazExtEauDsECSEauChFr;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_eau;
+                    m_Generateur_Thermo_ECS.Sys_Thermo_Abso_Ecs = E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_eau_eau;
                 }
-                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_AbsoGaz_Double_Service.AbsoDsGazFrEauChExtEauDsECSx)
+                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_eau_glycolee_eau_haute_temperature)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = E_Systeme_Thermodynamique_Absorption_Chauffage.AbsoNrGazFrEauChExtEauDsECS;
-                    m_Generateur_Thermo_ECS.Sys_Thermo_Abso_Ecs = E_Systeme_Thermodynamique_Absorption_Ecs.AbsoDsGazFrEauChExtEauDsECSx;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_haute_temperature;
+                    m_Generateur_Thermo_ECS.Sys_Thermo_Abso_Ecs = E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_eau_glycolee_eau_haute_temperature;
                 }
-                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_AbsoGaz_Double_Service.AbsoDsGazFrEauChExtEauDsECS)
+                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_air_eau_haute_temperature)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = E_Systeme_Thermodynamique_Absorption_Chauffage.AbsoNrGazFrEauChExtEauDsECSx;
-                    m_Generateur_Thermo_ECS.Sys_Thermo_Abso_Ecs = E_Systeme_Thermodynamique_Absorption_Ecs.AbsoDsGazFrEauChExtEauDsECS;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_glycolee_eau_haute_temperature;
+                    m_Generateur_Thermo_ECS.Sys_Thermo_Abso_Ecs = E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_air_eau_haute_temperature;
                 }
                 else
                 {

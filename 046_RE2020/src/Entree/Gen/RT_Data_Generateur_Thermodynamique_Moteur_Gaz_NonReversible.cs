@@ -4,8 +4,6 @@ namespace RE2020.Entree.Gen
     using System.Runtime.InteropServices;
     using System.Runtime.Serialization;
     using System.Xml.Serialization;
-    using RE2020.Extensions;
-    using RE2020.Extensions.Enums;
     using RentaRo;
     using System.ComponentModel;
     #region /***** Class Documentation *****/
@@ -188,13 +186,13 @@ namespace RE2020.Entree.Gen
                 double[] vTheta_am = null;
                 double[] vTheta_av = null;
                 // Priorité chauffage
-                if (this.Id_FouGen_Mod == E_Id_FouGen_Mod6.Ch)
+                if (this.Id_FouGen_Mod == E_Id_FouGen_Mod6.Chauffage)
                 {
                     // In heating only Sys_Thermo_MG_Ch is read; Sys_Thermo_MG_Fr has no effect on
                     // the result.
                     switch (m_Sys_Thermo_MG_Ch)
                     {
-                        case E_Systeme_Thermodynamique_Moteur_Gaz_Chauffage.Air_Exterieur___Eau:
+                        case E_Systeme_Thermodynamique_Moteur_Gaz_Chauffage.GHP_air_exterieur_eau:
                             // Extraire les conditions possibles en chauffage empruntées par l’installation
                             vTheta_am = new double[5] { -15d, -7d, 2d, 7d, 20d };
                             // The pivot uses zero-based indexes into these grids. With PosAval = 1
@@ -206,7 +204,7 @@ namespace RE2020.Entree.Gen
                             // fourth entry, 7 °C, not the third entry.
                             oPointPivot.PosAmont = 3;
                             break;
-                        case E_Systeme_Thermodynamique_Moteur_Gaz_Chauffage.Air_Exterieur___Air_Recyclé:
+                        case E_Systeme_Thermodynamique_Moteur_Gaz_Chauffage.GHP_air_exterieur_air_recycle:
                             // Extraire les conditions possibles en chauffage empruntées par l’installation
                             vTheta_am = new double[5] { -15d, -7d, 2d, 7d, 20d };
                             // The amont grid matches the air / water heating case; only the aval
@@ -227,13 +225,13 @@ namespace RE2020.Entree.Gen
                     }
                 }
                 // Priorité Froid
-                else if (this.Id_FouGen_Mod == E_Id_FouGen_Mod6.Fr)
+                else if (this.Id_FouGen_Mod == E_Id_FouGen_Mod6.Refroidissement)
                 {
                     // In cooling only Sys_Thermo_MG_Fr is read; Sys_Thermo_MG_Ch has no effect on
                     // the result.
                     switch (m_Sys_Thermo_MG_Fr)
                     {
-                        case E_Systeme_Thermodynamique_Moteur_Gaz_Refroidissement.Air_Exterieur___Eau:
+                        case E_Systeme_Thermodynamique_Moteur_Gaz_Refroidissement.Refroidisseurs_air_exterieur_eau:
                             // Extraire les conditions possibles en refroidissement empruntées par l’installation
                             vTheta_am = new double[5] { 5d, 15d, 25d, 35d, 45d };
                             // PosAval = 1 picks 9.5 °C aval and PosAmont = 3 picks 35 °C amont.
@@ -242,7 +240,7 @@ namespace RE2020.Entree.Gen
                             oPointPivot.PosAval = 1;
                             oPointPivot.PosAmont = 3;
                             break;
-                        case E_Systeme_Thermodynamique_Moteur_Gaz_Refroidissement.Air_Exterieur___Air_Recyclé_Refroidissement:
+                        case E_Systeme_Thermodynamique_Moteur_Gaz_Refroidissement.Refroidisseurs_air_exterieur_air_recycle:
                             // Extraire les conditions possibles en refroidissement empruntées par l’installation
                             vTheta_am = new double[5] { 5d, 15d, 25d, 35d, 45d };
                             // This aval grid has only four entries, so PosAval must stay between 0
@@ -831,7 +829,7 @@ namespace RE2020.Entree.Gen
         {
             // Always returns EauExtGly, whatever Id_Source_Amont holds. It has no setter and is
             // not serialized.
-            get { return RT_Id_Fl_Amont.EauExtGly; }
+            get { return RT_Id_Fl_Amont.Eau; }
         }
 
 

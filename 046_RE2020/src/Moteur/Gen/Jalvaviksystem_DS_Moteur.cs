@@ -1,26 +1,21 @@
-using COMETH.Moteur.Gen.Generateur;
 using RE2020.Entree.Gen;
-using RE2020.Extensions;
-using RE2020.Extensions.Boucle_Solaire;
-using RE2020.Extensions.Jalvavik;
-using RE2020.Extensions.PlugOut;
 using System;
 using System.Collections.Generic;
 using System.ComponentModel.Composition;
 
-namespace RE2020.Moteur.Gen
+namespace RE2020.Core
 {
     /// <summary>
     /// Exported through MEF as IMoteur_Generateur_Extension; the DataType metadata names the data
     /// class this engine is paired with, and the Data setter casts to that class.
     /// </summary>
     [Export(typeof(IMoteur_Generateur_Extension))]
-    [ExportMetadata("DataType", "RE2020.Entree.Gen.Jalvaviksystem_DS_Data")]
+    [ExportMetadata("DataType", "RE2020.Jalvaviksystem_DS_Data")]
     class Jalvaviksystem_DS_Moteur : COMETH_Generateur, IMoteur_Boucle_Solaire, IMoteur_Generateur, IMoteur_Generateur_Extension, IMoteur_Extension, IMoteur_Service_ECS, IMoteur_Service_Chauffage, IMoteur_Jalvavik
     {
         #region Propriétés
 
-        public RE2020.Entree.Gen.Jalvaviksystem_DS_Data _Data;
+        public RE2020.Jalvaviksystem_DS_Data _Data;
 
         public int drapeau_Q_cef_ECS { get; set; }
 
@@ -53,7 +48,7 @@ namespace RE2020.Moteur.Gen
             set
             {
                 // Throws InvalidCastException if any other NORBEMEX_Data_Generateur is assigned.
-                _Data = (RE2020.Entree.Gen.Jalvaviksystem_DS_Data)value;
+                _Data = (RE2020.Jalvaviksystem_DS_Data)value;
             }
             get { return _Data; }
         }
@@ -82,6 +77,7 @@ namespace RE2020.Moteur.Gen
         public RT_Consommations_Energies Q_Cef_Ch { get; internal set; }
 
         public RT_Consommations_Energies Q_Cef_Ecs { get; internal set; }
+        public E_Id_Saisonnier_ECS Id_Saisonnier_ECS { get; set; } = E_Id_Saisonnier_ECS.Annuel;
 
         public double Q_cons { get; internal set; }
 
@@ -97,7 +93,7 @@ namespace RE2020.Moteur.Gen
 
         public void Initialise()
         {
-            Id_En_Gen = E_Id_En_Gen.PAC;
+            Id_En_Gen = E_Id_En_Gen.Electricite;
 
             Initialise_Boucle_Solaire();
             Initialise_PAC();
@@ -189,12 +185,12 @@ namespace RE2020.Moteur.Gen
 
         }
 
-        private Dictionary<E_Type_Emetteur, double> _listeCorrespondanceTypoEmetteurDfou0 = new Dictionary<E_Type_Emetteur, double>
+        private Dictionary<E_Type_Emetteur_Jalvavik, double> _listeCorrespondanceTypoEmetteurDfou0 = new Dictionary<E_Type_Emetteur_Jalvavik, double>
         {
-            {E_Type_Emetteur.Plancher_chauffant,32 },
-            {E_Type_Emetteur.Panneaux_rayonnants,19 },
-            {E_Type_Emetteur.Ventilo_Convecteur,6 },
-            {E_Type_Emetteur.Radiateur_eau,2 }
+            {E_Type_Emetteur_Jalvavik.Plancher_et_plafond_chauffant_ou_rafraichissants_integres_au_bati_inertie_forte,32 },
+            {E_Type_Emetteur_Jalvavik.Radiateurs_et_plafonds_chauffants_ou_rafraichissants_inertie_moyenne,19 },
+            {E_Type_Emetteur_Jalvavik.VCV_et_plafonds_chauffants_ou_rafraichissants_inertie_faible,6 },
+            {E_Type_Emetteur_Jalvavik.Systemes_a_air,2 }
         };
 
 
@@ -289,20 +285,20 @@ namespace RE2020.Moteur.Gen
         #endregion
 
         #region Plug out
-        [RT_SortieClimat(RT_Types_SortiesClimat.Hauteur_du_Soleil)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Hs)]
         public ISortieMoteur<double> Hauteur_soleil { get; set; }
 
         #region Climat
-        [RT_SortieClimat(RT_Types_SortiesClimat.Vitesse_du_vent)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Vent)]
         public ISortieMoteur<double> V_vent { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Température_du_ciel)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Temp_Ciel)]
         public ISortieMoteur<double> Te_ciel { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Température_ext)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Theta_ext { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Température_de_l_eau_de_ville)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         //Pas d'aléa
         public ISortieMoteur<double> Teau { get; set; }
         #endregion
@@ -359,20 +355,20 @@ namespace RE2020.Moteur.Gen
             // Justifie branch below.
             switch (_Data.Statut_Performances)
             {
-                case E_Statut_Performances.Certifie:
+                case E_Statut_Performances_Jalvavik.Certifie:
                     COP_pivot = _Data.COP_pivot;
                     COP_10_65 = _Data.COP_10_65;
                     break;
-                case E_Statut_Performances.Justifie:
+                case E_Statut_Performances_Jalvavik.Justifie:
                     COP_pivot = _Data.COP_pivot * 0.9;
                     COP_10_65 = _Data.COP_10_65 * 0.9;
                     break;
-                case E_Statut_Performances.Par_defaut:
+                case E_Statut_Performances_Jalvavik.Declare:
                     // The default COP is 80 % of the declared value, capped at COP_util_max. For
                     // example, a declared 5 gives min(4, 3.4) = 3.4.
                     COP_pivot = Math.Min(_Data.COP_pivot * 0.8, COP_util_max);
                     break;
-                case E_Statut_Performances.Hypothese:
+                case E_Statut_Performances_Jalvavik.Defaut:
                     COP_pivot = 2.72;
                     break;
                 default:
@@ -419,7 +415,7 @@ namespace RE2020.Moteur.Gen
             double Rat19 = 0.9;
             double Rat20 = 0.8;
 
-            if (_Data.Statut_Performances == E_Statut_Performances.Certifie || _Data.Statut_Performances == E_Statut_Performances.Justifie)
+            if (_Data.Statut_Performances == E_Statut_Performances_Jalvavik.Certifie || _Data.Statut_Performances == E_Statut_Performances_Jalvavik.Justifie)
             {
                 // Both expressions reduce to the mean of the pivot and the 10/65 values. For
                 // example, COP_pivot 3 and COP_10_65 2 give 2.5 for the 55 °C row.
@@ -475,13 +471,13 @@ namespace RE2020.Moteur.Gen
 
             switch (_Data.Statut_Taux)
             {
-                case E_Valeur_Certifie_Justifiee_Defaut.Certifie:
+                case E_Valeur_Certifie_Justifiee_Defaut_Jalvavik.Valeur_Certifiee:
                     Taux = _Data.Taux;
                     break;
-                case E_Valeur_Certifie_Justifiee_Defaut.Justifie:
+                case E_Valeur_Certifie_Justifiee_Defaut_Jalvavik.Valeur_Justifiee:
                     Taux = _Data.Taux * 1.1;
                     break;
-                case E_Valeur_Certifie_Justifiee_Defaut.Par_defaut:
+                case E_Valeur_Certifie_Justifiee_Defaut_Jalvavik.Valeur_Par_Defaut:
                     Taux = 0.02;
                     break;
                 default:
@@ -527,7 +523,7 @@ namespace RE2020.Moteur.Gen
 
                 // Even when the heat pump is off, standby power Paux is drawn unless the system is
                 // heat pump only with IdEcs_Seul at 0.
-                if (_Data.Fonct_Systeme == E_Fonct_Systeme.PAC_SEUL && IdEcs_Seul == 0)
+                if (_Data.Fonct_Systeme == E_Fonct_Systeme_Jalvavik.Chauffage_et_ECS && IdEcs_Seul == 0)
                 {
                     Pelec = 0;
                 }
@@ -548,7 +544,7 @@ namespace RE2020.Moteur.Gen
                 Tcharge = Pfou / Pff_pc;//Taux de charge
 
                 double Paux_pc;
-                if (_Data.Fonct_Systeme == E_Fonct_Systeme.PAC_SEUL)
+                if (_Data.Fonct_Systeme == E_Fonct_Systeme_Jalvavik.Chauffage_et_ECS)
                 {                   
                     // With IdEcs_Seul at 1 this equals Paux. With IdEcs_Seul at 0, only the
                     // running fraction, Tcharge * Paux, is charged.

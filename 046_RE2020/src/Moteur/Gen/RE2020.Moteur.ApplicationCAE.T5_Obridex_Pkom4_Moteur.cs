@@ -2,9 +2,8 @@ using System.Collections.Generic;
 using System;
 using System.ComponentModel.Composition;
 using RE2020.Entree.Gen;
-using RE2020.Extensions;
 
-namespace RE2020.Moteur.Gen
+namespace RE2020.Core
 {
     /// <summary>
     /// MEF export. The DataType metadata names the data class this engine pairs with, and the Data
@@ -12,7 +11,7 @@ namespace RE2020.Moteur.Gen
     /// </summary>
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "RE2020.Entree.Gen.T5_Obridex_Pkom4_Data")]
-    class T5_Obridex_Pkom4_Moteur : IMoteur_Generateur_Thermodynamique, IMoteur_Generateur_Thermodynamique_Triple_service
+    class T5_Obridex_Pkom4_Moteur : IMoteur_Generateur_Thermodynamique, IMoteur_Generateur_Thermodynamique_Triple_service, IMoteur_Generateur_Extension
     {
         T5_Obridex_Pkom4_Data _Data;
         public NORBEMEX_Data_Generateur Data
@@ -158,7 +157,7 @@ namespace RE2020.Moteur.Gen
         {
             get
             {
-                return RT_Types_Fonctionnements_Generateur.TRIPLE_SERVICE;
+                return RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS;
             }
         }
 
@@ -267,7 +266,7 @@ namespace RE2020.Moteur.Gen
             double PHI_Fou_Gen_Ch = 0.0;
             // IdFonction is set before delegating so that the per-function read-outs point at
             // heating's results for this call.
-            _Data.IdFonction = RE2020.Extensions.Obridex.EnumIdFonction.Chauffage;
+            _Data.IdFonction = EnumIdFonction.Chauffage;
             PHI_Fou_Gen_Ch = _Data.GenerateurChauffage.Run_Ch(aQreq, aTheta_aval, aRat_puiDispo);
 
             return PHI_Fou_Gen_Ch;
@@ -292,7 +291,7 @@ namespace RE2020.Moteur.Gen
         {
             double PHI_Fou_Gen_Fr = 0.0;
             // IdFonction is set first so the read-outs refer to cooling's results.
-            _Data.IdFonction = RE2020.Extensions.Obridex.EnumIdFonction.Refroidissement;
+            _Data.IdFonction = EnumIdFonction.Refroidissement;
             PHI_Fou_Gen_Fr = _Data.GenerateurRefroidissement.Run_Fr(aQreq, aTheta_aval, aRat_puiDispo);
 
             return PHI_Fou_Gen_Fr;
@@ -320,7 +319,7 @@ namespace RE2020.Moteur.Gen
         public double Run_Ecs(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {
             // IdFonction is set first so the read-outs refer to hot-water results.
-            _Data.IdFonction = RE2020.Extensions.Obridex.EnumIdFonction.ECS;
+            _Data.IdFonction = EnumIdFonction.Ecs;
 
             return _Data.GenerateurEcs.Run_Ecs(aQreq, aTheta_aval, aRat_puiDispo);
         }

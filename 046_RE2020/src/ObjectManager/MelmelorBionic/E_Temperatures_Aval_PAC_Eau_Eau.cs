@@ -1,4 +1,3 @@
-using System.Runtime.InteropServices.JavaScript;
 
 
 /// <summary>
@@ -6,7 +5,7 @@ using System.Runtime.InteropServices.JavaScript;
 /// </summary>
 namespace RE2020.ObjectManager.MelmelorBionic
 {
-    using RE2020.CSTBDecoration;
+    using RE2020.GARTARADecoration;
     using System.Xml.Serialization;
 
     /// <summary>

@@ -25,7 +25,7 @@ namespace RE2020.Services.Factory_Climat
             // InputDataException.
             switch (m_RT_Data_Simu.Altitude)
             {
-                case E_Classe_Altitude.Inferieure_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
                     Climat.CorrAlt = 100;
                     break;
                 case E_Classe_Altitude.Entre_400m_et_800m_inclus:
@@ -39,7 +39,7 @@ namespace RE2020.Services.Factory_Climat
             }
 
 
-            Climat.Mode.Valeur = m_RT_Data_Simu.Mode_Calcul_RT;
+            ((RE2020.Core.SortieMoteur<E_Mode_de_calcul>)Climat.Mode).Valeur = m_RT_Data_Simu.Mode_Calcul_RT;
             Climat.Zone_Ete_Int_Lit = m_RT_Data_Simu.Zone_Ete_Int_Lit;
             // These coefficients are the same for every zone, mode and altitude.
             Climat.Cven = 0.9;
@@ -72,7 +72,7 @@ namespace RE2020.Services.Factory_Climat
             // throws for it later.
             switch (m_RT_Data_Simu.Altitude)
             {
-                case E_Classe_Altitude.Inferieure_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
                     if (Zone_Climatique_Th_BC == E_Zone_Climatique.H3)
                     {
                         Climat.TAM = 15.445505968382;

@@ -38,7 +38,7 @@ namespace RE2020.Services.Factory_Climat
                 }
                 // The base temperature depends only on the zone group and never on the mode: -9
                 // for H1A to H1C, -6 for H2A to H2D and -3 for H3.
-                Climat.Temp_Base.Valeur = -9;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = -9;
             }
             else
             if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1B)
@@ -51,7 +51,7 @@ namespace RE2020.Services.Factory_Climat
                 {
                     mMatriceMeteo.Data_Meteo = new COMETH_Matrice_Meteo_H1b_Nancy().Matrice_Meteo;
                 }
-                Climat.Temp_Base.Valeur = -9;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = -9;
             }
             else
             if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1C)
@@ -64,7 +64,7 @@ namespace RE2020.Services.Factory_Climat
                 {
                     mMatriceMeteo.Data_Meteo = new COMETH_Matrice_Meteo_H1c_Macon().Matrice_Meteo;
                 }
-                Climat.Temp_Base.Valeur = -9;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = -9;
             }
             else
             if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2A)
@@ -77,7 +77,7 @@ namespace RE2020.Services.Factory_Climat
                 {
                     mMatriceMeteo.Data_Meteo = new COMETH_Matrice_Meteo_H2a_Rennes().Matrice_Meteo;
                 }
-                Climat.Temp_Base.Valeur = -6;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = -6;
             }
             else
             if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2B)
@@ -90,7 +90,7 @@ namespace RE2020.Services.Factory_Climat
                 {
                     mMatriceMeteo.Data_Meteo = new COMETH_Matrice_Meteo_H2b_Tours().Matrice_Meteo;
                 }
-                Climat.Temp_Base.Valeur = -6;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = -6;
             }
             else
             if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2C)
@@ -103,7 +103,7 @@ namespace RE2020.Services.Factory_Climat
                 {
                     mMatriceMeteo.Data_Meteo = new COMETH_Matrice_Meteo_H2c_Agen().Matrice_Meteo;
                 }
-                Climat.Temp_Base.Valeur = -6;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = -6;
             }
             else
             if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2D)
@@ -116,7 +116,7 @@ namespace RE2020.Services.Factory_Climat
                 {
                     mMatriceMeteo.Data_Meteo = new COMETH_Matrice_Meteo_H2d_Carpentras().Matrice_Meteo;
                 }
-                Climat.Temp_Base.Valeur = -6;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = -6;
             }
             else
             if (Zone_Climatique_Th_BC == E_Zone_Climatique.H3)
@@ -129,7 +129,7 @@ namespace RE2020.Services.Factory_Climat
                 {
                     mMatriceMeteo.Data_Meteo = new COMETH_Matrice_Meteo_H3_Marignane().Matrice_Meteo;
                 }
-                Climat.Temp_Base.Valeur = -3;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = -3;
             }
             else
             {

@@ -49,7 +49,7 @@ namespace RE2020.Services.Factory_Climat
                     mMatriceMeteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Ea_littoral().Matrice_Meteo;
                 }
                 // Temp_Base and Eseq always get the same value: 4 for Ea to Ec and 3 for Ed.
-                Climat.Temp_Base.Valeur = 4;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = 4;
                 Climat.Eseq = 4;
             }
             else
@@ -63,7 +63,7 @@ namespace RE2020.Services.Factory_Climat
                 {
                     mMatriceMeteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Eb_littoral().Matrice_Meteo;
                 }
-                Climat.Temp_Base.Valeur = 4;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = 4;
                 Climat.Eseq = 4;
             }
             else
@@ -90,7 +90,7 @@ namespace RE2020.Services.Factory_Climat
                 {
                     mMatriceMeteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Ec_littoral().Matrice_Meteo;
                 }
-                Climat.Temp_Base.Valeur = 4;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = 4;
                 Climat.Eseq = 4;
             }
             else
@@ -118,7 +118,7 @@ namespace RE2020.Services.Factory_Climat
                 {
                     mMatriceMeteo.Data_Meteo = new COMETH_Matrice_Meteo_THCE2012_Ed_interieur().Matrice_Meteo;
                 }
-                Climat.Temp_Base.Valeur = 3;
+                ((RE2020.Core.SortieMoteur<double>)Climat.Temp_Base).Valeur = 3;
                 Climat.Eseq = 3;
             }
             else

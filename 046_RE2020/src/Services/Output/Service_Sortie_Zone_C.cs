@@ -1,3 +1,4 @@
+using System;
 using System.Xml.Linq;
 using System.Xml.Schema;
 using System.Xml.Serialization;

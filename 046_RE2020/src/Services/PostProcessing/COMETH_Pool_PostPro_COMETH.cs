@@ -32,7 +32,7 @@ namespace RE2020.Services.PostProcessing
                     // A thread with no registered instance gets an InputDataException.
                     if (!_map.ContainsKey(System.Threading.Thread.CurrentThread.ManagedThreadId) == true)
                     {
-                        throw new RE2020.Core.InputDataException("Le PostPro_COMETH n'a pas été initialisé.Appelez la fonction PostPro_RT.Add_PostPro_RT().");
+                        throw new InputDataException("Le PostPro_COMETH n'a pas été initialisé.Appelez la fonction PostPro_RT.Add_PostPro_RT().");
                     }
                     return _map[System.Threading.Thread.CurrentThread.ManagedThreadId];
                 }

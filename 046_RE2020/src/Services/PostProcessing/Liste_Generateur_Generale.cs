@@ -1,5 +1,4 @@
 using System;
-using RE2020.Helpers;
 
 
 namespace RE2020.Services.PostProcessing

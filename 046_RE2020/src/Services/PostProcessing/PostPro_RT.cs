@@ -1,8 +1,6 @@
+using System.Collections.Generic;
 using RE2020.Core;
-using RE2020.Core.COMETH_Calcul;
 using RE2020.Core.Engine;
-using RE2020.Core.Engine.AbstractClass;
-using RE2020.Services.Logging;
 
 namespace RE2020.Services.PostProcessing;
 
@@ -78,7 +76,7 @@ internal class PostPro_RT : COMETH_Objet
 
         // Th_DBC always gets the sensitivity collection. Run still calls the study only when
         // Option_Sensibilite is not None.
-        if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Sensibilite_Mode.None ||
+        if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite ||
             aRT_Data_Projet.Simu.Mode == RT_Mode_de_calcul.Th_DBC)
         {
             // Création du vecteur de sortie de post traitement des scénarios de sensibilité
@@ -116,7 +114,7 @@ internal class PostPro_RT : COMETH_Objet
                 // below then reads the collection from whichever object the handler left in place.
                 m_PostPro_RT_D.Run(aRT_Data_Projet, lCOMETH_Data_Sortie_Projet, ref aRT_Data_Sortie_Projet, aRT_Data_Projet.Simu.Mode_Calcul_RT);
 
-                if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Sensibilite_Mode.None)
+                if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite)
                 {
                     // Sensitivity reads the building collection of the mode just processed, so it
                     // must follow that handler.
@@ -127,7 +125,7 @@ internal class PostPro_RT : COMETH_Objet
             else if (aRT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_B)
             {
                 m_PostPro_RT_B.Run(aRT_Data_Projet, lCOMETH_Data_Sortie_Projet, aRT_Data_Sortie_Projet);
-                if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Sensibilite_Mode.None)
+                if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite)
                 {
                     m_Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_B_Collection, aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
                 }
@@ -170,7 +168,7 @@ internal class PostPro_RT : COMETH_Objet
                 m_PostPro_RT_Gen.Clear();
                 m_PostPro_RT_C.Clear();
 
-                if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Sensibilite_Mode.None)
+                if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite)
                 {
                     m_Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_C_Collection, aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
                 }
@@ -191,7 +189,7 @@ internal class PostPro_RT : COMETH_Objet
             {
                 m_PostPro_RT_D.Run(aRT_Data_Projet, lCOMETH_Data_Sortie_Projet, ref aRT_Data_Sortie_Projet, aRT_Data_Projet.Simu.Mode_Calcul_RT);
 
-                if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Sensibilite_Mode.None)
+                if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite)
                 {
                     m_Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection,
                          aRT_Data_Sortie_Projet.Data_Sortie_Batiment_D_Collection, aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
@@ -227,7 +225,7 @@ internal class PostPro_RT : COMETH_Objet
                 m_PostPro_RT_Gen.Clear();
                 m_PostPro_RT_C.Clear();
 
-                if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Sensibilite_Mode.None)
+                if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite)
                 {
                     m_Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_C_Collection, aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
                 }
@@ -239,7 +237,7 @@ internal class PostPro_RT : COMETH_Objet
         else if (aRT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_B)
         {
             m_PostPro_RT_B.Run(aRT_Data_Projet, lCOMETH_Data_Sortie_Projet, aRT_Data_Sortie_Projet);
-            if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Sensibilite_Mode.None)
+            if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite)
             {
                 m_Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_B_Collection, aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
             }
@@ -274,7 +272,7 @@ internal class PostPro_RT : COMETH_Objet
             m_PostPro_RT_Gen.Clear();
             m_PostPro_RT_C.Clear();
 
-            if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Sensibilite_Mode.None)
+            if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite)
             {
                 m_Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_C_Collection, aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
             }
@@ -295,7 +293,7 @@ internal class PostPro_RT : COMETH_Objet
             // object.
             m_PostPro_RT_E.Run(aRT_Data_Projet, lCOMETH_Data_Sortie_Projet, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection, aRT_Data_Projet.Simu.Mode_Calcul_RT);
 
-            if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Sensibilite_Mode.None)
+            if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite)
             {
                 m_Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection,
                                                 aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection, aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
@@ -309,7 +307,7 @@ internal class PostPro_RT : COMETH_Objet
 
             m_PostPro_RT_D.Run(aRT_Data_Projet, lCOMETH_Data_Sortie_Projet, ref aRT_Data_Sortie_Projet, aRT_Data_Projet.Simu.Mode_Calcul_RT);
 
-            if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Sensibilite_Mode.None)
+            if (aRT_Data_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite)
             {
                 m_Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection,
                      aRT_Data_Sortie_Projet.Data_Sortie_Batiment_D_Collection, aRT_Data_Projet.Simu.Type_Etude_Sensibilite);

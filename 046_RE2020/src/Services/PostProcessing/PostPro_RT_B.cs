@@ -1,4 +1,3 @@
-using COMETH_Pool_PostPro_RT;
 using RE2020;
 using RE2020.Core;
 using RE2020.Core.Engine;
@@ -744,7 +743,7 @@ namespace RE2020.Services.PostProcessing
             // the reset below, because they read the lists it nulls.
             Cadenceur.OnFinalization += Post_Traitement_Final;
             Cadenceur.OnEndHour += Post_Traitement_Horaire;
-            PostPro_RT.Post_Traitement();
+            COMETH_Pool_PostPro_RT.PostPro_RT.Post_Traitement();
             Cadenceur.OnEndHour -= Post_Traitement_Horaire;
             Cadenceur.OnFinalization -= Post_Traitement_Final;
 

@@ -1,3 +1,4 @@
+using RE2020.Entree.Gen;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -5,7 +6,6 @@ using RE2020.Core;
 using RE2020.Core.Engine;
 using RE2020.Services.Simu;
 using RE2020.Services.Typologie;
-using RE2020.Services.PostProcessing._PCAD_Collector;
 
 namespace RE2020.Services.PostProcessing
 {
@@ -2287,7 +2287,7 @@ namespace RE2020.Services.PostProcessing
             //3. MICROCOGÃ‰NÃ‰RATEUR
             if (gen is RT_Data_Generateur_Micro_Cogenerateur)
             {
-                if (((RT_Data_Generateur_Micro_Cogenerateur)gen).Combustible == E_Combustible.Gaz)
+                if (((RT_Data_Generateur_Micro_Cogenerateur)gen).Combustible == E_Combustible.GazNaturel)
                 {
                     return E_PEBN_Energie_Principale.Gaz_naturel;
                 }
@@ -2318,7 +2318,7 @@ namespace RE2020.Services.PostProcessing
             //3C. MICROCOGÃ‰NÃ‰RATEUR ASSOCIÃ‰ A UN BALLON
             if (gen is RT_Data_Source_Ballon_Base_MicroCogenerationChp)
             {
-                if (((RT_Data_Source_Ballon_Base_MicroCogenerationChp)gen).Combustible == E_Combustible.Gaz)
+                if (((RT_Data_Source_Ballon_Base_MicroCogenerationChp)gen).Combustible == E_Combustible.GazNaturel)
                 {
                     return E_PEBN_Energie_Principale.Gaz_naturel;
                 }
@@ -2998,7 +2998,7 @@ namespace RE2020.Services.PostProcessing
             {
                 // GPL is grouped with gas for micro-cogeneration. A fuel outside the listed ones
                 // falls through to SansObjet.
-                if ((((RT_Data_Generateur_Micro_Cogenerateur)gen).Combustible == E_Combustible.Gaz) || (((RT_Data_Generateur_Micro_Cogenerateur)gen).Combustible == E_Combustible.GPL))
+                if ((((RT_Data_Generateur_Micro_Cogenerateur)gen).Combustible == E_Combustible.GazNaturel) || (((RT_Data_Generateur_Micro_Cogenerateur)gen).Combustible == E_Combustible.GPL))
                 {
                     return E_Generateur.Systeme_cogeneration_gaz;
                 }

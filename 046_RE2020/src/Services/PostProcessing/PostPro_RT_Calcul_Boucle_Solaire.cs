@@ -1,30 +1,7 @@
+using RE2020.Core;
 using System;
 using RE2020.Core.Engine;
-using RE2020.Services.Cadenceur;
-using RE2020.Services.Cvc;
-using RE2020.Services.Cvc.En;
-using RE2020.Services.Cvc.Renouvelable;
-using RE2020.Services.NetGain;
 using RE2020.Services.Typologie;
-using RE2020.Services.Cvc.Generations.Net;
-using RE2020.Services.Cvc.Generations;
-using RE2020.Services.Cvc.Generations.Mode;
-using RE2020.Services.Cvc.ThUtile;
-using RE2020.Services.Cvc.ThUtile.AppelPuisance;
-using RE2020.Services.Cvc.ThUtile.Chauffage;
-using RE2020.Services.Cvc.ThUtile.Necessite;
-using RE2020.Services.Cvc.ThUtile.Refroidissement;
-using RE2020.Services.Cvc.Ventilation;
-using RE2020.Services.Net;
-using RE2020.Services.Cvc.En.Electricite;
-using RE2020.Services.Cvc.En.Hydraulique;
-using RE2020.Services.Cvc.En.Eolien;
-using RE2020.Services.Cvc.En.Air;
-using RE2020.Services.Cvc.En.Bois;
-using RE2020.Services.Cvc.En.ReseauExterieur;
-using RE2020.Services.Zone.Solaire;
-using RE2020.Services.NetGain.ECS;
-using RE2020.Services.NetGain.Equipement;
 
 
 namespace RE2020.Services.PostProcessing 

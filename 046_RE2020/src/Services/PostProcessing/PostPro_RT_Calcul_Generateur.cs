@@ -2,15 +2,8 @@
 using System.Collections.Generic;
 using System.Linq;
 using RE2020;
-using RT_RE2020;
 using RE2020.Core;
 using RE2020.Core.Engine;
-using RE2020.Services.Contracts;
-using RE2020.Utils;
-using RE2020.Core.Models;
-using RE2020.Core.Data;
-using RE2020.Core.Domain;
-using RE2020.PACPROMO;
 
 
 namespace RE2020.Services.PostProcessing

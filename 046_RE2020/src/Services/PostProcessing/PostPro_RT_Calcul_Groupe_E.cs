@@ -1,18 +1,7 @@
 using System;
 using RE2020.Core;
 using RE2020.Core.Engine;
-using RE2020.Services.Cadenceur;
-using RE2020.Services.Cvc;
-using RE2020.Services.Cvc.En;
-using RE2020.Services.Cvc.Generations;
-using RE2020.Services.Cvc.Generations.Mode;
-using RE2020.Services.Cvc.Generations.Puissance;
-using RE2020.Services.Cvc.Renouvelable;
-using RE2020.Services.NetGain;
-using RE2020.Services.Project;
 using RE2020.Services.Typologie;
-using RE2020.Services.Zone;
-using RE2020.Services.Zone.Solaire;
 
 namespace RE2020.Services.PostProcessing
 {

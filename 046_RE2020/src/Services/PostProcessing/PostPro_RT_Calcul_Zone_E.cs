@@ -1,20 +1,7 @@
 using RE2020.Core.Engine;
 using RE2020.Services;
-using RE2020.Services.Cadenceur;
-using RE2020.Services.Cvc;
-using RE2020.Services.Cvc.En;
-using RE2020.Services.Cvc.Generations;
-using RE2020.Services.Cvc.Generations.Mode;
-using RE2020.Services.Cvc.Generations.Net;
-using RE2020.Services.Cvc.Renouvelable;
-using RE2020.Services.Cvc.ThUtile;
 using RE2020.Core;
-using RE2020.Services.Cvc.ThUtile.AppelPuisance;
-using RE2020.Services.Cvc.ThUtile.Necessite;
-using RE2020.Services.NetGain;
 using RE2020.Services.Typologie;
-using RE2020.Services.Zone.Solaire;
-using RE2020.Services.Project;
 
 namespace RE2020.Services.PostProcessing
 {

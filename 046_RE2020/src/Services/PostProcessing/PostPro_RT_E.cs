@@ -1,8 +1,5 @@
 using RE2020.Core;
 using RE2020.Core.Engine;
-using RE2020.Services.Cadenceur;
-using RE2020.Services.Climat;
-using RE2020.Services.NetGain;
 using RE2020.Services.Typologie;
 using System;
 using System.Collections.Generic;

@@ -4,18 +4,7 @@ using RE2020.Core;
 using RE2020.Core.Engine;
 
 using RE2020.Services;
-using RE2020.Services.Cadenceur;
-using RE2020.Services.Cvc;
-using RE2020.Services.Cvc.En;
-using RE2020.Services.Net;
-using RE2020.Services.Cvc.Generations;
-using RE2020.Services.Cvc.Generations.Mode;
 using RE2020.Services.PostProcessing;
-using RE2020.Services.Cvc.Renouvelable;
-using RE2020.Services.NetGain;
-using RE2020.Services.Zone;
-using RE2020.Services.Cvc.ThUtile;
-using RE2020.Services.Zone.Solaire;
 
 namespace RE2020.Services.PostProcessing
 {

@@ -71,7 +71,7 @@ namespace RE2020.Services.PostProcessing
             l_Outputs.Append(aSortie_Projet.Altitude.ToString() + "\n" + ";");
             l_Outputs.Append("\n");
 
-            if (aMode == E_Mode_de_calcul.Th_BBIO)
+            if (aMode == E_Mode_de_calcul.Th_B)
             {
                 // One BBIO section per building, in collection order, all in the same file.
                 foreach (RT_Data_Sortie_Batiment_B l_Data_Bat in aSortie_Projet.Data_Sortie_Batiment_B_Collection)

@@ -3,7 +3,6 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using RE2020.ObjetsJSON;
 using RE2020.Core;
 using RE2020.Core.Engine;
 
@@ -145,7 +144,7 @@ namespace RE2020.Services.PostProcessing
 
                 // Only the NE sensitivity option aborts on long undersizing. Under any other
                 // option the flags are copied into the output and processing goes on.
-                if(aSimu.Option_Sensibilite == E_Option_Sensibilite.NE)
+                if(aSimu.Option_Sensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite)
                 {
 
                     // Throwing here stops the whole initialisation before this generation is added
@@ -797,7 +796,7 @@ namespace RE2020.Services.PostProcessing
                         lRT_Data_Sortie_Batiment.O_Cef_comb_tot_coge_annuel = lRT_Data_Sortie_Batiment.O_Cef_Ch_comb_bat + lRT_Data_Sortie_Batiment.O_Cef_ECS_comb_bat;
                         // Overwritten by every cogeneration generator visited, so the value left
                         // is the one from the last such generator in the list.
-                        lRT_Data_Sortie_Batiment.m_IsProdCogeEnr = lRT_Data_Sortie_Genrateur.TypeCombustibleBois != RT_TypesCombustiblesBois.Null;
+                        lRT_Data_Sortie_Batiment.m_IsProdCogeEnr = lRT_Data_Sortie_Genrateur.TypeCombustibleBois != RT_TypesCombustiblesBois.sansObjet;
 
                         // The guard keeps the rate from being 0/0 when the building has neither
                         // production nor combustion. The rate is 100 × (fuel + self-used

@@ -4,15 +4,10 @@ using System.Collections.Generic;
 
 using RE2020;
 using RE2020.Services;
-using RE2020.Services.DataInput;
 using RE2020.Services.PostProcessing;
 
 using RE2020.Core.Engine;
-using RE2020.Thermic;
-using RE2020.Thermic.B;
-using RE2020.Thermic.B05;
 
-using RE2020.Enums;
 
 namespace RE2020.Services.PostProcessing
 {

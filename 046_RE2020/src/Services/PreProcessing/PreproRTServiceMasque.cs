@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 
 
-using RE2020.Utils;
-using RE2020.Database;
 using RE2020.Core;
 
 

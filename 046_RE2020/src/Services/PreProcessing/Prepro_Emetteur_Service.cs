@@ -257,7 +257,7 @@ namespace RE2020.Services.PreProcessing
                     }
                     else
                     {
-                        if (aRT_Data_Emetteur.Typologie_Emetteur_Chaud == E_Typologie_Emetteur_Ch.Non_Spécifié)
+                        if (aRT_Data_Emetteur.Typologie_Emetteur_Chaud == E_Typologie_Emetteur_Ch.Sans_objet)
                         {
                             throw new InputDataException("La typologie d'un émetteur en chauffage n'a pas été définie", aRT_Data_Emetteur, "Typologie_Emetteur_Chaud");                           
                         }
@@ -356,7 +356,7 @@ namespace RE2020.Services.PreProcessing
                     }
                     else
                     {
-                        if (aRT_Data_Emetteur.Typologie_Emetteur_Froid == E_Typologie_Emetteur_Fr.Non_Spécifié)
+                        if (aRT_Data_Emetteur.Typologie_Emetteur_Froid == E_Typologie_Emetteur_Fr.Sans_objet)
                         {
                             throw new InputDataException("La typologie d'un émetteur en refroidissement n'a pas été définie", aRT_Data_Emetteur, "Typologie_Emetteur_Froid");
                         }

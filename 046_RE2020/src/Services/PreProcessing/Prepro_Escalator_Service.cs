@@ -3,7 +3,6 @@ using System.Collections.Generic;
 
 using RE2020.Core;
 using RE2020.Core.Engine;
-using RE2020.Core.Model.Data_Model;
 
 namespace RE2020.Services.PreProcessing
 {

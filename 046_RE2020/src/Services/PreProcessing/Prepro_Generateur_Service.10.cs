@@ -1,9 +1,8 @@
+using RE2020.Entree.Gen;
 using System;
 using System.Linq;
 using RE2020.Core;
 using RE2020.Services.PreProcessing;
-using RE2020.Processing.MainProcessing;
-using RE2020.Helpers;
 using System.Linq.Expressions;
 
 namespace RE2020.Services.PreProcessing

@@ -1,12 +1,8 @@
+using RE2020.Entree.Gen;
 using System;
 
-using RT_Donnees = RE2020.InputRT;
 using COMETH_Donnees = RE2020.Core;
-using RT_Outil = RE2020.Traduction;
 using RE2020.Core; 
-using RE2020.Utilitaire; 
-using RE2020.Data;
-using RE2020.Traduction;
 
 namespace RE2020.Services.PreProcessing
 {

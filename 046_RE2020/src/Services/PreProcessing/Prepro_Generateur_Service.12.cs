@@ -1,3 +1,4 @@
+using RE2020.Core;
 using System;
 
 namespace RE2020.Services.PreProcessing
@@ -369,11 +370,11 @@ namespace RE2020.Services.PreProcessing
                 // performance matrix.
                 if (aRT_Generateur_Thermodynamique.Statut_COR.GetLength(0) != nb_Temp_Aval)
                 {
-                    throw new InputDataException("La matrice des indiateurs de certification doit avoir " + nb_Temp_Aval.ToString() + " lignes pour cette machine. Cf. Méthode Section 10.21", aRT_Generateur_Thermodynamique, nameof(aRT_Generateur_Thermodynamique.COR));
+                    throw new InputDataException("La matrice des indiateurs de certification doit avoir " + nb_Temp_Aval.ToString() + " lignes pour cette machine. Cf. Méthode Section 10.21", aRT_Generateur_Thermodynamique, nameof(aRT_Generateur_Thermodynamique.Statut_COR));
                 }
                 if (aRT_Generateur_Thermodynamique.Statut_COR.GetLength(1) != nb_Temp_Amont)
                 {
-                    throw new InputDataException("La matrice des indiateurs de certification doit avoir " + nb_Temp_Amont.ToString() + " colonnes pour cette machine. Cf. Méthode Section 10.21", aRT_Generateur_Thermodynamique, nameof(aRT_Generateur_Thermodynamique.COR));
+                    throw new InputDataException("La matrice des indiateurs de certification doit avoir " + nb_Temp_Amont.ToString() + " colonnes pour cette machine. Cf. Méthode Section 10.21", aRT_Generateur_Thermodynamique, nameof(aRT_Generateur_Thermodynamique.Statut_COR));
                 }
                 if (aRT_Generateur_Thermodynamique.Paux_uext.GetLength(0) != nb_Temp_Aval)
                 {
@@ -408,7 +409,7 @@ namespace RE2020.Services.PreProcessing
                     }
                     else if (aGenerateurThermo.Statut_COR[i, j] != 1 && aCop[i, j] != 0)
                     {
-                        throw new InputDataException("Les valeur de cette matrices sont à choisir parmi 1 et 2",aGenerateurThermo,nameof(aGenerateurThermo.COR));
+                        throw new InputDataException("Les valeur de cette matrices sont à choisir parmi 1 et 2",aGenerateurThermo,nameof(aGenerateurThermo.Statut_COR));
                     }
 
                 }

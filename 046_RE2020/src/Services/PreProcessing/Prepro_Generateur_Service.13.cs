@@ -1,3 +1,4 @@
+using RE2020.Entree.Gen;
 namespace RE2020.Services.PreProcessing
 {
     /// <summary>
@@ -60,7 +61,7 @@ namespace RE2020.Services.PreProcessing
                         flag = false;
                 }
                 if (flag == false)
-                    throw new Exchange.Exceptions.InputDataException("Les paramètres LRcontmin et CCP_LRcontmin caractérisent la limite basse de la plage de fonctionnement à charge modulable du compresseur/brûleur du générateur thermodynamique. Ils doivent être strictement positifs", gener_abs, "LRcontmin, CCP_LRcontmin");
+                    throw new InputDataException("Les paramètres LRcontmin et CCP_LRcontmin caractérisent la limite basse de la plage de fonctionnement à charge modulable du compresseur/brûleur du générateur thermodynamique. Ils doivent être strictement positifs", gener_abs, "LRcontmin, CCP_LRcontmin");
                 return;
             }
 
@@ -78,7 +79,7 @@ namespace RE2020.Services.PreProcessing
                         flag = false;
                 }
                 if (flag == false)
-                    throw new Exchange.Exceptions.InputDataException("Les paramètres LRcontmin et CCP_LRcontmin caractérisent la limite basse de la plage de fonctionnement à charge modulable du compresseur/brûleur du générateur thermodynamique. Ils doivent être strictement positifs", gener_elec, "LRcontmin, CCP_LRcontmin");
+                    throw new InputDataException("Les paramètres LRcontmin et CCP_LRcontmin caractérisent la limite basse de la plage de fonctionnement à charge modulable du compresseur/brûleur du générateur thermodynamique. Ils doivent être strictement positifs", gener_elec, "LRcontmin, CCP_LRcontmin");
                 return;
             }
 
@@ -95,7 +96,7 @@ namespace RE2020.Services.PreProcessing
                         flag = false;
                 }
                 if (flag == false)
-                    throw new Exchange.Exceptions.InputDataException("Les paramètres LRcontmin et CCP_LRcontmin caractérisent la limite basse de la plage de fonctionnement à charge modulable du compresseur/brûleur du générateur thermodynamique. Ils doivent être strictement positifs", gener_mg, "LRcontmin, CCP_LRcontmin");
+                    throw new InputDataException("Les paramètres LRcontmin et CCP_LRcontmin caractérisent la limite basse de la plage de fonctionnement à charge modulable du compresseur/brûleur du générateur thermodynamique. Ils doivent être strictement positifs", gener_mg, "LRcontmin, CCP_LRcontmin");
                 return;
             }
 
@@ -112,7 +113,7 @@ namespace RE2020.Services.PreProcessing
                         flag = false;
                 }
                 if (flag == false)
-                    throw new Exchange.Exceptions.InputDataException(
+                    throw new InputDataException(
                         "Les paramètres LRcontmin et CCP_LRcontmin caractérisent la limite basse de la plage de fonctionnement à charge modulable du compresseur/brûleur du générateur thermodynamique. Ils doivent être strictement positifs",
                         gener_mgecs, "LRcontmin, CCP_LRcontmin");
             }

@@ -2,18 +2,9 @@ namespace RE2020.Services.PreProcessing
 {
     using System;
 
-    using Common.Domain;
-    using Common.Domain.ControleValeurs;
-    using Common.Domain.Controles_non_bloquants;
-    using Common.Domain.PrimairePCE;
     using Core;
-    using Domain;
-    using Domain.Controle_non_bloquants;
-    using Domain.ControleValeurs;
-    using Domain.COP;
-    using Domain.Results;
 
-    internal class Prepro_Generateur_Service
+    internal partial class Prepro_Generateur_Service
     {
         /// <summary>
         /// Builds the calculation parameters for a micro-cogeneration unit from its declared

@@ -83,7 +83,7 @@ namespace RE2020.Services.PreProcessing
             // status is refused here.
             if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_standard || a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_basse_temperature || a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_condensation || a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_standard || a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_basse_temperature || a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_condensation)
             {
-                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.Valeur_Defaut)
+                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                 {
                     throw new InputDataException("Chaudière gaz ou fioul : le Q_aux_nom (puissance d'auxiliaire à charge nominale) ne peut pas être définie par défaut. Rentrer une valeur", a_RT_Data_Generateur_combustion, "Valeur_Mesuree_Defaut_Q_aux_nom");
                 }
@@ -101,7 +101,7 @@ namespace RE2020.Services.PreProcessing
                 metG.Id_En_Gen = E_Id_En_Gen.Gaz;
 
                 // Any ventilation other than VMC_Standard takes the lower standby coefficients.
-                if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation.VMC_Standard)
+                if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation_Generateur_Combustion.Presence_de_ventilation)
                 {
                     _alphaQponderee = 2.5; // alpha = 2,5 pour ventilation standard
                     _betaQponderee = -0.8; //beta = -0,8 pour ventilation standard
@@ -170,7 +170,7 @@ namespace RE2020.Services.PreProcessing
                 metG.Id_Fl_Aval = E_Id_Fluide.Eau;
                 metG.Id_En_Gen = E_Id_En_Gen.Fioul;
 
-                if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation.VMC_Standard)
+                if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation_Generateur_Combustion.Presence_de_ventilation)
                 {
                     _alphaQponderee = 2.5; // alpha = 2,5 pour ventilation standard
                     _betaQponderee = -0.8; //beta = -0,8 pour ventilation standard
@@ -234,7 +234,7 @@ namespace RE2020.Services.PreProcessing
                 // The class table is needed only when at least one of the two efficiencies uses a
                 // default. Otherwise the coefficients stay 0 and are not read, and an unknown
                 // class is then not rejected.
-                if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_Pint == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Defaut || a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Defaut)
+                if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_Pint == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Par_Defaut || a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Par_Defaut)
                 {
                     if (a_RT_Data_Generateur_combustion.Class_Chaud_Bois == E_Classe_Chaudiere_Bois.Classe_5)
                     {
@@ -278,7 +278,7 @@ namespace RE2020.Services.PreProcessing
                 }
 
                 // The loading type is checked only when the standby loss is defaulted.
-                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.Valeur_Defaut)
+                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                 {
                     if (a_RT_Data_Generateur_combustion.Chargement_Chaudiere_Bois == E_Chargement_Chaudiere_Bois.Chaudiere_atmospherique_a_biomasse_a_chargement_manuel || a_RT_Data_Generateur_combustion.Chargement_Chaudiere_Bois == E_Chargement_Chaudiere_Bois.Chaudiere_a_biomasse_assistee_par_ventilateur_a_chargement_manuel)
                     {
@@ -298,7 +298,7 @@ namespace RE2020.Services.PreProcessing
 
                 // The draught and feed type is checked only when the auxiliary power is defaulted.
                 // Manual feed with natural draught yields 0 W.
-                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.Valeur_Defaut)
+                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                 {
                     if (a_RT_Data_Generateur_combustion.Alim_Chaudiere_Bois == E_Chaudiere_Bois.Tirage_naturel_alimentation_manuelle)
                     {
@@ -353,7 +353,7 @@ namespace RE2020.Services.PreProcessing
 
                 // A wood boiler must name its wood fuel, and the message carries the generator
                 // name so the entry can be found.
-                if (a_RT_Data_Generateur_combustion.TypeCombustibleBois == E_Combustible_Bois.Default)
+                if (a_RT_Data_Generateur_combustion.TypeCombustibleBois == RT_TypesCombustiblesBois.sansObjet)
                 {
                     throw new InputDataException("Chaudière bois (" + a_RT_Data_Generateur_combustion.Name + "): le type de combustible bois n'est pas défini.", a_RT_Data_Generateur_combustion);
                 }
@@ -369,7 +369,7 @@ namespace RE2020.Services.PreProcessing
                     _alphaPint = 0.0;    // alpha_rendement_PN = 0 pour radiateur à gaz <5kW
                     _betaPint = 0.0;    // beta_rendement_PN  = 0 pour radiateur à gaz <5kW
                 }
-                else if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Par_les_murs_ou_toit)
+                else if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Micro_ventouse)
                 {
                     _alphaPn = 84.0; // alpha_rendement_PN = 84 pour Radiateur gaz (kW > 5 - ventouse)
                     _betaPn = 0.0;  // beta_rendement_PN  = 0 pour Radiateur gaz (kW > 5 - ventouse) 
@@ -385,7 +385,7 @@ namespace RE2020.Services.PreProcessing
                 }
                 // The auxiliary power is built up from 0 W: 40 W for a wall or roof flue, plus 40
                 // W for an emission-side fan. This gives 0, 40 or 80 W with no per-kW term.
-                if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Par_les_murs_ou_toit)
+                if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Micro_ventouse)
                 {
                     _alphaKaux_gEl = 40.0;
                 }
@@ -405,7 +405,7 @@ namespace RE2020.Services.PreProcessing
                 metG.Id_En_Gen = E_Id_En_Gen.Gaz;
 
                 // Flue types other than these three leave Fmaj at the value the new object holds.
-                if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Par_les_murs_ou_toit)
+                if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Micro_ventouse)
                 {
                     metG.Fmaj = 1.02; // Fmaj = 1,02 pour Radiateur gaz (ventouse)
                 }
@@ -450,7 +450,7 @@ namespace RE2020.Services.PreProcessing
             }
             else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_standard || a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_condensation)
             {
-                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.Valeur_Defaut)
+                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                 {
                     // With beta 0 the standby loss is a flat percentage of Pn. For example, 20 kW
                     // × 1.70 % gives 340 W.
@@ -854,7 +854,7 @@ namespace RE2020.Services.PreProcessing
                 // With NON_F the module's thermal power is entered separately and may not exceed
                 // the whole unit's nominal power. The comparison is made in kW, before the
                 // conversion to W. With any other value the module takes the full nominal power.
-                if (a_RT_Data_Generateur_combustion.Id_app_inte == E_App_Int.NON_F)
+                if (a_RT_Data_Generateur_combustion.Id_app_inte == E_Cogeneration_Appoint_Separe_Integre.Appoint_separe)
                 {
                     // la puissance du module de cogéné doit être inf à la puissance du générateur à combustion
                     if (a_RT_Data_Generateur_combustion.Pn_th_coge > a_RT_Data_Generateur_combustion.Pn_gen)

@@ -2,8 +2,6 @@ using System;
 using System.Collections.Generic;
 
 using RE2020.Core;
-using RE2020.T5_Twido;
-using RE2020.GenericWrite;
 
 namespace RE2020.Services.PreProcessing
 {

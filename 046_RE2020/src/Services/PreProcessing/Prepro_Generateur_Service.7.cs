@@ -1,15 +1,13 @@
 using System;
 
 using RE2020.Core;
-using RE2020.Domain;
-using RE2020.Services.Logging;
 
 namespace RE2020.Services.PreProcessing
 {
     /// <summary>
     /// Preprocessing service that turns input generator descriptions into engine generator data.
     /// </summary>
-    internal class Prepro_Generateur_Service
+    internal partial class Prepro_Generateur_Service
     {
         /// <summary>
         /// Builds one dual-service engine generator that holds a heating sub-generator and an ECS

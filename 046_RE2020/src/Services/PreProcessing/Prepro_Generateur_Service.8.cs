@@ -1,5 +1,5 @@
+using RE2020.Entree.Gen;
 using RE2020.Core;
-using RE2020.Metier.Utility;
 
 
 namespace RE2020.Services.PreProcessing

@@ -1,9 +1,4 @@
-using RE2020.Analyses;
-using RE2020.Containers.Ventilations;
 using RE2020.Core;
-using RE2020.Enums;
-using RE2020.Enums.Mediums;
-using RE2020.Interfaces;
 using System;
 using System.Diagnostics.CodeAnalysis;
 using System.Runtime.CompilerServices;

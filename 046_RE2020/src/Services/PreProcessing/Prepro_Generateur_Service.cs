@@ -1,7 +1,7 @@
+using RE2020.Entree.Gen;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using efficiencyDll;
 using RE2020.Core;
 
 namespace RE2020.Services.PreProcessing
@@ -272,7 +272,7 @@ namespace RE2020.Services.PreProcessing
 
             // This check runs after the output object is built, so an undefined fuel type throws
             // and nothing is returned.
-            if (aRT_Data_Generateur_Poele_Insert.TypeCombustibleBois == E_TypeCombustibleBois.INDEFINI)
+            if (aRT_Data_Generateur_Poele_Insert.TypeCombustibleBois == RT_TypesCombustiblesBois.sansObjet)
             {
                 throw new InputDataException("Poêle à bois (" + aRT_Data_Generateur_Poele_Insert.Name + "): le type de combustible bois n'est pas défini.", aRT_Data_Generateur_Poele_Insert);
             }
@@ -314,7 +314,7 @@ namespace RE2020.Services.PreProcessing
             // Only the three listed ventilation cases have a value. Any other value throws.
             switch (aVentilation)
             {
-                case E_Ventilation_Generateur_Combustion.Absence_de_ventilation:
+                case E_Ventilation_Generateur_Combustion.Absence_de_ventilateur:
                     return 0.5;
                 case E_Ventilation_Generateur_Combustion.Presence_de_ventilation:
                     return 0.75;

@@ -18,7 +18,7 @@ namespace RE2020.Services.PreProcessing
 
             anOut.Index = a_RT_Data_Parking.Index;
 
-            anOut.Type_Parking = a_RT_Data_Parking.Type_Parking == RT_Data_Parking.E_Type_Parking.Local_Velo ? E_Type_Parking.Local_Velo : E_Type_Parking.Parking;
+            anOut.Type_Parking = a_RT_Data_Parking.Type_Parking == E_Type_Parking.Exterieur ? E_Type_Parking.Exterieur : E_Type_Parking.Interieur;
             // The flag is inverted: Oui gives 0 and any other value gives 1.
             anOut.Ex = (a_RT_Data_Parking.Ex == RT_Oui_Non.Oui) ? 0 : 1;
 
@@ -52,8 +52,8 @@ namespace RE2020.Services.PreProcessing
 
             string anErrorMsg = "Les plages horaires du parking sont incomplètes ou erronées";
 
-            RT_Data_Parking.E_Type_Plage_Horaire aE_Type_PlagDse = a_RT_Data_Parking.Type_PlagDse;
-            RT_Data_Parking.E_Type_Plage_Horaire aE_Type_PlagDwe = a_RT_Data_Parking.Type_PlagDwe;
+            E_Type_Plage_Horaire aE_Type_PlagDse = a_RT_Data_Parking.Type_PlagDse;
+            E_Type_Plage_Horaire aE_Type_PlagDwe = a_RT_Data_Parking.Type_PlagDwe;
 
             //A noter qu' il peur y avoir des champs sans référence car l'utilisation n'est pas la bonne, étant donné qu'il peut ne pas y avoir de verification à faire.
             //Par conséquent une fois qu'on sait qu'il n'y a pas de vérification a faire on continue.
@@ -61,11 +61,11 @@ namespace RE2020.Services.PreProcessing
             {
                 #region PlagDse 
 
-                if (aE_Type_PlagDse == RT_Data_Parking.E_Type_Plage_Horaire.Jamais)
+                if (aE_Type_PlagDse == E_Type_Plage_Horaire.Jamais)
                 {
                     anOut.PlagDse = null;
                 }
-                else if (aE_Type_PlagDse == RT_Data_Parking.E_Type_Plage_Horaire.Sans_Pondération)
+                else if (aE_Type_PlagDse == E_Type_Plage_Horaire.Continu)
                 {
                     // Sans_Pondération ignores any entered slots and uses the fixed pair {0, 25}.
                     anOut.PlagDse = new int[2] { 0, 25 };
@@ -91,11 +91,11 @@ namespace RE2020.Services.PreProcessing
                 #endregion
                 #region PlagDwe 
 
-                if (aE_Type_PlagDwe == RT_Data_Parking.E_Type_Plage_Horaire.Jamais)
+                if (aE_Type_PlagDwe == E_Type_Plage_Horaire.Jamais)
                 {
                     anOut.PlagDwe = null;
                 }
-                else if (aE_Type_PlagDwe == RT_Data_Parking.E_Type_Plage_Horaire.Sans_Pondération)
+                else if (aE_Type_PlagDwe == E_Type_Plage_Horaire.Continu)
                 {
                     anOut.PlagDwe = new int[2] { 0, 25 };
                 }

@@ -1,5 +1,4 @@
 using RE2020.Core;
-using RT2024.ExtensionsObjets;
 using RE2020.ObjectManager;
 using System;
 using System.Collections.Generic;
@@ -346,14 +345,14 @@ namespace RE2020.Services.PreProcessing
                     // affecte dans les sources ballon, la référence au ballon prod stockage
                     if (lProductionStockage.Source_Ballon_Appoint_Collection != null && lProductionStockage.Source_Ballon_Appoint_Collection.Count > 0)
                     {
-                        foreach (var lSource_Ballon_Appoint in lProductionStockage.Source_Ballon_Appoint_Collection)
+                        foreach (IRT_Data_Source_Ballon_Appoint lSource_Ballon_Appoint in lProductionStockage.Source_Ballon_Appoint_Collection)
                         {
                             lSource_Ballon_Appoint.Id_Parent_Production_Stockage = lProductionStockage.Index;
                         }
                     }
                     if (lProductionStockage.Source_Ballon_Base_Collection.Count > 0)
                     {
-                        foreach (var lSource_Ballon_Base in lProductionStockage.Source_Ballon_Base_Collection)
+                        foreach (IRT_Data_Source_Ballon_Base lSource_Ballon_Base in lProductionStockage.Source_Ballon_Base_Collection)
                         {
                             lSource_Ballon_Base.Id_Parent_Production_Stockage = lProductionStockage.Index;
                         }

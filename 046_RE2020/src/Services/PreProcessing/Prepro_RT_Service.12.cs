@@ -20,7 +20,7 @@ namespace RE2020.Services.PreProcessing
 
             // Scans the upstream sources for a water loop carrying water. The first match turns
             // the result into the water-loop subtype with R_eff_trBE set to 0.8.
-            foreach (var aSource in a_RTData_Generation.Source_Amont_Collection)
+            foreach (IRT_Data_Source_Amont aSource in a_RTData_Generation.Source_Amont_Collection)
                 if (aSource.Source_Amont_Eau == RT_Source_Amont_Eau.Boucle_Eau && aSource.Id_Fl_Amont == RT_Type_Fluide.Eau)
                 {
                     // Testing the flag before creating the object makes a second water loop throw
@@ -100,7 +100,7 @@ namespace RE2020.Services.PreProcessing
             if (a_RT_Data_PCAD.Boucle_Solaire_ProdCAD_Collection.Count > 1)
                 throw new InputDataException("Il ne peut y avoir plus d'une boucle solaire dans une PCAD", a_RT_Data_PCAD.Boucle_Solaire_ProdCAD_Collection);
 
-            aCOMETH_Data_PCAD.Boucle_solaire = (NORBEMEX_Data_Boucle_Solaire)new Prepro_Generateur_Service().Create_Generateur(a_RT_Data_PCAD.Boucle_Solaire_ProdCAD_Collection[0], aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite);
+            aCOMETH_Data_PCAD.Boucle_solaire = (NORBEMEX_Data_Boucle_Solaire)new Prepro_Generateur_Service().Create_Generateur(a_RT_Data_PCAD.Boucle_Solaire_ProdCAD_Collection[0], aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite, null); // a PCAD belongs to the project, not to a generation
             aCOMETH_Data_PCAD.Boucle_solaire.Is_regulateur_temperature = true; //PCAD Toujours en mode régulateur de température, il y a beaucoup d'entrées sorties sur cet objet
 
             //Bloc ballons décentralisés
@@ -166,7 +166,7 @@ namespace RE2020.Services.PreProcessing
                 if (aData.Source_Ballon_Appoint_Collection.Count != 1)
                     throw new InputDataException("Le ballon décentralisé de la PCAD doit contenir un seul et unique appoint");
 
-                aData_Appoint.Generateur_ECS = new Prepro_Generateur_Service().Create_Generateur(aData.Source_Ballon_Appoint_Collection[0]);
+                aData_Appoint.Generateur_ECS = new Prepro_Generateur_Service().Create_Generateur(aData.Source_Ballon_Appoint_Collection[0], null);
                 aData_Appoint.Echangeur_Ballon = new COMETH_Data_Echangeur_Ballon();
                 aData_Appoint.Echangeur_Ballon.UA_hx_Vtot = new Prepro_Ballon_Service().Calcul_Coefficient_Echangeur_Hydraulique(aData.V_tot);
 
@@ -544,7 +544,7 @@ namespace RE2020.Services.PreProcessing
             else
             {
                 //C'est la somme des Pc du champ
-                foreach (var aCapteurPV in aRT_Data_Onduleur.Capteur_PV_Collection)
+                foreach (RT_Data_Capteur_PV aCapteurPV in aRT_Data_Onduleur.Capteur_PV_Collection)
                 {
                     // The default Pac is 80% of the summed nominal power of the field. For
                     // example, 10 modules at 300 W give 0.8 * 10 * 300 = 2400 W. An empty module

@@ -514,7 +514,7 @@ namespace RE2020.Services.PreProcessing
                     }
                     // A constant-air-volume unit only accepts the constant-operation regulation.
                     // It throws for any other choice, including ATec.
-                    if (isCTA_DAC && aData_Bouche_Conduit.Type_Regul_Non_Res != E_Type_Regulation_Ventilation_Non_Residentiel.Aucune_Fonctionement_Constant)
+                    if (isCTA_DAC && aData_Bouche_Conduit.Type_Regul_Non_Res != E_Type_Regulation_Ventilation_Non_Residentiel.Aucune_regulation_des_debits)
                     {
                         throw new InputDataException("Une centrale de traitement d'air à débit d'air constant ne peut avoir une régulation de débit", aData_Bouche_Conduit, nameof(aData_Bouche_Conduit.Type_Regul_Non_Res));
                     }
@@ -553,7 +553,7 @@ namespace RE2020.Services.PreProcessing
                     double pexpValue = 0.667;
 
                     // Flux reprise specifique
-                    if (aData_Bouche_Conduit.Type_Bouche_Conduit == E_Type_Bouche.Reprise)
+                    if (aData_Bouche_Conduit.Type_Bouche_Conduit == E_Type_Bouche.Repris)
                     {
                         //Case of connected emetter
                         if(aData_Bouche_Conduit.Emetteur_Collection.Count != 0)
@@ -706,7 +706,7 @@ namespace RE2020.Services.PreProcessing
                                     aData_Groupe.Emetteur_Froid_Collection.Add(comethenr);
                                 }
 
-                                if (emt.Gest_vcv != E_CDC_Enum.Non)
+                                if (emt.Gest_vcv != E_Gestion_Ventilation.Pas_De_Ventilateur)
                                 {
                                     // A local fan is added whenever Gest_vcv is anything other
                                     // than Non, even if the emitter is neither heating nor
@@ -738,7 +738,7 @@ namespace RE2020.Services.PreProcessing
                 //Calcul du débit total calcule en cas de rédutcion en comble
                 foreach (RT_Data_Bouche_Conduit aRT_Data_Bouche_Conduit in aRT_Groupe.Bouche_Conduit_Collection)
                 {
-                    if (aRT_Data_Bouche_Conduit.Type_Bouche_Conduit == E_Type_Bouche.Reprise)
+                    if (aRT_Data_Bouche_Conduit.Type_Bouche_Conduit == E_Type_Bouche.Repris)
                     {
                         sqvTotPointeRep=sqvTotPointeRep+aRT_Data_Bouche_Conduit.Qv_rep_pointe;
                     }
@@ -782,7 +782,7 @@ namespace RE2020.Services.PreProcessing
                     double pexpValue = 0.667;
 
                     // Flux reprise specifique
-                    if (aRT_Data_Bouche_Conduit.Type_Bouche_Conduit == E_Type_Bouche.Reprise)
+                    if (aRT_Data_Bouche_Conduit.Type_Bouche_Conduit == E_Type_Bouche.Repris)
                     {
                         //Case of connected emetter
                         if (aRT_Data_Bouche_Conduit.Emetteur_Collection.Count != 0)
@@ -939,7 +939,7 @@ namespace RE2020.Services.PreProcessing
                                     aData_Groupe.Emetteur_Froid_Collection.Add(comethenr);
                                 }
 
-                                if (emt.Gest_vcv != E_CDC_Enum.Non)
+                                if (emt.Gest_vcv != E_Gestion_Ventilation.Pas_De_Ventilateur)
                                 {
                                     COMETH_Data_Ventilateur_Local comethenr = Convert_Data_Ventilateur_Local(emt);
                                     aData_Groupe.Ventilateur_Local_Collection.Add(comethenr);

@@ -191,7 +191,7 @@ namespace RE2020.Services.PreProcessing
 
                             foreach (RT_Data_Entree_Air it in aRT_Groupe.Entree_Air_Collection)
                             {
-                                if (it.Type_entree_air == E_Type_entree_air.Entree_air_Manuelle)
+                                if (it.Type_entree_air == E_Type_entree_air.Entree_air_fixe)
                                 {
                                     listeEA_Manuel.Add(it);
                                 }
@@ -260,7 +260,7 @@ namespace RE2020.Services.PreProcessing
                                 // but plays no part in the average.
                                 somme_debit_reg += it.R_f * it.Module_1;
 
-                                if (it.Type_entree_air == E_Type_entree_air.Entree_air_Manuelle && it.Module == 0) throw new InputDataException("Le module de l'entrée d'air ne peut pas être nul.", it, nameof(it.Module));
+                                if (it.Type_entree_air == E_Type_entree_air.Entree_air_fixe && it.Module == 0) throw new InputDataException("Le module de l'entrée d'air ne peut pas être nul.", it, nameof(it.Module));
 
                             }
 
@@ -306,7 +306,7 @@ namespace RE2020.Services.PreProcessing
                             RT_Data_Entree_Air_Collection listeEA_AutoReglab = new RT_Data_Entree_Air_Collection();
                             foreach (RT_Data_Entree_Air it in aRT_Groupe.Entree_Air_Collection)
                             {
-                                if (it.Type_entree_air == E_Type_entree_air.Entree_air_Manuelle)
+                                if (it.Type_entree_air == E_Type_entree_air.Entree_air_fixe)
                                 {
                                     listeEA_Manuel.Add(it);
                                 }
@@ -359,8 +359,8 @@ namespace RE2020.Services.PreProcessing
 
                                 // Every self-regulating inlet needs both modules non-zero, or the
                                 // whole conversion stops.
-                                if (it.Module_1 == 0) throw new InputDataException("Le module de l'entrée d'air ne peut pas être nul.", it, nameof(it.Debit_f));
-                                if (it.Module_2 == 0) throw new InputDataException("Le module de l'entrée d'air ne peut pas être nul.", it, nameof(it.Debit_f));
+                                if (it.Module_1 == 0) throw new InputDataException("Le module de l'entrée d'air ne peut pas être nul.", it, nameof(it.Module_1));
+                                if (it.Module_2 == 0) throw new InputDataException("Le module de l'entrée d'air ne peut pas être nul.", it, nameof(it.Module_2));
                             }
 
                             if (is_EA_equip == true)

@@ -9,7 +9,7 @@ namespace RE2020.Services.PreProcessing
     /// Preprocessing service that turns declared calculation inputs into engine data objects. The
     /// member shown converts one mechanical ventilation system.
     /// </summary>
-    internal class Prepro_RT_Service : COMETH_Objet
+    internal partial class Prepro_RT_Service : COMETH_Objet
     {
         /// <summary>
         /// Builds the engine object for one mechanical ventilation system. It validates the inputs,
@@ -23,10 +23,10 @@ namespace RE2020.Services.PreProcessing
             Core.COMETH_Data_Ventilation_Mecanique res = null;
             // The pit/over-ventilation synchronisation is only meaningful when a night-cooling
             // function exists.
-            if (a_RT_Data_Ven_Meca.Synchro_Surventil_Puits == RT_Type_Surventilation_Puits.Surventilation_Puits && a_RT_Data_Ven_Meca.Is_Rafnoc == RT_Type_FonctionRAFNOC.Non_RaffNOC)
+            if (a_RT_Data_Ven_Meca.Synchro_Surventil_Puits == RT_Type_Surventilation_Puits.Surventilation_Puits && a_RT_Data_Ven_Meca.Is_Rafnoc == RT_Type_Rafnoc.Pas_de_Fonction_Rafnoc)
             {
                 // Thrown as a plain System.Exception, so a handler that only catches
-                // Errors.InputDataException will not catch this one. The check runs before the
+                // InputDataException will not catch this one. The check runs before the
                 // type branches and so applies to every ventilation type.
                 throw new System.Exception("La synchronisation entre passage dans le puits climatique et surventilation mécanique nécessite la présence d'une fonction de rafraichissement par surventilation mécanique.");
             }
@@ -50,7 +50,7 @@ namespace RE2020.Services.PreProcessing
                 {
                     if (((Core.COMETH_Data_VMC_Simple_Flux)res).Pch == 0 || ((Core.COMETH_Data_VMC_Simple_Flux)res).Pfr == 0)
                     {
-                        throw new Errors.InputDataException("Ventilation_Mecanique simple flux par insufflation: la centrale de ventilation est reliée à un puits hydraulique. Les puissances d'échangeur eau/air, Pch et Pfr, doivent être non-nulles !", a_RT_Data_Ven_Meca);
+                        throw new InputDataException("Ventilation_Mecanique simple flux par insufflation: la centrale de ventilation est reliée à un puits hydraulique. Les puissances d'échangeur eau/air, Pch et Pfr, doivent être non-nulles !", a_RT_Data_Ven_Meca);
                     }
                 }
 
@@ -66,7 +66,7 @@ namespace RE2020.Services.PreProcessing
                     // instead of an index error.
                     if (aBouche_Conduit_Collection.Count == 0)
                     {
-                        throw new Errors.InputDataException("Un système de ventilation simple flux doit être connecté au minimum à une une bouche conduit");
+                        throw new InputDataException("Un système de ventilation simple flux doit être connecté au minimum à une une bouche conduit");
                     }
 
                     // Only the first connected mouth decides whether extract or supply fan powers
@@ -87,7 +87,7 @@ namespace RE2020.Services.PreProcessing
                     // pressure values were already chosen above.
                     if (a_RT_Data_Ven_Meca.Niveau_Pression == E_Niveau_Pression.Basse_Pression)
                     {
-                        throw new Errors.InputDataException("Une ventilation basse pression ne peut être utilisée que dans un bâtiment de type résidentiel");
+                        throw new InputDataException("Une ventilation basse pression ne peut être utilisée que dans un bâtiment de type résidentiel");
                     }
                 }
                 else
@@ -101,7 +101,7 @@ namespace RE2020.Services.PreProcessing
                     // The first mouth seeds the maximum, and the loop then visits it again.
                     // Including it twice does not change the result.
                     double h_pointe_table_maison = h_pointe_table[(int)aBouche_Conduit_Collection[0].Type_Regul_Res];
-                    foreach (var BC in aBouche_Conduit_Collection)
+                    foreach (RT_Data_Bouche_Conduit BC in aBouche_Conduit_Collection)
                     {
                         h_pointe_table_maison = Math.Max(h_pointe_table[(int)BC.Type_Regul_Res], h_pointe_table_maison);
                     }
@@ -109,7 +109,7 @@ namespace RE2020.Services.PreProcessing
                     // be an extract mouth, and its leakage flow is rescaled.
                     if (a_RT_Data_Ven_Meca.Niveau_Pression == E_Niveau_Pression.Basse_Pression)
                     {
-                        foreach (var BC in aBouche_Conduit_Collection)
+                        foreach (RT_Data_Bouche_Conduit BC in aBouche_Conduit_Collection)
                         {
                             // Deltap_bc_maison is 40 whatever the typology. Only Deltap_bc_appart
                             // changes: it is 160 for a collective residential building and 80
@@ -157,7 +157,7 @@ namespace RE2020.Services.PreProcessing
                                     // A low-pressure system may not have a supply mouth. The first
                                     // such mouth met aborts the conversion, and mouths already
                                     // processed keep their rescaled leakage flows.
-                                    throw new Errors.InputDataException("Une basse pression ne peut pas être de type soufflage", BC, "Type_Bouche_Conduit");
+                                    throw new InputDataException("Une basse pression ne peut pas être de type soufflage", BC, "Type_Bouche_Conduit");
                                 }
                             }
                         }
@@ -167,7 +167,7 @@ namespace RE2020.Services.PreProcessing
                     // double flux but this is the single-flow branch.
                     if (aBouche_Conduit_Collection.Count == 0)
                     {
-                        throw new Errors.InputDataException("Un système de ventilation double flux doit être connecté au minimum à une une bouche conduit");
+                        throw new InputDataException("Un système de ventilation double flux doit être connecté au minimum à une une bouche conduit");
                     }
 
                     // As above, the kind of the first mouth alone chooses between extract and
@@ -216,7 +216,7 @@ namespace RE2020.Services.PreProcessing
                 if (a_RT_Data_Ven_Meca.Is_Prechaud == RT_Oui_Non.Oui && a_RT_Data_Ven_Meca.Is_Prefroid == RT_Oui_Non.Oui && a_RT_Data_Ven_Meca.T_ex_prechaud >= a_RT_Data_Ven_Meca.T_ex_prefroid
                     && a_Mode != E_Mode_de_calcul.Th_DB && a_Mode != E_Mode_de_calcul.Th_DC)
                 {
-                    throw new Errors.InputDataException("Une température extérieure de préchaud doit être inférieure à une température extérieure de préfroid", a_RT_Data_Ven_Meca, "T_ex_prefroid & T_ex_prechaud");
+                    throw new InputDataException("Une température extérieure de préchaud doit être inférieure à une température extérieure de préfroid", a_RT_Data_Ven_Meca, "T_ex_prefroid & T_ex_prechaud");
                 }
                 res = new Core.COMETH_Data_VMC_Double_Flux();
                 ((Core.COMETH_Data_VMC_Double_Flux)res).Index = a_RT_Data_Ven_Meca.Index;
@@ -227,7 +227,7 @@ namespace RE2020.Services.PreProcessing
                 double[] epsilon_classe_table = new double[] { 0.8, 0.9, 1 };
                 ((Core.COMETH_Data_VMC_Double_Flux)res).Epsilon = a_RT_Data_Ven_Meca.Epsilon * epsilon_classe_table[(int)(a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur)];
                 // if no certification then epsilon_echangeur = 0.5 maxi
-                if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RT_Classe_Echangeur.Non_certifiee)
+                if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Declaree)
                 {
                     // The 0.5 cap is applied before the sensitivity scaling below. An uncertified
                     // exchanger in an Impact_Ventilation_Amelio study can therefore reach 0.5 *
@@ -268,7 +268,7 @@ namespace RE2020.Services.PreProcessing
                 {
                     if (((Core.COMETH_Data_VMC_Double_Flux)res).Pch == 0 || ((Core.COMETH_Data_VMC_Double_Flux)res).Pfr == 0)
                     {
-                        throw new Errors.InputDataException("Ventilation_mecanique double-flux reliée à un puits hydraulique: les puissances d'échangeur eau/air, Pch et Pfr, doivent être non nulles !", a_RT_Data_Ven_Meca);
+                        throw new InputDataException("Ventilation_mecanique double-flux reliée à un puits hydraulique: les puissances d'échangeur eau/air, Pch et Pfr, doivent être non nulles !", a_RT_Data_Ven_Meca);
                     }
                 }
                 ((Core.COMETH_Data_VMC_Double_Flux)res).Type_Echangeur = a_RT_Data_Ven_Meca.Type_Echangeur;
@@ -328,7 +328,7 @@ namespace RE2020.Services.PreProcessing
                     // emptiness check.
                     double[] h_pointe_table = new double[] { 14, 7 };
                     double h_pointe_table_maison = h_pointe_table[(int)aBouche_Conduit_Collection[0].Type_Regul_Res];
-                    foreach (var BC in aBouche_Conduit_Collection)
+                    foreach (RT_Data_Bouche_Conduit BC in aBouche_Conduit_Collection)
                     {
                         h_pointe_table_maison = Math.Max(h_pointe_table[(int)BC.Type_Regul_Res], h_pointe_table_maison);
                     }
@@ -417,7 +417,7 @@ namespace RE2020.Services.PreProcessing
                 // The flag is written back into all_Bouche_Conduit_Collection. Once any mouth of
                 // this system has an emitter, every mouth of the system has one from then on,
                 // including for code that runs after this method.
-                foreach (var bouche_conduit in aBouche_Conduit_Collection)
+                foreach (RT_Data_Bouche_Conduit bouche_conduit in aBouche_Conduit_Collection)
                 {
                     var bouche_conduit_cometh = all_Bouche_Conduit_Collection.GetElementAtIndex(bouche_conduit.Index);
                     if (bouche_conduit_cometh.Have_Emetteur)
@@ -429,7 +429,7 @@ namespace RE2020.Services.PreProcessing
                 // Only reached when at least one mouth of this system has an emitter.
                 if (isEmetteurInOneDuctMouthPresent)
                 {
-                    foreach (var bouche_conduit in aBouche_Conduit_Collection)
+                    foreach (RT_Data_Bouche_Conduit bouche_conduit in aBouche_Conduit_Collection)
                     {
                         all_Bouche_Conduit_Collection.GetElementAtIndex(bouche_conduit.Index).Have_Emetteur = true;
                     }
@@ -453,7 +453,7 @@ namespace RE2020.Services.PreProcessing
                 if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAC && a_RT_Data_Ven_Meca.Is_Prechaud == RT_Oui_Non.Oui && a_RT_Data_Ven_Meca.Is_Prefroid == RT_Oui_Non.Oui && a_RT_Data_Ven_Meca.T_ex_prechaud >= a_RT_Data_Ven_Meca.T_ex_prefroid
                     && a_Mode != E_Mode_de_calcul.Th_DB && a_Mode != E_Mode_de_calcul.Th_DC)
                 {
-                    throw new Errors.InputDataException("Une température extérieure de préchaud doit être inférieure à une température extérieure de préfroid", a_RT_Data_Ven_Meca, "T_ex_prefroid & T_ex_prechaud");
+                    throw new InputDataException("Une température extérieure de préchaud doit être inférieure à une température extérieure de préfroid", a_RT_Data_Ven_Meca, "T_ex_prefroid & T_ex_prechaud");
                 }
                 // CTA_DAC and CTA_DAC_TV share this engine object. They are told apart only
                 // through Type_Ventilation_Mecanique, set after the branches.
@@ -464,7 +464,7 @@ namespace RE2020.Services.PreProcessing
                 double[] epsilon_classe_table = new double[] { 0.8, 0.9, 1 };
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAC)res).Epsilon = a_RT_Data_Ven_Meca.Epsilon * epsilon_classe_table[(int)(a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur)];
                 // if no certification then epsilon_echangeur = 0.5 maxi
-                if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RT_Classe_Echangeur.Non_certifiee)
+                if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Declaree)
                 {
                     double epsilon_echangeur_LIM = 0.5;
                     ((Core.COMETH_Data_Centrale_Double_Flux_DAC)res).Epsilon = Math.Min(((Core.COMETH_Data_Centrale_Double_Flux_DAC)res).Epsilon, epsilon_echangeur_LIM);
@@ -498,7 +498,7 @@ namespace RE2020.Services.PreProcessing
                 {
                     if (((Core.COMETH_Data_Centrale_Double_Flux_DAC)res).Pch == 0 || ((Core.COMETH_Data_Centrale_Double_Flux_DAC)res).Pfr == 0)
                     {
-                        throw new Errors.InputDataException("Ventilation_mecanique de type CTA DAC reliée à un puits hydraulique: les puissances d'échangeur eau/air, Pch et Pfr, doivent être non nulles !", a_RT_Data_Ven_Meca);
+                        throw new InputDataException("Ventilation_mecanique de type CTA DAC reliée à un puits hydraulique: les puissances d'échangeur eau/air, Pch et Pfr, doivent être non nulles !", a_RT_Data_Ven_Meca);
                     }
                 }
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAC)res).Type_CTA_DAC = a_RT_Data_Ven_Meca.Type_CTA_DAC;
@@ -506,7 +506,7 @@ namespace RE2020.Services.PreProcessing
                 // Strict order is required: T_ENC equal to T_ENF is rejected as well.
                 if (a_RT_Data_Ven_Meca.T_ENC >= a_RT_Data_Ven_Meca.T_ENF)
                 {
-                    throw new Errors.InputDataException("CTA DAC: les températures de consigne de la régulation du taux d'air neuf, T_ENC et T_ENF, doivent être définies telles que T_ENC < T_ENF.", a_RT_Data_Ven_Meca, "T_ENF;T_ENC");
+                    throw new InputDataException("CTA DAC: les températures de consigne de la régulation du taux d'air neuf, T_ENC et T_ENF, doivent être définies telles que T_ENC < T_ENF.", a_RT_Data_Ven_Meca, "T_ENF;T_ENC");
                 }
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAC)res).T_aux_AN = a_RT_Data_Ven_Meca.T_aux_AN;
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAC)res).T_ENC = a_RT_Data_Ven_Meca.T_ENC;
@@ -634,14 +634,14 @@ namespace RE2020.Services.PreProcessing
                 {
                     double[] h_pointe_table = new double[] { 14, 7 };
                     double h_pointe_table_maison = h_pointe_table[(int)aBouche_Conduit_Collection[0].Type_Regul_Res];
-                    foreach (var BC in aBouche_Conduit_Collection)
+                    foreach (RT_Data_Bouche_Conduit BC in aBouche_Conduit_Collection)
                     {
                         h_pointe_table_maison = Math.Max(h_pointe_table[(int)BC.Type_Regul_Res], h_pointe_table_maison);
                     }
                 }
 
                 // recuperation les débits de base soufflage et reprise
-                foreach (var Elem in aBouche_Conduit_Collection)
+                foreach (RT_Data_Bouche_Conduit Elem in aBouche_Conduit_Collection)
                 {
                     // Every connected mouth must carry non-zero active-mode and occupied
                     // neutral-zone flows for its kind. The test is exact equality with 0, so only
@@ -651,11 +651,11 @@ namespace RE2020.Services.PreProcessing
                     {
                         if (Elem.Qv_rep_CH == 0)
                         {
-                            throw new Errors.InputDataException("Le débit de reprise en mode actif en occupation ne peut pas être nul, il correspond au moins au débit de zone neutre en occupation", Elem, nameof(Elem.Qv_rep_CH));
+                            throw new InputDataException("Le débit de reprise en mode actif en occupation ne peut pas être nul, il correspond au moins au débit de zone neutre en occupation", Elem, nameof(Elem.Qv_rep_CH));
                         }
                         if (Elem.Qv_rep_ZN_occ == 0)
                         {
-                            throw new Errors.InputDataException("Le débit de reprise extrait par la centrale à l'extérieur en occupation ne peut pas être nul", Elem, nameof(Elem.Qv_rep_ZN_occ));
+                            throw new InputDataException("Le débit de reprise extrait par la centrale à l'extérieur en occupation ne peut pas être nul", Elem, nameof(Elem.Qv_rep_ZN_occ));
                         }
                     }
                     // Supply mouths may blow no night-cooling air, but the occupied hygiene flows
@@ -666,11 +666,11 @@ namespace RE2020.Services.PreProcessing
 
                         if (Elem.Qv_souf_CH == 0)
                         {
-                            throw new Errors.InputDataException("Le débit de soufflage en mode actif en occupation ne peut pas être nul, il correspond au moins au débit de zone neutre en occupation", Elem, nameof(Elem.Qv_souf_CH));
+                            throw new InputDataException("Le débit de soufflage en mode actif en occupation ne peut pas être nul, il correspond au moins au débit de zone neutre en occupation", Elem, nameof(Elem.Qv_souf_CH));
                         }
                         if (Elem.Qv_souf_ZN_occ == 0)
                         {
-                            throw new Errors.InputDataException("Le débit de soufflage en zone neutre en occupation ne peut pas être nul, il correpsond au moins au débit d'hygiène en occupation", Elem, nameof(Elem.Qv_souf_ZN_occ));
+                            throw new InputDataException("Le débit de soufflage en zone neutre en occupation ne peut pas être nul, il correpsond au moins au débit d'hygiène en occupation", Elem, nameof(Elem.Qv_souf_ZN_occ));
                         }
                     }
                 }
@@ -683,7 +683,7 @@ namespace RE2020.Services.PreProcessing
 
                 bool isEmetteurInOneDuctMouthPresent = false;
                 // facon de determiner toutes les bouches relié a la meca
-                foreach (var bouche_conduit in aBouche_Conduit_Collection)
+                foreach (RT_Data_Bouche_Conduit bouche_conduit in aBouche_Conduit_Collection)
                 {
                     var bouche_conduit_cometh = all_Bouche_Conduit_Collection.GetElementAtIndex(bouche_conduit.Index);
                     if (bouche_conduit_cometh.Have_Emetteur)
@@ -696,7 +696,7 @@ namespace RE2020.Services.PreProcessing
                 // collection.
                 if (isEmetteurInOneDuctMouthPresent)
                 {
-                    foreach (var bouche_conduit in aBouche_Conduit_Collection)
+                    foreach (RT_Data_Bouche_Conduit bouche_conduit in aBouche_Conduit_Collection)
                     {
                         all_Bouche_Conduit_Collection.GetElementAtIndex(bouche_conduit.Index).Have_Emetteur = true;
                     }
@@ -726,7 +726,7 @@ namespace RE2020.Services.PreProcessing
                 double[] epsilon_classe_table = new double[] { 0.8, 0.9, 1 };
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).Epsilon = a_RT_Data_Ven_Meca.Epsilon * epsilon_classe_table[(int)(a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur)];
                 // if no certification then epsilon_echangeur = 0.5 maxi
-                if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RT_Classe_Echangeur.Non_certifiee)
+                if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Declaree)
                 {
                     double epsilon_echangeur_LIM = 0.5;
                     ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).Epsilon = Math.Min(((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).Epsilon, epsilon_echangeur_LIM);
@@ -760,14 +760,14 @@ namespace RE2020.Services.PreProcessing
                 {
                     if (((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).Pch == 0 || ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).Pfr == 0)
                     {
-                        throw new Errors.InputDataException("Ventilation_mecanique de type CTA DAV reliée à un puits hydraulique: les puissances d'échangeur eau/air, Pch et Pfr, doivent être non nulles !", a_RT_Data_Ven_Meca);
+                        throw new InputDataException("Ventilation_mecanique de type CTA DAV reliée à un puits hydraulique: les puissances d'échangeur eau/air, Pch et Pfr, doivent être non nulles !", a_RT_Data_Ven_Meca);
                     }
                 }
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).Type_Regulation = a_RT_Data_Ven_Meca.Type_Regulation;
                 // As for CTA_DAC, T_ENC must be strictly below T_ENF.
                 if (a_RT_Data_Ven_Meca.T_ENC >= a_RT_Data_Ven_Meca.T_ENF)
                 {
-                    throw new Errors.InputDataException("CTA DAV: les températures de consigne de la régulation du taux d'air neuf, T_ENC et T_ENF, doivent être définies telles que T_ENC < T_ENF.", a_RT_Data_Ven_Meca, "T_ENF;T_ENC");
+                    throw new InputDataException("CTA DAV: les températures de consigne de la régulation du taux d'air neuf, T_ENC et T_ENF, doivent être définies telles que T_ENC < T_ENF.", a_RT_Data_Ven_Meca, "T_ENF;T_ENC");
                 }
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).T_aux_AN = a_RT_Data_Ven_Meca.T_aux_AN;
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).T_ENC = a_RT_Data_Ven_Meca.T_ENC;
@@ -876,29 +876,29 @@ namespace RE2020.Services.PreProcessing
                 // Flow validation and emitter detection share one loop. There is no early break,
                 // so every mouth is validated even after an emitter is found.
                 bool isEmetteurInOneDuctMouthPresent = false;
-                foreach (var bouche_conduit in aBouche_Conduit_Collection)
+                foreach (RT_Data_Bouche_Conduit bouche_conduit in aBouche_Conduit_Collection)
                 {
                     Core.COMETH_Data_Bouche_Conduit bc = all_Bouche_Conduit_Collection.GetElementAtIndex(bouche_conduit.Index);
                     if (bc is Core.COMETH_Data_Bouche_Conduit_Repris)
                     {
                         if (bouche_conduit.Qv_rep_CH == 0)
                         {
-                            throw new Errors.InputDataException("Le débit de reprise en mode actif en occupation ne peut pas être nul, il correspond au moins au débit de zone neutre en occupation", bouche_conduit, nameof(bouche_conduit.Qv_rep_CH));
+                            throw new InputDataException("Le débit de reprise en mode actif en occupation ne peut pas être nul, il correspond au moins au débit de zone neutre en occupation", bouche_conduit, nameof(bouche_conduit.Qv_rep_CH));
                         }
                         if (bouche_conduit.Qv_rep_ZN_occ == 0)
                         {
-                            throw new Errors.InputDataException("Le débit de reprise extrait par la centrale à l'extérieur en occupation ne peut pas être nul", bouche_conduit, nameof(bouche_conduit.Qv_rep_ZN_occ));
+                            throw new InputDataException("Le débit de reprise extrait par la centrale à l'extérieur en occupation ne peut pas être nul", bouche_conduit, nameof(bouche_conduit.Qv_rep_ZN_occ));
                         }
                     }
                     if (bc is Core.COMETH_Data_Bouche_Conduit_Soufflage)
                     {
                         if (bouche_conduit.Qv_souf_CH == 0)
                         {
-                            throw new Errors.InputDataException("Le débit de soufflage en mode actif en occupation ne peut pas être nul, il correspond au moins au débit de zone neutre en occupation", bouche_conduit, nameof(bouche_conduit.Qv_souf_CH));
+                            throw new InputDataException("Le débit de soufflage en mode actif en occupation ne peut pas être nul, il correspond au moins au débit de zone neutre en occupation", bouche_conduit, nameof(bouche_conduit.Qv_souf_CH));
                         }
                         if (bouche_conduit.Qv_souf_ZN_occ == 0)
                         {
-                            throw new Errors.InputDataException("Le débit de soufflage en zone neutre en occupation ne peut pas être nul, il correpsond au moins au débit d'hygiène en occupation", bouche_conduit, nameof(bouche_conduit.Qv_souf_ZN_occ));
+                            throw new InputDataException("Le débit de soufflage en zone neutre en occupation ne peut pas être nul, il correpsond au moins au débit d'hygiène en occupation", bouche_conduit, nameof(bouche_conduit.Qv_souf_ZN_occ));
                         }
                     }
                     // One mouth with an emitter is enough to flag the whole system below.
@@ -912,18 +912,18 @@ namespace RE2020.Services.PreProcessing
                 // collection, as in the other double-flow branches.
                 if (isEmetteurInOneDuctMouthPresent)
                 {
-                    foreach (var bouche_conduit in aBouche_Conduit_Collection)
+                    foreach (RT_Data_Bouche_Conduit bouche_conduit in aBouche_Conduit_Collection)
                     {
                         all_Bouche_Conduit_Collection.GetElementAtIndex(bouche_conduit.Index).Have_Emetteur = true;
                     }
                 }
 
-                if (a_RT_Data_Ven_Meca.Is_Rafnoc != RT_Type_FonctionRAFNOC.Non_RaffNOC)
+                if (a_RT_Data_Ven_Meca.Is_Rafnoc != RT_Type_Rafnoc.Pas_de_Fonction_Rafnoc)
                 {
                     // recuperation les débits max soufflage et reprise
                     double Qrep_Rafnoc_consommation = 0;
                     double Qsouf_Rafnoc_consommation = 0;
-                    foreach (var Elem in aBouche_Conduit_Collection)
+                    foreach (RT_Data_Bouche_Conduit Elem in aBouche_Conduit_Collection)
                     {
                         if (Elem.Id_Systeme_Mecanique == a_RT_Data_Ven_Meca.Index)
                         {
@@ -964,7 +964,7 @@ namespace RE2020.Services.PreProcessing
 
                 // A mouth is summed as supply or extract according to its engine type. A mouth of
                 // neither type adds nothing to any total.
-                foreach (var bouche_conduit in aBouche_Conduit_Collection)
+                foreach (RT_Data_Bouche_Conduit bouche_conduit in aBouche_Conduit_Collection)
                 {
                     var bouche_conduit_cometh = all_Bouche_Conduit_Collection.GetElementAtIndex(bouche_conduit.Index);
                     if (bouche_conduit_cometh is Core.COMETH_Data_Bouche_Conduit_Soufflage conduitSouf)
@@ -983,19 +983,19 @@ namespace RE2020.Services.PreProcessing
                 // the error.
                 if (a_RT_Data_Ven_Meca.Pvent_souf_occ != 0 && qvSouf == 0.0)
                 {
-                    throw new Errors.InputDataException($"Centrale double-flux: la somme des débits de soufflage en occupation est nulle alors que la puissance de ventilateur de soufflage est non-nulle en occupation");
+                    throw new InputDataException($"Centrale double-flux: la somme des débits de soufflage en occupation est nulle alors que la puissance de ventilateur de soufflage est non-nulle en occupation");
                 }
                 if (a_RT_Data_Ven_Meca.Pvent_souf_inocc != 0 && qvSoufInocc == 0.0)
                 {
-                    throw new Errors.InputDataException($"Centrale double-flux: la somme des débits de soufflage en inoccupation est nulle alors que la puissance de ventilateur de soufflage est non-nulle en inoccupation");
+                    throw new InputDataException($"Centrale double-flux: la somme des débits de soufflage en inoccupation est nulle alors que la puissance de ventilateur de soufflage est non-nulle en inoccupation");
                 }
                 if (a_RT_Data_Ven_Meca.Pvent_rep_occ != 0 && qvRep == 0.0)
                 {
-                    throw new Errors.InputDataException($"Centrale double-flux: la somme des débits de reprise en occupation est nulle alors que la puissance de ventilateur de reprise est non-nulle en occupation");
+                    throw new InputDataException($"Centrale double-flux: la somme des débits de reprise en occupation est nulle alors que la puissance de ventilateur de reprise est non-nulle en occupation");
                 }
                 if (a_RT_Data_Ven_Meca.Pvent_rep_inocc != 0 && qvRepInocc == 0.0)
                 {
-                    throw new Errors.InputDataException($"Centrale double-flux: la somme des débits de reprise en inoccupation est nulle alors que la puissance de ventilateur de reprise est non-nulle en inoccupation");
+                    throw new InputDataException($"Centrale double-flux: la somme des débits de reprise en inoccupation est nulle alors que la puissance de ventilateur de reprise est non-nulle en inoccupation");
                 }
             }
 
@@ -1011,7 +1011,7 @@ namespace RE2020.Services.PreProcessing
                 var qvRepZNInocc = 0.0;
                 var qvRepZNOcc = 0.0;
 
-                foreach (var bouche_conduit in aBouche_Conduit_Collection)
+                foreach (RT_Data_Bouche_Conduit bouche_conduit in aBouche_Conduit_Collection)
                 {
                     var bouche_conduit_cometh = all_Bouche_Conduit_Collection.GetElementAtIndex(bouche_conduit.Index);
                     if (bouche_conduit_cometh is Core.COMETH_Data_Bouche_Conduit_Soufflage conduitSouf)
@@ -1032,34 +1032,34 @@ namespace RE2020.Services.PreProcessing
                 // mouths.
                 if (a_RT_Data_Ven_Meca.Pvent_souf_CH != 0 && qvSouf == 0.0)
                 {
-                    throw new Errors.InputDataException($"CTA: la somme des débits de soufflage en mode actif est nulle alors que la puissance de ventilateur de soufflage est non-nulle");
+                    throw new InputDataException($"CTA: la somme des débits de soufflage en mode actif est nulle alors que la puissance de ventilateur de soufflage est non-nulle");
                 }
                 if (a_RT_Data_Ven_Meca.Pvent_souf_ZN_inocc != 0 && qvSoufZNInocc == 0.0)
                 {
-                    throw new Errors.InputDataException($"CTA: la somme des débits de soufflage en zone neutre en inoccupation est nulle alors que la puissance de ventilateur de soufflage est non-nulle");
+                    throw new InputDataException($"CTA: la somme des débits de soufflage en zone neutre en inoccupation est nulle alors que la puissance de ventilateur de soufflage est non-nulle");
                 }
                 if (a_RT_Data_Ven_Meca.Pvent_souf_ZN_occ != 0 && qvSoufZNOcc == 0.0)
                 {
-                    throw new Errors.InputDataException($"CTA: la somme des débits de soufflage en zone neutre en occupation est nulle alors que la puissance de ventilateur de soufflage est non-nulle");
+                    throw new InputDataException($"CTA: la somme des débits de soufflage en zone neutre en occupation est nulle alors que la puissance de ventilateur de soufflage est non-nulle");
                 }
                 if (a_RT_Data_Ven_Meca.Pvent_rep_CH != 0 && qvRep == 0.0)
                 {
-                    throw new Errors.InputDataException($"CTA: la somme des débits de reprise en mode actif est nulle alors que la puissance de ventilateur de reprise est non-nulle");
+                    throw new InputDataException($"CTA: la somme des débits de reprise en mode actif est nulle alors que la puissance de ventilateur de reprise est non-nulle");
                 }
                 if (a_RT_Data_Ven_Meca.Pvent_rep_ZN_inocc != 0 && qvRepZNInocc == 0.0)
                 {
-                    throw new Errors.InputDataException($"CTA: la somme des débits de reprise en zone neutre en inoccupation est nulle alors que la puissance de ventilateur de reprise est non-nulle");
+                    throw new InputDataException($"CTA: la somme des débits de reprise en zone neutre en inoccupation est nulle alors que la puissance de ventilateur de reprise est non-nulle");
                 }
                 if (a_RT_Data_Ven_Meca.Pvent_rep_ZN_occ != 0 && qvRepZNOcc == 0.0)
                 {
-                    throw new Errors.InputDataException($"CTA: la somme des débits de reprise en zone neutre en occupation est nulle alors que la puissance de ventilateur de reprise est non-nulle");
+                    throw new InputDataException($"CTA: la somme des débits de reprise en zone neutre en occupation est nulle alors que la puissance de ventilateur de reprise est non-nulle");
                 }
                 // Unlike the checks above, this one holds whatever the fan power. A CTA always
                 // needs a non-zero occupied neutral-zone supply flow, because that flow is the
                 // hygiene flow.
                 if (qvSoufZNOcc == 0.0)
                 {
-                    throw new Errors.InputDataException($"CTA: la somme des débits de soufflage en zone neutre en occupation correspond au débit d'hygiène, elle ne peut pas être nulle.");
+                    throw new InputDataException($"CTA: la somme des débits de soufflage en zone neutre en occupation correspond au débit d'hygiène, elle ne peut pas être nulle.");
                 }
             }
 

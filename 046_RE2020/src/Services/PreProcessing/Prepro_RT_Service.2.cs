@@ -148,7 +148,7 @@ namespace RE2020.Services.PreProcessing
                     // than the entered Tli_ap; equal values pass. The test reads the two fields on
                     // the baie itself, not the factors just placed on aProtection_Autre. It is
                     // skipped whenever Option_Sensibilite is anything other than Non.
-                    if (aSimu.Option_Sensibilite == E_Option_Sensibilite.Non && a_RT_Data_Baie.Tli_ap < a_RT_Data_Baie.Tlid_ap)
+                    if (aSimu.Option_Sensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite && a_RT_Data_Baie.Tli_ap < a_RT_Data_Baie.Tlid_ap)
                     {
                         throw new InputDataException("Dans la protection mobile de la baie, Tlid_ap ne peut pas être supérieur a Tli_ap.", a_RT_Data_Baie, "Tli_ap");
                     }
@@ -2565,7 +2565,7 @@ namespace RE2020.Services.PreProcessing
                     // needs a branch here and in the block below.
                     if (aProtection_Venitien.Type_GPM_SV == E_Type_GPM_SV.Sun_Tracking)
                     {
-                        if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_MaisonIndividuelle
+                        if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_B
                             || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C
                             || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DB
                             || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DC)
@@ -2591,7 +2591,7 @@ namespace RE2020.Services.PreProcessing
                     // blocks: Alpha_sv keeps its initial value and no mode is rejected.
                     if (aProtection_Venitien.Type_GPM_SV == E_Type_GPM_SV.Manuel_Lame_Fixe || aProtection_Venitien.Type_GPM_SV == E_Type_GPM_SV.Automatique_45)
                     {
-                        if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_MaisonIndividuelle || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C
+                        if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_B || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C
                         || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DB
                         || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DC)
                         {
@@ -2609,8 +2609,8 @@ namespace RE2020.Services.PreProcessing
                     // Factor matrices for Th_C, Th_MaisonIndividuelle, Th_DB and Th_DC. Only the
                     // types handled in the two branches below get factors; any other Type_GPM_SV
                     // leaves every Sw_* and Tl_* matrix as created.
-                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C
-                        || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_MaisonIndividuelle
+                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_B
+                        || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C
                         || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DB
                         || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DC)
                     {

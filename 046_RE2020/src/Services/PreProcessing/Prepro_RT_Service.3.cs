@@ -1,5 +1,4 @@
 using RE2020.Core;
-using RE2020.Core.Constants;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -90,7 +89,7 @@ namespace RE2020.Services.PreProcessing
 
             E_Mode_de_calcul mode_calcul = aRT_Data_Simu.Mode_Calcul_RT;
 
-            String departement = aRT_Data_Simu.Departement;
+            String departement = aRT_Data_Simu.Departement.ToString();
             #endregion
 
             //control
@@ -155,7 +154,7 @@ namespace RE2020.Services.PreProcessing
                 else if (local_RT_Data_Espace_Tampon is IData_Espace_Tampon_Extension)
                 {
                     {
-                        if (local_RT_Data_Espace_Tampon is IData_Espace_Tampon_Solarise)
+                        if (local_RT_Data_Espace_Tampon is IRT_Data_Espace_Tampon_Solarise)
                         {
                             if ((local_RT_Data_Espace_Tampon as IRT_Data_Espace_Tampon_Solarise).Paroi_Ext_ET_Collection.Count == 0)
                             {

@@ -6,7 +6,6 @@ using RE2020;
 using RE2020.Core.Engine;
 using RE2020.ObjectManager;
 using RE2020.Services.Typologie;
-using RE2020.Services.ResultTreatment;
     
 
 
@@ -50,7 +49,7 @@ namespace RE2020.Services.PreProcessing
             {
                 if (a_RT_Data_Groupe.SU <= 0)
                 {
-                    throw new InputDataException("La SU doit être strictement supérieure à 0", a_RT_Data_Groupe, nameof(a_RT_Data_Groupe.SURT));
+                    throw new InputDataException("La SU doit être strictement supérieure à 0", a_RT_Data_Groupe, nameof(a_RT_Data_Groupe.SU));
                 }
                 else
                     lSU = a_RT_Data_Groupe.SU;
@@ -86,7 +85,7 @@ namespace RE2020.Services.PreProcessing
 
             // Sans_Horloge is rejected for heating only. The cooling programme type is copied
             // without any check.
-            if (a_RT_Data_Groupe.Type_Pgrm_Ch == E_Sans_Programmation_Horaire.Sans_Horloge)
+            if (a_RT_Data_Groupe.Type_Pgrm_Ch == RT_Type_Pgrm_Ch.Sans_Horloge)
             {
                 throw new InputDataException("Le paramètre Type_Pgrm_Ch au niveau du groupe d'index " + a_RT_Data_Groupe.Index + " ne peut pas prendre la valeur 0 (Sans_Horloge)");
             }
@@ -177,7 +176,7 @@ namespace RE2020.Services.PreProcessing
             // Th_EB in category 2, and any active sensitivity option widen the bounds to ±10000,
             // which effectively removes them.
             if ((aRT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_ERef) ||
-                ((aRT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB) && (a_RT_Data_Groupe.Categorie_CE==E_Categorie_CE.Categorie_2))||(aRT_Data_Simu.Option_Sensibilite!=E_Option_Sensibilite.Non_Active))
+                ((aRT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB) && (a_RT_Data_Groupe.Categorie_CE==E_Categorie_CE.Categorie_2))||(aRT_Data_Simu.Option_Sensibilite!=E_Option_Sensibilite.Sans_Etude_Sensibilite))
                 {
                 lCOMETH_Data_Groupe.TempAirMax = 10000;
                 lCOMETH_Data_Groupe.TempAirMin = -10000;
@@ -296,7 +295,7 @@ namespace RE2020.Services.PreProcessing
                 // A thermal bridge with detailed calculation is taken as entered, with its own
                 // length and orientation. Otherwise it must have no masks and is split into four
                 // equal pieces.
-                if (lRT_Data_Lineaire.Is_Detail_Calcul == RT_Oui_Non.Non) // detail de calcul pas pris en compte
+                if (lRT_Data_Lineaire.Is_Detail_Calcul == E_Simplifiee_Detaillee.Simplifiee) // detail de calcul pas pris en compte
                 {
                     COMETH_Data_Lineaire lCOMETH_Data_Lineaire = Convert_Data_Lineaire(lRT_Data_Lineaire, aRT_Data_Simu, aCollect_COMETH_Data_Masque_Collection, aCollect_Ori_Alpha, aCollect_Ori_Beta,
                         lRT_Data_Lineaire.Ll, lRT_Data_Lineaire.Alpha, lRT_Data_Lineaire.Beta, lCOMETH_Data_Groupe.Is_Climatise);
@@ -374,7 +373,7 @@ namespace RE2020.Services.PreProcessing
                                 }
 
                                 // ventilateur local uniquement en clim
-                                if (lRT_Data_Emetteur.Gest_vcv != E_Gest_vcv_Mode.Pas_de_gestion)
+                                if (lRT_Data_Emetteur.Gest_vcv != E_Gestion_Ventilation.Pas_De_Ventilateur)
                                 {
                                     lCOMETH_Data_Groupe.Ventilateur_Local_Collection.Add(Convert_Data_Ventilateur_Local(lRT_Data_Emetteur));
                                 }
@@ -782,7 +781,7 @@ namespace RE2020.Services.PreProcessing
                 lCOMETH_Data_Inertie.Cms = 850 * a_Agr;
                 lCOMETH_Data_Inertie.Ams = 3 * a_Agr;
             }
-            else if (lInertie_Sequentielle == E_Inertie_Sequentielle.Par_saisie_utilisateur)
+            else if (lInertie_Sequentielle == E_Inertie_Sequentielle.Custom)
             {
                 lCOMETH_Data_Inertie.Cms = a_RT_Data_Inertie.Cms_surf * a_Agr;
                 lCOMETH_Data_Inertie.Ams = a_RT_Data_Inertie.Ams_surf * a_Agr;
@@ -812,7 +811,7 @@ namespace RE2020.Services.PreProcessing
                 lCOMETH_Data_Inertie.Cma = 6000 * a_Agr;
                 lCOMETH_Data_Inertie.Ama = 1 * a_Agr;
             }
-            else if (lInertie_Annuelle == E_Inertie_Annuelle.Par_saisie_utilisateur)
+            else if (lInertie_Annuelle == E_Inertie_Annuelle.Custom)
             {
                 lCOMETH_Data_Inertie.Cma = a_RT_Data_Inertie.Cma_surf * a_Agr;
                 lCOMETH_Data_Inertie.Ama = a_RT_Data_Inertie.Ama_surf * a_Agr;

@@ -1,13 +1,12 @@
 using System;
 using System.Collections.Generic;
-using RE2020.Business.Data;
 using RE2020.Core;
 using RE2020.Core.Engine;
 using static System.Math;
 
 namespace RE2020.Services.PreProcessing
 {
-	internal class Prepro_RT_Service : COMETH_Objet
+	internal partial class Prepro_RT_Service : COMETH_Objet
 	{
 		#region Methodes Metiers
 
@@ -58,7 +57,7 @@ namespace RE2020.Services.PreProcessing
 				aOutput.Psil = a_RT_Data_Lineaire.Psil;
 			}
 			
-			if (a_RT_Data_Lineaire.Is_Detail_Calcul == RT_Oui_Non.Non)
+			if (a_RT_Data_Lineaire.Is_Detail_Calcul == E_Simplifiee_Detaillee.Simplifiee)
 			{
 				aOutput.Is_Detail_Calcul = false;
 			}
@@ -69,7 +68,7 @@ namespace RE2020.Services.PreProcessing
 			aOutput.Is_Vegetalise = false;
 			aOutput.T_Simul_Deb_V = 0;
 			aOutput.T_Simul_Fin_V = 0;
-			if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_CE  || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C)
+			if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_B  || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C)
             {
 				
 				aOutput.Sfl_NonVegetalise_annee = a_RT_Data_Lineaire.Sf_cl;
@@ -87,7 +86,7 @@ namespace RE2020.Services.PreProcessing
 				aOutput.Sfl_NonVegetalise_ete = 0.02;
 
 			}
-			else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_CE || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DC)
+			else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_B || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DC)
 			{
 				aOutput.Sfl_NonVegetalise_annee = a_RT_Data_Lineaire.Sf_cl;
 				if((a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DC) & aIs_Climatise==true)
@@ -216,7 +215,7 @@ namespace RE2020.Services.PreProcessing
 			}
 
 			// Récupération du type de calcul
-			if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_CE  || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DC)
+			if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_B  || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DC)
 			{
 				// Only climatised Th_DB/Th_DC take separate summer coefficients. Every other case
 				// here reuses the annual ones for summer.

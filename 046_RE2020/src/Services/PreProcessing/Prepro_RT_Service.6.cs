@@ -10,7 +10,7 @@ namespace RE2020.Services.PreProcessing
     /// <summary>
     /// RT_Service implementation of Prepro
     /// </summary>
-    internal class Prepro_RT_Service : RE2020.Core.Engine.COMETH_Objet
+    internal partial class Prepro_RT_Service : RE2020.Core.Engine.COMETH_Objet
     {
         /// <summary>
         /// Builds the engine zone from one input zone. It validates usage, height, groups, the
@@ -64,7 +64,7 @@ namespace RE2020.Services.PreProcessing
 
             COMETH_Data_Zone result = new COMETH_Data_Zone();
             E_Mode_de_calcul v_Mode_de_calcul = aRT_Data_Simu.Mode_Calcul_RT;
-            E_Zone_Climatique v_d_2_zone_climatique = aRT_Data_Simu.Departement;
+            E_Zone_Climatique v_d_2_zone_climatique = Outil_Climat.GetZoneClimatique((int)aRT_Data_Simu.Departement);
             result.Index = a_RT_Data_Zone.Index;
 
             double Azone = 0;
@@ -395,7 +395,7 @@ namespace RE2020.Services.PreProcessing
                                         // other outlet type sets aBoucheConduitReprise. The error
                                         // branches below depend on this exact mapping, so change
                                         // the flags and the messages together.
-                                        if (v_COMETH_Data_Bouche_Conduit.Type_Bouche_Conduit == RT_Type_Bouche_Conduit.Reprise)
+                                        if (v_COMETH_Data_Bouche_Conduit.Type_Bouche_Conduit == E_Type_Bouche.Repris)
                                             aBoucheConduitEssouffle = true;
                                         else
                                             aBoucheConduitReprise = true;
@@ -627,8 +627,8 @@ namespace RE2020.Services.PreProcessing
                     // Ventilation_Mecanique_Collection through Index_Systeme_Mecanique. So the
                     // entries added above, and their order, decide which system each outlet is
                     // tied to.
-                    RE2020.Core.Engine.NORBEMEX_Data_Ventilation_Mecanique a_COMETH_Data_Ventilation_Mecanique = result.Ventilation_Mecanique_Collection.GetElementAtIndex(aCOMETH_Data_Bouche_Conduit.Index_Systeme_Mecanique); 
-                    if (a_COMETH_Data_Ventilation_Mecanique is IData_Ventilation_Mecanique_DAV)
+                    RE2020.NORBEMEX_Data_Ventilation_Mecanique a_COMETH_Data_Ventilation_Mecanique = result.Ventilation_Mecanique_Collection.GetElementAtIndex(aCOMETH_Data_Bouche_Conduit.Index_Systeme_Mecanique); 
+                    if (a_COMETH_Data_Ventilation_Mecanique is RE2020.Core.Engine.NORBEMEX_Centrale_Double_Flux_DAV)
                     {
                         if (aCOMETH_Data_Bouche_Conduit is RE2020.Core.COMETH_Data_Bouche_Conduit_Repris aCOMETH_Data_Bouche_Conduit_Repris)
                         {
@@ -678,7 +678,7 @@ namespace RE2020.Services.PreProcessing
                                     {
                                         foreach (RT_Data_Bouche_Conduit v_COMETH_Data_Bouche_Conduit in v_COMETH_Data_Groupe.Bouche_Conduit_Collection)
                                         {
-                                            if (v_COMETH_Data_Bouche_Conduit.Id_Systeme_Mecanique == v_COMETH_Data_Ventilation_Mecanique.Index && v_COMETH_Data_Bouche_Conduit.Type_Bouche_Conduit == RT_Type_Bouche_Conduit.Reprise)
+                                            if (v_COMETH_Data_Bouche_Conduit.Id_Systeme_Mecanique == v_COMETH_Data_Ventilation_Mecanique.Index && v_COMETH_Data_Bouche_Conduit.Type_Bouche_Conduit == E_Type_Bouche.Repris)
                                             {
                                                 if(v_COMETH_Data_Ventilation_Mecanique is IData_Ventilation_Mecanique_Extension v_VM_Ext)
                                                 {
@@ -727,7 +727,7 @@ namespace RE2020.Services.PreProcessing
                                 {
                                     foreach (RT_Data_Bouche_Conduit v_COMETH_Data_Bouche_Conduit in v_COMETH_Data_Groupe.Bouche_Conduit_Collection)
                                     {
-                                        if (v_COMETH_Data_Bouche_Conduit.Id_Systeme_Mecanique == v_COMETH_Data_Ventilation_Mecanique.Index && v_COMETH_Data_Bouche_Conduit.Type_Bouche_Conduit == RT_Type_Bouche_Conduit.Reprise)
+                                        if (v_COMETH_Data_Bouche_Conduit.Id_Systeme_Mecanique == v_COMETH_Data_Ventilation_Mecanique.Index && v_COMETH_Data_Bouche_Conduit.Type_Bouche_Conduit == E_Type_Bouche.Repris)
                                         {
                                             if(v_COMETH_Data_Ventilation_Mecanique is IData_Ventilation_Mecanique_Extension v_VM_Ext)
                                             {

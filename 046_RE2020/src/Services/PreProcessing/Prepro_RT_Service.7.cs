@@ -816,7 +816,7 @@ namespace RE2020.Services.PreProcessing
                                                 // is tied to this distribution. The test only runs
                                                 // while a heating or mixed intergroup distribution
                                                 // of some generation is being processed.
-                                                if (lBouche.Type_Bouche_Conduit == E_Type_Bouche_Conduit.Reprise) {
+                                                if (lBouche.Type_Bouche_Conduit == E_Type_Bouche.Repris) {
                                                     throw new InputDataException(@"Un émetteur ne peut pas être défini sur une bouche-conduit de reprise.", lBouche);
                                                 }
                                                 if (lEmet.Distribution_Groupe_Chaud != null && lEmet.Distribution_Groupe_Chaud.Id_Dist_1re == lDistriIn.Index)
@@ -994,7 +994,7 @@ namespace RE2020.Services.PreProcessing
                                         {
                                             foreach (RT_Data_Emetteur lEmet in lBouche.Emetteur_Collection)
                                             {
-                                                if (lBouche.Type_Bouche_Conduit == E_Type_Bouche_Conduit.Reprise) {
+                                                if (lBouche.Type_Bouche_Conduit == E_Type_Bouche.Repris) {
                                                     throw new InputDataException(@"Un émetteur ne peut pas être défini sur une bouche-conduit de reprise.", lBouche);
                                                 }
                                                 if (lEmet.Distribution_Groupe_Chaud != null && lEmet.Distribution_Groupe_Chaud.Id_Dist_1re == lDistriIn.Index)
@@ -1058,7 +1058,7 @@ namespace RE2020.Services.PreProcessing
                                         {
                                             bool? lSoufflage = null;
                                             for (int i = 0; i < lDistriInChaud.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection.Count; i++) {
-                                                if (lDistriInChaud.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection[i].Type_2nd == E_Type_2nd.Reseau_Distribution_Fictif) {
+                                                if (lDistriInChaud.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection[i].Type_2nd == RT_Type_2nd.Reseau_Distribution_Fictif) {
                                                     // lSoufflage stays null until the first fictive
                                                     // secondary sets it. Every later fictive secondary
                                                     // of the same primary is compared with that first
@@ -1253,7 +1253,7 @@ namespace RE2020.Services.PreProcessing
                                 lProjet.Generation_Collection[lProjet.Generation_Collection.Count - 1].Gestion_Regulation_Generation.Dist_Primaire_Chaud_Collection.Count - 1] is COMETH_Data_Distribution_Intergroupe_Chaud) {
                                 if ( (lProjet.Generation_Collection[lProjet.Generation_Collection.Count - 1].Gestion_Regulation_Generation.Dist_Primaire_Chaud_Collection[
                                     lProjet.Generation_Collection[lProjet.Generation_Collection.Count - 1].Gestion_Regulation_Generation.Dist_Primaire_Chaud_Collection.Count - 1]
-                                    as COMETH_Data_Distribution_Intergroupe_Chaud).Type_Prim != RT_Type_Prim.Reseau_Distribution_Fictif)
+                                    as COMETH_Data_Distribution_Intergroupe_Chaud).Type_Prim != RT_Type_2nd.Reseau_Distribution_Fictif)
                                 {
                                     lThetaMaxDispDistriGeneration = this.Calcul_Theta_Max_Distribution_Primaire_Ch(
                                         lProjet.Generation_Collection[lProjet.Generation_Collection.Count - 1].Gestion_Regulation_Generation.Dist_Primaire_Chaud_Collection);
@@ -1663,7 +1663,7 @@ namespace RE2020.Services.PreProcessing
                                         {
                                             bool? lSoufflage = null;
                                             for (int i = 0; i < lDistriInFroid.Ges_Reg_Primaire_Froid.Dist_Second_Froid_Collection.Count; i++) {
-                                                if (lDistriInFroid.Ges_Reg_Primaire_Froid.Dist_Second_Froid_Collection[i].Type_2nd == E_Type_2nd.Reseau_Distribution_Fictif) {
+                                                if (lDistriInFroid.Ges_Reg_Primaire_Froid.Dist_Second_Froid_Collection[i].Type_2nd == RT_Type_2nd.Reseau_Distribution_Fictif) {
                                                     if (lSoufflage != null) {
                                                         if (lDistriInFroid.Ges_Reg_Primaire_Froid.Dist_Second_Froid_Collection[i].IsConnectedToBoucheConduit != lSoufflage) {
                                                             throw new InputDataException(@"Une distribution intergroupe fictive ne peut pas être reliée à la fois à une émission/distribution sur l'air soufflé de la ventilation et une émission/distribution sur l'air ambiant du groupe");
@@ -1793,7 +1793,7 @@ namespace RE2020.Services.PreProcessing
                         {
                             if (lProjet.Generation_Collection[lProjet.Generation_Collection.Count - 1].
                                 Gestion_Regulation_Generation.Dist_Primaire_Froid_Collection[lProjet.Generation_Collection[lProjet.Generation_Collection.Count - 1].Gestion_Regulation_Generation.Dist_Primaire_Froid_Collection.Count - 1].Type_Prim
-                                != RT_Type_Prim.Reseau_Distribution_Fictif)
+                                != RT_Type_2nd.Reseau_Distribution_Fictif)
                             {
                                 lThetaMaxDispDistriGenerationFroid = this.Calcul_Theta_Max_Distribution_Primaire_Fr(lProjet.Generation_Collection[lProjet.Generation_Collection.Count - 1].
                                     Gestion_Regulation_Generation.Dist_Primaire_Froid_Collection);

@@ -1,8 +1,5 @@
 using RE2020.Core;
 using RE2020.Core.Engine;
-using RE2020.Services.GenChauff_Solaire;
-using RE2020.Services.PCAD;
-using RE2020.Services.Ventilation;
 using System;
 using System.Collections.Generic;
 

@@ -1,7 +1,6 @@
 using System;
 using RE2020.Core;
 using RE2020.Core.Engine;
-using RE2020.Core.Utils;
 using RE2020.Services.Typologie;
 
 namespace RE2020.Services.PreProcessing
@@ -568,7 +567,7 @@ namespace RE2020.Services.PreProcessing
                         temp.Grad_Ecl = E_Grad_Ecl.Gradation_manuelle_en_fonction_de_lumiere_du_jour;
                         temp.Fr_Grad_Ecl = E_Fr_Grad_ecl.Gestion_non_fractionnee;
 
-                        if (temp.Gest_Ecl == E_Gest_Ecl.Pas_de_gestion || temp.Gest_Ecl == E_Gest_Ecl.Interrupteur_manuel_marche_arret || temp.Gest_Ecl == E_Gest_Ecl.Interrupteur_manuel_et_programmation_horaire || temp.Grad_Ecl == E_Grad_Ecl.Pas_de_gradation || temp.Grad_Ecl == E_Grad_Ecl.Gradation_manuelle_en_fonction_de_lumiere_du_jour)
+                        if (temp.Gest_Ecl == E_Gest_Ecl.Pas_De_Commande || temp.Gest_Ecl == E_Gest_Ecl.Interrupteur_manuel_marche_arret || temp.Gest_Ecl == E_Gest_Ecl.Interrupteur_manuel_et_programmation_horaire || temp.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel || temp.Grad_Ecl == E_Grad_Ecl.Gradation_manuelle_en_fonction_de_lumiere_du_jour)
                             temp.Pecl_aux = 0;
 
                     }
@@ -607,7 +606,7 @@ namespace RE2020.Services.PreProcessing
                         temp.Gest_Ecl = E_Gest_Ecl.Interrupteur_manuel_marche_arret;
                         temp.Grad_Ecl = E_Grad_Ecl.Gradation_manuelle_en_fonction_de_lumiere_du_jour;
                     }
-                    else if (aTypologie is Typologie_Immeuble_bureaux && aRT_Ecl.Locaux_Bureau == E_Locaux_Bureau.Open_space)
+                    else if (aTypologie is Typologie_Immeuble_bureaux && aRT_Ecl.Locaux_Bureau == E_Locaux_Bureau.Bureau)
                     {
                         double lPeclOld = aRT_Ecl.Pecl_tot;
                         // The top-up applies only when the declared Pecl_tot is below 10. At 10 or
@@ -650,7 +649,7 @@ namespace RE2020.Services.PreProcessing
                     }
                     else if (aTypologie is Typologie_Centre_Commerciel_Magasin_ZI)
                     {
-                        if (aRT_Ecl.Locaux_Commerce_Magazin_ZI == E_Locaux_Commerce_Magazin_ZI.Pas_local_Cuisine || aRT_Ecl.Locaux_Commerce_Magazin_ZI == E_Locaux_Commerce_Magazin_ZI.Aire_De_Vente)
+                        if (aRT_Ecl.Locaux_Commerce_Magazin_ZI == E_Locaux_Commerce_Magazin_ZI.Petit_Magasin || aRT_Ecl.Locaux_Commerce_Magazin_ZI == E_Locaux_Commerce_Magazin_ZI.Aire_De_Vente)
                         {
                             // For sales areas and the Pas_local_Cuisine case the value is floored
                             // at 4.5, so 3 becomes 4.5 and 6 stays 6. Other locals of this
@@ -671,8 +670,8 @@ namespace RE2020.Services.PreProcessing
             // This reads the input's own Gest_Ecl and Grad_Ecl, not the values forced into temp by
             // the mode branches. With no management or a manual switch, and with no dimming or
             // manual daylight dimming, Pecl_aux ends at 0 whatever the mode set.
-            if (aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Pas_de_gestion || aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Interrupteur_manuel_marche_arret || aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Interrupteur_manuel_et_programmation_horaire)
-                if (aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Gradation_manuelle_en_fonction_de_lumiere_du_jour || aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Pas_de_gradation)
+            if (aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Pas_De_Commande || aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Interrupteur_manuel_marche_arret || aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Interrupteur_manuel_et_programmation_horaire)
+                if (aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Gradation_manuelle_en_fonction_de_lumiere_du_jour || aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel)
                     temp.Pecl_aux = 0;
 
 

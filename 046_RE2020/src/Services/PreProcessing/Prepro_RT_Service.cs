@@ -1,3 +1,4 @@
+using RE2020.Core.Enums;
 using RE2020.Core;
 using RE2020.Core.Engine;
 using RE2020.Services.Typologie;
@@ -162,7 +163,7 @@ namespace RE2020.Services.PreProcessing
             // A reference calculation on a window without a mobile shade replaces all declared
             // solar and light factors with reference values. The annual and summer factors then
             // receive the same values.
-            if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_ERef && aData_Baie.Type_PM == E_Type_PM.Sans_PM)
+            if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_ERef && aData_Baie.Type_PM == E_Type_PM.Pas_PM)
             {
                 double lSw1 = 0.0;
                 double lSw2 = 0.0;
@@ -248,7 +249,7 @@ namespace RE2020.Services.PreProcessing
 
             // This check reads the declared Tli_sp and Tlid_sp, not the values adjusted above. It
             // runs only when the simulation has no perturbation option.
-            if (aSimu.Option_Sensibilite == E_Option_Sensibilite.Sans_Perturbation
+            if (aSimu.Option_Sensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite
                 && aData_Baie.Tli_sp < aData_Baie.Tlid_sp)
             {
                 throw new InputDataException("Dans la baie, Tlid ne peut pas être supérieur a Tli.", aData_Baie, nameof(aData_Baie.Tli_sp_interpole));

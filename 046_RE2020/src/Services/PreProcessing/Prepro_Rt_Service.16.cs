@@ -1,65 +1,11 @@
 using System;
 using RE2020.Core;
 using RE2020.Core.Engine;
-using RE2020.Core.Structure;
-using RE2020.Services.Addon;
-using RE2020.Services.Addon._2CV;
-using RE2020.Services.Basic;
-using RE2020.Services.ERL;
-using RE2020.Services.Generation;
-using RE2020.Services.Generation.PV;
-using RE2020.Services.ImportData;
-using RE2020.Services.Lux;
-using RE2020.Services.PreProcessing.Useful_Data;
-using RE2020.Services.PreProcessing.Useful_Data.Window;
-using RE2020.Services.PuitsClimatique;
 using RE2020.Services.Simu;
 using RE2020.Services.Typologie;
-using RE2020.Services.Useful;
-using RE2020.Services.Useful.Prix_Besoin;
-using RE2020.Services.Valeur_Reference;
-using RE2020.Services.Ventilation;
-using RE2020.Services.Ventilation.VMC;
 using System.Collections.Generic;
 using System.Linq;
-using COMETH.Services.Constantes.BSO;
-using MathNet.Numerics.LinearAlgebra.Double;
-using PIMENT.Services.Constantes.SimulStatIndex;
-using RE2020.Core.Lux;
-using RE2020.Services.Eau;
-using RE2020.Services.Ecs;
-using RE2020.Services.EnergieRenouvelable._2CV;
-using RE2020.Services.Simu.Utils;
-using RE2020.Services.Systeme;
-using RE2020.Services.ThermiqueZone;
-using Constante = RE2020.Services.Basic.Constante;
-using RT_Base_Service = RE2020.Services.Systeme.RT_Base_Service;
-using RT_Data_Eau = RE2020.Core.RT_Data_Eau;
-using RT_Data_Installations_Systemes = RE2020.Core.RT_Data_Installations_Systemes;
-using RT_Data_Table_Enceinte_PAC_AirWater = RE2020.Core.RT_Data_Table_Enceinte_PAC_AirWater;
-using RT_Data_Table_Enceinte_PAC_Double_Service = RE2020.Core.RT_Data_Table_Enceinte_PAC_Double_Service;
-using RT_Data_Table_Enceinte_PAC_Simple_Service = RE2020.Core.RT_Data_Table_Enceinte_PAC_Simple_Service;
-using RT_Data_Table_PAC_Booster_Collection = RE2020.Core.RT_Data_Table_PAC_Booster_Collection;
-using RT_Data_Table_PAC_Collection = RE2020.Core.RT_Data_Table_PAC_Collection;
-using RT_Data_Table_PAC_PAC_3CL_Collection = RE2020.Core.RT_Data_Table_PAC_PAC_3CL_Collection;
-using RT_Data_Table_Résistance_Electrique_Collection = RE2020.Core.RT_Data_Table_Résistance_Electrique_Collection;
-using SRT_Parameters_Service = RE2020.Services.Systeme.SRT_Parameters_Service;
-using Solver = RE2020.Services.Systeme.Solver;
 using System.Xml.Serialization;
-using RE2020.Services.Validation;
-using MathNet.Numerics.LinearAlgebra.Generic;
-using RE2020.Services.Ecs.Table_PAC;
-using RE2020.Services.Emission_Distribution;
-using RE2020.Services.Ventilation.Serialisation;
-using RE2020.Services.Astre;
-using RT_Data_Entete = RE2020.Core.RT_Data_Entete;
-using RE2020.Services.Life;
-using RE2020.Services.Useful_2020;
-using RE2020.Services.Status;
-using RE2020.Services.Valeur_Reference.Hydraulique;
-using RE2020.Services.Systeme.EGuide;
-using RE2020.Services.Typologie.Residentiel_MaisonIndiv;
-using RE2020.Services.Typologie.Residentiel_Collectif;
 
 namespace RE2020.Services.PreProcessing
 {
@@ -78,7 +24,7 @@ namespace RE2020.Services.PreProcessing
             COMETH_Data_Ventilation_Mecanique data_Ventilation_Mecanique = new COMETH_Data_VMC_Double_Flux();
             // Synchronising the ground-coupled duct with mechanical over-ventilation is refused
             // unless night cooling by over-ventilation is enabled.
-            if (a_RT_Data_Ven_Meca.Synchro_Surventil_Puits == RT_Type_Surventilation_Puits.Surventilation_Puits && a_RT_Data_Ven_Meca.Is_Raf_noc == RT_Oui_Non.Non)
+            if (a_RT_Data_Ven_Meca.Synchro_Surventil_Puits == RT_Type_Surventilation_Puits.Surventilation_Puits && a_RT_Data_Ven_Meca.Is_Raf_noc == RT_Type_Rafnoc.Pas_de_Fonction_Rafnoc)
                 throw new Exception("La synchronisation entre passage dans le puits climatique et surventilation mécanique nécessite la présence d'une fonction de rafraichissement par surventilation mécanique.");
 
             data_Ventilation_Mecanique.Index = a_RT_Data_Ven_Meca.Index;
@@ -91,7 +37,7 @@ namespace RE2020.Services.PreProcessing
 
             // Without certification the already reduced value is also capped at 0.5. The
             // sensitivity factors below apply after this cap.
-            if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RT_Certification_Echangeur.Pas_de_certification)
+            if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RE2020.RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Declaree)
             {
                 var cehn_efficace_no_certif = 0.5;
                 (data_Ventilation_Mecanique as COMETH_Data_VMC_Double_Flux).Epsilon = Math.Min(cehn_efficace_no_certif, (data_Ventilation_Mecanique as COMETH_Data_VMC_Double_Flux).Epsilon);
@@ -152,7 +98,7 @@ namespace RE2020.Services.PreProcessing
                 // Throws if the outlet collection is empty. The loop below visits element 0 again,
                 // which does not change the maximum.
                 double maxBesh = deltaBeshPointe[(int)aBouche_Conduit_Collection[0].Type_Regul_Res];// En Bréviaire, dans le fichier Constantes.dat, il est noté DELTA_BESH = 14., sauf cas spécifiques du prétraitement.
-                foreach (var item in aBouche_Conduit_Collection)
+                foreach (RT_Data_Bouche_Conduit item in aBouche_Conduit_Collection)
                 {
                     maxBesh = Math.Max(deltaBeshPointe[(int)item.Type_Regul_Res], maxBesh);
                 }
@@ -186,10 +132,10 @@ namespace RE2020.Services.PreProcessing
             var aRes_Data_Ventilation_Naturelle_Hybride = new COMETH_Data_Ventilation_Naturelle_Hybride();
             aRes_Data_Ventilation_Naturelle_Hybride.Index = a_RT_Data_Ventilation_Mecanique.Index;
             List<E_Type_Ventilation_NatHyb> aVentilationMeca = new List<E_Type_Ventilation_NatHyb>(0);
-            foreach (var groupe in aRT_Data_Zone.Groupe_Collection)
+            foreach (RT_Data_Groupe groupe in aRT_Data_Zone.Groupe_Collection)
             {
 
-                foreach (var aRT_Data_Ventilation_Naturelle_Hybride in groupe.Ventilation_Naturelle_Hybride_Collection)
+                foreach (RT_Data_Ventilation_Naturelle_Hybride aRT_Data_Ventilation_Naturelle_Hybride in groupe.Ventilation_Naturelle_Hybride_Collection)
                 {
                     if (aRT_Data_Ventilation_Naturelle_Hybride.Id_Systeme_Mecanique == a_RT_Data_Ventilation_Mecanique.Index)
                     {
@@ -233,7 +179,7 @@ namespace RE2020.Services.PreProcessing
             {
                 a_RT_Data_Ventilation_Mecanique.H_gd.CopyTo(aRes_Data_Ventilation_Naturelle_Hybride.H_gd, 0);
             }
-            else if (a_RT_Data_Ventilation_Mecanique.Origine_Horaire == E_Origine_Horaires_Ven_Hyb.Calcul)
+            else if (a_RT_Data_Ventilation_Mecanique.Origine_Horaire == E_Origine_Horaires_Ven_Hyb.Avis_Technique)
             {
                 if (aTypologie_Base is Typologie_Maison_Individuelle)
                 {
@@ -537,8 +483,8 @@ namespace RE2020.Services.PreProcessing
                     throw new InputDataException("La valeur du Loc_Occ_Pass dans les baies doit être 0 (Faux) ou 1 (Vrai)");
                 }
             }
-            else if (((aZone == E_Zone_Climatique.H1B) || (aZone == E_Zone_Climatique.H2B)) && (aAltitude == E_Classe_Altitude.Inferieure_a_400)
-                     || ((aZone == E_Zone_Climatique.H1C || aZone == E_Zone_Climatique.H2C) && (aAltitude == E_Classe_Altitude.Inferieure_a_400 || aAltitude == E_Classe_Altitude.Entre_400m_et_800m_inclus))
+            else if (((aZone == E_Zone_Climatique.H1B) || (aZone == E_Zone_Climatique.H2B)) && (aAltitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
+                     || ((aZone == E_Zone_Climatique.H1C || aZone == E_Zone_Climatique.H2C) && (aAltitude == E_Classe_Altitude.Entre_0m_et_400m_inclus || aAltitude == E_Classe_Altitude.Entre_400m_et_800m_inclus))
                      || ((aZone == E_Zone_Climatique.H2D || aZone == E_Zone_Climatique.H3) && (aAltitude == E_Classe_Altitude.Superieure_a_800m || aAltitude == E_Classe_Altitude.Entre_400m_et_800m_inclus))
                      )//Dossier 30.8 - R2 - E1 - Valeur de référence du facteur solaire et transmission lumineuse de référence
             {
@@ -574,7 +520,7 @@ namespace RE2020.Services.PreProcessing
                         aFacteurSolaire = 0.65; // dans les autres locaux spécifiques
                 }
             }
-            else if ((aZone == E_Zone_Climatique.H2D || aZone == E_Zone_Climatique.H3) && (aAltitude == E_Classe_Altitude.Inferieure_a_400))
+            else if ((aZone == E_Zone_Climatique.H2D || aZone == E_Zone_Climatique.H3) && (aAltitude == E_Classe_Altitude.Entre_0m_et_400m_inclus))
             {
                 if (aLoc_Occ_Pass == 0)// Locaux occupés classiques
                 {

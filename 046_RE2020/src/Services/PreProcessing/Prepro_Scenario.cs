@@ -700,7 +700,7 @@ namespace RE2020.Services.PreProcessing
             IndOccGpm = new float[len];
 
             // Selecteur de mode de calcul
-            if (aMode == E_Mode_de_calcul.RE2020_Maison_individuelle || aMode == E_Mode_de_calcul.Th_C || aMode == E_Mode_de_calcul.Th_DB || aMode == E_Mode_de_calcul.Th_DC)
+            if (aMode == E_Mode_de_calcul.Th_B || aMode == E_Mode_de_calcul.Th_C || aMode == E_Mode_de_calcul.Th_DB || aMode == E_Mode_de_calcul.Th_DC)
             {
                 // These modes follow the calendar month, while the Th_EB, Th_EC and Th_ERef modes
                 // read a fixed month. Any other mode throws below, after the buffers are allocated

@@ -4,10 +4,8 @@ using System;
 using System.Xml.Linq;
 using System.Linq;
 using System.Globalization;
-using RE2020.Data.DataBase;
 using RE2020.Services.PostProcessing;
 using RE2020.Core;
-using RE2020.Core.Interface;
 
 namespace RE2020.Services.PreProcessing
 {
@@ -37,7 +35,7 @@ namespace RE2020.Services.PreProcessing
             // Returns true when the scenario must be rebuilt and false only when the cached one
             // can be reused. Modes fall into two families, RT2020/Th_C and Th_EB/Th_EC/Th_ERef.
             // Moving from one family to the other always forces a rebuild.
-            if (((mMode == E_Mode_de_calcul.RT2020 || mMode == E_Mode_de_calcul.Th_C) && (aMode == E_Mode_de_calcul.RT2020 || aMode == E_Mode_de_calcul.Th_C))
+            if (((mMode == E_Mode_de_calcul.Th_B || mMode == E_Mode_de_calcul.Th_C) && (aMode == E_Mode_de_calcul.Th_B || aMode == E_Mode_de_calcul.Th_C))
                 || ((mMode == E_Mode_de_calcul.Th_EB || mMode == E_Mode_de_calcul.Th_EC || mMode == E_Mode_de_calcul.Th_ERef) && (aMode == E_Mode_de_calcul.Th_EB || aMode == E_Mode_de_calcul.Th_EC || aMode == E_Mode_de_calcul.Th_ERef)))
             {
                 // Any change of usage, zone area or dwelling count invalidates the cache.

@@ -1,5 +1,4 @@
 using RE2020.Core.Outils;
-using RE2020.Data.DataBase;
 using RE2020.Services.Typologie;
 
 namespace RE2020.Services.PreProcessing

@@ -1,7 +1,7 @@
+using RE2020.Math_GARTARA;
 using System;
 using System.Collections;
 using System.Collections.Generic;
-using RE2020.Math_CSTB;
 
 
 namespace RE2020.Services.Typologie

@@ -1,5 +1,4 @@
 using System;
-using RT2012.CalculRT2012;
 
 namespace RE2020.Services.Typologie
 {
@@ -70,7 +69,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override double GetM_BGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieur_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A")
                     return 0.05;
@@ -158,11 +157,11 @@ namespace RE2020.Services.Typologie
                 return 0;
         }
 
-        public override double GetM_BBruit(string aZoneMeteo, RT_Niveau_Exposition_Bruit Exp_BR_Groupe, RT_Usage aRT_Usage, Services.E_Categorie_CE Categorie_CE)
+        public override double GetM_BBruit(string aZoneMeteo, RT_Niveau_Exposition_Bruit Exp_BR_Groupe, RT_Usage aRT_Usage, E_Categorie_CE Categorie_CE)
         {
             // Only Category_3 receives a modulation; zone and noise exposure do not change the
             // result.
-            if (Categorie_CE == Services.E_Categorie_CE.Categorie_3)
+            if (Categorie_CE == E_Categorie_CE.Categorie_3)
                 return 0.2;
             else
                 return 0;
@@ -173,22 +172,22 @@ namespace RE2020.Services.Typologie
             return 0;
         }
 
-        public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, Services.E_Categorie_CE aE_Categorie_Ce)
+        public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
             // Below 400 m the result is 0 for any category. Above 400 m, only Category_1 is
             // modulated.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieur_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
-                if (aE_Categorie_Ce == Services.E_Categorie_CE.Categorie_1)
+                if (aE_Categorie_Ce == E_Categorie_CE.Categorie_1)
                     return 0.1;
                 else
                     return 0.0;
             }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce == Services.E_Categorie_CE.Categorie_1)
+                if (aE_Categorie_Ce == E_Categorie_CE.Categorie_1)
                     return 0.2;
                 else
                     return 0.0;
@@ -197,21 +196,21 @@ namespace RE2020.Services.Typologie
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
         }
 
-        public override double Get_DH_max(string aZoneMeteo, double aSmoy_logement, Services.E_Categorie_CE categorie_1_2_groupe, RT_Oui_Non Is_climatise, RT_Usage aRT_Usage, RT_Oui_Non Is_Surelevation_Clim)
+        public override double Get_DH_max(string aZoneMeteo, double aSmoy_logement, E_Categorie_CE categorie_1_2_groupe, RT_Oui_Non Is_climatise, RT_Usage aRT_Usage, RT_Oui_Non Is_Surelevation_Clim)
         {
             // Category_1 not air-conditioned, or air-conditioned outside H3 and H2D, gets 3300.
             // Air-conditioned Category_1 in H3 or H2D gets 8000. Category_1 with an Is_climatise
             // other than Oui or Non reaches the exception.
-            if ((categorie_1_2_groupe == Services.E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Non)
-                || (categorie_1_2_groupe == Services.E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Oui
+            if ((categorie_1_2_groupe == E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Non)
+                || (categorie_1_2_groupe == E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Oui
                 && (aZoneMeteo != "H3" && aZoneMeteo != "H2D")))
                 return 3300;
-            else if (categorie_1_2_groupe == Services.E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Oui
+            else if (categorie_1_2_groupe == E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Oui
                 && (aZoneMeteo == "H3" || aZoneMeteo == "H2D"))
                 return 8000;
-            else if (categorie_1_2_groupe == Services.E_Categorie_CE.Categorie_2)
+            else if (categorie_1_2_groupe == E_Categorie_CE.Categorie_2)
                 return 9500;
-            else if (categorie_1_2_groupe == Services.E_Categorie_CE.Categorie_3)
+            else if (categorie_1_2_groupe == E_Categorie_CE.Categorie_3)
                 return double.PositiveInfinity;
             else
                 throw new InputDataException("La catégorie de contraintes extérieures n'est pas reconnue.");
@@ -227,14 +226,14 @@ namespace RE2020.Services.Typologie
             return 163;
         }
 
-        public override double GetM_CType(Services.E_Categorie_CE aE_Categorie_Ce)
+        public override double GetM_CType(E_Categorie_CE aE_Categorie_Ce)
         {
             // Category_2 and Category_3 share the same value.
-            if (aE_Categorie_Ce == Services.E_Categorie_CE.Categorie_1)
+            if (aE_Categorie_Ce == E_Categorie_CE.Categorie_1)
                 return 6.4;
-            else if (aE_Categorie_Ce == Services.E_Categorie_CE.Categorie_2)
+            else if (aE_Categorie_Ce == E_Categorie_CE.Categorie_2)
                 return 10.4;
-            else if (aE_Categorie_Ce == Services.E_Categorie_CE.Categorie_3)
+            else if (aE_Categorie_Ce == E_Categorie_CE.Categorie_3)
                 return 10.4;
             else
                 throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2/CE3 pour le calcul du MCtype maximum moyen.");
@@ -242,7 +241,7 @@ namespace RE2020.Services.Typologie
 
         public override double GetM_CGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage, DateTime date_depot_PC)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieur_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A")
                     return 0.0;
@@ -309,11 +308,11 @@ namespace RE2020.Services.Typologie
                 throw new InputDataException("Classe d'altitude inconnue");
         }
 
-        public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, Services.E_Categorie_CE aE_Categorie_Ce)
+        public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
             // Every known class gives 0, but an unrecognised class still throws, so the input is
             // still validated.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieur_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.0;
@@ -333,7 +332,7 @@ namespace RE2020.Services.Typologie
             return 0;
         }
 
-        public override double GetM_CSurf_tot(double aCep_nr_MaxMoyen, double aSREF_Batiment_usage_zone, RT_Usage aRT_Usage, DateTime date_depot_PC, RT_TypesReseauUrbain aType_Reseau, Services.RT_Oui_Non aIs_Reseau_Classe)
+        public override double GetM_CSurf_tot(double aCep_nr_MaxMoyen, double aSREF_Batiment_usage_zone, RT_Usage aRT_Usage, DateTime date_depot_PC, RT_TypesReseauUrbain aType_Reseau, RT_Oui_Non aIs_Reseau_Classe)
         {
             // Same shape as the Bbio surface term, and zero at 500 (113 - 0.226 × 500 = 0).
             // Example: 100 gives (113 - 22.6) / 163 ≈ 0.555 with the 163 maximum. aCep_nr_MaxMoyen
@@ -344,9 +343,9 @@ namespace RE2020.Services.Typologie
                 return 0;
         }
 
-        public override double GetM_CCat(string aZoneMeteo, Services.E_Categorie_CE aE_Categorie_CE, RT_Usage aRT_Usage)
+        public override double GetM_CCat(string aZoneMeteo, E_Categorie_CE aE_Categorie_CE, RT_Usage aRT_Usage)
         {
-            if (aE_Categorie_CE == Services.E_Categorie_CE.Categorie_3)
+            if (aE_Categorie_CE == E_Categorie_CE.Categorie_3)
                 return 0.05;
             else
                 return 0;
@@ -385,7 +384,7 @@ namespace RE2020.Services.Typologie
             return m_CGes;
         }
 
-        public override double GetM_CSurf(double aMCtype, double aSREF_Zone, int aNbLogement, Services.E_Categorie_CE aE_Categorie_Ce)
+        public override double GetM_CSurf(double aMCtype, double aSREF_Zone, int aNbLogement, E_Categorie_CE aE_Categorie_Ce)
         {
             double SREF_LIMITE_CAT1 = 1000;
             double SREF_LIMITE_CAT2_CAT3 = 500;
@@ -393,7 +392,7 @@ namespace RE2020.Services.Typologie
             // Category_1 uses a 1000 threshold. Every other category, Category_3 included, uses
             // 500 with its own slope, and none of them throws. Both branches reach 0 at their
             // threshold. Example for the 500 branch: 260 gives (500 - 260) / 2400 = 0.1.
-            if (aE_Categorie_Ce == Services.E_Categorie_CE.Categorie_1)
+            if (aE_Categorie_Ce == E_Categorie_CE.Categorie_1)
             {
                 if (aSREF_Zone <= SREF_LIMITE_CAT1)
                     return (aSREF_Zone - 1000) / 6270;

@@ -1,4 +1,3 @@
-using RT2012.CalculRT2012;
 
 namespace RE2020.Services.Typologie
 {

@@ -1,5 +1,4 @@
 using System;
-using RT2012.CalculRT2012;
 
 namespace RE2020.Services.Typologie
 {
@@ -92,7 +91,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override double GetM_BGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieur_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A")
                     return 0.1;
@@ -176,11 +175,11 @@ namespace RE2020.Services.Typologie
             return 0;
         }
 
-        public override double GetM_BBruit(string aZoneMeteo, RT_Niveau_Exposition_Bruit Exp_BR_Groupe, RT_Usage aRT_Usage, Services.E_Categorie_CE Categorie_CE)
+        public override double GetM_BBruit(string aZoneMeteo, RT_Niveau_Exposition_Bruit Exp_BR_Groupe, RT_Usage aRT_Usage, E_Categorie_CE Categorie_CE)
         {
             // The zone is checked only for Category_3. Other categories return 0 without
             // validating it, so a bad zone string throws only in that case.
-            if (Categorie_CE == Services.E_Categorie_CE.Categorie_3)
+            if (Categorie_CE == E_Categorie_CE.Categorie_3)
             {
                 if (aZoneMeteo == "H1A")
                     return 0.05;
@@ -210,11 +209,11 @@ namespace RE2020.Services.Typologie
             return 0;
         }
 
-        public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, Services.E_Categorie_CE aE_Categorie_Ce)
+        public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
             // Depends on altitude class alone and is the same for every category. In the retail
             // typology, by contrast, only Category_1 is modulated.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieur_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.2;
@@ -224,21 +223,21 @@ namespace RE2020.Services.Typologie
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
         }
 
-        public override double Get_DH_max(string aZoneMeteo, double aSmoy_logement, Services.E_Categorie_CE categorie_1_2_groupe, RT_Oui_Non Is_climatise, RT_Usage aRT_Usage, RT_Oui_Non Is_Surelevation_Clim)
+        public override double Get_DH_max(string aZoneMeteo, double aSmoy_logement, E_Categorie_CE categorie_1_2_groupe, RT_Oui_Non Is_climatise, RT_Usage aRT_Usage, RT_Oui_Non Is_Surelevation_Clim)
         {
             // Category_1 not air-conditioned, or air-conditioned outside H3 and H2D, gets 550.
             // Air-conditioned Category_1 in H3 or H2D and Category_2 both get 1600. Category_3 is
             // unbounded.
-            if ((categorie_1_2_groupe == Services.E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Non)
-                || (categorie_1_2_groupe == Services.E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Oui
+            if ((categorie_1_2_groupe == E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Non)
+                || (categorie_1_2_groupe == E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Oui
                 && (aZoneMeteo != "H3" && aZoneMeteo != "H2D")))
                 return 550;
-            else if (categorie_1_2_groupe == Services.E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Oui
+            else if (categorie_1_2_groupe == E_Categorie_CE.Categorie_1 && Is_climatise == RT_Oui_Non.Oui
                 && (aZoneMeteo == "H3" || aZoneMeteo == "H2D"))
                 return 1600;
-            else if (categorie_1_2_groupe == Services.E_Categorie_CE.Categorie_2)
+            else if (categorie_1_2_groupe == E_Categorie_CE.Categorie_2)
                 return 1600;
-            else if (categorie_1_2_groupe == Services.E_Categorie_CE.Categorie_3)
+            else if (categorie_1_2_groupe == E_Categorie_CE.Categorie_3)
                 return double.PositiveInfinity;
             else
                 throw new InputDataException("La catégorie de contraintes extérieures n'est pas reconnue.");
@@ -257,14 +256,14 @@ namespace RE2020.Services.Typologie
 
         }
 
-        public override double GetM_CType(Services.E_Categorie_CE aE_Categorie_Ce)
+        public override double GetM_CType(E_Categorie_CE aE_Categorie_Ce)
         {
             // Category_2 and Category_3 share the value 2.
-            if (aE_Categorie_Ce == Services.E_Categorie_CE.Categorie_1)
+            if (aE_Categorie_Ce == E_Categorie_CE.Categorie_1)
                 return 1.7;
-            else if (aE_Categorie_Ce == Services.E_Categorie_CE.Categorie_2)
+            else if (aE_Categorie_Ce == E_Categorie_CE.Categorie_2)
                 return 2;
-            else if (aE_Categorie_Ce == Services.E_Categorie_CE.Categorie_3)
+            else if (aE_Categorie_Ce == E_Categorie_CE.Categorie_3)
                 return 2;
             else
                 throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2/CE3 pour le calcul du MCtype maximum moyen.");
@@ -274,7 +273,7 @@ namespace RE2020.Services.Typologie
         {
             // Unlike GetM_BGeo here, negative values appear for both H2C and H3 below 400 m (-0.05
             // each).
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieur_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A")
                     return 0.1;
@@ -341,10 +340,10 @@ namespace RE2020.Services.Typologie
                 throw new InputDataException("Classe d'altitude inconnue");
         }
 
-        public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, Services.E_Categorie_CE aE_Categorie_Ce)
+        public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
             // Depends on altitude class alone and is the same for every category.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieur_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
@@ -364,18 +363,18 @@ namespace RE2020.Services.Typologie
             return 0;
         }
 
-        public override double GetM_CSurf_tot(double aCep_nr_MaxMoyen, double aSREF_Batiment_usage_zone, RT_Usage aRT_Usage, DateTime date_depot_PC, RT_TypesReseauUrbain aType_Reseau, Services.RT_Oui_Non aIs_Reseau_Classe)
+        public override double GetM_CSurf_tot(double aCep_nr_MaxMoyen, double aSREF_Batiment_usage_zone, RT_Usage aRT_Usage, DateTime date_depot_PC, RT_TypesReseauUrbain aType_Reseau, RT_Oui_Non aIs_Reseau_Classe)
         {
             // No total-surface modulation of Cep for this typology, unlike retail in an industrial
             // zone.
             return 0;
         }
 
-        public override double GetM_CCat(string aZoneMeteo, Services.E_Categorie_CE aE_Categorie_CE, RT_Usage aRT_Usage)
+        public override double GetM_CCat(string aZoneMeteo, E_Categorie_CE aE_Categorie_CE, RT_Usage aRT_Usage)
         {
             // As with GetM_BBruit, only Category_3 validates the zone, and every other category
             // returns 0.
-            if (aE_Categorie_CE == Services.E_Categorie_CE.Categorie_3)
+            if (aE_Categorie_CE == E_Categorie_CE.Categorie_3)
             {
                 if (aZoneMeteo == "H1A")
                     return 0.0;
@@ -476,11 +475,11 @@ namespace RE2020.Services.Typologie
         /// Category_3 is rejected here with InputDataException, unlike GetM_CType and the retail
         /// typology. Callers must pass Category_1 or Category_2.
         /// </summary>
-        public override double GetM_CSurf(double aMCtype, double aSREF_Zone, int aNbLogement, Services.E_Categorie_CE aE_Categorie_Ce)
+        public override double GetM_CSurf(double aMCtype, double aSREF_Zone, int aNbLogement, E_Categorie_CE aE_Categorie_Ce)
         {
             double SREF_LIMITE = 500;
 
-            if (aE_Categorie_Ce == Services.E_Categorie_CE.Categorie_1)
+            if (aE_Categorie_Ce == E_Categorie_CE.Categorie_1)
             {
                 // The test is strict < 500, yet both formulas already reach 0 at 500 (0.25 -
                 // 0.0005 × 500 = 0), so the value is continuous. Example: 200 gives 0.15 for
@@ -490,7 +489,7 @@ namespace RE2020.Services.Typologie
                 else
                     return 0.0;
             }
-            else if (aE_Categorie_Ce == Services.E_Categorie_CE.Categorie_2)
+            else if (aE_Categorie_Ce == E_Categorie_CE.Categorie_2)
             {
                 if (aSREF_Zone < SREF_LIMITE)
                     return 0.55 - 0.0011 * aSREF_Zone;

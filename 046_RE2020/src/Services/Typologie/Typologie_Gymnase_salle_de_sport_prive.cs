@@ -73,7 +73,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         override public double GetM_BGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage)
         {
-            if (E_Classe_Altitude.Inferieure_ou_egale_a_400m == aE_Classe_Altitude)
+            if (E_Classe_Altitude.Entre_0m_et_400m_inclus == aE_Classe_Altitude)
             {
                 if ("H1A" == aZoneMeteo) return 0.00;
                 if ("H1B" == aZoneMeteo) return 0.10;
@@ -153,7 +153,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         override public double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.00;
 
             if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
@@ -226,7 +226,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         override public double GetM_CGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage, DateTime date_depot_PC)
         {
-            if (E_Classe_Altitude.Inferieure_ou_egale_a_400m == aE_Classe_Altitude)
+            if (E_Classe_Altitude.Entre_0m_et_400m_inclus == aE_Classe_Altitude)
             {
                 if ("H1A" == aZoneMeteo) return 0.00;
                 if ("H1B" == aZoneMeteo) return 0.10;
@@ -276,7 +276,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         override public double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.00;
             if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {

@@ -1,6 +1,4 @@
 using System;
-using E_Lot_HE_PartieCommune;
-using E_Lot_HE_ExclusifPrive;
 
 namespace RE2020.Services.Typologie
 {
@@ -72,7 +70,7 @@ namespace RE2020.Services.Typologie
         {
             // The room must have been registered in the constructor. The mode cast to int must be
             // between 0 and 4, or indexing the five-entry array throws.
-            return m_C1[aRTLocal.Locaux_Hopital_partie_nuit.ToString()][(int)aRTLocal.Gest_Ecl];
+            return ((double[])m_C1[aRTLocal.Locaux_Hopital_partie_nuit.ToString()])[(int)aRTLocal.Gest_Ecl];
         }
 
         /// <summary>
@@ -81,7 +79,7 @@ namespace RE2020.Services.Typologie
         public override double getEiref(RT_Data_Eclairage aRTLocal)
         {
             // Reads the night-ward room field of the lighting data, not the hotel one.
-            return m_EIref[aRTLocal.Locaux_Hopital_partie_nuit.ToString()];
+            return (double)m_EIref[aRTLocal.Locaux_Hopital_partie_nuit.ToString()];
         }
 
         public override double Get_Nb_Bouchon()
@@ -105,7 +103,7 @@ namespace RE2020.Services.Typologie
             // negative (H2A at or below 400 m gives -0.05).
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egal_a_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
 
                     switch (aZoneMeteo)
                     {
@@ -236,7 +234,7 @@ namespace RE2020.Services.Typologie
             // constraints.
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egal_a_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
                     return 0;
 
                 case E_Classe_Altitude.Entre_400m_et_800m_inclus:
@@ -337,7 +335,7 @@ namespace RE2020.Services.Typologie
             // Same two-level layout and error handling as GetM_BGeo, with its own values.
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egal_a_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
 
                     switch (aZoneMeteo)
                     {
@@ -433,7 +431,7 @@ namespace RE2020.Services.Typologie
             // Only the class above 800 m raises this term, by 0.1, whatever the category.
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egal_a_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
                     return 0;
 
                 case E_Classe_Altitude.Entre_400m_et_800m_inclus:

@@ -101,7 +101,7 @@ namespace RE2020.Services.Typologie
             // The altitude class is tested before the zone, so an unknown altitude class throws
             // even with a valid zone. Only the eight exact, case-sensitive codes H1A to H3 are
             // accepted; anything else throws InputDataException. The usage argument is not read.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_entre_0m_et_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 switch (aZoneMeteo)
                 {
@@ -189,7 +189,7 @@ namespace RE2020.Services.Typologie
         {
             // The steps are 0, 0.1 and 0.2 by altitude class, the same as GetM_CAlt, and the
             // category is not read.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_entre_0m_et_400m_inclus) { return 0; }
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) { return 0; }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus) { return 0.1; }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m) { return 0.2; }
             else throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -256,7 +256,7 @@ namespace RE2020.Services.Typologie
         {
             // The same rules as GetM_BGeo apply: altitude first, then exact zone codes, and the
             // usage and date arguments are not read.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_entre_0m_et_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 switch (aZoneMeteo)
                 {
@@ -309,7 +309,7 @@ namespace RE2020.Services.Typologie
 
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_entre_0m_et_400m_inclus) { return 0; }
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) { return 0; }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus) { return 0.1; }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m) { return 0.2; }
             else throw new InputDataException("L'altitude rentrée n'est pas reconnue.");

@@ -1,5 +1,4 @@
 using System;
-using E_Lot_HE_ExclusifPrive;
 
 
 namespace RE2020.Services.Typologie
@@ -54,7 +53,7 @@ namespace RE2020.Services.Typologie
         {
             // Reads the hotel room field. A room type absent from the constructor fails the
             // lookup, and a mode above index 4 is out of range.
-            return m_C1[aRTLocal.Locaux_Hotel_1_ou_2etoiles_Jour.ToString()][(int)aRTLocal.Gest_Ecl];
+            return ((double[])m_C1[aRTLocal.Locaux_Hotel_1_ou_2etoiles_Jour.ToString()])[(int)aRTLocal.Gest_Ecl];
         }
 
         /// <summary>
@@ -62,7 +61,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override double getEiref(RT_Data_Eclairage aRTLocal)
         {
-            return m_EIref[aRTLocal.Locaux_Hotel_1_ou_2etoiles_Jour.ToString()];
+            return (double)m_EIref[aRTLocal.Locaux_Hotel_1_ou_2etoiles_Jour.ToString()];
         }
 
         public override double Get_Nb_Bouchon()
@@ -85,7 +84,7 @@ namespace RE2020.Services.Typologie
             // throw InputDataException. H2A at or below 400 m gives a negative term, -0.10.
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egal_a_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
 
                     switch (aZoneMeteo)
                     {
@@ -222,7 +221,7 @@ namespace RE2020.Services.Typologie
             // argument is not read.
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egal_a_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
                     return 0;
 
                 case E_Classe_Altitude.Entre_400m_et_800m_inclus:
@@ -314,7 +313,7 @@ namespace RE2020.Services.Typologie
             // 400 m is again negative.
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egal_a_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
 
                     switch (aZoneMeteo)
                     {
@@ -410,7 +409,7 @@ namespace RE2020.Services.Typologie
             // Unlike the hospital, this term rises with each altitude class: 0, 0.1, then 0.2.
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egal_a_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
                     return 0;
 
                 case E_Classe_Altitude.Entre_400m_et_800m_inclus:

@@ -103,7 +103,7 @@ namespace RE2020.Services.Typologie
             // The altitude class is checked first, so an unknown class throws even when the zone
             // is valid. Zone codes must match exactly, case included; the usage argument is not
             // read.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_entre_0m_et_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 switch (aZoneMeteo)
                 {
@@ -190,7 +190,7 @@ namespace RE2020.Services.Typologie
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
             // The steps are 0, 0.1 and 0.2 by altitude class, and the category is not read.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_entre_0m_et_400m_inclus) { return 0; }
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) { return 0; }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus) { return 0.1; }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m) { return 0.2; }
             else throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -251,7 +251,7 @@ namespace RE2020.Services.Typologie
         public override double GetM_CGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage, DateTime date_depot_PC)
         {
             // The same rules as GetM_BGeo apply, and the usage and date arguments are not read.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_entre_0m_et_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 switch (aZoneMeteo)
                 {
@@ -304,7 +304,7 @@ namespace RE2020.Services.Typologie
 
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_entre_0m_et_400m_inclus) { return 0; }
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) { return 0; }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus) { return 0.1; }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m) { return 0.2; }
             else throw new InputDataException("L'altitude rentrée n'est pas reconnue.");

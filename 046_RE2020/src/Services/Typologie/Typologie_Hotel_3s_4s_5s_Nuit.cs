@@ -76,7 +76,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override Double GetM_BGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 switch (aZoneMeteo)
                 {
@@ -188,7 +188,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override Double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0;
             }
@@ -279,7 +279,7 @@ namespace RE2020.Services.Typologie
 
         public override Double GetM_CGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage, DateTime date_depot_PC)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 switch (aZoneMeteo)
                 {
@@ -358,7 +358,7 @@ namespace RE2020.Services.Typologie
         }
         public override Double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0;
             }

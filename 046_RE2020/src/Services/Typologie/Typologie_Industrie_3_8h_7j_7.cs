@@ -146,7 +146,7 @@ namespace RE2020.Services.Typologie
         {
             // Si l'altitude est inférieure ou égale à 400m (c'est-à-dire qu'on récupère la valeur par défaut renseignée par les 
             // rédacteurs de la RT 2012)
-            if (aE_Classe_Altitude == E_Classe_Altitude.Valeur_Par_Defaut)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 // Zone names are compared exactly and case-sensitively. "h1a", a padded name or
                 // null matches nothing and reaches the throw rather than a default. The altitude
@@ -316,7 +316,7 @@ namespace RE2020.Services.Typologie
             
             {
                 // Si l'altitude est inférieure à 400m (valeur par defaut entrée par l'utilisateur dans le libellé de l'altitude)
-                if (aE_Classe_Altitude == E_Classe_Altitude.Valeur_Par_Defaut)
+                if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 {
                     // No altitude modulation in the default band, whatever the category.
                     return 0;
@@ -452,7 +452,7 @@ namespace RE2020.Services.Typologie
         public override double GetM_CGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage, DateTime date_depot_PC)
         {
             // Si l'altitude est inférieure à 400m (valeur par defaut entrée par l'utilisateur dans le libellé de l'altitude)
-            if (aE_Classe_Altitude == E_Classe_Altitude.Valeur_Par_Defaut)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 // Zone matching is the same as in GetM_BGeo: exact, case-sensitive, and null
                 // reaches the throw. The values differ from MBGeo in several zones, so the two
@@ -511,7 +511,7 @@ namespace RE2020.Services.Typologie
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
             // Si l'altitude est inférieure à 400m (valeur par defaut entrée par l'utilisateur dans le libellé de l'altitude)
-            if (aE_Classe_Altitude == E_Classe_Altitude.Valeur_Par_Defaut)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 // 0 in the default band for every category.
                 return 0;
@@ -578,7 +578,7 @@ namespace RE2020.Services.Typologie
         /// <param name="aBbio_MaxMoyen"></param>
         /// <param name="aSREF_Batiment_usage_zone"></param>
         /// <returns></returns>
-        public override double GetM_CSurf_tot(double aCep_nr_MaxMoyen, double aSREF_Batiment_usage_zone, RT_Usage aRT_Usage, DateTime date_depot_PC, RT_TypesReseauUrbain aType_Reseau = RT_TypesReseauUrbain.Aucun, RT_Oui_Non aIs_Reseau_Classe = RT_Oui_Non.Non)
+        public override double GetM_CSurf_tot(double aCep_nr_MaxMoyen, double aSREF_Batiment_usage_zone, RT_Usage aRT_Usage, DateTime date_depot_PC, RT_TypesReseauUrbain aType_Reseau = RT_TypesReseauUrbain.Sans_Objet, RT_Oui_Non aIs_Reseau_Classe = RT_Oui_Non.Non)
         {
             // Inclusive at 5000, where 15 - 0.003 × 5000 = 0, so there is no jump. Example: SREF
             // 1000 with Cep_nr_MaxMoyen 290 gives (15 - 3) / 290 ≈ 0.041. The network type and

@@ -146,7 +146,7 @@ namespace RE2020.Services.Typologie
         {
             // Si l'altitude est inférieure ou égale à 400m (c'est-à-dire qu'on récupère la valeur par défaut renseignée par les 
             // rédacteurs de la RT 2012)
-            if (aE_Classe_Altitude == E_Classe_Altitude.Valeur_Par_Defaut)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 // Zone names must match exactly and case-sensitively; null or any other spelling
                 // reaches the throw. The altitude class is tested first, so an unknown class
@@ -302,7 +302,7 @@ namespace RE2020.Services.Typologie
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
             // Si l'altitude est inférieure à 400m (valeur par defaut entrée par l'utilisateur dans le libellé de l'altitude)
-            if (aE_Classe_Altitude == E_Classe_Altitude.Valeur_Par_Defaut)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 // No altitude modulation in the default band, whatever the category.
                 return 0;
@@ -437,7 +437,7 @@ namespace RE2020.Services.Typologie
         public override double GetM_CGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage, DateTime date_depot_PC)
         {
             // Si l'altitude est inférieure à 400m (valeur par defaut entrée par l'utilisateur dans le libellé de l'altitude)
-            if (aE_Classe_Altitude == E_Classe_Altitude.Valeur_Par_Defaut)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 // Same exact, case-sensitive zone matching as GetM_BGeo, with null reaching the
                 // throw. The values differ from MBGeo in most zones, so the two tables cannot be
@@ -496,7 +496,7 @@ namespace RE2020.Services.Typologie
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
             // Si l'altitude est inférieure à 400m (valeur par defaut entrée par l'utilisateur dans le libellé de l'altitude)
-            if (aE_Classe_Altitude == E_Classe_Altitude.Valeur_Par_Defaut)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 // 0 in the default band for every category.
                 return 0;
@@ -565,7 +565,7 @@ namespace RE2020.Services.Typologie
         /// <param name="aBbio_MaxMoyen"></param>
         /// <param name="aSREF_Batiment_usage_zone"></param>
         /// <returns></returns>
-        public override double GetM_CSurf_tot(double aCep_nr_MaxMoyen, double aSREF_Batiment_usage_zone, RT_Usage aRT_Usage, DateTime date_depot_PC, RT_TypesReseauUrbain aType_Reseau = RT_TypesReseauUrbain.Aucun, RT_Oui_Non aIs_Reseau_Classe = RT_Oui_Non.Non)
+        public override double GetM_CSurf_tot(double aCep_nr_MaxMoyen, double aSREF_Batiment_usage_zone, RT_Usage aRT_Usage, DateTime date_depot_PC, RT_TypesReseauUrbain aType_Reseau = RT_TypesReseauUrbain.Sans_Objet, RT_Oui_Non aIs_Reseau_Classe = RT_Oui_Non.Non)
         {
             // Only the year of the filing date is read; month and day play no part.
             int year = date_depot_PC.Year;
@@ -576,18 +576,18 @@ namespace RE2020.Services.Typologie
                 // Only a classified network with a filing year inside the bounded window tested
                 // here uses the 365 / 0.073 pair. Example: SREF 1000 with Cep_nr_MaxMoyen 94 gives
                 // (365 - 73) / 94 ≈ 3.106.
-                if (aType_Reseau!=RT_TypesReseauUrbain.Aucun && aIs_Reseau_Classe == RT_Oui_Non.Oui && year >= 2025 && year <2028)
+                if (aType_Reseau!=RT_TypesReseauUrbain.Sans_Objet && aIs_Reseau_Classe == RT_Oui_Non.Oui && year >= 2025 && year <2028)
                 {
                     return (365 - 0.073 * aSREF_Batiment_usage_zone) / aCep_nr_MaxMoyen;
                 }
-                else if (aType_Reseau != RT_TypesReseauUrbain.Aucun && aIs_Reseau_Classe == RT_Oui_Non.Oui && year >= 2028)
+                else if (aType_Reseau != RT_TypesReseauUrbain.Sans_Objet && aIs_Reseau_Classe == RT_Oui_Non.Oui && year >= 2028)
                 {
                     // This branch and every later one return the same 265 / 0.053 formula, so
                     // outside that window the network type and classification do not change the
                     // result. Example: SREF 1000 gives (265 - 53) / 94 ≈ 2.255.
                     return (265 - 0.053 * aSREF_Batiment_usage_zone) / aCep_nr_MaxMoyen;
                 }
-                else if (aType_Reseau != RT_TypesReseauUrbain.Aucun)
+                else if (aType_Reseau != RT_TypesReseauUrbain.Sans_Objet)
                 {
                     return (265 - 0.053 * aSREF_Batiment_usage_zone) / aCep_nr_MaxMoyen;
                 }

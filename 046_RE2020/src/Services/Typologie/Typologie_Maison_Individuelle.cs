@@ -1,5 +1,3 @@
-using SOLROLIO;
-using RE2020.Utilitaires;
 
 namespace RE2020.Services.Typologie
 {

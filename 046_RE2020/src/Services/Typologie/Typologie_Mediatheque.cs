@@ -101,7 +101,7 @@ internal class Typologie_Mediatheque : Typologie_Tertiaire
     {
         // The modulation depends on both the altitude class and the weather zone. The zone is
         // compared with ==, which is ordinal and case-sensitive, so "h1a" is not accepted.
-        if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+        if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
         {
             if (aZoneMeteo == "H1A")
             {
@@ -381,7 +381,7 @@ internal class Typologie_Mediatheque : Typologie_Tertiaire
     {
         // This table has the same shape as the Bbio geographic table but different values. The two
         // must not be swapped when one is edited.
-        if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+        if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
         {
             if (aZoneMeteo == "H1A")
             {
@@ -511,7 +511,7 @@ internal class Typologie_Mediatheque : Typologie_Tertiaire
     {
         // All three altitude classes give 0, but an unrecognised class still throws. The input is
         // therefore validated even though the value never changes.
-        if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+        if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
         {
             return 0.0;
         }

@@ -87,7 +87,7 @@ namespace RE2020.Services.Typologie
     /// </summary>
     public override double GetM_BGeo (string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage)
     {
-      if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_Inferieure_400m) //(Alt <= 400)
+      if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) //(Alt <= 400)
       {
         if (aZoneMeteo == "H3")
         {
@@ -250,7 +250,7 @@ namespace RE2020.Services.Typologie
     /// </summary>
     public override double GetM_BAlt (E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
     {
-      if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_Inferieure_400m) // (Alt <= 400m)
+      if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) // (Alt <= 400m)
       {
         return 0;
       }
@@ -330,7 +330,7 @@ namespace RE2020.Services.Typologie
     /// </summary>
     public override double GetM_CGeo (string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage, DateTime date_depot_PC)
     {
-      if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_Inferieure_400m) //(Alt <= 400)
+      if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) //(Alt <= 400)
       {
         if (aZoneMeteo == "H3")
         {
@@ -447,7 +447,7 @@ namespace RE2020.Services.Typologie
 
     public override double GetM_CAlt (E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
     {
-      if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_Inferieure_400m) //(Alt <= 400m)
+      if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) //(Alt <= 400m)
       {
         return 0;
       }

@@ -93,7 +93,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override double GetM_BGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 //const double H1A < 400m = 0.1
                 if (aZoneMeteo == "H1A")
@@ -276,7 +276,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 const double M_BAlt = 0;
                 return M_BAlt;
@@ -393,7 +393,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override double GetM_CGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage, DateTime date_depot_PC)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 //src="RE2020\bin\Debug\net5.0\data\RE2020_F30c_Table 17 (p39)_Hotel_Residence secondaire_FJT_CiteU sans etablissement sanitaire_CEP max_inf-400m.jpg" alt="RE2020_F30c_Table 17 (p39)_Hotel_Residence secondaire_FJT_CiteU sans etablissement sanitaire_CEP max_inf-400m">
                 //const double H1A < 400m = 0.10
@@ -546,7 +546,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 const double M_CAlt = 0;
                 return M_CAlt;

@@ -2,9 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 
-using SOLROLIO;
 using RE2020.Math_GARTARA;
-using RE2020.Utilitaires;
 
 namespace RE2020.Services.Typologie
 {
@@ -66,7 +64,7 @@ namespace RE2020.Services.Typologie
             if (aRT_Usage == RT_Usage.Maison_individuelle)
             {
 
-                if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+                if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 {
                     if (aZoneMeteo == "H3") { return -0.100; }
                     if (aZoneMeteo == "H2B") { return 0.000; }
@@ -110,7 +108,7 @@ namespace RE2020.Services.Typologie
             }
             else if (aRT_Usage == RT_Usage.Residentiel_collectif)
             {
-                if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+                if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 {
                     if (aZoneMeteo == "H3") { return -0.100; }
                     if (aZoneMeteo == "H2B") { return 0.000; }
@@ -322,7 +320,7 @@ namespace RE2020.Services.Typologie
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
             //On ne tient pas compte de la catégorie CE.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m) { return (0); }
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) { return (0); }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus) { return (0.3); }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m) { return (0.6); }
             else { throw new InputDataException("L'altitude rentrée n'est pas reconnue."); } //NG1
@@ -431,7 +429,7 @@ namespace RE2020.Services.Typologie
             if (aRT_Usage == RT_Usage.Maison_individuelle)
             {
 
-                if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+                if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 {
                     // Only the calendar year of the filing date matters: any date in 2025 or later
                     // gives the newer value.
@@ -474,7 +472,7 @@ namespace RE2020.Services.Typologie
 
             else if (aRT_Usage == RT_Usage.Residentiel_collectif)
             {
-                if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+                if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 {
                     if (aZoneMeteo == "H3") { return -0.15; }
                     if (aZoneMeteo == "H2B") { return 0.000; }
@@ -650,7 +648,7 @@ namespace RE2020.Services.Typologie
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
             //On ne tient pas compte de la catégorie CE.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m) { return (0); }
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) { return (0); }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus) { return (0.2); }
             else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m) { return (0.4); }
             else { throw new InputDataException("L'altitude rentrée n'est pas reconnue."); } //NG1

@@ -1,9 +1,5 @@
 using System.Diagnostics.Contracts;
 
-using RE2020.Enums;
-using RE2020.Services.Contexts;
-using RE2020.Workflow.Models;
-using RE2020.Workflow.Utils;
 
 namespace RE2020.Services.Typologie;
 

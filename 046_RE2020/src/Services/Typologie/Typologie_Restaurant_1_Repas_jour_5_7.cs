@@ -1,9 +1,6 @@
-using RE2020.Workflow.Utils;
 
 using System;
 
-using RE2020.Enums;
-using RE2020.Workflow.Models;
 
 namespace RE2020.Services.Typologie
 {
@@ -88,7 +85,7 @@ namespace RE2020.Services.Typologie
             // Looked up by altitude class, then by climate zone. Zone names must match exactly,
             // case included, and an unknown zone throws InputDataException. Values can be
             // negative: H2C below 400 m gives −0.05.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A") return 0.1;
                 if (aZoneMeteo == "H1B") return 0.15;
@@ -197,7 +194,7 @@ namespace RE2020.Services.Typologie
             // Below 400 m, no category gets anything. Between 400 and 800 m, only category 1 gets
             // 0.3. Above 800 m, category 1 gets 0.6 and every other category 0.2. Only the
             // altitude class is validated here; any category other than 1 takes the lower value.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
@@ -307,7 +304,7 @@ namespace RE2020.Services.Typologie
         {
             // Same lookup and error rules as GetM_BGeo, with smaller values. H2C and H3 below 400
             // m are negative (−0.05).
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A") return 0.1;
                 if (aZoneMeteo == "H1B") return 0.1;
@@ -350,7 +347,7 @@ namespace RE2020.Services.Typologie
         {
             // Between 400 and 800 m, every category gets 0.1. Only above 800 m does category 1
             // (0.3) differ from the others (0.1).
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;

@@ -1,9 +1,6 @@
-using RE2020.Workflow.Utils;
 
 using System;
 
-using RE2020.Enums;
-using RE2020.Workflow.Models;
 
 
 namespace RE2020.Services.Typologie
@@ -87,7 +84,7 @@ namespace RE2020.Services.Typologie
             // Looked up by altitude class, then by climate zone, with exact, case-sensitive zone
             // names. Any other zone or altitude class throws InputDataException. H2A below 400 m
             // is negative (−0.05).
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A") return 0.05;
                 if (aZoneMeteo == "H1B") return 0.15;
@@ -196,7 +193,7 @@ namespace RE2020.Services.Typologie
             // Below 400 m, the result is 0 for every category. Between 400 and 800 m, only
             // category 1 gets 0.2. Above 800 m, category 1 gets 0.4 and every other category 0.1.
             // Categories are not validated here.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
@@ -305,7 +302,7 @@ namespace RE2020.Services.Typologie
         {
             // Same lookup and error rules as GetM_BGeo, with smaller values. H2A below 400 m is
             // negative (−0.05).
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A") return 0.05;
                 if (aZoneMeteo == "H1B") return 0.1;
@@ -349,7 +346,7 @@ namespace RE2020.Services.Typologie
             // Unlike the other restaurant typology, the 400 to 800 m band depends on category
             // here: category 1 gets 0.1 and the others 0. Above 800 m, category 1 gets 0.2 and the
             // others 0.1.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
             else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {

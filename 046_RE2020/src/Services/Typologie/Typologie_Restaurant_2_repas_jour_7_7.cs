@@ -1,7 +1,4 @@
 using System;
-using RE2020.Library;
-using RE2020.RaccourcisLibBO;
-using static RE2020.RT_Moteur_Types_Batiment;
 
 namespace RE2020.Services.Typologie
 {
@@ -61,7 +58,7 @@ namespace RE2020.Services.Typologie
         {
             // Zone codes must match one of the eight codes exactly, including case. Any other
             // code, null included, throws InputDataException. GetM_CGeo follows the same rule.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A") { return 0.05; }
                 if (aZoneMeteo == "H1B") { return 0.10; }
@@ -135,7 +132,7 @@ namespace RE2020.Services.Typologie
         {
             // Only category 1 gets an increase between 400 and 800 m. Above 800 m, category 1 gets
             // 0.4 and the other categories get 0.1.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0;
             }
@@ -237,7 +234,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override double GetM_CGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage, System.DateTime date_depot_PC)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A") { return 0.05; }
                 if (aZoneMeteo == "H1B") { return 0.10; }
@@ -281,7 +278,7 @@ namespace RE2020.Services.Typologie
         {
             // Category 1 gets 0.1 and 0.2, half of its GetM_BAlt values. The other categories keep
             // 0 and 0.1.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0;
             }

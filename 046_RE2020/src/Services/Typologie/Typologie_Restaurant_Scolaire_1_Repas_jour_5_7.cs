@@ -1,7 +1,4 @@
 using System;
-using RE2020.Library;
-using RE2020.RaccourcisLibBO;
-using static RE2020.RT_Moteur_Types_Batiment;
 
 namespace RE2020.Services.Typologie
 {
@@ -60,7 +57,7 @@ namespace RE2020.Services.Typologie
         {
             // Zone codes must match one of the eight codes exactly, including case. Any other
             // code, null included, throws InputDataException. GetM_CGeo follows the same rule.
-            if(aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if(aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A") { return 0.15; }
                 if (aZoneMeteo == "H1B") { return 0.20; }
@@ -132,7 +129,7 @@ namespace RE2020.Services.Typologie
 
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0;
             }
@@ -230,7 +227,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override double GetM_CGeo(string aZoneMeteo, E_Classe_Altitude aE_Classe_Altitude, RT_Usage aRT_Usage, System.DateTime date_depot_PC)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A") { return 0.10; }
                 if (aZoneMeteo == "H1B") { return 0.10; }
@@ -276,7 +273,7 @@ namespace RE2020.Services.Typologie
         /// </summary>
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_CE aE_Categorie_Ce)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_a_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0;
             }

@@ -69,7 +69,7 @@ namespace RE2020.Services.Typologie
             // Zone codes are compared with exact, case-sensitive string equality, so "h1a" or a
             // trailing space throws. Each altitude class must list all eight zones, because a zone
             // added to only one branch still throws in the others.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A" ) { return 0.10; }
                 if (aZoneMeteo == "H1B") { return 0.15; }
@@ -147,7 +147,7 @@ namespace RE2020.Services.Typologie
             E_Categorie_CE aE_Categorie_Ce)
         {
 
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0.0 ;
             }
@@ -246,7 +246,7 @@ namespace RE2020.Services.Typologie
         {
             // Same layout and error rules as GetM_BGeo. H3 below 400 m is the only negative entry
             // (-0.05).
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A") { return 0.05; }
                 if (aZoneMeteo == "H1B") { return 0.10; }
@@ -293,7 +293,7 @@ namespace RE2020.Services.Typologie
            E_Categorie_CE aE_Categorie_Ce)
         {
 
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0.0;
             }

@@ -67,7 +67,7 @@ namespace RE2020.Services.Typologie
             // Exact, case-sensitive zone matching applies, so any code outside the eight listed
             // throws. H3 stays at 0.15 in all three altitude classes, and H2A below 400 m is the
             // only negative value.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A") { return 0.05; }
                 if (aZoneMeteo == "H1B") { return 0.10; }
@@ -146,7 +146,7 @@ namespace RE2020.Services.Typologie
             // Unlike the school typology, categories other than Categorie_1 get 0.0 between 400 m
             // and 800 m. Above 800 m, Categorie_1 gets 0.40 and the rest get 0.10, and no category
             // value throws here.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0.0 ;
             }
@@ -240,7 +240,7 @@ namespace RE2020.Services.Typologie
         {
             // H2A below 400 m is the only negative entry (-0.05). H2D and H3 are the only zones
             // whose value is lower above 400 m than below it.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aZoneMeteo == "H1A") { return 0.0; }
                 if (aZoneMeteo == "H1B") { return 0.05; }
@@ -287,7 +287,7 @@ namespace RE2020.Services.Typologie
            E_Categorie_CE aE_Categorie_Ce)
         {
 
-            if (aE_Classe_Altitude == E_Classe_Altitude.Inferieure_ou_egale_a_400m_inclus)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0.0;
             }

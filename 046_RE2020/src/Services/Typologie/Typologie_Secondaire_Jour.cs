@@ -1,8 +1,5 @@
 using System;
 using RE2020.Math_GARTARA;
-using RE2020.Interop;
-using RE2020.CS_Common;
-using RE2020.InterfaceRT;
 
 namespace RE2020.Services.Typologie
 {
@@ -98,7 +95,7 @@ namespace RE2020.Services.Typologie
             double Result = new double();
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egale_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
                     {
                         // H2A at or below 400 m is the only negative entry, so it lowers the limit
                         // instead of raising it.
@@ -193,7 +190,7 @@ namespace RE2020.Services.Typologie
             double Result = new double();
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egale_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
                     {
                         Result = 0;
                         break;
@@ -285,7 +282,7 @@ namespace RE2020.Services.Typologie
             double Result = new double();
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egale_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
                     {
                         if (aZoneMeteo == "H3") Result = 0.3;
                         else if (aZoneMeteo == "H2B") Result = 0;
@@ -337,7 +334,7 @@ namespace RE2020.Services.Typologie
             double Result = new double();
             switch (aE_Classe_Altitude)
             {
-                case E_Classe_Altitude.Inferieure_ou_egale_400m:
+                case E_Classe_Altitude.Entre_0m_et_400m_inclus:
                     {
                         Result = 0;
                         break;

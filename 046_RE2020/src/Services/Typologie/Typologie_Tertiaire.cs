@@ -1,4 +1,3 @@
-using RE2020.InterfaceRT;
 using RE2020.Math_GARTARA;
 using System.Collections.Generic;
 
@@ -37,7 +36,7 @@ namespace RE2020.Services.Typologie
             double valEIref = getEiref(aRT_Eclairage);
             double valJQRE = 2 * valEIref;
 
-            if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.Pas_De_Gradation)
+            if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel)
             {
                 out_pointsForC2 = new List<COMETH_Point>(2);
                 out_pointsForC2.Add(new COMETH_Point("A", 0, 1));
