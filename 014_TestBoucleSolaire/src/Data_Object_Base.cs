@@ -1,11 +1,8 @@
 using System;
 using System.Xml.Serialization;
 using System.ComponentModel.Composition;
-using RT2012.Tools;
 using RT2012.Extensions;
-using RT2012.PhysicalValue;
 using RT2012.Extensions.Boucle_Solaire;
-using CSTB.RT_Batiment_Elements;
 using RentaRo;
 namespace Test_Boucle_Solaire
 {

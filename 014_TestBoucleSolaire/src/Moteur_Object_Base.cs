@@ -1,10 +1,7 @@
 using System;
-using RT2012.Tools;
 using System.ComponentModel.Composition;
 using RT2012.Extensions;
-using RT2012.PhysicalValue;
 using RT2012.Extensions.Boucle_Solaire;
-using BoucleSolaire_Tools;
 
 namespace Test_Boucle_Solaire
 {

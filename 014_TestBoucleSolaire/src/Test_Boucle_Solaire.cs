@@ -1,13 +1,8 @@
 using System;
 using System.ComponentModel.Composition;
 using RT2012.Extensions;
-using RT2012.Tools;
-using CSTB.RT_Batiment_Elements;
-using CSTB.RT_Batiment_Elements.Parois.Classes;
-using CSTB.RT_Batiment_Elements.Parois.Interfaces;
 using RT2012.Extensions.PlugOut;
 using RT2012.Extensions.Boucle_Solaire;
-using BoucleSolaire_Tools;
 
 
 namespace Test_Boucle_Solaire
@@ -25,7 +20,7 @@ namespace Test_Boucle_Solaire
     /// Le logiciel associe cette implémentation avec la classe de données associé 
     /// en utilisant la méta donnée "DataType".
     /// </summary>
-    class Test_Boucle_Solaire : Moteur_Object_Base, IMoteur_Generateur_Extension, IMoteur_Boucle_Solaire
+    class Test_Boucle_Solaire : Moteur_Object_Base, IMoteur_Generateur_Extension, IMoteur_Boucle_Solaire, IMoteur_Service_ECS
     {
         /// <summary>
         /// Created once in the constructor, and Q_Cef_Ecs always returns this same instance.
@@ -40,12 +35,12 @@ namespace Test_Boucle_Solaire
             // Every energy type is set to 0 so readers find a defined value for each one; nothing
             // afterwards changes them.
             m_Q_cEF = new RT_Consommations_Energies();
-            m_Q_cEF[RT_Types_Energies.Auxiliaire_Electrique] = 0.0;
-            m_Q_cEF[RT_Types_Energies.Combustible_Fossile] = 0.0;
-            m_Q_cEF[RT_Types_Energies.Combustible_Bois] = 0.0;
-            m_Q_cEF[RT_Types_Energies.Electricité] = 0.0;
-            m_Q_cEF[RT_Types_Energies.Electricité_Pure] = 0.0;
-            m_Q_cEF[RT_Types_Energies.Agro_combustible_Pure] = 0.0;
+            m_Q_cEF[RT_Types_Energies.Electricite] = 0.0;
+            m_Q_cEF[RT_Types_Energies.Gaz] = 0.0;
+            m_Q_cEF[RT_Types_Energies.Bois] = 0.0;
+            m_Q_cEF[RT_Types_Energies.Electricite] = 0.0;
+            m_Q_cEF[RT_Types_Energies.Electricite] = 0.0;
+            m_Q_cEF[RT_Types_Energies.Bois] = 0.0;
         }
 
         #region IMoteur_Extension Membres
@@ -103,13 +98,13 @@ namespace Test_Boucle_Solaire
 
         public RT_Types_Energies Id_En_Gen
         {
-            // The energy is wood, while Id_Fou_Gen reports ELEC.
-            get { return RT_Types_Energies.Combustible_Bois; }
+            // The energy is wood, while Id_Fou_Gen reports ECS.
+            get { return RT_Types_Energies.Bois; }
         }
 
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.ELEC; }
+            get { return RT_Types_Fonctionnements_Generateur.ECS; }
         }
 
         /// <summary>

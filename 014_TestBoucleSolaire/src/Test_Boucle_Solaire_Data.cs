@@ -1,7 +1,6 @@
 using System;
 using System.ComponentModel.Composition;
 using RT2012.Extensions;
-using CSTB.RT_Batiment_Elements;
 using RT2012.Extensions.PlugOut;
 using RT2012.Extensions.Boucle_Solaire;
 using RentaRo;
@@ -62,7 +61,7 @@ namespace Test_Boucle_Solaire
         public E_Id_Fluide Id_Fl_Aval
         {
             // Fixed value, not stored, so it cannot differ from one instance to another.
-            get { return E_Id_Fluide.Aval_ECS; }
+            get { return E_Id_Fluide.Eau; }
         }
 
         /// <summary>
@@ -72,7 +71,7 @@ namespace Test_Boucle_Solaire
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
             // Matches the Id_Fou_Gen value returned by the calculation class.
-            get { return RT_Types_Fonctionnements_Generateur.ELEC; }
+            get { return RT_Types_Fonctionnements_Generateur.ECS; }
         }
         #endregion
 

@@ -15,7 +15,7 @@ namespace T5_LORMEVEX_PAC_CO2
     /// </summary>
     [XmlRoot("T5_LORMEVEX_PAC_CO2")]
     [Export(typeof(IData_Source_Ballon_Base_Extension))]
-    public class PAC_CO2_Data:IData_Generateur_Thermodynamique
+    public class PAC_CO2_Data:IData_Generateur_Thermodynamique, IData_Source_Ballon_Base_Extension
     {
         public enum E_Valeur_Declaree_Defaut:int
         {
@@ -203,10 +203,10 @@ namespace T5_LORMEVEX_PAC_CO2
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen 
         {
             // Fixed value, excluded from XML; this generator always runs in DHW mode.
-            get { return RT_Types_Fonctionnements_Generateur.PCS_Ecs; }
+            get { return RT_Types_Fonctionnements_Generateur.ECS; }
             private set
             {
-                // Same guard: only PCS_Ecs is accepted, because the getter returns it as a
+                // Same guard: only ECS is accepted, because the getter returns it as a
                 // constant.
                 if (value != Id_Fou_Gen)
                     throw new Exception(string.Format("Id_Fou_Gen non valide dans {0}, voulu={1}", this.Name, this.Id_Fou_Gen));

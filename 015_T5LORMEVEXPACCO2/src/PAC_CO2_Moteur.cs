@@ -33,11 +33,11 @@ namespace T5_LORMEVEX_PAC_CO2
 		protected const double Cnn_Pabs_av_15_10 = 1.050; //On a utilisé la notion de double au lieu de real en pascal
 		protected const double Cnn_Pabs_av_15_20 = 0.950; //On a utilisé la notion de double au lieu de real en pascal
 		protected const double Cnn_Pabs_av_15_26 = 0.890; //On a utilisé la notion de double au lieu de real en pascal
-		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.HeureLegale)]
+		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
 		public ISortieMoteur<int> Heure_Legal { get; set; }
-		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.MoisEnCours)]
+		[RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
 		public ISortieMoteur<RT_Mois> IMOIS { get; set; }
-		[RT_SortieClimat(RT_Types_SortiesClimat.Temperature_Eau_EF)]
+		[RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
 		public ISortieMoteur<double> Teau { get; set; }
 		#endregion
 
@@ -204,8 +204,8 @@ namespace T5_LORMEVEX_PAC_CO2
 			// construction. Only outdoor air is accepted.
 			if (_Data.Id_Source_Amont == 0)
 				throw new Exception(string.Format("Une source amont de type Air Extérieur doit être connectée à {0}", _Data.Name));
-			if(Source_Amont.Idamont_Air_Type!=RT_Types_Source_Amont_Air.AirExterieur)
-			throw new Exception(string.Format("Type de source amont non valide dans {0}, voulu={1}", _Data.Name,RT_Types_Source_Amont_Air.AirExterieur));
+			if(Source_Amont.Idamont_Air_Type!=RT_Types_Source_Amont_Air.Air_Exterieur)
+			throw new Exception(string.Format("Type de source amont non valide dans {0}, voulu={1}", _Data.Name,RT_Types_Source_Amont_Air.Air_Exterieur));
 		}
 
 		#region Proprietes
@@ -455,7 +455,7 @@ namespace T5_LORMEVEX_PAC_CO2
 
 			if ( _Data.Statut_Donnee == PAC_CO2_Data.E_Existe_Valeur_Certifiee_Mesuree.Val_Perf_Certifiee_ou_Mesuree )
 			{
-				if ( _Data.Theta_Amont == PAC_CO2_Data.E_Temperatures_Amont.aucune || _Data.Theta_Aval == PAC_CO2_Data.E_Temperatures_Aval.aucune )
+				if ( _Data.Theta_Amont == PAC_CO2_Data.E_Temperatures_Amont.Sans_objet || _Data.Theta_Aval == PAC_CO2_Data.E_Temperatures_Aval.Sans_objet )
 					throw new Exception( string.Format( "Une des balises Theta_Amont ou Theta_Aval dans {0} n'est pas spécifiée", this._Data.Name ) );
 			}
 		}

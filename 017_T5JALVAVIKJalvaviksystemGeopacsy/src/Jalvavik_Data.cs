@@ -1,8 +1,6 @@
 using RentaRo;
 using RT2012.Extensions;
 using RT2012.Extensions.PlugOut;
-using RT2012.Extensions.Ballon;
-using RT2012.Extensions.Production;
 using RT2012.Extensions.Production_Stockage;
 using RT2012.Extensions.Enums;
 using System;
@@ -161,7 +159,7 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
         {
             // Always water; the property title declares Min and Max both 1, so no other fluid is
             // accepted.
-            get { return E_Id_Fluide.Id_Fl_Eau; }
+            get { return E_Id_Fluide.Eau; }
         }
         /// <summary>
         /// Fonction du générateur en production et stockage ECS
@@ -367,5 +365,15 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
         public double Pcirc_second { get; set; }
 
         #endregion
+    }
+
+    /// <summary>
+    /// Fonctions imposées au générateur et au stockage d'une production et stockage ECS
+    /// (les deux doivent valoir ECS, 3).
+    /// </summary>
+    internal static class _Ges_GENERATEUR_STOCKAGE
+    {
+        internal const RT_Types_Fonctionnements_Generateur Default_value_idfougen = RT_Types_Fonctionnements_Generateur.ECS;
+        internal const RT_Id_FouGen_Mode1 Default_value_idfousto = RT_Id_FouGen_Mode1.ECS;
     }
 }

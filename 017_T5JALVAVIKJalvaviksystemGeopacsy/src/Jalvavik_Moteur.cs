@@ -108,13 +108,13 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
         [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> T_Simul { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Hauteur_soleil)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Hs)]
         public ISortieMoteur<double> Hauteur_soleil { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.V_vent)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Vent)]
         public ISortieMoteur<double> V_vent { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Te_ciel)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Temp_Ciel)]
         public ISortieMoteur<double> Te_ciel { get; set; }
 
         [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
@@ -179,7 +179,7 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
 			Uz_strat = new double[5];
 
 			switch (_Data.Statut_UA_stock){
-			case Jalvavik_Data.E_Statut_UA_stock.Defaut:
+			case Jalvavik_Data.E_Statut_UA_stock.Certifiee:
 				UA_stock_utile = _Data.UA_stock;
 				break;
 				case Jalvavik_Data.E_Statut_UA_stock.Justifiee:
@@ -197,7 +197,7 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
 			}
 
 			switch (_Data.Statut_UA_strat){
-			case Jalvavik_Data.E_Statut_UA_strat.Defaut:
+			case Jalvavik_Data.E_Statut_UA_strat.Certifiee:
 				UA_strat_utile = _Data.UA_strat;
 				break;
 				case Jalvavik_Data.E_Statut_UA_strat.Justifiee:
@@ -931,7 +931,7 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
 					if (T_Simul.Valeur == 0)
 					{
 						string nom_generateur = Generateur_Ballon[0].Generateur_Pour_Stockage.Data.Name;
-						if ((Generateur_Ballon[0].Generateur_Pour_Stockage.Id_En_Gen != RT_Types_Energies.Electricite) || (Generateur_Ballon[0].Generateur_Pour_Stockage.Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.ECS_Seul))
+						if ((Generateur_Ballon[0].Generateur_Pour_Stockage.Id_En_Gen != RT_Types_Energies.Electricite) || (Generateur_Ballon[0].Generateur_Pour_Stockage.Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.ECS))
 						{
 							throw new Exception(String.Format("Le générateur {0} connecté au Titre V Geopacsystem doit être un générateur thermodynamique à compression électrique simple service (ECS uniquement) de marque Jalsarel.", nom_generateur));
 						}
@@ -949,11 +949,11 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
 			}
 
 			// Passes the single-service flag to the backup generator.
-			if (Generateur_Ballon[1].Generateur_Pour_Stockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS_Seul)
+			if (Generateur_Ballon[1].Generateur_Pour_Stockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
 			{
 				(Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = 1;
 			}
-			else if (Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ECS)
+			else if (Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
 			{
 				(Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = IdEcs_Seul;
 			}
@@ -1024,7 +1024,7 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
 			Generateur_Ballon[1].Run_Ecs(Qreq_strat_app, (Tz_strat_i[3, i - 1] + Tz_strat_h_moins_1[3]) / 2, 1);
 			Pmax_app = Generateur_Ballon[1].Generateur_Pour_Stockage.Pmax;
 			Id_Fou_Gen_app = Generateur_Ballon[1].Generateur_Pour_Stockage.Id_Fou_Gen;
-			if (Id_Fou_Gen_app == RT_Types_Fonctionnements_Generateur.Chauffage_ECS)
+			if (Id_Fou_Gen_app == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
 			{
 				// Example: Vtot_strat 300 gives 689; a 2000 Wh requirement under a 3000 W Pmax
 				// raises the output temperature by about 2.9 °C.

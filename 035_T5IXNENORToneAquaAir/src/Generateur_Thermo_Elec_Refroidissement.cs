@@ -477,7 +477,7 @@ namespace T5_IXNENOR_ToneAquaAir
       // Delivered full-load power is capped by what the upstream source can supply. m_EER_pc /
       // (m_EER_pc + 1) is the share of rejected heat that is delivered cooling. Example: EER 3
       // gives 0.75.
-      m_Pfou_pc = Math.Min(m_Pfou_pc, Source_Amont.Calcul_Puissance_Fournie_Maximale(m_EER_pc / (m_EER_pc + 1), RT_Types_Fonctionnements_Generateur.ProductionFroide));
+      m_Pfou_pc = Math.Min(m_Pfou_pc, Source_Amont.Calcul_Puissance_Fournie_Maximale(pData.Rdim, m_EER_pc / (m_EER_pc + 1), RT_Types_Fonctionnements_Generateur.Refroidissement));
       // Temperature limits zero the delivered power. With the "or" rule, either bound being
       // crossed is enough. With the "and" rule, both bounds must be crossed.
       if (pData.Lim_Theta_Fr == E_Lim_T.Limite_sur_Tmax_ou_Tmin)
@@ -665,7 +665,7 @@ namespace T5_IXNENOR_ToneAquaAir
 
     public override RT_Types_Fonctionnements_Generateur Id_Fou_Gen
     {
-      get { return RT_Types_Fonctionnements_Generateur.ProductionFroide; }
+      get { return RT_Types_Fonctionnements_Generateur.Refroidissement; }
     }
 
     public Double Pn_Gen_Fr

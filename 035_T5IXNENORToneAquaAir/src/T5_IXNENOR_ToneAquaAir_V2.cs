@@ -236,7 +236,7 @@ namespace T5_IXNENOR_ToneAquaAir
     /// </summary>
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "T5_IXNENOR_ToneAquaAir.T5_IXNENOR_ToneAquaAir_Data")]
-    class T5_IXNENOR_ToneAquaAir : Moteur_Object_Base, IMoteur_Generateur_Extension
+    class T5_IXNENOR_ToneAquaAir : Moteur_Object_Base, IMoteur_Generateur_Extension, IMoteur_Service_ECS, IMoteur_Service_Chauffage, IMoteur_Service_Refroidissement, IMoteur_Generateur_Thermodynamique, IMoteur_Generateur_Thermodynamique_Triple_service, IMoteur_Generateur_Thermodynamique_Triple_service_Temps_Bascul
     {
         #region Variables internes
 
@@ -388,7 +388,7 @@ namespace T5_IXNENOR_ToneAquaAir
         /// </summary>
         public RT2012.Extensions.RT_Types_Energies Id_En_Gen
         {
-            get { return RT_Types_Energies.ENR_ELECTRICITE; }
+            get { return RT_Types_Energies.Electricite; }
         }
 
         public double Phi_Rejet { get; set; }
@@ -399,7 +399,7 @@ namespace T5_IXNENOR_ToneAquaAir
         {
             get
             {
-                return RT_Types_Fonctionnements_Generateur.GEN_HYBRIDE;
+                return RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS;
             }
         }
 
@@ -657,13 +657,14 @@ namespace T5_IXNENOR_ToneAquaAir
         }
 
         /// <summary>
-        /// Only ambient temperature and upstream source are passed on; other inputs set on this
-        /// object, such as Theta_amont, are not forwarded here.
+        /// Ambient temperature, upstream source and the upstream temperature it gave this hour are
+        /// passed on.
         /// </summary>
         private void Transfert_Data(Generateur_Thermo_Elec_MonoPoste lGenerateur)
         {
             lGenerateur.Theta_amb = this.Theta_amb;
             lGenerateur.Source_Amont = this.Source_Amont;
+            lGenerateur.Theta_amont = this.Theta_amont;
         }
 
         /// <summary>

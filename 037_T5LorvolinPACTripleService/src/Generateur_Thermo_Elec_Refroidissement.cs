@@ -242,7 +242,7 @@ namespace T5_Lorvolin_PAC_TripleService
             // Output is limited both by EER × Pabs and by what the upstream source can supply.
             // EER/(EER+1) is the share of the heat handled that comes from the source.
             m_Pfou_pc = m_Pabs_pc * m_EER_pc;
-            m_Pfou_pc = Math.Min(m_Pfou_pc, Source_Amont.Calcul_Puissance_Fournie_Maximale((m_EER_pc / (m_EER_pc + 1)), RT_Types_Fonctionnements_Generateur.Refroidissement));
+            m_Pfou_pc = Math.Min(m_Pfou_pc, Source_Amont.Calcul_Puissance_Fournie_Maximale(pData.Rdim, (m_EER_pc / (m_EER_pc + 1)), RT_Types_Fonctionnements_Generateur.Refroidissement));
             // Cooling limits are the reverse of the hot-water ones: a maximum upstream temperature
             // and a minimum downstream temperature. Out of range, output is zero.
             if (pData.Lim_Theta_Fr == E_Lim_T.Limite_sur_Tmax_ou_Tmin)

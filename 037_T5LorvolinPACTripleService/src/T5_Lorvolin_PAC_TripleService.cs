@@ -11,7 +11,7 @@ namespace T5_Lorvolin_PAC_TripleService
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "T5_Lorvolin_PAC_TripleService.T5_Lorvolin_PAC_TripleService_Data")]
 
-    class T5_Lorvolin_PAC_TripleService : Moteur_Object_Base, IMoteur_Generateur_Extension
+    class T5_Lorvolin_PAC_TripleService : Moteur_Object_Base, IMoteur_Generateur_Extension, IMoteur_Service_ECS, IMoteur_Service_Chauffage, IMoteur_Service_Refroidissement, IMoteur_Generateur_Thermodynamique, IMoteur_Generateur_Thermodynamique_Triple_service
     {
         /// <summary>
         /// Set by whichever of Run_Ch or Run_Fr produces first in an hour and cleared only in
@@ -112,7 +112,7 @@ namespace T5_Lorvolin_PAC_TripleService
         {
             get
             {
-                return RT_Types_Fonctionnements_Generateur.Aero_Solaire1;
+                return RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS;
             }
         }
         public double Qrest { get; private set; }
@@ -366,9 +366,10 @@ namespace T5_Lorvolin_PAC_TripleService
         /// <param name="lGenerateur">sous classe generateur</param>
         private void Transfert_Data(Generateur_Thermo_Elec_MonoPoste lGenerateur)
         {
-            // Only these two values are passed down; Theta_amont and Waux_Am are not forwarded.
+            // Waux_Am is not forwarded.
             lGenerateur.Theta_amb = Theta_amb;
             lGenerateur.Source_Amont = Source_Amont;
+            lGenerateur.Theta_amont = Theta_amont;
         }
 
         #endregion

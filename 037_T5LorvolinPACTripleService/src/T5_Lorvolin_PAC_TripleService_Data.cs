@@ -278,7 +278,7 @@ namespace T5_Lorvolin_PAC_TripleService
         { 
             get
             {
-                if (Lim_Theta_Fr != E_Lim_T.Non_Pertinent)
+                if (Lim_Theta_Fr != E_Lim_T.Pas_de_limite)
                 {
                     return Theta_Min_Av_Fr;
                 }
@@ -297,7 +297,7 @@ namespace T5_Lorvolin_PAC_TripleService
         {
             get
             {
-                return RT2012.Extensions.Enums.E_Temperatures_Aval_Air_Eau_Ecs.Cinquante_huit_celsius;
+                return RT2012.Extensions.Enums.E_Temperatures_Aval_Air_Eau_Ecs.Quarante_Cinq_celsius;
             }
         }
 
@@ -306,7 +306,7 @@ namespace T5_Lorvolin_PAC_TripleService
         {
             get
             {
-                return RT2012.Extensions.Enums.E_Temperatures_Amont_Air_Eau_Ecs.Deux_celsius;
+                return RT2012.Extensions.Enums.E_Temperatures_Amont_Air_Eau_Ecs.Sept_celsius;
             }
         }
 
@@ -447,7 +447,7 @@ namespace T5_Lorvolin_PAC_TripleService
 
         public RT2012.Extensions.E_Id_Fluide Id_Fl_Aval { get { return E_Id_Fluide.Eau; } }
 
-        public RT_Id_Fl_Amont Id_Fl_Amont { get { return RT_Id_Fl_Amont.AirExterieur; } }
+        public RT_Id_Fl_Amont Id_Fl_Amont { get { return RT_Id_Fl_Amont.Air; } }
 
         /// <summary>
         /// This is the only public settable array here, and nothing shown fills it, so it starts as
@@ -470,12 +470,12 @@ namespace T5_Lorvolin_PAC_TripleService
             {
                 double computedThetaMax = 100.0;
 
-                if (Lim_Theta_Ch != E_Lim_T.Non_Pertinent)
+                if (Lim_Theta_Ch != E_Lim_T.Pas_de_limite)
                 {
                     computedThetaMax = Math.Min(computedThetaMax, this.Theta_Max_Av_Ch);
                 }
 
-                if (Lim_Theta_Ecs != E_Lim_T.Non_Pertinent)
+                if (Lim_Theta_Ecs != E_Lim_T.Pas_de_limite)
                 {
                     computedThetaMax = Math.Min(computedThetaMax, this.Theta_Max_Av_Ecs);
                 }

@@ -108,7 +108,7 @@ namespace T5_ALDENEX_PAC_NRP
         }
 
         [RentaRo.RentaRo_Property(Title = "Fonction du générateur.", Min = "6", Max = "6", Unit = "-")]
-        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.Ecs_Et_Chauffage_Ou_Froid; } }
+        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS; } }
 
         [RentaRo.RentaRo_Property(Title = "Indice de priorité du générateur en ECS", Min = "1", Max = "+infini", Unit = "-")]
         public int Idpriorite_Ecs { get; set; }

@@ -129,7 +129,7 @@ namespace T5_ALDENEX_PAC_NRP
         /// These calendar outputs are filled by the engine through the attributes and shared by
         /// reference with all three generators through _donneesCalendrier.
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Time_Now)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> Heure_Legal
         {
             get { return _donneesCalendrier.Heure_Legal; }
@@ -143,21 +143,21 @@ namespace T5_ALDENEX_PAC_NRP
             set { _donneesCalendrier.T_Simul = value; }
         }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Iday_Now)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> IMOIS
         {
             get { return _donneesCalendrier.IMOIS; }
             set { _donneesCalendrier.IMOIS = value; }
         }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Wday_now)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
         public ISortieMoteur<RT_Jour> Jsem
         {
             get { return _donneesCalendrier.Jsem; }
             set { _donneesCalendrier.Jsem = value; }
         }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Nday_now)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<int> Jmois
         {
             get { return _donneesCalendrier.Jmois; }
@@ -279,7 +279,7 @@ namespace T5_ALDENEX_PAC_NRP
 
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.Pac_AirExt_EauCh; }
+            get { return RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS; }
         }
 
         public double Qprelec

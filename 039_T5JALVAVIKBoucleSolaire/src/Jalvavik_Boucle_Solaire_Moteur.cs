@@ -7,7 +7,7 @@ namespace T5_JALVAVIK_Boucle_Solaire
 {
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "T5_JALVAVIK_Boucle_Solaire.Jalvavik_Boucle_Solaire_Data")]
-    public class Jalvavik_Boucle_Solaire_Moteur :  IMoteur_Generateur_Extension, IMoteur_Boucle_Solaire
+    public class Jalvavik_Boucle_Solaire_Moteur :  IMoteur_Generateur_Extension, IMoteur_Boucle_Solaire, IMoteur_Service_ECS
     {
         #region Fields
         internal Jalvavik_Boucle_Solaire_Data _Data;
@@ -166,7 +166,7 @@ namespace T5_JALVAVIK_Boucle_Solaire
             R_fonctecs = 0;
             // Only the internal renewable entry is cleared; other energy entries of Q_Cef_Ecs are
             // left untouched.
-            Q_Cef_Ecs[RT_Types_Energies.Enr_INT] = 0;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] = 0;
             // Passes the available solar irradiance on as maximum power; Isr_star must be set by
             // the caller before Run_Ecs, otherwise Pmax takes whatever was last assigned (0
             // initially).

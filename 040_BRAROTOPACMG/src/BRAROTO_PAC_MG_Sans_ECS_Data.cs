@@ -6,6 +6,7 @@ using System.Xml;
 using RentaRo;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
+using RT2012.Entree;
 
 
 namespace BRAROTO_PAC_MG
@@ -16,7 +17,7 @@ namespace BRAROTO_PAC_MG
     /// </summary>
     [XmlRoot("BRAROTO_PAC_MG")]
     [Export(typeof(IData_Generateur_Instantane_Extension))]
-    public class BRAROTO_PAC_MG_Sans_ECS_Data : Data_Object_Base, IData_Generateur_Thermodynamique, NORBEMEX_Data_Generateur
+    public class BRAROTO_PAC_MG_Sans_ECS_Data : Data_Object_Base, IData_Generateur_Thermodynamique, NORBEMEX_Data_Generateur, IData_Generateur_Instantane_Extension
     {
         /// <summary>
         /// Supplies the temperature extraction and the zero-outside-selection check used in the
@@ -58,13 +59,13 @@ namespace BRAROTO_PAC_MG
         {
             // This always returns the same fixed table choice, so the getter ignores any value
             // stored for it.
-            get { return E_Temperatures_Aval_Air_Extrait_Air_Recycle.table_6; }
+            get { return E_Temperatures_Aval_Air_Extrait_Air_Recycle.Vingt_Cinq_celsius_Vingt_celsius_Quinze_celsius_Dix_celsius_Cinq_celsius; }
         }
 
         [RentaRo_Property(Title = "Valeurs des températures amont pour la machine air/air moteur gaz en fonctionnement chauffage", Value = "1")]
         public E_Temperatures_Amont_Air_Extrait_Air_Recycle Theta_Amont_Air_Air_Ch
         {
-            get { return E_Temperatures_Amont_Air_Extrait_Air_Recycle.table_6; }
+            get { return E_Temperatures_Amont_Air_Extrait_Air_Recycle.Moins_Quinze_celsius_Moins_Sept_celsius_Deux_celsius_Sept_celsius_Vingt_celsius; }
         }
 
         [RentaRo_Property(Title = "Matrice des performances en mode chauffage selon les températures amont et aval avant correction", Value = "0", Min = "0", Unit = "kW")]
@@ -114,7 +115,7 @@ namespace BRAROTO_PAC_MG
         /// This status is always Declaree, so the gas pivot has no default mode.
         /// </summary>
         [XmlIgnore]
-        public RT_Valeur_Declaree_Defaut Statut_Val_Pabs_Pivot_Ch { get { return RT_Valeur_Declaree_Defaut.Declaree; } }
+        public RT_Valeur_Declaree_Defaut Statut_Val_Pabs_Pivot_Ch { get { return RT_Valeur_Declaree_Defaut.Valeur_Declaree; } }
 
         [RentaRo_Property(Title = "Valeur pivot déclarée de la puissance absorbée en gaz lorsqu'il n'y a pas de performance certifiée ou justifiée en chauffage", Unit = "kW", Value = "0", Min = "0")]
         public double Val_Pabs_pivot_Ch { get; set; }
@@ -161,13 +162,13 @@ namespace BRAROTO_PAC_MG
         [RentaRo_Property(Title = "Valeurs des températures aval pour la machine air/air moteur gaz en fonctionnement refroidissement", Value = "1")]
         public E_Temperatures_Aval_Air_Exterieur_Air_Recycle_Fr Theta_Aval_Air_Air_Fr
         {
-            get { return E_Temperatures_Aval_Air_Exterieur_Air_Recycle_Fr.table_4; }
+            get { return E_Temperatures_Aval_Air_Exterieur_Air_Recycle_Fr.Vingt_Deux_Vingt_Sept_Trente_Deux_Trente_Sept_celsius; }
         }
 
         [RentaRo_Property(Title = "Valeurs des températures amont pour la machine air/air moteur gaz en fonctionnement refroidissement", Value = "1")]
         public E_Temperatures_Amont_Air_Exterieur_Air_Recycle_Fr Theta_Amont_Air_Air_Fr
         {
-            get { return E_Temperatures_Amont_Air_Exterieur_Air_Recycle_Fr.table_6; }
+            get { return E_Temperatures_Amont_Air_Exterieur_Air_Recycle_Fr.Cinq_Quinze_VingtCinq_TrenteCinq_QuranteCinq_celsius; }
         }
 
         [RentaRo_Property(Title = "Matrice des performances en mode refroidissement selon les températures amont et aval avant correction", Value = "0", Min = "0", Unit = "kW")]
@@ -213,7 +214,7 @@ namespace BRAROTO_PAC_MG
         public double Val_EER_pivot { get; set; }
         
         [XmlIgnore]
-        public RT_Valeur_Declaree_Defaut Statut_Val_Pabs_Pivot_Fr { get { return RT_Valeur_Declaree_Defaut.Declaree; } }
+        public RT_Valeur_Declaree_Defaut Statut_Val_Pabs_Pivot_Fr { get { return RT_Valeur_Declaree_Defaut.Valeur_Declaree; } }
 
         [RentaRo_Property(Title = "Valeur pivot déclarée de la puissance absorbée en gaz lorsqu'il n'y a pas de performance certifiée ou justifiée en refroidissement", Unit = "kW", Value = "0", Min = "0")]
         public double Val_Pabs_pivot_Fr { get; set; }
@@ -266,7 +267,7 @@ namespace BRAROTO_PAC_MG
 
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.Generateur_Thermodynamique; }
+            get { return RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement; }
         }
 
         public E_Id_Fluide Id_Fl_Aval
@@ -276,7 +277,7 @@ namespace BRAROTO_PAC_MG
 
         public RT_Id_Fl_Amont Id_Fl_Amont
         {
-            get { return RT_Id_Fl_Amont.Air_exterieur;}
+            get { return RT_Id_Fl_Amont.Air;}
         }
 
         public double[] Theta_Aval { get; set; }

@@ -86,13 +86,13 @@ namespace Test_Boucle_Solaire_ProdCAD
         [XmlIgnoreAttribute]
         public E_Id_Fluide Id_Fl_Aval
         {
-            get { return E_Id_Fluide.Eau_Glycolee; }
+            get { return E_Id_Fluide.Eau; }
         }
 
         [XmlIgnoreAttribute]
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.RT_FG_Prelevement; }
+            get { return RT_Types_Fonctionnements_Generateur.ECS; }
         }
     }
 
@@ -104,7 +104,7 @@ namespace Test_Boucle_Solaire_ProdCAD
     /// </remarks>
     [ExportMetadata("DataType", "Test_Boucle_Solaire_ProdCAD.Test_Boucle_Solaire_ProdCAD_Data"),
     Export(typeof(IMoteur_Boucle_Solaire_ProdCAD_Extension))]
-    class Test_Boucle_Solaire_ProdCAD : Moteur_Object_Base, IMoteur_Boucle_Solaire_ProdCAD_Extension
+    class Test_Boucle_Solaire_ProdCAD : Moteur_Object_Base, IMoteur_Boucle_Solaire_ProdCAD_Extension, IMoteur_Service_ECS
     {
         public Test_Boucle_Solaire_ProdCAD()
         { }
@@ -135,17 +135,17 @@ namespace Test_Boucle_Solaire_ProdCAD
         public double Theta_amb { get; set; }
 
         /// <summary>
-        /// Fixed values that the host reads to classify this generator: secondary energy, draw-off
-        /// operation.
+        /// Fixed values that the host reads to classify this generator: electricity (its own
+        /// consumption, none), hot-water operation.
         /// </summary>
         public RT_Types_Energies Id_En_Gen
         {
-            get { return RT_Types_Energies.RT_EN_Secondaire; }
+            get { return RT_Types_Energies.Electricite; }
         }
 
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.RT_FG_Prelevement; }
+            get { return RT_Types_Fonctionnements_Generateur.ECS; }
         }
 
         public double Qrest

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using System.Diagnostics.Metrics;
 using System.Linq;
 using System.Text;
 
@@ -327,7 +326,7 @@ namespace LandaNia
             var l = _lua;
             var func = l.GetFunction("getBoucheInsufflation");
             // The rule name is upper-cased here, whereas GetInfoBouche passes it unchanged.
-            var r = func.Call(new object[] { (int)typeFlux, typeVentilation.ToString().ToUpper(), configLogement, domaine == SoltaRix.Domaine.tertiaire ? true : false, true });
+            var r = func.Call(new object[] { (int)typeFlux, typeVentilation.ToString().ToUpper(), configLogement, domaine == SoltaRix.Domaine.Tertiaire ? true : false, true });
             if (r == null) return null;
             var bouche = (LuaTable)r[0];
             if (bouche == null) return null;
@@ -362,7 +361,7 @@ namespace LandaNia
         {
             var l = _lua;
             var func = l.GetFunction("getBouche");
-            var r = func.Call(new object[] { (int)typeFlux, typeVentilation.ToString(), configLogement, typePiece, true, domaine == SoltaRix.Domaine.tertiaire ? true : false, bSecondeBouche });
+            var r = func.Call(new object[] { (int)typeFlux, typeVentilation.ToString(), configLogement, typePiece, true, domaine == SoltaRix.Domaine.Tertiaire ? true : false, bSecondeBouche });
             if (r == null || r.Length == 0) return null;
             var bouche = (LuaTable)r[0];
             if (bouche == null) return null;
@@ -382,7 +381,7 @@ namespace LandaNia
         /// </summary>
         string GetCode(SoltaRix.Domaine domaine)
         {
-            if (domaine == SoltaRix.Domaine.multifamilial) return "22";
+            if (domaine == SoltaRix.Domaine.Collectif) return "22";
             return "13";
         }
 
@@ -394,7 +393,7 @@ namespace LandaNia
             int nbSdb, int nbWc, int nbSalleEau, int nbSdbWcCommun, SoltaRix.Domaine domaine)
         {
             var func = _lua.GetFunction("getInfo");
-            var objs = new object[] { typeVentilation.ToString(), produit, logement.ToString(), nbSdb, nbWc, nbSalleEau, nbSdbWcCommun, "", true, domaine == SoltaRix.Domaine.tertiaire ? true : false };
+            var objs = new object[] { typeVentilation.ToString(), produit, logement.ToString(), nbSdb, nbWc, nbSalleEau, nbSdbWcCommun, "", true, domaine == SoltaRix.Domaine.Tertiaire ? true : false };
             var r = func.Call(objs);
             if (r == null) return null;
             var bouche = (LuaTable)r[0];
@@ -407,7 +406,7 @@ namespace LandaNia
             if (bouche["debitPointe"] != null) info.debitPointe = ConvertToDouble(bouche["debitPointe"]);
             if (bouche["smea"] != null) info.smea = ConvertToDouble(bouche["smea"]);
             // For the tertiary domain, smeaMI overrides smea when it is present.
-            if (domaine == SoltaRix.Domaine.tertiaire && bouche["smeaMI"] != null) info.smea = ConvertToDouble(bouche["smeaMI"]);
+            if (domaine == SoltaRix.Domaine.Tertiaire && bouche["smeaMI"] != null) info.smea = ConvertToDouble(bouche["smeaMI"]);
             if (bouche["puissance"] != null) info.puissance = ConvertToDouble(bouche["puissance"]);
             if (bouche["QvPV"] != null) info.QvPV = ConvertToDouble(bouche["QvPV"]);
             if (bouche["QvGV"] != null) info.QvGV = ConvertToDouble(bouche["QvGV"]);
@@ -443,7 +442,7 @@ namespace LandaNia
                 else if (str == "L185" || str == "185L" || str == "L200" || str == "200L")
                     info.aqua = SoltaRix.TypeAquacosy.L200;
                 else
-                    info.aqua = SoltaRix.TypeAquacosy.none;
+                    info.aqua = SoltaRix.TypeAquacosy.Sans;
             }
             if (table["puissance"] != null) info.puissance = ConvertToDouble(table["puissance"]);
             if (table["cop"] != null) info.cop = ConvertToDouble(table["cop"]);
@@ -460,7 +459,7 @@ namespace LandaNia
         {
             List<InfoAquacosy> f = new List<InfoAquacosy>();
             var func = _lua.GetFunction("infoAquacosy");
-            var objs = new object[] { typeVentilation.ToString(), produit, logement.ToString(), nbSdb, nbWc, nbSalleEau, nbSdbWcCommun, "", domaine == SoltaRix.Domaine.tertiaire ? true : false, cdepCaisson };
+            var objs = new object[] { typeVentilation.ToString(), produit, logement.ToString(), nbSdb, nbWc, nbSalleEau, nbSdbWcCommun, "", domaine == SoltaRix.Domaine.Tertiaire ? true : false, cdepCaisson };
             var r = func.Call(objs);
             if (r == null) return f;
             var table = (LuaTable)r[0];
@@ -477,7 +476,7 @@ namespace LandaNia
                     else if (str == "L185" || str == "185L" || str == "L200" || str == "200L")
                         info.aqua = SoltaRix.TypeAquacosy.L200;
                     else
-                        info.aqua = SoltaRix.TypeAquacosy.none;
+                        info.aqua = SoltaRix.TypeAquacosy.Sans;
                 }
                 if (item["puissance"] != null) info.puissance = ConvertToDouble(item["puissance"]);
                 if (item["cop"] != null) info.cop = ConvertToDouble(item["cop"]);

@@ -15,7 +15,7 @@ namespace T5_BralaVio_Boucle_Solaire_Selbevo
 	/// </summary>
 	[XmlRoot("T5_BralaVio_Boucle_Solaire_Selbevo")]
 	[Export(typeof(IData_Source_Ballon_Base_Extension))]
-	public class T5_BralaVio_Boucle_Solaire_Selbevo_Data : IData_Source_Ballon_Base_Extension
+	public class T5_BralaVio_Boucle_Solaire_Selbevo_Data : IData_Source_Ballon_Base_Extension, IData_Boucle_Solaire
 	{
         #region Declarations attributes
 
@@ -43,8 +43,8 @@ namespace T5_BralaVio_Boucle_Solaire_Selbevo
             // Downstream fluid and operating mode have private setters and are marked XmlIgnore,
             // so these constructor values are the only ones they can hold, even after
             // deserialization.
-            Id_Fl_Aval = E_Id_Fluide.ECS;
-            Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Modulant_En_Continu;
+            Id_Fl_Aval = E_Id_Fluide.Eau;
+            Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
             // Id_Ori and Is_regulateur_temperature are XmlIgnore, so after XML deserialization
             // they keep these constructor defaults and are not read back from the file.
             Id_Ori = 1;
@@ -146,7 +146,7 @@ namespace T5_BralaVio_Boucle_Solaire_Selbevo
 	/// </summary>
 	[Export(typeof(IMoteur_Generateur_Extension))]
 	[ExportMetadata("DataType", "T5_BralaVio_Boucle_Solaire_Selbevo.T5_BralaVio_Boucle_Solaire_Selbevo_Data")] 
-	internal class T5_BralaVio_Boucle_Solaire_Selbevo_Moteur : IMoteur_Generateur_Extension
+	internal class T5_BralaVio_Boucle_Solaire_Selbevo_Moteur : IMoteur_Generateur_Extension, IMoteur_Service_ECS, IMoteur_Service_Chauffage, IMoteur_Boucle_Solaire
 	{
 		#region variables
 
@@ -332,9 +332,9 @@ namespace T5_BralaVio_Boucle_Solaire_Selbevo
 			p_sol = 0.0; 
 			Pn_Gen_Ecs = 0.0; 
 			R_fonctecs = 0.0; 
-			// Only the SECONDAIRE entry of Q_Cef_Ecs is cleared; any other energy type in the
+			// Only the Electricite entry of Q_Cef_Ecs is cleared; any other energy type in the
 			// collection keeps what it held before this call.
-			Q_Cef_Ecs[RT_Types_Energies.SECONDAIRE] = 0.0; 
+			Q_Cef_Ecs[RT_Types_Energies.Electricite] = 0.0; 
 
 			// Only the hot-water pass exposes the irradiance: Pmax takes Isr_star after the resets
 			// above, so it is the one value this pass reports that is not zero. The heating pass
@@ -366,8 +366,8 @@ namespace T5_BralaVio_Boucle_Solaire_Selbevo
 			Taux_Charge =0.0; 
 			Q_fou = 0.0; 
 			Pn_Gen_Ch = 0.0; 
-			// Only the SECONDAIRE entry of Q_Cef_Ch is reset here.
-			Q_Cef_Ch[RT_Types_Energies.SECONDAIRE] = 0.0;
+			// Only the Electricite entry of Q_Cef_Ch is reset here.
+			Q_Cef_Ch[RT_Types_Energies.Electricite] = 0.0;
 
 			return 0.0;
         }

@@ -1,5 +1,5 @@
 using System;
-using LuaInterface;
+using NLua;
 using System.Windows.Forms;
 
 namespace LuaScript
@@ -9,7 +9,7 @@ namespace LuaScript
         /// <summary>
         /// Static, so every LuaMain instance shares one interpreter and its global values.
         /// </summary>
-        public static LuaInterface.Lua lua = new LuaInterface.Lua();
+        public static NLua.Lua lua = new NLua.Lua();
 
         public object this[string fullPath]
         {
@@ -23,7 +23,7 @@ namespace LuaScript
             }
         }
 
-        public LuaInterface.LuaTable GetTable(string fullPath)
+        public NLua.LuaTable GetTable(string fullPath)
         {
             return lua.GetTable(fullPath);
         }
@@ -47,7 +47,7 @@ namespace LuaScript
         /// Unlike chargeScript, failures are shown and then swallowed, so callers get null and must
         /// check for it.
         /// </summary>
-        public object[] call(string function,object[] args)
+        public object[] call(string function,params object[] args)
         {
             try
             {

@@ -2,7 +2,7 @@ using System;
 
 using RT2012.Extensions;
 
-using T5_BralaVio_Selbevo_Data;
+using static T5_BralaVio_Selbevo.T5_BralaVio_Selbevo_Data;
 
 namespace T5_BralaVio_Selbevo
 {
@@ -347,7 +347,7 @@ namespace T5_BralaVio_Selbevo
             double UA_s_loc;
             // A declared UA is used as is, a justified one gets a 10 % margin, and otherwise a
             // default of 0.16·√V is used, e.g. 300 L gives about 2.77.
-            if (this.statut_donnee_UA == E_statut_donnee_UA.Valeur_indiqu_e_ballon)
+            if (this.statut_donnee_UA == E_statut_donnee_UA.Valeur_certifiee_ballon)
                 UA_s_loc = this.UA_s;
             else if (this.statut_donnee_UA == E_statut_donnee_UA.Valeur_justifiee_ballon)
                 UA_s_loc = 1.1 * this.UA_s;
@@ -356,7 +356,7 @@ namespace T5_BralaVio_Selbevo
 
             /// Pour le ballon solaire
             double UA_solaire_loc;
-            if (this.statut_donnee_UA_solaire == E_statut_donnee_UA_solaire.Valeur_indiqu_e_ballon)
+            if (this.statut_donnee_UA_solaire == E_statut_donnee_UA_solaire.Valeur_certifiee_ballon)
                 UA_solaire_loc = this.UA_solaire;
             else if (this.statut_donnee_UA_solaire == E_statut_donnee_UA_solaire.Valeur_justifiee_ballon)
                 UA_solaire_loc = 1.1 * this.UA_solaire;
@@ -752,7 +752,7 @@ namespace T5_BralaVio_Selbevo
                 }
 
                 // Without a solar tank, mains water enters zone 1 directly.
-                if (this.Solaire_direct == ESolaire_direct.solaire_direct_absent)
+                if (this.Solaire_direct == ESolaire_direct.sans_solaire_direct)
                 {
                     this.T_ballon_i_it[1] = (Tb_ini[1] * (Vz[1] - Vp_loc) + this.theta_cw * Vp_loc) / Vz[1];
                 }

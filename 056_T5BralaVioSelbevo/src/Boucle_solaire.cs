@@ -2,7 +2,7 @@ using System;
 using System.Xml.Serialization;
 
 using RT2012.Extensions;
-using T5_BralaVio_Selbevo_Data;
+using static T5_BralaVio_Selbevo.T5_BralaVio_Selbevo_Data;
 
 namespace T5_BralaVio_Selbevo
 {

@@ -1,5 +1,5 @@
 using System.Xml.Serialization;
-using T5_BralaVio_Selbevo_Data;
+using static T5_BralaVio_Selbevo.T5_BralaVio_Selbevo_Data;
 
 namespace T5_BralaVio_Selbevo
 {

@@ -34,7 +34,11 @@ namespace T5_BralaVio_Selbevo
 
             [XmlEnum("1")]
             [RentaRo_Enum("1 : appoint_combustion_en_serie")]            
-            appoint_combustion_serie
+            appoint_combustion_serie,
+
+            [XmlEnum("2")]
+            [RentaRo_Enum("2 : appoint_combustion_en_parallele")]
+            appoint_combustion_parallele
         }
         /// <summary>
         /// No member maps to 0, so a freshly built instance holds a Type_PAC value with no XmlEnum
@@ -157,21 +161,21 @@ namespace T5_BralaVio_Selbevo
         {
             get
             {
-                return Id_Fou_Sto;
+                return (RT_Types_Fonctionnements_Generateur)Id_Fou_Sto;
             }
             set
             {
-                Id_Fou_Sto = value;
+                Id_Fou_Sto = (RT2012.Extensions.Enums.RT_Id_FouGen_Mode1)value;
             }
         }
 
         private RT2012.Extensions.Enums.RT_Id_FouGen_Mode1 _Id_Fou_Sto;
         /// <summary>
-        /// The getter always returns Stockage, whatever was stored in the field, so this component
+        /// The getter always returns ECS, whatever was stored in the field, so this component
         /// always declares itself as storage.
         /// </summary>
         [XmlIgnore]
-        public RT2012.Extensions.Enums.RT_Id_FouGen_Mode1 Id_Fou_Sto { get { return RT2012.Extensions.Enums.RT_Id_FouGen_Mode1.Stockage; } private set { _Id_Fou_Sto = value; } }
+        public RT2012.Extensions.Enums.RT_Id_FouGen_Mode1 Id_Fou_Sto { get { return RT2012.Extensions.Enums.RT_Id_FouGen_Mode1.ECS; } private set { _Id_Fou_Sto = value; } }
 
         private double _Theta_max_av_IGen;
         [XmlIgnore]
@@ -200,7 +204,7 @@ namespace T5_BralaVio_Selbevo
 
             _Source_Ballon_Appoint_Collection = new Data_Source_Ballon_Appoint_Collection();
 
-            Id_Fl_Aval = E_Id_Fluide.ELECTRICITE;
+            Id_Fl_Aval = E_Id_Fluide.Eau;
             Idpriorite_Ecs = 1;
             Idpriorite_Ch = 99;
             // Matches the lower bound declared on theta_b_max.
@@ -283,7 +287,7 @@ namespace T5_BralaVio_Selbevo
         #endregion
 
         #region IPE_BG_T5_GenerateurThermique_Ballon_Base
-        [RentaRo_Property(Title = "Type d'appoint", Unit = "-", Min = "0", Max = "1")]
+        [RentaRo_Property(Title = "Type d'appoint", Unit = "-", Min = "0", Max = "2")]
         public E_type_appoint type_appoint { get; set; }
         #endregion
 

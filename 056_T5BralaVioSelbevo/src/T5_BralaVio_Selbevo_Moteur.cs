@@ -114,26 +114,26 @@ namespace T5_BralaVio_Selbevo
         public double Waux_Pro { get; set; }
         public RT_Consommations_Energies Q_Cef_Ecs { get; set; }
         public RT_Consommations_Energies Q_Cef_Ch { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.Text)]                // Température extérieure de l'air (°C)
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]                // Température extérieure de l'air (°C)
         public RT2012.Extensions.ISortieMoteur<Double> Text { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.Te_ciel)]             //  Température du ciel (°C)	
+        [RT_SortieClimat(RT_Types_SortiesClimat.Temp_Ciel)]             //  Température du ciel (°C)	
         public RT2012.Extensions.ISortieMoteur<Double> Te_ciel { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_cw)]          // Température de l'eau froide d'entrée (1.45)
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]          // Température de l'eau froide d'entrée (1.45)
         public RT2012.Extensions.ISortieMoteur<Double> theta_cw { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.vitesse_vent)]             // vitesse_vent Vitesse du vent (m/s)	
+        [RT_SortieClimat(RT_Types_SortiesClimat.Vent)]             // vitesse_vent Vitesse du vent (m/s)	
         public RT2012.Extensions.ISortieMoteur<Double> vitesse_vent { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_legal)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public RT2012.Extensions.ISortieMoteur<Int32> Heure_legal { get; set; }       // heure_legal    Heures légales (1.45)	
-        [RT_SortieClimat(RT_Types_SortiesClimat.hauteur_soleil)]          // soleil_hauteur Hauteur du soleil
+        [RT_SortieClimat(RT_Types_SortiesClimat.Hs)]          // soleil_hauteur Hauteur du soleil
         public RT2012.Extensions.ISortieMoteur<Double> hauteur_soleil { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.azimut_soleil)]          // azimut_soleil Azimut du soleil
+        [RT_SortieClimat(RT_Types_SortiesClimat.As)]          // azimut_soleil Azimut du soleil
         public RT2012.Extensions.ISortieMoteur<Double> azimut_soleil { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.NumMois)]          // NumMois Numéro du mois (de 1 à 12) (1.38)	
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]          // NumMois Numéro du mois (de 1 à 12) (1.38)	
         public RT2012.Extensions.ISortieMoteur<RT_Mois> NumMois { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.NumJour)]          // NumJour Numéro du jour dans l'année (de 1 à 365) (1.40)	
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_annee)]          // NumJour Numéro du jour dans l'année (de 1 à 365) (1.40)	
         public RT2012.Extensions.ISortieMoteur<Int32> NumJour { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Pastemps)]          // Pastemps Le pas de temps pour le calendrier(min) (1.45)	
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]          // Pastemps Le pas de temps pour le calendrier(min) (1.45)	
         public RT2012.Extensions.ISortieMoteur<Int32> Pastemps { get; set; }
         [XmlIgnore]
         public T5_BralaVio_Selbevo_Data.EType_PAC Type_PAC { get; set; }
@@ -405,7 +405,7 @@ namespace T5_BralaVio_Selbevo
             // Generator 1 is the backup: the flag that it serves hot water only is forced to 1 for
             // an individual DHW generator, and otherwise copied from the building when this
             // plug-in serves DHW.
-            if ((this.Generateur_Ballon[1].Generateur_Pour_Stockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECSIndividuel))
+            if ((this.Generateur_Ballon[1].Generateur_Pour_Stockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS))
             { (this.Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = 1; }
             else
             {

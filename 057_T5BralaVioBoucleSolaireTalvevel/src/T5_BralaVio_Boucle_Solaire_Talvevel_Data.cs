@@ -8,7 +8,6 @@
   using System.Xml.Serialization;
 
   using RentaRo;
-  using RentaRo.Plugs;
 
   using RT2012.Extensions;
   using RT2012.Extensions.Boucle_Solaire;
@@ -23,7 +22,7 @@
     /// </summary>
     [Export(typeof(IData_Source_Ballon_Base_Extension))]
     [XmlRoot("T5_BralaVio_Boucle_Solaire_Talvevel")]
-    public class T5_BralaVio_Boucle_Solaire_Talvevel_Data : IData_Source_Ballon_Base_Extension
+    public class T5_BralaVio_Boucle_Solaire_Talvevel_Data : IData_Source_Ballon_Base_Extension, IData_Boucle_Solaire
     {
       /// <summary>
       /// The masks collection is created in the constructor, so a freshly built instance never

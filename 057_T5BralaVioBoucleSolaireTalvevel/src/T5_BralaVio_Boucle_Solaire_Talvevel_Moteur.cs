@@ -9,7 +9,6 @@ namespace T5_BralaVio_Boucle_Solaire_Talvevel
   using System;
 
   using RentaRo;
-  using RentaRo.Plugs;
 
   using RT2012.Extensions;
   using RT2012.Extensions.Boucle_Solaire;
@@ -22,7 +21,7 @@ namespace T5_BralaVio_Boucle_Solaire_Talvevel
   /// </summary>
   [ExportMetadata("DataType", "T5_BralaVio_Boucle_Solaire_Talvevel.T5_BralaVio_Boucle_Solaire_Talvevel_Data")]
   [Export(typeof(IMoteur_Generateur_Extension))]
-  internal class T5_BralaVio_Boucle_Solaire_Talvevel_Moteur : IMoteur_Generateur_Extension
+  internal class T5_BralaVio_Boucle_Solaire_Talvevel_Moteur : IMoteur_Generateur_Extension, IMoteur_Service_ECS, IMoteur_Service_Chauffage, IMoteur_Boucle_Solaire
   {
     /// <summary>
     ///  Données du generateur
@@ -130,7 +129,7 @@ namespace T5_BralaVio_Boucle_Solaire_Talvevel
 
       Pn_Gen_Ecs = 0;
       R_fonctecs = 0;
-      Q_Cef_Ecs[RT_Types_Energies.ELECT] = 0;
+      Q_Cef_Ecs[RT_Types_Energies.Electricite] = 0;
 
       // Phi_vc and Taux_Charge are reused to carry the azimuth and the tilt out of the component,
       // e.g. Alpha 180 gives Phi_vc 180, and Pmax carries Isr_star; they are not a power or a load
@@ -158,7 +157,7 @@ namespace T5_BralaVio_Boucle_Solaire_Talvevel
       Taux_Charge = 0;
       Q_fou = 0;
       Pn_Gen_Ch = 0;
-      Q_Cef_Ch[RT_Types_Energies.ELECT] = 0;
+      Q_Cef_Ch[RT_Types_Energies.Electricite] = 0;
 
       double endQ = 0;
       return endQ;

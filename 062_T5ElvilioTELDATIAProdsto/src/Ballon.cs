@@ -119,7 +119,7 @@ namespace T5_Elvilio_TELDATIA_Prod_sto
             Pez_hmoins1[1] = Pez_hmoins1[2] = Pez_hmoins1[3] = Pez_hmoins1[4] = 0;
 
             // Calcul du volume des 4 zone
-            if (Statut_faux == RT_Valeur_Saisie_Defaut.Defaut)
+            if (Statut_faux == RT_Valeur_Saisie_Defaut.Valeur_Par_Defaut)
             {
                 f_aux = 0.5;
             }
@@ -132,11 +132,11 @@ namespace T5_Elvilio_TELDATIA_Prod_sto
 
             // Calcul du ua de chaque zone
             double ua_s = 0;
-            if (Valeur_Certifiee_Justifiee_Defaut == RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.CertifieeCOM)
+            if (Valeur_Certifiee_Justifiee_Defaut == RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Certifiee_Ballon)
             {
                 ua_s = UA_S;
             }
-            else if (Valeur_Certifiee_Justifiee_Defaut == RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.JustifieeThese)
+            else if (Valeur_Certifiee_Justifiee_Defaut == RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Justifiee_Ballon)
             {
                 // Formule justifiée par thèse
                 ua_s = 1.1 * UA_S;
@@ -158,8 +158,8 @@ namespace T5_Elvilio_TELDATIA_Prod_sto
             }
 
             // si pas de valeur certifiées le delta theta sera de 2 °C
-            if (Statut_Delta_Theta_Base == RT_Valeur_Declaree_Defaut.Defaut) Delta_Theta_base = 2;
-            if (Statut_Delta_Theta_Appoint == RT_Valeur_Declaree_Defaut.Defaut) Delta_Theta_appoint = 2;
+            if (Statut_Delta_Theta_Base == RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut) Delta_Theta_base = 2;
+            if (Statut_Delta_Theta_Appoint == RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut) Delta_Theta_appoint = 2;
         }
 
         public Ballon()
@@ -462,7 +462,7 @@ namespace T5_Elvilio_TELDATIA_Prod_sto
             Qreq_sto_base = 0;
 
             // Vérification des conditions de fonctionnement de chauffage parallèle (si présent)
-            if (type_gest_th_base == RT_Gestion_Thermostat_Ballon.Reduit)
+            if (type_gest_th_base == RT_Gestion_Thermostat_Ballon.Chauffage_De_Nuit)
             {
                 // Reduced management allows heating only while Heure_legal is below 5, or above 23
                 // when that value can occur.
@@ -624,7 +624,7 @@ namespace T5_Elvilio_TELDATIA_Prod_sto
             Qreq_sto_app = 0;
 
             // Vérification des conditions de fonctionnement
-            if (type_gest_th_appoint == RT_Gestion_Thermostat_Ballon.Reduit)
+            if (type_gest_th_appoint == RT_Gestion_Thermostat_Ballon.Chauffage_De_Nuit)
             {
                 if (Heure_legal > 23 || Heure_legal < 5)
                 {

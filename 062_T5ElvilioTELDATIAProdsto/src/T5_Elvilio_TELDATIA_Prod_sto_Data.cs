@@ -65,7 +65,7 @@ namespace T5_Elvilio_TELDATIA_Prod_sto
             {
                 // The getter ignores the backing field and always returns this constant, so the
                 // private setter never changes what callers read.
-                return E_Id_Fluide.eau_et_ou_vapeur;
+                return E_Id_Fluide.Eau;
             }
             private set
             {
@@ -79,7 +79,7 @@ namespace T5_Elvilio_TELDATIA_Prod_sto
             {
                 // Always reports the storage role regardless of _Id_Fou_Sto; the setter has no
                 // observable effect on this property.
-                return RT_Id_FouGen_Mode1.Sto;
+                return RT_Id_FouGen_Mode1.ECS;
             }
             private set
             {
@@ -93,7 +93,7 @@ namespace T5_Elvilio_TELDATIA_Prod_sto
             {
                 // Fixed to the storage operating type; _Id_Fou_Gen is written by the setter but
                 // never read.
-                return RT_Types_Fonctionnements_Generateur.Sto;
+                return RT_Types_Fonctionnements_Generateur.ECS;
             }
             private set
             {

@@ -172,7 +172,7 @@ namespace T5_Elvilio_TELDATIA_Prod_sto
             myStreamWriter.Close();
 
             // fichier CH
-            if (this._Data.Id_Fou_Sto == RT_Id_FouGen_Mode1.Cas_d_une_pac_reversible)
+            if (this._Data.Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage_et_ECS)
             {
                 StreamWriter myStreamWriter2 = new StreamWriter(Cst_Nom_Fichier_Debug_Extension_Excel_ch, true);
 
@@ -398,25 +398,25 @@ namespace T5_Elvilio_TELDATIA_Prod_sto
  
         #endregion
         #region Sorties de moteur
-        [RT_SortieClimat(RT_Types_SortiesClimat.Temperature)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Text { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Temperature_Ext_Comparative_Base)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Temp_Base)]
         public ISortieMoteur<double> Text_base { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Temperature_Eau_Froide)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> theta_cw { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.HeureLegale)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> Heure_legal { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.NumeroMois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> NumMois { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.NumeroJourMois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<int> NumJour { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.NumeroPasTemps)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> Pastemps { get; set; }
        
         #endregion

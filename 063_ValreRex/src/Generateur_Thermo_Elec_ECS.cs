@@ -219,7 +219,7 @@ namespace ValreRex
         #region Accesseurs
         public override RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.Production_Eau_Chaude_Sanitaire; }
+            get { return RT_Types_Fonctionnements_Generateur.ECS; }
         }
 
         #region Donnees_De_Sortie

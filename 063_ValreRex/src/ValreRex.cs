@@ -313,9 +313,10 @@ namespace ValreRex
 
         private void Transfert_Data(Generateur_Thermo_Elec_MonoPoste lGenerateur)
         {
-         // Only the ambient temperature is forwarded; the other inputs reach the sub-generators
-         // through Data set in Initialise.
+         // The ambient and upstream temperatures are forwarded; the other inputs reach the
+         // sub-generators through Data set in Initialise.
          lGenerateur.Theta_amb = Theta_amb;
+         lGenerateur.Theta_amont = Theta_amont;
         }
 
         private void Calcul_Final_Donnees_Sortie()

@@ -472,7 +472,7 @@ namespace ValreRex
         {
             // The downstream fluid identifier is fixed and does not depend on any property of the
             // instance.
-            get { return E_Id_Fluide.DTP; }
+            get { return E_Id_Fluide.Eau; }
 
         }
 
@@ -482,7 +482,7 @@ namespace ValreRex
         public RT2012.Extensions.RT_Id_Fl_Amont Id_Fl_Amont
         {
             // The upstream fluid identifier is fixed as well, whatever the configured source.
-            get { return RT_Id_Fl_Amont.BPS; }
+            get { return RT_Id_Fl_Amont.Eau; }
 
         }
 
@@ -495,9 +495,8 @@ namespace ValreRex
         /// </summary>
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            // The generator always reports the Spécifique operating type, which the summary of
-            // this property reserves for tanks.
-            get { return RT_Types_Fonctionnements_Generateur.Spécifique; }
+            // The generator always reports the same type: heating and DHW, its two services.
+            get { return RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS; }
         }
 
         /// <summary>

@@ -3,31 +3,11 @@ using System.Collections.Generic;
 using System.IO;
 using System.Reflection;
 using LuaScript;
-using LuaInterface;
+using NLua;
 using Tools;
 
 namespace Caissons
 {
-    public class Corel
-    {
-        public String codeMoteur { get; set; }
-        public String D0 { get; set; }
-        public String D1 { get; set; }
-        public String D2 { get; set; }
-        public String CDstd0 { get; set; }
-        public String CDstd1 { get; set; }
-        public String CDstd2 { get; set; }
-        public String CDPTI0 { get; set; }
-        public String CDPTI1 { get; set; }
-    }
-
-    public class AccessoireBatterie
-    {
-        public String intitule { get; set; }
-        public String code { get; set; }
-        public bool hasToiture { get; set; }
-    }
-
     public class Acoustique
     {
         public double[] lw { get; set; }

@@ -3,15 +3,6 @@ using System.Collections.Generic;
 namespace Caissons
 {
 	
-		public class Acoustique
-		{
-			/// <summary>
-			/// Five slots, one per octave band, kept parallel to lw; the arrays are allocated but
-			/// each List inside starts null and must be created before use.
-			/// </summary>
-			public List<double>[] octave= new List<double>[5];
-			public double[] lw= new double[5];
-		}
 		public class BatterieAntiGivre
 		{
 			public string puissance;

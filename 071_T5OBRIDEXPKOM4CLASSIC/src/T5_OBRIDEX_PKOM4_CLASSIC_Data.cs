@@ -15,7 +15,7 @@ namespace T5_OBRIDEX_PKOM4_CLASSIC
 	/// </summary>
 	[XmlRoot("T5_OBRIDEX_PKOM4_CLASSIC")]
 	[Export(typeof(IData_Source_Ballon_Base_Extension))]
-	public class T5_OBRIDEX_PKOM4_CLASSIC_Data : Data_Object_Base, IData_Generateur_Thermodynamique
+	public class T5_OBRIDEX_PKOM4_CLASSIC_Data : Data_Object_Base, IData_Generateur_Thermodynamique, IData_Source_Ballon_Base_Extension
 	{
 		/// <summary>
 		/// Keys for ListeGenerateurParFonction. The values are set explicitly, so code that stores
@@ -129,7 +129,7 @@ namespace T5_OBRIDEX_PKOM4_CLASSIC
 		/// generators built here.
 		/// </summary>
 		[RentaRo_Property(Title = "Fonctions du générateur.", Min = "6", Max = "6",Unit = "-")]
-		public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.Chauffage_Et_Ecs_Et_Refroidissement; } }
+		public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS; } }
 
 		/// <summary>
 		/// The three priority indexes are fixed at 1 and have no setters, so they never appear in

@@ -1,6 +1,5 @@
 using System.Xml.Serialization;
 
-using CSTB.MoteurRT2012;
 using RentaRo;
 
 

@@ -146,8 +146,8 @@ namespace T5_DRAVIRIA_Triple_C
                                                             , pData.Pabs_Ch
                                                             , pData.Performance_Ch
                                                             , pData.COR_Ch
-                                                            , out m_Val_Theta_Amont
-                                                            , out m_Val_Theta_Aval
+                                                            , ref m_Val_Theta_Amont
+                                                            , ref m_Val_Theta_Aval
                                                             , ref m_Matrice_Performances
                                                             , ref  m_Matrice_Puissance_Absorbee_Pleine_Charge
                                                             , (int)pData.Theta_Aval_Air_Air_Ch
@@ -342,7 +342,7 @@ namespace T5_DRAVIRIA_Triple_C
         /// </summary>
         public override RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.Chaud; }
+            get { return RT_Types_Fonctionnements_Generateur.Chauffage; }
         }
         public double Pn_Gen_Ch { get; private set; }
         public RT_Consommations_Energies Q_Cef_Ch { get; private set; }

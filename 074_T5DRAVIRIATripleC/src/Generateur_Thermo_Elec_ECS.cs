@@ -146,10 +146,10 @@ namespace T5_DRAVIRIA_Triple_C
                                                                                                                    (this.pData).Pabs_Ecs,
                                                                                                                    (this.pData).Performance_Ecs,
                                                                                                                    (this.pData).COR_Ecs,
-                                                                                                                   out this.m_Val_Theta_Amont,
-                                                                                                                   out this.m_Val_Theta_Aval,
-                                                                                                                   out this.m_Matrice_Performances,
-                                                                                                                   out this.m_Matrice_Puissance_Absorbee_Pleine_Charge,
+                                                                                                                   ref this.m_Val_Theta_Amont,
+                                                                                                                   ref this.m_Val_Theta_Aval,
+                                                                                                                   ref this.m_Matrice_Performances,
+                                                                                                                   ref this.m_Matrice_Puissance_Absorbee_Pleine_Charge,
                                                                                                                    (int)((this.pData).Theta_Aval_Air_Eau_Ecs),
                                                                                                                    (int)((this.pData).Theta_Amont_Air_Eau_Ecs));
 
@@ -277,7 +277,7 @@ namespace T5_DRAVIRIA_Triple_C
         {
             get
             {
-                return RT2012.Extensions.RT_Types_Fonctionnements_Generateur.RT_FG_ECS;
+                return RT2012.Extensions.RT_Types_Fonctionnements_Generateur.ECS;
             }
         }
 

@@ -311,7 +311,7 @@ namespace T5_DRAVIRIA_Triple_C
         {
             get
             {
-                return RT_Types_Energies.RT_TE_Electrique;
+                return RT_Types_Energies.Electricite;
             }
         }
 

@@ -140,8 +140,8 @@ namespace T5_DRAVIRIA_Triple_C
                                                             , pData.Pabs_Fr
                                                             , pData.Performance_Fr
                                                             , pData.COR_Fr
-                                                            , out m_Val_Theta_Amont
-                                                            , out m_Val_Theta_Aval
+                                                            , ref m_Val_Theta_Amont
+                                                            , ref m_Val_Theta_Aval
                                                             , ref m_Matrice_Performances
                                                             , ref m_Matrice_Puissance_Absorbee_Pleine_Charge
                                                             , (int)pData.Theta_Aval_Air_Air_Fr
@@ -316,7 +316,7 @@ namespace T5_DRAVIRIA_Triple_C
         /// </summary>
         public override RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.Froid; }
+            get { return RT_Types_Fonctionnements_Generateur.Refroidissement; }
         }
         public double Pn_Gen_Fr { get; private set; }
         public RT_Consommations_Energies Q_Cef_Fr { get; private set; }

@@ -10,7 +10,7 @@ namespace T5_DRAVIRIA_Triple_C
     /// </summary>
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "T5_DRAVIRIA_Triple_C.T5_DRAVIRIA_TripleC_Data")]
-    internal class T5_DRAVIRIA_TripleC : RT2012.Extensions.Moteur_Object_Base, IMoteur_Generateur_Extension, IMoteur_Service_ECS, IMoteur_Generateur_Thermodynamique_Triple_service
+    internal class T5_DRAVIRIA_TripleC : RT2012.Extensions.Moteur_Object_Base, IMoteur_Generateur_Extension, IMoteur_Service_ECS, IMoteur_Service_Chauffage, IMoteur_Service_Refroidissement, IMoteur_Generateur_Thermodynamique, IMoteur_Generateur_Thermodynamique_Triple_service
     {
         private Generateur_Thermo_Elec_ECS m_Generateur_Thermo_ECS;
         private Generateur_Thermo_Elec_Chauffage m_Generateur_Thermo_Chauffage;
@@ -28,7 +28,7 @@ namespace T5_DRAVIRIA_Triple_C
         public double Q_fou { get; private set; }
         public double Eta_eff { get; private set; }
         public double Rat_Fonct_ECS { get; private set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.RTE_CalToPerfEner_Nh)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> Hleg { get; set; }
 
         public IMoteur_Generateur_Thermodynamique Generateur_Thermo_ECS
@@ -104,7 +104,7 @@ namespace T5_DRAVIRIA_Triple_C
         {
             get
             {
-                return RT_Types_Energies.RT_TE_Electrique;
+                return RT_Types_Energies.Electricite;
             }
         }
 
@@ -119,12 +119,12 @@ namespace T5_DRAVIRIA_Triple_C
             {
                 if ((this.Data as T5_DRAVIRIA_TripleC_Data).ModeTripleC == E_Mode_TripleC.Sans_refroidissement)
                 {
-                    return RT_Types_Fonctionnements_Generateur.RT_FG_Chauf_ou_ECS;
+                    return RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS;
                 }
                 else
                 {
                     // Nouvelle fonction pour fonctionnement TripleC.
-                    return RT_Types_Fonctionnements_Generateur.RT_FG_Chauf_ou_Fr;
+                    return RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS;
                 }
             }
         }
@@ -347,13 +347,14 @@ namespace T5_DRAVIRIA_Triple_C
         }
 
         /// <summary>
-        /// Only the ambient temperature and the source are passed across; Theta_amont is not copied
-        /// to the generator.
+        /// The ambient temperature, the source and the upstream temperature it gave this hour are
+        /// passed across to the generator about to run.
         /// </summary>
         private void Transfert_Data(Generateur_Thermo_Elec_MonoPoste lGenerateur)
         {
             lGenerateur.Theta_amb = this.Theta_amb;
             lGenerateur.Source_Amont = this.Source_Amont;
+            lGenerateur.Theta_amont = this.Theta_amont;
         }
 
         /// <summary>

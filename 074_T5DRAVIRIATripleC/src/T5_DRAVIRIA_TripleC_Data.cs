@@ -423,7 +423,7 @@ namespace T5_DRAVIRIA_Triple_C
         /// Définition de l'Id de fluide réseau aval
         /// </summary>
         [XmlIgnore]
-        public E_Id_Fluide Id_Fl_Aval => E_Id_Fluide.E_Id_Fluide_Eau;
+        public E_Id_Fluide Id_Fl_Aval => E_Id_Fluide.Eau;
 
         /// <summary>
         /// Définition du statut de la température aval mini en fonction de l'existance ou non de performance
@@ -436,7 +436,7 @@ namespace T5_DRAVIRIA_Triple_C
         /// list air temperatures on the upstream side to match.
         /// </summary>
         [XmlIgnore]
-        public RT_Id_Fl_Amont Id_Fl_Amont => RT_Id_Fl_Amont.RT_Id_Fl_Amont_Aero;
+        public RT_Id_Fl_Amont Id_Fl_Amont => RT_Id_Fl_Amont.Air;
 
         /// <summary>
         /// Définition du type de fonctionnement du générateur
@@ -449,10 +449,10 @@ namespace T5_DRAVIRIA_Triple_C
                 // Only Sans_refroidissement selects the two-service type; every other value,
                 // including any value outside the enum, is treated as the mode with cooling.
                 if (ModeTripleC == E_Mode_TripleC.Sans_refroidissement)
-                    return RT_Types_Fonctionnements_Generateur.RT_Fou_Gen_Thermodynamique_ai_2T;
+                    return RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS;
                 // Avec_refroidissement falls here, so the cooling data below is only meaningful to
                 // the calculation when this type is returned.
-                return RT_Types_Fonctionnements_Generateur.RT_Fou_Gen_Thermodynamique_ai_Ch_Fr;
+                return RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS;
             }
         }
 

@@ -20,7 +20,7 @@ namespace RunRT2012
 		{
 			try
 			{
-	            RT2012.RT2012_Facade facade = new RT2012.RT2012_Facade();
+	            RT2012.RT_Facade facade = new RT2012.RT_Facade();
 	            RT2012.Sortie.RT_Data_Sortie_Projet output = facade.Run_From_XMLFile(inFilepath);
 	            output.Write_XMLFile_From_Path(outFilepath);				
 			}

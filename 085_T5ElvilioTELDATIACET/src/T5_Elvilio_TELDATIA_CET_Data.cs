@@ -50,7 +50,7 @@ namespace T5_Elvilio_TELDATIA_CET
         {
             // Always reports domestic hot water; the backing field is never read, so a value
             // assigned through the private setter has no effect on what callers see.
-            get { return E_Id_Fluide.EAU_CHAUDE_SANITAIRE; }
+            get { return E_Id_Fluide.Eau; }
             // Private setter only stores into the field, which no getter reads; kept so the member
             // has a setter.
             private set { _Id_Fl_Aval = value; }
@@ -59,7 +59,7 @@ namespace T5_Elvilio_TELDATIA_CET
         [XmlIgnore]
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.GenECS; }
+            get { return RT_Types_Fonctionnements_Generateur.ECS; }
             private set { _Id_Fou_Gen = value; }
         }
         private RT_Types_Fonctionnements_Generateur _Id_Fou_Gen;
@@ -77,7 +77,7 @@ namespace T5_Elvilio_TELDATIA_CET
         {
             // Upstream source is always indoor air for this component, independent of any
             // serialized value.
-            get { return RT_Id_Fl_Amont.AIR_INT; }
+            get { return RT_Id_Fl_Amont.Air; }
             private set { _Id_Fl_Amont = value; }
         }
 

@@ -6,7 +6,7 @@ using RT2012.Extensions;
 namespace T5_Elvilio_TELDATIA_CET
 {
     [Export(typeof(IMoteur_Generateur_Extension)), ExportMetadata("DataType", "T5_Elvilio_TELDATIA_CET.T5_Elvilio_TELDATIA_CET_Data")]
-    class T5_Elvilio_TELDATIA_CET_Moteur : IMoteur_Generateur_Extension
+    class T5_Elvilio_TELDATIA_CET_Moteur : IMoteur_Generateur_Extension, IMoteur_Service_ECS, IMoteur_Service_Chauffage
     {
 
         #region Constantes
@@ -125,7 +125,7 @@ namespace T5_Elvilio_TELDATIA_CET
 
         public RT_Types_Energies Id_En_Gen
         {
-            get { return RT_Types_Energies.PAC_Elec; }
+            get { return RT_Types_Energies.Electricite; }
         }
         
         public double Pn_Gen_Ch {get;set;}
@@ -142,11 +142,11 @@ namespace T5_Elvilio_TELDATIA_CET
         public RT_Consommations_Energies Q_Cef_Ch { get; set; }
         public RT_Consommations_Energies Q_Cef_Ecs { get; set; }
         public double Phi_Rejet { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.NumMois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> NumMois { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.NumJour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<int> NumJour { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Pastemps)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> Pastemps { get; set; }
 
 #endregion
@@ -410,17 +410,17 @@ namespace T5_Elvilio_TELDATIA_CET
             Theta_aval_ECS = aTheta_aval;
 
             // Attribuer un numero de mois a chaque pas de temps
-            if (NumMois.Valeur == RT_Mois.janvier) nummois_h = 1;
-            else if (NumMois.Valeur == RT_Mois.février) nummois_h = 2;
-            else if (NumMois.Valeur == RT_Mois.mars) nummois_h = 3;
-            else if (NumMois.Valeur == RT_Mois.avril) nummois_h = 4;
-            else if (NumMois.Valeur == RT_Mois.mai) nummois_h = 5;
-            else if (NumMois.Valeur == RT_Mois.juin) nummois_h = 6;
-            else if (NumMois.Valeur == RT_Mois.juillet) nummois_h = 7;
-            else if (NumMois.Valeur == RT_Mois.août) nummois_h = 8;
-            else if (NumMois.Valeur == RT_Mois.septembre) nummois_h = 9;
-            else if (NumMois.Valeur == RT_Mois.octobre) nummois_h = 10;
-            else if (NumMois.Valeur == RT_Mois.novembre) nummois_h = 11;
+            if (NumMois.Valeur == RT_Mois.Janvier) nummois_h = 1;
+            else if (NumMois.Valeur == RT_Mois.Fevrier) nummois_h = 2;
+            else if (NumMois.Valeur == RT_Mois.Mars) nummois_h = 3;
+            else if (NumMois.Valeur == RT_Mois.Avril) nummois_h = 4;
+            else if (NumMois.Valeur == RT_Mois.Mai) nummois_h = 5;
+            else if (NumMois.Valeur == RT_Mois.Juin) nummois_h = 6;
+            else if (NumMois.Valeur == RT_Mois.Juillet) nummois_h = 7;
+            else if (NumMois.Valeur == RT_Mois.Aout) nummois_h = 8;
+            else if (NumMois.Valeur == RT_Mois.Septembre) nummois_h = 9;
+            else if (NumMois.Valeur == RT_Mois.Octobre) nummois_h = 10;
+            else if (NumMois.Valeur == RT_Mois.Novembre) nummois_h = 11;
             else nummois_h = 12;
 
             // Source temperature is the monthly value from theta_b, so it is constant within a
@@ -449,10 +449,10 @@ namespace T5_Elvilio_TELDATIA_CET
             double Pmax_bis = m_Pfou_pc * 1000;
             Q_cons_ECS = _Data.Rdim * m_Pabs_LR * 1000;
             Q_fou_ECS = _Data.Rdim * m_Pfou_LR * 1000;
-            // Qreqact is in kWh per unit of Rdim but is not converted back with ×1000 like the
-            // other outputs. It is also reset to 0 when the generator is off, so off hours report
+            // Qreqact is in kWh per unit of Rdim, converted back to Wh like the other outputs. It
+            // is reset to 0 each hour and set only when the generator runs, so off hours report
             // no remaining need.
-            Q_rest_ECS = _Data.Rdim * (Qreqact - m_Pfou_LR);
+            Q_rest_ECS = _Data.Rdim * (Qreqact - m_Pfou_LR) * 1000;
             double Phi_rejet_ECS_bis = m_LR;
             // This is the minimum with 0, so it is zero or negative: negative when absorbed power
             // is below supplied heat, meaning heat taken from the room.

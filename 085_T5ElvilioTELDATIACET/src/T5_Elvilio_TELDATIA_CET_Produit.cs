@@ -3,16 +3,6 @@ using System.Xml.Serialization;
 using RT2012.Extensions;
 
 using RentaRo;
-using RentaRo_Bool;
-using RentaRo_Short;
-using RentaRo_Double;
-using RentaRo_String;
-using RentaRo_NString;
-using RentaRo_TableBool;
-using RentaRo_TableShort;
-using RentaRo_TableDouble;
-using RentaRo_TableString;
-using RentaRo_MasqueSaisie;
 
 
 namespace T5_Elvilio_TELDATIA_CET

@@ -10,6 +10,8 @@ namespace SoltaRix
         [DisplayText("185L")]
         L185,
         [DisplayText("Sans")]
-        Sans
+        Sans,
+        [DisplayText("200L")]
+        L200
     }
 }

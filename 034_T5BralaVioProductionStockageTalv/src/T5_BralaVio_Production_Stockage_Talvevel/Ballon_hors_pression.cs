@@ -1,8 +1,7 @@
 using System;
 using System.Linq;
 
-using RentaRo_Lib;
-using T5_BralaVio_Production_Stockage_Talvevel_Data;
+using static T5_BralaVio_Production_Stockage_Talvevel.T5_BralaVio_Production_Stockage_Talvevel_Data;
 
 namespace T5_BralaVio_Production_Stockage_Talvevel
 {
@@ -821,9 +820,9 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
             // With a 40 l exchanger, each zone holds 10 l of exchanger fluid.
             Vz_prim[4] = Vz_prim[3] = Vz_prim[2] = Vz_prim[1] = Vtot_hx_ecs / 4.0;
             double UA_b_na;
-            // A flat-rate status uses UA_s as given. A tank-maker value is raised by 10 %. Any
+            // A certified status uses UA_s as given. A tank-maker value is raised by 10 %. Any
             // other status replaces UA_s with a formula based on total volume.
-            if (statut_donnee_UA == E_statut_donnee_UA.Valeur_forfaitaire)
+            if (statut_donnee_UA == E_statut_donnee_UA.Valeur_certifiee_ballon)
             {
                 UA_b_na = UA_s;
             }
@@ -855,7 +854,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
             double UA_b_app;
             // Same three-way choice as for the main tank, but with the backup tank's own status
             // and value.
-            if (statut_donnee_UA_app == E_statut_donnee_UA.Valeur_forfaitaire)
+            if (statut_donnee_UA_app == E_statut_donnee_UA.Valeur_certifiee_ballon)
             {
                 UA_b_app = UA_s_app;
             }

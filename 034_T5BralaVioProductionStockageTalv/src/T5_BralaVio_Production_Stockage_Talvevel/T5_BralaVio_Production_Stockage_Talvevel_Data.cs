@@ -70,7 +70,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
         /// same value twice.
         /// </summary>
         [XmlIgnore]
-        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get => Id_Fou_Sto; set => Id_Fou_Sto = value; }
+        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get => (RT_Types_Fonctionnements_Generateur)Id_Fou_Sto; set => Id_Fou_Sto = (RT2012.Extensions.Enums.RT_Id_FouGen_Mode1)value; }
 
         [RentaRo_Property(Title = "Température avale maximale")]
         public double Theta_max_av_IGen { get; set; }

@@ -76,25 +76,25 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
         [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Text { get; set; } // Text en °C à l'heure du calcul
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_cw)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> theta_cw { get; set; } // theta_eau_froide en °C à l'heure du calcul
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_legal)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> Heure_legal { get; set; } // heure légale à l'heure du calcul heure[   ]
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Hauteur_soleil)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Hs)]
         public ISortieMoteur<double> hauteur_soleil { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Azimut_soleil)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.As)]
         public ISortieMoteur<double> azimut_soleil { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Num_mois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> NumMois { get; set; } // numéro du mois à l'heure du calcul
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Num_jour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<int>  NumJour { get; set; }  // numéro du jour dans le mois à l'heure du calcul
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Past_Temps)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> Pastemps { get; set; } // pas de temps en mn = [H]
 
         #endregion
@@ -220,7 +220,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[0];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[0];
                 UA_hx_charge = UA_hx_charge_Liste[0];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[0];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[0];
@@ -246,7 +246,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[1];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[1];
                 UA_hx_charge = UA_hx_charge_Liste[1];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[1];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[1];
@@ -271,7 +271,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[2];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[2];
                 UA_hx_charge = UA_hx_charge_Liste[2];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[2];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[2];
@@ -296,7 +296,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[3];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[3];
                 UA_hx_charge = UA_hx_charge_Liste[3];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[3];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[3];
@@ -322,7 +322,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[4];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[4];
                 UA_hx_charge = UA_hx_charge_Liste[4];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[4];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[4];
@@ -348,7 +348,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[5];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[5];
                 UA_hx_charge = UA_hx_charge_Liste[5];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[5];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[5];
@@ -373,7 +373,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[6];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[6];
                 UA_hx_charge = UA_hx_charge_Liste[6];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[6];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[6];
@@ -398,7 +398,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[7];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[7];
                 UA_hx_charge = UA_hx_charge_Liste[7];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[7];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[7];
@@ -423,7 +423,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[8];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[8];
                 UA_hx_charge = UA_hx_charge_Liste[8];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[8];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[8];
@@ -449,7 +449,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[9];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[9];
                 UA_hx_charge = UA_hx_charge_Liste[9];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[9];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[9];
@@ -475,7 +475,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[10];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[10];
                 UA_hx_charge = UA_hx_charge_Liste[10];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[10];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[10];
@@ -501,7 +501,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[11];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[11];
                 UA_hx_charge = UA_hx_charge_Liste[11];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[11];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[11];
@@ -528,7 +528,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[12];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[12];
                 UA_hx_charge = UA_hx_charge_Liste[12];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[12];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[12];
@@ -553,7 +553,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[13];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[13];
                 UA_hx_charge = UA_hx_charge_Liste[13];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[13];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[13];
@@ -578,7 +578,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[14];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[14];
                 UA_hx_charge = UA_hx_charge_Liste[14];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[14];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[14];
@@ -604,7 +604,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 mBallon_hors_pression.z_haut_ecs = z_haut_ecs_Liste[15];
                 mBallon_hors_pression.UA_hx_ch = UA_hx_ch_Liste[15];
                 UA_hx_charge = UA_hx_charge_Liste[15];
-                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                if (_Data.statut_boucle_solaire != T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     mBallon_hors_pression.z_bas_ecs = z_bas_ecs_BS_Liste[15];
                     mBallon_hors_pression.z_haut_ch = z_haut_ch_BS_Liste[15];
@@ -753,7 +753,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
             }
 
             // Modification de isolant des pertes supplémentaire
-            if (_Data.Is_sto_vc == T5_BralaVio_Production_Stockage_Talvevel_Data.E_Is_sto_vc.non)
+            if (_Data.Is_sto_vc == T5_BralaVio_Production_Stockage_Talvevel_Data.E_position_ballon.Hors_volume_chauffe)
             {
                 Is_sto_vc = 0; // Module isolant supplémentaire non utilisé
             }
@@ -822,7 +822,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 {
                     (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = 1;
                 }
-                else if (Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Ecs)
+                else if (Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                 {
                     (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = IdEcs_Seul;
                 }
@@ -834,7 +834,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 {
                     (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = 1;
                 }
-                else if (Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Ecs)
+                else if (Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                 {
                     (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = IdEcs_Seul;
                 }
@@ -1053,7 +1053,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                 T_moy_ech_charge = mBallon_hors_pression.T_moy_ech_charge;
             }
             // Cas boucle solaire IBC
-            else if (_Data.statut_boucle_solaire == T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+            else if (_Data.statut_boucle_solaire == T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
             {
                 Pmax_solaire = Generateur_Ballon[0].Run_Ecs(Qreq_ballon_ecs, aTheta_aval, aRat_puiDispo);
                 W_aux_boucle_solaire = Generateur_Ballon[0].Generateur_Pour_Stockage.Waux_Pro;
@@ -1442,7 +1442,7 @@ namespace T5_BralaVio_Production_Stockage_Talvevel
                     T4_isol_Nbitersol = mBallon_hors_pression.T4_isol_Nbitersol;
                     T_moy_ech_charge = mBallon_hors_pression.T_moy_ech_charge;
                 }
-                else if (_Data.statut_boucle_solaire == T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_IBC)
+                else if (_Data.statut_boucle_solaire == T5_BralaVio_Production_Stockage_Talvevel_Data.E_statut_boucle_solaire.Boucle_solaire_BIV)
                 {
                     Pmax_solaire = Generateur_Ballon[0].Run_Ecs(Qreq_assemb_ch, aTheta_aval, aRat_puiDispo);
                     W_aux_boucle_solaire = Generateur_Ballon[0].Generateur_Pour_Stockage.Waux_Pro;

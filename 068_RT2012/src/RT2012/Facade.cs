@@ -6,16 +6,16 @@ using System.IO;
 using System.Security.Cryptography;
 using System.Text;
 using System.Threading;
-using COMETH.ExtensionsManager;
+
 using COMETH.Moteur.Cadenceur;
 using COMETH.Moteur.Eex.Meteo.Climat;
 using RT2012.Prepro_RT;
 using RT2012.PostPro_RT;
 using RT2012.Extensions;
-using RentaRo_Lib.Points;
 using System.Runtime.InteropServices;
 using Microsoft.CSharp;
 using System.Security.Policy;
+using COMETH;
 
 namespace RT2012
 {
@@ -57,7 +57,7 @@ namespace RT2012
 
         #region cadenceur
 
-        protected COMETH.Moteur.Cadenceur.COMETH_CadenceurDuProjetCourant m_Cadenceur = null;
+        protected COMETH.COMETH_CadenceurDuProjetCourant m_Cadenceur = null;
 
         #endregion
 
@@ -135,7 +135,7 @@ namespace RT2012
         {
             COMETH_Pool_Prepro_Scenario.Remove_Prepro_Scenarii();
             COMETH_PoolDeCadenceur.RemoveCadenceur();
-            COMETH.Moteur.Eex.Meteo.COMETH_PoolDeClimat.RemoveClimat();
+            COMETH.COMETH_PoolDeClimat.RemoveClimat();
             COMETH_Pool_PostPro_COMETH.Remove_PostPro_COMETH();
             COMETH_Pool_PostPro_RT.Remove_PostPro_RT();
             COMETH_Pool_ExtensionsManager.RemoveExtensionsManager();

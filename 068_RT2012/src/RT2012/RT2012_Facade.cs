@@ -5,7 +5,6 @@ using System.Security.Cryptography;
 using System.Text;
 using System.Runtime.InteropServices;
 
-using Cte.Apps.Utilities;
 
 using RT2012.Sortie;
 using COMETH;
@@ -202,8 +201,8 @@ namespace RT2012
                             // already in its Th_EB or Th_EC pass. In that mode the second pass
                             // adds to the first pass's results instead of replacing them.
                             if (lMode_Calcul_E != Entree.Eex.E_Mode_Calcul_E.Calcul_ThRef_ThEB_ThEC ||
-                                (aRT_Data_Projet.Simu.Mode_Calcul_RT != Entree.Eex.E_Mode_Calcul_RT.Th_EB &&
-                                aRT_Data_Projet.Simu.Mode_Calcul_RT != Entree.Eex.E_Mode_Calcul_RT.Th_EC))
+                                (aRT_Data_Projet.Simu.Mode_Calcul_RT != Entree.Eex.E_Mode_de_calcul.Th_EB &&
+                                aRT_Data_Projet.Simu.Mode_Calcul_RT != Entree.Eex.E_Mode_de_calcul.Th_EC))
                             {
                                 result.Init_Collections(); // RAZ de résultats
                             }
@@ -230,8 +229,8 @@ namespace RT2012
                         // 2 assemblage du projet Clim/Entrees 
                         // 3 calcul des besoins 
 
-                        if (aRT_Data_Projet.Simu.Mode_Calcul_RT == Entree.Eex.E_Mode_Calcul_RT.Th_I ||
-                            aRT_Data_Projet.Simu.Mode_Calcul_RT == Entree.Eex.E_Mode_Calcul_RT.Th_C)
+                        if (aRT_Data_Projet.Simu.Mode_Calcul_RT == Entree.Eex.E_Mode_de_calcul.Th_I ||
+                            aRT_Data_Projet.Simu.Mode_Calcul_RT == Entree.Eex.E_Mode_de_calcul.Th_C)
                         {
                             RT2012.Factory_Climat.RT2012.Factory_RT2012_Calcul_ThBC lFactory = new RT2012.Factory_Climat.RT2012.Factory_RT2012_Calcul_ThBC(aRT_Data_Projet.Simu);
                             lFacade.Factory_Climat = lFactory;

@@ -5,7 +5,6 @@ using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Threading;
 using System.Xml.Linq;
-using COMETH.COMETH_Status;
 using COMETH.Moteur.Cadenceur;
 using COMETH.Moteur.Eex.Meteo;
 using COMETH.Moteur.Eex.Meteo.Climat;

@@ -222,7 +222,7 @@ namespace T5_ALDENEX_PAC_NRP.interne.elementbase
         /// <since>RT2012-1.0.0.12</since>
         public RT_Types_Energies Id_En_Gen
         {
-            get { return RT_Types_Energies.Ele; }
+            get { return RT_Types_Energies.Electricite; }
         }
 
         /// <summary>
@@ -707,7 +707,7 @@ namespace T5_ALDENEX_PAC_NRP.interne.elementbase
                 get
                 {
                     //Eau Glacée
-                    return RT_Id_Fl_Amont.Ecs_FR;
+                    return RT_Id_Fl_Amont.Eau;
                 }
                 set
                 {
@@ -739,7 +739,7 @@ namespace T5_ALDENEX_PAC_NRP.interne.elementbase
             /// <since>RT2012</since>
             public E_Id_Fluide Id_Fl_Aval
             {
-                get { return E_Id_Fluide.Ecs; }
+                get { return E_Id_Fluide.Eau; }
                 set
                 {
                     // The downstream fluid is fixed to Ecs; assigning anything else throws.

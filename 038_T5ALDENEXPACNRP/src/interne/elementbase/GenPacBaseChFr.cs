@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using RT2012.Extensions;
-using CSTB.RT2012.ScriptDll.Reglementaire;
 
 namespace T5_ALDENEX_PAC_NRP.interne.elementbase
 {

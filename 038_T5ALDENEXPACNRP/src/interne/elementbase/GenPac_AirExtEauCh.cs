@@ -1,6 +1,5 @@
 using System;
 using RT2012.Extensions;
-using CSTB.RT2012.ScriptDll.Reglementaire;
 
 namespace T5_ALDENEX_PAC_NRP.interne.elementbase
 {
@@ -39,7 +38,7 @@ namespace T5_ALDENEX_PAC_NRP.interne.elementbase
         /// </summary>
         public override RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.Chaud; }
+            get { return RT_Types_Fonctionnements_Generateur.Chauffage; }
         }
 
         #endregion
@@ -105,7 +104,7 @@ namespace T5_ALDENEX_PAC_NRP.interne.elementbase
 
             Q_fou = dQfou + dQfourc;
 
-            Q_Cef_Ch[RT_Types_Energies.N_Fr] = Q_cons;
+            Q_Cef_Ch[RT_Types_Energies.Electricite] = Q_cons;
 
             Pn_Gen_Ch = _ValPabsAjuste * _ValCopOuEerAjuste * 1000;
 

@@ -1,5 +1,4 @@
 using System;
-using CSTB.RT2012.ScriptDll.Reglementaire;
 using RT2012.Extensions;
 
 namespace T5_ALDENEX_PAC_NRP.interne.elementbase
@@ -27,7 +26,7 @@ namespace T5_ALDENEX_PAC_NRP.interne.elementbase
         /// </summary>
         public override RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.Froid; }
+            get { return RT_Types_Fonctionnements_Generateur.Refroidissement; }
         }
 
         #endregion
@@ -123,7 +122,7 @@ namespace T5_ALDENEX_PAC_NRP.interne.elementbase
 
             Q_fou = dfou + dQfou;
 
-            Q_Cef_Fr[RT_Types_Energies.N_Fr] = Q_cons;
+            Q_Cef_Fr[RT_Types_Energies.Electricite] = Q_cons;
 
             // Nominal cooling power is absorbed power in kW × EER × 1000, giving watts.
             Pn_Gen_Fr = _ValPabsAjuste * _ValCopOuEerAjuste * 1000;

@@ -1,6 +1,4 @@
 using RT2012.Extensions;
-using CSTB.Data.Lib.Interface;
-using CSTB.Data.Lib;
 
 namespace RT2012.Meteo
 {

@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using static COMETH.COMETH_Status.TRC;
 using COMETH.Moteur;
 using RT2012.Extensions;
 

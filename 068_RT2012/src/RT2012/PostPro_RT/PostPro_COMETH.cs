@@ -12,7 +12,6 @@ using System.ComponentModel.Composition;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 
-using COMETH.COMETH_Status;
 using COMETH.Data.Sortie;
 using COMETH.Data.Sortie.Data_Parking;
 using COMETH.Data.Sortie.Pv.Data_Onduleur;
@@ -31,11 +30,11 @@ using COMETH.Data.Sortie.Ven.Data_Ventilations_Mecaniques;
 using COMETH.Data.Sortie.Ven.Grille;
 using COMETH.Data.Sortie.Ecl.Data_Eclairage;
 using COMETH.Data.Sortie.Emi.Data_Ventilateur_Local;
-using COMETH.Data.Sortie.Sto.Data_PCAD;
 using COMETH.Data.Sortie.Sto.Data_Assemblage_Ballon_Generique;
 using COMETH.Data.Sortie.Dis.Data_Distribution;
 using COMETH.Data.Sortie.Gen.Data_Boucle_Solaire;
 using COMETH.Moteur.Gen.Generateur;
+using COMETH;
 
 
 

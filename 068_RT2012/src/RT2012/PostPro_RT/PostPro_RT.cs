@@ -1,37 +1,20 @@
 using System;
 using RT2012.Sortie;
 using COMETH.Data.Sortie.Bat;
-using COMETH.Data.Sortie.Bat.Batiment;
-using GARTARA.RT.MonoZone;
-using COMETH.Data.Sortie.Bat.Data_Client;
-using GARTARA.RT.MonoZone.Constants;
-using GARTARA.RT.Emission;
-using COMETH.Data.Sortie.Bat.Data_Batiment_Infer.Data_Batiment_Infer_SB_PP;
-using COMETH.Data.Sortie.Bat.Data_Batiment_Infer.Data_Batiment_Infer_SB_PP_Logement;
-using GARTARA.RT.Data_Sortie;
-using GARTARA.RT.Stationnaire;
 
 
 
-using GARTARA.RT.SortieHoraire;
-using GARTARA.RT.Moteur;
-using GARTARA.RT.MonoZone;
-using GARTARA.RT.MonoZone.Constants;
 using System;
-using GARTARA.Utility.Diagnostics;
-using CComposants = GARTARA.RT.MonoZone.Constants.Composants;
-using GARTARA.RT.Constants;
-using GARTARA.RT.Program;
-using GARTARA.RT.Parameters;
-using RT2012.Moteur;
+
 using RT2012.Extensions;
 using RT2012.Sortie;
+using RT2012.Postpro_RT2012;
 
 
 
 namespace RT2012.PostPro_RT
 {
-    internal class PostPro_RT : COMETH.Moteur.COMETH_Objet
+    internal class PostPro_RT : COMETH.COMETH_Objet
     {
     	#region m_PostPro_RT_C
         internal PostPro_RT_C m_PostPro_RT_C;

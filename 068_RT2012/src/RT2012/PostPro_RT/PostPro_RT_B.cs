@@ -1,8 +1,6 @@
 using System;
 using COMETH;
 using COMETH.Moteur;
-using COMETH_Pool_PostPro_RT;
-using Cometh_RT_2012;
 using System.Collections.Generic;
 using RT2012.Simu;
 using RT2012.Extensions;

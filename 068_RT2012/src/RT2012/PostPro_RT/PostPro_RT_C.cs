@@ -2,8 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using RT2012.Postpro_RT2012.PostPro_PEBN;
-using COMETH.Data_Struc;
-using COMETH.Data.In.Compute;
 using COMETH.Data.Sortie.Bat.Data_Ascenseur;
 using COMETH.Data.Sortie.Bat.Data_Batiment;
 using COMETH.Data.Sortie.Bat.Data_Brasseur_Air;
@@ -27,6 +25,7 @@ using RT2012.Sortie;
 using RT2012.Sortie.RT_Data_Sortie_C;
 using RT2012.Sortie.RT_Data_Sortie_Gen;
 using RT2012.Typologie;
+using COMETH;
 
 namespace RT2012.PostPro_RT
 {

@@ -1,15 +1,12 @@
 using System;
 
-using CSTB.Cadenceur;
-using CSTB.Climat;
 
-using Usr;
 
 using COMETH.Moteur;
 using COMETH.Data.Sortie.Bat;
 using COMETH.Data.Sortie.Bat.Data_Batiment;
-using RT2012.Post_Pro;
 using RT2012.Sortie.RT_Data_Sortie_B;
+using COMETH;
 
 namespace RT2012.PostPro_RT
 {

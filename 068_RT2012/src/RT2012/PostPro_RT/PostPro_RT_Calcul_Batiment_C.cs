@@ -11,7 +11,7 @@ using COMETH.Moteur.Constantes;
 
 namespace RT2012.PostPro_RT
 {
-    class PostPro_RT_Calcul_Batiment_C : COMETH.Moteur.COMETH_Objet
+    class PostPro_RT_Calcul_Batiment_C : COMETH.COMETH_Objet
     {
         /// <summary>
         /// Called once per simulated hour. It adds this hour's building PV output to the current

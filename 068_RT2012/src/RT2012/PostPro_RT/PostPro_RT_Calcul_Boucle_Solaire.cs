@@ -3,16 +3,14 @@ using System.Linq;
 using System.Diagnostics.CodeAnalysis;
 using System.Runtime;
 using COMETH.Moteur;
-using CSTB.Meteo;
-using COMETH.Moteur.Calcul;
 using RT2012.Sortie.RT_Data_Sortie_C;
 using COMETH.Data.Sortie.Bat.Data_Batiment;
 using COMETH.Data.Sortie.Bat.Data_Zone;
-using RentaRo_Lib.Data;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using COMETH.Data.Sortie.Gen.Data_Boucle_Solaire;
 using COMETH.Moteur.Constantes; 
+using COMETH;
 
 namespace RT2012.PostPro_RT
 {

@@ -7,12 +7,10 @@ using COMETH.Extensions.Enums;
 using COMETH.Moteur;
 using COMETH.Moteur.CO2;
 using COMETH.Moteur.Constantes;
-using COMETH.Moteur.Ecrans.Gen.Generateur;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions.Interfaces_Extension.Enums;
 using RT2012.Postpro_RT2012.PostPro_PEBN;
-using RT2012.Sortie.RT_Data_Sortie_Bat;
 using RT2012.Sortie.RT_Data_Sortie_C;
 using RT2012.Sortie.RT_Data_Sortie_Gen;
 using System;
@@ -21,7 +19,7 @@ using System.Linq;
 
 namespace RT2012.PostPro_RT
 {
-    class PostPro_RT_Calcul_Generateur : COMETH.Moteur.COMETH_Objet
+    class PostPro_RT_Calcul_Generateur : COMETH.COMETH_Objet
     {
         PostPro_PEBN_Batiment postProPEBNbat;
         /// <summary>

@@ -3,7 +3,6 @@ using System.Linq;
 
 using COMETH;
 using COMETH.Moteur;
-using COMETH.Ressources;
 using COMETH.Data.Sortie;
 using COMETH.Moteur.Constantes;
 using RT2012.Sortie.RT_Data_Sortie_C;

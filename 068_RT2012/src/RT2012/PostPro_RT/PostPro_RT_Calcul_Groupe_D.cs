@@ -5,13 +5,14 @@ using RT2012.Extensions.Enums;
 using COMETH.Moteur;
 using COMETH.Moteur.Constantes;
 using COMETH.Data.Sortie.Bat.Data_Groupe;
+using COMETH;
 
 namespace RT2012.PostPro_RT
 {
 	/// <summary>
 	/// Groups the results of one group's hourly values into monthly and annual figures.
 	/// </summary>
-	class PostPro_RT_Calcul_Groupe_D : COMETH.Moteur.COMETH_Objet
+	class PostPro_RT_Calcul_Groupe_D : COMETH.COMETH_Objet
 	{
 		/// <summary>
 		/// Call once, after all hourly calls: dividing the monthly sums again would scale them down

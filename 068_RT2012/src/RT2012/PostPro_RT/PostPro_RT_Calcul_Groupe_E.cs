@@ -13,7 +13,7 @@ namespace RT2012.PostPro_RT
   internal class PostPro_RT_Calcul_Groupe_E : COMETH_Objet
   {
     // NP: Fonction invoquée á la fin de chaque simulation
-    public void Post_Traitement_Final(RT_Data_Sortie_Groupe_E aRT_Data_Sortie_Groupe_E, COMETH.Data.Sortie.Bat.Data_Groupe.COMETH_Data_Sortie_Groupe aData_Sortie_Groupe)
+    public void Post_Traitement_Final(RT_Data_Sortie_Groupe_E aRT_Data_Sortie_Groupe_E, COMETH.COMETH_Data_Sortie_Groupe aData_Sortie_Groupe)
     {
       // O_Tic is the highest of temperature times occupancy over the simulated tics, minus O_DTI,
       // with a floor of 26. Example: a maximum of 29.5 with O_DTI 1 gives 28.5, and a result of 24

@@ -14,7 +14,7 @@ namespace RT2012.PostPro_RT
 	/// Post-processing that folds group results into zone results, then shares building-level local
 	/// solar electricity among zones by floor area.
 	/// </summary>
-	class PostPro_RT_Calcul_Zone_C : COMETH.Moteur.COMETH_Objet
+	class PostPro_RT_Calcul_Zone_C : COMETH.COMETH_Objet
 	{
 		/// <summary>
 		/// Called once per group of the zone: every zone total below uses +=, so the zone fields

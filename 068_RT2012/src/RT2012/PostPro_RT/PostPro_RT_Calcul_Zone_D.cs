@@ -5,6 +5,7 @@ using COMETH.Moteur.Constantes;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using COMETH.Data.Sortie.Bat.Data_Groupe;
+using COMETH;
 
 namespace RT2012.PostPro_RT
 {

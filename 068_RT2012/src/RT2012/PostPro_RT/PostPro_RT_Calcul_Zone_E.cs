@@ -4,7 +4,6 @@ using RT2012.Sortie.RT_Data_Sortie_E;
 using RT2012.Typologie;
 using RT2012.Entree.Bat;
 using COMETH.Data.Sortie.Bat.Data_Zone;
-using GARTARA.Simulation;
 
 namespace RT2012.PostPro_RT
 {

@@ -6,7 +6,6 @@ using COMETH.Data.Sortie.Bat.Data_Batiment;
 using COMETH.Data.Sortie.Bat.Data_Groupe;
 using COMETH.Data.Sortie.Bat.Data_Projet;
 using COMETH.Data.Sortie.Bat.Data_Zone;
-using GARTARA.Simulation;
 using COMETH.Moteur;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
@@ -16,7 +15,6 @@ using RT2012.Sortie;
 using RT2012.Sortie.RT_Data_Sortie_C;
 using RT2012.Sortie.RT_Data_Sortie_E;
 using RT2012.Typologie;
-using RT2012.PostPro_RT.Genie_climatique;
 
 namespace RT2012.PostPro_RT
 {

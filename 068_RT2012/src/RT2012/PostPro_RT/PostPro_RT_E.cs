@@ -7,9 +7,9 @@ using COMETH.Data.Sortie.Bat.Data_Zone;
 using COMETH.Data.Sortie.Bat.Data_Groupe;
 using RT2012.Sortie.RT_Data_Sortie_E;
 using RT2012.Extensions.Enums;
-using RentaRo_Interface.Data_Geo;
 using COMETH.Moteur;
 using RT2012.Extensions;
+using COMETH;
 
 namespace RT2012.PostPro_RT
 {

@@ -13,6 +13,7 @@ using RT2012.Sortie.RT_Data_Sortie_Periodique;
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using COMETH;
 
 
 namespace RT2012.PostPro_RT
@@ -43,7 +44,7 @@ namespace RT2012.PostPro_RT
         private List<COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur> m_Data_Generateur_Sortie_Collection;
         private List<COMETH_Data_Sortie_Batiment> m_COMETH_Data_Sortie_Batiment_Collection;
         private List<COMETH.Data.Sortie.Gen.Data_Gestion_Regulation_Generation.COMETH_Data_Sortie_Gestion_Regulation_Generation> m_Data_Gestion_Regulation_Generation_Sortie_Collection;
-        private List<COMETH.Data.Sortie.Sto.Data_PCAD.COMETH_Data_Sortie_PCAD> m_Data_PCAD_Collection;
+        private List<COMETH.COMETH_Data_Sortie_PCAD> m_Data_PCAD_Collection;
         private List<RT_Data_Sortie_Generateur> m_RT_Data_Sortie_Generateur_Collection;
         /// <summary>
         /// Maps a group index to the index of the building that holds it. It is filled only in
@@ -81,7 +82,7 @@ namespace RT2012.PostPro_RT
             m_RT_Data_Sortie_Generateur_Collection = new List<RT_Data_Sortie_Generateur>();
             m_Data_Generateur_Sortie_Collection = new List<COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur>();
             m_Data_Gestion_Regulation_Generation_Sortie_Collection = new List<COMETH.Data.Sortie.Gen.Data_Gestion_Regulation_Generation.COMETH_Data_Sortie_Gestion_Regulation_Generation>();
-            m_Data_PCAD_Collection = new List<COMETH.Data.Sortie.Sto.Data_PCAD.COMETH_Data_Sortie_PCAD>();
+            m_Data_PCAD_Collection = new List<COMETH.COMETH_Data_Sortie_PCAD>();
 
             m_COMETH_Data_Sortie_Batiment_Collection = aSortie_Projet.Data_Sortie_Batiment_Collection;
             m_RT_Data_Sortie_Batiment_C_Collection = aRT_Data_Sortie_Projet.Data_Sortie_Batiment_C_Collection;
@@ -346,7 +347,7 @@ namespace RT2012.PostPro_RT
 
             // The casts assume the project collections are concrete List instances. If they are
             // not, the cast throws InvalidCastException.
-            foreach (var lData_Sortie_PCAD in (List<COMETH.Data.Sortie.Sto.Data_PCAD.COMETH_Data_Sortie_PCAD>)aSortie_Projet.Data_Sortie_PCAD_Collection)
+            foreach (var lData_Sortie_PCAD in (List<COMETH.COMETH_Data_Sortie_PCAD>)aSortie_Projet.Data_Sortie_PCAD_Collection)
             {
                 var lRT_Data_Sortie_PCAD = new RT_Data_Sortie_PCAD();
 
@@ -366,7 +367,7 @@ namespace RT2012.PostPro_RT
                 // connection. Only the per-generator hourly call at the start of
                 // Post_Traitement_Horaire reaches them, since their IdGeneration is never set
                 // here.
-                foreach (var lData_Sortie_Ballon_PCAD in (List<COMETH.Data.Sortie.Sto.Data_PCAD.COMETH_Data_Sortie_Ballon_PCAD>)lData_Sortie_PCAD.Data_Sortie_Ballon_Distribution_PCAD_Collection)
+                foreach (var lData_Sortie_Ballon_PCAD in (List<COMETH.COMETH_Data_Sortie_Ballon_PCAD>)lData_Sortie_PCAD.Data_Sortie_Ballon_Distribution_PCAD_Collection)
                 {
                     var lRT_Data_Sortie_Generateur = new RT_Data_Sortie_Generateur();
 

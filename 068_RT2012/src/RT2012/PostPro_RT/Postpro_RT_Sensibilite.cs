@@ -6,12 +6,8 @@ using RT2012.Sortie.RT_Data_Sensibilite;
 using RT2012.Extensions;
 using RT2012.Sortie.RT_Data_Sortie_B;
 using RT2012.Sortie.RT_Data_Sortie_C;
-using RT2012.Sortie.RT_Data_Sortie_I;
 using RT2012.Sortie.RT_Data_Sortie_E;
-using RT2012.Sortie.RT_Data_Sortie_E_Autre;
-using RT2012.Sortie.RT_Data_Sortie_E_CEP;
-using RT2012.Sortie.RT_Data_Sortie_E_TIC;
-using RT2012.Sortie.RT_Data_Sortie_S;
+using COMETH;
 
 namespace RT2012.PostPro_RT
 {

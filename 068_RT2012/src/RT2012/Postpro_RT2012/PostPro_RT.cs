@@ -2,7 +2,6 @@ using COMETH.Data.Sortie.Bat.Data_Projet;
 using COMETH.Moteur.Cadenceur;
 using RT2012.Entree.Eex;
 using RT2012.Sortie;
-using COMETH.COMETH_Status;
 using System;
 namespace RT2012.Postpro_RT2012
 {
@@ -61,7 +60,7 @@ namespace RT2012.Postpro_RT2012
          aRT_Data_Sortie_Projet.Zone_Climatique_Ete=aData_Sortie_Projet.Zone_Climatique_Ete;
          aRT_Data_Sortie_Projet.Zone_Climatique_Hiver=aData_Sortie_Projet.Zone_Climatique_Hiver;
 
-         if (aRT_Data_Projet.Simu.Mode_Calcul_RT==E_Mode_Calcul_RT.Th_BCE)
+         if (aRT_Data_Projet.Simu.Mode_Calcul_RT==E_Mode_de_calcul.Th_BCE)
          {
             PostPro_RT_B.Run(aRT_Data_Projet, aData_Sortie_Projet, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_B_Collection);
 
@@ -70,7 +69,7 @@ namespace RT2012.Postpro_RT2012
                 Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_B_Collection, aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
             }
          }
-         else if(aRT_Data_Projet.Simu.Mode_Calcul_RT==E_Mode_Calcul_RT.Th_C)
+         else if(aRT_Data_Projet.Simu.Mode_Calcul_RT==E_Mode_de_calcul.Th_C)
          {
             PostPro_RT_C.Initialisation(aRT_Data_Projet, aData_Sortie_Projet, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_C_Collection);
             PostPro_RT_Gen.Initialisation(aRT_Data_Projet.Simu.Mode_Calcul_RT, aRT_Data_Sortie_Projet, aData_Sortie_Projet);
@@ -92,11 +91,11 @@ namespace RT2012.Postpro_RT2012
                 Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_C_Collection, aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
             }
          }
-         else if(aRT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+         else if(aRT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
          {
             PostPro_RT_ERef.Run(aRT_Data_Projet, aData_Sortie_Projet, aRT_Data_Sortie_Projet);
          }
-         else if(aRT_Data_Projet.Simu.Mode_Calcul_RT==E_Mode_Calcul_RT.Th_EB || aRT_Data_Projet.Simu.Mode_Calcul_RT==E_Mode_Calcul_RT.Th_EC)
+         else if(aRT_Data_Projet.Simu.Mode_Calcul_RT==E_Mode_de_calcul.Th_EB || aRT_Data_Projet.Simu.Mode_Calcul_RT==E_Mode_de_calcul.Th_EC)
          {            
             PostPro_RT_E.Run(aRT_Data_Projet, aData_Sortie_Projet, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection, aRT_Data_Projet.Simu.Mode_Calcul_RT);
 

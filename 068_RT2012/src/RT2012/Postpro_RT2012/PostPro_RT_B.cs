@@ -13,6 +13,7 @@ using RT2012.Simu;
 using RT2012.Sortie.RT_Data_Sortie_B;
 using RT2012.Typologie;
 using System;
+using COMETH;
 
 namespace RT2012.Postpro_RT2012
 {
@@ -79,8 +80,8 @@ namespace RT2012.Postpro_RT2012
                         lRT_Data_Sortie_Groupe_B.Index = lRT_Data_Groupe.Index;
                         lRT_Data_Sortie_Groupe_B.Name = lRT_Data_Groupe.Name;
                         bool lSurf_RT_SHAB =
-                            lRT_Data_Zone.Usage == E_Usage.Maison_individuelle ||
-                            lRT_Data_Zone.Usage == E_Usage.Residentiel_collectif;
+                            lRT_Data_Zone.Usage == RT_Usage.Maison_individuelle ||
+                            lRT_Data_Zone.Usage == RT_Usage.Residentiel_collectif;
                         // Residential zones report SHAB and other zones report SURT. The unused
                         // figure is set to 0, so the zone sums at the top of Run and the
                         // S_CE1/S_CE2 totals only ever collect one kind of surface.
@@ -237,8 +238,8 @@ namespace RT2012.Postpro_RT2012
                 // The entered permeability is used when the user entered it, and always for
                 // residential usages. Otherwise the default of the zone typology applies.
                 if (lRT_Data_Groupe.Permeabilite.Valeur_Saisie_Defaut_Q4PaSurf == E_Valeur_Saisie_Defaut.Valeur_Saisie ||
-                    lTypologie.Usage == E_Usage.Maison_individuelle ||
-                    lTypologie.Usage == E_Usage.Residentiel_collectif)
+                    lTypologie.Usage == RT_Usage.Maison_individuelle ||
+                    lTypologie.Usage == RT_Usage.Residentiel_collectif)
                 {
                     lPermeabilite_Saisi = lRT_Data_Groupe.Permeabilite.Q4PaSurf;
                 }
@@ -283,8 +284,8 @@ namespace RT2012.Postpro_RT2012
                         lIndex_Sortie_Zone++;
                     }
 
-                    if (lRT_Data_Zone.Usage != E_Usage.Maison_individuelle &&
-                        lRT_Data_Zone.Usage != E_Usage.Residentiel_collectif)
+                    if (lRT_Data_Zone.Usage != RT_Usage.Maison_individuelle &&
+                        lRT_Data_Zone.Usage != RT_Usage.Residentiel_collectif)
                     {
                         foreach (RT_Data_Groupe lRT_Data_Groupe in lRT_Data_Zone.Groupe_Collection)
                         {
@@ -489,8 +490,8 @@ namespace RT2012.Postpro_RT2012
                     foreach (RT_Data_Sortie_Groupe_B lRT_Data_Sortie_Groupe_B in lRT_Data_Sortie_Zone.Data_Sortie_Groupe_B_Collection)
                     {
                         COMETH_Data_Sortie_Groupe lCOMETH_Data_Sortie_Groupe = (COMETH_Data_Sortie_Groupe)lCOMETH_Data_Sortie_Zone.Data_Sortie_Groupe_Collection.GetElementAtIndex(lRT_Data_Sortie_Groupe_B.Index);
-                        if (((Typologie_Base)(object)lCOMETH_Data_Sortie_Zone.Typologie).Usage != E_Usage.Maison_individuelle &&
-                            ((Typologie_Base)(object)lCOMETH_Data_Sortie_Zone.Typologie).Usage != E_Usage.Residentiel_collectif)
+                        if (((Typologie_Base)(object)lCOMETH_Data_Sortie_Zone.Typologie).Usage != RT_Usage.Maison_individuelle &&
+                            ((Typologie_Base)(object)lCOMETH_Data_Sortie_Zone.Typologie).Usage != RT_Usage.Residentiel_collectif)
                         {
                             // For non-residential groups, the same surface coefficient as the zone
                             // total is applied, so the group values add up to the zone SHON_RT.
@@ -580,8 +581,8 @@ namespace RT2012.Postpro_RT2012
                     lRT_Data_Sortie_Zone_B.S_CE1 = 0.0;
                     lRT_Data_Sortie_Zone_B.S_CE2 = 0.0;
                     lRT_Data_Sortie_Zone_B.S_Clim = 0.0;
-                    if (lRT_Data_Sortie_Zone_B.Usage == E_Usage.Maison_individuelle ||
-                        lRT_Data_Sortie_Zone_B.Usage == E_Usage.Residentiel_collectif)
+                    if (lRT_Data_Sortie_Zone_B.Usage == RT_Usage.Maison_individuelle ||
+                        lRT_Data_Sortie_Zone_B.Usage == RT_Usage.Residentiel_collectif)
                     {
                         foreach (RT_Data_Sortie_Groupe_B lRT_Data_Sortie_Groupe_B in lRT_Data_Sortie_Zone_B.Data_Sortie_Groupe_B_Collection)
                         {

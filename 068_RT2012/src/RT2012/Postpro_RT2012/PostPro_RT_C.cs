@@ -12,11 +12,11 @@ using RT2012.Extensions;
 using RT2012.Simu;
 using RT2012.Typologie;
 using RT2012.Sortie.RT_Data_Sortie_C;
-using RT2012.Sortie.RT_Data_Sortie_DH;
 using RT2012.Sortie.RT_Data_Sortie_E;
 using RT2012.Sortie.RT_Data_Sortie_Gen;
 
 using System;
+using COMETH;
 
 namespace RT2012.Postpro_RT2012
 {    
@@ -109,8 +109,8 @@ namespace RT2012.Postpro_RT2012
                         // SHAB is kept only for residential usages and SURT only for the others.
                         // Each group therefore carries exactly one non-zero surface, which the
                         // later sums rely on.
-                        lRT_Data_Sortie_Groupe_C.O_SHAB = (lRT_Data_Zone.Usage == E_Usage.Residentiel_collectif || lRT_Data_Zone.Usage == E_Usage.Maison_individuelle) ? lRT_Data_Groupe.SHAB : 0.0;
-                        lRT_Data_Sortie_Groupe_C.O_SURT = (lRT_Data_Zone.Usage == E_Usage.Residentiel_collectif || lRT_Data_Zone.Usage == E_Usage.Maison_individuelle) ? 0.0 : lRT_Data_Groupe.SURT;
+                        lRT_Data_Sortie_Groupe_C.O_SHAB = (lRT_Data_Zone.Usage == RT_Usage.Residentiel_collectif || lRT_Data_Zone.Usage == RT_Usage.Maison_individuelle) ? lRT_Data_Groupe.SHAB : 0.0;
+                        lRT_Data_Sortie_Groupe_C.O_SURT = (lRT_Data_Zone.Usage == RT_Usage.Residentiel_collectif || lRT_Data_Zone.Usage == RT_Usage.Maison_individuelle) ? 0.0 : lRT_Data_Groupe.SURT;
                         lRT_Data_Sortie_Zone_C.Data_Sortie_Groupe_C_Collection.Add(lRT_Data_Sortie_Groupe_C);
                         // The same group object is held both in its zone and in the flat global
                         // list. Values computed through one path can be seen through the other.
@@ -167,7 +167,7 @@ namespace RT2012.Postpro_RT2012
                     }
 
                     // Pour les Groupes usage autre que Maison, Résidentiel Collectif...
-                    if (lRT_Data_Zone.Usage != E_Usage.Maison_individuelle && lRT_Data_Zone.Usage != E_Usage.Residentiel_collectif)
+                    if (lRT_Data_Zone.Usage != RT_Usage.Maison_individuelle && lRT_Data_Zone.Usage != RT_Usage.Residentiel_collectif)
                     {
                         // Pour chaque Groupe...
                         foreach (RT_Data_Groupe lRT_Data_Groupe in lRT_Data_Zone.Groupe_Collection)
@@ -311,7 +311,7 @@ namespace RT2012.Postpro_RT2012
                         COMETH_Data_Sortie_Groupe lCOMETH_Data_Sortie_Groupe = (COMETH_Data_Sortie_Groupe)lCOMETH_Data_Sortie_Zone.Data_Sortie_Groupe_Collection.GetElementAtIndex(lRT_Data_Sortie_Groupe_C.Index);
 
                         // Calcul de la ShonRT par groupe.
-                        if (lCOMETH_Data_Sortie_Zone.Typologie.Usage != E_Usage.Maison_individuelle && lCOMETH_Data_Sortie_Zone.Typologie.Usage != E_Usage.Residentiel_collectif)
+                        if (lCOMETH_Data_Sortie_Zone.Typologie.Usage != RT_Usage.Maison_individuelle && lCOMETH_Data_Sortie_Zone.Typologie.Usage != RT_Usage.Residentiel_collectif)
                         {
                             // Non-residential groups apply the typology coefficient to their own
                             // SURT, the same rule the zone total uses.

@@ -1,7 +1,6 @@
 using System;
 using System.Linq;
 
-using COMETH.Moteur.ClimSyst;
 using COMETH.Moteur.Gen;
 using COMETH.Moteur.Constantes;
 using COMETH.Moteur.Cadenceur;
@@ -9,16 +8,8 @@ using COMETH.Moteur.Cadenceur;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 using RT2012.Sortie;
 using RT2012.Sortie.RT_Data_Sortie_C;
-using RT2012.Sortie.RT_Data_Sortie_ClimSyst;
 using RT2012.Sortie.RT_Data_Sortie_Gen;
 
-using GARTARA.Toolbox.String_Tools;
-using GARTARA.Toolbox.Misc_Tools;
-using GARTARA.MonzoneBuild.Building.Combine;
-using GARTARA.MonzoneBuild.Building.Zone.Composite;
-using COMETH.Moteur.ClimFroid;
-using GARTARA.Simulation.Constantes;
-using COMETH.Moteur.Collector;
 
 namespace RT2012.Postpro_RT2012
 {

@@ -4,6 +4,7 @@ using COMETH.Moteur.Cadenceur;
 using COMETH.Data.Sortie.Bat.Data_Groupe;
 using COMETH.Moteur.Gen.Generateur;
 using RT2012.Sortie.RT_Data_Sortie_C;
+using COMETH;
 
 namespace RT2012.Postpro_RT2012
 {

@@ -6,6 +6,7 @@ using COMETH.Moteur.Constantes;
 using COMETH.Moteur.Gen;
 using COMETH.Moteur.Gen.Generateur;
 using RT2012.Sortie.RT_Data_Sortie_E;
+using COMETH;
 
 namespace RT2012.Postpro_RT2012
 {

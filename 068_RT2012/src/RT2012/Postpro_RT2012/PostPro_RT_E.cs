@@ -7,6 +7,8 @@ using COMETH.Data.Sortie.Bat.Data_Zone;
 using COMETH.Moteur.Cadenceur;
 using RT2012.Entree.Eex;
 using RT2012.Sortie.RT_Data_Sortie_E;
+using COMETH;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Postpro_RT2012
 {
@@ -18,7 +20,7 @@ namespace RT2012.Postpro_RT2012
         /// <summary>
         /// Mode de calcul : gt ou ic
         /// </summary>
-        private static E_Mode_Calcul_RT m_Mode_Calcul;
+        private static E_Mode_de_calcul m_Mode_Calcul;
         
         /// <summary>
         /// La collection des data de sortie cine des groupes actifs 
@@ -71,7 +73,7 @@ namespace RT2012.Postpro_RT2012
                         aRT_Data_Sortie_Groupe.Name = aRT_Data_Groupe.Name;
                         // Residential zones report SHAB and leave SURT at 0; other zones do the
                         // reverse.
-                        bool aIsResidentiel = aRT_Data_Zone.Usage == Typologie.E_Usage.Maison_individuelle || aRT_Data_Zone.Usage == Typologie.E_Usage.Residentiel_collectif;
+                        bool aIsResidentiel = aRT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Maison_individuelle || aRT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Residentiel_collectif;
                         aRT_Data_Sortie_Groupe.O_SHAB = aIsResidentiel ? aRT_Data_Groupe.SHAB : 0;
                         aRT_Data_Sortie_Groupe.O_SURT = aIsResidentiel ? 0 : aRT_Data_Groupe.SURT;
                         // CE1 splits on air conditioning; every other category becomes CE2.
@@ -98,7 +100,7 @@ namespace RT2012.Postpro_RT2012
         /// <param name="aSortie_Projet">Les datas de sortie cine</param>
         /// <param name="aData_Sortie_Batiment_E_Collection">Les datas de sortie RT Eref</param>
         /// <param name="aMode">Mode de calcul, Eref ou TIC</param>
-        public static void Run(RT_Data_Projet aRT_Data_Projet, COMETH_Data_Sortie_Projet aSortie_Projet, RT_Data_Sortie_Batiment_E_Collection aData_Sortie_Batiment_E_Collection, E_Mode_Calcul_RT aMode)
+        public static void Run(RT_Data_Projet aRT_Data_Projet, COMETH_Data_Sortie_Projet aSortie_Projet, RT_Data_Sortie_Batiment_E_Collection aData_Sortie_Batiment_E_Collection, E_Mode_de_calcul aMode)
         {
 
             // Builds the output tree only on the first run. Later runs reuse it, so the Tic_ref
@@ -114,7 +116,7 @@ namespace RT2012.Postpro_RT2012
         /// <param name="aSortie_Projet">Les données de sortie COMETH</param>
         /// <param name="aData_Sortie_Batiment_E_Collection">Les données de sortie RT pour Eref</param>
         /// <param name="aMode">Mode de calcul, Eref ou TIC</param>
-        private static void Run(COMETH_Data_Sortie_Projet aSortie_Projet, RT_Data_Sortie_Batiment_E_Collection aData_Sortie_Batiment_E_Collection, E_Mode_Calcul_RT aMode)
+        private static void Run(COMETH_Data_Sortie_Projet aSortie_Projet, RT_Data_Sortie_Batiment_E_Collection aData_Sortie_Batiment_E_Collection, E_Mode_de_calcul aMode)
         {
             // When the creation step was skipped, the flat collections are rebuilt by walking the
             // existing tree in the same building, zone, group order.
@@ -221,10 +223,10 @@ namespace RT2012.Postpro_RT2012
             {
                 // Tic_ref computes every group. Th_EC computes only air-conditioned CE1 groups,
                 // and Th_EB computes air-conditioned CE1 and CE2 groups.
-                if (m_Mode_Calcul == E_Mode_Calcul_RT.Tic_ref ||
-                    (m_Mode_Calcul == E_Mode_Calcul_RT.Th_EC && m_RT_Data_Sortie_Groupe_E_Collection[i].O_Type_Groupe == E_Type_Groupe.CE1_Climatise) ||
-                    (m_Mode_Calcul == E_Mode_Calcul_RT.Th_EB && m_RT_Data_Sortie_Groupe_E_Collection[i].O_Type_Groupe == E_Type_Groupe.CE1_Climatise) ||
-                    (m_Mode_Calcul == E_Mode_Calcul_RT.Th_EB && m_RT_Data_Sortie_Groupe_E_Collection[i].O_Type_Groupe == E_Type_Groupe.CE2))
+                if (m_Mode_Calcul == E_Mode_de_calcul.Tic_ref ||
+                    (m_Mode_Calcul == E_Mode_de_calcul.Th_EC && m_RT_Data_Sortie_Groupe_E_Collection[i].O_Type_Groupe == E_Type_Groupe.CE1_Climatise) ||
+                    (m_Mode_Calcul == E_Mode_de_calcul.Th_EB && m_RT_Data_Sortie_Groupe_E_Collection[i].O_Type_Groupe == E_Type_Groupe.CE1_Climatise) ||
+                    (m_Mode_Calcul == E_Mode_de_calcul.Th_EB && m_RT_Data_Sortie_Groupe_E_Collection[i].O_Type_Groupe == E_Type_Groupe.CE2))
                 {
                     PostPro_RT_Calcul_Groupe_E.Post_Traitement_Final(m_RT_Data_Sortie_Groupe_E_Collection[i], m_Data_Groupe_Sortie_Collection[i]);
                 }

@@ -24,7 +24,7 @@ namespace RT2012.Postpro_RT2012
         {
             // The simulation runs in Tic_ref mode, filling O_Tic and O_Tic_h, which are then moved
             // into the reference fields.
-            PostPro_RT_E.Run(aRT_Data_Projet, aSortie_Projet, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection, E_Mode_Calcul_RT.Tic_ref);
+            PostPro_RT_E.Run(aRT_Data_Projet, aSortie_Projet, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection, E_Mode_de_calcul.Tic_ref);
             foreach (RT_Data_Sortie_Batiment_E aBat in aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection)
             {
                 foreach (RT_Data_Sortie_Zone_E aZone in aBat.Data_Sortie_Zone_E_Collection)

@@ -1,47 +1,33 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using RT2012.CalculTh;
-using RT2012.Constante;
-using RT2012.Entree.Geo;
-using RT2012.Entree.Apport;
-using RT2012.Entree.Climatique;
-using RT2012.Entree.Enveloppe;
-using RT2012.Entree.Eclairage;
-using RT2012.Entree.Clim_Ventilation;
 using System.Text;
-using RT2012.Entree.Eau_ECS;
-using RT2012.Entree.Enveloppe_climatique_E;
-using RT2012.Validation_E.Resultat_Json;
 using RT2012.Entree;
 using RT2012.Entree.Eex;
-using RT2012.CalculTh.Eex;
 using RT2012.Sortie.RT_Data_Sortie_C;
 using RT2012.Sortie.RT_Data_Sortie_B;
 using RT2012.Sortie.RT_Data_Sortie_E;
 using RT2012.Sortie.RT_Data_Sortie_Periodique;
-using RT2012.Sortie.RT_Data_Sortie_J;
 using RT2012.Sortie.RT_Data_Sortie_Gen;
 using System.IO;
-using RT2012.Constante.Th_BCE_2012;
 using System.Resources;
 using COMETH;
 
 
 namespace RT2012.Postpro_RT2012
 {
-    static class PostPro_RT_GA
+    class PostPro_RT_GA
     {
         static string m_DLL_Directory;
 
         //Creation du fichier de sortie.csv qui servira pour le moteur d'export RT2012
         public static void Write_RT2012_Output(RT2012.Sortie.RT_Data_Sortie_Projet aSortie_Projet
-            , Entree.Eex.E_Mode_Calcul_RT aMode, Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite
+            , Entree.Eex.E_Mode_de_calcul aMode, Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite
             , string anOutput_Directory)
         {
             // Tic_ref produces no results file at all, neither the detailed one nor the summary
             // copy.
-            if (aMode == Entree.Eex.E_Mode_Calcul_RT.Tic_ref) return;
+            if (aMode == Entree.Eex.E_Mode_de_calcul.Tic_ref) return;
 
             StringBuilder filename = new StringBuilder();
             Encoding enc8 = Encoding.UTF8;
@@ -53,7 +39,7 @@ namespace RT2012.Postpro_RT2012
             // The conventional study keeps the short name, e.g. "Resultats_Th_C.csv"; any other
             // study adds its type, e.g. "Resultats_Th_C_<type>.csv", so the two runs do not
             // overwrite each other.
-            if (aType_Etude_Sensibilite == RT2012.Entree.Eex.E_Type_Etude_Sensibilite.Etude_Conventionnelle)
+            if (aType_Etude_Sensibilite == RT2012.Extensions.E_Type_Etude_Sensibilite.Etude_Conventionnelle)
                 filename.Append("Resultats_" + aMode.ToString() + ".csv");                
             else filename.Append("Resultats_" + aMode.ToString() + "_"+ aType_Etude_Sensibilite.ToString() + ".csv");
 
@@ -83,12 +69,12 @@ namespace RT2012.Postpro_RT2012
             Title.Append(aSortie_Projet.Altitude.ToString()+"\n;");
             Title.Append("\n");
 
-            if (aMode == Entree.Eex.E_Mode_Calcul_RT.Bbio)
+            if (aMode == Entree.Eex.E_Mode_de_calcul.Bbio)
             {
                 foreach (RT_Data_Sortie_Batiment_B Calc_BB in aSortie_Projet.Data_Sortie_Batiment_B_Collection)
                     Send_To_Output_BBIO(Calc_BB, Title);
             }
-            else if (aMode == Entree.Eex.E_Mode_Calcul_RT.Th_C)
+            else if (aMode == Entree.Eex.E_Mode_de_calcul.Th_C)
             {
                 foreach (RT_Data_Sortie_Batiment_C bat in aSortie_Projet.Data_Sortie_Batiment_C_Collection)
                     Send_To_Output_C(bat, Title);
@@ -96,7 +82,7 @@ namespace RT2012.Postpro_RT2012
                 // building, not per building.
                 Affichage_Indicateurs_Sous_Dimensionnement(aSortie_Projet.Data_Sortie_Generation_Collection, Title); 
 		    }
-            else if (aMode == Entree.Eex.E_Mode_Calcul_RT.Th_EB || aMode == Entree.Eex.E_Mode_Calcul_RT.Th_EC)
+            else if (aMode == Entree.Eex.E_Mode_de_calcul.Th_EB || aMode == Entree.Eex.E_Mode_de_calcul.Th_EC)
             {
                 foreach (RT_Data_Sortie_Batiment_E aSortie_Batiment in
                     aSortie_Projet.Data_Sortie_Batiment_E_Collection)

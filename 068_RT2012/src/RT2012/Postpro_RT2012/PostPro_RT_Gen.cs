@@ -9,13 +9,14 @@ using COMETH.Data.Sortie.Gen.Data_Generateur;
 using COMETH.Data.Sortie.Gen.Data_Generation;
 using COMETH.Data.Sortie.Sto.Data_Assemblage_Ballon_Autre;
 using COMETH.Data.Sortie.Sto.Data_Assemblage_Ballon_AS_Instantane;
-using COMETH.Data.Sortie.Sto.Data_PCAD;
 using COMETH.Moteur.Cadenceur;
 
 using RT2012.Entree.Eex;
 using RT2012.Sortie;
 using RT2012.Sortie.RT_Data_Sortie_C;
 using RT2012.Sortie.RT_Data_Sortie_Gen;
+using COMETH;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Postpro_RT2012
 {
@@ -31,9 +32,9 @@ namespace RT2012.Postpro_RT2012
         static RT_Data_Sortie_Generateur_Collection m_RT_Data_Sortie_Generateur_Collection;
         static Dictionary<int, int> m_Dico_Gr_Bat;
 
-        static E_Mode_Calcul_RT m_Mode;
+        static E_Mode_de_calcul m_Mode;
 
-        public static void Initialisation(E_Mode_Calcul_RT aMode, RT_Data_Sortie_Projet aRT_Data_Sortie_Projet, COMETH_Data_Sortie_Projet aSortie_Projet)
+        public static void Initialisation(E_Mode_de_calcul aMode, RT_Data_Sortie_Projet aRT_Data_Sortie_Projet, COMETH_Data_Sortie_Projet aSortie_Projet)
         {
             m_Mode = aMode;
 
@@ -50,7 +51,7 @@ namespace RT2012.Postpro_RT2012
             // mode, and Add throws if two groups share an Index.
             m_Dico_Gr_Bat = new Dictionary<int, int>();
             m_Dico_Gr_Bat.Clear();
-            if (aMode == E_Mode_Calcul_RT.Th_C)
+            if (aMode == E_Mode_de_calcul.Th_C)
             {
                 foreach (RT_Data_Sortie_Batiment_C data_sortie_bat in m_RT_Data_Sortie_Batiment_C_Collection)
                 {
@@ -432,7 +433,7 @@ namespace RT2012.Postpro_RT2012
             double Shonrt = 0;
             // Final totals are computed only in Th_C mode, the only mode in which the group to
             // building map is filled.
-            if (m_Mode == E_Mode_Calcul_RT.Th_C)
+            if (m_Mode == E_Mode_de_calcul.Th_C)
             {
                 #region Post Traitement par batiment
 

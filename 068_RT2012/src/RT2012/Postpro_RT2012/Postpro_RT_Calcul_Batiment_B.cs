@@ -3,7 +3,6 @@ using RT2012.Constantes;
 using COMETH.Data.Sortie.Bat.Data_Batiment;
 using COMETH.Moteur.Eex;
 
-using RT2012.Vitrages;
 
 namespace RT2012.Postpro_RT2012
 {

@@ -4,6 +4,7 @@ using COMETH.Data.Sortie.Bat.Data_Groupe;
 using COMETH.Moteur.Eex;
 using COMETH.Moteur.Eex.Meteo;
 using COMETH.Moteur.Cadenceur;
+using COMETH;
 namespace RT2012.Postpro_RT2012
 {
     static class PostPro_RT_Calcul_Groupe_B

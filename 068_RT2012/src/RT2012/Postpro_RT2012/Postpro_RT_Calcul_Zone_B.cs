@@ -5,7 +5,6 @@ using RT2012.Sortie.RT_Data_Sortie_B;
 using COMETH.Data.Sortie.Bat.Data_Zone;
 using COMETH.Data.Sortie.Bat.Data_Groupe;
 
-using RT2012.Vitrages;
 
 namespace RT2012.Postpro_RT2012
 {

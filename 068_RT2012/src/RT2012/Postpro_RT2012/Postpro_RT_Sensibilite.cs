@@ -1,16 +1,12 @@
 using System;
 using System.Linq;
-using GARTARA.CPE.Projet.Data;
 using RT2012.Sortie.RT_Data_Sensibilite;
 using RT2012.Sortie.RT_Data_Sortie_B;
 using RT2012.Entree.Eex;
-using GARTARA.CPE.Projet.Data.RT2012;
 using RT2012.Sortie.RT_Data_Sortie_C;
 using RT2012.Sortie.RT_Data_Sortie_E;
-using RT2012.Entree.Th_E_Ch;
-using RT2012.Entree.Th_E_Fr;
-using RT2012.Entree.Zone;
 using RT2012.Entree.Bat;
+using RT2012.Extensions;
 
 namespace RT2012.Postpro_RT2012
 {

@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using COMETH.Exceptions;
 
 namespace RT2012.Prepro_RT
 {

@@ -5,24 +5,12 @@ using System.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using RT2012.Entree.Gen;
-using RT2012.Extensions.Gen;
 
-using PointGeom = RT2012.Entree.Gen.PointGeom;
-using RT2012.Entree.Geom;
+
 using RT2012.Entree;
-using RT2012.Extensions.Gen_Inst;
-using RT2012.Inst;
 using COMETH.Data.Entree.Gen.Data_Generateur;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT;
-using RT2012.Prepro_RT_Instal.SystemeInstallation;
-using RT2012.Entree.Gen.Gen_ECS;
-using RT2012.Prepro_RT_Instal;
-using COMETH.Data.Entree.Gen.Data_Generateur.Reseaux_de_Chaleur;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Refroidissement;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Chauffage;
-using ANACHARSIS.Carnot.Thermodynamics;
-using ANACHARSIS.Carnot.TimeSemantics;
-using COMETH.Data.Entree.Gen.Data_Generateur.EnR_Process;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {

@@ -4,9 +4,9 @@ using System.Linq;
 using RT2012.Extensions ;
 using RT2012.Extensions.Enums;
 using RT2012.Entree.Eex ;
-using COMETH.Data.Entree.Eex.Data_Masque;
 using RT2012.Extensions.Base;
 using RT2012.Extensions.PlugOut;
+using COMETH;
 
 namespace RT2012.Prepro_RT 
 {

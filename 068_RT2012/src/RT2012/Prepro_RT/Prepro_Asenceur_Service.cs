@@ -4,12 +4,11 @@ using System.Collections.Generic;
 
 using RT2012.Extensions;
 using RT2012.Data_RT2012;
-using COMETH.Cout_Horaires;
 using COMETH.Moteur.Bat;
 using COMETH.Moteur.Bat.Ascenseur;
 using COMETH.Data;
 using COMETH.Data.Entree;
-using COMETH.Data.Entree.Bat.Data_Ascenseur;
+using COMETH;
 
 #endregion
 
@@ -26,7 +25,7 @@ namespace RT2012.Prepro_RT
         /// Convetit les données relatives à un ascenseur selon la norme RT2012 en données
         /// structurées selon le model de GARTARA_COMETH
         /// </summary>
-        internal COMETH.Data.Entree.Bat.Data_Ascenseur.COMETH_Data_Ascenseur Convert_Data(
+        internal COMETH.COMETH_Data_Ascenseur Convert_Data(
                 RT2012.Data_RT2012.Entree.Bat.Data_RT_Ascenseur.RT_Data_Ascenseur a_RT_Data_Ascenseur,
             List<Zone_Connect> aZoneConnect)
         {

@@ -1,19 +1,14 @@
 using System;
 using System.Collections.Generic;
-using COMETH.Data.Entree.Sto.Data_Eau_Chaude;
 using COMETH.Data.Entree.Gen.Data_Generateur;
 using RT2012.Entree.Gen;
 using COMETH.Data.Entree.Gen;
-using RT2012.Entree.Type_Invariants;
-using RT2012.Generaux.RT2012_Constantes;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions.Production_Stockage;
 using RT2012.Extensions.PlugOut;
-using COMETH.Data.Entree.Sto.Data_PCAD;
-using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe_ECS;
-using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe;
 using RT2012.Entree.Eex;
+using COMETH;
 
 
 
@@ -55,7 +50,7 @@ namespace RT2012.Prepro_RT
         /// <param name="a_RT_Data_Ballon"></param>
         /// <param name="aType_Etude_Sensibilite"></param>
         /// <returns></returns>
-        private COMETH_Data_Ballon_Stockage Create_Ballon_Stockage_Base(RT_Data_Ballon_Base a_RT_Data_Ballon, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        private COMETH_Data_Ballon_Stockage Create_Ballon_Stockage_Base(RT_Data_Ballon_Base a_RT_Data_Ballon, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
 
             // Builds the storage description for the base tank. Heat loss UA_S is taken from the
@@ -151,7 +146,7 @@ namespace RT2012.Prepro_RT
         /// <param name="a_RT_Data_Ballon"></param>
         /// <param name="aType_Etude_Sensibilite"></param>
         /// <returns></returns>
-        private COMETH_Data_Ballon_Stockage Create_Ballon_Stockage_Appoint(RT_Data_Ballon_Base a_RT_Data_Ballon, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        private COMETH_Data_Ballon_Stockage Create_Ballon_Stockage_Appoint(RT_Data_Ballon_Base a_RT_Data_Ballon, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
 
             COMETH_Data_Ballon_Stockage l_COMETH_Data_Ballon_Stockage;
@@ -251,7 +246,7 @@ namespace RT2012.Prepro_RT
         /// <param name="a_RT_Data_Ballon"></param>
         /// <param name="aType_Etude_Sensibilite"></param>
         /// <returns></returns>
-        private COMETH_Data_Ballon_Stockage Create_Ballon_Stockage_Base_Extension(IRT_Data_Ballon_Decentralise a_RT_Data_Ballon, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        private COMETH_Data_Ballon_Stockage Create_Ballon_Stockage_Base_Extension(IRT_Data_Ballon_Decentralise a_RT_Data_Ballon, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
 
             // Same logic as Create_Ballon_Stockage_Base, taking the decentralised interface so
@@ -351,7 +346,7 @@ namespace RT2012.Prepro_RT
         /// </summary>
         /// <param name="a_RT_Data_Production_Stockage"></param>
         /// <returns></returns>
-        public COMETH_Data_Assemblage_Echangeur_Generateur_Ballon Create_Assemblage_Echangeur_Generateur_Base(RT2012.Extensions.Production_Stockage.IRT_Data_Production_Stockage a_RT_Data_Production_Stockage, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_Calcul_RT aE_Mode_de_calcul, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite,
+        public COMETH_Data_Assemblage_Echangeur_Generateur_Ballon Create_Assemblage_Echangeur_Generateur_Base(RT2012.Extensions.Production_Stockage.IRT_Data_Production_Stockage a_RT_Data_Production_Stockage, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_de_calcul aE_Mode_de_calcul, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite,
             double aVtot = 0.0)
         {
             // At most one base source is accepted. The two checks cover the concrete input class
@@ -419,7 +414,7 @@ namespace RT2012.Prepro_RT
 
 
 
-        private COMETH_Data_Assemblage_Ballon Create_Assemblage_Ballon(RT_Data_Ballon_Base a_RT_Data_Ballon, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        private COMETH_Data_Assemblage_Ballon Create_Assemblage_Ballon(RT_Data_Ballon_Base a_RT_Data_Ballon, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Common skeleton for every tank assembly: fixed initial and limit temperatures, the
             // assembly count and one base storage entry at index 0. Callers then add sources, zone
@@ -470,7 +465,7 @@ namespace RT2012.Prepro_RT
         /// Extension counterpart of Create_Assemblage_Ballon. It also copies f_aux from the input,
         /// which the non-extension variant leaves to its callers.
         /// </summary>
-        private COMETH_Data_Assemblage_Ballon Create_Assemblage_Ballon_Extension(IRT_Data_Ballon_Decentralise a_RT_Data_Ballon, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        private COMETH_Data_Assemblage_Ballon Create_Assemblage_Ballon_Extension(IRT_Data_Ballon_Decentralise a_RT_Data_Ballon, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             COMETH_Data_Assemblage_Ballon l_COMETH_Data_Assemblage_Ballon = new COMETH_Data_Assemblage_Ballon();
 
@@ -633,7 +628,7 @@ namespace RT2012.Prepro_RT
         /// <param name="a_RT_Data_Ballon"></param>
         /// <param name="aType_Etude_Sensibilite"></param>
         /// <returns></returns>
-        public COMETH_Data_Assemblage_Ballon_Decentralise_PCAD Create_Assemblage_Ballon_Decentralise_PCAD(RT_Data_Ballon_Decentralise a_RT_Data_Ballon, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        public COMETH_Data_Assemblage_Ballon_Decentralise_PCAD Create_Assemblage_Ballon_Decentralise_PCAD(RT_Data_Ballon_Decentralise a_RT_Data_Ballon, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Builds a decentralised PCAD tank. Base plus backup, two sources, with zone sizes
             // taken from f_aux.
@@ -783,7 +778,7 @@ namespace RT2012.Prepro_RT
         }
 
 
-        public NORBEMEX_Data_Assemblage_Ballon_Decentralise_PCAD Create_Assemblage_Ballon_Decentralise_PCAD_Extension(IRT_Data_Ballon_Decentralise a_RT_Data_Ballon, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        public NORBEMEX_Data_Assemblage_Ballon_Decentralise_PCAD Create_Assemblage_Ballon_Decentralise_PCAD_Extension(IRT_Data_Ballon_Decentralise a_RT_Data_Ballon, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // The input object itself is used as the output PCAD object, so the assignments below
             // change the caller's instance.
@@ -834,7 +829,7 @@ namespace RT2012.Prepro_RT
         /// <param name="aRTData_Ballon_Centralise"></param>
         /// <param name="aType_Etude_Sensibilite"></param>
         /// <returns></returns>
-        public COMETH_Data_Assemblage_Ballon_Centralise_PCAD Create_Assemblage_Ballon_Centralise_PCAD(RT_Data_Ballon_Centralise aRTData_Ballon_Centralise, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        public COMETH_Data_Assemblage_Ballon_Centralise_PCAD Create_Assemblage_Ballon_Centralise_PCAD(RT_Data_Ballon_Centralise aRTData_Ballon_Centralise, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Builds a centralised PCAD tank: a single base source with equal zone volumes.
             COMETH_Data_Assemblage_Ballon_Centralise_PCAD l_COMETH_Data_Assemblage_Ballon_Centralise_PCAD = new COMETH_Data_Assemblage_Ballon_Centralise_PCAD();
@@ -1059,7 +1054,7 @@ namespace RT2012.Prepro_RT
         /// <param name="aCollectOribeta"></param>
         /// <returns></returns>
         public COMETH_Data_Assemblage_Ballon_BaseSeule Create_Assemblage_Ballon_BaseSeule(
-            RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS, List<double> aCollectOrialpha, List<double> aCollectOribeta, E_Mode_Calcul_RT aE_Mode_de_calcul, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+            RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS, List<double> aCollectOrialpha, List<double> aCollectOribeta, E_Mode_de_calcul aE_Mode_de_calcul, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Validation runs first, so the base source used below exists and is unique.
             Test_Production_Stockage_ECS(a_RT_Data_Production_Stockage_ECS);
@@ -1125,7 +1120,7 @@ namespace RT2012.Prepro_RT
         /// <param name="aType_Etude_Sensibilite"></param>
         /// <returns></returns>
         public COMETH_Data_Assemblage_Ballon_AS_Instantane Create_Assemblage_Ballon_Base_AS_Instantane(
-            RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS, List<double> aCollectOrialpha, List<double> aCollectOribeta, E_Mode_Calcul_RT aE_Mode_de_calcul,RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+            RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS, List<double> aCollectOrialpha, List<double> aCollectOribeta, E_Mode_de_calcul aE_Mode_de_calcul,RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Base plus separate instantaneous backup. Only the base side is built here, because
             // the backup is declared at generation level.
@@ -1178,7 +1173,7 @@ namespace RT2012.Prepro_RT
         }
 
         public COMETH_Data_Assemblage_Ballon_Base_et_Appoint Create_Assemblage_Ballon_Base_et_Appoint(RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS, List<double> aCollectOrialpha,
-            List<double> aCollectOribeta, E_Mode_Calcul_RT aE_Mode_de_calcul, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+            List<double> aCollectOribeta, E_Mode_de_calcul aE_Mode_de_calcul, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Only the main type gets sources, zones and controls. Any other type returns an
             // assembly holding the common tank data and nothing more.
@@ -1276,7 +1271,7 @@ namespace RT2012.Prepro_RT
         /// mode and adds a third control for the heating loop.
         /// </summary>
         public COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Independant Create_Assemblage_SSC_ap_ch_Independant(
-            RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS, List<double> aCollectOrialpha, List<double> aCollectOribeta, E_Mode_Calcul_RT aE_Mode_de_calcul, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+            RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS, List<double> aCollectOrialpha, List<double> aCollectOribeta, E_Mode_de_calcul aE_Mode_de_calcul, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             Test_Production_Stockage_ECS(a_RT_Data_Production_Stockage_ECS);
 
@@ -1378,7 +1373,7 @@ namespace RT2012.Prepro_RT
         /// same way as the independent variant, with the same fixed zone layout.
         /// </summary>
         public COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Raccorde Create_Assemblage_SSC_ap_ch_Raccorde(RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS, List<double> aCollectOrialpha,
-            List<double> aCollectOribeta, E_Mode_Calcul_RT aE_Mode_de_calcul, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+            List<double> aCollectOribeta, E_Mode_de_calcul aE_Mode_de_calcul, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             Test_Production_Stockage_ECS(a_RT_Data_Production_Stockage_ECS);
 
@@ -1487,7 +1482,7 @@ namespace RT2012.Prepro_RT
         /// <param name="aType_Etude_Sensibilite"></param>
         /// <returns></returns>
         public COMETH_Data_Assemblage_Ballon_AS_Ballon Create_Assemblage_Ballon_AS_Ballon(RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS, List<double> aCollectOrialpha,
-            List<double> aCollectOribeta, E_Mode_Calcul_RT aE_Mode_de_calcul, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+            List<double> aCollectOribeta, E_Mode_de_calcul aE_Mode_de_calcul, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Base tank plus a separate backup tank. The second storage entry goes at index 1 and
             // has its own volume, losses and zone vector.

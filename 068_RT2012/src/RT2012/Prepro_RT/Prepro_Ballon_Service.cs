@@ -1,6 +1,4 @@
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Sto.Data_Eau_Chaude;
-using COMETH.Data.Entree.Sto.Data_PCAD;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
@@ -10,8 +8,10 @@ using RT2012.Extensions.Production_Stockage;
 using RT2012.Prepro_RT;
 using System;
 using System.Collections.Generic;
-using static RT2012.Extensions.RT_Batiment;
-using static RT2012.Extensions.RT_Generateur;
+
+
+using Enums = RT2012.Extensions.Enums;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {
@@ -679,7 +679,7 @@ namespace RT2012.Prepro_RT
 
             #region les parametres recopies de Prepro PCAD
             l_Assemblage.Distribution_Intergroupe_ECS.type_reseau_primaire_e = 0;
-            (l_Assemblage.Distribution_Intergroupe_Chaud as COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe.COMETH_Data_Distribution_Intergroupe_Chaud).Create_HydrauliqueSansPertes();
+            (l_Assemblage.Distribution_Intergroupe_Chaud as COMETH.COMETH_Data_Distribution_Intergroupe_Chaud).Create_HydrauliqueSansPertes();
             l_Assemblage.Theta_max_av_IGen = 1000;
             l_Assemblage.Nb_Temp_Aval = 2;
             #endregion
@@ -741,11 +741,11 @@ namespace RT2012.Prepro_RT
         {
             NORBEMEX_Data_Assemblage_Ballon_Decentralise_PCAD l_Assemblage = a_RT_Data_Ballon as NORBEMEX_Data_Assemblage_Ballon_Decentralise_PCAD;
 
-            l_Assemblage.Distribution_Intergroupe_ECS = new COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe_ECS.COMETH_Data_Distribution_Intergroupe_ECS();
+            l_Assemblage.Distribution_Intergroupe_ECS = new COMETH.COMETH_Data_Distribution_Intergroupe_ECS();
 
 
 
-            l_Assemblage.Distribution_Intergroupe_Chaud = new COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe.COMETH_Data_Distribution_Intergroupe_Chaud();
+            l_Assemblage.Distribution_Intergroupe_Chaud = new COMETH.COMETH_Data_Distribution_Intergroupe_Chaud();
 
             l_Assemblage.Assemblage_Ballon = Create_Assemblage_Ballon_Extension(a_RT_Data_Ballon, aType_Etude_Sensibilite);
 

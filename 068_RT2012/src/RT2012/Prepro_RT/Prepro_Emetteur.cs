@@ -1,7 +1,9 @@
 using System;
 using RT2012.Entree.Emi;
-using COMETH.Data.Entree.Emi.Data_Emetteur;
 using RT2012.Entree.Eex;
+using RT2012.Extensions;
+using COMETH;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT
 {
@@ -102,7 +104,7 @@ namespace RT2012.Prepro_RT
         /// <param name="aRT_Data_Emetteur">Donnée d'entrée RT_Data_Emetteur</param>
         /// <param name="aMode_de_calcul">Mode de calcul RT.</param>
         /// <returns>Donnée COMETH_Data_Emetteur_Chaud.</returns>
-        internal COMETH_Data_Emetteur_Chaud Convert_Data_Emetteur_Chaud(RT_Data_Emetteur aRT_Data_Emetteur, E_Mode_Calcul_RT aMode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal COMETH_Data_Emetteur_Chaud Convert_Data_Emetteur_Chaud(RT_Data_Emetteur aRT_Data_Emetteur, E_Mode_de_calcul aMode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             //Init
             Init_Prepro();
@@ -116,9 +118,9 @@ namespace RT2012.Prepro_RT
             // only Th_C and Th_EC read aRT_Data_Emetteur.
             switch (aMode_de_calcul)
             {
-                case E_Mode_Calcul_RT.Th_B:
-                case E_Mode_Calcul_RT.Th_EB:
-                case E_Mode_Calcul_RT.Tic_ref:
+                case E_Mode_de_calcul.Th_B:
+                case E_Mode_de_calcul.Th_EB:
+                case E_Mode_de_calcul.Tic_ref:
                     //cas de l'émetteur de ref.
 
                     //Récupération des données.
@@ -130,8 +132,8 @@ namespace RT2012.Prepro_RT
                     l_Sortie.Psd = 0.5;
                     l_Sortie.Rat_em = 1;
                     break;
-                case E_Mode_Calcul_RT.Th_C:
-                case E_Mode_Calcul_RT.Th_EC:
+                case E_Mode_de_calcul.Th_C:
+                case E_Mode_de_calcul.Th_EC:
                     //Cas standard
                     //Récupération des données.
                     //Index valire d'emetteur
@@ -282,7 +284,7 @@ namespace RT2012.Prepro_RT
         /// <param name="aRT_Data_Emetteur">Donnée d'entrée RT_Data_Emetteur</param>
         /// <param name="aMode_de_calcul">Mode de calcul RT.</param>
         /// <returns>Donnée COMETH_Data_Emetteur_Froid.</returns>
-        internal COMETH_Data_Emetteur_Froid Convert_Data_Emetteur_Froid(RT_Data_Emetteur aRT_Data_Emetteur, E_Mode_Calcul_RT aMode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal COMETH_Data_Emetteur_Froid Convert_Data_Emetteur_Froid(RT_Data_Emetteur aRT_Data_Emetteur, E_Mode_de_calcul aMode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             //Init
             Init_Prepro();
@@ -294,9 +296,9 @@ namespace RT2012.Prepro_RT
 
             switch (aMode_de_calcul)
             {
-                case E_Mode_Calcul_RT.Th_B:
-                case E_Mode_Calcul_RT.Th_EB:
-                case E_Mode_Calcul_RT.Tic_ref:
+                case E_Mode_de_calcul.Th_B:
+                case E_Mode_de_calcul.Th_EB:
+                case E_Mode_de_calcul.Tic_ref:
                     l_Sortie.Cem = 1;
                     l_Sortie.Delta_Temp_vs = 0;
                     l_Sortie.Delta_Temp_vt = 0;
@@ -305,8 +307,8 @@ namespace RT2012.Prepro_RT
                     l_Sortie.Rat_em = 1;
                     l_Sortie.Psd = 0.5;
                     break;
-                case E_Mode_Calcul_RT.Th_C:
-                case E_Mode_Calcul_RT.Th_EC:
+                case E_Mode_de_calcul.Th_C:
+                case E_Mode_de_calcul.Th_EC:
                     //Cas standard
                     //Récupération des données.
                     //Index valire d'emetteur

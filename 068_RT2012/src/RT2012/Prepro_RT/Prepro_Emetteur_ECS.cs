@@ -1,10 +1,10 @@
-using COMETH.Data.Entree.Emi.Data_Emetteur_ECS;
 using COMETH.Moteur.Cadenceur;
 using RT2012.Entree.Emi;
 using RT2012.Entree.Eex;
 using RT2012.Extensions;
 using RT2012.Typologie;
 using System;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {
@@ -101,7 +101,7 @@ namespace RT2012.Prepro_RT
         /// <param name="aAUDIT_Scenario_Personnalise">Si le scenario est personnalisé pour l'audit.</param>
         /// <param name="aType_Etude_Sensibilite">Type d'Etude de sensibilité</param>
         /// <returns>Objet RT_Data_Emetteur_ECS prêt à etre utilisé par Effinergie</returns>
-        internal COMETH_Data_Emetteur_ECS Convert_Data(RT_Data_Emetteur_ECS a_RT_Data_Emetteur_ECS, Typologie_Base aTypologie, E_Usage aUsage, double[] aInd_Vac, double a_Agr_em_e, E_Type_Etude_Sensibilite aType_Etude_Sensibilite, RT_Oui_Non aAUDIT_Scenario_Personnalise = RT_Oui_Non.Non)
+        internal COMETH_Data_Emetteur_ECS Convert_Data(RT_Data_Emetteur_ECS a_RT_Data_Emetteur_ECS, Typologie_Base aTypologie, RT_Usage aUsage, double[] aInd_Vac, double a_Agr_em_e, E_Type_Etude_Sensibilite aType_Etude_Sensibilite, RT_Oui_Non aAUDIT_Scenario_Personnalise = RT_Oui_Non.Non)
         {
             COMETH_Data_Emetteur_ECS l_Sortie = new COMETH_Data_Emetteur_ECS();
             Prepro_Besoin_ECS m_Prepro_Besoin_ECS = new Prepro_Besoin_ECS();
@@ -167,10 +167,10 @@ namespace RT2012.Prepro_RT
             l_Sortie.i_ecs = new double[l_Duree_de_Simul];
             //Cas ou le type de batiments nécessite le calcul de vacance scolaire etc is use fu.
 
-            if (aUsage == E_Usage.Ecole_Primaire ||
-                aUsage == E_Usage.Secondaire_partie_jour ||
-                aUsage == E_Usage.Secondaire_partie_nuit ||
-                aUsage == E_Usage.Universite)
+            if (aUsage == RT_Usage.Ecole_Primaire ||
+                aUsage == RT_Usage.Secondaire_partie_jour ||
+                aUsage == RT_Usage.Secondaire_partie_nuit ||
+                aUsage == RT_Usage.Universite)
             {
                 // Pour tous les batiments autre que residentiel :
                 for (int i = 0; i < l_Duree_de_Simul; i++)

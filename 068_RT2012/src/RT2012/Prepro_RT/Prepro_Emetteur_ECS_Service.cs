@@ -1,9 +1,8 @@
 using System;
-using COMETH.Data.Entree.Emi;
-using COMETH.Data.Entree.Emi.Data_Emetteur_ECS;
 using RT2012.Entree.Emi;
 using RT2012.Extensions;
 using RT2012.Typologie;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {

@@ -1,12 +1,10 @@
 using System;
 using System.Linq;
-using RT2012.Composants;
-using RT2012.Composants.ScriptDataGen;
 using RT2012.Entree.Gen;
 using RT2012.Extensions;
-using RT2012.Prepro_RT.Entree.Bat;
 using COMETH.Data.Entree.Gen.Data_Generateur;
 using COMETH.Extensions.Enums;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {

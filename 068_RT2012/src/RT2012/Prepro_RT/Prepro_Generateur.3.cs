@@ -3,29 +3,20 @@ using System.Collections.Generic;
 using RT2012.Entree;
 using RT2012.Entree.Eex;
 using RT2012.Entree.Gen;
-using RT2012.Entree.Stk;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
-using RT2012.Extensions.Temp;
-using COMETH.Data.Entree.Eex.Data_Masque;
-using COMETH.Data.Entree.Eex.Data_Orientation;
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Gen.Data_Generateur.Generateur_Virtuel;
-using COMETH.Data.Entree.Gen.Data_Generateur.Photovoltaique;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Simple;
-using COMETH.Data.Entree.Ind;
-using COMETH.Moteur.Gen.Source;
-using COMETH.Moteur.Sortie;
-using COMETH.Moteur.Gen.Fluide;
-using Sortie = COMETH.Moteur.Sortie.Sortie;
+
+using COMETH;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT
 {
 	partial class Prepro_Generateur
 	{
         private NORBEMEX_Data_Boucle_Solaire
-            Create_Generateur_Boucle_Solaire_Extension(IRT_Data_Boucle_Solaire aRT_Data_Boucle_Solaire, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+            Create_Generateur_Boucle_Solaire_Extension(IRT_Data_Boucle_Solaire aRT_Data_Boucle_Solaire, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // The "as" cast yields null when the input does not also implement the target
             // interface, so the next line would then throw a NullReferenceException. The same
@@ -80,7 +71,7 @@ namespace RT2012.Prepro_RT
             Create_Generateur_Boucle_Solaire(RT_Data_Source_Ballon_Base_Boucle_Solaire aRT_Data_Base_Generateur_Boucle_Solaire,
                                                                 List<double> aCollect_Ori_Alpha,
                                                                 List<double> aCollect_Ori_Beta,
-                                                                E_Mode_Calcul_RT aE_Mode_de_calcul,
+                                                                E_Mode_de_calcul aE_Mode_de_calcul,
                                                                 E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
 
@@ -201,7 +192,7 @@ namespace RT2012.Prepro_RT
         private COMETH_Data_Generateur Create_Generateur_Boucle_Solaire(RT_Data_Boucle_Solaire_ProdCAD aRT_Data_Base_Generateur_Boucle_Solaire,
                                                                         List<double> aCollect_Ori_Alpha,
                                                                         List<double> aCollect_Ori_Beta,
-                                                                        E_Mode_Calcul_RT aE_Mode_de_calcul,
+                                                                        E_Mode_de_calcul aE_Mode_de_calcul,
                                                                         E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             var l_COMETH_Data_Boucle_Solaire = new COMETH_Data_Boucle_Solaire();
@@ -422,13 +413,13 @@ namespace RT2012.Prepro_RT
             // but no longer match its compressor mode.
             if (aRT_Generateur_Thermodynamique.Valeur_Declaree_Defaut == RT2012.Extensions.Enums.RT_Valeur_Declaree_Defaut.PAC_Reversible)
             {
-                aData_Generateur_Thermodynamique.Fonctionnement_Compresseur = COMETH.Moteur.Gen.Generateur.E_Type_Fonctionnement_Compresseur.Fonctionnement_cycle_marche_arrêt_compresseur; // SPF 2012 non disponible pour une PAC PAR => Valeurs par défaut
+                aData_Generateur_Thermodynamique.Fonctionnement_Compresseur = RT2012.Extensions.E_Fonctionnement_Compresseur.Fonctionnement_cycle_marche_arrêt_compresseur; // SPF 2012 non disponible pour une PAC PAR => Valeurs par défaut
             }
             else
             {
                 // This cast relies on the two compressor-mode enums sharing the same underlying
                 // values. A value that exists only in the input enum passes the cast unchecked.
-                aData_Generateur_Thermodynamique.Fonctionnement_Compresseur = (COMETH.Moteur.Gen.Generateur.E_Type_Fonctionnement_Compresseur)aRT_Generateur_Thermodynamique.Fonctionnement_Compresseur;
+                aData_Generateur_Thermodynamique.Fonctionnement_Compresseur = (RT2012.Extensions.E_Fonctionnement_Compresseur)aRT_Generateur_Thermodynamique.Fonctionnement_Compresseur;
             }
 
             // Same reliance on matching underlying values between Lim_Theta and E_Type_Lim_T.

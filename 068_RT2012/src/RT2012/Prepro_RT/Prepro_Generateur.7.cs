@@ -1,6 +1,5 @@
 using System;
 using System.Linq;
-using COMETH.Data.Generateur;
 using COMETH.Data.Entree;
 using RT2012.Entree;
 using RT2012.Entree.Gen;
@@ -10,10 +9,8 @@ using COMETH.Data.Entree.Gen.Data_Generateur;
 using COMETH.Data.Entree.Data_Generation.Generateurs;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique;
 using RT2012.Extensions.Enums;
-using COMETH.Data.Entree.Data_Generation.Generateurs.Boucle_Tertiaire;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz.Cascade;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Elec;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {

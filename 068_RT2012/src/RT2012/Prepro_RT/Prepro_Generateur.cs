@@ -2,6 +2,8 @@ using System;
 using System.Collections.Generic;
 using RT2012.Entree.Gen;
 using RT2012.Entree.Eex;
+using RT2012.Extensions.Enums;
+using RT2012.Extensions;
 namespace RT2012.Prepro_RT
 {
     internal partial class Prepro_Generateur
@@ -28,7 +30,7 @@ namespace RT2012.Prepro_RT
         /* Publiques */
        
 
-        public RT2012.Extensions.NORBEMEX_Data_Generateur Create_Generateur(RT2012.Extensions.IRT_Data_Generateur aRT_Data_Generateur, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        public RT2012.Extensions.NORBEMEX_Data_Generateur Create_Generateur(RT2012.Extensions.IRT_Data_Generateur aRT_Data_Generateur, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // The order of these tests matters for any type that matches more than one of them,
             // because the first match wins.
@@ -159,9 +161,9 @@ namespace RT2012.Prepro_RT
 
         /* Privees */
 
-        private COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur Create_Generateur_Poele_Insert(RT_Data_Generateur_Poele_Insert aRT_Data_Generateur_Poele_Insert)
+        private COMETH.COMETH_Data_Generateur Create_Generateur_Poele_Insert(RT_Data_Generateur_Poele_Insert aRT_Data_Generateur_Poele_Insert)
         {
-            COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Poele_Insert aCOMETH_Data_Generateur_Poele_Insert = new COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Poele_Insert();
+            COMETH.COMETH_Data_Generateur_Poele_Insert aCOMETH_Data_Generateur_Poele_Insert = new COMETH.COMETH_Data_Generateur_Poele_Insert();
 
             aCOMETH_Data_Generateur_Poele_Insert.Index = aRT_Data_Generateur_Poele_Insert.Index;
             aCOMETH_Data_Generateur_Poele_Insert.Rdim = aRT_Data_Generateur_Poele_Insert.Rdim;
@@ -185,9 +187,9 @@ namespace RT2012.Prepro_RT
             return aCOMETH_Data_Generateur_Poele_Insert;
         }
 
-        private COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur Create_Generateur_Reseau_Chaleur(RT_Data_Generateur_Reseau_Fourniture a_RT_Data_Generateur_Reseau_Chaleur)
+        private COMETH.COMETH_Data_Generateur Create_Generateur_Reseau_Chaleur(RT_Data_Generateur_Reseau_Fourniture a_RT_Data_Generateur_Reseau_Chaleur)
         {
-            COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Reseau_Chaleur aCOMETH_Data_Generateur_Reseau_Chaleur = new COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Reseau_Chaleur();
+            COMETH.COMETH_Data_Generateur_Reseau_Chaleur aCOMETH_Data_Generateur_Reseau_Chaleur = new COMETH.COMETH_Data_Generateur_Reseau_Chaleur();
 
             aCOMETH_Data_Generateur_Reseau_Chaleur.Index = a_RT_Data_Generateur_Reseau_Chaleur.Index;
             aCOMETH_Data_Generateur_Reseau_Chaleur.Name = a_RT_Data_Generateur_Reseau_Chaleur.Name;

@@ -1,4 +1,3 @@
-using COMETH.Data.Entree.Eex.Data_Masque;
 using COMETH.Data.Entree.Gen.Data_Generateur;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique;
 using RT2012.Entree;
@@ -8,6 +7,8 @@ using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Extensions.Enums;
 using System.Collections.Generic;
+using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {

@@ -11,7 +11,7 @@ namespace RT2012.Prepro_RT
 {
     internal partial class Prepro_Generateur_Service
     {
-        private double Create_Matrices_Pac_air_exterieur_eau_Fr(RT_Data_Generateur_Thermodynamique_Elec_NonReversible aRT_Generateur_Thermodynamique, COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Refroidissement.COMETH_Data_Generateur_Thermodynamique_Elec_Refroidissement lCOMETH_Data_Generateur_Thermodynamique)
+        private double Create_Matrices_Pac_air_exterieur_eau_Fr(RT_Data_Generateur_Thermodynamique_Elec_NonReversible aRT_Generateur_Thermodynamique, COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_Refroidissement lCOMETH_Data_Generateur_Thermodynamique)
         {
             double lCopBase = 2.5;
             double lCopBasFroid_Fr = 1.15;
@@ -192,12 +192,12 @@ namespace RT2012.Prepro_RT
             return lCopBase;
         }
 
-        private COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur Create_Generateur_Thermodynamique_Reversible(RT_Data_Generateur_Thermodynamique_Elec_Autre aT_Data_Generateur_Thermodynamique_Reversible)
+        private COMETH.COMETH_Data_Generateur Create_Generateur_Thermodynamique_Reversible(RT_Data_Generateur_Thermodynamique_Elec_Autre aT_Data_Generateur_Thermodynamique_Reversible)
         {
             COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible lCOMETH_Generateur_Thermodynamique_Reversible = new COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible();
 
-            lCOMETH_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Chauffage = (COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Chauffage.COMETH_Data_Generateur_Thermodynamique_Elec_Chauffage)Create_Generateur_Thermodynamique(aT_Data_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Chauffage);
-            lCOMETH_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Refroidissement = (COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Refroidissement.COMETH_Data_Generateur_Thermodynamique_Elec_Refroidissement)Create_Generateur_Thermodynamique(aT_Data_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Refroidissement);
+            lCOMETH_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Chauffage = (COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_Chauffage)Create_Generateur_Thermodynamique(aT_Data_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Chauffage);
+            lCOMETH_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Refroidissement = (COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_Refroidissement)Create_Generateur_Thermodynamique(aT_Data_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Refroidissement);
 
             lCOMETH_Generateur_Thermodynamique_Reversible.Id_type = aT_Data_Generateur_Thermodynamique_Reversible.Cat_Gen;
             // The downstream fluid is taken from the heating sub-generator, so
@@ -248,7 +248,7 @@ namespace RT2012.Prepro_RT
             return lCOMETH_Generateur_Thermodynamique_Reversible;
         }
 
-        private void InitializeMatriceCOMETHData(RT_Data_Generateur_Thermodynamique_Elec_NonReversible aRT_Generateur_Thermodynamique, COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.COMETH_Data_Generateur_Thermodynamique_Elec_MonoPoste aCOMETH_Data_Generateur_Thermodynamique)
+        private void InitializeMatriceCOMETHData(RT_Data_Generateur_Thermodynamique_Elec_NonReversible aRT_Generateur_Thermodynamique, COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT.COMETH_Data_Generateur_Thermodynamique_Elec_MonoPoste aCOMETH_Data_Generateur_Thermodynamique)
         {
             int lNbTempAmont = aCOMETH_Data_Generateur_Thermodynamique.Val_Temp_Amont.Length;
             int lNbTempAval = aCOMETH_Data_Generateur_Thermodynamique.Val_Temp_Aval.Length;
@@ -291,7 +291,7 @@ namespace RT2012.Prepro_RT
             }
         }
 
-        private void Copy_Generateur_Thermodynamique_Gaz_Abso_Mono_Service_Partie1(RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible aRT_Generateur_Thermodynamique, COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_MonoPoste aData_Generateur_Thermodynamique)
+        private void Copy_Generateur_Thermodynamique_Gaz_Abso_Mono_Service_Partie1(RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible aRT_Generateur_Thermodynamique, COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_MonoPoste aData_Generateur_Thermodynamique)
         {
             aData_Generateur_Thermodynamique.Index = aRT_Generateur_Thermodynamique.Index;
             aData_Generateur_Thermodynamique.Name = aRT_Generateur_Thermodynamique.Name;

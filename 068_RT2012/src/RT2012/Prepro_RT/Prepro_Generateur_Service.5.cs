@@ -1,7 +1,7 @@
+using COMETH;
 namespace RT2012.Prepro_RT
 {
     using COMETH.Data.Entree.Gen.Data_Generateur;
-    using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz;
     using RT2012.Entree.Gen;
     using RT2012.Extensions;
     using RT2012.Extensions.Enums;

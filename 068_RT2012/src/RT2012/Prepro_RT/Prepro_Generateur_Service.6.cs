@@ -3,15 +3,10 @@ using RT2012.Entree;
 using RT2012.Entree.Gen;
 using COMETH.Data.Entree.Data_Generation.Generateurs;
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Gen.Data_Generateur.RappelEnergie;
-using RT2012.Entree.Gen.RappelEnergie;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Electrique;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.ElecGaz;
-using COMETH.Data.Entree.Gen.Pompe_A_Chaleur;
 using System.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {
@@ -25,7 +20,7 @@ namespace RT2012.Prepro_RT
         /// unchanged.
         /// </summary>
         private void Copy_Generateur_Thermodynamique_Gaz_Abso_Mono_Service_Partie2(RT2012.Entree.Gen.RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible aRT_Generateur_Thermodynamique,
-                                                                                    COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_MonoPoste aData_Generateur_Thermodynamique)
+                                                                                    COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_MonoPoste aData_Generateur_Thermodynamique)
         {
             // The declared Rdt_Comp is a percentage, so it is divided by 100 before the factor is
             // applied. Example for a standard boiler: 92 becomes 0.92 * 0.95 = 0.874.
@@ -152,7 +147,7 @@ namespace RT2012.Prepro_RT
         /// field. The declared matrices are not copied here.
         /// </summary>
         private void Initialize_Matrice_Data_Generateur(RT2012.Entree.Gen.RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible aRT_Generateur_Thermodynamique,
-                                                        COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_MonoPoste aCOMETH_Data_Generateur_Thermodynamique)
+                                                        COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_MonoPoste aCOMETH_Data_Generateur_Thermodynamique)
         {
             int aNbTempAmont = aCOMETH_Data_Generateur_Thermodynamique.Val_Temp_Amont.Length;
             int aNbTempAval = aCOMETH_Data_Generateur_Thermodynamique.Val_Temp_Aval.Length;

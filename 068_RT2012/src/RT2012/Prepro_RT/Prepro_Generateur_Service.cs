@@ -1,23 +1,12 @@
 using System;
 using System.Collections.Generic;
-using GARTARA.MESOCOVIA.CL_BUtils;
 using RT2012.Extensions;
 using RT2012.Entree.Gen;
 using RT2012.Extensions.Enums;
-using COMETH.Data.Entree.Gen.Data_Global;
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Gen.Data_Emetteur;
-using COMETH.Data.Entree.Gen.Data_Emetteur_Prim;
-using COMETH.Data.Entree.Gen.Data_Emetteur_Real;
-using COMETH.Data.Entree.Gen.Data_Emetteur_Term;
-using COMETH.Data.Entree.Gen.Data_Emetteur_Util;
-using COMETH.Data.Entree.Gen.Data_Emetteur_Distri;
-using COMETH.Data.Entree.Gen.Data_Emetteur_Stock;
-using COMETH.Data.Entree.Gen.Data_Emetteur_Emission;
-using COMETH.Data.Entree.Gen.Data_Reseau_Distribution;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Extensions.PlugOut;
-using COMETH.Data.Entree.Gen.Data_Condenseur;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {
@@ -322,7 +311,7 @@ namespace RT2012.Prepro_RT
         /// </summary>
         /// <param name="aGaz"></param>
         /// <returns></returns>
-        private double Get_PCSI_Gaz(E_Combustible_Gaz aGaz)
+        private double Get_PCSI_Gaz(RT2012.Entree.Gen.E_Combustible_Gaz aGaz)
         {
             // PCSI donné par l'arrêté tarifaire 2012
             if(aGaz == E_Combustible_Gaz.Gaz_Naturel)

@@ -1,7 +1,5 @@
 using System;
 using RT2012.Entree;
-using RT2012.Entree.Par;
-using RT2012.Entree.Ins;
 using RT2012.Extensions;
 
 namespace RT2012.Prepro_RT

@@ -1,7 +1,5 @@
 using System.Runtime;
 using RT2012.Entree;
-using RT2012.Entree.Ins;
-using RT2012.Entree.Ins.Baies_vitrees;
 
 namespace RT2012.Prepro_RT
 {

@@ -9,7 +9,7 @@ using RT2012.Extensions.Enums;
 using RT2012.Extensions.ExtensionsManager;
 using RT2012.Extensions.Production_Stockage;
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Gen.Data_Gestion_Regulation_Generation;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {
@@ -21,7 +21,7 @@ namespace RT2012.Prepro_RT
         /// then the alternating-mode check. The first rule broken throws RT_Data_Exception, or
         /// Exception for the tank count, and nothing is returned.
         /// </summary>
-        internal COMETH_Data_Generation Convert_Data(RT_Data_Generation a_RTData_Generation, List<double> aOri_Alpha, List<double> aOri_Beta, E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal COMETH_Data_Generation Convert_Data(RT_Data_Generation a_RTData_Generation, List<double> aOri_Alpha, List<double> aOri_Beta, E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             int lIndex_i = 0;
             COMETH_Data_Generation lData_Generation = new COMETH_Data_Generation();

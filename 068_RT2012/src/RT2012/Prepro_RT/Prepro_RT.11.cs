@@ -3,35 +3,15 @@ using System.Collections.Generic;
 using System.Linq;
 using COMETH.Data.Entree.Gen;
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Gen.Data_Metadonnees;
-using COMETH.Data.Entree.Gen.Data_Source_Amont;
-using COMETH.Data.Entree.Sto.Data_Echangeur_Ballon;
-using COMETH.Data.Entree.Sto.Data_Eau_Chaude;
-using COMETH.Data.Entree.Sto.Data_PCAD;
-using COMETH.Data.Entree.Sto.Data_PCAD_Collection;
-using COMETH.Data.Entree.Sto.Data_Stockage;
-using COMETH.Data.Entree.Sto.Data_Stockage_Ballon;
-using COMETH.Data.Entree.Sto.Data_Stockage_Chauffage;
-using COMETH.Data.Entree.Sto.Data_Stockage_Chauffage_Collection;
-using COMETH.Data.Entree.Sto.Data_Stockage_Collection;
-using COMETH.ExtensionsDeveloppeur.GenerateurConventionnel.Data.Entree.Gen;
-using COMETH.ExtensionsDeveloppeur.StockageConventionnel.Data.Entree.Sto;
-using COMETH.LogExceptionsManager;
 using COMETH.Moteur.Gen.Gestion_Regulation_Generation;
-using COMETH.Moteur.In.Meteo;
-using COMETH.Moteur.Sto.Ballon;
-using COMETH.Moteur.Sto.PCAD;
 using RT2012.Entree.Eex;
 using RT2012.Entree.Gen;
 using RT2012.Entree.Pv;
-using RT2012.Entree.Scr;
-using RT2012.Entree.Scr_Collection;
 using RT2012.Extensions;
-using RT2012.Extensions.EnergySource;
 using RT2012.Extensions.ExtensionsManager;
 using RT2012.Extensions.Production_Stockage;
-using RT2012.Sortie.Gen;
-using RT2012.Sortie.Sto;
+using COMETH;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT
 {
@@ -79,14 +59,14 @@ namespace RT2012.Prepro_RT
         /// Méthode qui permet de transformer les données RT de PCAD en données pour le moteur SOL_load2
         /// </summary>
         /// <returns>données convertis pour le moteur SOL_load2</returns>
-        internal COMETH.Data.Entree.Sto.Data_Eau_Chaude.COMETH_Data_PCAD Convert_Data(
+        internal COMETH.COMETH_Data_PCAD Convert_Data(
             RT_Data_PCAD a_RT_Data_PCAD,
             List<double> aOri_Alpha,
             List<double> aOri_Beta,
-            E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite
+            E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite
             aType_Etude_Sensibilite)
         {
-            COMETH.Data.Entree.Sto.Data_Eau_Chaude.COMETH_Data_PCAD lRetour = new COMETH.Data.Entree.Sto.Data_Eau_Chaude.COMETH_Data_PCAD();
+            COMETH.COMETH_Data_PCAD lRetour = new COMETH.COMETH_Data_PCAD();
 
             lRetour.Index = a_RT_Data_PCAD.Index;
             lRetour.Pos_Gen = (int)a_RT_Data_PCAD.Pos_Gen;
@@ -334,9 +314,9 @@ namespace RT2012.Prepro_RT
         /// Méthode qui permet de transformer les données RT de capteurs PHOTOVOLTAIQUES en données pour le moteur SOL_Photovoltaique
         /// </summary>
         /// <returns>données convertis pour le moteur SOL_Photovoltaique</returns>
-        internal COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_Capteur_PV Convert_Data(RT_Data_Capteur_PV a_RT_Data_Capteur, COMETH.Data.Entree.Eex.Data_Masque.COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_Calcul_RT aMode)
+        internal COMETH.COMETH_Data_Capteur_PV Convert_Data(RT_Data_Capteur_PV a_RT_Data_Capteur, COMETH.COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_de_calcul aMode)
         {
-            COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_Capteur_PV lRetour = new COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_Capteur_PV();
+            COMETH.COMETH_Data_Capteur_PV lRetour = new COMETH.COMETH_Data_Capteur_PV();
 
             int[] lPos_Mask = null;
 
@@ -497,9 +477,9 @@ namespace RT2012.Prepro_RT
         }
         #endregion
         #region Overload Convert_Data pour créer un COMETH_Data_Onduleur_PV
-        internal COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_Onduleur_PV Convert_Data(RT_Data_Onduleur_PV aRT_Data_Onduleur)
+        internal COMETH.COMETH_Data_Onduleur_PV Convert_Data(RT_Data_Onduleur_PV aRT_Data_Onduleur)
         {
-            COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_Onduleur_PV lRetour = new COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_Onduleur_PV();
+            COMETH.COMETH_Data_Onduleur_PV lRetour = new COMETH.COMETH_Data_Onduleur_PV();
 
             double lPac_Onduleur_Val;
 
@@ -622,10 +602,10 @@ namespace RT2012.Prepro_RT
         /// Méthode qui permet de transformer les données RT de PV_install en données pour le moteur SOL_Photovoltaique
         /// </summary>
         /// <returns>données convertis pour le moteur SOL_Photovoltaique</returns>
-        internal COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_PV_install Convert_Data(RT_Data_PV_install aRT_Data_PV_install)
+        internal COMETH.COMETH_Data_PV_install Convert_Data(RT_Data_PV_install aRT_Data_PV_install)
         {
             // Returns a new installation object without copying any field from the input.
-            COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_PV_install lRetour = new COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_PV_install();
+            COMETH.COMETH_Data_PV_install lRetour = new COMETH.COMETH_Data_PV_install();
             return lRetour;
         }
         #endregion

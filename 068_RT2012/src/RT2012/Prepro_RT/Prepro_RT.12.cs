@@ -5,11 +5,11 @@ using System.ComponentModel.Composition;
 using RT2012.Extensions;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
-using RT2012.Entree.Syr;
 using RT2012.Entree.Ven;
 using RT2012.Typologie;
 using RT2012.Entree.Emi;
-using COMETH.Data.Entree.Bat.Data_Groupe;
+using COMETH;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT
 {
@@ -18,17 +18,17 @@ namespace RT2012.Prepro_RT
         /// <summary>
         /// provisoirement en interne
         /// </summary>
-        internal void Convert_Data_Aeration(RT_Data_Groupe a_RT_Data_Groupe, ref COMETH.Data.Entree.Bat.Data_Groupe.COMETH_Data_Groupe aData_Groupe, Typologie_Base aTypologie_Base, E_Mode_Calcul_RT a_Mode)
+        internal void Convert_Data_Aeration(RT_Data_Groupe a_RT_Data_Groupe, ref COMETH.COMETH_Data_Groupe aData_Groupe, Typologie_Base aTypologie_Base, E_Mode_de_calcul a_Mode)
         {
             // Aeration openings are turned into engine data only for the Th_C and Th_EC modes; any
             // other mode adds nothing and raises no error.
-            if (a_Mode == E_Mode_Calcul_RT.Th_C || a_Mode == E_Mode_Calcul_RT.Th_EC)
+            if (a_Mode == E_Mode_de_calcul.Th_C || a_Mode == E_Mode_de_calcul.Th_EC)
             {
                 // COEEM converts m3/h inputs to m3/s by dividing by 3600.
                 const double COEEM = 3600;// conversion
                 foreach (RT_Data_Aeration current_aeration in a_RT_Data_Groupe.Aeration_Collection)
                 {
-                    COMETH.Data.Entree.Ven.Data_Aeration.COMETH_Data_Aeration current_aeration_data = new COMETH.Data.Entree.Ven.Data_Aeration.COMETH_Data_Aeration();
+                    COMETH.COMETH_Data_Aeration current_aeration_data = new COMETH.COMETH_Data_Aeration();
                     // Each opening keeps its buffer-space id, so the engine can link it to that
                     // space.
                     current_aeration_data.Espace_Tampon_Id = current_aeration.Id_Et;
@@ -67,8 +67,8 @@ namespace RT2012.Prepro_RT
 
                     // Each opening becomes a pair of terminals: one supply carrying the flow in
                     // and one extract carrying the same flow out.
-                    COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage air_neuf = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage();
-                    COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris air_vicie = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris();
+                    COMETH.COMETH_Data_Bouche_Conduit_Soufflage air_neuf = new COMETH.COMETH_Data_Bouche_Conduit_Soufflage();
+                    COMETH.COMETH_Data_Bouche_Conduit_Repris air_vicie = new COMETH.COMETH_Data_Bouche_Conduit_Repris();
 
                     // Extract flows are stored as negative values and supply flows as positive
                     // values. The engine reads the sign as the direction of the air.
@@ -102,18 +102,18 @@ namespace RT2012.Prepro_RT
         /// emitter. It throws NotSupportedException for any mode other than Th_B, Th_EB, Tic_ref,
         /// Th_C or Th_EC.
         /// </summary>
-        internal void Convert_Data_Bouche_Conduit(RT_Data_Groupe aRT_Groupe, COMETH_Data_Groupe aData_Groupe, RT_Data_Ventilation_Mecanique_Collection aVentilation_Mecanique_Collection, Typologie_Base aTypologie_Base, E_Mode_Calcul_RT a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal void Convert_Data_Bouche_Conduit(RT_Data_Groupe aRT_Groupe, COMETH_Data_Groupe aData_Groupe, RT_Data_Ventilation_Mecanique_Collection aVentilation_Mecanique_Collection, Typologie_Base aTypologie_Base, E_Mode_de_calcul a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             const double COEEM = 3600;// conversion
 
             // In the Th_B, Th_EB and Tic_ref modes the entered terminals are ignored. The group
             // gets one extract and one supply terminal carrying its theoretical ventilation flows.
-            if (a_Mode == E_Mode_Calcul_RT.Th_B || a_Mode == E_Mode_Calcul_RT.Th_EB || a_Mode == E_Mode_Calcul_RT.Tic_ref)
+            if (a_Mode == E_Mode_de_calcul.Th_B || a_Mode == E_Mode_de_calcul.Th_EB || a_Mode == E_Mode_de_calcul.Tic_ref)
             {// article 7.3.2.3 p58, il suffit d'usbstituer les débits dans les bouches et conduits saisis par les débits de ventilation théorique MV.
 
                 double[] VENT_DEBIT = new double[2]; // en m3/s
-                COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris bouche_conduit_repris = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris();
-                COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage bouche_conduit_soufflage = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage();
+                COMETH.COMETH_Data_Bouche_Conduit_Repris bouche_conduit_repris = new COMETH.COMETH_Data_Bouche_Conduit_Repris();
+                COMETH.COMETH_Data_Bouche_Conduit_Soufflage bouche_conduit_soufflage = new COMETH.COMETH_Data_Bouche_Conduit_Soufflage();
 
 
                 VENT_DEBIT[0] = aRT_Groupe.Qv_inocc_BBIO / COEEM;
@@ -137,7 +137,7 @@ namespace RT2012.Prepro_RT
             else
             {
 
-                if (a_Mode == E_Mode_Calcul_RT.Th_C || a_Mode == E_Mode_Calcul_RT.Th_EC)
+                if (a_Mode == E_Mode_de_calcul.Th_C || a_Mode == E_Mode_de_calcul.Th_EC)
                 {
                     #region Calcul
 
@@ -243,7 +243,7 @@ namespace RT2012.Prepro_RT
                                 throw new RT_Data_Exception("Une batterie de chaud ou de froid ne peut être connectée à une bouche de reprise", current_bouche_conduit);
                             }
 
-                            COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris current_conduit_repris = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris();
+                            COMETH.COMETH_Data_Bouche_Conduit_Repris current_conduit_repris = new COMETH.COMETH_Data_Bouche_Conduit_Repris();
                             current_conduit_repris.Index = current_bouche_conduit.Index;
                             current_conduit_repris.Dugd = current_dugd;
                             // Example with Dugd = 14, pointe = 120 and base = 60 m3/h: (120*14 +
@@ -284,7 +284,7 @@ namespace RT2012.Prepro_RT
                         }
                         else
                         {
-                            COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage current_conduit_soufflage = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage();
+                            COMETH.COMETH_Data_Bouche_Conduit_Soufflage current_conduit_soufflage = new COMETH.COMETH_Data_Bouche_Conduit_Soufflage();
 
                             current_conduit_soufflage.Index = current_bouche_conduit.Index;
                             current_conduit_soufflage.Dugd = current_dugd;
@@ -334,7 +334,7 @@ namespace RT2012.Prepro_RT
 
                                         // Emitters on ducts are always converted as a conventional
                                         // study, whatever study type was passed in.
-                                        COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud current_emetteur_chaud = Prepro_Emetteur.InstancePartagee.Convert_Data_Emetteur_Chaud(current_emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
+                                        COMETH.COMETH_Data_Emetteur_Chaud current_emetteur_chaud = Prepro_Emetteur.InstancePartagee.Convert_Data_Emetteur_Chaud(current_emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                                         current_emetteur_chaud.IsConnectedToBoucheConduit = true;
                                         // IdBoucheConduit holds the source terminal's Index. This
                                         // is the same value given to the converted duct's Index.
@@ -344,7 +344,7 @@ namespace RT2012.Prepro_RT
                                     }
                                     if (current_emetteur.Is_emetteur_froid == RT_Oui_Non.oui)
                                     {
-                                        COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid current_emetteur_froid = Prepro_Emetteur.InstancePartagee.Convert_Data_Emetteur_Froid(current_emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
+                                        COMETH.COMETH_Data_Emetteur_Froid current_emetteur_froid = Prepro_Emetteur.InstancePartagee.Convert_Data_Emetteur_Froid(current_emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
 
                                         current_emetteur_froid.IsConnectedToBoucheConduit = true;
                                         current_emetteur_froid.IdBoucheConduit = current_bouche_conduit.Index;
@@ -440,7 +440,7 @@ namespace RT2012.Prepro_RT
                                     throw new RT_Data_Exception("Une batterie de chaud ou de froid ne peut être connectée à une bouche de reprise", current_bouche_conduit);
                                 }
 
-                                COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris current_conduit_repris = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris();
+                                COMETH.COMETH_Data_Bouche_Conduit_Repris current_conduit_repris = new COMETH.COMETH_Data_Bouche_Conduit_Repris();
                                 current_conduit_repris.Index = current_bouche_conduit.Index;
                                 // Only the occupied flow is multiplied by current_cndbnr. The
                                 // unoccupied, CH and ZN flows get Cdep alone.
@@ -480,7 +480,7 @@ namespace RT2012.Prepro_RT
                             }
                             else
                             {
-                                COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage current_conduit_soufflage = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage();
+                                COMETH.COMETH_Data_Bouche_Conduit_Soufflage current_conduit_soufflage = new COMETH.COMETH_Data_Bouche_Conduit_Soufflage();
 
                                 current_conduit_soufflage.Index = current_bouche_conduit.Index;
                                 current_conduit_soufflage.Qv_souf_dep_occ = current_cdep * current_bouche_conduit.Qv_souf_occ * current_cndbnr / COEEM;
@@ -525,14 +525,14 @@ namespace RT2012.Prepro_RT
                                     {
                                         if (current_emetteur.Is_emetteur_chaud == RT_Oui_Non.oui)
                                         {
-                                            COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud current_emetteur_chaud = Prepro_Emetteur.InstancePartagee.Convert_Data_Emetteur_Chaud(current_emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
+                                            COMETH.COMETH_Data_Emetteur_Chaud current_emetteur_chaud = Prepro_Emetteur.InstancePartagee.Convert_Data_Emetteur_Chaud(current_emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                                             current_emetteur_chaud.IsConnectedToBoucheConduit = true;
                                             current_emetteur_chaud.IdBoucheConduit = current_bouche_conduit.Index;
                                             aData_Groupe.Emetteur_Chaud_Collection.Add(current_emetteur_chaud);
                                         }
                                         if (current_emetteur.Is_emetteur_froid == RT_Oui_Non.oui)
                                         {
-                                            COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid current_emetteur_froid = Prepro_Emetteur.InstancePartagee.Convert_Data_Emetteur_Froid(current_emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
+                                            COMETH.COMETH_Data_Emetteur_Froid current_emetteur_froid = Prepro_Emetteur.InstancePartagee.Convert_Data_Emetteur_Froid(current_emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                                             current_emetteur_froid.IsConnectedToBoucheConduit = true;
                                             current_emetteur_froid.IdBoucheConduit = current_bouche_conduit.Index;
                                             aData_Groupe.Emetteur_Froid_Collection.Add(current_emetteur_froid);
@@ -561,7 +561,7 @@ namespace RT2012.Prepro_RT
             // This loop runs over the whole collection, so it also marks terminals added earlier,
             // such as those from the aeration conversion, as long as they were added before this
             // call.
-            foreach (COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit c_bouche_conduit in aData_Groupe.Bouche_Conduit_Collection)
+            foreach (COMETH.COMETH_Data_Bouche_Conduit c_bouche_conduit in aData_Groupe.Bouche_Conduit_Collection)
             {
                 c_bouche_conduit.IsRelieClim = nRelieClim;
             }

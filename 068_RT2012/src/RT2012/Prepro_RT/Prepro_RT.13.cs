@@ -1,31 +1,13 @@
 using System;
 using RT2012.Extensions;
-using RT2012.Entree.Enu;
 using RT2012.Constantes;
-using RT2012.Entree.Setup;
-using RT2012.Resultat;
 using RT2012.Entree.Bat;
-using RT2012.Entree.Mur;
-using RT2012.Entree.Bch;
 using RT2012.Entree.Ven;
-using RT2012.Entree.Dhw;
-using RT2012.Entree.Prj;
 using RT2012.Entree.Eex;
-using RT2012.Script;
 using RT2012.Meteo;
 using RT2012.Typologie;
-using RT2012.Production;
-using COMETH.Data.Entree.Prj;
-using COMETH.Data.Entree.Bat.Data_Batiment;
-using COMETH.Data.Entree.Bat.Data_Zone;
-using COMETH.Data.Entree.Bat.Data_Groupe;
-using COMETH.Data.Entree.Bat.Data_Mur;
-using COMETH.Data.Entree.Bat.Data_PontThermique;
-using COMETH.Data.Entree.Ven.Data_VMC;
 using COMETH.Data.Entree.Ven.Data_Puits_Climatique;
-using COMETH.Data.Entree.Dhw.Data_Defaut_Dhw;
-using COMETH.Data.Entree.Enu;
-using COMETH.Data.Entree.Enr;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {
@@ -114,11 +96,11 @@ namespace RT2012.Prepro_RT
                         // The windward and leeward sides get different wind coefficients. That is
                         // why the same inlet is repeated once per side.
                         lCp = lRT.Get_Cp(lHauteur, E_Facade_vent.facade_au_vent, lEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                        lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(lHauteurs[0], lDebit_f, lR_f, lCp));
-                        lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(lHauteurs[1], lDebit_f, lR_f, lCp));
+                        lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(lHauteurs[0], lDebit_f, lR_f, lCp));
+                        lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(lHauteurs[1], lDebit_f, lR_f, lCp));
                         lCp = lRT.Get_Cp(lHauteur, E_Facade_vent.facade_sous_le_vent, lEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                        lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(lHauteurs[0], lDebit_f, lR_f, lCp));
-                        lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(lHauteurs[1], lDebit_f, lR_f, lCp));
+                        lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(lHauteurs[0], lDebit_f, lR_f, lCp));
+                        lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(lHauteurs[1], lDebit_f, lR_f, lCp));
                     }
 
 
@@ -152,11 +134,11 @@ namespace RT2012.Prepro_RT
                         lDebit_f *= .25;
 
                         lCp = lRT.Get_Cp(lHauteur, E_Facade_vent.facade_au_vent, lEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                        lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(lHauteurs[0], lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
-                        lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(lHauteurs[1], lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
+                        lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(lHauteurs[0], lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
+                        lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(lHauteurs[1], lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
                         lCp = lRT.Get_Cp(lHauteur, E_Facade_vent.facade_sous_le_vent, lEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                        lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(lHauteurs[0], lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
-                        lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(lHauteurs[1], lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
+                        lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(lHauteurs[0], lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
+                        lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(lHauteurs[1], lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
                     }
                     }
                     //Fin Vérifier s'il y a des entrées d'air sinon on quite ExecuteGCalcul_EA immédiatement
@@ -216,9 +198,9 @@ namespace RT2012.Prepro_RT
                             lDebit_f *= .5;
 
                             lCp = lRT.Get_Cp(lHauteur, E_Facade_vent.facade_au_vent, lEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                            lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(lHauteurs, lDebit_f, lR_f, lCp));
+                            lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(lHauteurs, lDebit_f, lR_f, lCp));
                             lCp = lRT.Get_Cp(lHauteur, E_Facade_vent.facade_sous_le_vent, lEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                            lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(lHauteurs, lDebit_f, lR_f, lCp));
+                            lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(lHauteurs, lDebit_f, lR_f, lCp));
                         }
 
 
@@ -263,9 +245,9 @@ namespace RT2012.Prepro_RT
                             lDebit_f *= .5;
 
                             lCp = lRT.Get_Cp(lHauteur, E_Facade_vent.facade_au_vent, lEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                            lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(lHauteurs, lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
+                            lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(lHauteurs, lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
                             lCp = lRT.Get_Cp(lHauteur, E_Facade_vent.facade_sous_le_vent, lEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                            lGroupe.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(lHauteurs, lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
+                            lGroupe.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(lHauteurs, lDebit_f, lDebit_fAR, lDeltaP1_AR, lDeltaP2_AR, lR_f, lCp));
                         }
                     }
                     //Fin Vérifier s'il y a des entrées d'air sinon on quite ExecuteGCalcul_EA immédiatement
@@ -316,8 +298,8 @@ namespace RT2012.Prepro_RT
                 // Houses and collective housing always use the entered Q4PaSurf. Other uses take
                 // the typology default unless a value was entered.
                 if (lRT_Data_Groupe.Permeabilite.Valeur_Saisie_Defaut_Q4PaSurf == E_Valeur_Saisie_Defaut.Valeur_Saisie
-                    ||aTypologie.Usage== E_Usage.Maison_individuelle
-                    || aTypologie.Usage==E_Usage.Residentiel_collectif)
+                    ||aTypologie.Usage== RT_Usage.Maison_individuelle
+                    || aTypologie.Usage==RT_Usage.Residentiel_collectif)
                     lQ4PaSurf = lRT_Data_Groupe.Permeabilite.Q4PaSurf;
                 else
                     lQ4PaSurf = aTypologie.Q4PaSurf_Defaut(); // initialise avec valeur defaut //19/12/2013 //31_ENE._.RT_Data_Graphes_Aeraulique__.docx        
@@ -329,14 +311,14 @@ namespace RT2012.Prepro_RT
                 // A sensitivity study replaces Q4PaSurf only when the study type matches the
                 // zone's use. Any other combination keeps the value from above.
                 if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_MI 
-                    && aRT_Data_Zone.Usage == E_Usage.Maison_individuelle)
+                    && aRT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
                     Q4PaSurf_Etude = 0.2;
                 else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_LC 
-                    && aRT_Data_Zone.Usage == E_Usage.Residentiel_collectif)
+                    && aRT_Data_Zone.Usage == RT_Usage.Residentiel_collectif)
                     Q4PaSurf_Etude = 0.6;
                 else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_Tertiaire 
-                    && aRT_Data_Zone.Usage != E_Usage.Maison_individuelle 
-                    && aRT_Data_Zone.Usage != E_Usage.Residentiel_collectif)                    
+                    && aRT_Data_Zone.Usage != RT_Usage.Maison_individuelle 
+                    && aRT_Data_Zone.Usage != RT_Usage.Residentiel_collectif)                    
                     Q4PaSurf_Etude = 0.5 * lQ4PaSurf;
 
                 else

@@ -2,10 +2,11 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using RT2012.Entree.Ven;
-using COMETH.Data.Entree.Ven.Data_Bouche_Conduit;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique;
 using RT2012.Typologie;
 using RT2012.Entree.Eex;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
 
 
 namespace RT2012.Prepro_RT
@@ -19,15 +20,15 @@ namespace RT2012.Prepro_RT
         /// and set emitter flags. Calling this twice for the same system applies those changes
         /// twice.
         /// </summary>
-        internal COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Ventilation_Mecanique Convert_Data(RT_Data_Ventilation_Mecanique a_RT_Data_Ven_Meca, Typologie_Base aTypologie_Base, E_Mode_Calcul_RT a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite, RT_Data_Bouche_Conduit_Collection aBouche_Conduit_Collection, COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Collection all_Bouche_Conduit_Collection)
+        internal COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Ventilation_Mecanique Convert_Data(RT_Data_Ventilation_Mecanique a_RT_Data_Ven_Meca, Typologie_Base aTypologie_Base, E_Mode_de_calcul a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite, RT_Data_Bouche_Conduit_Collection aBouche_Conduit_Collection, COMETH.COMETH_Data_Bouche_Conduit_Collection all_Bouche_Conduit_Collection)
         {
             COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Ventilation_Mecanique data_ventilation_mecanique = null;
 
             switch (a_Mode)
             {
-                case E_Mode_Calcul_RT.Th_B:
-                case E_Mode_Calcul_RT.Th_EB:
-                case E_Mode_Calcul_RT.Tic_ref:
+                case E_Mode_de_calcul.Th_B:
+                case E_Mode_de_calcul.Th_EB:
+                case E_Mode_de_calcul.Tic_ref:
                     {
                         // In the Th_B, Th_EB and Tic_ref modes, every system is replaced by a
                         // single exchanger object with index 1 and a fixed efficiency of 0.5. The
@@ -37,8 +38,8 @@ namespace RT2012.Prepro_RT
                         ((COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Echangeur_BBIO)data_ventilation_mecanique).Epsilon = 0.5;
                     }
                     break;
-                case E_Mode_Calcul_RT.Th_C:
-                case E_Mode_Calcul_RT.Th_EC:
+                case E_Mode_de_calcul.Th_C:
+                case E_Mode_de_calcul.Th_EC:
                     {
                         #region VMC simple flux
                         if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == Extensions.RT_Type_Ven_Meca.Vmc_simple_flux)

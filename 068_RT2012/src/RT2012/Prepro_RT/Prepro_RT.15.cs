@@ -6,14 +6,14 @@ using RT2012.Entree.Eex;
 using RT2012.Entree.Ven;
 using RT2012.Constantes;
 using RT2012.Typologie;
-using COMETH.COMETH_Status;
 using RT2012.Simu;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT
 {
 	internal partial class Prepro_RT
 	{
-		internal COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Ventilation_Mecanique Convert_Data(IRT_Data_Double_Flux a_RT_Data_Ven_Meca, Typologie.Typologie_Base aTypologie_Base, E_Mode_Calcul_RT a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite, RT2012.Entree.Ven.RT_Data_Bouche_Conduit_Collection aBouche_Conduit_Collection, COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Collection all_Bouche_Conduit_Collection)
+		internal COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Ventilation_Mecanique Convert_Data(IRT_Data_Double_Flux a_RT_Data_Ven_Meca, Typologie.Typologie_Base aTypologie_Base, E_Mode_de_calcul a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite, RT2012.Entree.Ven.RT_Data_Bouche_Conduit_Collection aBouche_Conduit_Collection, COMETH.COMETH_Data_Bouche_Conduit_Collection all_Bouche_Conduit_Collection)
 		{
 			COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Ventilation_Mecanique aCOMETH_Data_Ventilation_Mecanique = new COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_VMC_Double_Flux();
 			((COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_VMC_Double_Flux)aCOMETH_Data_Ventilation_Mecanique).Index = a_RT_Data_Ven_Meca.Index;
@@ -337,7 +337,7 @@ namespace RT2012.Prepro_RT
 			}
 		}
 
-		internal COMETH.Data.Entree.Data_Projet.COMETH_Data_Projet Convert(RT_Data_Projet aRT_Data_Projet)
+		internal COMETH.COMETH_Data_Projet Convert(RT_Data_Projet aRT_Data_Projet)
 		{
 			// Raises the progress status before the whole project is converted.
 			Status.Declenche_Status("Pré-traitement des données d'entrée");

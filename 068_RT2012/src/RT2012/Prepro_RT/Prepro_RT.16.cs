@@ -1,3 +1,4 @@
+using RT2012.Extensions.Enums;
 namespace RT2012.Prepro_RT
 {
     using COMETH;
@@ -7,7 +8,7 @@ namespace RT2012.Prepro_RT
     using System;
     using System.Runtime.CompilerServices;
 
-    internal class Prepro_RT
+    internal partial class Prepro_RT
     {
         /// <summary>
         /// Returns how many simulation runs the project needs and may set aMode_Calcul_E;
@@ -107,9 +108,9 @@ namespace RT2012.Prepro_RT
         /// Simu.Type_Etude_Sensibilite and reports the status. The index ranges must match the
         /// count from Set_Calcul_Iteration.
         /// </summary>
-        public E_Mode_Calcul_RT Set_Calcul_Mode(RT_Data_Projet aRT_Data_Projet, int lSimulTime, E_Mode_Calcul_E aMode_Calcul_E)
+        public E_Mode_de_calcul Set_Calcul_Mode(RT_Data_Projet aRT_Data_Projet, int lSimulTime, E_Mode_Calcul_E aMode_Calcul_E)
         {
-            E_Mode_Calcul_RT Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_B;
+            E_Mode_de_calcul Mode_de_Calcul_RT = E_Mode_de_calcul.Th_B;
             // Th_BCE enters this branch on every run, even after the Th_BCE code below changes
             // Option_Sensibilite.
             if ((aRT_Data_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite) || (aRT_Data_Projet.Simu.Mode == RT_Mode_de_calcul.Th_BCE))
@@ -117,11 +118,11 @@ namespace RT2012.Prepro_RT
                 aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                 if (aRT_Data_Projet.Simu.Mode == RT_Mode_de_calcul.Th_B)
                 {
-                    Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_B;
+                    Mode_de_Calcul_RT = E_Mode_de_calcul.Th_B;
                 }
                 else if (aRT_Data_Projet.Simu.Mode == RT_Mode_de_calcul.Th_C)
                 {
-                    Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_C;
+                    Mode_de_Calcul_RT = E_Mode_de_calcul.Th_C;
                 }
                 else if (aRT_Data_Projet.Simu.Mode == RT_Mode_de_calcul.Th_E)
                 {
@@ -132,7 +133,7 @@ namespace RT2012.Prepro_RT
                     int B_Eco_Sans_Apport_Solaire_max = Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)).Length;
                     if (lSimulTime < B_Eco_Sans_Apport_Solaire_max)
                     {
-                        Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_B;
+                        Mode_de_Calcul_RT = E_Mode_de_calcul.Th_B;
                         // The cast keeps the numeric value, so each member of the sub-enum must
                         // have the same value as its matching member of E_Type_Etude_Sensibilite.
                         aRT_Data_Projet.Simu.Type_Etude_Sensibilite = (E_Type_Etude_Sensibilite)Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)).GetValue(lSimulTime);
@@ -145,11 +146,11 @@ namespace RT2012.Prepro_RT
                     {
                         aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         aRT_Data_Projet.Simu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_B;
+                        Mode_de_Calcul_RT = E_Mode_de_calcul.Th_B;
                     }
                     else if (lSimulTime == checked(B_Eco_Sans_Apport_Solaire_max + 1))
                     {
-                        Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_C;
+                        Mode_de_Calcul_RT = E_Mode_de_calcul.Th_C;
                     }
                     else
                     {
@@ -173,7 +174,7 @@ namespace RT2012.Prepro_RT
             }
             else if (aRT_Data_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Etude_Sensibilite_Bbio_Sans_Apport_Solaire_Lumineux)
             {
-                Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_B;
+                Mode_de_Calcul_RT = E_Mode_de_calcul.Th_B;
                 // The index equal to the variant count is the conventional Th_B run that closes
                 // this study.
                 if (lSimulTime < Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)).Length)
@@ -188,7 +189,7 @@ namespace RT2012.Prepro_RT
             }
             else if (aRT_Data_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Etude_Sensibilite_Bbio)
             {
-                Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_B;
+                Mode_de_Calcul_RT = E_Mode_de_calcul.Th_B;
                 int B_Eco_Sans_Apport_Solaire_max = Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)).Length;
                 if (lSimulTime < B_Eco_Sans_Apport_Solaire_max)
                 {
@@ -220,7 +221,7 @@ namespace RT2012.Prepro_RT
                 int E_max = checked(C_max + Enum.GetValues(typeof(E_Type_Etude_Sensibilite_E)).Length * factor);
                 if (lSimulTime < B_Eco_Sans_Apport_Solaire_max)
                 {
-                    Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_B;
+                    Mode_de_Calcul_RT = E_Mode_de_calcul.Th_B;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = (E_Type_Etude_Sensibilite)Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)).GetValue(lSimulTime);
                 }
                 else if (lSimulTime < B_max)
@@ -231,7 +232,7 @@ namespace RT2012.Prepro_RT
                 }
                 else if (lSimulTime < C_max)
                 {
-                    Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_C;
+                    Mode_de_Calcul_RT = E_Mode_de_calcul.Th_C;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = (E_Type_Etude_Sensibilite)Enum.GetValues(typeof(E_Type_Etude_Sensibilite_C)).GetValue(checked(lSimulTime - B_max));
                 }
                 else if (lSimulTime < E_max)
@@ -242,13 +243,13 @@ namespace RT2012.Prepro_RT
                         // The mode alternates from the mode stored for the previous run. This
                         // depends on the caller saving each returned mode in Simu.Mode_Calcul_RT
                         // before the next call.
-                        if (aRT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB)
+                        if (aRT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB)
                         {
-                            Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_EC;
+                            Mode_de_Calcul_RT = E_Mode_de_calcul.Th_EC;
                         }
                         else
                         {
-                            Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_EB;
+                            Mode_de_Calcul_RT = E_Mode_de_calcul.Th_EB;
                         }
                         // Two consecutive indices share one variant. With C_max=10, indices 10 and
                         // 11 map to variant 0, and 12 and 13 to variant 1.
@@ -264,17 +265,17 @@ namespace RT2012.Prepro_RT
                 }
                 else if (lSimulTime == E_max)
                 {
-                    Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_B;
+                    Mode_de_Calcul_RT = E_Mode_de_calcul.Th_B;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                 }
                 else if (lSimulTime == checked(E_max + 1))
                 {
-                    Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_C;
+                    Mode_de_Calcul_RT = E_Mode_de_calcul.Th_C;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                 }
                 else if (lSimulTime == checked(E_max + 2))
                 {
-                    Mode_de_Calcul_RT = E_Mode_Calcul_RT.Tic_ref;
+                    Mode_de_Calcul_RT = E_Mode_de_calcul.Tic_ref;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                 }
                 else if (lSimulTime == checked(E_max + 3))
@@ -283,7 +284,7 @@ namespace RT2012.Prepro_RT
                     // conventional EC run. Otherwise this is the last index.
                     if (aMode_Calcul_E == E_Mode_Calcul_E.Calcul_ThRef_ThEB_ThEC)
                     {
-                        Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_EB;
+                        Mode_de_Calcul_RT = E_Mode_de_calcul.Th_EB;
                     }
                     else
                     {
@@ -293,7 +294,7 @@ namespace RT2012.Prepro_RT
                 }
                 else if (lSimulTime == checked(E_max + 4))
                 {
-                    Mode_de_Calcul_RT = E_Mode_Calcul_RT.Th_EC;
+                    Mode_de_Calcul_RT = E_Mode_de_calcul.Th_EC;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                 }
                 COMETH_Status.Status.Declenche_Status("Etude de sensibilité en cours : " + Mode_de_Calcul_RT.ToString().Replace("_", "-") + " - " + aRT_Data_Projet.Simu.Type_Etude_Sensibilite.ToString().Replace("_", " "));
@@ -310,43 +311,43 @@ namespace RT2012.Prepro_RT
         /// Index 0 is always the reference run, Tic_ref. Any index or mode not handled below falls
         /// back to Th_EB.
         /// </summary>
-        private E_Mode_Calcul_RT Set_Mode_E(int lSimulTime, E_Mode_Calcul_E aMode_Calcul_E)
+        private E_Mode_de_calcul Set_Mode_E(int lSimulTime, E_Mode_Calcul_E aMode_Calcul_E)
         {
             if (aMode_Calcul_E == E_Mode_Calcul_E.Calcul_ThRef_ThEB)
             {
                 if (lSimulTime == 0)
                 {
-                    return E_Mode_Calcul_RT.Tic_ref;
+                    return E_Mode_de_calcul.Tic_ref;
                 }
-                return E_Mode_Calcul_RT.Th_EB; // Par défaut
+                return E_Mode_de_calcul.Th_EB; // Par défaut
             }
             if (aMode_Calcul_E == E_Mode_Calcul_E.Calcul_ThRef_ThEC)
             {
                 if (lSimulTime == 0)
                 {
-                    return E_Mode_Calcul_RT.Tic_ref;
+                    return E_Mode_de_calcul.Tic_ref;
                 }
                 if (lSimulTime == 1)
                 {
-                    return E_Mode_Calcul_RT.Th_EC;
+                    return E_Mode_de_calcul.Th_EC;
                 }
             }
             else if (aMode_Calcul_E == E_Mode_Calcul_E.Calcul_ThRef_ThEB_ThEC)
             {
                 if (lSimulTime == 0)
                 {
-                    return E_Mode_Calcul_RT.Tic_ref;
+                    return E_Mode_de_calcul.Tic_ref;
                 }
                 if (lSimulTime == 1)
                 {
-                    return E_Mode_Calcul_RT.Th_EB;
+                    return E_Mode_de_calcul.Th_EB;
                 }
                 if (lSimulTime == 2)
                 {
-                    return E_Mode_Calcul_RT.Th_EC;
+                    return E_Mode_de_calcul.Th_EC;
                 }
             }
-            return E_Mode_Calcul_RT.Th_EB; // Par défaut
+            return E_Mode_de_calcul.Th_EB; // Par défaut
         }
     }
 }

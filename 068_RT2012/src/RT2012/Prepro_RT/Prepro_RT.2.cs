@@ -1,19 +1,15 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using COMETH.Data.Entree.Bat.Data_Batiment;
-using COMETH.Data.Entree.Eex.Data_Eex;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
-using COMETH.Data.Entree.Pv.Data_Photovoltaique;
 using System.ComponentModel.Composition;
 using RT2012.Extensions;
-using COMETH.Data.Entree.Bat.Data_Espace_Tampon;
 using RT2012.Extensions.PlugOut;
-using COMETH.Data.Entree.Eex.Data_Masque;
-using COMETH.Data.Entree.Bat.Data_Zone;
 using RT2012.Extensions.EspaceTampon;
 using RT2012.Entree.Pv;
+using COMETH;
+using RT2012.Extensions.Enums;
 
 
 namespace RT2012.Prepro_RT
@@ -46,7 +42,7 @@ namespace RT2012.Prepro_RT
         {
             COMETH_Data_Batiment lCOMETH_Data_Batiment = new COMETH_Data_Batiment();
             lCOMETH_Data_Batiment.Index = a_RT_Data_Batiment.Index;
-            E_Mode_Calcul_RT lMode = aRT_Data_Simu.Mode_Calcul_RT;
+            E_Mode_de_calcul lMode = aRT_Data_Simu.Mode_Calcul_RT;
             RT_Departement_DataSet.DepartementEnum? lDepartement = aRT_Data_Simu.Departement;
 
             // One mask collection is shared by every PV sensor, buffer-space wall and zone so that
@@ -230,7 +226,7 @@ namespace RT2012.Prepro_RT
                                                                         COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection,
                                                                         List<double> aCollect_Ori_Alpha,
                                                                         List<double> aCollect_Ori_Beta,
-                                                                        E_Mode_Calcul_RT aMode)
+                                                                        E_Mode_de_calcul aMode)
         {
             COMETH_Data_Espace_Tampon_Solarise lCOMETH_Data_Espace_Tampon_Solarise = new COMETH_Data_Espace_Tampon_Solarise();
 
@@ -313,7 +309,7 @@ namespace RT2012.Prepro_RT
                                                                         COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection,
                                                                         List<double> aCollect_Ori_Alpha,
                                                                         List<double> aCollect_Ori_Beta,
-                                                                        E_Mode_Calcul_RT aMode)
+                                                                        E_Mode_de_calcul aMode)
         {
             NORBEMEX_Data_Paroi_Ext_Espace_Tampon lCOMETH_Data_Paroi_Ext_ET = new COMETH_Data_Paroi_Ext_Espace_Tampon();
             int[] lId_Mas_CSTBT = null;

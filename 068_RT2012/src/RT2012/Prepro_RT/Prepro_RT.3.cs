@@ -1,4 +1,4 @@
-using STD = RT2012.Extensions.Standard;
+
 using System;
 using System.Collections.Generic;
 using COMETH_Data = COMETH.Data.Entree;
@@ -10,9 +10,9 @@ using RT2012.Extensions;
 using RT2012.Entree.Emi;
 using RT2012.Typologie;
 using RT2012.Entree.Ecl;
-using COMETH.Data.Entree.Bat.Data_Groupe;
-using COMETH.Data.Entree.Eex.Data_Masque;
 using RT2012.Entree.Ven;
+using COMETH;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT
 {
@@ -27,7 +27,7 @@ namespace RT2012.Prepro_RT
         ///<summary>
         ///Préprocessing d'un groupe
         ///</summary>
-        internal  COMETH_Data_Groupe Convert_Data(RT_Data_Groupe a_RT_Data_Groupe, RT_Data_Simu aRT_Data_Simu, Typologie_Base aTypologie, double aSurfaceUtileZone, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, RT_Data_Ventilation_Mecanique_Collection aVentilation_Mecanique_Collection, double aPocc, E_Usage aUsage, E_Classe_Altitude aAltitude, bool aIsCTADAV)
+        internal  COMETH_Data_Groupe Convert_Data(RT_Data_Groupe a_RT_Data_Groupe, RT_Data_Simu aRT_Data_Simu, Typologie_Base aTypologie, double aSurfaceUtileZone, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, RT_Data_Ventilation_Mecanique_Collection aVentilation_Mecanique_Collection, double aPocc, RT_Usage aUsage, E_Classe_Altitude aAltitude, bool aIsCTADAV)
         {
             COMETH_Data_Groupe Result = new COMETH_Data_Groupe();
 
@@ -36,12 +36,12 @@ namespace RT2012.Prepro_RT
 
             //SURT ou SHAB à prendre suivant l'usage de la typo uniquement
             double SURT_ou_SHAB_utilise;
-            E_Mode_Calcul_RT modeCalcul = aRT_Data_Simu.Mode_Calcul_RT;
+            E_Mode_de_calcul modeCalcul = aRT_Data_Simu.Mode_Calcul_RT;
             E_Type_Etude_Sensibilite typeEtude = aRT_Data_Simu.Type_Etude_Sensibilite;
             // Residential usages are measured on SHAB and all others on SURT. Only the chosen area
             // must be strictly positive, because it drives the ratio, Agr, inertia, lighting and
             // hot-water areas.
-            if (aUsage == E_Usage.Residentiel_collectif || aUsage == E_Usage.Maison_individuelle)
+            if (aUsage == RT_Usage.Residentiel_collectif || aUsage == RT_Usage.Maison_individuelle)
             {
                 //Residentiel
                 if (a_RT_Data_Groupe.SHAB <= 0)
@@ -113,7 +113,7 @@ namespace RT2012.Prepro_RT
             Result.Is_Hall = a_RT_Data_Groupe.Is_Hall == RT_Oui_Non.Oui;
 
             //En mode_calcul TH_EB, il faut ignorer Is_Climatise car la machine tournera en libre-évolution
-            if (modeCalcul == E_Mode_Calcul_RT.Th_C || modeCalcul == E_Mode_Calcul_RT.Th_EC)
+            if (modeCalcul == E_Mode_de_calcul.Th_C || modeCalcul == E_Mode_de_calcul.Th_EC)
             {
                 // A CE2 group is always treated as air-conditioned in Th_C and Th_EC, whatever
                 // Is_Climatise says.
@@ -126,7 +126,7 @@ namespace RT2012.Prepro_RT
                     Result.Is_Climatise = a_RT_Data_Groupe.Is_Climatise == RT_Oui_Non.Oui;
                 }
             }
-            else if (modeCalcul == E_Mode_Calcul_RT.Th_EB || modeCalcul == E_Mode_Calcul_RT.Tic_ref)
+            else if (modeCalcul == E_Mode_de_calcul.Th_EB || modeCalcul == E_Mode_de_calcul.Tic_ref)
             {
                 // In Th_EB and Tic_ref the group is never air-conditioned, so the building evolves
                 // freely. Any other mode stops here.
@@ -142,7 +142,7 @@ namespace RT2012.Prepro_RT
 
             // Detached houses take Httf as entered. Other usages take 1.5 in the "other case"
             // definition, and otherwise need at least 4 m.
-            if (aUsage == E_Usage.Maison_individuelle)
+            if (aUsage == RT_Usage.Maison_individuelle)
             {
                 Result.Httf = a_RT_Data_Groupe.Httf;
             }
@@ -248,11 +248,11 @@ namespace RT2012.Prepro_RT
                 }
 
                 //conversions du delta_trav_surv en fonction du mode de calcul
-                if (modeCalcul == E_Mode_Calcul_RT.Tic_ref)
+                if (modeCalcul == E_Mode_de_calcul.Tic_ref)
                 {
                     if (lBaieExterne)
                     {
-                        if (aUsage == E_Usage.Residentiel_collectif || aUsage == E_Usage.Maison_individuelle)
+                        if (aUsage == RT_Usage.Residentiel_collectif || aUsage == RT_Usage.Maison_individuelle)
                         {
                             Result.Delta_trav_surv = true;
                         }
@@ -328,7 +328,7 @@ namespace RT2012.Prepro_RT
                 // Only Th_C and Th_EC convert the emitters actually entered. In Th_B, Th_EB and
                 // Tic_ref a dummy hot emitter and a dummy cold emitter are added instead, always
                 // in conventional-study mode.
-                if (modeCalcul == E_Mode_Calcul_RT.Th_C || modeCalcul == E_Mode_Calcul_RT.Th_EC)
+                if (modeCalcul == E_Mode_de_calcul.Th_C || modeCalcul == E_Mode_de_calcul.Th_EC)
                 {
                     foreach (RT_Data_Emetteur aRT_Data_Emetteur in a_RT_Data_Groupe.Emetteur_Collection)
                     {
@@ -353,7 +353,7 @@ namespace RT2012.Prepro_RT
                         }
                     }
                 }
-                else if (modeCalcul == E_Mode_Calcul_RT.Th_B || modeCalcul == E_Mode_Calcul_RT.Th_EB || modeCalcul == E_Mode_Calcul_RT.Tic_ref)
+                else if (modeCalcul == E_Mode_de_calcul.Th_B || modeCalcul == E_Mode_de_calcul.Th_EB || modeCalcul == E_Mode_de_calcul.Tic_ref)
                 {
                     //ajout d'un émetteur chaud fictif
                     COMETH_Data.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud lEmetteur_Chaud = Prepro_Emetteur.InstancePartagee.Convert_Data_Emetteur_Chaud(null, modeCalcul, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
@@ -371,7 +371,7 @@ namespace RT2012.Prepro_RT
             }
 
             //Générer les exceptions de cohérence entre les groupes, les émetteurs, les distributions chaud et les distribution froid
-            if (modeCalcul == E_Mode_Calcul_RT.Th_C || modeCalcul == E_Mode_Calcul_RT.Th_EC)
+            if (modeCalcul == E_Mode_de_calcul.Th_C || modeCalcul == E_Mode_de_calcul.Th_EC)
             {
                 //Générer les exceptions pour les émetteurs
                 foreach (RT_Data_Emetteur emetteur in a_RT_Data_Groupe.Emetteur_Collection)
@@ -454,7 +454,7 @@ namespace RT2012.Prepro_RT
             Result.Saison = Convert_Data(a_RT_Data_Groupe, aTypologie, aAltitude);
 
             //Emetteurs ECS
-            if (modeCalcul == E_Mode_Calcul_RT.Th_C || modeCalcul == E_Mode_Calcul_RT.Th_EC)
+            if (modeCalcul == E_Mode_de_calcul.Th_C || modeCalcul == E_Mode_de_calcul.Th_EC)
             {
                 // Hot-water emitters are converted only in Th_C and Th_EC.
                 if (a_RT_Data_Groupe.Emetteur_ECS_Collection.Count != 0)
@@ -534,7 +534,7 @@ namespace RT2012.Prepro_RT
         ///<summary>
         ///Préprocessing de l'inertie
         ///</summary>
-        internal COMETH_Data.Bat.Data_Inertie.COMETH_Data_Inertie Convert_Data(RT_Data_Inertie a_RT_Data_Inertie, double a_Agr, E_Mode_Calcul_RT aMode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal COMETH_Data.Bat.Data_Inertie.COMETH_Data_Inertie Convert_Data(RT_Data_Inertie a_RT_Data_Inertie, double a_Agr, E_Mode_de_calcul aMode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             COMETH_Data.Bat.Data_Inertie.COMETH_Data_Inertie Result = new COMETH_Data.Bat.Data_Inertie.COMETH_Data_Inertie();
 
@@ -544,7 +544,7 @@ namespace RT2012.Prepro_RT
 
             // Tic_ref always forces medium daily inertia and indeterminate sequential inertia,
             // whatever was entered or studied.
-            if (aMode == E_Mode_Calcul_RT.Tic_ref)
+            if (aMode == E_Mode_de_calcul.Tic_ref)
             {
                 lInertieQuotidienne = E_Inertie_Quotidienne.Moyenne;
                 lInertieSequentielle = E_Inertie_Sequentielle.Indeterminee;
@@ -701,15 +701,15 @@ namespace RT2012.Prepro_RT
 
             // Th_BCE and Th_C use Sf_cl, Th_EB and Th_EC use Sf_el, and Tic_ref uses a fixed 0.02.
             // Any other mode, including Th_B, throws.
-            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_BCE || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C)
+            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_BCE || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C)
             {
                 Result.Sfl = a_RT_Data_Lineaire.Sf_cl;
             }
-            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC)
+            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EC)
             {
                 Result.Sfl = a_RT_Data_Lineaire.Sf_el;
             }
-            else if ((a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref))
+            else if ((a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref))
             {
                 Result.Sfl = 0.02;
             }

@@ -9,15 +9,15 @@ namespace RT2012.Prepro_RT
 {
     internal partial class Prepro_RT
     {
-        internal COMETH.Data.Entree.Bat.Data_Paroi_Opaque.COMETH_Data_Paroi_Opaque Convert_Data(RT_Data_Paroi_Opaque a_RT_Data_Paroi, RT_Data_Simu a_RT_Data_Simu,
-                                                                                                COMETH.Data.Entree.Eex.Data_Masque.COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection ,
+        internal COMETH.COMETH_Data_Paroi_Opaque Convert_Data(RT_Data_Paroi_Opaque a_RT_Data_Paroi, RT_Data_Simu a_RT_Data_Simu,
+                                                                                                COMETH.COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection ,
                                                                                                 List<Double> aCollect_Ori_Alpha, List<Double> aCollect_Ori_Beta)
         {
             //*************************
             // Conversion de la donnée 
             //*************************
 
-            COMETH.Data.Entree.Bat.Data_Paroi_Opaque.COMETH_Data_Paroi_Opaque _COMETH_Data_Paroi_Opaque = new COMETH.Data.Entree.Bat.Data_Paroi_Opaque.COMETH_Data_Paroi_Opaque();
+            COMETH.COMETH_Data_Paroi_Opaque _COMETH_Data_Paroi_Opaque = new COMETH.COMETH_Data_Paroi_Opaque();
 
 
             //***********************************
@@ -143,19 +143,19 @@ namespace RT2012.Prepro_RT
             // Calcul de Sf 
             //***********************
 
-            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_BCE || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C)
+            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_BCE || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C)
             {
                 // Th_BCE Th_C
                 _COMETH_Data_Paroi_Opaque.Sfk = a_RT_Data_Paroi.Sf_ck;
                 _COMETH_Data_Paroi_Opaque.Sf_Vk = a_RT_Data_Paroi.Sfc_Vk;
             }
-            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC)
+            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EC)
             {
                 // Th_EC Th_EB
                 _COMETH_Data_Paroi_Opaque.Sfk = a_RT_Data_Paroi.Sf_ek;
                 _COMETH_Data_Paroi_Opaque.Sf_Vk = a_RT_Data_Paroi.Sfe_Vk;
             }
-            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
             {
                 // In the Tic_ref mode, the solar factors are fixed at 0.02, except that a
                 // horizontal wall with descending flux gets 0.

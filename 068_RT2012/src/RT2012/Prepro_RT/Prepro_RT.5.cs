@@ -1,74 +1,22 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using COMETH.Data.Entree.Aer;
-using COMETH.Data.Entree.Bat.Data_Groupe;
-using COMETH.Data.Entree.Bat.Data_Masque;
-using COMETH.Data.Entree.Bat.Data_Mur;
-using COMETH.Data.Entree.Bat.Data_Paroi_Structure;
-using COMETH.Data.Entree.Bat.Data_Parois_Opaques;
-using COMETH.Data.Entree.Bat.Data_Parois_Vitrees;
-using COMETH.Data.Entree.Bat.Data_Pont_Thermique_Base;
-using COMETH.Data.Entree.Bat.Data_Pont_Thermique_Lineique;
-using COMETH.Data.Entree.Bat.Data_Pont_Thermique_Ponctuel;
-using COMETH.Data.Entree.Bat.Data_Projet;
-using COMETH.Data.Entree.Bat.Data_Scenarios_Usage;
-using COMETH.Data.Entree.Bat.Data_Zone;
-using COMETH.Data.Entree.Chf.Chaudieres;
-using COMETH.Data.Entree.Chf.Combustibles;
-using COMETH.Data.Entree.Chf.Data_Systeme_Chauffage;
-using COMETH.Data.Entree.Chf.Installations_chauffage;
-using COMETH.Data.Entree.Chf.Reseau_Chaud;
-using COMETH.Data.Entree.Clg.Data_Centrale_Frigorifique;
-using COMETH.Data.Entree.Clg.Data_Systeme_Climatisation;
-using COMETH.Data.Entree.ECS.Data_Reg_Ballon_Base;
-using COMETH.Data.Entree.ECS.Data_Systeme_ECS;
-using COMETH.Data.Entree.Eex.Data_Masque;
-using COMETH.Data.Entree.Eex.Data_Meteo_Departement;
-using COMETH.Data.Entree.Eex.Data_Tjme_Entree;
-using COMETH.Data.Entree.Eex.Data_Tjme_Intersaison;
-using COMETH.Data.Entree.Eex.Data_Tjme_Ponctuel;
-using COMETH.Data.Entree.Eex.Data_Tjme_Saison_Constante;
-using COMETH.Data.Entree.Fro.Data_Equipements_Frigorifiques;
-using COMETH.Data.Entree.Prd.Data_Production_Solaire_Photovoltaique;
-using COMETH.Data.Entree.Ref.Data_Donnee_Reference;
-using COMETH.Data.Entree.Ven.Data_Bouche_Conduit;
 using COMETH.Data.Entree.Ven.Data_Puits_Climatique;
-using COMETH.Data.Entree.Ven.Data_Reseaux_Gaines;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique;
-using COMETH.Data.Entree.Ven.Data_Ventilation_Naturelle_Conventionnelle;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Naturelle_Hybride;
-using COMETH.Data.Entree.Ecl.Data_Ascenseur;
-using COMETH.Data.Entree.Ecl.Data_Fourreau;
-using COMETH.Data.Entree.Ecl.Data_Reseau_Fourreaux;
-using COMETH.Data.Entree.Ecl.Data_Convoyeur_Tapis_Sol;
-using COMETH.Data.Entree.Ecl.Data_Escalier_Mecanique;
-using COMETH.Data.Entree.Ecl.Data_Point_Lumineux;
-using COMETH.Data.Entree.Ecl.Data_Reseau_Fourreaux_Collection;
-using COMETH.Data.Entree.Ecl.Data_Trottoir_Roulant;
-using COMETH.Data.Entree.Ecl.Data_TGBT;
-using COMETH.Data.Entree.Ecl.Suivi_Conso_Ecl;
-using COMETH.Data.Entree.Ecl.Gest_Conso_Ecl;
-using COMETH.Data.Entree.Bspro.Bspro_Systeme;
 
 
 using RT2012.Entree.Bat;
 using RT2012.Extensions;
-using RT2012.Extensions.ECL.Data_Circuit;
-using RT2012.Extensions.Permea;
-using RT2012.Extensions.Ventilation_Mecanique;
-using RT2012.Resultat;
 using RT2012.Typologie;
-using RT2012Dynamic;
-using RT2012Dynamic.Dynamic_Extensions;
-using Data_Mur = RT2012.Entree.Bat.Mur.Data_Mur;
-using Data_Paroi_Vitree = RT2012.Entree.Bat.Vitree.Data_Paroi_Vitree;
-using Data_Pont_Thermique_Base = RT2012.Entree.Bat.Pont_Thermique.Data_Pont_Thermique_Base;
-using Data_Pont_Thermique_Lineique = RT2012.Entree.Bat.Pont_Thermique.Data_Pont_Thermique_Lineique;
-using Data_Stock_ECS_Constructeur = RT2012.Entree.ECS.Data_Stock_ECS_Constructeur;
-using Data_Systeme_Chauffage = RT2012.Entree.Chf.Data_Systeme_Chauffage;
-using Data_Systeme_Climatisation = RT2012.Entree.Clg.Data_Systeme_Climatisation;
-using Data_Systeme_ECS = RT2012.Entree.ECS.Data_Systeme_ECS;
+
+
+
+
+
+
+
+
 using System.Xml.Linq;
 
 
@@ -82,9 +30,9 @@ namespace RT2012.Prepro_RT
         /// groups, ventilation systems and air wells in that order. Any invalid configuration ends
         /// the conversion with an RT_Data_Exception naming the zone, system or air well at fault.
         /// </summary>
-        internal COMETH.Data.Entree.Bat.Data_Zone.COMETH_Data_Zone Convert_Data(RT2012.Entree.Bat.RT_Data_Zone a_RT_Data_Zone
+        internal COMETH.COMETH_Data_Zone Convert_Data(RT2012.Entree.Bat.RT_Data_Zone a_RT_Data_Zone
                                                                               , RT2012.Entree.Eex.RT_Data_Simu aRT_Data_Simu
-                                                                              , COMETH.Data.Entree.Eex.Data_Masque.COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection
+                                                                              , COMETH.COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection
                                                                               , List<double> aCollect_Ori_Alpha
                                                                               , List<double> aCollect_Ori_Beta
                                                                               , RT2012.Entree.Eex.E_Classe_Altitude aAltitude)
@@ -94,18 +42,18 @@ namespace RT2012.Prepro_RT
             a_RT_Data_Zone.IsLocalModifiable = true;
 
             // #15355 - Les bâtiments de santé (tels que des résidences étudiantes, des hôpitaux) ne sont jamais traversants
-            if (a_RT_Data_Zone.Usage != E_Usage.Residentiel_collectif)
+            if (a_RT_Data_Zone.Usage != RT_Usage.Residentiel_collectif)
             {
                 // Collective housing keeps whatever Is_Traversant the user entered; for every
                 // other usage the value is forced here, NON for night and continuous-occupancy
                 // usages and OUI for all the rest.
-                if (a_RT_Data_Zone.Usage == E_Usage.Occupation_Continue
-                 || a_RT_Data_Zone.Usage == E_Usage.Hotel_1_etoile_partie_nuit
-                 || a_RT_Data_Zone.Usage == E_Usage.Hotel_2_etoile_partie_nuit
-                 || a_RT_Data_Zone.Usage == E_Usage.Hotel_3_etoile_partie_nuit
-                 || a_RT_Data_Zone.Usage == E_Usage.Hotel_4_etoile_partie_nuit
-                 || a_RT_Data_Zone.Usage == E_Usage.Residence_medicalisee
-                 || a_RT_Data_Zone.Usage == E_Usage.Residence_Etudiante)
+                if (a_RT_Data_Zone.Usage == RT_Usage.Occupation_Continue
+                 || a_RT_Data_Zone.Usage == RT_Usage.Hotel_1_etoile_partie_nuit
+                 || a_RT_Data_Zone.Usage == RT_Usage.Hotel_2_etoile_partie_nuit
+                 || a_RT_Data_Zone.Usage == RT_Usage.Hotel_3_etoile_partie_nuit
+                 || a_RT_Data_Zone.Usage == RT_Usage.Hotel_4_etoile_partie_nuit
+                 || a_RT_Data_Zone.Usage == RT_Usage.Residence_medicalisee
+                 || a_RT_Data_Zone.Usage == RT_Usage.Residence_Etudiante)
                 {
                     a_RT_Data_Zone.Is_Traversant = RT_Oui_Non.NON;
                 }
@@ -119,14 +67,14 @@ namespace RT2012.Prepro_RT
             // the rest of the conversion.
             a_RT_Data_Zone.IsLocalModifiable = false;
 
-            COMETH.Data.Entree.Bat.Data_Zone.COMETH_Data_Zone a = new COMETH.Data.Entree.Bat.Data_Zone.COMETH_Data_Zone();
-            RT2012.Entree.Eex.E_Mode_Calcul_RT aModeCalcul = aRT_Data_Simu.Mode_Calcul_RT;
+            COMETH.COMETH_Data_Zone a = new COMETH.COMETH_Data_Zone();
+            RT2012.Extensions.Enums.E_Mode_de_calcul aModeCalcul = aRT_Data_Simu.Mode_Calcul_RT;
             string aDepartement = aRT_Data_Simu.Departement;
             a.Index = a_RT_Data_Zone.Index;
 
             // Si les surfaces de la zone ne sont pas renseignées, ces paramètres doiventt être non nuls
-            if (a_RT_Data_Zone.Usage == E_Usage.Residentiel_collectif
-                 || a_RT_Data_Zone.Usage == E_Usage.Maison_individuelle)
+            if (a_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif
+                 || a_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
             {
                 // Housing zones rely on SHON_RT and the dwelling count instead of room-group
                 // areas, so zero or negative values are rejected before any derived value is
@@ -143,8 +91,8 @@ namespace RT2012.Prepro_RT
             double aSHAB_RT = 0;
             foreach (RT_Data_Groupe aRT_Data_Groupe in a_RT_Data_Zone.Groupe_Collection)
             {
-                if (a_RT_Data_Zone.Usage == E_Usage.Residentiel_collectif
-                 || a_RT_Data_Zone.Usage == E_Usage.Maison_individuelle)
+                if (a_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif
+                 || a_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
                 {
                     aSHAB_RT += aRT_Data_Groupe.SHAB;
                 }
@@ -163,8 +111,8 @@ namespace RT2012.Prepro_RT
                 int i = 0;
                 foreach (RT_Data_Groupe aRT_Data_Groupe in a_RT_Data_Zone.Groupe_Collection)
                 {
-                    if (a_RT_Data_Zone.Usage == E_Usage.Residentiel_collectif
-                 || a_RT_Data_Zone.Usage == E_Usage.Maison_individuelle)
+                    if (a_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif
+                 || a_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
                     {
                         aPourcentageSHABtot[i] = (float)(aRT_Data_Groupe.SHAB / aSHAB_RT);
                     }
@@ -203,7 +151,7 @@ namespace RT2012.Prepro_RT
 
 
             #region Usage
-            if (a_RT_Data_Zone.Usage == E_Usage.Aucun)
+            if (a_RT_Data_Zone.Usage == RT_Usage.Aucun)
                 throw new RT_Data_Exception("L'usage de la zone n'est pas renseigné.", a_RT_Data_Zone);
             else
             {
@@ -230,7 +178,7 @@ namespace RT2012.Prepro_RT
                 // of 3 and a zone height of 6 this gives 6.
                 a.Hauteur_Moyenne = a_RT_Data_Zone.Hauteur + 0.5 * a_RT_Data_Zone.Hauteur_Zone;
 
-                // Un msg erreur est déjà sorti quand Usage == E_Usage.Aucun
+                // Un msg erreur est déjà sorti quand Usage == RT_Usage.Aucun
             }
             #endregion Usage
 
@@ -250,66 +198,66 @@ namespace RT2012.Prepro_RT
                 double aPocc = 0;
                 double aPderog = 0;
 
-                if (a_RT_Data_Zone.Usage == E_Usage.Maison_individuelle
-                 || a_RT_Data_Zone.Usage == E_Usage.Bureaux
-                 || a_RT_Data_Zone.Usage == E_Usage.Hopital_partie_jour)
+                if (a_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle
+                 || a_RT_Data_Zone.Usage == RT_Usage.Bureaux
+                 || a_RT_Data_Zone.Usage == RT_Usage.Hopital_partie_jour)
                 {
                     aPocc = 0.5;
                     aPderog = 0.25;
                 }
-                else if (a_RT_Data_Zone.Usage == E_Usage.Residentiel_collectif)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif)
                 {
                     aPocc = 0.7;
                     aPderog = 0.25;
                 }
-                else if (a_RT_Data_Zone.Usage == E_Usage.Creche_garderie_pouponniere
-                      || a_RT_Data_Zone.Usage == E_Usage.Ecole_Primaire
-                      || a_RT_Data_Zone.Usage == E_Usage.Secondaire_partie_jour
-                      || a_RT_Data_Zone.Usage == E_Usage.Universite)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Creche_garderie_pouponniere
+                      || a_RT_Data_Zone.Usage == RT_Usage.Ecole_Primaire
+                      || a_RT_Data_Zone.Usage == RT_Usage.Secondaire_partie_jour
+                      || a_RT_Data_Zone.Usage == RT_Usage.Universite)
                 {
                     aPocc = 0.7;
                     aPderog = 0.4;
                 }
-                else if (a_RT_Data_Zone.Usage == E_Usage.Secondaire_partie_nuit
-                      || a_RT_Data_Zone.Usage == E_Usage.Occupation_Continue
-                      || a_RT_Data_Zone.Usage == E_Usage.Hotel_1_2_etoile_partie_jour
-                      || a_RT_Data_Zone.Usage == E_Usage.Hotel_3_4_etoile_partie_jour
-                      || a_RT_Data_Zone.Usage == E_Usage.Hotel_1_etoile_partie_nuit
-                      || a_RT_Data_Zone.Usage == E_Usage.Hotel_2_etoile_partie_nuit
-                      || a_RT_Data_Zone.Usage == E_Usage.Hotel_3_etoile_partie_nuit
-                      || a_RT_Data_Zone.Usage == E_Usage.Hotel_4_etoile_partie_nuit
-                      || a_RT_Data_Zone.Usage == E_Usage.Residence_medicalisee
-                      || a_RT_Data_Zone.Usage == E_Usage.Hopital_partie_nuit
-                      || a_RT_Data_Zone.Usage == E_Usage.Residence_Etudiante)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Secondaire_partie_nuit
+                      || a_RT_Data_Zone.Usage == RT_Usage.Occupation_Continue
+                      || a_RT_Data_Zone.Usage == RT_Usage.Hotel_1_2_etoile_partie_jour
+                      || a_RT_Data_Zone.Usage == RT_Usage.Hotel_3_4_etoile_partie_jour
+                      || a_RT_Data_Zone.Usage == RT_Usage.Hotel_1_etoile_partie_nuit
+                      || a_RT_Data_Zone.Usage == RT_Usage.Hotel_2_etoile_partie_nuit
+                      || a_RT_Data_Zone.Usage == RT_Usage.Hotel_3_etoile_partie_nuit
+                      || a_RT_Data_Zone.Usage == RT_Usage.Hotel_4_etoile_partie_nuit
+                      || a_RT_Data_Zone.Usage == RT_Usage.Residence_medicalisee
+                      || a_RT_Data_Zone.Usage == RT_Usage.Hopital_partie_nuit
+                      || a_RT_Data_Zone.Usage == RT_Usage.Residence_Etudiante)
                 {
                     aPocc = 0.8;
                     aPderog = 0.25;
                 }
-                else if (a_RT_Data_Zone.Usage == E_Usage.Restauration_continue
-                      || a_RT_Data_Zone.Usage == E_Usage.Restauration_1_Repas_Jour_5_7
-                      || a_RT_Data_Zone.Usage == E_Usage.Restauration_2_Repas_Jour_6_7
-                      || a_RT_Data_Zone.Usage == E_Usage.Restauration_2_repas_Jour_7_7
-                      || a_RT_Data_Zone.Usage == E_Usage.Restauration_Scolaire_1_Repas_Jour_5_7
-                      || a_RT_Data_Zone.Usage == E_Usage.Restauration_Scolaire_3_Repas_Jour_5_7)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Restauration_continue
+                      || a_RT_Data_Zone.Usage == RT_Usage.Restauration_1_Repas_Jour_5_7
+                      || a_RT_Data_Zone.Usage == RT_Usage.Restauration_2_Repas_Jour_6_7
+                      || a_RT_Data_Zone.Usage == RT_Usage.Restauration_2_repas_Jour_7_7
+                      || a_RT_Data_Zone.Usage == RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7
+                      || a_RT_Data_Zone.Usage == RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7)
                 {
                     aPocc = 0.9;
                     aPderog = 0.1;
                 }
-                else if (a_RT_Data_Zone.Usage == E_Usage.Centre_commercial_Magasin_ZI
-                      || a_RT_Data_Zone.Usage == E_Usage.Industrie_3_87j_7j
-                      || a_RT_Data_Zone.Usage == E_Usage.Industrie_8_18)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Centre_commercial_Magasin_ZI
+                      || a_RT_Data_Zone.Usage == RT_Usage.Industrie_3_87j_7j
+                      || a_RT_Data_Zone.Usage == RT_Usage.Industrie_8_18)
                 {
                     aPocc = 0.7;
                     aPderog = 0.1;
                 }
-                else if (a_RT_Data_Zone.Usage == E_Usage.Gymnase_Sportif_Scolaire
-                      || a_RT_Data_Zone.Usage == E_Usage.Aerogare
-                      || a_RT_Data_Zone.Usage == E_Usage.Gymnase_Municipal_Privee)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Gymnase_Sportif_Scolaire
+                      || a_RT_Data_Zone.Usage == RT_Usage.Aerogare
+                      || a_RT_Data_Zone.Usage == RT_Usage.Gymnase_Municipal_Privee)
                 {
                     aPocc = 0.9;
                     aPderog = 0;
                 }
-                else if (a_RT_Data_Zone.Usage == E_Usage.Tribunal)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Tribunal)
                 {
                     aPocc = 0.5;
                     aPderog = 0.1;
@@ -380,14 +328,14 @@ namespace RT2012.Prepro_RT
                 a.Af_zone = 0;
                 a.At_zone = 0;
 
-                foreach (COMETH.Data.Entree.Bat.Data_Groupe.COMETH_Data_Groupe groupe in a.Groupe_Collection)
+                foreach (COMETH.COMETH_Data_Groupe groupe in a.Groupe_Collection)
                 {
                     a.Af_zone += groupe.Af;
                     a.At_zone += groupe.At;
                 }
             }
             // TH-C et TH-EC
-            if (aModeCalcul == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_C || aModeCalcul == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EC)
+            if (aModeCalcul == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_C || aModeCalcul == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EC)
             {
                 Convert_Data_EA(a_RT_Data_Zone, a, a.Typologie);
             }
@@ -407,9 +355,9 @@ namespace RT2012.Prepro_RT
 
             // Collects every terminal of every converted group; this combined list is passed to
             // each ventilation conversion below.
-            foreach (COMETH.Data.Entree.Bat.Data_Groupe.COMETH_Data_Groupe groupe in a.Groupe_Collection)
+            foreach (COMETH.COMETH_Data_Groupe groupe in a.Groupe_Collection)
             {
-                foreach (COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit brent in groupe.Bouche_Conduit_Collection)
+                foreach (COMETH.COMETH_Data_Bouche_Conduit brent in groupe.Bouche_Conduit_Collection)
                 {
 
                     aCOMETH_Data_Bouche_Conduit_Collection.Add(brent);
@@ -419,7 +367,7 @@ namespace RT2012.Prepro_RT
 
             // In the Th_B, Th_EB and Tic_ref modes the user's systems are ignored and a single
             // default system built from an empty input covers all the zone's terminals.
-            if (aModeCalcul == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_B || aModeCalcul == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EB || aModeCalcul == RT2012.Entree.Eex.E_Mode_Calcul_RT.Tic_ref)
+            if (aModeCalcul == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_B || aModeCalcul == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EB || aModeCalcul == RT2012.Extensions.Enums.E_Mode_de_calcul.Tic_ref)
             {
 
                 COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Ventilation_Mecanique aCOMETH_Data_Ventilation_Mecanique = new COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Ventilation_Mecanique();
@@ -430,7 +378,7 @@ namespace RT2012.Prepro_RT
                 a.Ventilation_Mecanique_Collection.Add(aCOMETH_Data_Ventilation_Mecanique);
 
             }
-            else if (aModeCalcul == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_C || aModeCalcul == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EC)
+            else if (aModeCalcul == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_C || aModeCalcul == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EC)
             {
                 foreach (RT2012.Extensions.IRT_Data_Ventilation_Mecanique aVM in a_RT_Data_Zone.Ventilation_Mecanique_Collection)
                 {
@@ -633,9 +581,9 @@ namespace RT2012.Prepro_RT
             double aDebit_Ext_CH_dep_occ = 0;
             double aDebit_Ext_CH_dep_inocc = 0;
             int bvarFlag = 0;
-            foreach (COMETH.Data.Entree.Bat.Data_Groupe.COMETH_Data_Groupe groupe in a.Groupe_Collection)
+            foreach (COMETH.COMETH_Data_Groupe groupe in a.Groupe_Collection)
             {
-                foreach (COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit brent in groupe.Bouche_Conduit_Collection)
+                foreach (COMETH.COMETH_Data_Bouche_Conduit brent in groupe.Bouche_Conduit_Collection)
                 {
                     // Terminals refer to systems by Index_Systeme_Mecanique, which must match an
                     // entry of the collection just built.
@@ -651,19 +599,19 @@ namespace RT2012.Prepro_RT
                             bvarFlag = 1;
                         }
 
-                        if (brent is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris)
+                        if (brent is COMETH.COMETH_Data_Bouche_Conduit_Repris)
                         {
-                            aDebit_Ext_ZN_dep_occ += (brent as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris).Qv_rep_ZN_dep_occ;
-                            aDebit_Ext_ZN_dep_inocc += (brent as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris).Qv_rep_ZN_dep_inocc;
-                            aDebit_Ext_CH_dep_occ += (brent as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris).Qv_rep_CH_dep_occ;
-                            aDebit_Ext_CH_dep_inocc += (brent as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris).Qv_rep_CH_dep_inocc;
+                            aDebit_Ext_ZN_dep_occ += (brent as COMETH.COMETH_Data_Bouche_Conduit_Repris).Qv_rep_ZN_dep_occ;
+                            aDebit_Ext_ZN_dep_inocc += (brent as COMETH.COMETH_Data_Bouche_Conduit_Repris).Qv_rep_ZN_dep_inocc;
+                            aDebit_Ext_CH_dep_occ += (brent as COMETH.COMETH_Data_Bouche_Conduit_Repris).Qv_rep_CH_dep_occ;
+                            aDebit_Ext_CH_dep_inocc += (brent as COMETH.COMETH_Data_Bouche_Conduit_Repris).Qv_rep_CH_dep_inocc;
                         }
-                        else if (brent is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage)
+                        else if (brent is COMETH.COMETH_Data_Bouche_Conduit_Soufflage)
                         {
-                            aDebit_Ext_ZN_dep_occ += (brent as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_ZN_dep_occ;
-                            aDebit_Ext_ZN_dep_inocc += (brent as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_ZN_dep_inocc;
-                            aDebit_Ext_CH_dep_occ += (brent as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_CH_dep_occ;
-                            aDebit_Ext_CH_dep_inocc += (brent as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_CH_dep_inocc;
+                            aDebit_Ext_ZN_dep_occ += (brent as COMETH.COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_ZN_dep_occ;
+                            aDebit_Ext_ZN_dep_inocc += (brent as COMETH.COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_ZN_dep_inocc;
+                            aDebit_Ext_CH_dep_occ += (brent as COMETH.COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_CH_dep_occ;
+                            aDebit_Ext_CH_dep_inocc += (brent as COMETH.COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_CH_dep_inocc;
 
                         }
                         // Every terminal on a variable-flow system is marked, whether or not the
@@ -686,7 +634,7 @@ namespace RT2012.Prepro_RT
             aCOMETH_Data_Bouche_Conduit_Collection = null;
             // Air wells are only converted in Th_C and Th_EC; in other modes they are ignored
             // without validation.
-            if (aModeCalcul == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_C || aModeCalcul == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EC)
+            if (aModeCalcul == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_C || aModeCalcul == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EC)
             {
                 foreach (RT2012.Entree.Ven.RT_Data_Puits_Climatique aRT_Data_Puits_Climatique in a_RT_Data_Zone.Puits_Climatique_Collection)
                 {

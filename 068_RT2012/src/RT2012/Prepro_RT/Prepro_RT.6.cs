@@ -3,22 +3,13 @@ using System.Collections.Generic;
 using System.Linq;
 
 using RT2012.Entree.Bat;
-using COMETH.Data.Entree.Bat.Data_Batiment;
 using COMETH.Data.Entree.Gen.Data_Generateur;
 using RT2012.Entree.Eex;
 using RT2012.Entree.Gen;
 using RT2012.Entree.Dis;
 using RT2012.Entree.Emi;
 using RT2012.Entree.Ven;
-using COMETH.Data.Entree.Data_Projet;
-using COMETH.Data.Entree.Dis.Data_Distribution_CTA;
-using COMETH.Data.Entree.Dis.Data_Distribution_Groupe;
-using COMETH.Data.Entree.Dis.Data_Distribution_Groupe_ECS;
-using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe;
-using COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe;
-using COMETH.Data.Entree.Res;
-using COMETH.Data.Entree.Gen.Data_Gen_Reg_Ges_Rep;
-using COMETH.Data.Entree.Sto.Data_Eau_Chaude;
+
 
 
 using RT2012.Extensions;
@@ -32,27 +23,9 @@ using RT2012.Extensions.Production_Stockage;
 
 
 using RT2012.Extensions.ExtensionsManager;
+using COMETH;
 
-using COMETH.Data.Entree.Res.Data_Resultats;
-using RT2012.Sorties.Erreur;
-using RT2012.Moteur.RT_Creation_Ez;
-using RT2012.Creation_BSimu.BSIO;
 
-using COMETH.Data.Entree.Res.Data_Resultats.Intitule_Zone_rt;
-using COMETH.Data.Entree.Res.Data_Resultats.Intitule_Zone_Sf_Rt;
-using COMETH.Data.Entree.Res.Data_Resultats.Emetteur_rt;
-using COMETH.Data.Entree.Res.Data_Resultats.Emetteur_Sf_Rt;
-using COMETH.Data.Entree.Res.Data_Resultats.Table_Horaire_Rt_Gr;
-using COMETH.Data.Entree.Res.Data_Resultats.Table_Horaire_Sf_Rt_Gr;
-using COMETH.Data.Entree.Res.Data_Resultats.Gen;
-using COMETH.Data.Entree.Res.Data_Resultats.Intitule_Synt_Rt_Gr;
-using COMETH.Data.Entree.Res.Data_Resultats.Intitule_Synt_Sf_Rt_Gr;
-using COMETH.Data.Entree.Res.Data_Resultats.Synt_Rt_Ges_Zone;
-using COMETH.Data.Entree.Res.Data_Resultats.Synt_Sf_Rt_Ges_Zone;
-using COMETH.Data.Entree.Res.Data_Resultats.Synt_Rt_Gr;
-using COMETH.Data.Entree.Res.Data_Resultats.Synt_Sf_Rt_Gr;
-using RT2012.Extensions.Gestion_Absence;
-using COMETH.Data.Entree.Res.Data_Resultats.Synt_Rt_Rep_Bat;
 
 namespace RT2012.Prepro_RT
 {
@@ -98,7 +71,7 @@ namespace RT2012.Prepro_RT
             // Everything in this block, including the later rule that every climatised group needs
             // cold, applies only to Th_C and Th_EC. In any other mode the result contains only the
             // converted buildings.
-            if (a_RT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C || a_RT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC)
+            if (a_RT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C || a_RT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EC)
             {
 
                 // Details des erreurs
@@ -142,7 +115,7 @@ namespace RT2012.Prepro_RT
                                             // and all other usages on SURT. Either area is scaled
                                             // by the emitter's share Rat_em_e. For example, SHAB
                                             // 120 with Rat_em_e 0.25 gives 30.
-                                            if (l_Zone.Usage == RT2012.Typologie.E_Usage.Residentiel_collectif || l_Zone.Usage == RT2012.Typologie.E_Usage.Maison_individuelle)
+                                            if (l_Zone.Usage == RT2012.Extensions.RT_Usage.Residentiel_collectif || l_Zone.Usage == RT2012.Extensions.RT_Usage.Maison_individuelle)
                                             {
                                                 l_SHAB_AC = l_Groupe.SHAB * l_Emetteur_ECS.Rat_em_e;
                                             }
@@ -355,7 +328,7 @@ namespace RT2012.Prepro_RT
                                                     // SHAB for residential usages, SURT otherwise, times
                                                     // Rat_em_e.
                                                     Double l_SHAB_AC = 0;
-                                                    if (l_Zone.Usage == RT2012.Typologie.E_Usage.Residentiel_collectif || l_Zone.Usage == RT2012.Typologie.E_Usage.Maison_individuelle)
+                                                    if (l_Zone.Usage == RT2012.Extensions.RT_Usage.Residentiel_collectif || l_Zone.Usage == RT2012.Extensions.RT_Usage.Maison_individuelle)
                                                     {
                                                         l_SHAB_AC = l_Groupe.SHAB * l_Emetteur.Rat_em_e;
                                                     }
@@ -963,7 +936,7 @@ namespace RT2012.Prepro_RT
                                                     NORBEMEX_Data_Distribution_Intergroupe_ECS l_Dist_Int =
                                                         l_Data.Generation_Collection.GetElementAtIndex(l_DIS_PRI_Mixte.Id_Gen).Gestion_Regulation_Generation.Dist_Primaire_ECS_Collection.GetElementAtIndex(l_DIS_PRI_Mixte.Index);
                                                     Double l_SHAB_AC = 0;
-                                                    if (l_Zone.Usage == RT2012.Typologie.E_Usage.Residentiel_collectif || l_Zone.Usage == RT2012.Typologie.E_Usage.Maison_individuelle)
+                                                    if (l_Zone.Usage == RT2012.Extensions.RT_Usage.Residentiel_collectif || l_Zone.Usage == RT2012.Extensions.RT_Usage.Maison_individuelle)
                                                     {
                                                         l_SHAB_AC = l_Groupe.SHAB * l_Emetteur.Rat_em_e;
                                                     }

@@ -14,39 +14,17 @@ using RT2012.Extensions.Distribution_Groupe_ECS;
 using RT2012.Extensions.Distribution_Groupe_Froid;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
-using RT2012.Extensions.Distribution_Intergroupe_Froid;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions.Production_Stockage;
-using RT2012.Extensions.Zone;
 using RT2012.Typologie;
 using COMETH.Data.Entree.Bat;
-using COMETH.Data.Entree.Dis.Data_Distribution_CTA;
-using Batiment = COMETH.Data.Entree.Bat.Data_Batiment.COMETH_Data_Batiment;
-using COMETH.Data.Entree.Dis.Data_Distribution_Groupe;
-using COMETH.Data.Entree.Dis.Data_Distribution_Groupe_ECS;
-using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe;
-using COMETH.Data.Entree.Eex;
-using COMETH.Data.Entree.Emi;
+using Batiment = COMETH.COMETH_Data_Batiment;
+
 using COMETH.Data.Entree.Gen;
-using COMETH.Data.Entree.Projet;
-using COMETH.Data.Entree.Zon;
-using COMETH.Data.Resultats;
-using COMETH.Batiment.Internal;
-using COMETH.Calcul_Conso_Holding;
-using COMETH.Emission_Chaud;
-using COMETH.Emission_Froid;
-using COMETH.Emission_Chaud.Data;
-using COMETH.Emission_ECS.Data;
-using COMETH.Emission_Froid.Data;
-using COMETH.Run_Calcul;
-using COMETH.Verification;
-using COMETH.Emission;
-using COMETH.Emission.Data;
-using COMETH.Generation;
-using RT2012.Cfg;
 using RT2012.Typologie;
-using Projet = COMETH.Data.Entree.Projet.Data_Projet.COMETH_Data_Projet;
+using Projet = COMETH.COMETH_Data_Projet;
 using System.ComponentModel.Composition.Primitives;
+using COMETH;
 namespace RT2012.Prepro_RT
 {
     internal partial class Prepro_RT
@@ -160,7 +138,7 @@ namespace RT2012.Prepro_RT
             if (_bcl_solaireProdCAD.delta_theta_reg != 3)
             {
 
-                if (lRT_Data_Zone.Usage == E_Usage.Residentiel_collectif || lRT_Data_Zone.Usage == E_Usage.Maison_individuelle)
+                if (lRT_Data_Zone.Usage == RT_Usage.Residentiel_collectif || lRT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
                 {
                     _bcl_solaireProdCAD.delta_theta_reg = 1;
                 }
@@ -182,7 +160,7 @@ namespace RT2012.Prepro_RT
             // houses and 3 for every other use.
             if (_bcl_Solaire.delta_theta_reg != 3)
             {
-                if (lRT_Data_Zone.Usage == E_Usage.Residentiel_collectif || lRT_Data_Zone.Usage == E_Usage.Maison_individuelle)
+                if (lRT_Data_Zone.Usage == RT_Usage.Residentiel_collectif || lRT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
                 {
                     _bcl_Solaire.delta_theta_reg = 1;
                 }
@@ -377,7 +355,7 @@ namespace RT2012.Prepro_RT
         /// <returns></returns>
         internal COMETH_Data_Distribution_Groupe_ECS Convert_Data(
             RT_Data_Distribution_Groupe_ECS a_RT_Data_Dist_Second_ECS,
-            E_Usage aUsage,
+            RT_Usage aUsage,
             double agr_em_e,
             E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
@@ -399,7 +377,7 @@ namespace RT2012.Prepro_RT
             if (a_RT_Data_Dist_Second_ECS.delta_lvc == E_Valeur_Defaut_Distribution_Secondaire.Valeur_Par_Defaut)
             {
 
-                if (aUsage == E_Usage.Maison_individuelle || aUsage == E_Usage.Residentiel_collectif)
+                if (aUsage == RT_Usage.Maison_individuelle || aUsage == RT_Usage.Residentiel_collectif)
                 {
                     // For housing the default green-zone length scales with emitter area, 6 m per
                     // 80. Example: agr_em_e = 160 gives 6 * 160 / 80 = 12.

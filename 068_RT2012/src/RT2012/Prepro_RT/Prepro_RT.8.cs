@@ -6,57 +6,21 @@ using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using RT2012.Typologie;
 using RT2012.Entree.Eex;
-using RT2012.Entree.Gd;
 using RT2012.Entree.Dis;
 using RT2012.Entree.Ecl;
-using RT2012.Entree.Eau;
-using RT2012.Bilan;
-using RT2012.Results;
 using RT2012.Constantes;
 
-using ENUM_2nd_St = RT2012.Entree.Dis.E_Type_2nd;
-using ENUM_FrgGestEcl = RT2012.Entree.Ecl.E_Fr_Grad_ecl;
+using ENUM_2nd_St = RT2012.Extensions.E_Type_2nd;
+using ENUM_FrgGestEcl = RT2012.Extensions.E_Fr_Grad_ecl;
 
-using COMETH.Data.Entree.Dis.Mode_Circuit;
-using COMETH.Data.Entree.Dis.Type_2nd;
-using COMETH.Data.Entree.Dis;
-using COMETH.Data.Entree.Dis.Data_Gestion_Distribution_CTA;
-using COMETH.Data.Entree.Dis.Data_Gestion_Distribution_Groupe;
 
-using COMETH.Data.Entree.Ecl.Data_Gestion_Eclairage;
-using COMETH.Data.Entree.Ecl;
-using COMETH.Data.Entree.Ecl.Data_Eclairage;
+using COMETH;
 
-using COMETH.Data.Entree.Eau.Data_Eau_Chaude;
 
-using COMETH.Data.Entree.Gd;
 
-using COMETH.Data.Entree.Generation;
-using COMETH.Data.Entree.Generation.Type_Fr_Ch;
-using COMETH.Data.Entree.Generation.Type_Generateur;
-using COMETH.Data.Entree.Generation.Data_NonMotorise_Primaire;
-using COMETH.Data.Entree.Generation.Data_NonMotorise_Solaire;
-using COMETH.Data.Entree.Generation.Data_Cogenerateur;
-using COMETH.Data.Entree.Generation.Data_Eau_Chaude;
-using COMETH.Data.Entree.Generation.Data_Generateur;
-using COMETH.Data.Entree.Generation.Data_Chauffage_Climatisation;
-using COMETH.Data.Entree.Generation.Data_Moteur;
-using COMETH.Data.Entree.Generation.Data_Reseau_Enterre;
-using COMETH.Data.Entree.Generation.Data_Besoins_Generateurs;
-using COMETH.Data.Entree.Generation.Data_Regroupement_E_P;
-using COMETH.Data.Entree.Generation.Data_Total;
-using COMETH.Data.Entree.Generation.Data_PPE1_Type4;
-using COMETH.Data.Entree.Generation.Data_PPE2;
-using COMETH.Data.Entree.Generation.Data_Pac_Assiste_Solaire;
-using COMETH.Data.Entree.Generation.Data_Production_Stockage;
-using COMETH.Data.Entree.Generation.Data_Statique_Primaire;
-using COMETH.Data.Entree.Generation.Data_Statique_Solaire;
 
-using COMETH.Data.Entree.Ventilation;
-using COMETH.Data.Entree.Ventilation.Data_Ventilation;
-using COMETH.Data.Entree.Ventilation.Data_Ventile;
 
-using COMETH.Data.Entree.Disaggregation;
+
 
 namespace RT2012.Prepro_RT
 {
@@ -270,10 +234,10 @@ namespace RT2012.Prepro_RT
         /// </summary>
         /// <param name="aData_Gestion_Regulation_Distribution"> Data d'entrée à convertir</param>
         /// <returns> Utilisé dans l'auditeur </returns>
-        internal COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe.COMETH_Data_Gestion_Regulation_Intergroupe_Chaud Convert_Data_Gestion_Regulation_Chaud(RT_Data_Distribution_Intergroupe_Chaud aData_Gestion_Regulation_Distribution)
+        internal COMETH.COMETH_Data_Gestion_Regulation_Intergroupe_Chaud Convert_Data_Gestion_Regulation_Chaud(RT_Data_Distribution_Intergroupe_Chaud aData_Gestion_Regulation_Distribution)
         {
             //Le type primaire de DH doit être identique à celui du type secondaire de distribution pour un réseau hydraulique
-            COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe.COMETH_Data_Gestion_Regulation_Intergroupe_Chaud Data_Gestion_Distribution_Intergroupe = new COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe.COMETH_Data_Gestion_Regulation_Intergroupe_Chaud();
+            COMETH.COMETH_Data_Gestion_Regulation_Intergroupe_Chaud Data_Gestion_Distribution_Intergroupe = new COMETH.COMETH_Data_Gestion_Regulation_Intergroupe_Chaud();
             // Mixed primaries are treated as hydraulic. Any other Type_Prim value leaves the field
             // at its default.
             switch (aData_Gestion_Regulation_Distribution.Type_Prim)
@@ -302,10 +266,10 @@ namespace RT2012.Prepro_RT
         /// </summary>
         /// <param name="aData_Gestion_Regulation_Distribution"> Data d'entrée à convertir</param>
         /// <returns> Utilisé dans l'auditeur </returns>
-        internal COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe.COMETH_Data_Gestion_Regulation_Intergroupe_Froid Convert_Data_Gestion_Regulation_Froid(RT_Data_Distribution_Intergroupe_Froid aData_Gestion_Regulation_Distribution)
+        internal COMETH.COMETH_Data_Gestion_Regulation_Intergroupe_Froid Convert_Data_Gestion_Regulation_Froid(RT_Data_Distribution_Intergroupe_Froid aData_Gestion_Regulation_Distribution)
         {
             //Le type primaire de DH doit être identique à celui du type secondaire de distribution pour un réseau hydraulique
-            COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe.COMETH_Data_Gestion_Regulation_Intergroupe_Froid Data_Gestion_Distribution_Intergroupe = new COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe.COMETH_Data_Gestion_Regulation_Intergroupe_Froid();
+            COMETH.COMETH_Data_Gestion_Regulation_Intergroupe_Froid Data_Gestion_Distribution_Intergroupe = new COMETH.COMETH_Data_Gestion_Regulation_Intergroupe_Froid();
             // The mapping is identical to the heating intergroup case, with mixed primaries
             // treated as hydraulic.
             switch (aData_Gestion_Regulation_Distribution.Type_Prim)
@@ -336,7 +300,7 @@ namespace RT2012.Prepro_RT
         /// <param name="aAgr">L'agrandissement</param>
         /// <param name="aMode">Le mode de calcul</param>
         /// <returns>Data Eclairage Cométh</returns>
-        internal COMETH_Data_Eclairage Convert_Data(RT_Data_Eclairage aRT_Ecl, Typologie_Base aTypologie, double aAgr, E_Mode_Calcul_RT aMode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal COMETH_Data_Eclairage Convert_Data(RT_Data_Eclairage aRT_Ecl, Typologie_Base aTypologie, double aAgr, E_Mode_de_calcul aMode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             COMETH_Data_Eclairage Ecl = new COMETH_Data_Eclairage();
 
@@ -349,7 +313,7 @@ namespace RT2012.Prepro_RT
             
             switch (aMode)
             {
-                case E_Mode_Calcul_RT.Th_B:
+                case E_Mode_de_calcul.Th_B:
                     
                     // Residential zones get fixed values whatever the input: total power 1.4, no
                     // auxiliary power, and ratios of 1.
@@ -409,8 +373,8 @@ namespace RT2012.Prepro_RT
                     break;
 
                 // Th_EB and Tic_ref apply the same defaults as Th_B.
-                case E_Mode_Calcul_RT.Th_EB:
-                case E_Mode_Calcul_RT.Tic_ref:
+                case E_Mode_de_calcul.Th_EB:
+                case E_Mode_de_calcul.Tic_ref:
                     if (aTypologie is Typologie_Residentiel)
                     {
                         RT_Ecl.Fr_Grad_Ecl = E_Fr_Grad_ecl.Gestion_non_fractionnee;
@@ -465,8 +429,8 @@ namespace RT2012.Prepro_RT
                 default:
                     // The default branch accepts only Th_C and Th_EC. Any other calculation mode
                     // raises NotSupportedException.
-                    if (aMode == E_Mode_Calcul_RT.Th_C ||
-                        aMode == E_Mode_Calcul_RT.Th_EC)
+                    if (aMode == E_Mode_de_calcul.Th_C ||
+                        aMode == E_Mode_de_calcul.Th_EC)
                     {
                         // These are the occupation ratios indexed by Eff_immo_projet for sales
                         // areas.

@@ -1,8 +1,7 @@
+using COMETH;
+using RT2012.Extensions.Enums;
 namespace RT2012.Prepro_RT
 {
-    using COMETH.Data.Entree.Eex.Data_Masque;
-    using COMETH.Data.Entree.Ein.Data_Saison;
-    using COMETH.Data.Entree.Emi.Data_Emetteur;
     using COMETH.Moteur.Emi.Emetteur;
     using RT2012;
     using RT2012.Entree.Eex;
@@ -11,7 +10,7 @@ namespace RT2012.Prepro_RT
 
     internal partial class Prepro_RT
     {
-        internal int[] Convert_Data(RT2012.Extensions.PlugOut.NORBEMEX_Data_Masque_Collection aData_Masque_Collection, RT2012.Extensions.PlugOut.Data_Masque_Collection aRT_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, double aalpha, double abeta, E_Mode_Calcul_RT aE_Mode_de_calcul)
+        internal int[] Convert_Data(RT2012.Extensions.PlugOut.NORBEMEX_Data_Masque_Collection aData_Masque_Collection, RT2012.Extensions.PlugOut.Data_Masque_Collection aRT_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, double aalpha, double abeta, E_Mode_de_calcul aE_Mode_de_calcul)
         {
             List<int> list = new List<int>();
             // Every mask gets an index in the result, except a side mask in Tic_ref mode: that
@@ -19,7 +18,7 @@ namespace RT2012.Prepro_RT
             // masks are kept there.
             foreach (RT2012.Extensions.PlugOut.IRT_Data_Masque masque in (System.Collections.CollectionBase)aRT_Data_Masque_Collection)
             {
-                if (aE_Mode_de_calcul != E_Mode_Calcul_RT.Tic_ref)
+                if (aE_Mode_de_calcul != E_Mode_de_calcul.Tic_ref)
                 {
                     foreach (RT2012.Extensions.PlugOut.NORBEMEX_Data_Masque existing in aData_Masque_Collection)
                     {
@@ -196,7 +195,7 @@ namespace RT2012.Prepro_RT
             COMETH_Data_Saison_Groupe_Algo2012 data = new COMETH_Data_Saison_Groupe_Algo2012();
             // The five residential or continuous-occupancy uses get ambience category 3. Every
             // other use gets 1.
-            data.cat_amb = (aTypologie.Usage == RT2012.Typologie.E_Usage.Maison_individuelle) || ((((aTypologie.Usage == RT2012.Typologie.E_Usage.Residentiel_collectif) || (aTypologie.Usage == RT2012.Typologie.E_Usage.Residence_Etudiante)) || (aTypologie.Usage == RT2012.Typologie.E_Usage.Occupation_Continue)) || (aTypologie.Usage == RT2012.Typologie.E_Usage.Residence_medicalisee)) ? 3 : 1;
+            data.cat_amb = (aTypologie.Usage == RT2012.Extensions.RT_Usage.Maison_individuelle) || ((((aTypologie.Usage == RT2012.Extensions.RT_Usage.Residentiel_collectif) || (aTypologie.Usage == RT2012.Extensions.RT_Usage.Residence_Etudiante)) || (aTypologie.Usage == RT2012.Extensions.RT_Usage.Occupation_Continue)) || (aTypologie.Usage == RT2012.Extensions.RT_Usage.Residence_medicalisee)) ? 3 : 1;
             // The season start and end thresholds and the restart count are fixed here and do not
             // depend on the group or the altitude passed in.
             data.seuil_debut_ch = 40.0;

@@ -2,17 +2,13 @@ using System;
 using System.Collections.Generic;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
-using COMETH.Moteur.Bat.Masque;
 using RT2012.Extensions;
-using COMETH.Data.Entree.Bat.Data_Baie;
 using COMETH.Data.Entree.Bat;
 
 using RT2012.Typologie;
 using COMETH.Moteur.Bat.Baie;
 using RT2012.Extensions.Enums;
-using COMETH.Data.Entree.Bat.Data_Masque;
-using COMETH.Data.Entree.Eex.Data_Masque;
-using COMETH.Data.Entree.Bat.Data_Gestion_Ouverture;
+using COMETH;
 
 
 
@@ -105,7 +101,7 @@ namespace RT2012.Prepro_RT
             lCOMETH_Data_Baie.Tlid_sp = a_RT_Data_Baie.Tlid_sp;
 
             //correction sur les apports solaires dans le chapitre Eb et Ec:
-            if (aSimu.Mode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EB || aSimu.Mode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EC)
+            if (aSimu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EB || aSimu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EC)
             {
                 // In Th_EB and Th_EC the "_e" solar factors replace the "_c" ones; the light
                 // transmissions are reassigned to the same values they already hold.
@@ -121,7 +117,7 @@ namespace RT2012.Prepro_RT
 
 
             //correction sur les apports solaires dans le calcul Tic_ref
-            if (aSimu.Mode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Tic_ref & lCOMETH_Data_Baie.Type_PM == E_Type_PM.PM0)
+            if (aSimu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Tic_ref & lCOMETH_Data_Baie.Type_PM == E_Type_PM.PM0)
             {
                 double lSw1 = 0;
                 double lSw2 = 0;
@@ -255,7 +251,7 @@ namespace RT2012.Prepro_RT
             if (a_RT_Data_Baie.Baie_ouvrable == RT_Ouvrable.Ouvrable)
             {
                 
-                if (aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref || aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C)
+                if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C)
                 {
                     if (aIs_Climatise)
                     {
@@ -276,7 +272,7 @@ namespace RT2012.Prepro_RT
                  lCOMETH_Data_Gestion_Ouverture.Mode_Gestion[E_Saison.MiSaison] = a_RT_Data_Baie.Mode_Gestion_MiSaison;
                  //En ETE :
                  //Pour les moteurs Eb & Ec, suivant le type de climatisation, le mode ne sera pas le même :
-                 if (aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+                 if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
 	             {
 		             // Tic_ref always forces manual summer management, whatever the declared
 		             // summer mode.
@@ -285,7 +281,7 @@ namespace RT2012.Prepro_RT
 	             {
 		             // In Th_EB and Th_EC a cooled group takes its summer mode from
 		             // Mode_Gestion_E; every other case uses the declared summer mode.
-		             if ((aSimu.Mode_Calcul_RT==E_Mode_Calcul_RT.Th_EB || aSimu.Mode_Calcul_RT==E_Mode_Calcul_RT.Th_EC) && aIs_Climatise == true)
+		             if ((aSimu.Mode_Calcul_RT==E_Mode_de_calcul.Th_EB || aSimu.Mode_Calcul_RT==E_Mode_de_calcul.Th_EC) && aIs_Climatise == true)
                      {
                          lCOMETH_Data_Gestion_Ouverture.Mode_Gestion[E_Saison.Ete] = a_RT_Data_Baie.Mode_Gestion_E;
                      }
@@ -387,8 +383,8 @@ namespace RT2012.Prepro_RT
             }
 
                 //Ete
-            if (((aSimu.Mode_Calcul_RT==E_Mode_Calcul_RT.Tic_ref || aSimu.Mode_Calcul_RT==E_Mode_Calcul_RT.Th_C) && lRT_Type_Gestion_Ouverture_Baie_Ete == RT_Type_Gestion_Ouverture_Baie.AutomatiqueNuit)
-                || ((aSimu.Mode_Calcul_RT==E_Mode_Calcul_RT.Th_EB || aSimu.Mode_Calcul_RT==E_Mode_Calcul_RT.Th_EC)
+            if (((aSimu.Mode_Calcul_RT==E_Mode_de_calcul.Tic_ref || aSimu.Mode_Calcul_RT==E_Mode_de_calcul.Th_C) && lRT_Type_Gestion_Ouverture_Baie_Ete == RT_Type_Gestion_Ouverture_Baie.AutomatiqueNuit)
+                || ((aSimu.Mode_Calcul_RT==E_Mode_de_calcul.Th_EB || aSimu.Mode_Calcul_RT==E_Mode_de_calcul.Th_EC)
                 && a_RT_Data_Baie.Mode_Gestion_E == RT_Type_Gestion_Ouverture_Baie.AutomatiqueNuit && aIs_Climatise == false))
             {
                 if (a_RT_Data_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == RT_Valeur_Declaree_Defaut.Defaut)
@@ -416,7 +412,7 @@ namespace RT2012.Prepro_RT
 
             // A cooled group in Th_EB and Th_EC instead reads Param_OuvBaie_E; the two summer
             // blocks cannot both apply because they test opposite values of aIs_Climatise.
-            if ((aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB || aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC) && a_RT_Data_Baie.Mode_Gestion_E == RT_Type_Gestion_Ouverture_Baie.AutomatiqueNuit && aIs_Climatise == true)
+            if ((aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EC) && a_RT_Data_Baie.Mode_Gestion_E == RT_Type_Gestion_Ouverture_Baie.AutomatiqueNuit && aIs_Climatise == true)
             {
                 
                 if (a_RT_Data_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == RT_Valeur_Declaree_Defaut.Defaut)

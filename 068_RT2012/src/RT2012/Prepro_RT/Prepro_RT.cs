@@ -3,7 +3,6 @@ using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
 using RT2012.Typologie;
 using RT2012.Extensions;
-using RT2012.Catalogue.Cata_Materiaux;
 
 namespace RT2012.Prepro_RT
 {
@@ -20,17 +19,17 @@ namespace RT2012.Prepro_RT
         /// Tli_ap, and NotSupportedException for an unlisted mode on some venetian control types.
         /// Either one is thrown before anything is added.
         /// </summary>
-        internal COMETH.Data.Entree.Bat.Data_Protection_Solaire.COMETH_Data_Protection_Mobile_Collection Convert_Data_Protection_Mobile_Collection(
+        internal COMETH.COMETH_Data_Protection_Mobile_Collection Convert_Data_Protection_Mobile_Collection(
             RT_Data_Baie a_RT_Data_Baie,
             RT_Data_Simu aSimu,
-            E_Usage aUsage,
+            RT_Usage aUsage,
             int aDepartement,
             E_Classe_Altitude aAltitude,
             E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // The collection is created up front, so every path returns a non-null collection,
             // including Pas_PM and any Type_PM the switch does not list.
-            COMETH.Data.Entree.Bat.Data_Protection_Solaire.COMETH_Data_Protection_Mobile_Collection t_Data_Protection_Mobile_Coll = new COMETH.Data.Entree.Bat.Data_Protection_Solaire.COMETH_Data_Protection_Mobile_Collection();
+            COMETH.COMETH_Data_Protection_Mobile_Collection t_Data_Protection_Mobile_Coll = new COMETH.COMETH_Data_Protection_Mobile_Collection();
 
             // These manual thresholds are fixed and are not read from the window.
             // tTemp_Op_Lim_Manu is used only by the shutter and roller-blind object.
@@ -55,7 +54,7 @@ namespace RT2012.Prepro_RT
                     // Tic_ref they are replaced by reference values derived from Alpha, Beta,
                     // Loc_Occ_Pass, Exp_BR, the department and the altitude class. The user's
                     // optical inputs therefore reach the engine only outside Tic_ref.
-                    if (aSimu.Mode_Calcul_RT != E_Mode_Calcul_RT.Tic_ref)
+                    if (aSimu.Mode_Calcul_RT != E_Mode_de_calcul.Tic_ref)
                     {
                         t_PM.Sw1 = a_RT_Data_Baie.Sw1_ap;
                         t_PM.Sw2 = a_RT_Data_Baie.Sw2_ap;
@@ -143,7 +142,7 @@ namespace RT2012.Prepro_RT
 
                     // Tic_ref always uses manual non-motorised control, whatever the window
                     // declares; other modes take the window's Type_GPM.
-                    if (aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
                     {
                         t_PM.Type_GPM = COMETH.Moteur.Bat.Baie.E_Type_GPM.Manuel_Non_Motorisee;
                     }
@@ -201,16 +200,16 @@ namespace RT2012.Prepro_RT
                         switch (aUsage)
                         {
                             // Résidentiel
-                            case E_Usage.Maison_individuelle:
-                            case E_Usage.Residentiel_collectif:
-                            case E_Usage.Secondaire_partie_nuit:
-                            case E_Usage.Occupation_Continue:
-                            case E_Usage.Hotel_1_etoile_partie_nuit:
-                            case E_Usage.Hotel_2_etoile_partie_nuit:
-                            case E_Usage.Hotel_3_etoile_partie_nuit:
-                            case E_Usage.Hotel_4_etoile_partie_nuit:
-                            case E_Usage.Residence_medicalisee:
-                            case E_Usage.Residence_Etudiante:
+                            case RT_Usage.Maison_individuelle:
+                            case RT_Usage.Residentiel_collectif:
+                            case RT_Usage.Secondaire_partie_nuit:
+                            case RT_Usage.Occupation_Continue:
+                            case RT_Usage.Hotel_1_etoile_partie_nuit:
+                            case RT_Usage.Hotel_2_etoile_partie_nuit:
+                            case RT_Usage.Hotel_3_etoile_partie_nuit:
+                            case RT_Usage.Hotel_4_etoile_partie_nuit:
+                            case RT_Usage.Residence_medicalisee:
+                            case RT_Usage.Residence_Etudiante:
                                 //Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.15;
                                 // In column 0, rows 0 to 3 are 0.15, 0.15, 0.2 and 0.25, and rows
@@ -323,10 +322,10 @@ namespace RT2012.Prepro_RT
                                 break;
 
                             // Tertiaire
-                            case E_Usage.Hotel_1_2_etoile_partie_jour:
-                            case E_Usage.Hotel_3_4_etoile_partie_jour:
-                            case E_Usage.Bureaux:
-                            case E_Usage.Hopital_partie_jour:
+                            case RT_Usage.Hotel_1_2_etoile_partie_jour:
+                            case RT_Usage.Hotel_3_4_etoile_partie_jour:
+                            case RT_Usage.Bureaux:
+                            case RT_Usage.Hopital_partie_jour:
                                 // Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.1;
                                 // For tertiary shutters, column 0 rows 0–3 are 0.1, 0.1, 0.1 and
@@ -434,10 +433,10 @@ namespace RT2012.Prepro_RT
                                 break;
 
                             // Scolaire
-                            case E_Usage.Creche_garderie_pouponniere:
-                            case E_Usage.Ecole_Primaire:
-                            case E_Usage.Secondaire_partie_jour:
-                            case E_Usage.Universite:
+                            case RT_Usage.Creche_garderie_pouponniere:
+                            case RT_Usage.Ecole_Primaire:
+                            case RT_Usage.Secondaire_partie_jour:
+                            case RT_Usage.Universite:
                                 // Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.1;
                                 t_PM.M_Rprot1_Man_Occ[1, 0] = 0.1;
@@ -541,12 +540,12 @@ namespace RT2012.Prepro_RT
                                 break;
 
                             // Restauration
-                            case E_Usage.Restauration_continue:
-                            case E_Usage.Restauration_1_Repas_Jour_5_7:
-                            case E_Usage.Restauration_2_repas_Jour_7_7:
-                            case E_Usage.Restauration_2_Repas_Jour_6_7:
-                            case E_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
-                            case E_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
+                            case RT_Usage.Restauration_continue:
+                            case RT_Usage.Restauration_1_Repas_Jour_5_7:
+                            case RT_Usage.Restauration_2_repas_Jour_7_7:
+                            case RT_Usage.Restauration_2_Repas_Jour_6_7:
+                            case RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
+                            case RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
                                 // Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.1;
                                 t_PM.M_Rprot1_Man_Occ[1, 0] = 0.1;
@@ -652,7 +651,7 @@ namespace RT2012.Prepro_RT
                                 break;
 
                             // Hospitalier
-                            case E_Usage.Hopital_partie_nuit:
+                            case RT_Usage.Hopital_partie_nuit:
                                 // Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.15;
                                 t_PM.M_Rprot1_Man_Occ[1, 0] = 0.15;
@@ -755,13 +754,13 @@ namespace RT2012.Prepro_RT
                                 break;
 
                             //Aucun calcul AIC, AER ou IND 8-18
-                            case E_Usage.Centre_commercial_Magasin_ZI:
-                            case E_Usage.Gymnase_Sportif_Scolaire:
-                            case E_Usage.Aerogare:
-                            case E_Usage.Industrie_3_87j_7j:
-                            case E_Usage.Industrie_8_18:
-                            case E_Usage.Tribunal:
-                            case E_Usage.Gymnase_Municipal_Privee:
+                            case RT_Usage.Centre_commercial_Magasin_ZI:
+                            case RT_Usage.Gymnase_Sportif_Scolaire:
+                            case RT_Usage.Aerogare:
+                            case RT_Usage.Industrie_3_87j_7j:
+                            case RT_Usage.Industrie_8_18:
+                            case RT_Usage.Tribunal:
+                            case RT_Usage.Gymnase_Municipal_Privee:
                                 //Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.2;
                                 t_PM.M_Rprot1_Man_Occ[1, 0] = 0.2;
@@ -878,16 +877,16 @@ namespace RT2012.Prepro_RT
                         switch (aUsage)
                         {
                             // Résidentiel
-                            case E_Usage.Maison_individuelle:
-                            case E_Usage.Residentiel_collectif:
-                            case E_Usage.Secondaire_partie_nuit:
-                            case E_Usage.Occupation_Continue:
-                            case E_Usage.Hotel_1_etoile_partie_nuit:
-                            case E_Usage.Hotel_2_etoile_partie_nuit:
-                            case E_Usage.Hotel_3_etoile_partie_nuit:
-                            case E_Usage.Hotel_4_etoile_partie_nuit:
-                            case E_Usage.Residence_medicalisee:
-                            case E_Usage.Residence_Etudiante:
+                            case RT_Usage.Maison_individuelle:
+                            case RT_Usage.Residentiel_collectif:
+                            case RT_Usage.Secondaire_partie_nuit:
+                            case RT_Usage.Occupation_Continue:
+                            case RT_Usage.Hotel_1_etoile_partie_nuit:
+                            case RT_Usage.Hotel_2_etoile_partie_nuit:
+                            case RT_Usage.Hotel_3_etoile_partie_nuit:
+                            case RT_Usage.Hotel_4_etoile_partie_nuit:
+                            case RT_Usage.Residence_medicalisee:
+                            case RT_Usage.Residence_Etudiante:
                                 //Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.1;
                                 t_PM.M_Rprot1_Man_Occ[1, 0] = 0.1;
@@ -996,10 +995,10 @@ namespace RT2012.Prepro_RT
                                 break;
 
                             // Tertiaire
-                            case E_Usage.Hotel_1_2_etoile_partie_jour:
-                            case E_Usage.Hotel_3_4_etoile_partie_jour:
-                            case E_Usage.Bureaux:
-                            case E_Usage.Hopital_partie_jour:
+                            case RT_Usage.Hotel_1_2_etoile_partie_jour:
+                            case RT_Usage.Hotel_3_4_etoile_partie_jour:
+                            case RT_Usage.Bureaux:
+                            case RT_Usage.Hopital_partie_jour:
                                 // Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.15;
                                 t_PM.M_Rprot1_Man_Occ[1, 0] = 0.15;
@@ -1107,10 +1106,10 @@ namespace RT2012.Prepro_RT
                                 break;
 
                             // Scolaire
-                            case E_Usage.Creche_garderie_pouponniere:
-                            case E_Usage.Ecole_Primaire:
-                            case E_Usage.Secondaire_partie_jour:
-                            case E_Usage.Universite:
+                            case RT_Usage.Creche_garderie_pouponniere:
+                            case RT_Usage.Ecole_Primaire:
+                            case RT_Usage.Secondaire_partie_jour:
+                            case RT_Usage.Universite:
                                 // Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.15;
                                 t_PM.M_Rprot1_Man_Occ[1, 0] = 0.15;
@@ -1213,12 +1212,12 @@ namespace RT2012.Prepro_RT
                                 break;
 
                             // Restauration
-                            case E_Usage.Restauration_continue:
-                            case E_Usage.Restauration_1_Repas_Jour_5_7:
-                            case E_Usage.Restauration_2_repas_Jour_7_7:
-                            case E_Usage.Restauration_2_Repas_Jour_6_7:
-                            case E_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
-                            case E_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
+                            case RT_Usage.Restauration_continue:
+                            case RT_Usage.Restauration_1_Repas_Jour_5_7:
+                            case RT_Usage.Restauration_2_repas_Jour_7_7:
+                            case RT_Usage.Restauration_2_Repas_Jour_6_7:
+                            case RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
+                            case RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
                                 // Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.15;
                                 t_PM.M_Rprot1_Man_Occ[1, 0] = 0.15;
@@ -1321,7 +1320,7 @@ namespace RT2012.Prepro_RT
                                 break;
 
                             // Hospitalier
-                            case E_Usage.Hopital_partie_nuit:
+                            case RT_Usage.Hopital_partie_nuit:
                                 // Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.15;
                                 t_PM.M_Rprot1_Man_Occ[1, 0] = 0.15;
@@ -1423,13 +1422,13 @@ namespace RT2012.Prepro_RT
                                 break;
 
                             //Aucun calcul AIC, AER ou IND 8-18
-                            case E_Usage.Centre_commercial_Magasin_ZI:
-                            case E_Usage.Gymnase_Sportif_Scolaire:
-                            case E_Usage.Aerogare:
-                            case E_Usage.Industrie_3_87j_7j:
-                            case E_Usage.Industrie_8_18:
-                            case E_Usage.Tribunal:
-                            case E_Usage.Gymnase_Municipal_Privee:
+                            case RT_Usage.Centre_commercial_Magasin_ZI:
+                            case RT_Usage.Gymnase_Sportif_Scolaire:
+                            case RT_Usage.Aerogare:
+                            case RT_Usage.Industrie_3_87j_7j:
+                            case RT_Usage.Industrie_8_18:
+                            case RT_Usage.Tribunal:
+                            case RT_Usage.Gymnase_Municipal_Privee:
                                 //Matrice des occultations Rprot1  des volets battants et roulants
                                 t_PM.M_Rprot1_Man_Occ[0, 0] = 0.2;
                                 t_PM.M_Rprot1_Man_Occ[1, 0] = 0.2;
@@ -1546,7 +1545,7 @@ namespace RT2012.Prepro_RT
                     // As in the other arm, Tic_ref forces manual non-motorised control. Every
                     // later test in this arm reads Type_GPM back from t_PM_Venitien, so it sees
                     // the value stored here, not the window's own Type_GPM.
-                    if (aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
                     {
                         t_PM_Venitien.Type_GPM = COMETH.Moteur.Bat.Baie.E_Type_GPM.Manuel_Non_Motorisee;
                     }
@@ -1580,16 +1579,16 @@ namespace RT2012.Prepro_RT
                     switch (aUsage)
                     {
                         // Résidentiel
-                        case E_Usage.Maison_individuelle:
-                        case E_Usage.Residentiel_collectif:
-                        case E_Usage.Secondaire_partie_nuit:
-                        case E_Usage.Occupation_Continue:
-                        case E_Usage.Hotel_1_etoile_partie_nuit:
-                        case E_Usage.Hotel_2_etoile_partie_nuit:
-                        case E_Usage.Hotel_3_etoile_partie_nuit:
-                        case E_Usage.Hotel_4_etoile_partie_nuit:
-                        case E_Usage.Residence_medicalisee:
-                        case E_Usage.Residence_Etudiante:
+                        case RT_Usage.Maison_individuelle:
+                        case RT_Usage.Residentiel_collectif:
+                        case RT_Usage.Secondaire_partie_nuit:
+                        case RT_Usage.Occupation_Continue:
+                        case RT_Usage.Hotel_1_etoile_partie_nuit:
+                        case RT_Usage.Hotel_2_etoile_partie_nuit:
+                        case RT_Usage.Hotel_3_etoile_partie_nuit:
+                        case RT_Usage.Hotel_4_etoile_partie_nuit:
+                        case RT_Usage.Residence_medicalisee:
+                        case RT_Usage.Residence_Etudiante:
                             t_PM_Venitien.M_Rprot1_Manu[0, 0] = 0.2;
                             t_PM_Venitien.M_Rprot1_Manu[1, 0] = 0.1;
                             t_PM_Venitien.M_Rprot1_Manu[2, 0] = 0.2;
@@ -1615,10 +1614,10 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Tertiaire
-                        case E_Usage.Hotel_1_2_etoile_partie_jour:
-                        case E_Usage.Hotel_3_4_etoile_partie_jour:
-                        case E_Usage.Bureaux:
-                        case E_Usage.Hopital_partie_jour:
+                        case RT_Usage.Hotel_1_2_etoile_partie_jour:
+                        case RT_Usage.Hotel_3_4_etoile_partie_jour:
+                        case RT_Usage.Bureaux:
+                        case RT_Usage.Hopital_partie_jour:
                             t_PM_Venitien.M_Rprot1_Manu[0, 0] = 0.2;
                             t_PM_Venitien.M_Rprot1_Manu[1, 0] = 0.1;
                             t_PM_Venitien.M_Rprot1_Manu[2, 0] = 0.2;
@@ -1643,10 +1642,10 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Scolaire
-                        case E_Usage.Creche_garderie_pouponniere:
-                        case E_Usage.Ecole_Primaire:
-                        case E_Usage.Secondaire_partie_jour:
-                        case E_Usage.Universite:
+                        case RT_Usage.Creche_garderie_pouponniere:
+                        case RT_Usage.Ecole_Primaire:
+                        case RT_Usage.Secondaire_partie_jour:
+                        case RT_Usage.Universite:
                             t_PM_Venitien.M_Rprot1_Manu[0, 0] = 0.2;
                             t_PM_Venitien.M_Rprot1_Manu[1, 0] = 0.1;
                             t_PM_Venitien.M_Rprot1_Manu[2, 0] = 0.2;
@@ -1672,12 +1671,12 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Restauration
-                        case E_Usage.Restauration_continue:
-                        case E_Usage.Restauration_1_Repas_Jour_5_7:
-                        case E_Usage.Restauration_2_repas_Jour_7_7:
-                        case E_Usage.Restauration_2_Repas_Jour_6_7:
-                        case E_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
-                        case E_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_continue:
+                        case RT_Usage.Restauration_1_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_2_repas_Jour_7_7:
+                        case RT_Usage.Restauration_2_Repas_Jour_6_7:
+                        case RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
                             t_PM_Venitien.M_Rprot1_Manu[0, 0] = 0.2;
                             t_PM_Venitien.M_Rprot1_Manu[1, 0] = 0.1;
                             t_PM_Venitien.M_Rprot1_Manu[2, 0] = 0.2;
@@ -1701,7 +1700,7 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Hospitalier
-                        case E_Usage.Hopital_partie_nuit:
+                        case RT_Usage.Hopital_partie_nuit:
                             t_PM_Venitien.M_Rprot1_Manu[0, 0] = 0.2;
                             t_PM_Venitien.M_Rprot1_Manu[1, 0] = 0.1;
                             t_PM_Venitien.M_Rprot1_Manu[2, 0] = 0.2;
@@ -1725,13 +1724,13 @@ namespace RT2012.Prepro_RT
                             break;
 
                         //Aucun calcul AIC, AER ou IND 8-18
-                        case E_Usage.Centre_commercial_Magasin_ZI:
-                        case E_Usage.Gymnase_Sportif_Scolaire:
-                        case E_Usage.Aerogare:
-                        case E_Usage.Industrie_3_87j_7j:
-                        case E_Usage.Industrie_8_18:
-                        case E_Usage.Tribunal:
-                        case E_Usage.Gymnase_Municipal_Privee:
+                        case RT_Usage.Centre_commercial_Magasin_ZI:
+                        case RT_Usage.Gymnase_Sportif_Scolaire:
+                        case RT_Usage.Aerogare:
+                        case RT_Usage.Industrie_3_87j_7j:
+                        case RT_Usage.Industrie_8_18:
+                        case RT_Usage.Tribunal:
+                        case RT_Usage.Gymnase_Municipal_Privee:
                             t_PM_Venitien.M_Rprot1_Manu[0, 0] = 0.2;
                             t_PM_Venitien.M_Rprot1_Manu[1, 0] = 0.1;
                             t_PM_Venitien.M_Rprot1_Manu[2, 0] = 0.2;
@@ -1764,11 +1763,11 @@ namespace RT2012.Prepro_RT
                     // here leave both Alpha_sv and Is_Alpha_sv_Cor untouched.
                     if (t_PM_Venitien.Type_GPM == COMETH.Moteur.Bat.Baie.E_Type_GPM.Sun_Tracking)
                     {
-                        if (aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_BCCE || aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C)
+                        if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_BCCE || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C)
                         {
                             t_PM_Venitien.Is_Alpha_sv_Cor = true;
                         }
-                        else if (aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC || aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB || aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+                        else if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EC || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
                         {
                             t_PM_Venitien.Alpha_sv = 90;
                         }
@@ -1781,11 +1780,11 @@ namespace RT2012.Prepro_RT
                     // values, so at most one of them runs.
                     if (t_PM_Venitien.Type_GPM == COMETH.Moteur.Bat.Baie.E_Type_GPM.Manuel_Lame_Fixe || t_PM_Venitien.Type_GPM == COMETH.Moteur.Bat.Baie.E_Type_GPM.Automatique_45)
                     {
-                        if (aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_BCCE || aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C)
+                        if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_BCCE || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C)
                         {
                             t_PM_Venitien.Alpha_sv = 45;
                         }
-                        else if (aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC || aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB || aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+                        else if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EC || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
                         {
                             t_PM_Venitien.Alpha_sv = 90;
                         }
@@ -1796,7 +1795,7 @@ namespace RT2012.Prepro_RT
                     // These are the optical matrices for Th_BCCE and Th_C. In a mode outside both
                     // blocks nothing is filled here, but for sun-tracking and fixed-slat types
                     // such a mode has already thrown above.
-                    if (aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_BCCE || aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C)
+                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_BCCE || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C)
                     {
                         if (t_PM_Venitien.Type_GPM == COMETH.Moteur.Bat.Baie.E_Type_GPM.Sun_Tracking)
                         {
@@ -1981,7 +1980,7 @@ namespace RT2012.Prepro_RT
                     // In Th_EC, Th_EB and Tic_ref, only row 0 of each optical matrix is filled,
                     // whichever control type applies. This mode set and the Th_BCCE/Th_C set above
                     // share no member, so at most one of the two blocks fills the matrices.
-                    if (aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC || aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB || aSimu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EC || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
                     {
 
                         if (t_PM_Venitien.Type_GPM == COMETH.Moteur.Bat.Baie.E_Type_GPM.Sun_Tracking)
@@ -2232,16 +2231,16 @@ namespace RT2012.Prepro_RT
                     switch (aUsage)
                     {
                         // Résidentiel
-                        case E_Usage.Maison_individuelle:
-                        case E_Usage.Residentiel_collectif:
-                        case E_Usage.Secondaire_partie_nuit:
-                        case E_Usage.Occupation_Continue:
-                        case E_Usage.Hotel_1_etoile_partie_nuit:
-                        case E_Usage.Hotel_2_etoile_partie_nuit:
-                        case E_Usage.Hotel_3_etoile_partie_nuit:
-                        case E_Usage.Hotel_4_etoile_partie_nuit:
-                        case E_Usage.Residence_medicalisee:
-                        case E_Usage.Residence_Etudiante:
+                        case RT_Usage.Maison_individuelle:
+                        case RT_Usage.Residentiel_collectif:
+                        case RT_Usage.Secondaire_partie_nuit:
+                        case RT_Usage.Occupation_Continue:
+                        case RT_Usage.Hotel_1_etoile_partie_nuit:
+                        case RT_Usage.Hotel_2_etoile_partie_nuit:
+                        case RT_Usage.Hotel_3_etoile_partie_nuit:
+                        case RT_Usage.Hotel_4_etoile_partie_nuit:
+                        case RT_Usage.Residence_medicalisee:
+                        case RT_Usage.Residence_Etudiante:
                             // The table has nine entries, indices 0 to 8. The residential values
                             // are 100000, 80000, 30000, then 100000, 60000, 20000, then 100000,
                             // 60000, 30000.
@@ -2257,10 +2256,10 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Tertiaire
-                        case E_Usage.Hotel_1_2_etoile_partie_jour:
-                        case E_Usage.Hotel_3_4_etoile_partie_jour:
-                        case E_Usage.Bureaux:
-                        case E_Usage.Hopital_partie_jour:
+                        case RT_Usage.Hotel_1_2_etoile_partie_jour:
+                        case RT_Usage.Hotel_3_4_etoile_partie_jour:
+                        case RT_Usage.Bureaux:
+                        case RT_Usage.Hopital_partie_jour:
                             // Tertiary, school, restaurant and Hopital_partie_nuit share one
                             // nine-value table: 60000, 80000, 40000, 60000, 80000, 30000, 80000,
                             // 80000, 20000. The same tables recur unchanged under Volet and
@@ -2278,10 +2277,10 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Scolaire
-                        case E_Usage.Creche_garderie_pouponniere:
-                        case E_Usage.Ecole_Primaire:
-                        case E_Usage.Secondaire_partie_jour:
-                        case E_Usage.Universite:
+                        case RT_Usage.Creche_garderie_pouponniere:
+                        case RT_Usage.Ecole_Primaire:
+                        case RT_Usage.Secondaire_partie_jour:
+                        case RT_Usage.Universite:
                             t_PM2.M_Ecl2_Occ[0] = 60000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 40000;
@@ -2294,12 +2293,12 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Restauration
-                        case E_Usage.Restauration_continue:
-                        case E_Usage.Restauration_1_Repas_Jour_5_7:
-                        case E_Usage.Restauration_2_repas_Jour_7_7:
-                        case E_Usage.Restauration_2_Repas_Jour_6_7:
-                        case E_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
-                        case E_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_continue:
+                        case RT_Usage.Restauration_1_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_2_repas_Jour_7_7:
+                        case RT_Usage.Restauration_2_Repas_Jour_6_7:
+                        case RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
                             t_PM2.M_Ecl2_Occ[0] = 60000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 40000;
@@ -2312,7 +2311,7 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Hospitalier
-                        case E_Usage.Hopital_partie_nuit:
+                        case RT_Usage.Hopital_partie_nuit:
                             t_PM2.M_Ecl2_Occ[0] = 60000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 40000;
@@ -2325,13 +2324,13 @@ namespace RT2012.Prepro_RT
                             break;
 
                         //Aucun calcul AIC, AER ou IND 8-18
-                        case E_Usage.Centre_commercial_Magasin_ZI:
-                        case E_Usage.Gymnase_Sportif_Scolaire:
-                        case E_Usage.Aerogare:
-                        case E_Usage.Industrie_3_87j_7j:
-                        case E_Usage.Industrie_8_18:
-                        case E_Usage.Tribunal:
-                        case E_Usage.Gymnase_Municipal_Privee:
+                        case RT_Usage.Centre_commercial_Magasin_ZI:
+                        case RT_Usage.Gymnase_Sportif_Scolaire:
+                        case RT_Usage.Aerogare:
+                        case RT_Usage.Industrie_3_87j_7j:
+                        case RT_Usage.Industrie_8_18:
+                        case RT_Usage.Tribunal:
+                        case RT_Usage.Gymnase_Municipal_Privee:
 
 
                             // This group uses 200000 for all nine entries.
@@ -2360,16 +2359,16 @@ namespace RT2012.Prepro_RT
                     switch (aUsage)
                     {
                         // Résidentiel
-                        case E_Usage.Maison_individuelle:
-                        case E_Usage.Residentiel_collectif:
-                        case E_Usage.Secondaire_partie_nuit:
-                        case E_Usage.Occupation_Continue:
-                        case E_Usage.Hotel_1_etoile_partie_nuit:
-                        case E_Usage.Hotel_2_etoile_partie_nuit:
-                        case E_Usage.Hotel_3_etoile_partie_nuit:
-                        case E_Usage.Hotel_4_etoile_partie_nuit:
-                        case E_Usage.Residence_medicalisee:
-                        case E_Usage.Residence_Etudiante:
+                        case RT_Usage.Maison_individuelle:
+                        case RT_Usage.Residentiel_collectif:
+                        case RT_Usage.Secondaire_partie_nuit:
+                        case RT_Usage.Occupation_Continue:
+                        case RT_Usage.Hotel_1_etoile_partie_nuit:
+                        case RT_Usage.Hotel_2_etoile_partie_nuit:
+                        case RT_Usage.Hotel_3_etoile_partie_nuit:
+                        case RT_Usage.Hotel_4_etoile_partie_nuit:
+                        case RT_Usage.Residence_medicalisee:
+                        case RT_Usage.Residence_Etudiante:
                             t_PM2.M_Ecl2_Occ[0] = 100000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 30000;
@@ -2382,10 +2381,10 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Tertiaire
-                        case E_Usage.Hotel_1_2_etoile_partie_jour:
-                        case E_Usage.Hotel_3_4_etoile_partie_jour:
-                        case E_Usage.Bureaux:
-                        case E_Usage.Hopital_partie_jour:
+                        case RT_Usage.Hotel_1_2_etoile_partie_jour:
+                        case RT_Usage.Hotel_3_4_etoile_partie_jour:
+                        case RT_Usage.Bureaux:
+                        case RT_Usage.Hopital_partie_jour:
                             t_PM2.M_Ecl2_Occ[0] = 60000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 40000;
@@ -2398,10 +2397,10 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Scolaire
-                        case E_Usage.Creche_garderie_pouponniere:
-                        case E_Usage.Ecole_Primaire:
-                        case E_Usage.Secondaire_partie_jour:
-                        case E_Usage.Universite:
+                        case RT_Usage.Creche_garderie_pouponniere:
+                        case RT_Usage.Ecole_Primaire:
+                        case RT_Usage.Secondaire_partie_jour:
+                        case RT_Usage.Universite:
                             t_PM2.M_Ecl2_Occ[0] = 60000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 40000;
@@ -2414,12 +2413,12 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Restauration
-                        case E_Usage.Restauration_continue:
-                        case E_Usage.Restauration_1_Repas_Jour_5_7:
-                        case E_Usage.Restauration_2_repas_Jour_7_7:
-                        case E_Usage.Restauration_2_Repas_Jour_6_7:
-                        case E_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
-                        case E_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_continue:
+                        case RT_Usage.Restauration_1_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_2_repas_Jour_7_7:
+                        case RT_Usage.Restauration_2_Repas_Jour_6_7:
+                        case RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
                             t_PM2.M_Ecl2_Occ[0] = 60000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 40000;
@@ -2432,7 +2431,7 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Hospitalier
-                        case E_Usage.Hopital_partie_nuit:
+                        case RT_Usage.Hopital_partie_nuit:
                             t_PM2.M_Ecl2_Occ[0] = 60000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 40000;
@@ -2445,13 +2444,13 @@ namespace RT2012.Prepro_RT
                             break;
 
                         //Aucun calcul AIC, AER ou IND 8-18
-                        case E_Usage.Centre_commercial_Magasin_ZI:
-                        case E_Usage.Gymnase_Sportif_Scolaire:
-                        case E_Usage.Aerogare:
-                        case E_Usage.Industrie_3_87j_7j:
-                        case E_Usage.Industrie_8_18:
-                        case E_Usage.Tribunal:
-                        case E_Usage.Gymnase_Municipal_Privee:
+                        case RT_Usage.Centre_commercial_Magasin_ZI:
+                        case RT_Usage.Gymnase_Sportif_Scolaire:
+                        case RT_Usage.Aerogare:
+                        case RT_Usage.Industrie_3_87j_7j:
+                        case RT_Usage.Industrie_8_18:
+                        case RT_Usage.Tribunal:
+                        case RT_Usage.Gymnase_Municipal_Privee:
                             t_PM2.M_Ecl2_Occ[0] = 200000;
                             t_PM2.M_Ecl2_Occ[1] = 200000;
                             t_PM2.M_Ecl2_Occ[2] = 200000;
@@ -2474,16 +2473,16 @@ namespace RT2012.Prepro_RT
                     switch (aUsage)
                     {
                         // Résidentiel
-                        case E_Usage.Maison_individuelle:
-                        case E_Usage.Residentiel_collectif:
-                        case E_Usage.Secondaire_partie_nuit:
-                        case E_Usage.Occupation_Continue:
-                        case E_Usage.Hotel_1_etoile_partie_nuit:
-                        case E_Usage.Hotel_2_etoile_partie_nuit:
-                        case E_Usage.Hotel_3_etoile_partie_nuit:
-                        case E_Usage.Hotel_4_etoile_partie_nuit:
-                        case E_Usage.Residence_medicalisee:
-                        case E_Usage.Residence_Etudiante:
+                        case RT_Usage.Maison_individuelle:
+                        case RT_Usage.Residentiel_collectif:
+                        case RT_Usage.Secondaire_partie_nuit:
+                        case RT_Usage.Occupation_Continue:
+                        case RT_Usage.Hotel_1_etoile_partie_nuit:
+                        case RT_Usage.Hotel_2_etoile_partie_nuit:
+                        case RT_Usage.Hotel_3_etoile_partie_nuit:
+                        case RT_Usage.Hotel_4_etoile_partie_nuit:
+                        case RT_Usage.Residence_medicalisee:
+                        case RT_Usage.Residence_Etudiante:
                             t_PM2.M_Ecl2_Occ[0] = 100000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 30000;
@@ -2496,10 +2495,10 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Tertiaire
-                        case E_Usage.Hotel_1_2_etoile_partie_jour:
-                        case E_Usage.Hotel_3_4_etoile_partie_jour:
-                        case E_Usage.Bureaux:
-                        case E_Usage.Hopital_partie_jour:
+                        case RT_Usage.Hotel_1_2_etoile_partie_jour:
+                        case RT_Usage.Hotel_3_4_etoile_partie_jour:
+                        case RT_Usage.Bureaux:
+                        case RT_Usage.Hopital_partie_jour:
                             t_PM2.M_Ecl2_Occ[0] = 60000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 40000;
@@ -2512,10 +2511,10 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Scolaire
-                        case E_Usage.Creche_garderie_pouponniere:
-                        case E_Usage.Ecole_Primaire:
-                        case E_Usage.Secondaire_partie_jour:
-                        case E_Usage.Universite:
+                        case RT_Usage.Creche_garderie_pouponniere:
+                        case RT_Usage.Ecole_Primaire:
+                        case RT_Usage.Secondaire_partie_jour:
+                        case RT_Usage.Universite:
                             t_PM2.M_Ecl2_Occ[0] = 60000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 40000;
@@ -2528,12 +2527,12 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Restauration
-                        case E_Usage.Restauration_continue:
-                        case E_Usage.Restauration_1_Repas_Jour_5_7:
-                        case E_Usage.Restauration_2_repas_Jour_7_7:
-                        case E_Usage.Restauration_2_Repas_Jour_6_7:
-                        case E_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
-                        case E_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_continue:
+                        case RT_Usage.Restauration_1_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_2_repas_Jour_7_7:
+                        case RT_Usage.Restauration_2_Repas_Jour_6_7:
+                        case RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
+                        case RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
                             t_PM2.M_Ecl2_Occ[0] = 60000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 40000;
@@ -2546,7 +2545,7 @@ namespace RT2012.Prepro_RT
                             break;
 
                         // Hospitalier
-                        case E_Usage.Hopital_partie_nuit:
+                        case RT_Usage.Hopital_partie_nuit:
                             t_PM2.M_Ecl2_Occ[0] = 60000;
                             t_PM2.M_Ecl2_Occ[1] = 80000;
                             t_PM2.M_Ecl2_Occ[2] = 40000;
@@ -2559,13 +2558,13 @@ namespace RT2012.Prepro_RT
                             break;
                             
                         //Aucun calcul AIC, AER ou IND 8-18
-                        case E_Usage.Centre_commercial_Magasin_ZI:
-                        case E_Usage.Gymnase_Sportif_Scolaire:
-                        case E_Usage.Aerogare:
-                        case E_Usage.Industrie_3_87j_7j:
-                        case E_Usage.Industrie_8_18:
-                        case E_Usage.Tribunal:
-                        case E_Usage.Gymnase_Municipal_Privee:
+                        case RT_Usage.Centre_commercial_Magasin_ZI:
+                        case RT_Usage.Gymnase_Sportif_Scolaire:
+                        case RT_Usage.Aerogare:
+                        case RT_Usage.Industrie_3_87j_7j:
+                        case RT_Usage.Industrie_8_18:
+                        case RT_Usage.Tribunal:
+                        case RT_Usage.Gymnase_Municipal_Privee:
                             t_PM2.M_Ecl2_Occ[0] = 200000;
                             t_PM2.M_Ecl2_Occ[1] = 200000;
                             t_PM2.M_Ecl2_Occ[2] = 200000;

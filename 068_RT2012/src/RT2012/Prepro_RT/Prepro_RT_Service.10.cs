@@ -1,14 +1,9 @@
-using COMETH.Data.Entree.Bat.Data_Groupe;
-using RT2012.Autres;
-using RT2012.Climatisation;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Emi;
 using RT2012.Entree.Pv;
 using RT2012.Entree.Ven;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
-using RT2012.Moteur;
-using RT2012.Prepro_RT.Prepro_Paroi;
 using RT2012.Typologie;
 using System;
 using System.Collections.Generic;
@@ -17,18 +12,18 @@ using System.Collections.Generic;
 
 namespace RT2012.Prepro_RT
 {
-    partial class Prepro_RT_Service : COMETH.Moteur.COMETH_Objet
+    partial class Prepro_RT_Service : COMETH.COMETH_Objet
     {
         #region photovoltaique
 
         /// <summary>
-        /// Method de conversion des données RT de type <see cref="RT_Data_Onduleur_PV"/>  en données ComethV9 de type <see cref="COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_Onduleur_PV"/>. La courbe d'éfficacité de l'onduleur est dépendante du choix de l'utilisateur.
+        /// Method de conversion des données RT de type <see cref="RT_Data_Onduleur_PV"/>  en données ComethV9 de type <see cref="COMETH.COMETH_Data_Onduleur_PV"/>. La courbe d'éfficacité de l'onduleur est dépendante du choix de l'utilisateur.
         /// </summary>
         /// <param name="aRT_Data_Onduleur">Données RT d'entré représenatnt les caractéristique de l'onduleur</param>
-        /// <returns>Données à envoyer au Moteur de calcul ComethV9 des solution photovoltaïque : <see cref="COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_Onduleur_PV"/></returns>
-        internal COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_Onduleur_PV Convert_Data_Onduleur_PV(RT_Data_Onduleur_PV aRT_Data_Onduleur)
+        /// <returns>Données à envoyer au Moteur de calcul ComethV9 des solution photovoltaïque : <see cref="COMETH.COMETH_Data_Onduleur_PV"/></returns>
+        internal COMETH.COMETH_Data_Onduleur_PV Convert_Data_Onduleur_PV(RT_Data_Onduleur_PV aRT_Data_Onduleur)
         {
-            COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_Onduleur_PV aOnduleur = new COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_Onduleur_PV();
+            COMETH.COMETH_Data_Onduleur_PV aOnduleur = new COMETH.COMETH_Data_Onduleur_PV();
             Math_GARTARA.COMETH_Math_GARTARA aMath = new Math_GARTARA.COMETH_Math_GARTARA();
             //calcul de la puissance de l'onduleur
             double aPnom_Capteur_Sum = 0;
@@ -134,12 +129,12 @@ namespace RT2012.Prepro_RT
         /// Conversion de installation photovoltaique de RT 2012 en une structure comethv9 pour le moteur
         /// </summary>
         /// <param name="aRT_Data_PV_install">anData_PV_install</param>
-        internal COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_PV_install Convert_Data_PV_install(RT_Data_PV_install aRT_Data_PV_install)
+        internal COMETH.COMETH_Data_PV_install Convert_Data_PV_install(RT_Data_PV_install aRT_Data_PV_install)
         {
 
             // The installation is returned freshly constructed. No field of the RT input is
             // copied.
-            COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_PV_install aData_PV_install = new COMETH.Data.Entree.Pv.Data_Photovoltaique.COMETH_Data_PV_install();
+            COMETH.COMETH_Data_PV_install aData_PV_install = new COMETH.COMETH_Data_PV_install();
             return aData_PV_install;
         }
         #endregion
@@ -152,7 +147,7 @@ namespace RT2012.Prepro_RT
         /// <param name="a_RT_Data_Groupe">Données des groupe RT</param>
         /// <param name="aComethData_Groupe">Données des groupe ComethV9</param>
         /// <param name="a_Mode">Mode de calcul du moteur à appliquer.</param>
-        internal void Convert_Data_Aeration(RT_Data_Zone aDataZone, RT_Data_Groupe a_RT_Data_Groupe, ref  COMETH.Data.Entree.Bat.Data_Groupe.COMETH_Data_Groupe aComethData_Groupe, Typologie_Base aTypologie_Base, E_Mode_de_calcul a_Mode)
+        internal void Convert_Data_Aeration(RT_Data_Zone aDataZone, RT_Data_Groupe a_RT_Data_Groupe, ref  COMETH.COMETH_Data_Groupe aComethData_Groupe, Typologie_Base aTypologie_Base, E_Mode_de_calcul a_Mode)
         {
             // Aeration is converted only in the two consumption modes. In every other mode the
             // method adds nothing to the group.
@@ -161,7 +156,7 @@ namespace RT2012.Prepro_RT
                 double heureEnSecondes = 3600.0;
                 foreach (RT_Data_Aeration aAeration in a_RT_Data_Groupe.Aeration_Collection)
                 {
-                    COMETH.Data.Entree.Ven.Data_Aeration.COMETH_Data_Aeration aCometh_Aeration = new COMETH.Data.Entree.Ven.Data_Aeration.COMETH_Data_Aeration();
+                    COMETH.COMETH_Data_Aeration aCometh_Aeration = new COMETH.COMETH_Data_Aeration();
                     aCometh_Aeration.Espace_Tampon_Id = aAeration.Id_Et;
                     double aTempsHebdo = 168;
                     double aTempsOccupationHebdo = 7;
@@ -183,8 +178,8 @@ namespace RT2012.Prepro_RT
                         aValeur[0] = coef * ((aAeration.Qv_pointe * aTempsOccupationHebdo + aAeration.Qv_base * (aTempsHebdo - aTempsOccupationHebdo)) / aTempsHebdo) / heureEnSecondes;
                         aValeur[1] = aValeur[0];
                     }
-                    COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage aSouf = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage();
-                    COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris aRep = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris();
+                    COMETH.COMETH_Data_Bouche_Conduit_Soufflage aSouf = new COMETH.COMETH_Data_Bouche_Conduit_Soufflage();
+                    COMETH.COMETH_Data_Bouche_Conduit_Repris aRep = new COMETH.COMETH_Data_Bouche_Conduit_Repris();
 
                     #region Débits hygieniques
                     // Each aeration becomes a balanced pair: extract flows are negative and supply
@@ -202,9 +197,9 @@ namespace RT2012.Prepro_RT
                     aSouf.Index_Aeration = aAeration.Index;
                     #endregion
 
-                    ((List<COMETH.Data.Entree.Ven.Data_Aeration.COMETH_Data_Aeration>)aComethData_Groupe.Aeration_Collection).Add(aCometh_Aeration);
-                    ((List<COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit>)aComethData_Groupe.Bouche_Conduit_Collection).Add(aRep);
-                    ((List<COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit>)aComethData_Groupe.Bouche_Conduit_Collection).Add(aSouf);
+                    ((List<COMETH.COMETH_Data_Aeration>)aComethData_Groupe.Aeration_Collection).Add(aCometh_Aeration);
+                    ((List<COMETH.COMETH_Data_Bouche_Conduit>)aComethData_Groupe.Bouche_Conduit_Collection).Add(aRep);
+                    ((List<COMETH.COMETH_Data_Bouche_Conduit>)aComethData_Groupe.Bouche_Conduit_Collection).Add(aSouf);
                 }
             }
         }
@@ -218,7 +213,7 @@ namespace RT2012.Prepro_RT
         /// <param name="aVentilation_Mecanique_Collection">Collection des systèmes de ventilations RT</param>
         /// <param name="aTypologie_Base">Typologie du bâtiment.</param>
         /// <param name="a_Mode">Mode de calcul du moteur à appliquer.</param>
-        internal void Convert_Data_Bouche_Conduit(RT_Data_Zone aDataZone, RT_Data_Groupe aRT_Groupe, COMETH.Data.Entree.Bat.Data_Groupe.COMETH_Data_Groupe aData_Groupe, RT_Data_Ventilation_Mecanique_Collection aVentilation_Mecanique_Collection, Typologie_Base aTypologie_Base, E_Mode_de_calcul a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal void Convert_Data_Bouche_Conduit(RT_Data_Zone aDataZone, RT_Data_Groupe aRT_Groupe, COMETH.COMETH_Data_Groupe aData_Groupe, RT_Data_Ventilation_Mecanique_Collection aVentilation_Mecanique_Collection, Typologie_Base aTypologie_Base, E_Mode_de_calcul a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             double heureEnSecondes = 3600.0;
             switch (a_Mode)
@@ -230,8 +225,8 @@ namespace RT2012.Prepro_RT
                     // Calcul des débits de pointes hygieniques
                     double[] aVal = new double[2];
 
-                    COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris aConduit_Rep = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris();
-                    COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage aConduit_Souf = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage();
+                    COMETH.COMETH_Data_Bouche_Conduit_Repris aConduit_Rep = new COMETH.COMETH_Data_Bouche_Conduit_Repris();
+                    COMETH.COMETH_Data_Bouche_Conduit_Soufflage aConduit_Souf = new COMETH.COMETH_Data_Bouche_Conduit_Soufflage();
 
                     // In sizing modes there is one synthetic extract/supply pair for the whole
                     // group. The fixed indices are 1 and 2, both tied to mechanical system 1, and
@@ -251,8 +246,8 @@ namespace RT2012.Prepro_RT
                     aConduit_Rep.Index_Systeme_Mecanique = 1;
                     aConduit_Souf.Index_Systeme_Mecanique = 1;
 
-                    ((List<COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduit_Rep);
-                    ((List<COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduit_Souf);
+                    ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduit_Rep);
+                    ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduit_Souf);
                     break;
                 case E_Mode_de_calcul.BBIO_Conso:
                 case E_Mode_de_calcul.RT_REF_Conso:
@@ -335,7 +330,7 @@ namespace RT2012.Prepro_RT
                                 if (aBoucheConduit.Emetteur_Collection.Count != 0)
                                     throw new InputDataException("Une batterie de chaud ou de froid ne peut être connectée à une bouche de reprise", aBoucheConduit);
 
-                                COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris aConduitRep = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris();
+                                COMETH.COMETH_Data_Bouche_Conduit_Repris aConduitRep = new COMETH.COMETH_Data_Bouche_Conduit_Repris();
                                 aConduitRep.Index = aBoucheConduit.Index;
                                 // Only the occupied flow gets the regulation factor. Unoccupied,
                                 // heating and night-zone flows are scaled by the network loss
@@ -366,11 +361,11 @@ namespace RT2012.Prepro_RT
                                 aConduitRep.R_rep = aBoucheConduit.R_rep;
                                 aConduitRep.Index_Systeme_Mecanique = aBoucheConduit.Id_Systeme_Mecanique;
                                 aConduitRep.Qrep_rafnoc = -aBoucheConduit.Qspec_rep_rafnoc / heureEnSecondes;
-                                ((List<COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitRep);
+                                ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitRep);
                             }
                             else
                             {
-                                COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage aConduitSouf_ComethEntry = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage();
+                                COMETH.COMETH_Data_Bouche_Conduit_Soufflage aConduitSouf_ComethEntry = new COMETH.COMETH_Data_Bouche_Conduit_Soufflage();
                                 aConduitSouf_ComethEntry.Index = aBoucheConduit.Index;
                                 aConduitSouf_ComethEntry.Qv_souf_dep_occ = aFacteurEtancheiteReseau * aBoucheConduit.Qv_souf_occ * aFacteurRegulationVentMeca / heureEnSecondes;
                                 aConduitSouf_ComethEntry.Qv_souf_dep_inocc = aFacteurEtancheiteReseau * aBoucheConduit.Qv_souf_inocc / heureEnSecondes;
@@ -407,26 +402,26 @@ namespace RT2012.Prepro_RT
                                             // A new converter is built for each emitter. The
                                             // sensitivity type is always passed as Undefined,
                                             // whatever the current study type.
-                                            COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud aEmetChaud_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
+                                            COMETH.COMETH_Data_Emetteur_Chaud aEmetChaud_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
                                             aEmetChaud_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetChaud_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
-                                            ((List<COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud>)aData_Groupe.Emetteur_Chaud_Collection).Add(aEmetChaud_ComethEntry);
+                                            ((List<COMETH.COMETH_Data_Emetteur_Chaud>)aData_Groupe.Emetteur_Chaud_Collection).Add(aEmetChaud_ComethEntry);
                                         }
                                         if (aEmetteur.Is_emetteur_froid == RT_Oui_Non.Tous_Oui)
                                         {
-                                            COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid aEmetFroid_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Froid(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
+                                            COMETH.COMETH_Data_Emetteur_Froid aEmetFroid_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Froid(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
                                             aEmetFroid_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetFroid_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
-                                            ((List<COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid>)aData_Groupe.Emetteur_Froid_Collection).Add(aEmetFroid_ComethEntry);
+                                            ((List<COMETH.COMETH_Data_Emetteur_Froid>)aData_Groupe.Emetteur_Froid_Collection).Add(aEmetFroid_ComethEntry);
                                         }
                                         if (aEmetteur.Gest_vcv != E_Type_Gestion_Temperature_Ventilation.Inactif)
                                         {
-                                            ((List<COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Ventilateur_Local>)aData_Groupe.Ventilateur_Local_Collection).Add(Convert_Data_Ventilateur_Local(aEmetteur));
+                                            ((List<COMETH.COMETH_Data_Ventilateur_Local>)aData_Groupe.Ventilateur_Local_Collection).Add(Convert_Data_Ventilateur_Local(aEmetteur));
                                         }
                                     }
                                 }
                                 aConduitSouf_ComethEntry.Qsouf_rafnoc = aBoucheConduit.Qspec_souf_rafnoc / heureEnSecondes;
-                                ((List<COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitSouf_ComethEntry);
+                                ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitSouf_ComethEntry);
                             }
                         }
                     }
@@ -478,7 +473,7 @@ namespace RT2012.Prepro_RT
                                 if (aBoucheConduit.Emetteur_Collection.Count != 0)
                                     throw new InputDataException("Une batterie de chaud ou de froid ne peut être connectée à une bouche de reprise", aBoucheConduit);
 
-                                COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris aConduitRep = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris();
+                                COMETH.COMETH_Data_Bouche_Conduit_Repris aConduitRep = new COMETH.COMETH_Data_Bouche_Conduit_Repris();
                                 aConduitRep.Index = aBoucheConduit.Index;
                                 aConduitRep.Dugd = aDureeUtilisationGrandDebit;
                                 // Extract flow is the weekly average of peak and base flow over
@@ -511,11 +506,11 @@ namespace RT2012.Prepro_RT
                                 aConduitRep.R_rep = aBoucheConduit.R_rep;
                                 aConduitRep.Index_Systeme_Mecanique = aBoucheConduit.Id_Systeme_Mecanique;
                                 aConduitRep.Qrep_rafnoc = -aBoucheConduit.Qspec_rep_rafnoc / heureEnSecondes;
-                                ((List<COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitRep);
+                                ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitRep);
                             }
                             else
                             {
-                                COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage aConduitSouf = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage();
+                                COMETH.COMETH_Data_Bouche_Conduit_Soufflage aConduitSouf = new COMETH.COMETH_Data_Bouche_Conduit_Soufflage();
                                 aConduitSouf.Index = aBoucheConduit.Index;
                                 aConduitSouf.Dugd = aDureeUtilisationGrandDebit;
                                 // Two minus signs cancel, so the blown flow stays positive.
@@ -552,26 +547,26 @@ namespace RT2012.Prepro_RT
                                     {
                                         if (aEmetteur.Is_emetteur_chaud == RT_Oui_Non.Tous_Oui)
                                         {
-                                            COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud aEmetChaud_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
+                                            COMETH.COMETH_Data_Emetteur_Chaud aEmetChaud_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
                                             aEmetChaud_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetChaud_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
-                                            ((List<COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud>)aData_Groupe.Emetteur_Chaud_Collection).Add(aEmetChaud_ComethEntry);
+                                            ((List<COMETH.COMETH_Data_Emetteur_Chaud>)aData_Groupe.Emetteur_Chaud_Collection).Add(aEmetChaud_ComethEntry);
                                         }
                                         if (aEmetteur.Is_emetteur_froid == RT_Oui_Non.Tous_Oui)
                                         {
-                                            COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid aEmetFroid_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Froid(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
+                                            COMETH.COMETH_Data_Emetteur_Froid aEmetFroid_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Froid(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
                                             aEmetFroid_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetFroid_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
-                                            ((List<COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid>)aData_Groupe.Emetteur_Froid_Collection).Add(aEmetFroid_ComethEntry);
+                                            ((List<COMETH.COMETH_Data_Emetteur_Froid>)aData_Groupe.Emetteur_Froid_Collection).Add(aEmetFroid_ComethEntry);
                                         }
                                         if (aEmetteur.Gest_vcv != E_Type_Gestion_Temperature_Ventilation.Inactif)
                                         {
-                                            ((List<COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Ventilateur_Local>)aData_Groupe.Ventilateur_Local_Collection).Add(Convert_Data_Ventilateur_Local(aEmetteur));
+                                            ((List<COMETH.COMETH_Data_Ventilateur_Local>)aData_Groupe.Ventilateur_Local_Collection).Add(Convert_Data_Ventilateur_Local(aEmetteur));
                                         }
                                     }
                                 }
                                 aConduitSouf.Qsouf_rafnoc = aBoucheConduit.Qspec_souf_rafnoc / heureEnSecondes;
-                                ((List<COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitSouf);
+                                ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitSouf);
                             }
                         }
                     }
@@ -592,12 +587,12 @@ namespace RT2012.Prepro_RT
                 IsRelie_Clim = false;
             }
 
-            foreach (COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit aComethBC in ((List<COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection))
+            foreach (COMETH.COMETH_Data_Bouche_Conduit aComethBC in ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection))
                 aComethBC.IsRelieClim = IsRelie_Clim;
 
             // This check runs after every outlet is converted. Emitters already in the group count
             // too, so a group whose emitters all come from elsewhere passes.
-            if (((List<COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid>)aData_Groupe.Emetteur_Froid_Collection).Count == 0 && ((List<COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud>)aData_Groupe.Emetteur_Chaud_Collection).Count == 0)
+            if (((List<COMETH.COMETH_Data_Emetteur_Froid>)aData_Groupe.Emetteur_Froid_Collection).Count == 0 && ((List<COMETH.COMETH_Data_Emetteur_Chaud>)aData_Groupe.Emetteur_Chaud_Collection).Count == 0)
                 throw new InputDataException("Un groupe doit être muni d'au moins un émetteur connecté à une génération.");
         }
         #endregion

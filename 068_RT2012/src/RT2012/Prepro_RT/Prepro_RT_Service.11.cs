@@ -1,28 +1,19 @@
 using System;
 using System.Linq;
 using COMETH.Data.Entree.Bat;
-using COMETH.Data.Entree.Ven.Data_Entree_Air;
 using COMETH.Data.Entree.Ven.Data_Permeabilite;
 using COMETH.Moteur.Bat.Zone;
 using COMETH.Moteur.Ven;
-using COMETH.Moteur.Ven.Bouche_Conduit;
-using COMETH.Moteur.Ven.Entree_Air;
-using COMETH.Moteur.Ven.Permeabilite;
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
 using RT2012.Entree.Ven;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using RT2012.Typologie;
-using COMETH.Data.Entree.Ven.Data_Brasseur_Air;
-using COMETH.Data.Entree.Bat.Data_Zone;
-using COMETH.Data.Entree.Bat.Data_Groupe;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique;
-using COMETH.Data.Entree.Ven.Data_PAC;
 using RT2012.Entree.Bat;
 using COMETH.Data.Entree.Ven.Data_Puits_Climatique;
 using COMETH.Data.Entree.Ven.Data_Puits_Hydraulique;
-using COMETH.Data.Entree.Ven.Data_Bouche_Conduit;
-using COMETH.Data.Meteo;
+using COMETH;
 
 /// <summary>
 /// Prépocessing de la ventilation
@@ -30,7 +21,7 @@ using COMETH.Data.Meteo;
 
 namespace RT2012.Prepro_RT
 {
-    internal partial class Prepro_RT_Service : COMETH.Moteur.COMETH_Objet
+    internal partial class Prepro_RT_Service : COMETH.COMETH_Objet
     {
         #region Méthodes Privées
 

@@ -2,11 +2,8 @@ using System;
 using System.Collections.Generic;
 using STD = System.Math;
 using RT2012;
-using RT2012.Data;
 using RT2012.Entree;
 using RT2012.Entree.Ven;
-using RT2012.Entree.PAC;
-using RT2012.Interface.Util;
 using RT2012.Typologie;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
@@ -14,20 +11,10 @@ using COMETH;
 using COMETH.Moteur;
 using COMETH.Data;
 using COMETH.Data.Entree;
-using COMETH.Data.Entree.Ven.Data_Bouche_Conduit;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique;
-using COMETH.Data.Entree.PAC.Data_Pompe_A_Chaleur;
 using System.Linq;
-using RT2012_Moteur;
-using GARTARA.ERT.Logging;
-using COMETH.Service;
-using COMETH.Service.Aux;
-using GARTARA.Simulateur.ServiceInterface.Diagnostic.CompilationError;
 using System.Xml.Linq;
-using RT2012.Interface.Sortie;
-using RT2012.Interface.Sortie.Ventilation;
 using System.ComponentModel.Composition;
-using GARTARA.Simulateur.ServiceInterface.Launch;
 
 
 namespace RT2012.Prepro_RT

@@ -1,18 +1,9 @@
+using RT2012.Extensions;
+using RT2012.Extensions.Distribution_Groupe_Chaud;
+using COMETH;
 namespace RT2012.Prepro_RT
 {
-    using COMETH.Data.Entree.Dis.Data_Distribution_CTA;
-    using COMETH.Data.Entree.Dis.Data_Distribution_Groupe;
-    using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe;
     using COMETH.Data.Entree.Gen;
-    using COMETH.DLL.HD.CStateChauffage;
-    using COMETH.DLL.HD.CStateClim;
-    using COMETH.Moteur.Dis.Distribution_CTA.Gestion_Regulation_CTA;
-    using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_CTA;
-    using COMETH_Data_Lib.Enumerations.Gen;
-    using Extensions;
-    using Extensions.Distribution_CTA;
-    using Extensions.Distribution_Groupe_Chaud;
-    using Extensions.Generateur;
     using RT2012.Entree.Dis;
     using System;
     using System.Collections.Generic;
@@ -174,13 +165,13 @@ namespace RT2012.Prepro_RT
             return lReturn;
         }
 
-        internal COMETH.Data.Entree.Dis.Data_Distribution_Groupe_ECS.COMETH_Data_Distribution_Groupe_ECS Convert_Data_Distribution_Groupe_ECS(
+        internal COMETH.COMETH_Data_Distribution_Groupe_ECS Convert_Data_Distribution_Groupe_ECS(
         RT_Data_Distribution_Groupe_ECS a_RT_Data_Dist_Second_ECS,
         RT_Usage aUsage,
         double agr_em_e,
         E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
-            COMETH.Data.Entree.Dis.Data_Distribution_Groupe_ECS.COMETH_Data_Distribution_Groupe_ECS lData_Dist_Second_Chaud = new COMETH.Data.Entree.Dis.Data_Distribution_Groupe_ECS.COMETH_Data_Distribution_Groupe_ECS();
+            COMETH.COMETH_Data_Distribution_Groupe_ECS lData_Dist_Second_Chaud = new COMETH.COMETH_Data_Distribution_Groupe_ECS();
             lData_Dist_Second_Chaud.Index = a_RT_Data_Dist_Second_ECS.Index;
             lData_Dist_Second_Chaud.Name = a_RT_Data_Dist_Second_ECS.Name;
 

@@ -3,34 +3,18 @@ using System.Collections.Generic;
 using System.Linq;
 using COMETH.Extensions.Enums;
 using COMETH.Extensions.Enums.Bat.Baie;
-using COMETH.Extensions.Noeud;
 using COMETH.Moteur;
 using COMETH.Moteur.Bat.Ascenseur;
-using COMETH.Data.Entree.Bat.Data_Batiment;
-using COMETH.Data.Entree.Bat.Data_Espace_Tampon;
-using COMETH.Data.Entree.Bat.Data_Zone;
-using COMETH.Data.Entree.Cfg;
-using COMETH.Data.Entree.Eex;
-using COMETH.Data.Entree.Eex.Data_Masque;
-using COMETH.Data.Entree.Exigences;
-using COMETH.Data.Entree.Pv.Data_Photovoltaique;
 using RT2012.Entree.Bat;
-using RT2012.Entree.Cfg;
-using RT2012.Entree.Cfg.Tables;
-using PPE = COMETH.Moteur.Bat.Pont_Passerelle;
+
 using RT2012.Entree.Eex;
 using RT2012.Entree.Pv;
 using G = COMETH.Moteur.Bat.Groupe;
 using RT2012.Extensions.EspaceTampon;
 using RT2012.Extensions.PlugOut;
 using RT2012.Extensions.Enums;
-using COMETH.Extensions.Enums.Bat.Pont;
-using COMETH.Data.Entree.Bat.Mobilete;
-using RT2012.Extensions.Outils;
-using RT2012.Extensions.Data_Altitude;
 using RT2012.Extensions;
-using RT2012.Entree.Util;
-using RT2012.Entree.Prem;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {

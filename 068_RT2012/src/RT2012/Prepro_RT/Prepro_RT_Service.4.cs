@@ -1,21 +1,19 @@
 using System;
 using System.Collections.Generic;
-using COMETH.Data.Entree.Bat.Data_Inertie;
-using COMETH.Data.Entree.Bat.Data_Lineaire;
 using COMETH.Data.Entree.Bat.Data_Paroi_Opaque;
-using COMETH.Data.Entree.Eex.Data_Masque;
 using COMETH.Moteur;
 using COMETH.Moteur.Constantes;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
+using COMETH;
 
 
 
 namespace RT2012.Prepro_RT
 {
-    internal partial class Prepro_RT_Service : COMETH.Moteur.COMETH_Objet
+    internal partial class Prepro_RT_Service : COMETH.COMETH_Objet
     {
 
         #region Fonctions Internal.
@@ -28,7 +26,7 @@ namespace RT2012.Prepro_RT
         ///<param name="a_RT_Data_Inertie">Donnée d'entrée inertie maître</param>
         ///<param name="a_Agr">Valeur de du zoning</param>
 
-        internal COMETH.Data.Entree.Bat.Data_Inertie.COMETH_Data_Inertie Convert_Data_Inertie(RT_Data_Inertie a_RT_Data_Inertie, double a_Agr, E_Mode_de_calcul aMode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal COMETH.COMETH_Data_Inertie Convert_Data_Inertie(RT_Data_Inertie a_RT_Data_Inertie, double a_Agr, E_Mode_de_calcul aMode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             COMETH_Data_Inertie l_COMETH_Data_Inertie;
             l_COMETH_Data_Inertie = new COMETH_Data_Inertie();
@@ -286,7 +284,7 @@ namespace RT2012.Prepro_RT
         ///<param name="aCollect_COMETH_Data_Masque_Collection"> Collection des masque </param>
 
 
-        internal COMETH.Data.Entree.Bat.Data_Lineaire.COMETH_Data_Lineaire Convert_Data_Lineaire(RT_Data_Lineaire a_RT_Data_Lineaire, RT_Data_Simu a_RT_Data_Simu, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<Double> aCollect_Ori_Alpha, List<Double> aCollect_Ori_Beta, Double aLl, Double aAlpha, Double aBeta, bool aIs_Climatise)
+        internal COMETH.COMETH_Data_Lineaire Convert_Data_Lineaire(RT_Data_Lineaire a_RT_Data_Lineaire, RT_Data_Simu a_RT_Data_Simu, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<Double> aCollect_Ori_Alpha, List<Double> aCollect_Ori_Beta, Double aLl, Double aAlpha, Double aBeta, bool aIs_Climatise)
         {
             COMETH_Data_Lineaire l_Lineaire = new COMETH_Data_Lineaire();
             int[] l_Id_Mas = null;
@@ -391,7 +389,7 @@ namespace RT2012.Prepro_RT
         ///<param name="aCollect_COMETH_Data_Masque_Collection"> Collection des masque </param>
         ///<param name="aCollect_Ori_Beta">Collection des orientations, inclinaisons des parois opaques.</param>
 
-        internal COMETH.Data.Entree.Bat.Data_Paroi_Opaque.COMETH_Data_Paroi_Opaque Convert_Data_Paroi_Opaque(RT_Data_Paroi_Opaque a_RT_Data_Paroi, RT_Data_Simu a_RT_Data_Simu, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<Double> aCollect_Ori_Alpha, List<Double> aCollect_Ori_Beta, bool aIs_Climatise)
+        internal COMETH.COMETH_Data_Paroi_Opaque Convert_Data_Paroi_Opaque(RT_Data_Paroi_Opaque a_RT_Data_Paroi, RT_Data_Simu a_RT_Data_Simu, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<Double> aCollect_Ori_Alpha, List<Double> aCollect_Ori_Beta, bool aIs_Climatise)
         {
             COMETH_Data_Paroi_Opaque l_Paroi = new COMETH_Data_Paroi_Opaque();
             l_Paroi.Index = a_RT_Data_Paroi.Index;

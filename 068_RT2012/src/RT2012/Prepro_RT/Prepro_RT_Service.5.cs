@@ -1,25 +1,11 @@
 using System;
 using System.Collections.Generic;
 using System.ComponentModel.Composition.Hosting;
-using COMETH.Data.Entree.Bat.Base;
-using COMETH.Data.Entree.Bat.Data_Groupe;
-using COMETH.Data.Entree.Bat.Data_Zone;
-using COMETH.Data.Entree.Bat.Data_Zone_Extensif;
-using COMETH.Data.Entree.Ven.Data_Bouche_Conduit;
 using COMETH.Data.Entree.Ven.Data_Puits_Climatique;
 using COMETH.Data.Entree.Ven.Data_Puits_Hydraulique;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Naturelle_Hybride;
-using COMETH.Data.Entree.Ven.Data_Ventilation_Naturelle_Hybride.Data_Ouvrant;
-using COMETH.Data.Entree.Ven.Data_Ventilation_Naturelle_Hybride.Data_Ouvrant_Automatique;
-using COMETH.Data.Prepro.Prepro_Typologie;
-using COMETH.Modelisation.Ventilation.MH;
-using COMETH.Modelisation.Ventilation.Multizone;
 using COMETH.Moteur;
-using COMETH.Moteur.Bat.Masque;
-using COMETH.Moteur.Bat.Surface_Vitree;
-using COMETH.Moteur.Ven.Bouche_Conduit;
-using COMETH.Moteur.Ven.Puits_Climatique;
 using COMETH.Moteur.Ven.Puits_Hydraulique;
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
 using RT2012.Entree.Bat;
@@ -28,16 +14,8 @@ using RT2012.Entree.Ven;
 using System.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.ExtensionsManager;
-using RT2012.Extensions.Conversion;
 using RT2012.Extensions.Enums;
-using RT2012.Extensions.Ventilation_Mecanique;
-using COMETH.Data.Entree.Bat.Data_Chauffage_Combustion;
-using COMETH.Data.Entree.Bat.Data_Eclairage;
-using COMETH.Data.Entree.Bat.Data_ECS;
-using COMETH.Data.Entree.Bat.Data_Liaison_Solaire;
-using COMETH.Data.Entree.Bat.Data_Pac_Geoth;
-using COMETH.Data.Entree.Eex;
-using COMETH.Data.Entree.Eex.Data_Masque;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {

@@ -1,7 +1,3 @@
-using COMETH_Data_Lib.Enumerations.Sic;
-using COMETH_DLL.Data_Input;
-using RT2012.CoreMicroC;
-using RT2012.Entree.Aut;
 using RT2012.Entree.Dis;
 using RT2012.Entree.Emi;
 using RT2012.Entree.Gen;

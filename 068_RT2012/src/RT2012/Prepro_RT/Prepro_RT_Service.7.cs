@@ -4,15 +4,13 @@ using RT2012.Typologie;
 using RT2012.Entree.Ecl;
 using RT2012.Entree.Emi;
 using RT2012.Extensions;
-using COMETH.Data.Entree.Ecl.Data_Eclairage;
-using COMETH.Data.Entree.Emi.Data_Emetteur;
 using RT2012.Entree.Bat;
-using COMETH.Data.Entree.Ein.Data_Saison;
 using RT2012.Extensions.Enums;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {
-    internal partial class Prepro_RT_Service : COMETH.Moteur.COMETH_Objet
+    internal partial class Prepro_RT_Service : COMETH.COMETH_Objet
     {
         internal COMETH_Data_Eclairage Convert_Data_Eclairage(RT_Data_Zone aData_Zone, RT_Data_Eclairage aRT_Ecl, Typologie_Base aTypologie, double aAgr, E_Mode_de_calcul aMode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {

@@ -1,12 +1,9 @@
 using System;
 using System.Collections.Generic;
 
-using GARTARA.RT2005.Constants;
-using GARTARA.RT2005.Geo;
 
 using COMETH;
 using COMETH.Moteur;
-using COMETH.Equations;
 using COMETH.Extensions;
 using COMETH.Data;
 using System.Linq;
@@ -17,11 +14,7 @@ using RT2012.Extensions.Enums;
 using RT2012.Extensions.ExtensionsManager;
 using RT2012.Extensions.Production_Stockage;
 
-using COMETH.Data.Entree.Data_Entree_Climatique;
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Gen.Data_Gestion_Regulation_Generation;
-using COMETH.Data.Entree.Gen.Data_Production_Stockage.Data_Assemblage_Ballon;
-using COMETH.Data.Entree.Gen.Data_Distribution_Rafraichissement_Direct;
 
 
 namespace RT2012.Prepro_RT

@@ -3,20 +3,10 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 
-using COMETH.Globalite;
 using COMETH.Data;
 using COMETH.Moteur;
-using COMETH.Common;
-using COMETH.Results;
 
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Gen.Data_Gestion_Regulation_Generation;
-using COMETH.Data.Entree.Gen.Data_Source_Amont;
-using COMETH.Data.Entree.Sto.Data_Eau_Chaude;
-using COMETH.Data.Entree.Sto.Data_Echangeur_Ballon;
-using COMETH.Data.Entree.Sto.Data_PCAD;
-using COMETH.Data.Entree.Pv.Data_Photovoltaique;
-using COMETH.Data.Entree.Eex.Data_branche;
 
 using RT2012.Entree.Gen;
 using RT2012.Entree.Eex;
@@ -28,13 +18,14 @@ using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Extensions.ExtensionsManager;
 using RT2012.Extensions.PlugOut;
 using RT2012.Extensions.Enums;
+using COMETH;
 
 
 
 #endregion
 namespace RT2012.Prepro_RT
 {
-    internal class Prepro_RT_Service : COMETH_Objet
+    internal partial class Prepro_RT_Service : COMETH_Objet
     {
 
         /// <summary>

@@ -4,11 +4,7 @@ using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Entree.Dis;
 using RT2012.Extensions.Enums;
-using COMETH.Data.Entree.Dis.Data_Gestion_Distribution_CTA;
-using COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe;
-using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe;
-using COMETH.Data.Entree.Dis.Data_Gestion_Distribution_Groupe;
-using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe_ECS;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {

@@ -1,15 +1,6 @@
 using System;
 using System.Collections.Generic;
 using COMETH.Data.Entree.Bat;
-using COMETH.Data.Entree.Bat.Data_Groupe;
-using COMETH.Data.Entree.Bat.Data_Lineaire;
-using COMETH.Data.Entree.Ein.Data_Apport_Interne;
-using COMETH.Data.Entree.Ecl.Data_Eclairage;
-using COMETH.Data.Entree.Eex;
-using COMETH.Data.Entree.Eex.Data_Masque;
-using COMETH.Data.Entree.Eex.Data_Saison;
-using COMETH.Data.Entree.Emi.Data_Emetteur;
-using COMETH.Data.Entree.Emi.Data_Emetteur_ECS;
 using RT2012.Entree.Bat;
 using RT2012.Extensions;
 using RT2012.Entree.Eex;
@@ -18,14 +9,13 @@ using RT2012.Entree.Ven;
 using RT2012.Extensions.ExtensionsManager;
 using RT2012.Typologie;
 using RT2012.Extensions.Enums;
-using COMETH.Data.Entree.Ven.Data_Aeration;
-using COMETH.Data.Entree.Emi;
 using RT2012.Entree.Ecl;
 using RT2012.Entree.Emi;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {
-    internal partial class Prepro_RT_Service : COMETH.Moteur.COMETH_Objet
+    internal partial class Prepro_RT_Service : COMETH.COMETH_Objet
     {
         #region COMETH_Data_Groupe 
 

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using COMETH.Interfaces;
 using COMETH.Extensions;
 
 using ENUMS = RT2012.Extensions.Enums;
@@ -9,10 +8,7 @@ using RT2012.Typologie;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
 using COMETH.Moteur;
-using COMETH.Data.Entree.Bat.Data_Zone;
-using COMETH.Data.Entree.Bat.Data_Baie;
-using COMETH.Data.Entree.Bat.Data_Gestion_Ouverture;
-using COMETH.Data.Entree.Eex.Data_Masque;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {

@@ -3,6 +3,7 @@ using System.Linq;
 
 using COMETH.Moteur;
 using RT2012.Entree.Ein;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {

@@ -5,6 +5,7 @@ using RT2012.Extensions;
 using RT2012.Entree.Ein;
 using COMETH.Extensions.Outils;
 using System.Globalization;
+using Enums = RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT
 {

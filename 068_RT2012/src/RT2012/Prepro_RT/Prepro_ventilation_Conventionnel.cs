@@ -1,5 +1,6 @@
 using RT2012.Extensions;
 using RT2012.Entree.Ven;
+using Enums = RT2012.Extensions.Enums;
 
 
 namespace RT2012.Prepro_RT

@@ -1,43 +1,21 @@
 using System;
 using System.Collections.Generic;
 using static System.Math;
-using COMETH.Constantes;
 using COMETH.Data.Entree.Bat;
-using COMETH.Data.Entree.Bat.Data_Batiment;
-using COMETH.Data.Entree.Data_Projet;
-using COMETH.Data.Entree.Eex;
-using COMETH.Data.Entree.Metabase;
-using COMETH.Data.Entree.Mur;
-using COMETH.Data.Entree.Sys;
-using COMETH.Data.Entree.Sys.Data_Emission;
-using COMETH.Data.Entree.Sys.Data_CarteR;
-using COMETH.Data.Entree.Sys.Data_Fechr;
-using COMETH.Data.Entree.Sys.Data_Generation;
-using COMETH.Data.Entree.Sys.Data_Production_ECS;
-using COMETH.Data.Entree.Sys.Data_Systeme_Chauffage_Global;
-using COMETH.Data.Entree.Sys.Data_Systeme_PVSansStockage_Global;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Naturelle_Hybride;
-using COMETH.Data.Entree.Ven.Data_Bouche_Conduit;
-using COMETH.Data.Entree.Bat.Data_Fenetre_Froide;
-using RT2012.Entree.Sys.Data_Emission;
-using RT2012.Entree.Sys.Data_CarteR;
-using RT2012.Entree.Sys.Data_Fechr;
-using RT2012.Entree.Sys.Data_Generation;
-using RT2012.Entree.Sys.Data_Production_ECS;
-using RT2012.Entree.Sys.Data_Systeme_Chauffage_Global;
-using RT2012.Entree.Sys.Data_Systeme_PVSansStockage_Global;
 using RT2012.Entree.Ven;
 using RT2012.Extensions;
 using RT2012.Typologie;
 using RT2012.Extensions.Enums;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {
-    internal partial class Prepro_RT_Service : COMETH.Moteur.COMETH_Objet
+    internal partial class Prepro_RT_Service : COMETH.COMETH_Objet
     {
         #region COMETH_Data_Ventilation_Mecanique COMETH_Data.Convert_Data_Ventilation_Mecanique(RT_Data_Zone)
-        internal COMETH_Data_Ventilation_Mecanique Convert_Data_Ventilation_Mecanique(RT2012.Entree.Bat.RT_Data_Zone aDataZone, IRT_Data_Double_Flux a_RT_Data_Ven_Meca, RT2012.Typologie.Typologie_Base aTypologie_Base, E_Mode_de_calcul a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite, RT2012.Entree.Ven.RT_Data_Bouche_Conduit_Collection aBouche_Conduit_Collection, COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Collection all_Bouche_Conduit_Collection)
+        internal COMETH_Data_Ventilation_Mecanique Convert_Data_Ventilation_Mecanique(RT2012.Entree.Bat.RT_Data_Zone aDataZone, IRT_Data_Double_Flux a_RT_Data_Ven_Meca, RT2012.Typologie.Typologie_Base aTypologie_Base, E_Mode_de_calcul a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite, RT2012.Entree.Ven.RT_Data_Bouche_Conduit_Collection aBouche_Conduit_Collection, COMETH.COMETH_Data_Bouche_Conduit_Collection all_Bouche_Conduit_Collection)
         {
             COMETH_Data_VMC_Double_Flux lData = new COMETH_Data_VMC_Double_Flux();
             #region Identification

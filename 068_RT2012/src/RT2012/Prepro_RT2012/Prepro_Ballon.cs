@@ -1,6 +1,3 @@
-using COMETH.Data.Entree.Sto.Data_Eau_Chaude;
-using COMETH.Data.Entree.Sto.Data_PCAD;
-using RT2012_Input_Data;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions.Production_Stockage;
 using RT2012.Entree.Eex;
@@ -8,6 +5,8 @@ using RT2012.Entree.Gen;
 using System;
 using System.Collections.Generic;
 using COMETH.Data.Entree.Gen.Data_Generateur;
+using RT2012.Extensions;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -172,7 +171,7 @@ namespace RT2012.Prepro_RT2012
         /// </summary>
         public static COMETH_Data_Assemblage_Echangeur_Generateur_Ballon Create_Assemblage_Echangeur_Generateur_Base(IRT_Data_Production_Stockage a_RT_Data_Production_Stockage,
                                                                                             List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta,
-                                                                                            E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite, double aVtot = 0)
+                                                                                            E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite, double aVtot = 0)
         {
 
             // A second base source is rejected. Only index 0 is ever converted, so extra entries
@@ -610,7 +609,7 @@ namespace RT2012.Prepro_RT2012
         /// </summary>
         public static COMETH_Data_Assemblage_Ballon_BaseSeule Create_Assemblage_Ballon_BaseSeule(RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS,
                                                                                                 List<double> aCollectOrialpha, List<double> aCollectOribeta,
-                                                                                                E_Mode_Calcul_RT aE_Mode_de_calcul , E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+                                                                                                E_Mode_de_calcul aE_Mode_de_calcul , E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Validation runs before anything is built, so a rejected input produces no partial
             // assembly.
@@ -658,7 +657,7 @@ namespace RT2012.Prepro_RT2012
         // toolkit as_ap_ss_appoint
         public static COMETH_Data_Assemblage_Ballon_AS_Instantane Create_Assemblage_Ballon_Base_AS_Instantane(RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS,
                                                                                                 List<double> aCollectOrialpha, List<double> aCollectOribeta,
-                                                                                                E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+                                                                                                E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Validation runs before anything is built, so a rejected input produces no partial
             // assembly.
@@ -705,7 +704,7 @@ namespace RT2012.Prepro_RT2012
         /// </summary>
         public static COMETH_Data_Assemblage_Ballon_Base_et_Appoint Create_Assemblage_Ballon_Base_et_Appoint(RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS,
                                                                                                 List<double> aCollectOrialpha, List<double> aCollectOribeta, 
-                                                                                                E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+                                                                                                E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             Test_Production_Stockage_ECS(a_RT_Data_Production_Stockage_ECS);
 
@@ -765,7 +764,7 @@ namespace RT2012.Prepro_RT2012
         // type 4 toolkit ss_ap_ch independant 
         public static COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Independant Create_Assemblage_SSC_ap_ch_Independant(RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS,
                                                                                                     List<double> aCollectOrialpha, List<double> aCollectOribeta,
-                                                                                                    E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+                                                                                                    E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             Test_Production_Stockage_ECS(a_RT_Data_Production_Stockage_ECS);
 
@@ -848,7 +847,7 @@ namespace RT2012.Prepro_RT2012
         /// </summary>
         public static COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Raccorde Create_Assemblage_SSC_ap_ch_Raccorde(RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS,
                                                                                                 List<double> aCollectOrialpha, List<double> aCollectOribeta,
-                                                                                                E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+                                                                                                E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             Test_Production_Stockage_ECS(a_RT_Data_Production_Stockage_ECS);
 
@@ -930,7 +929,7 @@ namespace RT2012.Prepro_RT2012
         // toolkit "as_ap_as_ballon"
         public static COMETH_Data_Assemblage_Ballon_AS_Ballon Create_Assemblage_Ballon_AS_Ballon(RT_Data_Production_Stockage a_RT_Data_Production_Stockage_ECS,
                                                                                     List<double> aCollectOrialpha, List<double> aCollectOribeta, 
-                                                                                    E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+                                                                                    E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             Test_Production_Stockage_ECS(a_RT_Data_Production_Stockage_ECS);
 

@@ -2,8 +2,8 @@ using System;
 using System.Linq;
 using RT2012.Entree.Eex;
 using RT2012.Typologie;
-using COMETH.Entree.Local.LocalCadenceur;
 using COMETH.Moteur.Cadenceur;
+using RT2012.Extensions;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -96,11 +96,11 @@ namespace RT2012.Prepro_RT2012
         }
 
 
-        private E_Usage m_Usage;
+        private RT_Usage m_Usage;
         /// <summary>
         /// Retourne ou change la valeur de Usage
         /// </summary>
-        public E_Usage Usage
+        public RT_Usage Usage
         {
             get
             {
@@ -286,10 +286,10 @@ namespace RT2012.Prepro_RT2012
             // values set from outside.
             switch (this.m_Usage)
             {
-                case E_Usage.Maison_individuelle:
+                case RT_Usage.Maison_individuelle:
                     Init_En_Residentiel_Individuel();
                     break;
-                case E_Usage.Residentiel_collectif:
+                case RT_Usage.Residentiel_collectif:
                     Init_En_Residentiel_Collectif();
                     break;
             }

@@ -1,4 +1,3 @@
-using RT2012.Multizone;
 
 namespace RT2012.Prepro_RT2012
 {

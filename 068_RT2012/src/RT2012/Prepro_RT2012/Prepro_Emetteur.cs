@@ -1,7 +1,8 @@
 using System;
 using RT2012.Entree.Emi;
-using RT2012.Multizone;
 using RT2012.Entree.Eex;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -61,17 +62,17 @@ namespace RT2012.Prepro_RT2012
         /// <param name="aRT_Data_Emetteur"></param>
         /// <param name="aMode_de_calcul"></param>
         /// <returns></returns>
-        internal static COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud Convert_Data_Emetteur_Chaud(RT_Data_Emetteur aRT_Data_Emetteur, E_Mode_Calcul_RT aMode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal static COMETH.COMETH_Data_Emetteur_Chaud Convert_Data_Emetteur_Chaud(RT_Data_Emetteur aRT_Data_Emetteur, E_Mode_de_calcul aMode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
 
             Init_Prepro();
-            COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud aCOMETH_Data_Emetteur = new COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud();
+            COMETH.COMETH_Data_Emetteur_Chaud aCOMETH_Data_Emetteur = new COMETH.COMETH_Data_Emetteur_Chaud();
             aCOMETH_Data_Emetteur.Cem = 1;
             switch (aMode_de_calcul)
             {
-                case E_Mode_Calcul_RT.Th_B:       
-                case E_Mode_Calcul_RT.Th_EB:  
-                case E_Mode_Calcul_RT.Tic_ref:
+                case E_Mode_de_calcul.Th_B:       
+                case E_Mode_de_calcul.Th_EB:  
+                case E_Mode_de_calcul.Tic_ref:
                     // Conventional modes ignore the emitter description and use neutral fixed
                     // values.
                     aCOMETH_Data_Emetteur.Delta_Temp_vs = 0;
@@ -81,8 +82,8 @@ namespace RT2012.Prepro_RT2012
                     aCOMETH_Data_Emetteur.Psd = 0.5;
                     aCOMETH_Data_Emetteur.Rat_em = 1;
                     break;
-                case E_Mode_Calcul_RT.Th_C:
-                case E_Mode_Calcul_RT.Th_EC:
+                case E_Mode_de_calcul.Th_C:
+                case E_Mode_de_calcul.Th_EC:
 
                     aCOMETH_Data_Emetteur.Index = aRT_Data_Emetteur.Index;
                     // Delta_Temp_vs_ch
@@ -198,16 +199,16 @@ namespace RT2012.Prepro_RT2012
 
         }
      
-        internal static COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid Convert_Data_Emetteur_Froid(RT_Data_Emetteur aRT_Data_Emetteur, E_Mode_Calcul_RT aMode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal static COMETH.COMETH_Data_Emetteur_Froid Convert_Data_Emetteur_Froid(RT_Data_Emetteur aRT_Data_Emetteur, E_Mode_de_calcul aMode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             Init_Prepro();
-            COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid aCOMETH_Data_Emetteur = new COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid();
+            COMETH.COMETH_Data_Emetteur_Froid aCOMETH_Data_Emetteur = new COMETH.COMETH_Data_Emetteur_Froid();
             aCOMETH_Data_Emetteur.Cem = 1;
             switch (aMode_de_calcul)
             {
-                case E_Mode_Calcul_RT.Th_B:
-                case E_Mode_Calcul_RT.Th_EB:
-                case E_Mode_Calcul_RT.Tic_ref:
+                case E_Mode_de_calcul.Th_B:
+                case E_Mode_de_calcul.Th_EB:
+                case E_Mode_de_calcul.Tic_ref:
                     // Repeats the Cem already set above; the result is the same.
                     aCOMETH_Data_Emetteur.Cem = 1;
                     aCOMETH_Data_Emetteur.Delta_Temp_vs = 0;
@@ -217,8 +218,8 @@ namespace RT2012.Prepro_RT2012
                     aCOMETH_Data_Emetteur.Rat_em = 1;
                     aCOMETH_Data_Emetteur.Psd = 0.5;
                     break;
-                case E_Mode_Calcul_RT.Th_C:
-                case E_Mode_Calcul_RT.Th_EC:
+                case E_Mode_de_calcul.Th_C:
+                case E_Mode_de_calcul.Th_EC:
                     aCOMETH_Data_Emetteur.Index = aRT_Data_Emetteur.Index;
 
                     // Delta_Temp_vs_fr

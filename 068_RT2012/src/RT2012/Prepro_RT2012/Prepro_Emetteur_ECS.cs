@@ -3,6 +3,7 @@ using RT2012.Entree.Emi;
 using RT2012.Typologie;
 using RT2012.Entree.Eex;
 using RT2012.Entree.Bat;
+using RT2012.Extensions;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -85,11 +86,11 @@ namespace RT2012.Prepro_RT2012
         /// </summary>
         /// <param name="a_RT_Data_Emetteur_ECS"></param>
         /// <returns></returns>
-        internal static COMETH.Data.Entree.Emi.Data_Emetteur_ECS.COMETH_Data_Emetteur_ECS Convert_Data(RT_Data_Emetteur_ECS a_RT_Data_Emetteur_ECS,
-            Typologie_Base aTypologie, E_Usage aUsage,
+        internal static COMETH.COMETH_Data_Emetteur_ECS Convert_Data(RT_Data_Emetteur_ECS a_RT_Data_Emetteur_ECS,
+            Typologie_Base aTypologie, RT_Usage aUsage,
             double[] aInd_Vac, double a_Agr_em_e, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
-            COMETH.Data.Entree.Emi.Data_Emetteur_ECS.COMETH_Data_Emetteur_ECS aCOMETH_Data = new COMETH.Data.Entree.Emi.Data_Emetteur_ECS.COMETH_Data_Emetteur_ECS();
+            COMETH.COMETH_Data_Emetteur_ECS aCOMETH_Data = new COMETH.COMETH_Data_Emetteur_ECS();
 
             RT2012.Prepro_RT2012.Prepro_Besoin_ECS aDonnees_Calcul_Besoin_ECS = new Prepro_Besoin_ECS();
 
@@ -150,7 +151,7 @@ namespace RT2012.Prepro_RT2012
             aCOMETH_Data.i_ecs = new double[Nb_pas];
             // For school and university usages, hot water is switched off in time steps where
             // aInd_Vac is 0; aInd_Vac must hold at least Nb_pas values.
-            if (aUsage == E_Usage.Ecole_Primaire || aUsage == E_Usage.Secondaire_partie_jour || aUsage == E_Usage.Secondaire_partie_nuit|| aUsage == E_Usage.Universite)
+            if (aUsage == RT_Usage.Ecole_Primaire || aUsage == RT_Usage.Secondaire_partie_jour || aUsage == RT_Usage.Secondaire_partie_nuit|| aUsage == RT_Usage.Universite)
             {
                 for (int i = 0; i < Nb_pas; i++)
                 {

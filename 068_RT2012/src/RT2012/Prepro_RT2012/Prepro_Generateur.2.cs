@@ -2,21 +2,9 @@ using System;
 using System.Linq;
 using COMETH.Data.Entree.Gen;
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Gen.Data_Reseau;
-using COMETH.Exceptions;
-using COMETH.Moteur.Gen.CalculTheorique;
 using COMETH.Moteur.Gen.Generateur;
-using COMETH.Moteur.Gen.Generateur.Noeud_Distribution;
-using COMETH.Moteur.Gen.Calcul_Reseau;
-using COMETH.Moteur.EcsGen.EcsLib;
-using GARTARA.BaseDonnees.Moteur;
-using ERRE.Data.Entree.ErreData;
-using ERRE.Lib;
-using ERRE.Moteur.Erre;
 using RT2012;
 using RT2012.Entree.Gen;
-using RT2012.Physique.RT_Physic.RT_Physic_Lib;
-using GARTARA.Lib.Physique;
 using RT2012.Extensions;
 
 namespace RT2012.Prepro_RT2012
@@ -30,9 +18,9 @@ namespace RT2012.Prepro_RT2012
         /// RT_Data_Exception, as does a disallowed value status, an efficiency under rendementMin
         /// or a result above 100 % on PCS. Powers are entered in kW.
         /// </summary>
-        static private COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur Create_Generateur_Combustion(RT_Data_Generateur_Combustion a_RT_Data_Generateur_combustion)
+        static private COMETH.COMETH_Data_Generateur Create_Generateur_Combustion(RT_Data_Generateur_Combustion a_RT_Data_Generateur_combustion)
         {
-            COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Combustion l_COMETH_Data_Generateur_combustion;
+            COMETH.COMETH_Data_Generateur_Combustion l_COMETH_Data_Generateur_combustion;
 
             double l_ThetaMax = 0;
             double l_ThetaMin = 0;

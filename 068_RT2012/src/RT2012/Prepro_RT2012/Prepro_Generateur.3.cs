@@ -1,17 +1,16 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using COMETH.Data.Entree.Eex.Data_Masque;
 using COMETH.Data.Entree.Gen.Data_Generateur;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT;
 using COMETH.Moteur.Gen.Generateur;
-using COMETH.Moteur.Utils;
 using RT2012.Entree;
 using RT2012.Entree.Eex;
 using RT2012.Entree.Gen;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Extensions.Enums;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -32,7 +31,7 @@ namespace RT2012.Prepro_RT2012
             IRT_Data_Boucle_Solaire aRT_Data_Boucle_Solaire,
             List<double> aCollect_Ori_Alpha,
             List<double> aCollect_Ori_Beta,
-            E_Mode_Calcul_RT aE_Mode_de_calcul,
+            E_Mode_de_calcul aE_Mode_de_calcul,
             E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // _RT: casting vers l'inteface NORBEMEX
@@ -93,7 +92,7 @@ namespace RT2012.Prepro_RT2012
             RT_Data_Source_Ballon_Base_Boucle_Solaire aRT_Data_Base_Generateur_Boucle_Solaire,
             List<double> aCollect_Ori_Alpha,
             List<double> aCollect_Ori_Beta,
-            E_Mode_Calcul_RT aE_Mode_de_calcul,
+            E_Mode_de_calcul aE_Mode_de_calcul,
             E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             COMETH_Data_Boucle_Solaire lData_Boucle_Solaire = new COMETH_Data_Boucle_Solaire();
@@ -225,7 +224,7 @@ namespace RT2012.Prepro_RT2012
             RT_Data_Boucle_Solaire_ProdCAD aRT_Data_Base_Generateur_Boucle_Solaire,
             List<double> aCollect_Ori_Alpha,
             List<double> aCollect_Ori_Beta,
-            E_Mode_Calcul_RT aE_Mode_de_calcul,
+            E_Mode_de_calcul aE_Mode_de_calcul,
             E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             COMETH_Data_Boucle_Solaire lData_Boucle_Solaire = new COMETH_Data_Boucle_Solaire();
@@ -454,12 +453,12 @@ namespace RT2012.Prepro_RT2012
                 // With a declared-default status, on/off cycling is forced whatever
                 // Fonctionnement_Compresseur holds. Because of this, the continuous-mode branch
                 // above can still fill LRcontmin.
-                aData_Generateur_Thermodynamique.Fonctionnement_Compresseur = E_Type_Fonctionnement_Compresseur.Fonctionnement_cycle_marche_arrêt_compresseur;
+                aData_Generateur_Thermodynamique.Fonctionnement_Compresseur = E_Fonctionnement_Compresseur.Fonctionnement_cycle_marche_arrêt_compresseur;
             }
             else
             {
                 // Enum-to-enum cast, so both enums must keep matching numeric values.
-                aData_Generateur_Thermodynamique.Fonctionnement_Compresseur = (E_Type_Fonctionnement_Compresseur)aRT_Generateur_Thermodynamique.Fonctionnement_Compresseur;
+                aData_Generateur_Thermodynamique.Fonctionnement_Compresseur = (E_Fonctionnement_Compresseur)aRT_Generateur_Thermodynamique.Fonctionnement_Compresseur;
             }
 
             // Enum-to-enum cast, so both enums must keep matching numeric values.

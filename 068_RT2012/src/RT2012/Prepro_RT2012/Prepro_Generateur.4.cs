@@ -1,22 +1,12 @@
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Gen.Data_Generateur.Chaudiere.Combustible;
-using COMETH.Data.Entree.Gen.Data_Generateur.EECS.Combustible;
-using COMETH.Data.Entree.Gen.Data_Generateur.EF;
-using COMETH.Data.Entree.Gen.Data_Generateur.PAC;
-using COMETH.Data.Entree.Gen.Data_Generateur.Poele.Combustible;
-using COMETH.Data.Entree.Gen.Data_Generateur.Radiateur.Combustible;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Chauffage;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Refroidissement;
 using COMETH.Moteur.Gen.Generateur;
 using RT2012.Entree.Gen;
-using RT2012.Entree.Gen.Chaud;
-using RT2012.Entree.Gen.EF;
-using RT2012.Entree.Gen.Refroid;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using System;
 using System.Linq;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {

@@ -1,6 +1,4 @@
 using System;
-using GARTARA.RT.DataManager.BaseDonnees;
-using GARTARA.RT.DataManager.Params;
 
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;

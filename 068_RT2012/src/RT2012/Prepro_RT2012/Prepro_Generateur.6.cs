@@ -7,6 +7,7 @@ using RT2012.Entree.Gen;
 using RT2012.Extensions;
 
 using RT2012.Extensions.Enums;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {

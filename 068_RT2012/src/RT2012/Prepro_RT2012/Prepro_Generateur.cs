@@ -7,6 +7,8 @@ using RT2012.Extensions.Boucle_Solaire;
 using COMETH.Moteur.Gen.Generateur;
 using System;
 using System.Collections.Generic;
+using RT2012.Extensions.Enums;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -21,7 +23,7 @@ namespace RT2012.Prepro_RT2012
         /// <param name="aE_Mode_de_calcul">Mode de calcul</param>
         /// <param name="aType_Etude_Sensibilite">Type d'étude de sensibilité</param>
         /// <returns>Retourne l'objet du générateur de la bonne casse RT200.COMETH</returns>
-        public static NORBEMEX_Data_Generateur Create_Generateur(IRT_Data_Generateur aRT_Data_Generateur, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        public static NORBEMEX_Data_Generateur Create_Generateur(IRT_Data_Generateur aRT_Data_Generateur, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // The order of the tests matters: the concrete solar-loop classes are tried before the
             // extension interfaces, so a type matching both takes the concrete path.

@@ -15,15 +15,15 @@ namespace RT2012.Prepro_RT2012
         /// method also writes into entries of all_Bouche_Conduit_Collection, so calling it twice on
         /// the same collection applies those changes twice.
         /// </summary>
-        internal static COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Ventilation_Mecanique Convert_Data(RT2012.Entree.Ven.RT_Data_Ventilation_Mecanique a_RT_Data_Ven_Meca, RT2012.Typologie.Typologie_Base aTypologie_Base, RT2012.Entree.Eex.E_Mode_Calcul_RT a_Mode, RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite, RT2012.Entree.Ven.RT_Data_Bouche_Conduit_Collection aBouche_Conduit_Collection, COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Collection all_Bouche_Conduit_Collection)
+        internal static COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Ventilation_Mecanique Convert_Data(RT2012.Entree.Ven.RT_Data_Ventilation_Mecanique a_RT_Data_Ven_Meca, RT2012.Typologie.Typologie_Base aTypologie_Base, RT2012.Extensions.Enums.E_Mode_de_calcul a_Mode, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite, RT2012.Entree.Ven.RT_Data_Bouche_Conduit_Collection aBouche_Conduit_Collection, COMETH.COMETH_Data_Bouche_Conduit_Collection all_Bouche_Conduit_Collection)
         {
             // Stays null when the mode is Th_C or Th_EC but the ventilation type matches none of
             // the four branches, and null is then returned.
             COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Ventilation_Mecanique sortie = null;
 
-            if (a_Mode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_B 
-                || a_Mode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EB
-                || a_Mode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Tic_ref)
+            if (a_Mode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_B 
+                || a_Mode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EB
+                || a_Mode == RT2012.Extensions.Enums.E_Mode_de_calcul.Tic_ref)
             {
                 // In these modes the real unit is ignored and a single exchanger is used, with
                 // index 1 and efficiency 0.5.
@@ -31,7 +31,7 @@ namespace RT2012.Prepro_RT2012
                 (sortie as COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Echangeur_BBIO).Index = 1;
                 (sortie as COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique.COMETH_Data_Echangeur_BBIO).Epsilon = 0.5;
             }
-            else if (a_Mode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_C || a_Mode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EC)
+            else if (a_Mode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_C || a_Mode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EC)
             {
                 // Each branch below builds its own output type. The night-cooling fields
                 // (Is_Rafnoc and Param_Rafnoc_*) are copied at the end of every branch because
@@ -59,17 +59,17 @@ namespace RT2012.Prepro_RT2012
 
                         // Only the first terminal is looked at. The later terminals of the same
                         // unit do not change which power pair is chosen.
-                        COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit aBouche_Conduit = (COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit)
+                        COMETH.COMETH_Data_Bouche_Conduit aBouche_Conduit = (COMETH.COMETH_Data_Bouche_Conduit)
                             (all_Bouche_Conduit_Collection.GetElementAtIndex(aBouche_Conduit_Collection[0].Index));
 
                         // If the first terminal is neither extract nor supply, both slots keep
                         // their default value of 0.
-                        if (aBouche_Conduit is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris)
+                        if (aBouche_Conduit is COMETH.COMETH_Data_Bouche_Conduit_Repris)
                         {
                             aPvent[0] = a_RT_Data_Ven_Meca.Pvent_rep_inocc;
                             aPvent[1] = a_RT_Data_Ven_Meca.Pvent_rep_occ;
                         }
-                        else if (aBouche_Conduit is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage)
+                        else if (aBouche_Conduit is COMETH.COMETH_Data_Bouche_Conduit_Soufflage)
                         {
                             aPvent[0] = a_RT_Data_Ven_Meca.Pvent_souf_inocc;
                             aPvent[1] = a_RT_Data_Ven_Meca.Pvent_souf_occ;
@@ -126,14 +126,14 @@ namespace RT2012.Prepro_RT2012
 
                                 // The terminal is fetched from the shared engine collection, so
                                 // the scaling below changes that shared object in place.
-                                COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit aBouche_Conduit = (COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit)(
+                                COMETH.COMETH_Data_Bouche_Conduit aBouche_Conduit = (COMETH.COMETH_Data_Bouche_Conduit)(
                                     all_Bouche_Conduit_Collection.GetElementAtIndex(aRT_Bouche.Index));
 
-                                if (aBouche_Conduit is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris)
+                                if (aBouche_Conduit is COMETH.COMETH_Data_Bouche_Conduit_Repris)
                                 {
-                                    (aBouche_Conduit as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris).Qv_rep_fuites *= tempRegul;
+                                    (aBouche_Conduit as COMETH.COMETH_Data_Bouche_Conduit_Repris).Qv_rep_fuites *= tempRegul;
                                 }
-                                else if (aBouche_Conduit is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage)
+                                else if (aBouche_Conduit is COMETH.COMETH_Data_Bouche_Conduit_Soufflage)
                                 {
                                     // Low-pressure systems accept extract terminals only. A supply
                                     // terminal stops the conversion, even if some extract leakages
@@ -152,11 +152,11 @@ namespace RT2012.Prepro_RT2012
 
                         // As in the non-residential case, the first terminal decides whether the
                         // extract or the supply weighting applies.
-                        COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit aBouche_Conduit_2 = (
-                            (COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit)(
+                        COMETH.COMETH_Data_Bouche_Conduit aBouche_Conduit_2 = (
+                            (COMETH.COMETH_Data_Bouche_Conduit)(
                             all_Bouche_Conduit_Collection.GetElementAtIndex(aBouche_Conduit_Collection[0].Index)));
 
-                        if (aBouche_Conduit_2 is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris)
+                        if (aBouche_Conduit_2 is COMETH.COMETH_Data_Bouche_Conduit_Repris)
                         {
                             // The weekly average of peak power over the peak hours and base power
                             // over the remaining hours. With peak 100, base 40 and 14 peak hours:
@@ -166,7 +166,7 @@ namespace RT2012.Prepro_RT2012
                             // periods.
                             aPvent[1] = aPvent[0];
                         }
-                        else if (aBouche_Conduit_2 is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage)
+                        else if (aBouche_Conduit_2 is COMETH.COMETH_Data_Bouche_Conduit_Soufflage)
                         {
                             aPvent[0] = (a_RT_Data_Ven_Meca.Pvent_pointe_souf * T_occ_tps_occ_regl_global + a_RT_Data_Ven_Meca.Pvent_base_souf * (T_T_occ_tps_occ - T_occ_tps_occ_regl_global)) / T_T_occ_tps_occ;
                             aPvent[1] = aPvent[0];
@@ -424,7 +424,7 @@ namespace RT2012.Prepro_RT2012
                     {
                         // The cast uses as, so an entry of another type would fail here with a
                         // null reference.
-                        if ((all_Bouche_Conduit_Collection.GetElementAtIndex(aRT_Bouche.Index) as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit).Have_Emetteur)
+                        if ((all_Bouche_Conduit_Collection.GetElementAtIndex(aRT_Bouche.Index) as COMETH.COMETH_Data_Bouche_Conduit).Have_Emetteur)
                         {
                             aBouche_Have_Emetteur = true;
                             break;
@@ -435,7 +435,7 @@ namespace RT2012.Prepro_RT2012
                     {
                         foreach (RT_Data_Bouche_Conduit aRT_Bouche in aBouche_Conduit_Collection)
                         {
-                            (all_Bouche_Conduit_Collection.GetElementAtIndex(aRT_Bouche.Index) as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit).Have_Emetteur = true;
+                            (all_Bouche_Conduit_Collection.GetElementAtIndex(aRT_Bouche.Index) as COMETH.COMETH_Data_Bouche_Conduit).Have_Emetteur = true;
                         }
                     }
 
@@ -499,10 +499,10 @@ namespace RT2012.Prepro_RT2012
                     {
                         // The engine entry sharing this terminal's index decides whether the
                         // extract or the supply rules apply.
-                        COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit aBouche_Conduit = (COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit)
+                        COMETH.COMETH_Data_Bouche_Conduit aBouche_Conduit = (COMETH.COMETH_Data_Bouche_Conduit)
                        (all_Bouche_Conduit_Collection.GetElementAtIndex(aRT_Bouche.Index));
 
-                        if (aBouche_Conduit is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris)
+                        if (aBouche_Conduit is COMETH.COMETH_Data_Bouche_Conduit_Repris)
                         {
                             // Extract terminals need both pre-heating extract flows.
                             if (aRT_Bouche.Qv_rep_CH_occ == 0)
@@ -514,7 +514,7 @@ namespace RT2012.Prepro_RT2012
                                 throw new RT_Data_Exception("Le débit de reprise pour le préchauffage en inoccupation ne peut pas être nul", a_RT_Data_Ven_Meca, "Qv_rep_CH_inocc");
                             }
                         }
-                        else if (aBouche_Conduit is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage)
+                        else if (aBouche_Conduit is COMETH.COMETH_Data_Bouche_Conduit_Soufflage)
                         {
                             // Supply terminals need both pre-heating supply flows.
                             if (aRT_Bouche.Qv_souf_CH_occ == 0)
@@ -539,7 +539,7 @@ namespace RT2012.Prepro_RT2012
                     {
                         foreach (RT_Data_Bouche_Conduit aRT_Bouche in aBouche_Conduit_Collection)
                         {
-                            (all_Bouche_Conduit_Collection.GetElementAtIndex(aRT_Bouche.Index) as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit).Have_Emetteur = true;
+                            (all_Bouche_Conduit_Collection.GetElementAtIndex(aRT_Bouche.Index) as COMETH.COMETH_Data_Bouche_Conduit).Have_Emetteur = true;
                         }
                     }
 
@@ -556,16 +556,16 @@ namespace RT2012.Prepro_RT2012
                             // though they are in this collection.
                             if (aRT_Bouche.Id_Systeme_Mecanique == a_RT_Data_Ven_Meca.Index)
                             {
-                                COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit aBouche_Conduit = (COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit)
+                                COMETH.COMETH_Data_Bouche_Conduit aBouche_Conduit = (COMETH.COMETH_Data_Bouche_Conduit)
                                 (all_Bouche_Conduit_Collection.GetElementAtIndex(aRT_Bouche.Index));
 
-                                if (aBouche_Conduit is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris)
+                                if (aBouche_Conduit is COMETH.COMETH_Data_Bouche_Conduit_Repris)
                                 {
-                                    q_rep_min_occ += (aBouche_Conduit as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris).Qrep_rafnoc;
+                                    q_rep_min_occ += (aBouche_Conduit as COMETH.COMETH_Data_Bouche_Conduit_Repris).Qrep_rafnoc;
                                 }
-                                else if (aBouche_Conduit is COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage)
+                                else if (aBouche_Conduit is COMETH.COMETH_Data_Bouche_Conduit_Soufflage)
                                 {
-                                    q_souf_min_occ += (aBouche_Conduit as COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage).Qsouf_rafnoc;
+                                    q_souf_min_occ += (aBouche_Conduit as COMETH.COMETH_Data_Bouche_Conduit_Soufflage).Qsouf_rafnoc;
                                 }
                             }
                         }

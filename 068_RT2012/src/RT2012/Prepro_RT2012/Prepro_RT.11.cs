@@ -1,8 +1,6 @@
 using System;
 using System.Collections.Generic;
 using RT2012.Extensions;
-using COMETH.Data.Entree.Ven.Data_Bouche_Conduit;
-using COMETH.Data.Entree.Data_Projet;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Naturelle_Hybride;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique;
 using RT2012.Entree.Bat;
@@ -13,6 +11,8 @@ using RT2012.Entree.Ven;
 using RT2012.Entree.Eex;
 using RT2012.Simu;
 using RT2012.Constantes;
+using COMETH;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -29,7 +29,7 @@ namespace RT2012.Prepro_RT2012
         /// <returns>Données de la ventilation mécanique transformées</returns>
         internal static COMETH_Data_Ventilation_Mecanique Convert_Data(IRT_Data_Double_Flux a_RT_Data_Ven_Meca,
                                                                        Typologie_Base aTypologie_Base,
-                                                                       E_Mode_Calcul_RT a_Mode,
+                                                                       E_Mode_de_calcul a_Mode,
                                                                        E_Type_Etude_Sensibilite aType_Etude_Sensibilite,
                                                                        RT_Data_Bouche_Conduit_Collection aBouche_Conduit_Collection,
                                                                        COMETH_Data_Bouche_Conduit_Collection all_Bouche_Conduit_Collection)

@@ -2,10 +2,11 @@ using System;
 using RT2012.Entree.Eex;
 using RT2012.Entree.Bat;
 using RT2012.Extensions;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT2012
 {
-    internal static class Prepro_RT
+    internal static partial class Prepro_RT
     {
         /// <summary>
         /// Returns how many runs the project needs. Set_Calcul_Mode maps indices 0 to result - 1,
@@ -111,9 +112,9 @@ namespace RT2012.Prepro_RT2012
         /// Simu.Type_Etude_Sensibilite for that run. aMode_Calcul_E should be the value produced by
         /// Set_Calcul_Iteration. Each call reports the run to the status display.
         /// </summary>
-        public static E_Mode_Calcul_RT Set_Calcul_Mode(RT_Data_Projet aRT_Data_Projet, int lSimulTime, E_Mode_Calcul_E aMode_Calcul_E)
+        public static E_Mode_de_calcul Set_Calcul_Mode(RT_Data_Projet aRT_Data_Projet, int lSimulTime, E_Mode_Calcul_E aMode_Calcul_E)
         {
-            E_Mode_Calcul_RT lModCalc = E_Mode_Calcul_RT.Th_B;
+            E_Mode_de_calcul lModCalc = E_Mode_de_calcul.Th_B;
             // The Th_BCE test keeps every Th_BCE run in this branch, even after the first runs
             // switch Option_Sensibilite to the Bbio study below.
             if ((aRT_Data_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite || aRT_Data_Projet.Simu.Mode == RT_Mode_de_calcul.Th_BCE))
@@ -123,11 +124,11 @@ namespace RT2012.Prepro_RT2012
                 aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                 if (aRT_Data_Projet.Simu.Mode == RT_Mode_de_calcul.Th_B)
                 {
-                    lModCalc = E_Mode_Calcul_RT.Th_B;
+                    lModCalc = E_Mode_de_calcul.Th_B;
                 }
                 else if (aRT_Data_Projet.Simu.Mode == RT_Mode_de_calcul.Th_C)
                 {
-                    lModCalc = E_Mode_Calcul_RT.Th_C;
+                    lModCalc = E_Mode_de_calcul.Th_C;
                 }
                 else if (aRT_Data_Projet.Simu.Mode == RT_Mode_de_calcul.Th_E)
                 {
@@ -141,7 +142,7 @@ namespace RT2012.Prepro_RT2012
                     // Set_Mode_E starting at 0.
                     if (lSimulTime < lTeSimChgmtMeteo) // T conv avec chgt meteo
                     {
-                        lModCalc = E_Mode_Calcul_RT.Th_B;
+                        lModCalc = E_Mode_de_calcul.Th_B;
                         // The cast keeps the numeric value, so every value of the variant enum
                         // must equal a member of E_Type_Etude_Sensibilite. Enum.GetValues returns
                         // values sorted by value, which decides which run gets which variant.
@@ -155,11 +156,11 @@ namespace RT2012.Prepro_RT2012
                     {
                         aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         aRT_Data_Projet.Simu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lModCalc = E_Mode_Calcul_RT.Th_B;
+                        lModCalc = E_Mode_de_calcul.Th_B;
                     }
                     else if (lSimulTime == lTeSimChgmtMeteo + 1)
                     {
-                        lModCalc = E_Mode_Calcul_RT.Th_C;
+                        lModCalc = E_Mode_de_calcul.Th_C;
                     }
                     else
                     {
@@ -173,7 +174,7 @@ namespace RT2012.Prepro_RT2012
             }
             else if (aRT_Data_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Etude_Sensibilite_Bbio_Sans_Apport_Solaire_Lumineux)
             {
-                lModCalc = E_Mode_Calcul_RT.Th_B;
+                lModCalc = E_Mode_de_calcul.Th_B;
                 if (lSimulTime < E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)).Length)
                 {
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = (E_Type_Etude_Sensibilite)E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)).GetValue(lSimulTime);
@@ -186,7 +187,7 @@ namespace RT2012.Prepro_RT2012
             }
             else if (aRT_Data_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Etude_Sensibilite_Bbio)
             {
-                lModCalc = E_Mode_Calcul_RT.Th_B;
+                lModCalc = E_Mode_de_calcul.Th_B;
                 int lTeSimChgmtMeteo = E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)).Length;
                 if (lSimulTime < lTeSimChgmtMeteo) // T conv avec chgt meteo
                 {
@@ -218,7 +219,7 @@ namespace RT2012.Prepro_RT2012
 
                 if (lSimulTime < lTeSimChgmtMeteo) // T conv avec modif meteo
                 {
-                    lModCalc = E_Mode_Calcul_RT.Th_B;
+                    lModCalc = E_Mode_de_calcul.Th_B;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = (E_Type_Etude_Sensibilite)E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)).GetValue(lSimulTime);
                 }
                 else if (lSimulTime < lTeSimOptB) //  simu option Etude_Sensibilite_Bbio
@@ -228,7 +229,7 @@ namespace RT2012.Prepro_RT2012
                 }
                 else if (lSimulTime < lTeSimOptC) // simu option sensi
                 {
-                    lModCalc = E_Mode_Calcul_RT.Th_C;
+                    lModCalc = E_Mode_de_calcul.Th_C;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = (E_Type_Etude_Sensibilite)E_Type_Etude_Sensibilite_C.GetValues(typeof(E_Type_Etude_Sensibilite_C)).GetValue(lSimulTime - lTeSimOptB);
                 }
                 else if (lSimulTime < lTeSimOptE) // simu option sensi
@@ -239,13 +240,13 @@ namespace RT2012.Prepro_RT2012
                         // The alternation reads the previous run's mode from Simu.Mode_Calcul_RT.
                         // This method never sets that field, so it must hold the last run's mode
                         // before each call.
-                        if (aRT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB)
+                        if (aRT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB)
                         {
-                            lModCalc = E_Mode_Calcul_RT.Th_EC;
+                            lModCalc = E_Mode_de_calcul.Th_EC;
                         }
                         else
                         {
-                            lModCalc = E_Mode_Calcul_RT.Th_EB;
+                            lModCalc = E_Mode_de_calcul.Th_EB;
                         }
                         // With two E scenarios each variant takes two runs in a row, Th_EB then
                         // Th_EC, so the offset is halved. Offsets 0 and 1 use variant 0, and
@@ -267,24 +268,24 @@ namespace RT2012.Prepro_RT2012
                     // The closing conventional runs are Th_B, Th_C, Tic_ref, then the E mode, with
                     // Th_EC only when there are two scenarios. An index past lTeSimOptE + 4
                     // returns Th_B and leaves Type_Etude_Sensibilite as it was.
-                    lModCalc = E_Mode_Calcul_RT.Th_B;
+                    lModCalc = E_Mode_de_calcul.Th_B;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                 }
                 else if (lSimulTime == lTeSimOptE + 1)
                 {
-                    lModCalc = E_Mode_Calcul_RT.Th_C;
+                    lModCalc = E_Mode_de_calcul.Th_C;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                 }
                 else if (lSimulTime == lTeSimOptE + 2)
                 {
-                    lModCalc = E_Mode_Calcul_RT.Tic_ref;
+                    lModCalc = E_Mode_de_calcul.Tic_ref;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                 }
                 else if (lSimulTime == lTeSimOptE + 3)
                 {
                     if (aMode_Calcul_E == E_Mode_Calcul_E.Calcul_ThRef_ThEB_ThEC)
                     {
-                        lModCalc = E_Mode_Calcul_RT.Th_EB;
+                        lModCalc = E_Mode_de_calcul.Th_EB;
                     }
                     else
                     {
@@ -294,7 +295,7 @@ namespace RT2012.Prepro_RT2012
                 }
                 else if (lSimulTime == lTeSimOptE + 4)
                 {
-                    lModCalc = E_Mode_Calcul_RT.Th_EC;
+                    lModCalc = E_Mode_de_calcul.Th_EC;
                     aRT_Data_Projet.Simu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                 }
                 COMETH.COMETH_Status.Status.Declenche_Status("Etude de sensibilité en cours : " + lModCalc.ToString().Replace("_","-") + " - " + aRT_Data_Projet.Simu.Type_Etude_Sensibilite.ToString().Replace("_", " "));
@@ -311,43 +312,43 @@ namespace RT2012.Prepro_RT2012
         /// Index 0 is the Tic_ref run for the three modes tested here. Any mode or index not
         /// matched returns Th_EB.
         /// </summary>
-        private static E_Mode_Calcul_RT Set_Mode_E(int lSimulTime, E_Mode_Calcul_E aMode_Calcul_E)
+        private static E_Mode_de_calcul Set_Mode_E(int lSimulTime, E_Mode_Calcul_E aMode_Calcul_E)
         {
             if (aMode_Calcul_E == E_Mode_Calcul_E.Calcul_ThEB)
             {
                 if (lSimulTime == 0)
                 {
-                    return E_Mode_Calcul_RT.Tic_ref;
+                    return E_Mode_de_calcul.Tic_ref;
                 }
-                return E_Mode_Calcul_RT.Th_EB;
+                return E_Mode_de_calcul.Th_EB;
             }
             else if (aMode_Calcul_E == E_Mode_Calcul_E.Calcul_ThRef_ThEC)
             {
                 if (lSimulTime == 0)
                 {
-                    return E_Mode_Calcul_RT.Tic_ref;
+                    return E_Mode_de_calcul.Tic_ref;
                 }
                 else if (lSimulTime == 1)
                 {
-                    return E_Mode_Calcul_RT.Th_EC;
+                    return E_Mode_de_calcul.Th_EC;
                 }
             }
             else if (aMode_Calcul_E == E_Mode_Calcul_E.Calcul_ThRef_ThEB_ThEC)
             {
                 if (lSimulTime == 0)
                 {
-                    return E_Mode_Calcul_RT.Tic_ref;
+                    return E_Mode_de_calcul.Tic_ref;
                 }
                 else if (lSimulTime == 1)
                 {
-                    return E_Mode_Calcul_RT.Th_EB;
+                    return E_Mode_de_calcul.Th_EB;
                 }
                 else if (lSimulTime == 2)
                 {
-                    return E_Mode_Calcul_RT.Th_EC;
+                    return E_Mode_de_calcul.Th_EC;
                 }
             }
-            return E_Mode_Calcul_RT.Th_EB;
+            return E_Mode_de_calcul.Th_EB;
         }
     }
 }

@@ -1,13 +1,11 @@
 using System;
 using System.Collections.Generic;
-using RentaRo_Lib.Generics;
-using CSTB.RT2012_Utils_Lib;
 using RT2012.Extensions;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
 using RT2012.Constantes;
 using COMETH.Data.Entree.Bat.Data_Paroi_Opaque;
-using COMETH.Data.Entree.Eex.Data_Masque;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -99,17 +97,17 @@ namespace RT2012.Prepro_RT2012
                 lRes.Uk_Beta = luk_Beta3;
             }
 
-            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.RT || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C)
+            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C)
             {
                 lRes.Sfk=a_RT_Data_Paroi.Sf_ck;
                 lRes.Sf_Vk = a_RT_Data_Paroi.Sfc_Vk;
             }
-            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC)
+            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EC)
             {
                 lRes.Sfk=a_RT_Data_Paroi.Sf_ek;
                 lRes.Sf_Vk = a_RT_Data_Paroi.Sfe_Vk;
             }
-            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref )
+            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref )
             {
                 // Tic_ref ignores the wall's solar factors and uses a fixed 0.02.
                 lRes.Sfk = 0.02;

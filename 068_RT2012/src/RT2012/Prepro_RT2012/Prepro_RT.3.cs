@@ -1,25 +1,19 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using GARTARA.RT2012;
-using COMETH.Data.Entree.Eex.Data_Masque;
-using COMETH.Data.Bat.Data_Puits_Climatique;
-using COMETH.Data.Entree.Bat.Data_Zone;
 using RT2012.Entree.Bat;
 using RT2012.Extensions;
-using COMETH.Data.Entree.Ven.Data_Unite_Distribution;
-using COMETH.Data.Entree.Ven.Data_Bouche_Conduit;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique;
 using RT2012.Entree.Ven;
-using COMETH.Data.Entree.Bat.Data_Groupe;
 using COMETH.Data.Entree.Ven.Data_Ventilation_Naturelle_Hybride;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {
     static partial class Prepro_RT
     {
 
-        internal static COMETH.Data.Entree.Bat.Data_Zone.COMETH_Data_Zone Convert_Data(RT_Data_Zone a_RT_Data_Zone, RT2012.Entree.Eex.RT_Data_Simu aRT_Data_Simu, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, RT2012.Entree.Eex.E_Classe_Altitude aAltitude)
+        internal static COMETH.COMETH_Data_Zone Convert_Data(RT_Data_Zone a_RT_Data_Zone, RT2012.Entree.Eex.RT_Data_Simu aRT_Data_Simu, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, RT2012.Entree.Eex.E_Classe_Altitude aAltitude)
         {
 
             // The zone and the project are unlocked only for the duration of the Is_Traversant
@@ -31,13 +25,13 @@ namespace RT2012.Prepro_RT2012
             // For these overnight and continuous-occupancy usages, Is_Traversant is forced to Non
             // no matter what was entered. This overwrites the source zone itself, not only the
             // converted copy.
-            if (a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Occupation_Continue ||
-                a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Hotel_1_etoile_partie_nuit ||
-                a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Hotel_2_etoile_partie_nuit ||
-                a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Hotel_3_etoile_partie_nuit ||
-                 a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Hotel_4_etoile_partie_nuit ||
-                 a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Residence_medicalisee ||
-                 a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Residence_Etudiante)
+            if (a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Occupation_Continue ||
+                a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Hotel_1_etoile_partie_nuit ||
+                a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Hotel_2_etoile_partie_nuit ||
+                a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Hotel_3_etoile_partie_nuit ||
+                 a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Hotel_4_etoile_partie_nuit ||
+                 a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Residence_medicalisee ||
+                 a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Residence_Etudiante)
             {
                 a_RT_Data_Zone.Is_Traversant = RT_Oui_Non.Non;
             }
@@ -47,14 +41,14 @@ namespace RT2012.Prepro_RT2012
 
             var lRes_COMETH_Data_Zone = new COMETH_Data_Zone();
 
-            RT2012.Entree.Eex.E_Mode_Calcul_RT laMode_Calcul_RT = aRT_Data_Simu.Mode_Calcul_RT;
+            RT2012.Extensions.Enums.E_Mode_de_calcul laMode_Calcul_RT = aRT_Data_Simu.Mode_Calcul_RT;
             string laDepartement = aRT_Data_Simu.Departement;
 
             lRes_COMETH_Data_Zone.Index = a_RT_Data_Zone.Index;
 
             // Housing usages must have a positive SHON_RT and at least one dwelling. Other usages
             // skip both checks, so a zero or negative SHON_RT or NB_logement passes for them.
-            if (a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Residentiel_collectif || a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Maison_individuelle)
+            if (a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Residentiel_collectif || a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Maison_individuelle)
             {
                 if (a_RT_Data_Zone.SHON_RT <= 0.0)
                 {
@@ -73,7 +67,7 @@ namespace RT2012.Prepro_RT2012
 
             foreach (RT_Data_Groupe lRT_Data_Groupe in a_RT_Data_Zone.Groupe_Collection)
             {
-                if (a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Residentiel_collectif || a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Maison_individuelle)
+                if (a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Residentiel_collectif || a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Maison_individuelle)
                 {
                     lTotal_Shon_Shab_Surt += lRT_Data_Groupe.SHAB;
                 }
@@ -94,7 +88,7 @@ namespace RT2012.Prepro_RT2012
                 int i = 0;
                 foreach (RT_Data_Groupe lRT_Data_Groupe in a_RT_Data_Zone.Groupe_Collection)
                 {
-                    if (a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Residentiel_collectif || a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.Maison_individuelle)
+                    if (a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Residentiel_collectif || a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.Maison_individuelle)
                     {
                         larr_Proportion[i] = (float)(lRT_Data_Groupe.SHAB / lTotal_Shon_Shab_Surt);
                     }
@@ -106,7 +100,7 @@ namespace RT2012.Prepro_RT2012
                 }
             }
 
-            if (a_RT_Data_Zone.Usage == RT2012.Typologie.E_Usage.NON_RENSEIGNE)
+            if (a_RT_Data_Zone.Usage == RT2012.Extensions.RT_Usage.NON_RENSEIGNE)
             {
                 throw new RT_Data_Exception("L'usage de la zone n'est pas renseigné.", a_RT_Data_Zone);
             }
@@ -146,60 +140,60 @@ namespace RT2012.Prepro_RT2012
                     lPocc = 0.0; lPderog = 0.0;
                     switch (a_RT_Data_Zone.Usage)
                     {
-                        case RT2012.Typologie.E_Usage.Maison_individuelle:
-                        case RT2012.Typologie.E_Usage.Bureaux:
-                        case RT2012.Typologie.E_Usage.Hopital_partie_jour:
+                        case RT2012.Extensions.RT_Usage.Maison_individuelle:
+                        case RT2012.Extensions.RT_Usage.Bureaux:
+                        case RT2012.Extensions.RT_Usage.Hopital_partie_jour:
                             lPocc = 0.5; lPderog = 0.25;
                             break;
 
-                        case RT2012.Typologie.E_Usage.Residentiel_collectif:
+                        case RT2012.Extensions.RT_Usage.Residentiel_collectif:
                             lPocc = 0.7; lPderog = 0.25;
                             break;
 
-                        case RT2012.Typologie.E_Usage.Creche_garderie_pouponniere:
-                        case RT2012.Typologie.E_Usage.Ecole_Primaire:
-                        case RT2012.Typologie.E_Usage.Secondaire_partie_jour:
-                        case RT2012.Typologie.E_Usage.Universite:
+                        case RT2012.Extensions.RT_Usage.Creche_garderie_pouponniere:
+                        case RT2012.Extensions.RT_Usage.Ecole_Primaire:
+                        case RT2012.Extensions.RT_Usage.Secondaire_partie_jour:
+                        case RT2012.Extensions.RT_Usage.Universite:
                             lPocc = 0.7; lPderog = 0.4;
                             break;
 
-                        case RT2012.Typologie.E_Usage.Secondaire_partie_nuit:
-                        case RT2012.Typologie.E_Usage.Occupation_Continue:
-                        case RT2012.Typologie.E_Usage.Hotel_1_2_etoile_partie_jour:
-                        case RT2012.Typologie.E_Usage.Hotel_3_4_etoile_partie_jour:
+                        case RT2012.Extensions.RT_Usage.Secondaire_partie_nuit:
+                        case RT2012.Extensions.RT_Usage.Occupation_Continue:
+                        case RT2012.Extensions.RT_Usage.Hotel_1_2_etoile_partie_jour:
+                        case RT2012.Extensions.RT_Usage.Hotel_3_4_etoile_partie_jour:
 
-                        case RT2012.Typologie.E_Usage.Hotel_1_etoile_partie_nuit:
-                        case RT2012.Typologie.E_Usage.Hotel_2_etoile_partie_nuit:
-                        case RT2012.Typologie.E_Usage.Hotel_3_etoile_partie_nuit:
-                        case RT2012.Typologie.E_Usage.Hotel_4_etoile_partie_nuit:
-                        case RT2012.Typologie.E_Usage.Residence_medicalisee:
-                        case RT2012.Typologie.E_Usage.Hopital_partie_nuit:
-                        case RT2012.Typologie.E_Usage.Residence_Etudiante:
+                        case RT2012.Extensions.RT_Usage.Hotel_1_etoile_partie_nuit:
+                        case RT2012.Extensions.RT_Usage.Hotel_2_etoile_partie_nuit:
+                        case RT2012.Extensions.RT_Usage.Hotel_3_etoile_partie_nuit:
+                        case RT2012.Extensions.RT_Usage.Hotel_4_etoile_partie_nuit:
+                        case RT2012.Extensions.RT_Usage.Residence_medicalisee:
+                        case RT2012.Extensions.RT_Usage.Hopital_partie_nuit:
+                        case RT2012.Extensions.RT_Usage.Residence_Etudiante:
                             lPocc = 0.8; lPderog = 0.25;
                             break;
 
-                        case RT2012.Typologie.E_Usage.Restauration_continue:
-                        case RT2012.Typologie.E_Usage.Restauration_1_Repas_Jour_5_7:
-                        case RT2012.Typologie.E_Usage.Restauration_2_Repas_Jour_6_7:
-                        case RT2012.Typologie.E_Usage.Restauration_2_repas_Jour_7_7:
-                        case RT2012.Typologie.E_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
-                        case RT2012.Typologie.E_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
+                        case RT2012.Extensions.RT_Usage.Restauration_continue:
+                        case RT2012.Extensions.RT_Usage.Restauration_1_Repas_Jour_5_7:
+                        case RT2012.Extensions.RT_Usage.Restauration_2_Repas_Jour_6_7:
+                        case RT2012.Extensions.RT_Usage.Restauration_2_repas_Jour_7_7:
+                        case RT2012.Extensions.RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
+                        case RT2012.Extensions.RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
 
                             lPocc = 0.9; lPderog = 0.1;
                             break;
 
-                        case RT2012.Typologie.E_Usage.Centre_commercial_Magasin_ZI:
-                        case RT2012.Typologie.E_Usage.Industrie_3_87j_7j:
-                        case RT2012.Typologie.E_Usage.Industrie_8_18:
+                        case RT2012.Extensions.RT_Usage.Centre_commercial_Magasin_ZI:
+                        case RT2012.Extensions.RT_Usage.Industrie_3_87j_7j:
+                        case RT2012.Extensions.RT_Usage.Industrie_8_18:
                             lPocc = 0.7; lPderog = 0.1;
                             break;
-                        case RT2012.Typologie.E_Usage.Gymnase_Sportif_Scolaire:
-                        case RT2012.Typologie.E_Usage.Aerogare:
-                        case RT2012.Typologie.E_Usage.Gymnase_Municipal_Privee:
+                        case RT2012.Extensions.RT_Usage.Gymnase_Sportif_Scolaire:
+                        case RT2012.Extensions.RT_Usage.Aerogare:
+                        case RT2012.Extensions.RT_Usage.Gymnase_Municipal_Privee:
                             lPocc = 0.9; lPderog = 0.0;
                             break;
 
-                        case RT2012.Typologie.E_Usage.Tribunal:
+                        case RT2012.Extensions.RT_Usage.Tribunal:
                             lPocc = 0.5; lPderog = 0.1;
                             break;
                     }
@@ -263,7 +257,7 @@ namespace RT2012.Prepro_RT2012
             }
             // The EA data is converted only in the Th_C and Th_EC modes. Permeability is converted
             // in every mode.
-            if (laMode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_C || laMode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EC)
+            if (laMode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_C || laMode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EC)
             {
                 Convert_Data_EA(a_RT_Data_Zone, lRes_COMETH_Data_Zone, lRes_COMETH_Data_Zone.Typologie);
             }
@@ -282,7 +276,7 @@ namespace RT2012.Prepro_RT2012
 
             // In the Th_B, Th_EB and Tic_ref modes, the user's ventilations are ignored. A single
             // default ventilation is built and given every bouche in the zone.
-            if (laMode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_B || laMode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EB || laMode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Tic_ref)
+            if (laMode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_B || laMode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EB || laMode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Tic_ref)
             {
 
                 COMETH_Data_Ventilation_Mecanique lCOMETH_Data_Ventilation_Mecanique = new COMETH_Data_Ventilation_Mecanique();
@@ -292,7 +286,7 @@ namespace RT2012.Prepro_RT2012
 
                 lRes_COMETH_Data_Zone.Ventilation_Mecanique_Collection.Add(lCOMETH_Data_Ventilation_Mecanique);
             }
-            else if (laMode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_C || laMode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EC)
+            else if (laMode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_C || laMode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EC)
             {
 
                 // In the Th_C and Th_EC modes, each ventilation is checked against the bouches
@@ -564,7 +558,7 @@ namespace RT2012.Prepro_RT2012
             lCOMETH_Data_Bouche_Conduit_Collection = null;
 
 
-            if (laMode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_C || laMode_Calcul_RT == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EC)
+            if (laMode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_C || laMode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EC)
             {
                 // In the Th_C and Th_EC modes, each ground-air exchanger must be referenced by at
                 // least one ventilation through Id_Puits_Climatique. A single-flow extract

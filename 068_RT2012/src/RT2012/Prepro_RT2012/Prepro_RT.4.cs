@@ -1,5 +1,4 @@
 using COMETH.Data.Entree;
-using COMETH.Data.Entree.Data_Projet;
 using RT2012.Entree;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Dis;
@@ -10,7 +9,6 @@ using RT2012.Entree.Ven;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
-using RT2012.Extensions.Distribution_Intergroupe_Froid;
 using RT2012.Extensions.Distribution_Intergroupe_Mixte;
 using RT2012.Extensions.Distribution_Groupe_Chaud;
 using RT2012.Extensions.Distribution_Groupe_ECS;
@@ -18,19 +16,13 @@ using RT2012.Extensions.Distribution_Groupe_Froid;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions.ExtensionsManager;
 using RT2012.Extensions.Production_Stockage;
-using RT2012.Prepro_RT2012.Utilitaire;
 using RT2012.Typologie;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using COMETH.Data.Entree.Dis.Data_Distribution_CTA;
-using COMETH.Data.Entree.Dis.Data_Distribution_Groupe_ECS;
-using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe;
-using COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe;
-using COMETH.Data.Entree.Sto.Data_Eau_Chaude;
-using COMETH.Data.Entree.Sto.Data_PCAD;
-using COMETH.Data.Entree.Dis.Data_Distribution_Groupe;
+
 using COMETH.Data.Entree.Gen.Data_Generateur;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -76,7 +68,7 @@ namespace RT2012.Prepro_RT2012
             // PCAD, generation and intergroup-network wiring and checks run only in these two
             // modes. In any other mode only buildings are converted, and generation and network
             // collections are ignored even when filled.
-            if (a_RT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C || a_RT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC)
+            if (a_RT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C || a_RT_Data_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EC)
             {
                 #region PCAD
 
@@ -116,7 +108,7 @@ namespace RT2012.Prepro_RT2012
                                             double l_Ratio;
 
                                             // Le RT de l'émetteur définit une surface / le RT du groupe définit une SURT 
-                                            if (l_RT_Data_Zone.Usage == E_Usage.Residentiel_collectif || l_RT_Data_Zone.Usage == E_Usage.Maison_individuelle)
+                                            if (l_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif || l_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
                                             {
                                                 // The ratio is a surface in m². Residential usages
                                                 // use the group's SHAB and all other usages use
@@ -316,7 +308,7 @@ namespace RT2012.Prepro_RT2012
                                                 double l_Ratio;
 
                                                 // Le RT de l'émetteur définit une surface / le RT du groupe définit une SURT 
-                                                if (l_RT_Data_Zone.Usage == E_Usage.Residentiel_collectif || l_RT_Data_Zone.Usage == E_Usage.Maison_individuelle)
+                                                if (l_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif || l_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
                                                 {
                                                     l_Ratio = l_RT_Data_Groupe.SHAB * l_RT_Data_Emetteur_ECS.Rat_em_e;
                                                 }
@@ -843,7 +835,7 @@ namespace RT2012.Prepro_RT2012
                                                 NORBEMEX_Data_Distribution_Intergroupe_ECS l_COMETH_Data_Distribution_Intergroupe_ECS = ((COMETH_Data_Generation)(object)l_COMETH_Data_Projet.Generation_Collection.GetElementAtIndex(l_COMETH_Projet_Extension.Id_Gen)).Gestion_Regulation_Generation.Dist_Primaire_ECS_Collection.GetElementAtIndex(l_COMETH_Projet_Extension.Index);
                                                 double l_Ratio;
                                                 // Le RT de l'émetteur définit une surface / le RT du groupe définit une SURT 
-                                                if (l_RT_Data_Zone.Usage == E_Usage.Residentiel_collectif || l_RT_Data_Zone.Usage == E_Usage.Maison_individuelle)
+                                                if (l_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif || l_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
                                                 {
                                                     l_Ratio = l_RT_Data_Groupe.SHAB * l_RT_Data_Emetteur_ECS.Rat_em_e;
                                                 }

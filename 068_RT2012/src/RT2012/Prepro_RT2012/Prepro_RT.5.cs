@@ -7,13 +7,9 @@ using RT2012.Typologie;
 using RT2012.Entree.Eex;
 using COMETH.Data;
 using COMETH.Moteur;
-using COMETH.Typologie;
-using COMETH.Data.Entree.Dis.Data_Distribution_CTA;
-using COMETH.Data.Entree.Dis.Data_Gestion_Distribution_CTA;
-using COMETH.Data.Entree.Dis.Data_Distribution_Groupe;
-using COMETH.Data.Entree.Dis.Data_Distribution_Groupe_ECS;
-using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe_ECS;
-using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe;
+
+using RT2012.Extensions;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -178,7 +174,7 @@ namespace RT2012.Prepro_RT2012
             double[] Temp_Entree_Groupe = new double[aDist_Second_Chaud_Collection.Count];
             // Each item in the list is cast to the concrete group class. An item of another class
             // implementing the interface throws InvalidCastException.
-            foreach (COMETH.Data.Entree.Dis.Data_Distribution_Groupe.COMETH_Data_Distribution_Groupe_Chaud aDist_Gr_Ch in aDist_Second_Chaud_Collection)
+            foreach (COMETH.COMETH_Data_Distribution_Groupe_Chaud aDist_Gr_Ch in aDist_Second_Chaud_Collection)
             {
                 // on calcul la température d'entrée groupe
                 Temp_Entree_Groupe[i] = Math.Max(aDist_Gr_Ch.Gestion_Regulation_Chaud.Theta_Dep_Dim
@@ -202,7 +198,7 @@ namespace RT2012.Prepro_RT2012
         /// <param name="a_RT_Data_Dist_Second_ECS"></param>
         /// <param name="aUsage"></param>
         /// <param name="agr_em_e"></param>
-        internal static COMETH_Data_Distribution_Groupe_ECS Convert_Data(RT_Data_Distribution_Groupe_ECS a_RT_Data_Dist_Second_ECS, E_Usage aUsage, double agr_em_e, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal static COMETH_Data_Distribution_Groupe_ECS Convert_Data(RT_Data_Distribution_Groupe_ECS a_RT_Data_Dist_Second_ECS, RT_Usage aUsage, double agr_em_e, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             COMETH_Data_Distribution_Groupe_ECS a_Second_Data_Distribution_Groupe_ECS = new COMETH_Data_Distribution_Groupe_ECS();
 
@@ -219,7 +215,7 @@ namespace RT2012.Prepro_RT2012
             //---Chapelet---------
             if (a_RT_Data_Dist_Second_ECS.delta_lvc == E_Valeur_Defaut_Distribution_Secondaire.Valeur_Par_Defaut)
             {
-                if (aUsage == E_Usage.Enseignement || aUsage == E_Usage.Hotellerie)
+                if (aUsage == RT_Usage.Enseignement || aUsage == RT_Usage.Hotellerie)
                 {
                     a_Second_Data_Distribution_Groupe_ECS.l_vc_2nd_e = (6 * agr_em_e / (0.8 * 100));
                 }

@@ -1,32 +1,27 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using COMETH.Data.Entree.Dis;
-using COMETH.Data.Entree.Ecl;
-using COMETH.Data.Entree.Eex;
+
 using COMETH.Moteur.Dis;
 using RT2012.Constantes;
 using RT2012.Entree.Dis;
 using RT2012.Entree.Ecl;
 using RT2012.Extensions;
 using RT2012.Extensions.PlugOut;
-using RT2012.Prepro_RT2012.Extensions;
 using RT2012.Entree.Eex;
-using RT2012.Entree.Sol;
 using RT2012.Typologie;
-using RT2012.Typologie.Extensions;
 using RT2012.Extensions.Enums;
-using COMETH_Data_Gestion_Regulation_Groupe_Chaud = COMETH.Data.Entree.Dis.Data_Gestion_Distribution_Groupe.COMETH_Data_Gestion_Regulation_Groupe_Chaud;
-using COMETH_Data_Gestion_Regulation_Groupe_Froid = COMETH.Data.Entree.Dis.Data_Gestion_Distribution_Groupe.COMETH_Data_Gestion_Regulation_Groupe_Froid;
-using COMETH_Data_Gestion_Regulation_Intergroupe_Chaud = COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe.COMETH_Data_Gestion_Regulation_Intergroupe_Chaud;
-using COMETH_Data_Gestion_Regulation_Intergroupe_Froid = COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe.COMETH_Data_Gestion_Regulation_Intergroupe_Froid;
-using E_Fonction_Prim = COMETH.Moteur.Dis.Gestion_Regulation_Distribution_Intergroupe.E_Fonction_Prim;
-using COMETH_Data_Eclairage = COMETH.Data.Entree.Ecl.Data_Eclairage.COMETH_Data_Eclairage;
-using COMETH_Data_Masque_Horizontal = COMETH.Data.Entree.Eex.Data_Masque.COMETH_Data_Masque_Horizontal;
-using COMETH_Data_Masque_Vert_Droite = COMETH.Data.Entree.Eex.Data_Masque.COMETH_Data_Masque_Vert_Droite;
-using COMETH_Data_Masque_Vert_Gauche = COMETH.Data.Entree.Eex.Data_Masque.COMETH_Data_Masque_Vert_Gauche;
-using COMETH_Data_Masque_Lointain_Azimutal = COMETH.Data.Entree.Eex.Data_Masque.COMETH_Data_Masque_Lointain_Azimutal;
-using COMETH_Data_Masque_Lointain_Vertical = COMETH.Data.Entree.Eex.Data_Masque.COMETH_Data_Masque_Lointain_Vertical;
+using COMETH_Data_Gestion_Regulation_Groupe_Chaud = COMETH.COMETH_Data_Gestion_Regulation_Groupe_Chaud;
+using COMETH_Data_Gestion_Regulation_Groupe_Froid = COMETH.COMETH_Data_Gestion_Regulation_Groupe_Froid;
+using COMETH_Data_Gestion_Regulation_Intergroupe_Chaud = COMETH.COMETH_Data_Gestion_Regulation_Intergroupe_Chaud;
+using COMETH_Data_Gestion_Regulation_Intergroupe_Froid = COMETH.COMETH_Data_Gestion_Regulation_Intergroupe_Froid;
+using E_Fonction_Prim = RT2012.Extensions.E_Fonction_Prim;
+using COMETH_Data_Eclairage = COMETH.COMETH_Data_Eclairage;
+using COMETH_Data_Masque_Horizontal = COMETH.COMETH_Data_Masque_Horizontal;
+using COMETH_Data_Masque_Vert_Droite = COMETH.COMETH_Data_Masque_Vert_Droite;
+using COMETH_Data_Masque_Vert_Gauche = COMETH.COMETH_Data_Masque_Vert_Gauche;
+using COMETH_Data_Masque_Lointain_Azimutal = COMETH.COMETH_Data_Masque_Lointain_Azimutal;
+using COMETH_Data_Masque_Lointain_Vertical = COMETH.COMETH_Data_Masque_Lointain_Vertical;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -163,7 +158,7 @@ namespace RT2012.Prepro_RT2012
         /// calculation mode and building type. Only Th_B, Th_EB and Tic_ref (first branch) and Th_C
         /// and Th_EC (second branch) are accepted; any other mode throws NotSupportedException.
         /// </summary>
-        internal static COMETH_Data_Eclairage Convert_Data(RT_Data_Eclairage aRT_Ecl, Typologie_Base aTypologie, double aAgr, RT2012.Entree.Eex.E_Mode_Calcul_RT aMode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal static COMETH_Data_Eclairage Convert_Data(RT_Data_Eclairage aRT_Ecl, Typologie_Base aTypologie, double aAgr, RT2012.Extensions.Enums.E_Mode_de_calcul aMode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             var vCOMETH_Data_Eclairage = new COMETH_Data_Eclairage();
 
@@ -175,7 +170,7 @@ namespace RT2012.Prepro_RT2012
             // In these modes the user's power, management and dimming are replaced by fixed values
             // for the building type. Bedrooms in the listed lodging types get 4, hotel bedrooms
             // get 4.65, and dwellings get 1.4 with a single non-fractioned management.
-            if (aMode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_B || aMode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EB  || aMode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Tic_ref )
+            if (aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_B || aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EB  || aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.Tic_ref )
             {
                 if (aTypologie is Typologie_Residentiel)
                 {
@@ -241,7 +236,7 @@ namespace RT2012.Prepro_RT2012
 
                  
             }
-            else if (aMode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_C || aMode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EC)
+            else if (aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_C || aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EC)
             {                      
               // This table is indexed by (int)Eff_immo_projet further down. Any enum value outside
               // 0..4 throws IndexOutOfRangeException.
@@ -408,7 +403,7 @@ namespace RT2012.Prepro_RT2012
         /// order, the collection position of each converted mask. An identical mask already present
         /// (is_Exist) is reused rather than duplicated, so several walls can point to one entry.
         /// </summary>
-        internal static int[] Convert_Data(NORBEMEX_Data_Masque_Collection aData_Masque_Collection, Data_Masque_Collection aRT_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, double aalpha, double abeta, RT2012.Entree.Eex.E_Mode_Calcul_RT aE_Mode_de_calcul)
+        internal static int[] Convert_Data(NORBEMEX_Data_Masque_Collection aData_Masque_Collection, Data_Masque_Collection aRT_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, double aalpha, double abeta, RT2012.Extensions.Enums.E_Mode_de_calcul aE_Mode_de_calcul)
         {
             var vRazVerticaux = new List<int>();
             
@@ -419,7 +414,7 @@ namespace RT2012.Prepro_RT2012
                 // In Tic_ref mode near masks (horizontal and vertical side) are skipped and only
                 // distant masks are registered. Mask types not matched by any test add no entry to
                 // the result.
-                if (aE_Mode_de_calcul != RT2012.Entree.Eex.E_Mode_Calcul_RT.Tic_ref)
+                if (aE_Mode_de_calcul != RT2012.Extensions.Enums.E_Mode_de_calcul.Tic_ref)
                 {
                     if (aRT_Data_Masque is RT_Data_Masque_Horizontal)
                     {

@@ -1,17 +1,12 @@
 using System;
 using System.Collections.Generic;
 
-using COMETH.Data.Entree.Ein.Data_Saison;
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Gen.Data_Gestion_Regulation_Generation;
-using COMETH.Data.Entree.Eex.Data_Masque;
 
 using COMETH.Moteur.Emi.Emetteur;
 
 
-using COMETH.Data.Entree.Emi.Data_Emetteur;
 
-using Physique.Gaz;
 
 
 using RT2012.Extensions;
@@ -25,6 +20,7 @@ using RT2012.Entree.Eex;
 using RT2012.Entree.Emi;
 using RT2012.Entree.Dis;
 using RT2012.Entree.Gen;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -82,13 +78,13 @@ namespace RT2012.Prepro_RT2012
         {
             COMETH_Data_Saison res = new COMETH_Data_Saison();
             // Residential and continuously occupied usages get ambiance category 3, and every
-            // other usage gets 1. An added E_Usage value falls into category 1 unless it is listed
+            // other usage gets 1. An added RT_Usage value falls into category 1 unless it is listed
             // here.
-            if ((aTypologie.Usage == E_Usage.Maison_individuelle)
-             || (aTypologie.Usage == E_Usage.Residentiel_collectif)
-             || (aTypologie.Usage == E_Usage.Residence_Etudiante)
-             || (aTypologie.Usage == E_Usage.Occupation_Continue)
-             || (aTypologie.Usage == E_Usage.Residence_medicalisee))
+            if ((aTypologie.Usage == RT_Usage.Maison_individuelle)
+             || (aTypologie.Usage == RT_Usage.Residentiel_collectif)
+             || (aTypologie.Usage == RT_Usage.Residence_Etudiante)
+             || (aTypologie.Usage == RT_Usage.Occupation_Continue)
+             || (aTypologie.Usage == RT_Usage.Residence_medicalisee))
             {
                 res.cat_amb = 3;
             }
@@ -190,7 +186,7 @@ namespace RT2012.Prepro_RT2012
         /// <param name="aE_Mode_de_calcul">Identifiant des etudes de sensibilites</param>
         /// <param name="aType_Etude_Sensibilite">enum des types des etudes de sensibilites</param>
         /// <returns></returns>
-        internal static COMETH_Data_Generation Convert_Data(RT_Data_Generation a_RTData_Generation, List<double> aOri_Alpha, List<double> aOri_Beta, E_Mode_Calcul_RT aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal static COMETH_Data_Generation Convert_Data(RT_Data_Generation a_RTData_Generation, List<double> aOri_Alpha, List<double> aOri_Beta, E_Mode_de_calcul aE_Mode_de_calcul, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             int nbre_generateur = 0;
             COMETH_Data_Generation res = new COMETH_Data_Generation();

@@ -2,22 +2,10 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using COMETH;
-using bct;
-using Input_Output;
 
 using COMETH.Data.Entree.Ven;
-using COMETH.Data.Entree.Ven.Data_Aeration;
-using COMETH.Data.Entree.Ven.Data_Bouche_Conduit;
-using COMETH.Data.Entree.Ven.Data_Reseau_Soufflage_Extraction;
-using COMETH.Data.Entree.Sto.Data_Eau_Chaude;
-using COMETH.Data.Entree.Sto.Data_PCAD;
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Gen.Data_Source_Amont;
-using COMETH.Data.Entree.Sto.Data_Ballon;
-using COMETH.Data.Entree.Sto.Data_Echangeur_Ballon;
-using COMETH.Data.Entree.Bat.Data_Groupe;
 
-using COMETH.Data.Entree.Pv.Data_Photovoltaique;
 using RT2012.Typologie;
 
 namespace RT2012.Prepro_RT2012
@@ -38,8 +26,8 @@ namespace RT2012.Prepro_RT2012
         internal static COMETH_Data_PCAD Convert_Data(RT2012.Entree.Gen.RT_Data_PCAD a_RT_Data_PCAD,
             List<double> aOri_Alpha,
             List<double> aOri_Beta,
-            RT2012.Entree.Eex.E_Mode_Calcul_RT aE_Mode_de_calcul,
-            RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+            RT2012.Extensions.Enums.E_Mode_de_calcul aE_Mode_de_calcul,
+            RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
 
             COMETH_Data_PCAD lData_PCAD = new COMETH_Data_PCAD();
@@ -264,10 +252,10 @@ namespace RT2012.Prepro_RT2012
         /// <param name="aMode"></param>
         /// <returns></returns>
         internal static COMETH_Data_Capteur_PV Convert_Data(RT2012.Entree.Pv.RT_Data_Capteur_PV a_RT_Data_Capteur,
-            COMETH.Data.Entree.Eex.Data_Masque.COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection,
+            COMETH.COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection,
             List<double> aCollect_Ori_Alpha,
             List<double> aCollect_Ori_Beta,
-            RT2012.Entree.Eex.E_Mode_Calcul_RT aMode)
+            RT2012.Extensions.Enums.E_Mode_de_calcul aMode)
         {
 
             COMETH_Data_Capteur_PV lData_Capteur_PV = new COMETH_Data_Capteur_PV();
@@ -562,11 +550,11 @@ namespace RT2012.Prepro_RT2012
 
         #region Methodes specifiques systeme ventilation
 
-        internal static void Convert_Data_Aeration(RT2012.Entree.Bat.RT_Data_Groupe a_RT_Data_Groupe, ref COMETH_Data_Groupe aData_Groupe, Typologie_Base aTypologie_Base, RT2012.Entree.Eex.E_Mode_Calcul_RT a_Mode)
+        internal static void Convert_Data_Aeration(RT2012.Entree.Bat.RT_Data_Groupe a_RT_Data_Groupe, ref COMETH_Data_Groupe aData_Groupe, Typologie_Base aTypologie_Base, RT2012.Extensions.Enums.E_Mode_de_calcul a_Mode)
         {
             // Flows are added only in the Th_C and Th_EC modes. In any other mode, aData_Groupe is
             // left unchanged.
-            if (a_Mode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_C || a_Mode == RT2012.Entree.Eex.E_Mode_Calcul_RT.Th_EC)
+            if (a_Mode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_C || a_Mode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EC)
             {
                 // Pour chaque groupe on a pour chaque espace tampon :
                 // un debits soufflage / debits extraction / debits aeration

@@ -1,15 +1,14 @@
 using System;
 using System.Linq;
 using RT2012.Entree.Bat;
-using COMETH.Data.Entree.Bat.Data_Zone;
 using RT2012.Typologie;
 using RT2012.Entree.Eex;
-using COMETH.Data.Entree.Bat.Data_Groupe;
 using RT2012.Entree.Ven;
 using COMETH.Data.Entree.Ven.Data_Permeabilite;
 using RT2012.Constantes;
 using COMETH.Data.Entree.Ven.Data_Puits_Climatique;
 using RT2012.Extensions;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -43,8 +42,8 @@ namespace RT2012.Prepro_RT2012
                 double Q4PaSurf_Utilise = 0;
 				//0 Valeur saisie par l'utilisateur (Attention ça peut être aussi la tabulée si on a tapé la mesure test à Défaut), 1 Valeur réglementaire demandé 
 				if ((l_RT_Groupe.Permeabilite.Valeur_Saisie_Defaut_Q4PaSurf == E_Valeur_Saisie_Defaut.Valeur_Saisie )
-					|| (aTypologie.Usage == E_Usage.Maison_individuelle)
-					|| (aTypologie.Usage == E_Usage.Residentiel_collectif))
+					|| (aTypologie.Usage == RT_Usage.Maison_individuelle)
+					|| (aTypologie.Usage == RT_Usage.Residentiel_collectif))
 				{
 					Q4PaSurf_Utilise = l_RT_Groupe.Permeabilite.Q4PaSurf;
 				}
@@ -56,11 +55,11 @@ namespace RT2012.Prepro_RT2012
 				double Q4PaSurf;
                 // Sensitivity studies replace the flow only for the matching usage; any other
                 // combination keeps the value chosen above.
-                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_RTex && aRT_Data_Zone.Usage == E_Usage.Maison_individuelle)
+                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_RTex && aRT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
 					Q4PaSurf = 0.2;
-                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_LC && aRT_Data_Zone.Usage == E_Usage.Residentiel_collectif)
+                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_LC && aRT_Data_Zone.Usage == RT_Usage.Residentiel_collectif)
 					Q4PaSurf = 0.6;
-				else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_Tertiaire && aRT_Data_Zone.Usage != E_Usage.Maison_individuelle && aRT_Data_Zone.Usage != E_Usage.Residentiel_collectif)
+				else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_Tertiaire && aRT_Data_Zone.Usage != RT_Usage.Maison_individuelle && aRT_Data_Zone.Usage != RT_Usage.Residentiel_collectif)
 					Q4PaSurf = 0.5 * Q4PaSurf_Utilise;
 				else
 					Q4PaSurf = Q4PaSurf_Utilise;

@@ -1,51 +1,13 @@
 using System;
 using System.Collections.Generic;
-using COMETH.Data.Entree.Abstract;
-using COMETH.Data.Entree.Bat.Composant_Systeme;
-using COMETH.Data.Entree.Bat.Data_Baie;
-using COMETH.Data.Entree.Bat.Enum;
-using COMETH.Data.Entree.Eex.Data_Masque;
-using COMETH.Data.Entree.Meteo;
-using COMETH.Data.Entree.Sched;
 using COMETH.Data.Sortie;
-using COMETH.Data.Sortie.Bat.Bilan_Thermique;
-using COMETH.Data.Sortie.Bat.Bilan_Ventilation;
-using COMETH.Data.Sortie.Bat.Conso_Globale;
-using COMETH.Data.Sortie.Bat.Confort._Results_Temp._Void_;
-using COMETH.Data.Sortie.Bat.ECS;
-using COMETH.Data.Sortie.Eclairage;
-using COMETH.Data.Sortie.RFrais;
-using COMETH.Data.Sortie.RVent;
-using COMETH.Data.Sortie.Temperature_Locaux;
-using COMETH.Enum;
-using COMETH.Moteur.Bat.Group;
-using COMETH.Moteur.Bat.Local;
-using COMETH.Moteur.Bat.Local.Conso_Globale;
-using COMETH.Eclairage;
 using COMETH.Moteur.Cadenceur;
-using COMETH.Moteur.Eclairage;
-using COMETH.Moteur.Morphologie;
-using COMETH.Moteur.Utilitaire;
-using RT2012.Entree.Abstract;
 using RT2012.Entree.Bat;
-using RT2012.Entree.Bat.Data_Appoint_ECS;
-using RT2012.Entree.Bat.Data_Appoint_Ventilation;
-using RT2012.Entree.Bat.Data_Biomasse;
-using RT2012.Entree.Bat.Enum;
 using RT2012.Entree.Eex;
-using RT2012.Entree.Eex.Data_Rht;
-using RT2012.Entree.Local;
-using RT2012.Entree.Local.Data_EnrFlux;
-using RT2012.Entree.Local.Horaire;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions.PlugOut;
-using RT2012.Extensions.MOTEUR;
-using RT2012.Extensions.MOTEUR.Biomasse;
-using RentaRo_Lib.Entree.Bat.Quotidien;
-using RentaRo_Lib.Entree.Fonction;
-using RentaRo_Lib.Moteur.Bat.Quotidien;
-using COMETH.MOTEUR.ANNEXE;
+using COMETH;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -75,11 +37,11 @@ namespace RT2012.Prepro_RT2012
                                                       List<double> aCollect_Ori_Beta,
                                                       Double aPocc,
                                                       RT2012.Typologie.Typologie_Base aTypologie_Base,
-                                                      RT2012.Entree.Eex.E_Mode_Calcul_RT aMode,
+                                                      RT2012.Extensions.Enums.E_Mode_de_calcul aMode,
                                                       Int32 aDepartement,
                                                       RT2012.Entree.Eex.E_Classe_Altitude aAltitude,
                                                       Boolean aIs_Climatise,
-                                                      RT2012.Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+                                                      RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Builds the engine-side opening in several passes: geometry, opening ratio, solar and
             // light factors, sensitivity adjustments, mobile protections, then seasonal opening
@@ -156,7 +118,7 @@ namespace RT2012.Prepro_RT2012
             // factors replaced. Sw values come from the _e variants, and Tli/Tlid come from the
             // computed reference values. All other modes keep the declared _sp values set just
             // above.
-            if (aMode == E_Mode_Calcul_RT.Tic_ref && l_Donnee_Out.Type_PM == COMETH.Moteur.Bat.Baie.E_Type_PM.PM)
+            if (aMode == E_Mode_de_calcul.Tic_ref && l_Donnee_Out.Type_PM == COMETH.Moteur.Bat.Baie.E_Type_PM.PM)
             {
                 //Préprocessing - Avec des options Baies
                 //début du traitement du cas le plus complet
@@ -262,7 +224,7 @@ namespace RT2012.Prepro_RT2012
             // GESTION OUVERTURES DES BAIES
             //=============================================
             //Mode de gestion - D'abord on les passes le spécifié (tout a fait possible puisque la Méthode Convert_Data travail pour passer de RT à COMETH)
-            COMETH.Data.Entree.Bat.Data_Gestion_Ouverture.COMETH_Data_Gestion_Ouverture l_Dla_Gestion_Ouverture = new COMETH.Data.Entree.Bat.Data_Gestion_Ouverture.COMETH_Data_Gestion_Ouverture();
+            COMETH.COMETH_Data_Gestion_Ouverture l_Dla_Gestion_Ouverture = new COMETH.COMETH_Data_Gestion_Ouverture();
 
             Prepro_Ouverture_Baie_Manuel_Conventionnelle l_Prepro = new Prepro_Ouverture_Baie_Manuel_Conventionnelle();
 
@@ -281,7 +243,7 @@ namespace RT2012.Prepro_RT2012
             {
                 // Manual summer opening in an air-conditioned group is rejected only in the Eb_C
                 // and Th_C modes.
-                if (aMode == E_Mode_Calcul_RT.Eb_C || aMode == E_Mode_Calcul_RT.Th_C)
+                if (aMode == E_Mode_de_calcul.Eb_C || aMode == E_Mode_de_calcul.Th_C)
                 {
                     if (aIs_Climatise && l_Mode_Gestion_Ete == E_Type_Gestion_Ouverture_Baie.Gestion_Manuelle)
                         throw new RT_Data_Exception("L'ouverture manuelle des baies en été est interdite lorsque le groupe est climatisé.", a_RT_Data_Baie, "Mode_Gestion_Ete");
@@ -292,7 +254,7 @@ namespace RT2012.Prepro_RT2012
                 l_Dla_Gestion_Ouverture.Mode_Gestion[2] = (COMETH.Moteur.Bat.Gestion_Ouverture.E_Type_Gestion_Ouverture_Baie)(a_RT_Data_Baie.Mode_Gestion_Hiver);
                 l_Dla_Gestion_Ouverture.Mode_Gestion[1] = (COMETH.Moteur.Bat.Gestion_Ouverture.E_Type_Gestion_Ouverture_Baie)(a_RT_Data_Baie.Mode_Gestion_MiSaison);
 
-                if (aMode == E_Mode_Calcul_RT.Tic_ref)
+                if (aMode == E_Mode_de_calcul.Tic_ref)
                 {
                     // The reference-consumption mode always forces manual summer management,
                     // whatever was declared.
@@ -302,7 +264,7 @@ namespace RT2012.Prepro_RT2012
                 {
                     // In Th_EB/Th_EC with air conditioning, summer uses Mode_Gestion_E. In every
                     // other case it uses the summer mode chosen above.
-                    if ((aMode == E_Mode_Calcul_RT.Th_EB || aMode == E_Mode_Calcul_RT.Th_EC) & aIs_Climatise)
+                    if ((aMode == E_Mode_de_calcul.Th_EB || aMode == E_Mode_de_calcul.Th_EC) & aIs_Climatise)
                         l_Dla_Gestion_Ouverture.Mode_Gestion[0] = (COMETH.Moteur.Bat.Gestion_Ouverture.E_Type_Gestion_Ouverture_Baie)(a_RT_Data_Baie.Mode_Gestion_E);
                     else
                         l_Dla_Gestion_Ouverture.Mode_Gestion[0] = (COMETH.Moteur.Bat.Gestion_Ouverture.E_Type_Gestion_Ouverture_Baie)(l_Mode_Gestion_Ete);
@@ -384,8 +346,8 @@ namespace RT2012.Prepro_RT2012
                 }
             }
             //Ete
-            if (((aMode == E_Mode_Calcul_RT.Eb_C) || (aMode == E_Mode_Calcul_RT.Th_C)) && (l_Mode_Gestion_Ete == E_Type_Gestion_Ouverture_Baie.Gestion_Auto) ||
-                 ((aMode == E_Mode_Calcul_RT.Th_EB || aMode == E_Mode_Calcul_RT.Th_EC) && (a_RT_Data_Baie.Mode_Gestion_E == E_Type_Gestion_Ouverture_Baie.Gestion_Auto) && aIs_Climatise == false))
+            if (((aMode == E_Mode_de_calcul.Eb_C) || (aMode == E_Mode_de_calcul.Th_C)) && (l_Mode_Gestion_Ete == E_Type_Gestion_Ouverture_Baie.Gestion_Auto) ||
+                 ((aMode == E_Mode_de_calcul.Th_EB || aMode == E_Mode_de_calcul.Th_EC) && (a_RT_Data_Baie.Mode_Gestion_E == E_Type_Gestion_Ouverture_Baie.Gestion_Auto) && aIs_Climatise == false))
             {
                 if (a_RT_Data_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == RT_Valeur_Declaree_Defaut.DEFAUT)
                 {
@@ -409,7 +371,7 @@ namespace RT2012.Prepro_RT2012
                 }
             }
             //Ete climatise climatisation de référence
-            if ((((aMode == E_Mode_Calcul_RT.Th_EB || aMode == E_Mode_Calcul_RT.Th_EC) & a_RT_Data_Baie.Mode_Gestion_E == E_Type_Gestion_Ouverture_Baie.Gestion_Auto)) & aIs_Climatise)
+            if ((((aMode == E_Mode_de_calcul.Th_EB || aMode == E_Mode_de_calcul.Th_EC) & a_RT_Data_Baie.Mode_Gestion_E == E_Type_Gestion_Ouverture_Baie.Gestion_Auto)) & aIs_Climatise)
             {
                 if (a_RT_Data_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == RT_Valeur_Declaree_Defaut.DEFAUT)
                 {

@@ -1,17 +1,13 @@
 using System;
 using System.Linq;
-using RentaRo_Lib;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Ven;
 using RT2012.Entree.Eex;
 using RT2012.Extensions;
 using RT2012.Constantes;
 using RT2012.Typologie;
-using RT2012.Entree.Ref;
-using RentaRo_Lib.Extensions_Data;
-using RT2012.Entree.Ma_Ref;
 using RT2012.Entree.Emi;
-using COMETH.Data.Entree.Eex;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -23,16 +19,16 @@ namespace RT2012.Prepro_RT2012
         /// mode, the call fails unless the group ends up with at least one heating or cooling
         /// emitter.
         /// </summary>
-        internal static void Convert_Data_Bouche_Conduit(Entree.Bat.RT_Data_Groupe aRT_Groupe, COMETH.Data.Entree.Bat.Data_Groupe.COMETH_Data_Groupe aData_Groupe, RT_Data_Ventilation_Mecanique_Collection aVentilation_Mecanique_Collection, Typologie_Base aTypologie_Base, E_Mode_Calcul_RT  a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal static void Convert_Data_Bouche_Conduit(Entree.Bat.RT_Data_Groupe aRT_Groupe, COMETH.COMETH_Data_Groupe aData_Groupe, RT_Data_Ventilation_Mecanique_Collection aVentilation_Mecanique_Collection, Typologie_Base aTypologie_Base, E_Mode_de_calcul  a_Mode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Divisor used on every flow, turning per-hour inputs into per-second values. For
             // example, 360 m3/h becomes 0.1 m3/s.
             double aConvertDebit = 3600.0;
             switch (a_Mode)
             {
-                case E_Mode_Calcul_RT.Th_B:
-                case E_Mode_Calcul_RT.Th_EB:
-                case E_Mode_Calcul_RT.Tic_ref:
+                case E_Mode_de_calcul.Th_B:
+                case E_Mode_de_calcul.Th_EB:
+                case E_Mode_de_calcul.Tic_ref:
                     {
                         
                         // Index 0 holds the unoccupied flow and index 1 the occupied flow. The
@@ -44,9 +40,9 @@ namespace RT2012.Prepro_RT2012
 
 
 
-                        COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris aCCD_Repris = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris();
+                        COMETH.COMETH_Data_Bouche_Conduit_Repris aCCD_Repris = new COMETH.COMETH_Data_Bouche_Conduit_Repris();
 
-                        COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage aCCD_Soufflage = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage();
+                        COMETH.COMETH_Data_Bouche_Conduit_Soufflage aCCD_Soufflage = new COMETH.COMETH_Data_Bouche_Conduit_Soufflage();
 
                         // Extract flows are sent with a negative sign and supply flows with a
                         // positive one. The same convention holds in the Th_C branches.
@@ -69,8 +65,8 @@ namespace RT2012.Prepro_RT2012
                         aData_Groupe.Bouche_Conduit_Collection.Add(aCCD_Soufflage);
                     } 
                     break;
-                case E_Mode_Calcul_RT.Th_C:
-                case E_Mode_Calcul_RT.Th_EC:
+                case E_Mode_de_calcul.Th_C:
+                case E_Mode_de_calcul.Th_EC:
                     {
                         // Loss coefficients are looked up by the integer value of
                         // E_Ventil_Deperdition. Only the first two enum positions can index this
@@ -186,7 +182,7 @@ namespace RT2012.Prepro_RT2012
                                     {
                                         throw new RT_Data_Exception("Une batterie de chaud ou de froid ne peut être connectée à une bouche de reprise", a_RT_Data_Bouche_Conduit);
                                     }
-                                    COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris aBaseReprise = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris();
+                                    COMETH.COMETH_Data_Bouche_Conduit_Repris aBaseReprise = new COMETH.COMETH_Data_Bouche_Conduit_Repris();
 
                                     aBaseReprise.Index = a_RT_Data_Bouche_Conduit.Index;
                                     // Only the occupied loss flow gets the regulation factor. The
@@ -229,7 +225,7 @@ namespace RT2012.Prepro_RT2012
                                 }
                                 else
                                 {
-                                    COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage aBaseSoufflage = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage();
+                                    COMETH.COMETH_Data_Bouche_Conduit_Soufflage aBaseSoufflage = new COMETH.COMETH_Data_Bouche_Conduit_Soufflage();
 
                                     aBaseSoufflage.Index = a_RT_Data_Bouche_Conduit.Index;
                                     aBaseSoufflage.Qv_souf_dep_occ = aValue_Cdep * a_RT_Data_Bouche_Conduit.Qv_souf_occ * aValue_Cndbnr / aConvertDebit;
@@ -277,14 +273,14 @@ namespace RT2012.Prepro_RT2012
                                                 // Emitters are converted under the conventional
                                                 // study even during a ventilation sensitivity run.
                                                 // They are linked back to this vent by its Index.
-                                                COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud aEmetteurChaud = Prepro_Emetteur.Convert_Data_Emetteur_Chaud(aRT_Data_Emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle); // dans le cas d'une sensibilité ventilation, on ne fait pas tourner avec les sensibilités ECS.
+                                                COMETH.COMETH_Data_Emetteur_Chaud aEmetteurChaud = Prepro_Emetteur.Convert_Data_Emetteur_Chaud(aRT_Data_Emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle); // dans le cas d'une sensibilité ventilation, on ne fait pas tourner avec les sensibilités ECS.
                                                 aEmetteurChaud.IsConnectedToBoucheConduit = true;
                                                 aEmetteurChaud.IdBoucheConduit = a_RT_Data_Bouche_Conduit.Index;
                                                 aData_Groupe.Emetteur_Chaud_Collection.Add(aEmetteurChaud);
                                             }
                                             if (aRT_Data_Emetteur.Is_emetteur_froid == RT_Oui_Non.Oui)
                                             {
-                                                COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid aEmetteurFroid = Prepro_Emetteur.Convert_Data_Emetteur_Froid(aRT_Data_Emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle); // dans le cas d'une sensibilité ventilation, on ne fait pas tourner avec les sensibilités ECS.
+                                                COMETH.COMETH_Data_Emetteur_Froid aEmetteurFroid = Prepro_Emetteur.Convert_Data_Emetteur_Froid(aRT_Data_Emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle); // dans le cas d'une sensibilité ventilation, on ne fait pas tourner avec les sensibilités ECS.
                                                 aEmetteurFroid.IsConnectedToBoucheConduit = true;
                                                 aEmetteurFroid.IdBoucheConduit = a_RT_Data_Bouche_Conduit.Index;
                                                 aData_Groupe.Emetteur_Froid_Collection.Add(aEmetteurFroid);
@@ -351,7 +347,7 @@ namespace RT2012.Prepro_RT2012
                                     {
                                         throw new RT_Data_Exception("Une batterie de chaud ou de froid ne peut être connectée à une bouche de reprise", a_RT_Data_Bouche_Conduit);
                                     }
-                                    COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris aBaseReprise = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Repris();
+                                    COMETH.COMETH_Data_Bouche_Conduit_Repris aBaseReprise = new COMETH.COMETH_Data_Bouche_Conduit_Repris();
 
                                     aBaseReprise.Index = a_RT_Data_Bouche_Conduit.Index;
                                     aBaseReprise.Dugd = aValue_Cndbnr;
@@ -387,7 +383,7 @@ namespace RT2012.Prepro_RT2012
                                 }
                                 else
                                 {
-                                    COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage aBaseSoufflage = new COMETH.Data.Entree.Ven.Data_Bouche_Conduit.COMETH_Data_Bouche_Conduit_Soufflage();
+                                    COMETH.COMETH_Data_Bouche_Conduit_Soufflage aBaseSoufflage = new COMETH.COMETH_Data_Bouche_Conduit_Soufflage();
 
                                     aBaseSoufflage.Index = a_RT_Data_Bouche_Conduit.Index;
                                     aBaseSoufflage.Dugd = aValue_Cndbnr;
@@ -418,14 +414,14 @@ namespace RT2012.Prepro_RT2012
                                         {
                                             if (aRT_Data_Emetteur.Is_emetteur_chaud == RT_Oui_Non.Oui)
                                             {
-                                                COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Chaud aEmetteurChaud = Prepro_Emetteur.Convert_Data_Emetteur_Chaud(aRT_Data_Emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle); // dans le cas d'une sensibilité ventilation, on ne fait pas tourner avec les sensibilités ECS.
+                                                COMETH.COMETH_Data_Emetteur_Chaud aEmetteurChaud = Prepro_Emetteur.Convert_Data_Emetteur_Chaud(aRT_Data_Emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle); // dans le cas d'une sensibilité ventilation, on ne fait pas tourner avec les sensibilités ECS.
                                                 aEmetteurChaud.IsConnectedToBoucheConduit = true;
                                                 aEmetteurChaud.IdBoucheConduit = a_RT_Data_Bouche_Conduit.Index;
                                                 aData_Groupe.Emetteur_Chaud_Collection.Add(aEmetteurChaud);
                                             }
                                             if (aRT_Data_Emetteur.Is_emetteur_froid == RT_Oui_Non.Oui)
                                             {
-                                                COMETH.Data.Entree.Emi.Data_Emetteur.COMETH_Data_Emetteur_Froid aEmetteurFroid = Prepro_Emetteur.Convert_Data_Emetteur_Froid(aRT_Data_Emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle); // dans le cas d'une sensibilité ventilation, on ne fait pas tourner avec les sensibilités ECS.
+                                                COMETH.COMETH_Data_Emetteur_Froid aEmetteurFroid = Prepro_Emetteur.Convert_Data_Emetteur_Froid(aRT_Data_Emetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle); // dans le cas d'une sensibilité ventilation, on ne fait pas tourner avec les sensibilités ECS.
                                                 aEmetteurFroid.IsConnectedToBoucheConduit = true;
                                                 aEmetteurFroid.IdBoucheConduit = a_RT_Data_Bouche_Conduit.Index;
                                                 aData_Groupe.Emetteur_Froid_Collection.Add(aEmetteurFroid);
@@ -461,7 +457,7 @@ namespace RT2012.Prepro_RT2012
         /// matching group of aZone. Both collections are paired by position k, so they must have
         /// the same order and at least as many target groups.
         /// </summary>
-        internal static COMETH.Data.Entree.Bat.Data_Zone.COMETH_Data_Zone Convert_Data_EA(RT_Data_Zone aRT_Data_Zone, COMETH.Data.Entree.Bat.Data_Zone.COMETH_Data_Zone aZone, Typologie_Base aTypologie)
+        internal static COMETH.COMETH_Data_Zone Convert_Data_EA(RT_Data_Zone aRT_Data_Zone, COMETH.COMETH_Data_Zone aZone, Typologie_Base aTypologie)
         {
             double aZn_Hz = aZone.Hauteur_Moyenne;
             var aEcrantage = E_Ecrantage.Normal;
@@ -478,7 +474,7 @@ namespace RT2012.Prepro_RT2012
                 for (int k = 0; k < aRT_Data_Zone.Groupe_Collection.Count; ++k)
                 {
                     RT_Data_Groupe aRT_Data_Groupe = aRT_Data_Zone.Groupe_Collection[k];
-                    COMETH.Data.Entree.Bat.Data_Groupe.COMETH_Data_Groupe aGroup = aZone.Groupe_Collection[k];
+                    COMETH.COMETH_Data_Groupe aGroup = aZone.Groupe_Collection[k];
 
                     bool aExistData = false;
                     double aModuleSum = 0.0;
@@ -532,13 +528,13 @@ namespace RT2012.Prepro_RT2012
                             // the inlet position, not Cp.
                             aCpEA = aPrepro_ventilation_Conventionnel_Calculation.Get_Cp(aZn_Hz, E_Facade_vent.facade_au_vent, aEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
 
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi[0], aModuleSum, aDebit_f, aCpEA));
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi[1], aModuleSum, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi[0], aModuleSum, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi[1], aModuleSum, aDebit_f, aCpEA));
 
                             aCpEA = aPrepro_ventilation_Conventionnel_Calculation.Get_Cp(aZn_Hz, E_Facade_vent.facade_sous_le_vent, aEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
 
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi[0], aModuleSum, aDebit_f, aCpEA));
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi[1], aModuleSum, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi[0], aModuleSum, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi[1], aModuleSum, aDebit_f, aCpEA));
                         }
 
                         //Calcul des données moyennes des entrées d'air autoréglables
@@ -579,12 +575,12 @@ namespace RT2012.Prepro_RT2012
                             aModuleSum = aModuleSum * 0.25;
 
                             aCpEA = aPrepro_ventilation_Conventionnel_Calculation.Get_Cp(aZn_Hz, E_Facade_vent.facade_au_vent, aEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi[0], aModuleSum, aModuleSum2, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi[1], aModuleSum, aModuleSum2, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi[0], aModuleSum, aModuleSum2, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi[1], aModuleSum, aModuleSum2, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
 
                             aCpEA = aPrepro_ventilation_Conventionnel_Calculation.Get_Cp(aZn_Hz, E_Facade_vent.facade_sous_le_vent, aEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi[0], aModuleSum, aModuleSum2, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi[1], aModuleSum, aModuleSum2, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi[0], aModuleSum, aModuleSum2, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi[1], aModuleSum, aModuleSum2, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
                         }
                     }
                 }
@@ -599,7 +595,7 @@ namespace RT2012.Prepro_RT2012
                 for (int k = 0; k < aRT_Data_Zone.Groupe_Collection.Count; ++k)
                 {
                     RT_Data_Groupe aRT_Data_Groupe = aRT_Data_Zone.Groupe_Collection[k];
-                    COMETH.Data.Entree.Bat.Data_Groupe.COMETH_Data_Groupe aGroup = aZone.Groupe_Collection[k];
+                    COMETH.COMETH_Data_Groupe aGroup = aZone.Groupe_Collection[k];
 
                     bool aExistData = false;
                     double aModuleSum = 0.0;
@@ -644,10 +640,10 @@ namespace RT2012.Prepro_RT2012
                             aModuleSum = aModuleSum * 0.5;
 
                             aCpEA = aPrepro_ventilation_Conventionnel_Calculation.Get_Cp(aZn_Hz, E_Facade_vent.facade_au_vent, aEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi, aModuleSum, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi, aModuleSum, aDebit_f, aCpEA));
 
                             aCpEA = aPrepro_ventilation_Conventionnel_Calculation.Get_Cp(aZn_Hz, E_Facade_vent.facade_sous_le_vent, aEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi, aModuleSum, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_Fixe(aHauteurType_Hi, aModuleSum, aDebit_f, aCpEA));
                         }
 
                         //Calcul des données moyennes des entrées d'air autoréglables
@@ -691,10 +687,10 @@ namespace RT2012.Prepro_RT2012
                             aModuleSum = aModuleSum * 0.5;
 
                             aCpEA = aPrepro_ventilation_Conventionnel_Calculation.Get_Cp(aZn_Hz, E_Facade_vent.facade_au_vent, aEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi, aModuleSum, aModuleSum3, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi, aModuleSum, aModuleSum3, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
 
                             aCpEA = aPrepro_ventilation_Conventionnel_Calculation.Get_Cp(aZn_Hz, E_Facade_vent.facade_sous_le_vent, aEcrantage, aRT_Data_Zone.Is_Traversant == RT_Oui_Non.Oui);
-                            aGroup.Entree_Air_Collection.Add(new COMETH.Data.Entree.Ven.Data_Entree_Air.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi, aModuleSum, aModuleSum3, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
+                            aGroup.Entree_Air_Collection.Add(new COMETH.COMETH_Data_Entree_Air_AutoReglable(aHauteurType_Hi, aModuleSum, aModuleSum3, aDelta_P1_AR, aDelta_P2_AR, aDebit_f, aCpEA));
                         }
                     }
                 }

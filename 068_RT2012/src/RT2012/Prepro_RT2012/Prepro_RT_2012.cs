@@ -5,18 +5,14 @@ using System.Linq;
 using System.ComponentModel.Composition; 
 
 using COMETH.Data.Entree.Bat;
-using COMETH.Data.Entree.Bat.Data_Batiment;
-using COMETH.Data.Entree.Bat.Data_Espace_Tampon;
-using COMETH.Data.Entree.Eex;
-using COMETH.Data.Entree.Eex.Data_Masque;
-using COMETH.Data.Entree.Pv.Data_Photovoltaique;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
 using RT2012.Entree.Pv;
 using RT2012.Extensions;
 using RT2012.Extensions.EspaceTampon;
-using RT2012.Extensions.PlugIn;
 using RT2012.Extensions.PlugOut;
+using COMETH;
+using RT2012.Extensions.Enums;
 #endregion
 
 namespace RT2012.Prepro_RT2012
@@ -36,7 +32,7 @@ namespace RT2012.Prepro_RT2012
 
             CDB.Index = a_RT_Data_Batiment.Index;
 
-            E_Mode_Calcul_RT
+            E_Mode_de_calcul
                 ModeCalcul = aRT_Data_Simu.Mode_Calcul_RT;
 
             COMETH_Data_Masque_Collection
@@ -212,7 +208,7 @@ namespace RT2012.Prepro_RT2012
         /// Lit buffer space: control settings are fixed, and the geometry and outer walls come from
         /// the input.
         /// </summary>
-        internal static COMETH_Data_Espace_Tampon_Solarise Convert_Data(RT_Data_Espace_Tampon_Solarise aEspace_Tampon_Solarise, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_Calcul_RT aMode)
+        internal static COMETH_Data_Espace_Tampon_Solarise Convert_Data(RT_Data_Espace_Tampon_Solarise aEspace_Tampon_Solarise, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_de_calcul aMode)
         {
             COMETH_Data_Espace_Tampon_Solarise
                 CDEsNS =  new COMETH_Data_Espace_Tampon_Solarise();
@@ -275,7 +271,7 @@ namespace RT2012.Prepro_RT2012
         /// Converts one outer wall of a buffer space. Its masks are added to the shared collection,
         /// and their indices are stored on the wall.
         /// </summary>
-        internal static NORBEMEX_Data_Paroi_Ext_Espace_Tampon Convert_Data(RT_Data_Paroi_Ext_ET aParoi_Ext_Espace_Tampon, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_Calcul_RT aMode)
+        internal static NORBEMEX_Data_Paroi_Ext_Espace_Tampon Convert_Data(RT_Data_Paroi_Ext_ET aParoi_Ext_Espace_Tampon, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Mode_de_calcul aMode)
         {
             NORBEMEX_Data_Paroi_Ext_Espace_Tampon
                 CDPEET =  new COMETH_Data_Paroi_Ext_Espace_Tampon();

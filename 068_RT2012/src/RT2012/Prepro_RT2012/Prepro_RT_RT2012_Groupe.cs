@@ -1,14 +1,7 @@
+using COMETH;
+using RT2012.Extensions.Enums;
 namespace RT2012.Prepro_RT2012
 {
-    using COMETH.Data.Entree.Bat.Data_Groupe;
-    using COMETH.Data.Entree.Bat.Data_Inertie;
-    using COMETH.Data.Entree.Bat.Data_Lineaire;
-    using COMETH.Data.Entree.Ecl.Data_Eclairage;
-    using COMETH.Data.Entree.Eex.Data_Masque;
-    using COMETH.Data.Entree.Ein.Data_Apport_Interne;
-    using COMETH.Data.Entree.Emi.Data_Emetteur;
-    using COMETH.Data.Entree.Emi.Data_Emetteur_ECS;
-    using COMETH.Data.Entree.Ven.Data_Bouche_Conduit;
     using COMETH.Moteur.Cadenceur;
     using RT2012.Entree.Bat;
     using RT2012.Entree.Ecl;
@@ -23,16 +16,16 @@ namespace RT2012.Prepro_RT2012
 
     internal static partial class Prepro_RT
     {
-        internal static COMETH_Data_Groupe Convert_Data(RT_Data_Groupe a_RT_Data_Groupe, RT_Data_Simu aRT_Data_Simu, Typologie_Base aTypologie, double aSurfaceUtileZone, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, RT_Data_Ventilation_Mecanique_Collection aVentilation_Mecanique_Collection, double aPocc, E_Usage aUsage, E_Classe_Altitude aAltitude, bool aIsCTADAV)
+        internal static COMETH_Data_Groupe Convert_Data(RT_Data_Groupe a_RT_Data_Groupe, RT_Data_Simu aRT_Data_Simu, Typologie_Base aTypologie, double aSurfaceUtileZone, COMETH_Data_Masque_Collection aCollect_COMETH_Data_Masque_Collection, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, RT_Data_Ventilation_Mecanique_Collection aVentilation_Mecanique_Collection, double aPocc, RT_Usage aUsage, E_Classe_Altitude aAltitude, bool aIsCTADAV)
         {
             COMETH_Data_Groupe voici_cad_graou = new COMETH_Data_Groupe();
             double nb_surf;
 
-            E_Mode_Calcul_RT Mode_Calcul_RT = aRT_Data_Simu.Mode_Calcul_RT;
+            E_Mode_de_calcul Mode_Calcul_RT = aRT_Data_Simu.Mode_Calcul_RT;
             E_Type_Etude_Sensibilite Type_Etude_Sensibilite = aRT_Data_Simu.Type_Etude_Sensibilite;
 
             // SHAB or SURT ?
-            if (aUsage == E_Usage.Residentiel_collectif | aUsage == E_Usage.Maison_individuelle)
+            if (aUsage == RT_Usage.Residentiel_collectif | aUsage == RT_Usage.Maison_individuelle)
             {
                 if (a_RT_Data_Groupe.SHAB <= 0)
                     throw new RT_Data_Exception("La SHAB doit être strictement supérieure à 0", a_RT_Data_Groupe, "SHAB");
@@ -92,9 +85,9 @@ namespace RT2012.Prepro_RT2012
 
             // Only the Th_BCE_2005, Th_C and Th_EC modes take the cooling flag from the input;
             // Th_EB and Tic_ref force it to false, and any other mode throws.
-            if (Mode_Calcul_RT == E_Mode_Calcul_RT.Th_BCE_2005 ||
-                Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C ||
-                Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC)
+            if (Mode_Calcul_RT == E_Mode_de_calcul.Th_BCE_2005 ||
+                Mode_Calcul_RT == E_Mode_de_calcul.Th_C ||
+                Mode_Calcul_RT == E_Mode_de_calcul.Th_EC)
             {
                 // A CE2 group is always treated as air-conditioned, whatever its Is_Climatise
                 // field says.
@@ -106,7 +99,7 @@ namespace RT2012.Prepro_RT2012
                 else
                     voici_cad_graou.Is_Climatise = a_RT_Data_Groupe.Is_Climatise == RT_Oui_Non.Oui;
             }
-            else if (Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB || Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+            else if (Mode_Calcul_RT == E_Mode_de_calcul.Th_EB || Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
             {
                 voici_cad_graou.Is_Climatise = false;
             }
@@ -116,7 +109,7 @@ namespace RT2012.Prepro_RT2012
 
             // A single house keeps its entered Httf with no bound. Other usages get 1.5 for
             // Autre_cas, or else the entered value, which must be at least 4.
-            if (aUsage == E_Usage.Maison_individuelle)
+            if (aUsage == RT_Usage.Maison_individuelle)
             {
                 voici_cad_graou.Httf = a_RT_Data_Groupe.Httf;
             }
@@ -208,11 +201,11 @@ namespace RT2012.Prepro_RT2012
                 // In Tic_ref, a residential group with at least one window at noise exposure BR3
                 // is forced to the through-flow case, overriding the value set from the group and
                 // typology earlier.
-                if (Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+                if (Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
                 {
                     if (Existe_Baie_BR3)
                     {
-                        if (aUsage == E_Usage.Residentiel_collectif | aUsage == E_Usage.Maison_individuelle)
+                        if (aUsage == RT_Usage.Residentiel_collectif | aUsage == RT_Usage.Maison_individuelle)
                         {
                             voici_cad_graou.Delta_trav_surv = true;
                         }
@@ -276,7 +269,7 @@ namespace RT2012.Prepro_RT2012
             //emetteur
             if (a_RT_Data_Groupe.Emetteur_Collection != null)
             {
-                if (Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C || Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC)
+                if (Mode_Calcul_RT == E_Mode_de_calcul.Th_C || Mode_Calcul_RT == E_Mode_de_calcul.Th_EC)
                 {
                     foreach (RT_Data_Emetteur rt_Data_Emetteur in a_RT_Data_Groupe.Emetteur_Collection)
                     {
@@ -298,7 +291,7 @@ namespace RT2012.Prepro_RT2012
                         }
                     }
                 }
-                else if (Mode_Calcul_RT == E_Mode_Calcul_RT.Th_B || Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB || Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+                else if (Mode_Calcul_RT == E_Mode_de_calcul.Th_B || Mode_Calcul_RT == E_Mode_de_calcul.Th_EB || Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
                 {
                     // In Th_B, Th_EB and Tic_ref, one conventional hot emitter and one
                     // conventional cold emitter are created from null input, whatever emitters the
@@ -317,7 +310,7 @@ namespace RT2012.Prepro_RT2012
             // Each emitter's heating or cooling flag must agree with whether it has a group
             // distribution: a flag without a distribution, or a distribution without a flag,
             // throws.
-            if (Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C || Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC)
+            if (Mode_Calcul_RT == E_Mode_de_calcul.Th_C || Mode_Calcul_RT == E_Mode_de_calcul.Th_EC)
             {
                 // Contrôle des champs distributions groupe
                 foreach (RT_Data_Emetteur rt_Data_Emetteur in a_RT_Data_Groupe.Emetteur_Collection)
@@ -371,7 +364,7 @@ namespace RT2012.Prepro_RT2012
             voici_cad_graou.Saison = Convert_Data(a_RT_Data_Groupe, aTypologie, aAltitude);
 
 
-            if (Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C || Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC)
+            if (Mode_Calcul_RT == E_Mode_de_calcul.Th_C || Mode_Calcul_RT == E_Mode_de_calcul.Th_EC)
             {
 
                 //ECS
@@ -410,7 +403,7 @@ namespace RT2012.Prepro_RT2012
             return voici_cad_graou;
         }
 
-        internal static COMETH_Data_Inertie Convert_Data(RT_Data_Inertie a_RT_Data_Inertie, double a_Agr, E_Mode_Calcul_RT aMode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
+        internal static COMETH_Data_Inertie Convert_Data(RT_Data_Inertie a_RT_Data_Inertie, double a_Agr, E_Mode_de_calcul aMode, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             COMETH_Data_Inertie voici_cad_graou = new COMETH_Data_Inertie();
             E_Inertie Type_Inertie;
@@ -419,7 +412,7 @@ namespace RT2012.Prepro_RT2012
             // Tic_ref always uses medium daily inertia with an undetermined sequential class. The
             // sensitivity studies override only the daily class and keep the entered sequential
             // class.
-            if (aMode == E_Mode_Calcul_RT.Tic_ref)
+            if (aMode == E_Mode_de_calcul.Tic_ref)
             {
                 Type_Inertie = E_Inertie.Moyenne;
                 Type_Inertie_Sequentielle = E_Inertie_Sequentielle.Indeterminee;
@@ -563,15 +556,15 @@ namespace RT2012.Prepro_RT2012
 
             // Th_BCE_2005 and Th_C use Sf_cl, Th_EB and Th_EC use Sf_el, Tic_ref uses a fixed
             // value, and Th_B or any other mode throws here.
-            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_BCE_2005 || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_C)
+            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_BCE_2005 || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C)
             {
                 dl.Sfl = a_RT_Data_Lineaire.Sf_cl;
             }
-            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Th_EC)
+            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_EC)
             {
                 dl.Sfl = a_RT_Data_Lineaire.Sf_el;
             }
-            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_Calcul_RT.Tic_ref)
+            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Tic_ref)
             {
                 // Valeur fixe, d'après K312-1.91
                 dl.Sfl = 0.02;

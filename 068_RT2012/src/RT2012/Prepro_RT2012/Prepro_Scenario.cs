@@ -1,27 +1,17 @@
 using System;
 using System.Linq;
-using RT2012.COMETHLink;
-using COMETH.Scenario;
-using COMETH.Moteur.Liste_Lecture_Variables_Independantes;
 using COMETH.Moteur.Cadenceur;
-using COMETH.Typologie;
 using RT2012.Extensions;
-using RT2012.Entree.Local;
-using COMETH.Prepro.TDP;
-using COMETH.Evenement;
 using COMETH.Moteur.Constantes;
 using RT2012.Prepro_RT2012;
 using RT2012.Typologie;
 using System.Xml;
 using System.Xml.Linq;
 using RT2012.Entree.Eex;
-using COMETH.Entree.Local;
 using RT2012.Entree.Ein;
 using System.Globalization;
-using RT2012.Localisation;
-using GARTARA.RT.DataAccess.Container;
-using GARTARA.RT.DataAccess.Model.Input.Flattened;
 using RT2012.Properties;
+using RT2012.Extensions.Enums;
 
 namespace RT2012.Prepro_RT2012
 {
@@ -65,11 +55,11 @@ namespace RT2012.Prepro_RT2012
         private static double[] mRat_l = null;
         private static bool mIs_Usage_Custom = false;
         private static int mNB_Logement = 0;
-        private static RT2012.Typologie.E_Usage mUsage;
+        private static RT2012.Extensions.RT_Usage mUsage;
         private static double mAzone = 0;
         private static float[] mRat_gr = null;
         private static string mFullPathScenario;
-        private static E_Mode_Calcul_RT mMode;
+        private static E_Mode_de_calcul mMode;
         private static E_Type_Etude_Sensibilite mType_Etude_Sensibilite;
 
         // déléguées pour la partie du scénario dépendant du mode de calcul
@@ -295,20 +285,20 @@ namespace RT2012.Prepro_RT2012
             , double[] aRat_l
             , bool aIs_Usage_Custom
             , int aNB_Logement
-            , RT2012.Typologie.E_Usage aUsage
+            , RT2012.Extensions.RT_Usage aUsage
             , double aAzone
             , float[] aRat_gr
             , string aFullPathScenario
-            , E_Mode_Calcul_RT aMode
+            , E_Mode_de_calcul aMode
             , E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Si le mode de calcul est différent une des propriéts, il faut recalculer les variables d'entrée en fonction du nouveau mode de calcul
             // Sinon il n'y a rien à faire
 
-            if (((mMode == E_Mode_Calcul_RT.Th_B || mMode == E_Mode_Calcul_RT.Th_C)
-                && (aMode == E_Mode_Calcul_RT.Th_B || aMode == E_Mode_Calcul_RT.Th_C))
-                || ((mMode == E_Mode_Calcul_RT.Th_EB || mMode == E_Mode_Calcul_RT.Th_EC || mMode == E_Mode_Calcul_RT.Tic_ref)
-                && (aMode == E_Mode_Calcul_RT.Th_EB || aMode == E_Mode_Calcul_RT.Th_EC || aMode == E_Mode_Calcul_RT.Tic_ref)))
+            if (((mMode == E_Mode_de_calcul.Th_B || mMode == E_Mode_de_calcul.Th_C)
+                && (aMode == E_Mode_de_calcul.Th_B || aMode == E_Mode_de_calcul.Th_C))
+                || ((mMode == E_Mode_de_calcul.Th_EB || mMode == E_Mode_de_calcul.Th_EC || mMode == E_Mode_de_calcul.Tic_ref)
+                && (aMode == E_Mode_de_calcul.Th_EB || aMode == E_Mode_de_calcul.Th_EC || aMode == E_Mode_de_calcul.Tic_ref)))
             {
                 // Returning true means the scenario must be recomputed. A change of usage, area or
                 // dwelling count always invalidates it. This block is only reached when the old
@@ -408,11 +398,11 @@ namespace RT2012.Prepro_RT2012
             , double[] aRat_l
             , bool aIs_Usage_Custom
             , int aNB_Logement
-            , RT2012.Typologie.E_Usage aUsage
+            , RT2012.Extensions.RT_Usage aUsage
             , double aAzone
             , float[] aRat_gr
             , string aFullPathScenario
-            , E_Mode_Calcul_RT aMode
+            , E_Mode_de_calcul aMode
             , E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             // Si le mode de calcul est différent une des propriéts, il faut recalculer les variables d'entrée en fonction du nouveau mode de calcul
@@ -480,11 +470,11 @@ namespace RT2012.Prepro_RT2012
                 IndOccGpm = new float[m_DureeSimul];
 
                 // Choix de la matrice scénario affecté par le mode de calcul
-                if (aMode == E_Mode_Calcul_RT.Th_B || aMode == E_Mode_Calcul_RT.Th_C)
+                if (aMode == E_Mode_de_calcul.Th_B || aMode == E_Mode_de_calcul.Th_C)
                 {
                     Get_Mois = Get_Mois_ThB_ThC;
                 }
-                else if (aMode == E_Mode_Calcul_RT.Th_EB || aMode == E_Mode_Calcul_RT.Th_EC || aMode == E_Mode_Calcul_RT.Tic_ref)
+                else if (aMode == E_Mode_de_calcul.Th_EB || aMode == E_Mode_de_calcul.Th_EC || aMode == E_Mode_de_calcul.Tic_ref)
                 {
                     Get_Mois = Get_Mois_ThEB_ThEC;
                 }
@@ -520,7 +510,7 @@ namespace RT2012.Prepro_RT2012
             return m_Typologie;
         }
 
-        private static void CalculScenario(bool aIs_Usage_Custom, int aNB_Logement, RT2012.Typologie.E_Usage aUsage, string aFullPathScenario)
+        private static void CalculScenario(bool aIs_Usage_Custom, int aNB_Logement, RT2012.Extensions.RT_Usage aUsage, string aFullPathScenario)
         {
 
             Load_Matrices_Conventionnelles(aIs_Usage_Custom, aUsage, aFullPathScenario);
@@ -1101,7 +1091,7 @@ namespace RT2012.Prepro_RT2012
 
         }
 
-        private static void From_Xml(bool aIs_Usage_Custom, RT2012.Typologie.E_Usage aTypeScenario, string aFullPathScenario)
+        private static void From_Xml(bool aIs_Usage_Custom, RT2012.Extensions.RT_Usage aTypeScenario, string aFullPathScenario)
         {
             string lFilePath;
             XElement lXml;
@@ -1112,100 +1102,100 @@ namespace RT2012.Prepro_RT2012
             {
                 switch (aTypeScenario)
                 {
-                    case RT2012.Typologie.E_Usage.Residentiel_collectif:
+                    case RT2012.Extensions.RT_Usage.Residentiel_collectif:
                         lFilePath = Resources.scenario_logements_collectifs;
                         break;
-                    case RT2012.Typologie.E_Usage.Maison_individuelle:
+                    case RT2012.Extensions.RT_Usage.Maison_individuelle:
                         lFilePath = Resources.scenario_maison_individuelle;
                         break;
-                    case RT2012.Typologie.E_Usage.Aerogare:
+                    case RT2012.Extensions.RT_Usage.Aerogare:
                         lFilePath = Resources.scenario_Transport_Aerogare;
                         break;
-                    case RT2012.Typologie.E_Usage.Centre_commercial_Magasin_ZI:
+                    case RT2012.Extensions.RT_Usage.Centre_commercial_Magasin_ZI:
                         lFilePath = Resources.scenario_Centre_commercial_Magasin_ZI;
                         break;
-                    case RT2012.Typologie.E_Usage.Creche_garderie_pouponniere:
+                    case RT2012.Extensions.RT_Usage.Creche_garderie_pouponniere:
                         lFilePath = Resources.scenario_Creche_Garderie;
                         break;
-                    case RT2012.Typologie.E_Usage.Occupation_Continue:
+                    case RT2012.Extensions.RT_Usage.Occupation_Continue:
                         lFilePath = Resources.scenario_Hebergement_occupation_continue__Foyer_JT_;
                         break;
-                    case RT2012.Typologie.E_Usage.Gymnase_Sportif_Scolaire:
+                    case RT2012.Extensions.RT_Usage.Gymnase_Sportif_Scolaire:
                         lFilePath = Resources.scenario_Etablissement_sportif;
                         break;
-                    case RT2012.Typologie.E_Usage.Gymnase_Municipal_Privee:
+                    case RT2012.Extensions.RT_Usage.Gymnase_Municipal_Privee:
                         lFilePath = Resources.scenario_Etablissement_sportif_municipal;
                         break;
-                    case RT2012.Typologie.E_Usage.Hopital_partie_nuit:
+                    case RT2012.Extensions.RT_Usage.Hopital_partie_nuit:
                         lFilePath = Resources.scenario_Hopital_partie_nuit;
                         break;
-                    case RT2012.Typologie.E_Usage.Hopital_partie_jour:
+                    case RT2012.Extensions.RT_Usage.Hopital_partie_jour:
                         lFilePath = Resources.scenario_Hopital_partie_jour;
                         break;
-                    case RT2012.Typologie.E_Usage.Hotel_1_etoile_partie_nuit:
+                    case RT2012.Extensions.RT_Usage.Hotel_1_etoile_partie_nuit:
                         lFilePath = Resources.scenario_Hotel_1et_partie_nuit;
                         break;
-                    case RT2012.Typologie.E_Usage.Hotel_2_etoile_partie_nuit:
+                    case RT2012.Extensions.RT_Usage.Hotel_2_etoile_partie_nuit:
                         lFilePath = Resources.scenario_Hotel_2et_partie_nuit;
                         break;
-                    case RT2012.Typologie.E_Usage.Hotel_3_etoile_partie_nuit:
+                    case RT2012.Extensions.RT_Usage.Hotel_3_etoile_partie_nuit:
                         lFilePath = Resources.scenario_Hotel_3et_partie_nuit;
                         break;
-                    case RT2012.Typologie.E_Usage.Hotel_4_etoile_partie_nuit:
+                    case RT2012.Extensions.RT_Usage.Hotel_4_etoile_partie_nuit:
                         lFilePath = Resources.scenario_Hotel_4et_partie_nuit;
                         break;
-                    case RT2012.Typologie.E_Usage.Hotel_1_2_etoile_partie_jour:
+                    case RT2012.Extensions.RT_Usage.Hotel_1_2_etoile_partie_jour:
                         lFilePath = Resources.scenario_Hotel_1et_2et_partie_jour;
                         break;
-                    case RT2012.Typologie.E_Usage.Hotel_3_4_etoile_partie_jour:
+                    case RT2012.Extensions.RT_Usage.Hotel_3_4_etoile_partie_jour:
                         lFilePath = Resources.scenario_Hotel_3et_4et_partie_jour;
                         break;
-                    case RT2012.Typologie.E_Usage.Bureaux:
+                    case RT2012.Extensions.RT_Usage.Bureaux:
                         lFilePath = Resources.scenario_Immeuble_de_bureaux;
                         break;
-                    case RT2012.Typologie.E_Usage.Ecole_Primaire:
+                    case RT2012.Extensions.RT_Usage.Ecole_Primaire:
                         lFilePath = Resources.scenario_Enseignement_Primaire;
                         break;
-                    case RT2012.Typologie.E_Usage.Restauration_continue:
+                    case RT2012.Extensions.RT_Usage.Restauration_continue:
                         lFilePath = Resources.scenario_Restauration_en_continue__18h_par_j_7j_sur_7_;
                         break;
-                    case RT2012.Typologie.E_Usage.Restauration_1_Repas_Jour_5_7:
+                    case RT2012.Extensions.RT_Usage.Restauration_1_Repas_Jour_5_7:
                         lFilePath = Resources.scenario_Restaurant_1repas_par_jour_5j_sur_7;
                         break;
-                    case RT2012.Typologie.E_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
+                    case RT2012.Extensions.RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
                         lFilePath = Resources.scenario_Restaurant_scolaire_1repas_par_jour_5j7;
                         break;
-                    case RT2012.Typologie.E_Usage.Restauration_2_repas_Jour_7_7:
+                    case RT2012.Extensions.RT_Usage.Restauration_2_repas_Jour_7_7:
                         lFilePath = Resources.scenario_Restaurant_2repas_par_jour_7j_sur_7;
                         break;
-                    case RT2012.Typologie.E_Usage.Restauration_2_Repas_Jour_6_7:
+                    case RT2012.Extensions.RT_Usage.Restauration_2_Repas_Jour_6_7:
                         lFilePath = Resources.scenario_Restaurant_2repas_par_jour_6j_sur_7;
                         break;
-                    case RT2012.Typologie.E_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
+                    case RT2012.Extensions.RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
                         lFilePath = Resources.scenario_Restaurant_scolaire_3_repas_par_jour_5j_sur_7;
                         break;
-                    case RT2012.Typologie.E_Usage.Residence_medicalisee:
+                    case RT2012.Extensions.RT_Usage.Residence_medicalisee:
                         lFilePath = Resources.scenario_Etablissement_sanitaire_avec_hebergement;
                         break;
-                    case RT2012.Typologie.E_Usage.Secondaire_partie_jour:
+                    case RT2012.Extensions.RT_Usage.Secondaire_partie_jour:
                         lFilePath = Resources.scenario_Enseignement_Secondaire_partie_jour;
                         break;
-                    case RT2012.Typologie.E_Usage.Secondaire_partie_nuit:
+                    case RT2012.Extensions.RT_Usage.Secondaire_partie_nuit:
                         lFilePath = Resources.scenario_Enseignement_Secondaire_partie_nuit;
                         break;
-                    case RT2012.Typologie.E_Usage.Universite:
+                    case RT2012.Extensions.RT_Usage.Universite:
                         lFilePath = Resources.scenario_Enseignement_Universite;
                         break;
-                    case RT2012.Typologie.E_Usage.Residence_Etudiante:
+                    case RT2012.Extensions.RT_Usage.Residence_Etudiante:
                         lFilePath = Resources.scenario_Hebergement_residence_etudiante__Cite_U_;
                         break;
-                    case RT2012.Typologie.E_Usage.Industrie_3_87j_7j:
+                    case RT2012.Extensions.RT_Usage.Industrie_3_87j_7j:
                         lFilePath = Resources.scenario_Industrie_3_8h_7j_7;
                         break;
-                    case RT2012.Typologie.E_Usage.Industrie_8_18:
+                    case RT2012.Extensions.RT_Usage.Industrie_8_18:
                         lFilePath = Resources.scenario_Industrie;
                         break;
-                    case RT2012.Typologie.E_Usage.Tribunal:
+                    case RT2012.Extensions.RT_Usage.Tribunal:
                         lFilePath = Resources.scenario_Tribunal;
                         break;
                     default:
@@ -1320,7 +1310,7 @@ namespace RT2012.Prepro_RT2012
             RT_Data_Projet.IsModifiable = false;
         }
 
-        private static void Load_Matrices_Conventionnelles(bool aIs_Usage_Custom, RT2012.Typologie.E_Usage aTypeScenario, string aFullPathScenario)
+        private static void Load_Matrices_Conventionnelles(bool aIs_Usage_Custom, RT2012.Extensions.RT_Usage aTypeScenario, string aFullPathScenario)
         {
             //Recupération du scenario dans le fichier xml
             From_Xml(aIs_Usage_Custom,aTypeScenario,aFullPathScenario);

@@ -1,7 +1,7 @@
 using RT2012.Entree.Bat;
 using RT2012.Entree.Gen;
-using curFacade_ven = RT2012.Entree.Ven.E_Facade_vent;
-using curService_ven = RT2012.Entree.Ven.E_Service;
+using curFacade_ven = RT2012.E_Facade_vent;
+
 
 namespace RT2012.Prepro_RT2012
 {
@@ -11,7 +11,7 @@ namespace RT2012.Prepro_RT2012
         {
 
         }
-        internal double Get_Cp(double Hmoy, RT2012.Entree.Ven.E_Facade_vent afacade, RT2012.Entree.Bat.E_Ecrantage aEcrantage, bool aIs_Traversant)
+        internal double Get_Cp(double Hmoy, RT2012.E_Facade_vent afacade, RT2012.Extensions.Enums.E_Ecrantage aEcrantage, bool aIs_Traversant)
         {
             // Each table holds one coefficient per facade and is indexed by the integer value of
             // afacade, so E_Facade_vent must keep five members numbered 0 to 4 in this column

@@ -46,5 +46,24 @@ namespace RT2012.Properties {
                 resourceCulture = value;
             }
         }
+        
+        /// <summary>
+        ///   Clé publique RSA (XML) de la vérification de licence. The .resx holding it is not in
+        ///   the tree, so the lookup finds no value and the licence check refuses.
+        /// </summary>
+        internal static string publickey {
+            get {
+                return ResourceManager.GetString("publickey", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Clé de licence chiffrée (absent from the tree, like publickey).
+        /// </summary>
+        internal static string EncryptedLicenceKey {
+            get {
+                return ResourceManager.GetString("EncryptedLicenceKey", resourceCulture);
+            }
+        }
     }
 }

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using RT2012.Extensions;
-using RT2012.Data_RT2012.FacadeCometh;
 using RT2012.Sortie.RT_Data_Sortie_B;
 using RT2012.Sortie.RT_Data_Sortie_C;
 using RT2012.Sortie.RT_Data_Sortie_E;
@@ -20,7 +19,6 @@ using System.Runtime.InteropServices;
 
 namespace RT2012.Sortie
 {
-    using Data_RT2012.Sortie;
 
     /// <summary>
     /// Exposed to COM with a dual interface, and serialisable by XmlSerializer under its class
@@ -168,6 +166,15 @@ namespace RT2012.Sortie
             String Filename = "Sortie.xml")
         {
             Write(Path.Combine(aOutputDirectoryPath, Filename), aHashKey);
+        }
+
+        /// <summary>
+        /// Ecriture du fichier XML de sortie dans le chemin spécifié par le paramêtre aXML_File_Path
+        /// </summary>
+        public void Write_XMLFile_From_Path(String aXML_File_Path)
+        {
+            if (aXML_File_Path == "") throw new InputDataException("Vous n'avez pas spécifié le chemin de votre fichier à écrire!");
+            Write(aXML_File_Path, HashKey ?? "");
         }
 
         #endregion Méthodes

@@ -159,69 +159,69 @@ namespace RT2012.Typologie
             // Order of the tests does not matter because each branch compares against a distinct
             // enum value; adding a usage needs both a Create method and a branch here, or it falls
             // into the exception.
-            if (aUsage == RT_Usage.Maison_Individuelle)
+            if (aUsage == RT_Usage.Maison_individuelle)
                 t = t = Create_Maison_Indiv();
-            else if (aUsage == RT_Usage.Residentiel_Collectif)
+            else if (aUsage == RT_Usage.Residentiel_collectif)
                 t = Create_Residentiel_Coll();
-            else if (aUsage == RT_Usage.Bureaux_ERP_IOP)
+            else if (aUsage == RT_Usage.Bureaux)
                 t = Create_Immeuble_bureau();
-            else if (aUsage == RT_Usage.Primaire)
+            else if (aUsage == RT_Usage.Ecole_Primaire)
                 t = Create_Primaire();
-            else if (aUsage == RT_Usage.EnseignementSecondaireJour)
+            else if (aUsage == RT_Usage.Secondaire_partie_jour)
                 t = Create_Secondaire_jour();
-            else if (aUsage == RT_Usage.EnseignementSecondaireNuit)
+            else if (aUsage == RT_Usage.Secondaire_partie_nuit)
                 t = Create_Secondaire_nuit();
-            else if (aUsage == RT_Usage.Hotel_1s_nuit)
+            else if (aUsage == RT_Usage.Hotel_1_etoile_partie_nuit)
                 t = Create_hotel_1s_nuit();
-            else if (aUsage == RT_Usage.Hotel_2s_nuit)
+            else if (aUsage == RT_Usage.Hotel_2_etoile_partie_nuit)
                 t = Create_hotel_2s_nuit();
-            else if (aUsage == RT_Usage.Hotel_3s_nuit)
+            else if (aUsage == RT_Usage.Hotel_3_etoile_partie_nuit)
                 t = Create_hotel_3s_nuit();
-            else if (aUsage == RT_Usage.Hotel_4s_nuit)
+            else if (aUsage == RT_Usage.Hotel_4_etoile_partie_nuit)
                 t = Create_hotel_4s_nuit();
-            else if (aUsage == RT_Usage.Hotel_1s_2s_jour)
+            else if (aUsage == RT_Usage.Hotel_1_2_etoile_partie_jour)
                 t = Create_hotel_1s_2s_jour();
-            else if (aUsage == RT_Usage.Hotel_3s_4s_jour)
+            else if (aUsage == RT_Usage.Hotel_3_4_etoile_partie_jour)
                 t = Create_hotel_3s_4s_jour();
-            else if (aUsage == RT_Usage.Restauration_Continue)
+            else if (aUsage == RT_Usage.Restauration_continue)
                 t = Create_Restauration_Continue();
-            else if (aUsage == RT_Usage.Restauration_1RJ57)
+            else if (aUsage == RT_Usage.Restauration_1_Repas_Jour_5_7)
                 t = Create_Restauration_1RJ57();
-            else if (aUsage == RT_Usage.Restauration_Scolaire_1RJ57)
+            else if (aUsage == RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7)
                 t = Create_Restauration_Scolaire_1RJ57();
-            else if (aUsage == RT_Usage.Restauration_2RJ77)
+            else if (aUsage == RT_Usage.Restauration_2_repas_Jour_7_7)
                 t = Create_Restauration_2RJ77();
-            else if (aUsage == RT_Usage.Restauration_2RJ67)
+            else if (aUsage == RT_Usage.Restauration_2_Repas_Jour_6_7)
                 t = Create_Restauration_2RJ67();
-            else if (aUsage == RT_Usage.Restauration_3RJ57)
+            else if (aUsage == RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7)
                 t = Create_Restauration_3RJ57();
-            else if (aUsage == RT_Usage.CC_Magazin_ZI)
+            else if (aUsage == RT_Usage.Centre_commercial_Magasin_ZI)
                 t = Create_CC_Magazin_ZI();
-            else if (aUsage == RT_Usage.Creche)
+            else if (aUsage == RT_Usage.Creche_garderie_pouponniere)
                 t = Create_Creche();
-            else if (aUsage == RT_Usage.Gymnase_Scolaire)
+            else if (aUsage == RT_Usage.Gymnase_Sportif_Scolaire)
                 t = Create_Gymnase_Scolaire();
-            else if (aUsage == RT_Usage.Industrie_3_8h_7j7)
+            else if (aUsage == RT_Usage.Industrie_3_87j_7j)
                 t = Create_Industrie3_8h_7j_7();
-            else if (aUsage == RT_Usage.Industrie_Autre)
+            else if (aUsage == RT_Usage.Industrie_8_18)
                 t = Create_Industrie_Autre();
-            else if (aUsage == RT_Usage.ETS_avec_Hebergement)
+            else if (aUsage == RT_Usage.Residence_medicalisee)
                 t = Create_Residence_medicalisee();
-            else if (aUsage == RT_Usage.Hopital_HCS_Nuit)
+            else if (aUsage == RT_Usage.Hopital_partie_nuit)
                 t = Create_Hopital_partie_nuit();
-            else if (aUsage == RT_Usage.Hopital_HCS_Jour)
+            else if (aUsage == RT_Usage.Hopital_partie_jour)
                 t = Create_Hopital_partie_jour();
-            else if (aUsage == RT_Usage.Foyer_Jeune_travailleur)
+            else if (aUsage == RT_Usage.Occupation_Continue)
                 t = Create_Foyer_JT();
             else if (aUsage == RT_Usage.Universite)
                 t = Create_Universite();
-            else if (aUsage == RT_Usage.Aeroport)
+            else if (aUsage == RT_Usage.Aerogare)
                 t = Create_Aeroport();
-            else if (aUsage == RT_Usage.Cite_Universitaire)
+            else if (aUsage == RT_Usage.Residence_Etudiante)
                 t = Create_CiteU();
             else if (aUsage == RT_Usage.Tribunal)
                 t = Create_Tribunal();
-            else if (aUsage == RT_Usage.Gymnase_Municipale_etPrivee)
+            else if (aUsage == RT_Usage.Gymnase_Municipal_Privee)
                 t = Create_Gymnase_Municipale_Privee();
             else
                 throw new InputDataException("L'usage " + aUsage.ToString() + "n'est pas connu par le moteur ThBCE 2012");

@@ -2,11 +2,9 @@
 #define compil_dev
 using RT2012.Entree.Ecl;
 using RT2012.Extensions;
-using Math_CSTB;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Ein;
 using RT2012.Entree.Eex;
-using RT2012.Results;
 
 namespace RT2012.Typologie
 {
@@ -20,7 +18,7 @@ namespace RT2012.Typologie
         {
             RT2012.Entree.Ecl.E_Locaux_Transport_Aerogare aRT_Aerogare;
 
-            aRT_Aerogare = E_Locaux_Transport_Aerogare.Aire_Circulation_Terminal;
+            aRT_Aerogare = E_Locaux_Transport_Aerogare.Galerie_Circulation;
             // The five C1 entries are indexed by the integer value of Gest_Ecl, so each array must
             // keep exactly five entries in enum order; a shorter array throws
             // IndexOutOfRangeException in getC1.
@@ -30,14 +28,14 @@ namespace RT2012.Typologie
             // key.
             m_EIref[aRT_Aerogare.ToString()] = 500d;
 
-            aRT_Aerogare = E_Locaux_Transport_Aerogare.Circulation_autre_que_Terminal;
+            aRT_Aerogare = E_Locaux_Transport_Aerogare.Voyageurs;
             m_C1[aRT_Aerogare.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
 
 
             m_EIref[aRT_Aerogare.ToString()] = 200d;
 
 
-            aRT_Aerogare = E_Locaux_Transport_Aerogare.Salle_Embarquement;
+            aRT_Aerogare = E_Locaux_Transport_Aerogare.Commerces;
             // All-ones rows mean the lighting management mode does not reduce consumption for this
             // space.
             m_C1[aRT_Aerogare.ToString()] = new double[] { 1, 1, 1, 1, 1 };
@@ -46,19 +44,19 @@ namespace RT2012.Typologie
             m_EIref[aRT_Aerogare.ToString()] = 200d;
 
 
-            aRT_Aerogare = E_Locaux_Transport_Aerogare.Livraison_Bagages;
+            aRT_Aerogare = E_Locaux_Transport_Aerogare.Bureau;
             m_C1[aRT_Aerogare.ToString()] = new double[] { 1, 1, 1, 1, 1 };
 
 
             m_EIref[aRT_Aerogare.ToString()] = 300d;
 
-            aRT_Aerogare = E_Locaux_Transport_Aerogare.Hall_central;
+            aRT_Aerogare = E_Locaux_Transport_Aerogare.Inspection_filtrage;
             m_C1[aRT_Aerogare.ToString()] = new double[] { 1, 1, 1, 1, 1 };
 
 
             m_EIref[aRT_Aerogare.ToString()] = 500d;
 
-            aRT_Aerogare = E_Locaux_Transport_Aerogare.Quai_enregistrement;
+            aRT_Aerogare = E_Locaux_Transport_Aerogare.Sanitaires_Vestaires;
             m_C1[aRT_Aerogare.ToString()] = new double[] { 1, 1, 0.75, 0.7, 0.6 };
 
 
@@ -215,11 +213,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_0_400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_400_800)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 {
@@ -230,7 +228,7 @@ namespace RT2012.Typologie
                     return 0;
                 }
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_sup_800)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
                 if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 {
@@ -376,15 +374,15 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_0_400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_400_800)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 return 0.1;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_sup_800)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
                 if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 {
@@ -409,7 +407,7 @@ namespace RT2012.Typologie
             double lCO2_Reseau_Chauf = 0;
             double lCO2_Reseau_Frais = 0;
             double Bonus_Ges = 0;
-            if (aRT_Data_Groupe.Bois_Energie == RT_Oui_Non.RT_Oui)
+            if (aRT_Data_Groupe.Bois_Energie == RT_Oui_Non.Oui)
             {
                 Bonus_Ges = 0.15;
             }
@@ -418,7 +416,7 @@ namespace RT2012.Typologie
                 // With both heating and cooling networks, the bonus is the mean of the two network
                 // terms. Example: heating at 40 gives 0.15 and cooling at 120 gives 0.05, so the
                 // bonus is 0.10.
-                if ((aRT_Data_Groupe.Is_Reseau_Ch == Entree.Bat.E_Is_Reseau_Ch.Oui) && (aRT_Data_Groupe.Is_Reseau_Fr == Entree.Bat.E_Is_Reseau_Fr.Oui))
+                if ((aRT_Data_Groupe.Is_Reseau_Ch == Entree.Bat.E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur) && (aRT_Data_Groupe.Is_Reseau_Fr == Entree.Bat.E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid))
                 {
                     //Chauffage
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
@@ -458,7 +456,7 @@ namespace RT2012.Typologie
 
                     Bonus_Ges = (lCO2_Reseau_Chauf + lCO2_Reseau_Frais) / 2;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == Entree.Bat.E_Is_Reseau_Ch.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == Entree.Bat.E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                     {
@@ -477,7 +475,7 @@ namespace RT2012.Typologie
                         Bonus_Ges = 0;
                     }
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == Entree.Bat.E_Is_Reseau_Fr.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == Entree.Bat.E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)
                     {

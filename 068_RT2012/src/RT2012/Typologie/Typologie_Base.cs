@@ -4,12 +4,11 @@ using System.Collections.Generic;
 using System.Collections;
 using RT2012.Entree.Ecl;
 using RT2012.Extensions;
-using Math_CSTB;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Ein;
 using RT2012.Entree;
 using RT2012.Entree.Eex;
-using RT2012.Results;
+using RT2012.Math_GARTARA;
 
 namespace RT2012.Typologie
 {
@@ -17,7 +16,7 @@ namespace RT2012.Typologie
     /// Base for all usage typologies. Lighting tables and the regulatory caps are supplied per
     /// usage, and the occupancy and gain scenarios are passed through to the COMETH typology.
     /// </summary>
-    internal abstract class Typologie_Base
+    public abstract class Typologie_Base
     {
         public abstract double getC1(RT2012.Entree.Ecl.RT_Data_Eclairage aRT);
         public abstract List<COMETH_Point> getPointsForC2(RT2012.Entree.Ecl.RT_Data_Eclairage aRT);
@@ -30,6 +29,10 @@ namespace RT2012.Typologie
         /// </summary>
         protected Hashtable m_C1 = new Hashtable();
         protected Hashtable m_EIref = new Hashtable();
+        /// <summary>
+        /// Length of a C1 row: one coefficient per lighting-management mode (E_Gest_Ecl), read by getC1.
+        /// </summary>
+        protected const int m_Tableau_C1_Size = 5;
 
         /// <summary>
         /// Constructeur de la classe Typologie
@@ -61,7 +64,7 @@ namespace RT2012.Typologie
 
         public virtual RT_Type_Calcul_Rouv_Manuel GetType_Calcul_Rouv_Manuel()
         {
-            return RT_Type_Calcul_Rouv_Manuel.Manuel;
+            return RT_Type_Calcul_Rouv_Manuel.Autre;
         }
 
 

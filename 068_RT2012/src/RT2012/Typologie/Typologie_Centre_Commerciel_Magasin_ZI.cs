@@ -13,7 +13,7 @@ namespace RT2012.Typologie
     {
         public Typologie_Centre_Commerciel_Magasin_ZI()
         {
-            E_Locaux_Commerce_Magazin_ZI leLocal = E_Locaux_Commerce_Magazin_ZI.Commerce_alimentaire_sup_120_m2;
+            E_Locaux_Commerce_Magazin_ZI leLocal = E_Locaux_Commerce_Magazin_ZI.Aire_De_Vente;
 
             // Each C1 array holds five entries and is indexed by the integer value of Gest_Ecl in
             // getC1, so it must keep one entry per lighting-management value, in enum order.
@@ -21,19 +21,19 @@ namespace RT2012.Typologie
             this.m_EIref[leLocal.ToString()] = 300.0;
 
 
-            leLocal = E_Locaux_Commerce_Magazin_ZI.Magasin_outillage_et_bricolage;
+            leLocal = E_Locaux_Commerce_Magazin_ZI.Circulation;
 
             this.m_C1[leLocal.ToString()] = new double[5] { 1, 1, 1, 1, 1 };
             this.m_EIref[leLocal.ToString()] = 300.0;
 
 
-            leLocal = E_Locaux_Commerce_Magazin_ZI.Magasin_vente_automobile_et_camion;
+            leLocal = E_Locaux_Commerce_Magazin_ZI.Petit_Magasin;
 
             this.m_C1[leLocal.ToString()] = new double[5] { 1, 1, 1, 1, 1 };
             this.m_EIref[leLocal.ToString()] = 300.0;
 
 
-            leLocal = E_Locaux_Commerce_Magazin_ZI.Centre_Commercial;
+            leLocal = E_Locaux_Commerce_Magazin_ZI.Sanitaires_Collectifs;
 
             // Index 0 is always 1, so C1 only lowers the lighting reference for the other
             // management modes; for example index 2 gives 0.65 × 200 = 130 when combined with
@@ -42,13 +42,13 @@ namespace RT2012.Typologie
             this.m_EIref[leLocal.ToString()] = 200.0;
 
 
-            leLocal = E_Locaux_Commerce_Magazin_ZI.Ensemble_commercial;
+            leLocal = E_Locaux_Commerce_Magazin_ZI.Douches_Collectives;
 
             this.m_C1[leLocal.ToString()] = new double[5] { 1, 0.7, 0.65, 0.6, 0.5 };
             this.m_EIref[leLocal.ToString()] = 200.0;
 
 
-            leLocal = E_Locaux_Commerce_Magazin_ZI.Espace_commercial_alimentaire_en_zone_isole;
+            leLocal = E_Locaux_Commerce_Magazin_ZI.Service;
 
             // These factors are far below the other rooms' (0.02 at index 4), so the management
             // mode almost cancels the reference for this room type.
@@ -84,9 +84,9 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 140.0;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 250.0;
 
             throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
@@ -100,29 +100,29 @@ namespace RT2012.Typologie
         {
             double lM_BGeo = 0.0;
 
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
-                if (aZoneMeteo == E_ZoneMeteo.H1A.ToString("G")) lM_BGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H1B.ToString("G")) lM_BGeo = 1.1;
-                else if (aZoneMeteo == E_ZoneMeteo.H1C.ToString("G")) lM_BGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2A.ToString("G")) lM_BGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2B.ToString("G")) lM_BGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2C.ToString("G")) lM_BGeo = 0.9;
-                else if (aZoneMeteo == E_ZoneMeteo.H2D.ToString("G")) lM_BGeo = 0.9;
-                else if (aZoneMeteo == E_ZoneMeteo.H3.ToString("G")) lM_BGeo = 0.9;
+                if (aZoneMeteo == E_Zone_Climatique.H1A.ToString("G")) lM_BGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H1B.ToString("G")) lM_BGeo = 1.1;
+                else if (aZoneMeteo == E_Zone_Climatique.H1C.ToString("G")) lM_BGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2A.ToString("G")) lM_BGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2B.ToString("G")) lM_BGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2C.ToString("G")) lM_BGeo = 0.9;
+                else if (aZoneMeteo == E_Zone_Climatique.H2D.ToString("G")) lM_BGeo = 0.9;
+                else if (aZoneMeteo == E_Zone_Climatique.H3.ToString("G")) lM_BGeo = 0.9;
                 else
                     throw new InputDataException("Zone météo inconnue");
             }
             else
             {
-                if (aZoneMeteo == E_ZoneMeteo.H1A.ToString("G")) lM_BGeo = 0.9;
-                else if (aZoneMeteo == E_ZoneMeteo.H1B.ToString("G")) lM_BGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H1C.ToString("G")) lM_BGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2A.ToString("G")) lM_BGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2B.ToString("G")) lM_BGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2C.ToString("G")) lM_BGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2D.ToString("G")) lM_BGeo = 1.1;
-                else if (aZoneMeteo == E_ZoneMeteo.H3.ToString("G")) lM_BGeo = 1.1;
+                if (aZoneMeteo == E_Zone_Climatique.H1A.ToString("G")) lM_BGeo = 0.9;
+                else if (aZoneMeteo == E_Zone_Climatique.H1B.ToString("G")) lM_BGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H1C.ToString("G")) lM_BGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2A.ToString("G")) lM_BGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2B.ToString("G")) lM_BGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2C.ToString("G")) lM_BGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2D.ToString("G")) lM_BGeo = 1.1;
+                else if (aZoneMeteo == E_Zone_Climatique.H3.ToString("G")) lM_BGeo = 1.1;
                 else
                     throw new InputDataException("Zone météo inconnue");
             }
@@ -136,18 +136,18 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_0_400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_400_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.1;
                 else
                     return 0.0;
             }
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_plus_high_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.2;
                 else
                     return 0.0;
@@ -174,9 +174,9 @@ namespace RT2012.Typologie
 
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 6.4;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 10.4;
 
             throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
@@ -186,29 +186,29 @@ namespace RT2012.Typologie
         {
             double lM_CGeo = 0.0;
 
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
-                if (aZoneMeteo == E_ZoneMeteo.H1A.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H1B.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H1C.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2A.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2B.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2C.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2D.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H3.ToString("G")) lM_CGeo = 1;
+                if (aZoneMeteo == E_Zone_Climatique.H1A.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H1B.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H1C.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2A.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2B.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2C.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2D.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H3.ToString("G")) lM_CGeo = 1;
                 else
                     throw new InputDataException("Zone météo inconnue");
             }
             else
             {
-                if (aZoneMeteo == E_ZoneMeteo.H1A.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H1B.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H1C.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2A.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2B.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2C.ToString("G")) lM_CGeo = 1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2D.ToString("G")) lM_CGeo = 1.1;
-                else if (aZoneMeteo == E_ZoneMeteo.H3.ToString("G")) lM_CGeo = 1.1;
+                if (aZoneMeteo == E_Zone_Climatique.H1A.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H1B.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H1C.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2A.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2B.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2C.ToString("G")) lM_CGeo = 1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2D.ToString("G")) lM_CGeo = 1.1;
+                else if (aZoneMeteo == E_Zone_Climatique.H3.ToString("G")) lM_CGeo = 1.1;
                 else
                     throw new InputDataException("Zone météo inconnue");
              }
@@ -221,11 +221,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_0_400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_400_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.0;
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_plus_high_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.0;
 
             throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -240,7 +240,7 @@ namespace RT2012.Typologie
         {
             double lM_CGes = 0.0, lM_CGes_ECS_Fr = 0.0;
 
-            if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.OUI)
+            if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)
                     lM_CGes_ECS_Fr = 0.15;
@@ -263,7 +263,7 @@ namespace RT2012.Typologie
 
         public override double GetM_CSurf(double aMCtype, double aShonRt_Zone, int aNbLogement, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 // For CE1 this term is zero or negative. At 500 it is (500 − 1000) / 6270 ≈ −0.08,
                 // so smaller CE1 areas lower the limit.

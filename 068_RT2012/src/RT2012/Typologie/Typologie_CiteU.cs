@@ -13,7 +13,7 @@ namespace RT2012.Typologie
     {
         public Typologie_CiteU()
         {
-            E_Locaux_Hebergement_Residence_Etudiante leLocal = E_Locaux_Hebergement_Residence_Etudiante.Circulations_ascenseurs;
+            E_Locaux_Hebergement_Residence_Etudiante leLocal = E_Locaux_Hebergement_Residence_Etudiante.Circulation_Accueil;
 
             // The five C1 values line up with the Gest_Ecl enum order used as the index in getC1;
             // index 0 stays at 1 so unmanaged lighting keeps the full EIref.
@@ -21,25 +21,25 @@ namespace RT2012.Typologie
             this.m_EIref[leLocal.ToString()] = 300.0;
 
 
-            leLocal = E_Locaux_Hebergement_Residence_Etudiante.Chambres_simples_doubles_avec_sanitaires;
+            leLocal = E_Locaux_Hebergement_Residence_Etudiante.Chambre;
 
             this.m_C1[leLocal.ToString()] = new double[5] { 1, 0.9, 0.85, 0.80, 0.70 };
             this.m_EIref[leLocal.ToString()] = 500.0;
 
 
-            leLocal = E_Locaux_Hebergement_Residence_Etudiante.Halls_d_entree_Locaux_de_service;
+            leLocal = E_Locaux_Hebergement_Residence_Etudiante.Sanitaires_Collectifs;
 
             this.m_C1[leLocal.ToString()] = new double[5] { 1, 0.80, 0.75, 0.70, 0.60 };
             this.m_EIref[leLocal.ToString()] = 100.0;
 
 
-            leLocal = E_Locaux_Hebergement_Residence_Etudiante.Salles_d_etude;
+            leLocal = E_Locaux_Hebergement_Residence_Etudiante.Douches_Collectives;
 
             this.m_C1[leLocal.ToString()] = new double[5] { 1, 0.7, 0.65, 0.60, 0.50 };
             this.m_EIref[leLocal.ToString()] = 200.0;
 
 
-            leLocal = E_Locaux_Hebergement_Residence_Etudiante.Salles_de_reunion_Bureaux_d_accueil;
+            leLocal = E_Locaux_Hebergement_Residence_Etudiante.Bureau;
 
             this.m_C1[leLocal.ToString()] = new double[5] { 1, 0.7, 0.65, 0.60, 0.50 };
             this.m_EIref[leLocal.ToString()] = 200.0;
@@ -74,9 +74,9 @@ namespace RT2012.Typologie
         /// <returns></returns>
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 60.0;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 90.0;
 
             throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
@@ -94,30 +94,30 @@ namespace RT2012.Typologie
 
             // The zones are listed in a different order from the commercial typology. Order has no
             // effect because each name matches only one branch.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
-                if (aZoneMeteo == E_ZoneMeteo.H3.ToString("G")) lM_BGeo = 0.8;
-                else if (aZoneMeteo == E_ZoneMeteo.H2B.ToString("G")) lM_BGeo = 1.0;
-                else if (aZoneMeteo == E_ZoneMeteo.H2A.ToString("G")) lM_BGeo = 1.1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2C.ToString("G")) lM_BGeo = 1.1;
-                else if (aZoneMeteo == E_ZoneMeteo.H1B.ToString("G")) lM_BGeo = 1.4;
-                else if (aZoneMeteo == E_ZoneMeteo.H1C.ToString("G")) lM_BGeo = 1.2;
-                else if (aZoneMeteo == E_ZoneMeteo.H1A.ToString("G")) lM_BGeo = 1.2;
-                else if (aZoneMeteo == E_ZoneMeteo.H2D.ToString("G")) lM_BGeo = 1.0;
+                if (aZoneMeteo == E_Zone_Climatique.H3.ToString("G")) lM_BGeo = 0.8;
+                else if (aZoneMeteo == E_Zone_Climatique.H2B.ToString("G")) lM_BGeo = 1.0;
+                else if (aZoneMeteo == E_Zone_Climatique.H2A.ToString("G")) lM_BGeo = 1.1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2C.ToString("G")) lM_BGeo = 1.1;
+                else if (aZoneMeteo == E_Zone_Climatique.H1B.ToString("G")) lM_BGeo = 1.4;
+                else if (aZoneMeteo == E_Zone_Climatique.H1C.ToString("G")) lM_BGeo = 1.2;
+                else if (aZoneMeteo == E_Zone_Climatique.H1A.ToString("G")) lM_BGeo = 1.2;
+                else if (aZoneMeteo == E_Zone_Climatique.H2D.ToString("G")) lM_BGeo = 1.0;
                 else
                     throw new InputDataException("Zone météo inconnue");
             }
             else // classe 2
             {
                 // In the non-CE1 branch H2D rises to 1.2 while H2A drops to 0.9.
-                if (aZoneMeteo == E_ZoneMeteo.H3.ToString("G")) lM_BGeo = 1.1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2B.ToString("G")) lM_BGeo = 1.0;
-                else if (aZoneMeteo == E_ZoneMeteo.H2A.ToString("G")) lM_BGeo = 0.9;
-                else if (aZoneMeteo == E_ZoneMeteo.H2C.ToString("G")) lM_BGeo = 1.0;
-                else if (aZoneMeteo == E_ZoneMeteo.H1B.ToString("G")) lM_BGeo = 1.2;
-                else if (aZoneMeteo == E_ZoneMeteo.H1C.ToString("G")) lM_BGeo = 1.2;
-                else if (aZoneMeteo == E_ZoneMeteo.H1A.ToString("G")) lM_BGeo = 1.0;
-                else if (aZoneMeteo == E_ZoneMeteo.H2D.ToString("G")) lM_BGeo = 1.2;
+                if (aZoneMeteo == E_Zone_Climatique.H3.ToString("G")) lM_BGeo = 1.1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2B.ToString("G")) lM_BGeo = 1.0;
+                else if (aZoneMeteo == E_Zone_Climatique.H2A.ToString("G")) lM_BGeo = 0.9;
+                else if (aZoneMeteo == E_Zone_Climatique.H2C.ToString("G")) lM_BGeo = 1.0;
+                else if (aZoneMeteo == E_Zone_Climatique.H1B.ToString("G")) lM_BGeo = 1.2;
+                else if (aZoneMeteo == E_Zone_Climatique.H1C.ToString("G")) lM_BGeo = 1.2;
+                else if (aZoneMeteo == E_Zone_Climatique.H1A.ToString("G")) lM_BGeo = 1.0;
+                else if (aZoneMeteo == E_Zone_Climatique.H2D.ToString("G")) lM_BGeo = 1.2;
                 else
                     throw new InputDataException("Zone météo inconnue");
             }
@@ -135,11 +135,11 @@ namespace RT2012.Typologie
         {
             // Unlike the commercial typology, the altitude bonus here is the same for CE1 and CE2,
             // and the category argument is unused.
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_0_400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_400_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.3;
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_plus_high_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.6;
 
             throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -175,9 +175,9 @@ namespace RT2012.Typologie
         /// <returns></returns>
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 1.8;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 2.1;
 
             throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
@@ -193,29 +193,29 @@ namespace RT2012.Typologie
         {
             double lM_CGeo = 0.0;
 
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
-                if (aZoneMeteo == E_ZoneMeteo.H3.ToString("G")) lM_CGeo = 0.8;
-                else if (aZoneMeteo == E_ZoneMeteo.H2B.ToString("G")) lM_CGeo = 1.0;
-                else if (aZoneMeteo == E_ZoneMeteo.H2A.ToString("G")) lM_CGeo = 1.1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2C.ToString("G")) lM_CGeo = 1.0;
-                else if (aZoneMeteo == E_ZoneMeteo.H1B.ToString("G")) lM_CGeo = 1.3;
-                else if (aZoneMeteo == E_ZoneMeteo.H1C.ToString("G")) lM_CGeo = 1.2;
-                else if (aZoneMeteo == E_ZoneMeteo.H1A.ToString("G")) lM_CGeo = 1.2;
-                else if (aZoneMeteo == E_ZoneMeteo.H2D.ToString("G")) lM_CGeo = 0.9;
+                if (aZoneMeteo == E_Zone_Climatique.H3.ToString("G")) lM_CGeo = 0.8;
+                else if (aZoneMeteo == E_Zone_Climatique.H2B.ToString("G")) lM_CGeo = 1.0;
+                else if (aZoneMeteo == E_Zone_Climatique.H2A.ToString("G")) lM_CGeo = 1.1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2C.ToString("G")) lM_CGeo = 1.0;
+                else if (aZoneMeteo == E_Zone_Climatique.H1B.ToString("G")) lM_CGeo = 1.3;
+                else if (aZoneMeteo == E_Zone_Climatique.H1C.ToString("G")) lM_CGeo = 1.2;
+                else if (aZoneMeteo == E_Zone_Climatique.H1A.ToString("G")) lM_CGeo = 1.2;
+                else if (aZoneMeteo == E_Zone_Climatique.H2D.ToString("G")) lM_CGeo = 0.9;
                 else
                     throw new InputDataException("Zone météo inconnue");
             }
             else
             {
-                if (aZoneMeteo == E_ZoneMeteo.H3.ToString("G")) lM_CGeo = 0.8;
-                else if (aZoneMeteo == E_ZoneMeteo.H2B.ToString("G")) lM_CGeo = 1.0;
-                else if (aZoneMeteo == E_ZoneMeteo.H2A.ToString("G")) lM_CGeo = 1.1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2C.ToString("G")) lM_CGeo = 0.9;
-                else if (aZoneMeteo == E_ZoneMeteo.H1B.ToString("G")) lM_CGeo = 1.2;
-                else if (aZoneMeteo == E_ZoneMeteo.H1C.ToString("G")) lM_CGeo = 1.1;
-                else if (aZoneMeteo == E_ZoneMeteo.H1A.ToString("G")) lM_CGeo = 1.1;
-                else if (aZoneMeteo == E_ZoneMeteo.H2D.ToString("G")) lM_CGeo = 0.9;
+                if (aZoneMeteo == E_Zone_Climatique.H3.ToString("G")) lM_CGeo = 0.8;
+                else if (aZoneMeteo == E_Zone_Climatique.H2B.ToString("G")) lM_CGeo = 1.0;
+                else if (aZoneMeteo == E_Zone_Climatique.H2A.ToString("G")) lM_CGeo = 1.1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2C.ToString("G")) lM_CGeo = 0.9;
+                else if (aZoneMeteo == E_Zone_Climatique.H1B.ToString("G")) lM_CGeo = 1.2;
+                else if (aZoneMeteo == E_Zone_Climatique.H1C.ToString("G")) lM_CGeo = 1.1;
+                else if (aZoneMeteo == E_Zone_Climatique.H1A.ToString("G")) lM_CGeo = 1.1;
+                else if (aZoneMeteo == E_Zone_Climatique.H2D.ToString("G")) lM_CGeo = 0.9;
                 else
                     throw new InputDataException("Zone météo inconnue");
             }
@@ -232,11 +232,11 @@ namespace RT2012.Typologie
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             // Same rule for both categories: 0.2 at 400–800 m and 0.4 above 800 m.
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_0_400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_400_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.2;
-            if (aE_Classe_Altitude == E_Classe_Altitude.A_plus_high_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.4;
 
             throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -254,7 +254,7 @@ namespace RT2012.Typologie
             // because the earlier test matches first.
             double lM_CGes = 0.0, lM_CGes_Chau = 0.0, lM_CGes_ECS_Fr = 0.0;
 
-            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.OUI && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.OUI)
+            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 #region Chauffage
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
@@ -288,7 +288,7 @@ namespace RT2012.Typologie
             else
             {
                 // With only one network, that network's bonus is used in full without halving.
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.OUI)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     #region Chauffage
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
@@ -305,7 +305,7 @@ namespace RT2012.Typologie
                 }
                 else
                 {
-                    if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.OUI)
+                    if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                     {
                         #region Froid
 
@@ -346,7 +346,7 @@ namespace RT2012.Typologie
         /// </summary>
         public override RT_Type_Calcul_Rouv_Manuel GetType_Calcul_Rouv_Manuel()
         {
-            return RT_Type_Calcul_Rouv_Manuel.PourCentCiteU;
+            return RT_Type_Calcul_Rouv_Manuel.Hotel_Res_Secondaire_FJT_CiteU_EtbSanitaire;
         }
 
         public override double Get_Coefficient_Multiplicatif_De_Surface()

@@ -16,30 +16,30 @@ namespace RT2012.Typologie
         public Typologie_Creche_Guarderie()
         {
             E_Locaux_Creche_Garderie_Pouponieres l_Locaux;
-            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Circulation;
+            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Circulation_Accueil;
             // Index 0 is 1 in every row, so the first lighting-management value applies no
             // reduction; the later entries shrink from there.
             m_C1[l_Locaux.ToString()] = new double[] { 1, 0.95, 0.9, 0.85, 0.75 };
             m_EIref[l_Locaux.ToString()] = 300;
 
-            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Cuisine;
+            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Bureau;
             m_C1[l_Locaux.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 };
             m_EIref[l_Locaux.ToString()] = 300;
 
-            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Group_SDB_Bureau;
+            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Salle_De_Jeu;
             m_C1[l_Locaux.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 };
             m_EIref[l_Locaux.ToString()] = 500;
 
 
-            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Hall;
+            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Sanitaire_Vestiaire;
             m_C1[l_Locaux.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 };
             m_EIref[l_Locaux.ToString()] = 500;
 
-            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Reunion;
+            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Salle_De_Reunion;
             m_C1[l_Locaux.ToString()] = new double[] { 1, 0.6, 0.55, 0.5, 0.4 };
             m_EIref[l_Locaux.ToString()] = 100;
 
-            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Salle_de_Repos;
+            l_Locaux = E_Locaux_Creche_Garderie_Pouponieres.Repos;
             m_C1[l_Locaux.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[l_Locaux.ToString()] = 200;
         }
@@ -93,10 +93,10 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 100;
 
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 125;
 
             else
@@ -111,7 +111,7 @@ namespace RT2012.Typologie
         public override double GetM_BGeo(string aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double l_Result = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H3")
                     l_Result = 0.8;
@@ -163,11 +163,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Classe0_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Classe801_1200)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.2;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Classe1200_Et_Plus)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.5;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -191,10 +191,10 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 1.7;
 
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 2;
 
             else
@@ -209,7 +209,7 @@ namespace RT2012.Typologie
         {
             double l_Result = 0;
 
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H3")
                     l_Result = 0.9;
@@ -261,11 +261,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Classe0_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Classe801_1200)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Classe1200_Et_Plus)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -281,10 +281,10 @@ namespace RT2012.Typologie
             Boolean l_ReUnCh = false;
             Boolean l_ReUnFr = false;
 
-            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Avec)
+            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 l_ReUnCh = true;
 
-            if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Avec)
+            if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 l_ReUnFr = true;
 
             // With both heating and cooling networks, each network gets its own CO2 coefficient
@@ -319,7 +319,7 @@ namespace RT2012.Typologie
             {
                 // Only one network is present here, so its band is used directly with no
                 // averaging; with neither network the coefficient is 0.
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Avec)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                         CoeefCepRes_Histo = 0.30;
@@ -330,7 +330,7 @@ namespace RT2012.Typologie
                     else if (150 <= aRT_Data_Groupe.Contenu_CO2_Reseau_Ch)
                         CoeefCepRes_Histo = 0.0;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Avec)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)
                         CoeefCepRes_Histo = 0.30;
@@ -358,14 +358,14 @@ namespace RT2012.Typologie
         {
             double l_Shon_Limite = 500;
 
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aShonRt_Zone < l_Shon_Limite)
                     return 0.25 - 0.0005 * aShonRt_Zone;
                 else
                     return 0.0;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 if (aShonRt_Zone < l_Shon_Limite)
                     return 0.55 - 0.0011 * aShonRt_Zone;

@@ -17,23 +17,23 @@ namespace RT2012.Typologie
         public Typologie_Etablissement_Sanitaire_Avec_Hebergement()
         {
             E_Locaux_Etablissement_Sanitaire_Avec_Hebergement l_Locaux;
-            l_Locaux = E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Circulation;
+            l_Locaux = E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Circulation_Accueil;
             m_C1[l_Locaux.ToString()] = new double[] { 1, 1, 1, 1, 1 };
             m_EIref[l_Locaux.ToString()] = 500;
 
-            l_Locaux = E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Espace_de_repos;
+            l_Locaux = E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Chambre;
             m_C1[l_Locaux.ToString()] = new double[] { 1, 1, 1, 1, 1 };
             m_EIref[l_Locaux.ToString()] = 200;
 
-            l_Locaux = E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Local_Technique;
+            l_Locaux = E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Bureau;
             m_C1[l_Locaux.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[l_Locaux.ToString()] = 200;
 
-            l_Locaux = E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Soins;
+            l_Locaux = E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Douches_Collectives;
             m_C1[l_Locaux.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[l_Locaux.ToString()] = 200;
 
-            l_Locaux = E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Sanitaires;
+            l_Locaux = E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Sanitaires_Collectifs;
             m_C1[l_Locaux.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 };
             m_EIref[l_Locaux.ToString()] = 500;
         }
@@ -64,9 +64,9 @@ namespace RT2012.Typologie
 
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 115;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 140;
             else
                 throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
@@ -79,7 +79,7 @@ namespace RT2012.Typologie
         {
             double l_Result = 0;
 
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H3")
                     l_Result = 0.9;
@@ -131,13 +131,13 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Classe0_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Classe801_1200)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Classe1200_Et_Plus)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.3;
                 else
                     return 0.2;
@@ -160,7 +160,7 @@ namespace RT2012.Typologie
         /// </summary>
         public override RT_Type_Calcul_Rouv_Manuel GetType_Calcul_Rouv_Manuel()
         {
-            return RT_Type_Calcul_Rouv_Manuel.Rouvrant;
+            return RT_Type_Calcul_Rouv_Manuel.Hotel_Res_Secondaire_FJT_CiteU_EtbSanitaire;
         }
 
         public override double GetCep_MaxMoyen()
@@ -170,9 +170,9 @@ namespace RT2012.Typologie
 
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 2.2;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 2.4;
             else
                 throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
@@ -186,7 +186,7 @@ namespace RT2012.Typologie
         {
             double l_Result = 0;
 
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H1A")
                     l_Result = 1.2;
@@ -238,20 +238,20 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Classe0_800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Classe801_1200)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.2;
                 else
                     return 0.1;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Classe1200_Et_Plus)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ceee1)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.3;
                 else
                     return 0.2;
@@ -278,10 +278,10 @@ namespace RT2012.Typologie
 
             else
             {
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Avec)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                     l_ReUnCh = true;
 
-                if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Avec)
+                if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                     l_ReUnFr = true;
 
                 // With both networks, the heating and cooling coefficients are averaged, e.g.
@@ -322,7 +322,7 @@ namespace RT2012.Typologie
                 {
                     // Only one network is present, so its coefficient is used as is; with neither
                     // network the result is 0.
-                    if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Avec)
+                    if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                     {
                         //Coefficient sur la RE1 Chauffage
                         if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
@@ -338,7 +338,7 @@ namespace RT2012.Typologie
                             CoeefCepRes_Histo = 0.0;
                     }
 
-                    else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Avec)
+                    else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                     {
                         //Coefficient sur la RE1 Frigo
                         if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)

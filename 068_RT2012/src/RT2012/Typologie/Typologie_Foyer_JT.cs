@@ -1,6 +1,5 @@
 namespace RT2012.Typologie
 {
-    using RT2012.CalculThBce;
     using RT2012.Entree.Bat;
     using RT2012.Entree.Ecl;
     using RT2012.Entree.Eex;
@@ -18,27 +17,27 @@ namespace RT2012.Typologie
             // Each entry pairs a five-value C1 row, indexed by the lighting management mode, with
             // a reference lighting value. A premises type not listed here has no key, so getC1 and
             // getEiref cannot resolve it.
-            E_Locaux_Hebergement_Occ_Continue loc = E_Locaux_Hebergement_Occ_Continue.FOYERS_DE_JEUNES_TRAVAILLEURS;
+            E_Locaux_Hebergement_Occ_Continue loc = E_Locaux_Hebergement_Occ_Continue.Foyer;
             // The first column is always 1, so the lowest management mode applies no reduction.
             // Later columns shrink the coefficient as management improves.
             this.m_C1[loc.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 };
             this.m_EIref[loc.ToString()] = 300d;
-            loc = E_Locaux_Hebergement_Occ_Continue.HOTELS_1_2_3_ET_4_ETOILES;
+            loc = E_Locaux_Hebergement_Occ_Continue.Salle_De_Conference;
             this.m_C1[loc.ToString()] = new double[] { 1, 0.6, 0.55, 0.5, 0.4 };
             this.m_EIref[loc.ToString()] = 300d;
-            loc = E_Locaux_Hebergement_Occ_Continue.HOTELS_4_ET_5_ETOILES;
+            loc = E_Locaux_Hebergement_Occ_Continue.Chambre;
             this.m_C1[loc.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 };
             this.m_EIref[loc.ToString()] = 500d;
-            loc = E_Locaux_Hebergement_Occ_Continue.REFUGES;
+            loc = E_Locaux_Hebergement_Occ_Continue.Bureau;
             this.m_C1[loc.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 };
             this.m_EIref[loc.ToString()] = 100d;
-            loc = E_Locaux_Hebergement_Occ_Continue.RESIDENCES_DE_TOURISME;
+            loc = E_Locaux_Hebergement_Occ_Continue.Circulation_Accueil;
             this.m_C1[loc.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             this.m_EIref[loc.ToString()] = 200d;
-            loc = E_Locaux_Hebergement_Occ_Continue.RESIDENCES_SOCIALES;
+            loc = E_Locaux_Hebergement_Occ_Continue.Sanitaires_Collectifs;
             this.m_C1[loc.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 };
             this.m_EIref[loc.ToString()] = 500d;
-            loc = E_Locaux_Hebergement_Occ_Continue.VILLAGES_DE_VACANCES;
+            loc = E_Locaux_Hebergement_Occ_Continue.Douches_Collectives;
             this.m_C1[loc.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             this.m_EIref[loc.ToString()] = 200d;
         }
@@ -98,8 +97,8 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1_196_OU_236_KWH_M_SHON_RT) return 60;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2_181_OU_221_KWH_M_SHON_RT) return 90;
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1) return 60;
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2) return 90;
             throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
         }
 
@@ -112,7 +111,7 @@ namespace RT2012.Typologie
         public override double GetM_BGeo(string aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double M_BGeo = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1_196_OU_236_KWH_M_SHON_RT)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H3")
                     M_BGeo = 0.8;
@@ -166,12 +165,12 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.PLAINE) return 0;
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) return 0;
 
-            if (aE_Classe_Altitude == E_Classe_Altitude.ALT400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.3;
 
-            if (aE_Classe_Altitude == E_Classe_Altitude.ALT800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.6;
 
             throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -192,7 +191,7 @@ namespace RT2012.Typologie
         public override RT_Type_Calcul_Rouv_Manuel GetType_Calcul_Rouv_Manuel()
         {
             // This typology selects the PourCentUrba mode for the manual opening calculation.
-            return RT_Type_Calcul_Rouv_Manuel.PourCentUrba;
+            return RT_Type_Calcul_Rouv_Manuel.Hotel_Res_Secondaire_FJT_CiteU_EtbSanitaire;
         }
 
         public override double GetCep_MaxMoyen()
@@ -206,8 +205,8 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1_196_OU_236_KWH_M_SHON_RT) return 1.8;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2_181_OU_221_KWH_M_SHON_RT) return 2.1;
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1) return 1.8;
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2) return 2.1;
             throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
         }
 
@@ -218,7 +217,7 @@ namespace RT2012.Typologie
         public override double GetM_CGeo(string aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double M_CGeo = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1_196_OU_236_KWH_M_SHON_RT)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 switch (aZoneMeteo)
                 {
@@ -309,12 +308,12 @@ namespace RT2012.Typologie
         {
             // Plain adds nothing. The 400 m and 800 m classes add fixed increments that do not
             // depend on the category.
-            if (aE_Classe_Altitude == E_Classe_Altitude.PLAINE) return 0;
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) return 0;
 
-            if (aE_Classe_Altitude == E_Classe_Altitude.ALT400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.2;
 
-            if (aE_Classe_Altitude == E_Classe_Altitude.ALT800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.4;
 
             throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -333,7 +332,7 @@ namespace RT2012.Typologie
 
             // With both networks the bonus is the mean of the two band values. For example,
             // heating at 40 (0.3) and cooling at 120 (0.1) gives 0.2.
-            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.OUI && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.OUI)
+            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 #region Calcul des termes effectifs
                 // The bands share their limits, and the first matching test wins. So exactly 50
@@ -362,7 +361,7 @@ namespace RT2012.Typologie
                 // single network.
                 ret = (seuil1 + seuil2) / 2;
             }
-            else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.OUI)
+            else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
             {
                 #region Calcul des termes effectifs
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
@@ -375,7 +374,7 @@ namespace RT2012.Typologie
                     ret = 0;
                 #endregion
             }
-            else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.OUI)
+            else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 #region Calcul des termes effectifs
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)

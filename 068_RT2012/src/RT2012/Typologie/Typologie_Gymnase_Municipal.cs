@@ -1,6 +1,5 @@
 namespace RT2012.Typologie
 {
-    using RT2012.CalculThBce;
     using RT2012.Entree.Bat;
     using RT2012.Entree.Ecl;
     using RT2012.Entree.Eex;
@@ -16,21 +15,21 @@ namespace RT2012.Typologie
         {
             // Four sport types are registered. Any other value of the enum has no key and cannot
             // be looked up by getC1 or getEiref.
-            E_Locaux_Etablissement_Sportif_Municipal_Prive loc = E_Locaux_Etablissement_Sportif_Municipal_Prive.SPORT_DE_COMBAT_ARTS_MARTIAUX;
+            E_Locaux_Etablissement_Sportif_Municipal_Prive loc = E_Locaux_Etablissement_Sportif_Municipal_Prive.Salle_De_Sport;
             this.m_C1[loc.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 };
             this.m_EIref[loc.ToString()] = 300d;
 
-            loc = E_Locaux_Etablissement_Sportif_Municipal_Prive.HANDBALL;
+            loc = E_Locaux_Etablissement_Sportif_Municipal_Prive.Circulation_Accueil;
             // Handball keeps 1 in the first two columns, so only the higher management modes
             // reduce its coefficient.
             this.m_C1[loc.ToString()] = new double[] { 1, 1, 0.95, 0.9, 0.8 };
             this.m_EIref[loc.ToString()] = 150d;
 
-            loc = E_Locaux_Etablissement_Sportif_Municipal_Prive.TENNIS;
+            loc = E_Locaux_Etablissement_Sportif_Municipal_Prive.Sanitaires_Collectifs;
             this.m_C1[loc.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             this.m_EIref[loc.ToString()] = 200d;
 
-            loc = E_Locaux_Etablissement_Sportif_Municipal_Prive.VOLLEY;
+            loc = E_Locaux_Etablissement_Sportif_Municipal_Prive.Douches_Collectives;
             this.m_C1[loc.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             this.m_EIref[loc.ToString()] = 200d;
         }
@@ -71,8 +70,8 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1_196_OU_236_KWH_M_SHON_RT) return 100;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2_181_OU_221_KWH_M_SHON_RT) return 120;
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1) return 100;
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2) return 120;
             throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
         }
 
@@ -83,7 +82,7 @@ namespace RT2012.Typologie
         public override double GetM_BGeo(string aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double M_BGeo = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1_196_OU_236_KWH_M_SHON_RT)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H1A")
                     M_BGeo = 1.1;
@@ -135,13 +134,13 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.PLAINE) return 0;
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) return 0;
 
             #region 400 METRES
 
-            if (aE_Classe_Altitude == E_Classe_Altitude.ALT400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1_196_OU_236_KWH_M_SHON_RT)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.3;
                 else
                     return 0.1;
@@ -152,9 +151,9 @@ namespace RT2012.Typologie
             #region 800 METRES
 
             // At 800 m, CE1 gets 0.5 and any other category gets 0.3.
-            if (aE_Classe_Altitude == E_Classe_Altitude.ALT800)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1_196_OU_236_KWH_M_SHON_RT)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.5;
                 else
                     return 0.3;
@@ -173,7 +172,7 @@ namespace RT2012.Typologie
         {
             #region CE1_196_OU_236_KWH_M_SHON_RT
 
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1_196_OU_236_KWH_M_SHON_RT)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 // For CE1 the line reaches 0 exactly at 1000. Example: 500 gives -0.4 + 0.8 = 0.4.
                 // Above 1000 the result is 0, so the curve has no jump. A zero area gives 0.8, and
@@ -215,8 +214,8 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1_196_OU_236_KWH_M_SHON_RT) return 2.4;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2_181_OU_221_KWH_M_SHON_RT) return 3;
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1) return 2.4;
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2) return 3;
             throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
         }
 
@@ -227,7 +226,7 @@ namespace RT2012.Typologie
         public override double GetM_CGeo(string aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double M_CGeo = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1_196_OU_236_KWH_M_SHON_RT)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H1A")
                     M_CGeo = 1.1;
@@ -279,9 +278,9 @@ namespace RT2012.Typologie
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             // The increment does not depend on the category, unlike GetM_BAlt in this class.
-            if (aE_Classe_Altitude == E_Classe_Altitude.PLAINE) return 0;
-            if (aE_Classe_Altitude == E_Classe_Altitude.ALT400) return 0.1;
-            if (aE_Classe_Altitude == E_Classe_Altitude.ALT800) return 0.3;
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus) return 0;
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus) return 0.1;
+            if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m) return 0.3;
 
             throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
         }
@@ -298,11 +297,11 @@ namespace RT2012.Typologie
 
             // The network bands mirror the accommodation typology at half the value: 0.15, 0.1,
             // 0.05 and 0. The first matching test wins at the shared limits 50, 100 and 150.
-            if (aRT_Data_Groupe.Bois_Energie == RT_Oui_Non.OUI)
+            if (aRT_Data_Groupe.Bois_Energie == RT_Oui_Non.Oui)
                 return 0.15;
             else
             {
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.OUI && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.OUI)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     #region Calcul des termes effectifs
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
@@ -328,7 +327,7 @@ namespace RT2012.Typologie
                     // 160 (0) gives 0.05.
                     ret = (seuil1 + seuil2) / 2;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.OUI)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     #region Calcul des termes effectifs
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
@@ -341,7 +340,7 @@ namespace RT2012.Typologie
                         ret = 0;
                     #endregion
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.OUI)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     #region Calcul des termes effectifs
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)

@@ -20,20 +20,20 @@ namespace RT2012.Typologie
         public Typologie_Gymnase_Scolaire()
         {
             E_Locaux_Etablissement_Sportif_Scolaire E_Localise;
-            E_Localise = E_Locaux_Etablissement_Sportif_Scolaire.Espace_desservant__vestiaire____sanitaire__local_de_rangement___RAS;
+            E_Localise = E_Locaux_Etablissement_Sportif_Scolaire.Sanitaires_Collectifs;
             // Five entries, indexed by (int)Gest_Ecl in getC1. A row must keep exactly five
             // values, or a mode will index outside the array.
             this.m_C1[E_Localise.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 };
             this.m_EIref[E_Localise.ToString()] = 300d;
-            E_Localise = E_Locaux_Etablissement_Sportif_Scolaire.Espace_d_echauffement_des_eleves___cirque__trampoline__;
+            E_Localise = E_Locaux_Etablissement_Sportif_Scolaire.Circulation_Accueil;
             this.m_C1[E_Localise.ToString()] = new double[] { 1, 1, 0.95, 0.9, 0.8 };
             this.m_EIref[E_Localise.ToString()] = 150d;
             // The regional and national hall entries carry identical values. Changing one does not
             // change the other.
-            E_Localise = E_Locaux_Etablissement_Sportif_Scolaire.Salle_deststyle_gym_et_terrain_de_niveau_regional___Espaces_regroupes_avec_gestion_simplifiee;
+            E_Localise = E_Locaux_Etablissement_Sportif_Scolaire.Salle_De_Sport;
             this.m_C1[E_Localise.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             this.m_EIref[E_Localise.ToString()] = 200d;
-            E_Localise = E_Locaux_Etablissement_Sportif_Scolaire.Salle_deststyle_gym_et_terrain_de_niveau_national___Espaces_regroupes_avec_gestion_simplifiee;
+            E_Localise = E_Locaux_Etablissement_Sportif_Scolaire.Douches_Collectives;
             this.m_C1[E_Localise.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             this.m_EIref[E_Localise.ToString()] = 200d;
         }
@@ -72,11 +72,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 44d;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_Ce2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 55d;
             }
@@ -95,7 +95,7 @@ namespace RT2012.Typologie
             double result = 0.0d;
             // Each category has its own column of zone factors. The CE1 column ranges from 0.7 in
             // H3 to 1.5 in H1B.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H1A")
                 {
@@ -182,13 +182,13 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_moins_de_400_m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0.0d;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_de_400_a_800_m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 {
                     return 0.4d;
                 }
@@ -197,9 +197,9 @@ namespace RT2012.Typologie
                     return 0.2d;
                 }
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_de_plus_de_800_m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 {
                     return 0.8d;
                 }
@@ -220,7 +220,7 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BSurf(double aBbio_MaxMoyen, double aShonRt_Zone, int aNbLogement, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aShonRt_Zone <= 1000d)
                 {
@@ -263,11 +263,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 1.1d;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_Ce2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 1.2d;
             }
@@ -283,7 +283,7 @@ namespace RT2012.Typologie
         public override double GetM_CGeo(string aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double result = 0.0d;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H1A")
                 {
@@ -370,15 +370,15 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_moins_de_400_m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0.0d;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_de_400_a_800_m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 return 0.2d;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_de_plus_de_800_m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
                 return 0.5d;
             }
@@ -406,7 +406,7 @@ namespace RT2012.Typologie
                 // With both networks connected, each network is banded on its own and the two
                 // results are averaged. For example, heating at 40 gives 0.3 and cooling at 120
                 // gives 0.1, so the result is 0.2.
-                if ((aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui) && (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui))
+                if ((aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur) && (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid))
                 {
                     // The bands share their endpoints, and the first matching branch wins. A
                     // content of exactly 50 gives 0.3 and exactly 100 gives 0.2.
@@ -446,7 +446,7 @@ namespace RT2012.Typologie
 
                     mCGes = (mCGes_RES_CH + mCGes_RES_FR) / 2d;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                     {
@@ -465,7 +465,7 @@ namespace RT2012.Typologie
                         mCGes = 0.0d;
                     }
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)
                     {

@@ -18,28 +18,28 @@ namespace RT2012.Typologie
         public Typologie_Hopital_Jour()
         {
             E_Locaux_Hopital_partie_jour E_Localise;
-            E_Localise = E_Locaux_Hopital_partie_jour.Bureaux_administratif;
+            E_Localise = E_Locaux_Hopital_partie_jour.Bureau;
             this.m_C1[E_Localise.ToString()] = new double[] { 1, 1, 0.95, 0.9, 0.8 };
             this.m_EIref[E_Localise.ToString()] = 500d;
-            E_Localise = E_Locaux_Hopital_partie_jour.Locaux_techniques_garage__ateliers__stockage;
+            E_Localise = E_Locaux_Hopital_partie_jour.Aire_De_Production;
             // A row of all 1s means the management mode never reduces this room's lighting.
             this.m_C1[E_Localise.ToString()] = new double[] { 1, 1, 1, 1, 1 };
             this.m_EIref[E_Localise.ToString()] = 200d;
-            E_Localise = E_Locaux_Hopital_partie_jour.espaces_circulations;
+            E_Localise = E_Locaux_Hopital_partie_jour.Circulation_Accueil;
             this.m_C1[E_Localise.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             this.m_EIref[E_Localise.ToString()] = 200d;
-            E_Localise = E_Locaux_Hopital_partie_jour.espaces_de_repos_des_visiteurs;
+            E_Localise = E_Locaux_Hopital_partie_jour.Sanitaires_Collectifs;
             this.m_C1[E_Localise.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             this.m_EIref[E_Localise.ToString()] = 200d;
-            E_Localise = E_Locaux_Hopital_partie_jour.locaux_d_hospitalisation_et_jardins;
+            E_Localise = E_Locaux_Hopital_partie_jour.Douches_Collectives;
             this.m_C1[E_Localise.ToString()] = new double[] { 1, 1, 1, 1, 1 };
             this.m_EIref[E_Localise.ToString()] = 500d;
             // These rows mirror the sports-hall rows of the same shape. The values are copied, not
             // shared.
-            E_Localise = E_Locaux_Hopital_partie_jour.locaux_d_hopitaliation_TGV;
+            E_Localise = E_Locaux_Hopital_partie_jour.Salle_Attente_Urgence_Consultation;
             this.m_C1[E_Localise.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 };
             this.m_EIref[E_Localise.ToString()] = 500d;
-            E_Localise = E_Locaux_Hopital_partie_jour.locaux_d_hopitalisation_veilleuse;
+            E_Localise = E_Locaux_Hopital_partie_jour.Reunion;
             this.m_C1[E_Localise.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             this.m_EIref[E_Localise.ToString()] = 500d;
         }
@@ -76,11 +76,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 120d;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_Ce2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 180d;
             }
@@ -96,7 +96,7 @@ namespace RT2012.Typologie
         public override double GetM_BGeo(string aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double result = 0.0d;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H1A")
                 {
@@ -184,13 +184,13 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_moins_de_400_m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0.0d;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_de_400_a_800_m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 {
                     return 0.3d;
                 }
@@ -199,9 +199,9 @@ namespace RT2012.Typologie
                     return 0.1d;
                 }
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_de_plus_de_800_m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 {
                     return 0.5d;
                 }
@@ -234,11 +234,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 2.6d;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_Ce2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 3.8d;
             }
@@ -251,7 +251,7 @@ namespace RT2012.Typologie
         public override double GetM_CGeo(string aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double result = 0.0d;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H1A")
                 {
@@ -338,13 +338,13 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_moins_de_400_m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0.0d;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_de_400_a_800_m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 {
                     return 0.2d;
                 }
@@ -353,9 +353,9 @@ namespace RT2012.Typologie
                     return 0.1d;
                 }
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Altitude_de_plus_de_800_m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie_Ce1_UE_ES_EU)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 {
                     return 0.4d;
                 }
@@ -388,7 +388,7 @@ namespace RT2012.Typologie
             {
                 // With both networks connected, the two band values are averaged. For example,
                 // heating at 30 gives 0.15 and cooling at 200 gives 0, so the result is 0.075.
-                if ((aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui) && (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui))
+                if ((aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur) && (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid))
                 {
                     // The bands overlap at 50, 100 and 150. The earlier branch decides, so exactly
                     // 100 gives 0.1.
@@ -428,7 +428,7 @@ namespace RT2012.Typologie
 
                     mCGes = (mCGes_RES_CH + mCGes_RES_FR) / 2d;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                     {
@@ -447,7 +447,7 @@ namespace RT2012.Typologie
                         mCGes = 0.0d;
                     }
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)
                     {

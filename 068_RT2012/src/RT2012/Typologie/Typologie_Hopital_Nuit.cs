@@ -16,40 +16,40 @@ namespace RT2012.Typologie
             // Tables are keyed by the enum name as a string, so renaming an enum member silently
             // drops its row and the later lookups fail.
             E_Locaux_Hopital_partie_nuit E_Local;
-            E_Local = E_Locaux_Hopital_partie_nuit.Chambre_partie_nuit;
+            E_Local = E_Locaux_Hopital_partie_nuit.Chambre;
             // Each C1 row needs one entry per lighting-management mode, because getC1 indexes it
             // by Gest_Ecl cast to int; the row must match m_Tableau_C1_Size.
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 1, 1, 1, 1 };
             m_EIref[E_Local.ToString()] = 500;
-            E_Local = E_Locaux_Hopital_partie_nuit.Locaux_collectifs;
+            E_Local = E_Locaux_Hopital_partie_nuit.Douches_Collectives;
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 1, 1, 1, 1 };
             m_EIref[E_Local.ToString()] = 200;
 
-            E_Local = E_Locaux_Hopital_partie_nuit.Surveillance_generale_partie_nuit;
+            E_Local = E_Locaux_Hopital_partie_nuit.Sanitaires_Collectifs;
             // The coefficient falls as the management mode index rises, e.g. mode 4 keeps half the
             // lighting need (0.5) against 1 for mode 0.
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[E_Local.ToString()] = 200;
 
-            E_Local = E_Locaux_Hopital_partie_nuit.Surveillance_par_zone_de_soin;
+            E_Local = E_Locaux_Hopital_partie_nuit.Soin_Et_offices;
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[E_Local.ToString()] = 200;
 
-            E_Local = E_Locaux_Hopital_partie_nuit.Veille;
+            E_Local = E_Locaux_Hopital_partie_nuit.Circulation_Accueil;
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 1, 1, 1, 1 };
             m_EIref[E_Local.ToString()] = 500;
 
-            E_Local = E_Locaux_Hopital_partie_nuit.Soins_urgents_hemodialyse_Brulure;
+            E_Local = E_Locaux_Hopital_partie_nuit.Salle_Attente_Urgence_Consultation;
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 0.9, 0.85, 0.8, 0.7 };
             m_EIref[E_Local.ToString()] = 500;
 
-            E_Local = E_Locaux_Hopital_partie_nuit.Intervention;
+            E_Local = E_Locaux_Hopital_partie_nuit.Bureau;
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 1, 1, 1, 1 };
             m_EIref[E_Local.ToString()] = 500;
 
             // Critical care keeps full lighting in the first two modes and only drops to 0.8 in
             // the last.
-            E_Local = E_Locaux_Hopital_partie_nuit.Reanimation_critique;
+            E_Local = E_Locaux_Hopital_partie_nuit.Aire_De_Production;
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 1, 0.95, 0.9, 0.8 };
             m_EIref[E_Local.ToString()] = 500;
 
@@ -153,11 +153,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(Entree.Eex.E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Inferieur_400m)
+            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_800m)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieur_800m)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieure_a_800m)
             {
                 if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.3;
@@ -178,7 +178,7 @@ namespace RT2012.Typologie
 
         public override RT_Type_Calcul_Rouv_Manuel GetType_Calcul_Rouv_Manuel()
         {
-            return RT_Type_Calcul_Rouv_Manuel.TYPE_CALCUL_ROUVERTURE_MANUELLE_CATEGORIE_HOPITAL_NUIT;
+            return RT_Type_Calcul_Rouv_Manuel.Hotel_Res_Secondaire_FJT_CiteU_EtbSanitaire;
         }
 
         public override double GetCep_MaxMoyen()
@@ -255,11 +255,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CAlt(RT2012.Entree.Eex.E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Inferieur_400m)
+            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_800m)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieur_800m)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieure_a_800m)
                 return 0.1;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -281,7 +281,7 @@ namespace RT2012.Typologie
                 // With both heating and cooling networks, each is banded and the two are averaged.
                 // For example, heating at 40 gives 0.15 and cooling at 120 gives 0.05, so the
                 // average is 0.10.
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     // The bands share their bounds (50, 100, 150); the first matching test wins,
                     // so exactly 50 gives 0.15 and exactly 100 gives 0.10.
@@ -304,9 +304,9 @@ namespace RT2012.Typologie
                         MCges_Fr = 0.0;
                     MCges_Other = (MCges_Ch + MCges_Fr) / 2;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui || aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur || aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
-                    if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+                    if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                     {
                         if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                             MCges_Other = 0.15;

@@ -15,21 +15,21 @@ namespace RT2012.Typologie
             : base()
         {
             E_Locaux_Hotel_1_ou_2etoiles_Jour E_Local;
-            E_Local = E_Locaux_Hotel_1_ou_2etoiles_Jour.Chambres_Hotel_1_et_2_etoiles;
+            E_Local = E_Locaux_Hotel_1_ou_2etoiles_Jour.Bureau_Standard;
             // Five coefficients, one per management mode, indexed by Gest_Ecl.
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 0.8, 0.75, 0.7, 0.6 };
             m_EIref[E_Local.ToString()] = 500;
 
-            E_Local = E_Locaux_Hotel_1_ou_2etoiles_Jour.Salle_de_bain;
+            E_Local = E_Locaux_Hotel_1_ou_2etoiles_Jour.Salle_A_Manger;
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[E_Local.ToString()] = 200;
 
-            E_Local = E_Locaux_Hotel_1_ou_2etoiles_Jour.Sanitaire;
+            E_Local = E_Locaux_Hotel_1_ou_2etoiles_Jour.Sanitaires_Collectifs;
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 0.8, 0.75, 0.7, 0.6 };
             m_EIref[E_Local.ToString()] = 100;
 
             // Circulation areas keep full lighting in every management mode.
-            E_Local = E_Locaux_Hotel_1_ou_2etoiles_Jour.Zone_de_circulation_autre_que_grand_hall;
+            E_Local = E_Locaux_Hotel_1_ou_2etoiles_Jour.Accueil_Circulation;
             m_C1[E_Local.ToString()] = new double[m_Tableau_C1_Size] { 1, 1, 1, 1, 1 };
             m_EIref[E_Local.ToString()] = 200;
         }
@@ -124,11 +124,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(RT2012.Entree.Eex.E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Inferieur_400m)
+            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_800m)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieur_800m)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -213,11 +213,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CAlt(RT2012.Entree.Eex.E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Inferieur_400m)
+            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_800m)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieur_800m)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");

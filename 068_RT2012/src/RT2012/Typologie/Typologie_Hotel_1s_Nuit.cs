@@ -16,23 +16,23 @@ namespace RT2012.Typologie
         {
             E_Locaux_Hotel_1etoile_Nuit aLocaux;
 
-            aLocaux = E_Locaux_Hotel_1etoile_Nuit.Entree;
+            aLocaux = E_Locaux_Hotel_1etoile_Nuit.Chambre;
             // Each C1 array is indexed by (int)Gest_Ecl, so that enum must map to 0..4. Index 0 is
             // 1.0, and higher indices reduce the coefficient.
             m_C1[aLocaux.ToString()] = new double[] { 1.0, 0.6, 0.55, 0.5, 0.4 };
             m_EIref[aLocaux.ToString()] = 300.0;
 
-            aLocaux = E_Locaux_Hotel_1etoile_Nuit.Sanitaires;
+            aLocaux = E_Locaux_Hotel_1etoile_Nuit.Sanitaires_Collectifs;
             m_C1[aLocaux.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[aLocaux.ToString()] = 200.0;
 
-            aLocaux = E_Locaux_Hotel_1etoile_Nuit.Local_Technique;
+            aLocaux = E_Locaux_Hotel_1etoile_Nuit.Service;
             // Technical rooms drop much lower than the other rooms (0.06 down to 0.02), so a wrong
             // Gest_Ecl index changes this room far more.
             m_C1[aLocaux.ToString()] = new double[] { 1.0, 0.06, 0.05, 0.04, 0.02 };
             m_EIref[aLocaux.ToString()] = 200.0;
 
-            aLocaux = E_Locaux_Hotel_1etoile_Nuit.Circulations;
+            aLocaux = E_Locaux_Hotel_1etoile_Nuit.Circulation;
             m_C1[aLocaux.ToString()] = new double[] { 1.0, 0.8, 0.75, 0.7, 0.6 };
             m_EIref[aLocaux.ToString()] = 100.0;
         }
@@ -140,11 +140,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Alt400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Alt800)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Alt1200)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -161,7 +161,7 @@ namespace RT2012.Typologie
 
         public override RT_Type_Calcul_Rouv_Manuel GetType_Calcul_Rouv_Manuel()
         {
-            return RT_Type_Calcul_Rouv_Manuel.Pas_De_Changement;
+            return RT_Type_Calcul_Rouv_Manuel.Hotel_Res_Secondaire_FJT_CiteU_EtbSanitaire;
         }
 
 
@@ -235,11 +235,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Alt400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Alt800)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Alt1200)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -260,7 +260,7 @@ namespace RT2012.Typologie
             }
             else
             {
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     // The comparisons run in order, so a boundary value takes the higher bonus: 50
                     // gives 0.3, 100 gives 0.2 and 150 gives 0.1. A NaN content matches no branch
@@ -287,7 +287,7 @@ namespace RT2012.Typologie
                     // (0.3) and cooling at 120 (0.1) gives (0.3 + 0.1) / 2 = 0.2.
                     lImpactEnCours = (lImpactReseauCh + lImpactReseauFr) / 2;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50.0)
                         lImpactEnCours = 0.3;
@@ -298,7 +298,7 @@ namespace RT2012.Typologie
                     else if (150.0 <= aRT_Data_Groupe.Contenu_CO2_Reseau_Ch)
                         lImpactEnCours = 0.0;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50.0)
                         lImpactEnCours = 0.3;

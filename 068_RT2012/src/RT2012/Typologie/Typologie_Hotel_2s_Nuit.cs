@@ -16,23 +16,23 @@ namespace RT2012.Typologie
         {
             E_Locaux_Hotel_2etoile_Nuit aLocaux;
 
-            aLocaux = E_Locaux_Hotel_2etoile_Nuit.Entree;
+            aLocaux = E_Locaux_Hotel_2etoile_Nuit.Chambre;
             // Each C1 array is indexed by (int)Gest_Ecl over 0..4, and index 0 is the full
             // coefficient of 1.0.
             m_C1[aLocaux.ToString()] = new double[] { 1.0, 0.6, 0.55, 0.5, 0.4 };
             m_EIref[aLocaux.ToString()] = 300.0;
 
-            aLocaux = E_Locaux_Hotel_2etoile_Nuit.Sanitaires;
+            aLocaux = E_Locaux_Hotel_2etoile_Nuit.Sanitaires_Collectifs;
             m_C1[aLocaux.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[aLocaux.ToString()] = 200.0;
 
-            aLocaux = E_Locaux_Hotel_2etoile_Nuit.Local_Technique;
+            aLocaux = E_Locaux_Hotel_2etoile_Nuit.Service;
             // Technical rooms drop to very small coefficients, so an index error has the most
             // effect here.
             m_C1[aLocaux.ToString()] = new double[] { 1.0, 0.06, 0.05, 0.04, 0.02 };
             m_EIref[aLocaux.ToString()] = 200.0;
 
-            aLocaux = E_Locaux_Hotel_2etoile_Nuit.Circulations;
+            aLocaux = E_Locaux_Hotel_2etoile_Nuit.Circulation;
             m_C1[aLocaux.ToString()] = new double[] { 1.0, 0.8, 0.75, 0.7, 0.6 };
             m_EIref[aLocaux.ToString()] = 100.0;
         }
@@ -136,11 +136,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Alt400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Alt800)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Alt1200)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -156,7 +156,7 @@ namespace RT2012.Typologie
 
         public override RT_Type_Calcul_Rouv_Manuel GetType_Calcul_Rouv_Manuel()
         {
-            return RT_Type_Calcul_Rouv_Manuel.Pas_De_Changement;
+            return RT_Type_Calcul_Rouv_Manuel.Hotel_Res_Secondaire_FJT_CiteU_EtbSanitaire;
         }
 
 
@@ -229,11 +229,11 @@ namespace RT2012.Typologie
         }
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Alt400)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Alt800)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Alt1200)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -254,7 +254,7 @@ namespace RT2012.Typologie
             }
             else
             {
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     // Boundary values take the higher bonus because the first matching branch
                     // wins. For example, exactly 100 gives 0.2, not 0.1.
@@ -280,7 +280,7 @@ namespace RT2012.Typologie
                     // heating at 80 (0.2) and cooling at 200 (0.0) gives 0.1.
                     lImpactEnCours = (lImpactReseauCh + lImpactReseauFr) / 2;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50.0)
                         lImpactEnCours = 0.3;
@@ -291,7 +291,7 @@ namespace RT2012.Typologie
                     else if (150.0 <= aRT_Data_Groupe.Contenu_CO2_Reseau_Ch)
                         lImpactEnCours = 0.0;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50.0)
                         lImpactEnCours = 0.3;

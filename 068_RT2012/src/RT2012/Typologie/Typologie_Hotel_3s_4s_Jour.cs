@@ -19,28 +19,28 @@ namespace RT2012.Typologie
         {
             # region Dictionnaires à utiliser pour le passage du chemin à la ligne 2 pour E_Locaux_Hotel_3_ou_4etoiles_Jour
             // Liste C1 exigence 1.1.1
-            E_Locaux_Hotel_3_ou_4etoiles_Jour TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Hall_et_accueil;
+            E_Locaux_Hotel_3_ou_4etoiles_Jour TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Accueil_Circulation;
             // Each room type is stored under its enum name as text. The C1 getter and the Eiref
             // getter look it up by that same name, so renaming an enum member changes the key. The
             // five C1 values follow the positions of the lighting-management index, and position 0
             // is always 1.0.
             m_C1[TypeLocal.ToString()] = new double[5] { 1.0, 0.9, 0.85, 0.8, 0.7 };
             m_EIref[TypeLocal.ToString()] = 500.0;
-            TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Chambre;
+            TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Bureau_Standard;
             m_C1[TypeLocal.ToString()] = new double[5] { 1.0, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[TypeLocal.ToString()] = 200.0;
-            TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Local_sanitaire;
+            TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Sanitaires_Collectifs;
             m_C1[TypeLocal.ToString()] = new double[5] { 1.0, 0.8, 0.75, 0.7, 0.6 };
             m_EIref[TypeLocal.ToString()] = 100.0;
-            TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Circulation;
+            TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Bar;
             // For circulation and stairs, C1 is 1.0 at every position, so the choice of lighting
             // management leaves their coefficient unchanged.
             m_C1[TypeLocal.ToString()] = new double[5] { 1.0, 1.0, 1.0, 1.0, 1.0 };
             m_EIref[TypeLocal.ToString()] = 200.0;
-            TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Escaliers;
+            TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Salle_A_Manger;
             m_C1[TypeLocal.ToString()] = new double[5] { 1.0, 1.0, 1.0, 1.0, 1.0 };
             m_EIref[TypeLocal.ToString()] = 200.0;
-            TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Buvette_Restauration;
+            TypeLocal = E_Locaux_Hotel_3_ou_4etoiles_Jour.Seminaire_Reunion;
             m_C1[TypeLocal.ToString()] = new double[5] { 1.0, 0.8, 0.75, 0.7, 0.6 };
             m_EIref[TypeLocal.ToString()] = 500.0;
             #endregion
@@ -105,9 +105,9 @@ namespace RT2012.Typologie
         {
             // This ceiling depends only on the category: 110 for Categorie1 and 165 for
             // Categorie2. Any other category value throws instead of falling back to a default.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 110.0;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 165.0;
             else
                 throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
@@ -128,7 +128,7 @@ namespace RT2012.Typologie
             // Any category other than Categorie1 takes the second table and does not throw.
             // GetBbio_MaxMoyen, by contrast, rejects an undefined category. An unknown zone always
             // throws.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 // Zone names are compared by exact, case-sensitive string equality. "h1a" or a
                 // name with trailing spaces throws rather than matching.
@@ -186,11 +186,11 @@ namespace RT2012.Typologie
         {
             // The result depends only on the altitude class, not on the category, and is the same
             // for both categories. It adds 0.1 per band above 400 m. An unrecognised class throws.
-            if (aE_Classe_Altitude == E_Classe_Altitude.A0_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.A401m_800m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.A_plus_800m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -234,9 +234,9 @@ namespace RT2012.Typologie
         {
             // The category factor is 3.0 for Categorie1 and 4.1 for Categorie2. An undefined
             // category throws.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 3.0;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 4.1;
             else
                 throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
@@ -254,7 +254,7 @@ namespace RT2012.Typologie
 
             // Any category other than Categorie1 falls into the second table. An unknown or
             // differently cased zone throws an InputDataException.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H1A")
                     aM_CGeo = 1.1;
@@ -310,11 +310,11 @@ namespace RT2012.Typologie
         {
             // Only the altitude band matters, giving 0.0, 0.1 or 0.2. An unrecognised class
             // throws.
-            if (aE_Classe_Altitude == E_Classe_Altitude.A0_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.A401m_800m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.A_plus_800m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");

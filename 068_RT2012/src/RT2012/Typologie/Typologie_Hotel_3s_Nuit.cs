@@ -26,7 +26,7 @@ namespace RT2012.Typologie
         {
             # region Dictionnaires à utiliser pour le passage du chemin à la ligne 2 pour E_Locaux_Hotel_3etoile_Nuit
             // Liste C1 exigence 1.1.1
-            E_Locaux_Hotel_3etoile_Nuit TypeLocal = E_Locaux_Hotel_3etoile_Nuit.Hall_et_accueil_Buvette_Restauration;
+            E_Locaux_Hotel_3etoile_Nuit TypeLocal = E_Locaux_Hotel_3etoile_Nuit.Sanitaires_Collectifs;
             // Each room type is stored under the enum name of the night list, which is a different
             // enum from the day typology. The five C1 values are read by the lighting-management
             // index, with position 0 at 1.0.
@@ -35,7 +35,7 @@ namespace RT2012.Typologie
             TypeLocal = E_Locaux_Hotel_3etoile_Nuit.Chambre;
             m_C1[TypeLocal.ToString()] = new double[5] { 1.0, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[TypeLocal.ToString()] = 200.0;
-            TypeLocal = E_Locaux_Hotel_3etoile_Nuit.Escalier;
+            TypeLocal = E_Locaux_Hotel_3etoile_Nuit.Service;
             // For stairs, every position after 0 drops steeply: 0.06, 0.05, 0.04 and 0.02. All the
             // other rooms stay at 0.4 or above.
             m_C1[TypeLocal.ToString()] = new double[5] { 1.0, 0.06, 0.05, 0.04, 0.02 };
@@ -106,9 +106,9 @@ namespace RT2012.Typologie
         {
             // Night ceilings are 75 for Categorie1 and 85 for Categorie2. Any other category
             // throws rather than returning a value.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 75.0;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 85.0;
             else
                 throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
@@ -129,7 +129,7 @@ namespace RT2012.Typologie
 
             // Any category other than Categorie1 uses the second table. Only an unrecognised zone
             // name throws, and names must match exactly, including case.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H1A")
                     aM_BGeo = 1.2;
@@ -185,11 +185,11 @@ namespace RT2012.Typologie
         {
             // The value is the same for both categories: 0.0, 0.1 or 0.2 by altitude band. Any
             // other class throws.
-            if (aE_Classe_Altitude == E_Classe_Altitude.A0_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.A401m_800m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.A_plus_800m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -229,7 +229,7 @@ namespace RT2012.Typologie
         {
             // The night typology fixes the Rouv calculation type. The day typology does not
             // override this getter.
-            return RT_Type_Calcul_Rouv_Manuel.R_COUV_14_RT_2012;
+            return RT_Type_Calcul_Rouv_Manuel.Hotel_Res_Secondaire_FJT_CiteU_EtbSanitaire;
         }
 
         /// <summary>
@@ -241,9 +241,9 @@ namespace RT2012.Typologie
         {
             // The night category factor is 2.2 for Categorie1 and 2.5 for Categorie2. An undefined
             // category throws.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 2.2;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 2.5;
             else
                 throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
@@ -261,7 +261,7 @@ namespace RT2012.Typologie
 
             // Any category other than Categorie1 uses the second table. In that table H3 gives
             // 1.0, whereas the first table gives 0.8. An unknown zone throws.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Categorie1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H1A")
                     aM_CGeo = 1.1;
@@ -317,11 +317,11 @@ namespace RT2012.Typologie
         {
             // The value is 0.0, 0.1 or 0.2 by altitude band, for either category. An unrecognised
             // class throws.
-            if (aE_Classe_Altitude == E_Classe_Altitude.A0_400m)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.A401m_800m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.A_plus_800m)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -349,7 +349,7 @@ namespace RT2012.Typologie
                 // networks are collective are the two bands averaged. Example: heating content 80
                 // gives 0.2 and the second network 120 gives 0.1, so the result is (0.2 + 0.1) / 2
                 // = 0.15.
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Chauffage_Collectif && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.ECS_Collective)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     //NOTE Pour les réseaux classés urbains et industriels de production locale, jusqu’au 03/02/2017, y avait l’écart : 50 kg/hab/an CO2 pour le coef 0,3 ; 100 kg/hab/an CO2 pour  le coef 0,2 ; 150 kg/hab/an CO2 pour le coef 0,1 ; et  superieur a 150 Kg/hab/an CO2 pour le coef 0
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50.0)
@@ -374,7 +374,7 @@ namespace RT2012.Typologie
                         aMCges_ECS = 0.0;
                     aMCges = (aMCges_chauffage + aMCges_ECS) / 2.0;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Chauffage_Collectif)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     // Only the heating network is collective here, so its band becomes the result
                     // directly with no averaging. A content that matches no test reaches the final
@@ -390,7 +390,7 @@ namespace RT2012.Typologie
                     else
                         aMCges = 0.0;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.ECS_Collective)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     // Only the second network is collective here, so its band is the result. The
                     // banding and the 0.0 fallback are the same as for the heating network.

@@ -16,7 +16,7 @@ namespace RT2012.Typologie
         public Typologie_Hotel_4s_Nuit()
         {
             //Paramètre qui dépende du type de local eclairage.locaux_hotel_4etoile_nuit            
-            E_Locaux_Hotel_4etoile_Nuit leLocalKey = E_Locaux_Hotel_4etoile_Nuit.Chambres;            
+            E_Locaux_Hotel_4etoile_Nuit leLocalKey = E_Locaux_Hotel_4etoile_Nuit.Chambre;            
 			// The five C1 factors are indexed by the integer value of Gest_Ecl in getC1, so each
 			// row must keep five entries in that enum's order; the first entry, 1, leaves the
 			// reference lighting unreduced.
@@ -26,17 +26,17 @@ namespace RT2012.Typologie
 			// that room type.
 			m_EIref[leLocalKey.ToString()] = 300.0;   
 
-			leLocalKey = E_Locaux_Hotel_4etoile_Nuit.Entrée_et_salle_détente;
+			leLocalKey = E_Locaux_Hotel_4etoile_Nuit.Sanitaires_Collectifs;
 			m_C1[leLocalKey.ToString()] = new double[] {1, 1, 0.95, 0.90, 0.80};  
 			m_EIref[leLocalKey.ToString()] = 150.0;  
 
-			leLocalKey = E_Locaux_Hotel_4etoile_Nuit.Parties_communes;
+			leLocalKey = E_Locaux_Hotel_4etoile_Nuit.Service;
 			// Unlike the other rows, the reductions here drop straight from 1 to 0.06; the values
 			// are kept as written.
 			m_C1[leLocalKey.ToString()] = new double[] {1,0.06, 0.05, 0.04, 0.020};  
 			m_EIref[leLocalKey.ToString()] = 200.0;   
 
-			leLocalKey = E_Locaux_Hotel_4etoile_Nuit.Restaurants;
+			leLocalKey = E_Locaux_Hotel_4etoile_Nuit.Circulation;
 			m_C1[leLocalKey.ToString()] = new double[] {1, 0.80, 0.75, 0.70, 0.60};  
 			m_EIref[leLocalKey.ToString()] = 100.0;  
         }
@@ -215,7 +215,7 @@ namespace RT2012.Typologie
         public override RT_Type_Calcul_Rouv_Manuel GetType_Calcul_Rouv_Manuel()
         {
             // Surfaces for this type are entered by hand rather than computed.
-            return RT_Type_Calcul_Rouv_Manuel.Manuel;
+            return RT_Type_Calcul_Rouv_Manuel.Autre;
         }
 
         #endregion
@@ -335,13 +335,13 @@ namespace RT2012.Typologie
             double lvalueGes3 = 0.0;
 
             // Wood energy takes precedence: it gives 0.3 and the network data are then not read.
-            if (aRT_Data_Groupe.Bois_Energie == RT_Oui_Non.OUI)
+            if (aRT_Data_Groupe.Bois_Energie == RT_Oui_Non.Oui)
                 lvalueGes3 = 0.3;
             else
             {
                 // With both networks, each CO2 content is banded separately and the two bonuses
                 // are averaged.
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.OUI && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.OUI)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     // Boundary values fall in the lower band because the first matching test wins:
                     // 50 gives 0.3, 100 gives 0.2, 150 gives 0.1.
@@ -368,7 +368,7 @@ namespace RT2012.Typologie
                     // (0.3 + 0.1) / 2 = 0.2.
                     lvalueGes3 = (lvalueGes1 + lvalueGes2) / 2.0;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.OUI)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     // Heating network only: its band is used directly without averaging.
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50.0)
@@ -380,7 +380,7 @@ namespace RT2012.Typologie
                     else if (150.0 <= aRT_Data_Groupe.Contenu_CO2_Reseau_Ch)
                         lvalueGes3 = 0.0;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.OUI)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     // Cooling network only: its band is used directly without averaging.
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50.0)

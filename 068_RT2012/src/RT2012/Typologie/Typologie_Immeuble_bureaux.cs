@@ -16,7 +16,7 @@ namespace RT2012.Typologie
         public Typologie_Immeuble_bureaux()
         {
             //Paramètre qui dépende du type de local eclairage.locaux_bureau            
-            E_Locaux_Bureau leLocalKey = E_Locaux_Bureau.Bureaux_individuels;            
+            E_Locaux_Bureau leLocalKey = E_Locaux_Bureau.Bureau;            
 			// Five C1 factors indexed by Gest_Ecl in getC1; each row must keep five entries in
 			// that enum's order, starting at 1 for no reduction.
 			m_C1[leLocalKey.ToString()] = new double[] {1.0, 0.90, 0.85, 0.80, 0.70};  
@@ -24,15 +24,15 @@ namespace RT2012.Typologie
 			// value must stay a double literal for the unboxing cast in getEiref.
 			m_EIref[leLocalKey.ToString()] = 500.0;   
 
-			leLocalKey = E_Locaux_Bureau.Bureaux_paysagers;
+			leLocalKey = E_Locaux_Bureau.Sanitaires_Collectifs;
 			m_C1[leLocalKey.ToString()] = new double[] {1.0, 0.70, 0.65, 0.60, 0.50};  
 			m_EIref[leLocalKey.ToString()] = 500.0;  
 
-			leLocalKey = E_Locaux_Bureau.Circulations;
+			leLocalKey = E_Locaux_Bureau.Circulation_Accueil;
 			m_C1[leLocalKey.ToString()] = new double[] {1.0,0.80, 0.75, 0.70, 0.60};  
 			m_EIref[leLocalKey.ToString()] = 100.0;   
 
-			leLocalKey = E_Locaux_Bureau.Salle_de_réunion;
+			leLocalKey = E_Locaux_Bureau.Salle_De_Reunion;
 			m_C1[leLocalKey.ToString()] = new double[] {1.0, 0.70, 0.65, 0.60, 0.50};  
 			m_EIref[leLocalKey.ToString()] = 200.0;  
         }
@@ -340,7 +340,7 @@ namespace RT2012.Typologie
             double lvalueGes2 = 0.0;
             double lvalueGes3 = 0.0;
 
-            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.OUI && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.OUI)
+            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 // Boundary values fall in the lower band since the first matching test wins: 50
                 // gives 0.3, 150 gives 0.1.
@@ -366,7 +366,7 @@ namespace RT2012.Typologie
                 // 2 = 0.1.
                 lvalueGes3 = (lvalueGes1 + lvalueGes2) / 2.0;
             }
-            else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.OUI)
+            else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
             {
                 // Heating network only: band used directly.
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50.0)
@@ -378,7 +378,7 @@ namespace RT2012.Typologie
                 else if (150.0 <= aRT_Data_Groupe.Contenu_CO2_Reseau_Ch)
                     lvalueGes3 = 0.0;
             }
-            else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.OUI)
+            else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 // Cooling network only: band used directly.
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50.0)

@@ -22,7 +22,7 @@ namespace RT2012.Typologie
            //Eclairage ==================================================================
 
 
-			E_Locaux_Industrie_3_8 E = E_Locaux_Industrie_3_8.Atelier_petite_mecanique;
+			E_Locaux_Industrie_3_8 E = E_Locaux_Industrie_3_8.Bureau;
 			// Each C1 row has five factors indexed by the lighting-management mode; the first
 			// entry is always 1.0, so mode 0 applies no reduction.
 			m_C1[E.ToString()] = new double[] { 1.0,0.90,0.85,0.8,0.7};
@@ -30,23 +30,23 @@ namespace RT2012.Typologie
 			// ToString() form or they will miss the entry.
 			m_EIref[E.ToString()] = 500.0;
 	
-			E = E_Locaux_Industrie_3_8.Atelier_lourd;
+			E = E_Locaux_Industrie_3_8.Circulation_Accueil;
 			m_C1[E.ToString()] = new double[] { 1.0, 0.80, 0.75, 0.70,0.60 };
 			m_EIref[E.ToString()] = 100.0;
 
-			E = E_Locaux_Industrie_3_8.Entrepot_stockage;
+			E = E_Locaux_Industrie_3_8.Production;
 			m_C1[E.ToString()] = new double[] { 1.0, 1, 1, 1,1 };
 			m_EIref[E.ToString()] = 300.0;
 
-			E = E_Locaux_Industrie_3_8.Hall_exposition;
+			E = E_Locaux_Industrie_3_8.Douches_Collectives;
 			m_C1[E.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.60,0.50 };
 			m_EIref[E.ToString()] = 200.0;
 
-			E = E_Locaux_Industrie_3_8.Local_artisanal;
+			E = E_Locaux_Industrie_3_8.Service;
 			m_C1[E.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.60, 0.50 };
 			m_EIref[E.ToString()] = 200.0;
 
-			E = E_Locaux_Industrie_3_8.Sanitaires_industrie;
+			E = E_Locaux_Industrie_3_8.Sanitaires_Vestaires;
 			// The sanitary factors drop far lower than the other room types, down to 0.02 at the
 			// last mode.
 			m_C1[E.ToString()] = new double[] { 1.0, 0.06, 0.05, 0.04, 0.02 };
@@ -93,9 +93,9 @@ namespace RT2012.Typologie
         {
             // Only Ce1 and Ce2 have a value; any other category is rejected as an input error
             // rather than given a default.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 250;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 320;
             else
                 throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
@@ -107,7 +107,7 @@ namespace RT2012.Typologie
 
 			// Any category other than Ce1 takes the second table, so no category check throws
 			// here, unlike GetBbio_MaxMoyen.
-			if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+			if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
 			{
 				// Zone names are compared exactly and case-sensitively; an unlisted string, or
 				// null, throws.
@@ -142,18 +142,18 @@ namespace RT2012.Typologie
 		public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
 		{
 			// The altitude modulation adds to the base, so the lowest class contributes nothing.
-			if (aE_Classe_Altitude == E_Classe_Altitude.H_0_400)
+			if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
 				return 0;
-			else if (aE_Classe_Altitude == E_Classe_Altitude.H_400_800)
+			else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
 			{
-				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
 					return 0.1;
 				else
 					return 0;
 			}
-			else if (aE_Classe_Altitude == E_Classe_Altitude.H_plus800)
+			else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
 			{
-				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
 					return 0.3;
 				else
 					return 0.1;
@@ -179,9 +179,9 @@ namespace RT2012.Typologie
 		public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
 		{
 			// Only Ce1 and Ce2 have a value; any other category throws.
-			if (aE_Categorie_Ce1_Ce2==E_Categorie_Ce1_Ce2.Ce1)
+			if (aE_Categorie_Ce1_Ce2==E_Categorie_Ce1_Ce2.CE1)
 				return 7;
-			else if (aE_Categorie_Ce1_Ce2==E_Categorie_Ce1_Ce2.Ce2)
+			else if (aE_Categorie_Ce1_Ce2==E_Categorie_Ce1_Ce2.CE2)
 				return 8;
 			else
 				throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
@@ -192,7 +192,7 @@ namespace RT2012.Typologie
 		{
 			double ltRet = 0;
 
-			if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+			if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
 			{
 				if (aZoneMeteo == "H1A") ltRet = 1.1;
 				else if (aZoneMeteo == "H1B") ltRet = 1.2;
@@ -225,13 +225,13 @@ namespace RT2012.Typologie
 		{
 			// The 400 to 800 m class gives 0.1 for both categories; only above 800 m does the
 			// category change the result.
-			if (aE_Classe_Altitude == E_Classe_Altitude.H_0_400)
+			if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
 				return 0;
-			else if (aE_Classe_Altitude == E_Classe_Altitude.H_400_800)
+			else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
 				return 0.1;
-			else if (aE_Classe_Altitude == E_Classe_Altitude.H_plus800)
+			else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
 			{
-				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
 					return 0.3;
 				else
 					return 0.2;
@@ -257,7 +257,7 @@ namespace RT2012.Typologie
 			else
 			{
 				// Si présence reseaux chaleur ou Récupération de chaleur Alors base société maître d'ouvrage ou exploitation
-				if ((aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui) && (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui))
+				if ((aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur) && (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid))
 				{
 					// CO2 bands share their edges: exactly 50 gives 0.3, exactly 100 gives 0.2 and
 					// exactly 150 gives 0.1, because the first matching test wins.
@@ -283,7 +283,7 @@ namespace RT2012.Typologie
 					// heating at 80 (0.2) and cooling at 160 (0) give 0.1.
 					ltRepMCGes = (ltTemp_1 + ltTemp_2) / 2.0;
 				}
-				else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+				else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
 				{
 
 					if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
@@ -296,7 +296,7 @@ namespace RT2012.Typologie
 						ltRepMCGes = 0;
 
 				}
-				else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+				else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
 				{
 
 					if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)

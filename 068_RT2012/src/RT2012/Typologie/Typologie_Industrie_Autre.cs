@@ -21,27 +21,27 @@ namespace RT2012.Typologie
             //Eclairage ==================================================================
 
 
-			E_Locaux_Industrie_8h_18 E = E_Locaux_Industrie_8h_18.Atelier_petite_mecanique;
+			E_Locaux_Industrie_8h_18 E = E_Locaux_Industrie_8h_18.Bureau;
 			m_C1[E.ToString()] = new double[] { 1.0, 0.90, 0.85, 0.8, 0.7};
 			m_EIref[E.ToString()] = 500.0;
 	
-			E = E_Locaux_Industrie_8h_18.Atelier_lourd;
+			E = E_Locaux_Industrie_8h_18.Circulation_Accueil;
 			m_C1[E.ToString()] = new double[] { 1.0, 0.80, 0.75, 0.70,0.60 };
 			m_EIref[E.ToString()] = 100.0;
 
-			E = E_Locaux_Industrie_8h_18.Entrepot_stockage;
+			E = E_Locaux_Industrie_8h_18.Production;
 			m_C1[E.ToString()] = new double[] { 1.0, 1, 1, 1,1 };
 			m_EIref[E.ToString()] = 300.0;
 
-			E = E_Locaux_Industrie_8h_18.Hall_exposition;
+			E = E_Locaux_Industrie_8h_18.Douches_Collectives;
 			m_C1[E.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.60,0.50 };
 			m_EIref[E.ToString()] = 200.0;
 
-			E = E_Locaux_Industrie_8h_18.Local_artisanal;
+			E = E_Locaux_Industrie_8h_18.Service;
 			m_C1[E.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.60,0.50 };
 			m_EIref[E.ToString()] = 200.0;
 
-			E = E_Locaux_Industrie_8h_18.Sanitaires_industrie;
+			E = E_Locaux_Industrie_8h_18.Sanitaires_Vestaires;
 			m_C1[E.ToString()] = new double[] { 1.0, 0.06, 0.05, 0.04, 0.02 };
 			m_EIref[E.ToString()] = 200.0;
 
@@ -83,9 +83,9 @@ namespace RT2012.Typologie
         {
             // These limits are lower than the three-shift values; only Ce1 and Ce2 are accepted,
             // and any other category throws.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 90;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce2)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 130;
             else
                 throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
@@ -96,7 +96,7 @@ namespace RT2012.Typologie
 			double ltRet= 0;
 
 			// Every category other than Ce1 falls to the second table.
-			if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+			if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
 			{
 				// Zone strings must match exactly; anything else, null included, throws
 				// InputDataException.
@@ -132,18 +132,18 @@ namespace RT2012.Typologie
 		{
 			// Below 400 m there is no modulation; the higher classes add more for Ce1 than for
 			// other categories.
-			if (aE_Classe_Altitude == E_Classe_Altitude.H_0_400)
+			if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
 				return 0;
-			else if (aE_Classe_Altitude == E_Classe_Altitude.H_400_800)
+			else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
 			{
-				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
 					return 0.2;
 				else
 					return 0.1;
 			}
-			else if (aE_Classe_Altitude == E_Classe_Altitude.H_plus800)
+			else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
 			{
-				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
 					return 0.5;
 				else
 					return 0.2;
@@ -169,9 +169,9 @@ namespace RT2012.Typologie
 		public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
 		{
 			// Only Ce1 and Ce2 are accepted; any other category throws.
-			if (aE_Categorie_Ce1_Ce2==E_Categorie_Ce1_Ce2.Ce1)
+			if (aE_Categorie_Ce1_Ce2==E_Categorie_Ce1_Ce2.CE1)
 				return 2.8;
-			else if (aE_Categorie_Ce1_Ce2==E_Categorie_Ce1_Ce2.Ce2)
+			else if (aE_Categorie_Ce1_Ce2==E_Categorie_Ce1_Ce2.CE2)
 				return 3.4;
 			else
 				throw new InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
@@ -183,7 +183,7 @@ namespace RT2012.Typologie
 			double ltRet = 0;
 
 			// Non-Ce1 categories use the second table, with larger values in H2D and H3.
-			if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+			if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
 			{
 				if (aZoneMeteo == "H1A") ltRet = 1.0;
 				else if (aZoneMeteo == "H1B") ltRet = 1.1;
@@ -215,13 +215,13 @@ namespace RT2012.Typologie
 		public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
 		{
 			// Only above 800 m does the category change the result.
-			if (aE_Classe_Altitude == E_Classe_Altitude.H_0_400)
+			if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
 				return 0;
-			else if (aE_Classe_Altitude == E_Classe_Altitude.H_400_800)
+			else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
 				return 0.1;
-			else if (aE_Classe_Altitude == E_Classe_Altitude.H_plus800)
+			else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
 			{
-				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+				if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
 					return 0.3;
 				else
 					return 0.2;
@@ -246,7 +246,7 @@ namespace RT2012.Typologie
 			else
 			{
 				// Si présence reseaux chaleur ou Récupération de chaleur Alors base société maître d'ouvrage ou exploitation
-				if ((aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui) && (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui))
+				if ((aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur) && (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid))
 				{
 					// Band edges overlap, and the first test wins: 50 gives 0.3, 100 gives 0.2 and
 					// 150 gives 0.1.
@@ -272,7 +272,7 @@ namespace RT2012.Typologie
 					// cooling at 120 (0.1) give 0.2.
 					ltRepMCGes = (ltTemp_1 + ltTemp_2) / 2.0;
 				}
-				else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+				else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
 				{
 
 					if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
@@ -285,7 +285,7 @@ namespace RT2012.Typologie
 						ltRepMCGes = 0;
 
 				}
-				else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+				else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
 				{
 
 					if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)

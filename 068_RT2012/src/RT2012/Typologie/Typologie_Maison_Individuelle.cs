@@ -1,13 +1,10 @@
 using System.Windows;
 using RT2012.Entree.Ecl;
 using RT2012.Entree;
-using Objets_Studio_Db;
 using RT2012.Extensions;
 using RT2012.Entree.Bat;
-using RT2012.Entree.Int;
 using RT2012.Entree.Eex;
 using RT2012.Entree.Ein;
-using RT2012.Resultats;
 
 namespace RT2012.Typologie
 {

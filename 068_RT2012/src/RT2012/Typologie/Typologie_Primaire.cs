@@ -1,14 +1,11 @@
 using System.Windows;
 
 using RT2012.Entree;
-using Objets_Studio_Db;
 using RT2012.Extensions;
 using RT2012.Entree.Bat;
-using RT2012.Entree.Int;
 using RT2012.Entree.Ecl;
 using RT2012.Entree.Eex;
 using RT2012.Entree.Ein;
-using RT2012.Resultats;
 
 namespace RT2012.Typologie
 {
@@ -23,19 +20,19 @@ namespace RT2012.Typologie
             // Each local gets a five-entry C1 row indexed by the lighting-management mode, plus a
             // reference illuminance in m_EIref. Adding a local type to the enum without a row here
             // makes getC1 and getEiref fail for it.
-            E_Locaux_Enseignement_Primaire aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Salle_de_Classe;
+            E_Locaux_Enseignement_Primaire aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Salle_De_Classe;
             // The rows are stored as object and cast back to double[] in getC1, so each one must
             // stay a double[] of at least as many entries as there are management modes.
             m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.95, 0.9, 0.85, 0.75 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 300.0;
-            aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Salle_de_Restaurant;
+            aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Salle_De_Reunion;
             m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 500.0;
-            aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Ateliers;
+            aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Bureau;
             m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 300.0;
-            aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Salle_Polyvalente;
+            aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Salle_De_Repos;
             m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 300.0;
-            aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Couloir;
+            aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Circulation_Accueil;
             m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.6, 0.55, 0.5, 0.4 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 100.0;
-            aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Salle_Multimédia;
+            aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Sanitaire_Vestiaire;
             m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 200.0;
         }
 
@@ -89,11 +86,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Avant_RT_2012)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 75;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Precaution)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 105;
             }
@@ -112,7 +109,7 @@ namespace RT2012.Typologie
             double aM_BGeo = 0;
             // Every category other than Avant_RT_2012 falls into the second table, including
             // values that GetBbio_MaxMoyen rejects.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Avant_RT_2012)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H3") // bleu
                 {
@@ -201,15 +198,15 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Moins_200_Metres)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0.0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Negatif_Moins_400_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 return 0.1;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Plus_400_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
                 return 0.2;
             }
@@ -238,11 +235,11 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Avant_RT_2012)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 2;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Precaution)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 2.8;
             }
@@ -259,7 +256,7 @@ namespace RT2012.Typologie
         public override double GetM_CGeo(string aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double aM_CGeo = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Avant_RT_2012)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H3") // bleu
                 {
@@ -344,15 +341,15 @@ namespace RT2012.Typologie
 
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Moins_200_Metres)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0.0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Negatif_Moins_400_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 return 0.1;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Plus_400_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
                 return 0.2;
             }
@@ -375,7 +372,7 @@ namespace RT2012.Typologie
 
             // When both networks are present, the bonus is the mean of the two. For example,
             // heating at 40 gives 0.3 and cooling at 120 gives 0.1, so the result is 0.2.
-            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                     aResCH = 0.3;
@@ -397,7 +394,7 @@ namespace RT2012.Typologie
 
                 aResSeul = (aResCH + aResFR) / 2;
             }
-            else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+            else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
             {
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                     aResSeul = 0.3;
@@ -408,7 +405,7 @@ namespace RT2012.Typologie
                 else if (150 <= aRT_Data_Groupe.Contenu_CO2_Reseau_Ch)
                     aResSeul = 0.0;
             }
-            else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+            else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)
                     aResSeul = 0.3;
@@ -433,7 +430,7 @@ namespace RT2012.Typologie
         {
             double SeuilMax = 500;
 
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Avant_RT_2012)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aShonRt_Zone < SeuilMax)
                     return 0.45 - 0.0009 * aShonRt_Zone;//Mcsurf
@@ -442,7 +439,7 @@ namespace RT2012.Typologie
                     return 0;
 
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Precaution)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 0;
             }

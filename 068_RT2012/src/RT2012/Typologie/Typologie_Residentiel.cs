@@ -4,8 +4,8 @@ using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
 using RT2012.Entree.Ecl;
 using RT2012.Extensions;
-using Math_CSTB;
 using RT2012.Entree;
+using RT2012.Math_GARTARA;
 
 namespace RT2012.Typologie
 {
@@ -67,11 +67,11 @@ namespace RT2012.Typologie
         #region BBio
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Avant_RT_2012)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 60;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Precaution)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 80;
             }
@@ -133,15 +133,15 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Moins_200_Metres)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0.0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Negatif_Moins_400_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 return 0.3;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Plus_400_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
                 return 0.6;
             }
@@ -161,11 +161,11 @@ namespace RT2012.Typologie
         #region MC*
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Avant_RT_2012)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 1;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Precaution)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 1.2;
             }
@@ -220,15 +220,15 @@ namespace RT2012.Typologie
 
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == E_Classe_Altitude.Moins_200_Metres)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 return 0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Negatif_Moins_400_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 return 0.2;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Plus_400_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
                 return 0.4;
             }
@@ -254,7 +254,7 @@ namespace RT2012.Typologie
             else
             {
 
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                         aResCH = 0.3;
@@ -276,7 +276,7 @@ namespace RT2012.Typologie
 
                     aResSeul = (aResCH + aResFR) / 2;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                         aResSeul = 0.3;
@@ -287,7 +287,7 @@ namespace RT2012.Typologie
                     else if (150 <= aRT_Data_Groupe.Contenu_CO2_Reseau_Ch)
                         aResSeul = 0.0;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)
                         aResSeul = 0.3;
@@ -316,7 +316,7 @@ namespace RT2012.Typologie
 
         public override RT_Type_Calcul_Rouv_Manuel GetType_Calcul_Rouv_Manuel()
         {
-            return RT_Type_Calcul_Rouv_Manuel.Orientee_Au_Sud;
+            return RT_Type_Calcul_Rouv_Manuel.Hotel_Res_Secondaire_FJT_CiteU_EtbSanitaire;
         }
         #endregion
         #endregion

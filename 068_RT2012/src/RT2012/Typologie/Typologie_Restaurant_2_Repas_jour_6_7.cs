@@ -15,15 +15,15 @@ namespace RT2012.Typologie
         {
 
             //Définition des valeurs de C1
-            RT2012.Entree.Ecl.E_Locaux_Restaurant_2_Repas_jour_6_7 l_Key = RT2012.Entree.Ecl.E_Locaux_Restaurant_2_Repas_jour_6_7.Manuelle_avec_pres_sans_tempo;
+            RT2012.Entree.Ecl.E_Locaux_Restaurant_2_Repas_jour_6_7 l_Key = RT2012.Entree.Ecl.E_Locaux_Restaurant_2_Repas_jour_6_7.Salle_De_Restaurant;
             this.m_C1[l_Key.ToString()] = new[] { 1.00d, 1.00d, 1.00d, 1.00d, 1.00d };
             this.m_EIref[l_Key.ToString()] = 200.00d;
             //--------------
-            l_Key = RT2012.Entree.Ecl.E_Locaux_Restaurant_2_Repas_jour_6_7.Manuelle_sans_pres_sans_tempo;
+            l_Key = RT2012.Entree.Ecl.E_Locaux_Restaurant_2_Repas_jour_6_7.Cuisine;
             this.m_C1[l_Key.ToString()] = new[] { 1.00d, 1.00d, 1.00d, 1.00d, 1.00d };
             this.m_EIref[l_Key.ToString()] = 200.00d;
             //--------------
-            l_Key = RT2012.Entree.Ecl.E_Locaux_Restaurant_2_Repas_jour_6_7.Auto_Dispo_agent_avec_gestion;
+            l_Key = RT2012.Entree.Ecl.E_Locaux_Restaurant_2_Repas_jour_6_7.Service;
             // Automatic control row: 1.00 at index 0, then 0.06 down to 0.02 for the higher
             // management modes.
             this.m_C1[l_Key.ToString()] = new[] { 1.00d, 0.06d, 0.05d, 0.04d, 0.02d };
@@ -106,16 +106,16 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_BAlt(RT2012.Entree.Eex.E_Classe_Altitude aE_Classe_Altitude, RT2012.Entree.Bat.E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Inf_400)
+            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.De_400_lt_800)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 if (aE_Categorie_Ce1_Ce2 == RT2012.Entree.Bat.E_Categorie_Ce1_Ce2.CE1)
                     return 0.2;
                 else
                     return 0;
             }
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Sup_800)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieure_a_800m)
             {
                 if (aE_Categorie_Ce1_Ce2 == RT2012.Entree.Bat.E_Categorie_Ce1_Ce2.CE1)
                     return 0.4;
@@ -198,16 +198,16 @@ namespace RT2012.Typologie
         /// </summary>
         public override double GetM_CAlt(RT2012.Entree.Eex.E_Classe_Altitude aE_Classe_Altitude, RT2012.Entree.Bat.E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Inf_400)
+            if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.De_400_lt_800)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 if (aE_Categorie_Ce1_Ce2 == RT2012.Entree.Bat.E_Categorie_Ce1_Ce2.CE1)
                     return 0.1;
                 else
                     return 0.0;
             }
-            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Sup_800)
+            else if (aE_Classe_Altitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieure_a_800m)
             {
                 if (aE_Categorie_Ce1_Ce2 == RT2012.Entree.Bat.E_Categorie_Ce1_Ce2.CE1)
                     return 0.2;

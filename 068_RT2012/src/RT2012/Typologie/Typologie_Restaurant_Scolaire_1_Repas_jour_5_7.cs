@@ -1,11 +1,7 @@
 using RT2012.Entree.Ecl;
-using RT2012.Sortie.Rep;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
 using RT2012.Extensions;
-using RT2012.Produit;
-using RT2012.Sortie.Veri_Data;
-using RT2012.Sortie.Cep;
 
 namespace RT2012.Typologie
 {
@@ -19,7 +15,7 @@ namespace RT2012.Typologie
             : base()
         {
             // Salles de restauration
-            E_Locaux_Restaurant_1_Repas_5_7 lLocaux = E_Locaux_Restaurant_1_Repas_5_7.hall_entree;
+            E_Locaux_Restaurant_1_Repas_5_7 lLocaux = E_Locaux_Restaurant_1_Repas_5_7.Cuisine;
             // Each room type stores a five-entry C1 array indexed by the lighting-management mode
             // cast to int, so every array must keep exactly five entries in mode order; index 0 is
             // 1 here, meaning no reduction for the first mode.
@@ -29,12 +25,12 @@ namespace RT2012.Typologie
             m_EIref[lLocaux.ToString()] = 200.0;
 
             // Cuisine
-            lLocaux = E_Locaux_Restaurant_1_Repas_5_7.salle_repas;
+            lLocaux = E_Locaux_Restaurant_1_Repas_5_7.Salle_De_Restaurant;
             m_C1[lLocaux.ToString()] = new double[] { 1, 1, 1, 1, 1 };
             m_EIref[lLocaux.ToString()] = 200.0;
 
             // Locaux annexes
-            lLocaux = E_Locaux_Restaurant_1_Repas_5_7.locaux_annexes;
+            lLocaux = E_Locaux_Restaurant_1_Repas_5_7.Service;
             // For annex rooms only, every mode past the first cuts C1 sharply: for example mode 2
             // gives 0.05, so the lighting term shrinks to five percent of its reference.
             m_C1[lLocaux.ToString()] = new double[] { 1, 0.06, 0.05, 0.04, 0.02 };
@@ -72,9 +68,9 @@ namespace RT2012.Typologie
         {
             // Only the two CE1/CE2 categories have a cap. Any other value, including one left
             // unset, raises InputDataException instead of falling back to a default.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 50;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Grand_collectif)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 60;
             else
                 throw new RT2012.Extensions.InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
@@ -91,7 +87,7 @@ namespace RT2012.Typologie
 
             // Any category other than Petit_collectif_maison_groupee takes the second table,
             // including categories that GetBbio_MaxMoyen would reject.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 // Zone codes are compared exactly and by case, so "h1a" or a code with spaces
                 // around it counts as unknown and throws.
@@ -147,13 +143,13 @@ namespace RT2012.Typologie
         {
             // Altitude adds to the multipliers rather than multiplying them: 0.0 at the lowest
             // class, up to 0.5 above 400 m for the first category.
-            if (aE_Classe_Altitude == E_Classe_Altitude.al_0_200)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_201_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.2;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_sup_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.5;
                 else
                     return 0.4;
@@ -189,9 +185,9 @@ namespace RT2012.Typologie
         {
             // The pattern matches GetBbio_MaxMoyen: the collective category has the higher value,
             // and an unset category throws.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 1.7;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Grand_collectif)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 2.2;
             else
                 throw new RT2012.Extensions.InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
@@ -205,7 +201,7 @@ namespace RT2012.Typologie
         {
             // As in GetM_BGeo, this initial value is always overwritten or the method throws.
             double iM_CGeo = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 // In this first-category table the multiplier falls from 1.2 in H1B to 0.9 in H3.
                 if (aZoneMeteo == "H1A")
@@ -258,19 +254,19 @@ namespace RT2012.Typologie
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             // An altitude class outside the three known values throws rather than adding nothing.
-            if (aE_Classe_Altitude == E_Classe_Altitude.al_0_200)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_201_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 // The middle altitude band adds nothing for the collective category.
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.1;
                 else
                     return 0.0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_sup_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.2;
                 else
                     return 0.1;

@@ -1,11 +1,7 @@
 using RT2012.Entree.Ecl;
-using RT2012.Sortie.Rep;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
 using RT2012.Extensions;
-using RT2012.Produit;
-using RT2012.Sortie.Veri_Data;
-using RT2012.Sortie.Cep;
 
 namespace RT2012.Typologie
 {
@@ -19,21 +15,21 @@ namespace RT2012.Typologie
             : base()
         {
             // Salles de restauration
-            E_Locaux_Restaurant_3_Repas_jour_5_7 lLocaux = E_Locaux_Restaurant_3_Repas_jour_5_7.hall_entree;
+            E_Locaux_Restaurant_3_Repas_jour_5_7 lLocaux = E_Locaux_Restaurant_3_Repas_jour_5_7.Cuisine;
             // This follows the same five-mode C1 layout as the other restaurant types; the order
             // must follow the Gest_Ecl enum values.
             m_C1[lLocaux.ToString()] = new double[] { 1, 1, 1, 1, 1 };
             m_EIref[lLocaux.ToString()] = 200.0;
 
             // Cuisine
-            lLocaux = E_Locaux_Restaurant_3_Repas_jour_5_7.salle_repas;
+            lLocaux = E_Locaux_Restaurant_3_Repas_jour_5_7.Salle_De_Restaurant;
             // Dining rooms keep C1 at 1 in every mode, so lighting management never reduces their
             // reference lighting.
             m_C1[lLocaux.ToString()] = new double[] { 1, 1, 1, 1, 1 };
             m_EIref[lLocaux.ToString()] = 200.0;
 
             // Locaux annexes
-            lLocaux = E_Locaux_Restaurant_3_Repas_jour_5_7.locaux_annexes;
+            lLocaux = E_Locaux_Restaurant_3_Repas_jour_5_7.Service;
             // Annex rooms use a reduced C1 in modes 1–4, from 0.06 down to 0.02.
             m_C1[lLocaux.ToString()] = new double[] { 1, 0.06, 0.05, 0.04, 0.02 };
             m_EIref[lLocaux.ToString()] = 200.0;
@@ -70,9 +66,9 @@ namespace RT2012.Typologie
         {
             // These caps are higher than for one meal a day (75/85 against 50/60); an unset
             // category throws.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 75;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Grand_collectif)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 85;
             else
                 throw new RT2012.Extensions.InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
@@ -88,7 +84,7 @@ namespace RT2012.Typologie
             double iM_BGeo = 0;
 
             // Every category except Petit_collectif_maison_groupee uses the second table.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 // Zone strings must match exactly and by case; anything else throws.
                 if (aZoneMeteo == "H1A")
@@ -145,20 +141,20 @@ namespace RT2012.Typologie
         {
             // This is an additive term: 0.0 at the lowest altitude class, 0.1–0.4 above it
             // depending on category.
-            if (aE_Classe_Altitude == E_Classe_Altitude.al_0_200)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_201_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 // The 201–400 m band splits by category here, while the one-meal type uses a flat
                 // 0.2.
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.2;
                 else
                     return 0.1;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_sup_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.4;
                 else
                     return 0.2;
@@ -190,9 +186,9 @@ namespace RT2012.Typologie
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             // An unset category throws, just as in GetBbio_MaxMoyen.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 2.6;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Grand_collectif)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 3.2;
             else
                 throw new RT2012.Extensions.InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
@@ -206,7 +202,7 @@ namespace RT2012.Typologie
         {
             // This initial value is always replaced or the method throws.
             double iM_CGeo = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 // This table is identical to the first-category M_CGeo table of the one-meal type.
                 if (aZoneMeteo == "H1A")
@@ -259,19 +255,19 @@ namespace RT2012.Typologie
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             // The values match the one-meal type: at most 0.2 is added, above 400 m.
-            if (aE_Classe_Altitude == E_Classe_Altitude.al_0_200)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_201_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 // The middle altitude band adds 0.0 for the collective category.
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.1;
                 else
                     return 0.0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_sup_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.2;
                 else
                     return 0.1;

@@ -1,11 +1,7 @@
 using RT2012.Entree.Ecl;
-using RT2012.Sortie.Rep;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Eex;
 using RT2012.Extensions;
-using RT2012.Produit;
-using RT2012.Sortie.Veri_Data;
-using RT2012.Sortie.Cep;
 
 namespace RT2012.Typologie
 {
@@ -19,20 +15,20 @@ namespace RT2012.Typologie
             : base()
         {
             // Salles de restauration
-            E_Locaux_Restauration_Continue lLocaux = E_Locaux_Restauration_Continue.hall_entree;
+            E_Locaux_Restauration_Continue lLocaux = E_Locaux_Restauration_Continue.Cuisine;
             // There are five C1 entries, one per Gest_Ecl mode, and the order must follow the enum
             // values.
             m_C1[lLocaux.ToString()] = new double[] { 1, 1, 1, 1, 1 };
             m_EIref[lLocaux.ToString()] = 200.0;
 
             // Cuisine
-            lLocaux = E_Locaux_Restauration_Continue.salle_repas;
+            lLocaux = E_Locaux_Restauration_Continue.Salle_De_Restaurant;
             // Dining rooms keep a C1 of 1 in every mode.
             m_C1[lLocaux.ToString()] = new double[] { 1, 1, 1, 1, 1 };
             m_EIref[lLocaux.ToString()] = 200.0;
 
             // Locaux annexes
-            lLocaux = E_Locaux_Restauration_Continue.locaux_annexes;
+            lLocaux = E_Locaux_Restauration_Continue.Service;
             // In annex rooms, mode 4 gives 0.02, which is two percent of the reference lighting.
             m_C1[lLocaux.ToString()] = new double[] { 1, 0.06, 0.05, 0.04, 0.02 };
             m_EIref[lLocaux.ToString()] = 200.0;
@@ -70,9 +66,9 @@ namespace RT2012.Typologie
         {
             // These caps are the highest of the three types (140/240), and an unset category
             // throws.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 140;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Grand_collectif)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 240;
             else
                 throw new RT2012.Extensions.InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du BBIO maximum moyen.");
@@ -88,7 +84,7 @@ namespace RT2012.Typologie
             double iM_BGeo = 0;
 
             // Every category except Petit_collectif_maison_groupee uses the second table.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 // The comparison is exact and case-sensitive, and unknown zones throw.
                 if (aZoneMeteo == "H1A")
@@ -142,20 +138,20 @@ namespace RT2012.Typologie
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             // This term is added, not multiplied: it is 0.0 at the lowest altitude class.
-            if (aE_Classe_Altitude == E_Classe_Altitude.al_0_200)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_201_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 // At 201–400 m the collective category adds nothing.
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.2;
                 else
                     return 0.0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_sup_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
                 // Above 400 m it adds 0.4 or 0.1 depending on category.
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.4;
                 else
                     return 0.1;
@@ -189,9 +185,9 @@ namespace RT2012.Typologie
         {
             // A value of 10 for the collective category, far above the school types; an unset
             // category throws.
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 return 6.8;
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Grand_collectif)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                 return 10;
             else
                 throw new RT2012.Extensions.InputDataException("Vous devez définir la valeur des catégories CE1/CE2 pour le calcul du MCtype maximum moyen.");
@@ -205,7 +201,7 @@ namespace RT2012.Typologie
         {
             // The initial value is always overwritten or the method throws.
             double iM_CGeo = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 // This table is identical to the first-category tables of both school types.
                 if (aZoneMeteo == "H1A")
@@ -258,20 +254,20 @@ namespace RT2012.Typologie
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             // An unrecognised altitude class throws.
-            if (aE_Classe_Altitude == E_Classe_Altitude.al_0_200)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_201_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 // The middle altitude band adds 0.0 for the collective category.
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.1;
                 else
                     return 0.0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.al_sup_400)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
                 // Above 400 m it adds 0.2 or 0.1 depending on category.
-                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Petit_collectif_maison_groupee)
+                if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.2;
                 else
                     return 0.1;

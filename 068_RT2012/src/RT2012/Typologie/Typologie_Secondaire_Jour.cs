@@ -1,5 +1,4 @@
 using System;
-using Math_GARTARA;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Ecl;
 using RT2012.Entree.Ein;
@@ -19,47 +18,47 @@ namespace RT2012.Typologie
         {
 
             {
-                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.salles_classe;
+                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Salle_De_Classe;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.95, 0.9, 0.85, 0.75 };
                 this.m_EIref[tIndex.ToString()] = 300.0;
             }
             {
-                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.salles_informatique;
+                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Salle_Enseignement_Informatique;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.8, 0.75, 0.7, 0.6 };
                 this.m_EIref[tIndex.ToString()] = 300.0;
             }
             {
-                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Salle_TP_sciences;
+                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Salle_De_Reunion;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.95, 0.9, 0.85, 0.75 };
                 this.m_EIref[tIndex.ToString()] = 300.0;
             }
             {
-                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Ateliers;
+                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Centre_Documentation;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.8, 0.75, 0.7, 0.6 };
                 this.m_EIref[tIndex.ToString()] = 300.0;
             }
             {
-                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Gymnases;
+                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Salle_Des_Prof;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.9, 0.85, 0.8, 0.7 };
                 this.m_EIref[tIndex.ToString()] = 500.0;
             }
             {
-                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Salle_sport;
+                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Salle_Conference_Polyvalente;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.8, 0.75, 0.7, 0.6 };
                 this.m_EIref[tIndex.ToString()] = 500.0;
             }
             {
-                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Locaux_rangement;
+                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Circulation_Accueil;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.8, 0.75, 0.7, 0.6 };
                 this.m_EIref[tIndex.ToString()] = 300.0;
             }
             {
-                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Sanitaire_personnel;
+                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Sanitaires_Collectifs;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.6, 0.55, 0.5, 0.4 };
                 this.m_EIref[tIndex.ToString()] = 100.0;
             }
             {
-                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Bureaux;
+                E_Locaux_Secondaire_Jour tIndex = E_Locaux_Secondaire_Jour.Bureau_Standard;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.6, 0.5 };
                 this.m_EIref[tIndex.ToString()] = 200.0;
             }
@@ -92,11 +91,11 @@ namespace RT2012.Typologie
 
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_collectif)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 50;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_individuel)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 60;
             }
@@ -109,7 +108,7 @@ namespace RT2012.Typologie
         public override double GetM_BGeo(String aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double tMBGeo = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_collectif)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H3")
                     tMBGeo = 0.8;
@@ -159,11 +158,11 @@ namespace RT2012.Typologie
 
         public override double GetM_BAlt(Entree.Eex.E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Basse_altitude)
+            if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
-            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Moyenne_altitude)
+            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.3;
-            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Haute_altitude)
+            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Superieure_a_800m)
                 return 0.6;
             else
                 throw new RT2012.Extensions.InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -181,11 +180,11 @@ namespace RT2012.Typologie
 
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_collectif)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 1.1;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_individuel)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 1.4;
             }
@@ -198,7 +197,7 @@ namespace RT2012.Typologie
         public override double GetM_CGeo(String aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double tMCGeo_Proj = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_collectif)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H3")
                     tMCGeo_Proj = 0.8;
@@ -245,11 +244,11 @@ namespace RT2012.Typologie
 
         public override double GetM_CAlt(Entree.Eex.E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Basse_altitude)
+            if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
-            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Moyenne_altitude)
+            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Haute_altitude)
+            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new RT2012.Extensions.InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -261,7 +260,7 @@ namespace RT2012.Typologie
             double tCout2 = 0;
             double tCout3 = 0;
 
-            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                     tCout1 = 0.3;
@@ -284,7 +283,7 @@ namespace RT2012.Typologie
                 tCout3 = (tCout1 + tCout2) / 2;
 
             }
-            else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+            else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
             {
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                     tCout3 = 0.3;
@@ -295,7 +294,7 @@ namespace RT2012.Typologie
                 else if (150 <= aRT_Data_Groupe.Contenu_CO2_Reseau_Ch)
                     tCout3 = 0;
             }
-            else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+            else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)
                     tCout3 = 0.3;
@@ -315,14 +314,14 @@ namespace RT2012.Typologie
         public override double GetM_CSurf(double aMCtype, double aShonRt_Zone, int aNbLogement, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double tLimite = 500;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_collectif)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aShonRt_Zone < tLimite)
                     return (0.75 - 0.0015 * aShonRt_Zone);
                 else
                     return 0;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_individuel)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 if (aShonRt_Zone < tLimite)
                     return (0.8 - 0.0016 * aShonRt_Zone);

@@ -1,5 +1,4 @@
 using System;
-using Math_GARTARA;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Ecl;
 using RT2012.Entree.Ein;
@@ -18,17 +17,17 @@ namespace RT2012.Typologie
         public Typologie_Secondaire_Nuit()
         {
             {
-                E_Locaux_Secondaire_Nuit tIndex = E_Locaux_Secondaire_Nuit.Internat;
+                E_Locaux_Secondaire_Nuit tIndex = E_Locaux_Secondaire_Nuit.Douches_Collectives;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.6, 0.5 };
                 this.m_EIref[tIndex.ToString()] = 200.0;
             }
             {
-                E_Locaux_Secondaire_Nuit tIndex = E_Locaux_Secondaire_Nuit.Hebergement;
+                E_Locaux_Secondaire_Nuit tIndex = E_Locaux_Secondaire_Nuit.Chambre;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.6, 0.5 };
                 this.m_EIref[tIndex.ToString()] = 200.0;
             }
             {
-                E_Locaux_Secondaire_Nuit tIndex = E_Locaux_Secondaire_Nuit.Autre_sanitaires;
+                E_Locaux_Secondaire_Nuit tIndex = E_Locaux_Secondaire_Nuit.Sanitaires_Collectifs;
                 this.m_C1[tIndex.ToString()] = new double[] { 1.0, 0.8, 0.75, 0.7, 0.6 };
                 this.m_EIref[tIndex.ToString()] = 100.0;
             }
@@ -68,11 +67,11 @@ namespace RT2012.Typologie
 
         public override double GetBbio_MaxMoyen(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_collectif)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 60;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_individuel)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 90;
             }
@@ -85,7 +84,7 @@ namespace RT2012.Typologie
         public override double GetM_BGeo(String aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double tMBGeo = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_collectif)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H3")
                     tMBGeo = 0.8;
@@ -132,11 +131,11 @@ namespace RT2012.Typologie
 
         public override double GetM_BAlt(Entree.Eex.E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Basse_altitude)
+            if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
-            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Moyenne_altitude)
+            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.1;
-            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Haute_altitude)
+            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Superieure_a_800m)
                 return 0.2;
             else
                 throw new RT2012.Extensions.InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -149,7 +148,7 @@ namespace RT2012.Typologie
 
         public override RT_Type_Calcul_Rouv_Manuel GetType_Calcul_Rouv_Manuel()
         {
-            return RT_Type_Calcul_Rouv_Manuel.Autre_secondaire;
+            return RT_Type_Calcul_Rouv_Manuel.Hotel_Res_Secondaire_FJT_CiteU_EtbSanitaire;
         }
 
         public override double GetCep_MaxMoyen()
@@ -159,11 +158,11 @@ namespace RT2012.Typologie
 
         public override double GetM_CType(E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_collectif)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 return 1.8;
             }
-            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_individuel)
+            else if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
             {
                 return 2.1;
             }
@@ -176,7 +175,7 @@ namespace RT2012.Typologie
         public override double GetM_CGeo(String aZoneMeteo, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             double tMCGeo_Proj = 0;
-            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.residentiel_collectif)
+            if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
                 if (aZoneMeteo == "H3")
                     tMCGeo_Proj = 0.8;
@@ -223,11 +222,11 @@ namespace RT2012.Typologie
 
         public override double GetM_CAlt(Entree.Eex.E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Basse_altitude)
+            if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0;
-            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Moyenne_altitude)
+            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.2;
-            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Haute_altitude)
+            else if (aE_Classe_Altitude == Entree.Eex.E_Classe_Altitude.Superieure_a_800m)
                 return 0.4;
             else
                 throw new RT2012.Extensions.InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -239,7 +238,7 @@ namespace RT2012.Typologie
             double tCout2 = 0;
             double tCout3 = 0;
 
-            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+            if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                     tCout1 = 0.3;
@@ -262,7 +261,7 @@ namespace RT2012.Typologie
                 tCout3 = (tCout1 + tCout2) / 2;
 
             }
-            else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+            else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
             {
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                     tCout3 = 0.3;
@@ -273,7 +272,7 @@ namespace RT2012.Typologie
                 else if (150 <= aRT_Data_Groupe.Contenu_CO2_Reseau_Ch)
                     tCout3 = 0;
             }
-            else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+            else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
             {
                 if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)
                     tCout3 = 0.3;

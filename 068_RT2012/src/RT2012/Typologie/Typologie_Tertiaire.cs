@@ -1,9 +1,9 @@
-using Math_GARTARA;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Ecl;
 using RT2012.Entree.Ein;
 using RT2012.Extensions;
 using System.Collections.Generic;
+using RT2012.Math_GARTARA;
 
 namespace RT2012.Typologie
 {
@@ -48,14 +48,14 @@ namespace RT2012.Typologie
             List<COMETH_Point> aPoints = new List<COMETH_Point>();
             double aEclairementRef = getEiref(aRT_Eclairage);
 
-            if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.NulleOuNonDetectable)
+            if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel)
             {
                 aPoints = new List<COMETH_Point>(2);
 
                 aPoints.Add(new COMETH_Point("A", 0, 1.0));
                 aPoints.Add(new COMETH_Point("B", 1, 1.0));
             }
-            else if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.Mediocre)
+            else if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.Gradation_manuelle_en_fonction_de_lumiere_du_jour)
             {
                 aPoints = new List<COMETH_Point>(5);
 
@@ -65,7 +65,7 @@ namespace RT2012.Typologie
                 aPoints.Add(new COMETH_Point("J", 2800, 0.0));
                 aPoints.Add(new COMETH_Point("Jprime", 3000, 0.0));
             }
-            else if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.Moyen)
+            else if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.Gradation_automatique_a_eclairement_constant)
             {
                 aPoints = new List<COMETH_Point>(6);
 
@@ -76,7 +76,7 @@ namespace RT2012.Typologie
                 aPoints.Add(new COMETH_Point("I", 2 * aEclairementRef + 0.1, 0.0));
                 aPoints.Add(new COMETH_Point("IPrime", 4 * aEclairementRef, 0.0));
             }
-            else if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.Bonne)
+            else if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.Allumage_extinction_par_detection_seuil)
             {
                 aPoints = new List<COMETH_Point>(4);
 

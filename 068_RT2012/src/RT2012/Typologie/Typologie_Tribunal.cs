@@ -1,12 +1,8 @@
 using System;
-using RT2012.Entree.AdjacenceBat;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Ecl;
 using RT2012.Entree.Eex;
-using RT2012.Entree.Pair;
 using RT2012.Extensions;
-using RT2012.Resultat;
-using RT2012.Simu.Adjacence;
 
 namespace RT2012.Typologie
 {
@@ -30,7 +26,7 @@ namespace RT2012.Typologie
 
             // Hall et circulation 
 
-            E_Locaux_Tribunal aLocaux_ERP = E_Locaux_Tribunal.Hall_et_circulation;
+            E_Locaux_Tribunal aLocaux_ERP = E_Locaux_Tribunal.Circulation;
             // Each C1 array holds one coefficient per lighting management mode and is indexed by
             // (int)Gest_Ecl in getC1, so it needs five entries in this order; a shorter array
             // makes getC1 throw IndexOutOfRangeException for the higher modes.
@@ -41,38 +37,38 @@ namespace RT2012.Typologie
 
             // Hall principal
 
-            aLocaux_ERP = E_Locaux_Tribunal.Hall_Principal;
+            aLocaux_ERP = E_Locaux_Tribunal.Attente_Gardee;
             // Every entry is 1, so the lighting management mode has no effect on the main hall.
             m_C1[aLocaux_ERP.ToString()] = new double[] {1,      1,     1,     1,  1};
             m_EIref[aLocaux_ERP.ToString()] = 300;
 
             // Bureaux
 
-            aLocaux_ERP = E_Locaux_Tribunal.Bureaux;
+            aLocaux_ERP = E_Locaux_Tribunal.Bureau;
             m_C1[aLocaux_ERP.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 };
             m_EIref[aLocaux_ERP.ToString()] = 500;
 
             // Pièces de consultations
 
-            aLocaux_ERP = E_Locaux_Tribunal.Pieces_de_consultations;
+            aLocaux_ERP = E_Locaux_Tribunal.Bibliotheque;
             m_C1[aLocaux_ERP.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 };
             m_EIref[aLocaux_ERP.ToString()] = 500;
 
             // Salle d'audience
 
-            aLocaux_ERP = E_Locaux_Tribunal.Salle_d_audience;
+            aLocaux_ERP = E_Locaux_Tribunal.Audience_Correctionnelle;
             m_C1[aLocaux_ERP.ToString()] = new double[] { 1,     0.9,  0.85,  0.8, 0.7 };
             m_EIref[aLocaux_ERP.ToString()] = 500;
 
             // Salle de motivation
 
-            aLocaux_ERP = E_Locaux_Tribunal.Salle_de_motivation;
+            aLocaux_ERP = E_Locaux_Tribunal.Accueil;
             m_C1[aLocaux_ERP.ToString()] = new double[] { 1,     0.9,  0.85,  0.8, 0.7 };
             m_EIref[aLocaux_ERP.ToString()] = 500;
 
             // Salle de détention
 
-            aLocaux_ERP = E_Locaux_Tribunal.Salle_de_detention;
+            aLocaux_ERP = E_Locaux_Tribunal.Audience_Civile;
             // The detention room uses lower coefficients than offices and the lowest reference
             // illuminance in this table, 100.
             m_C1[aLocaux_ERP.ToString()] = new double[] { 1,      0.8,    0.75,    0.7,  0.6 };
@@ -80,7 +76,7 @@ namespace RT2012.Typologie
 
             // Sanitaires
 
-            aLocaux_ERP = E_Locaux_Tribunal.Sanitaires;
+            aLocaux_ERP = E_Locaux_Tribunal.Sanitaires_Vestaires;
             // The sanitary coefficients drop sharply after the first mode: with mode index 1 the
             // time coefficient is 0.06 instead of 1.
             m_C1[aLocaux_ERP.ToString()] = new double[] { 1,    0.06,   0.05,   0.04, 0.02 };
@@ -88,7 +84,7 @@ namespace RT2012.Typologie
 
             // Salle de pratique
 
-            aLocaux_ERP = E_Locaux_Tribunal.Salle_de_pratique;
+            aLocaux_ERP = E_Locaux_Tribunal.Service;
             m_C1[aLocaux_ERP.ToString()] = new double[] { 1,    0.7,    0.65,     0.6,  0.5 };
             m_EIref[aLocaux_ERP.ToString()] = 200;
 
@@ -226,11 +222,11 @@ namespace RT2012.Typologie
         {
             // For courts the altitude term ignores the CE1/CE2 category: 0, 0.2 or 0.4 by altitude
             // class.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Alt_Inferieure_400_Metres)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_Entre_400_Et_799_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.2;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_Ou_Egale_800_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.40;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -347,11 +343,11 @@ namespace RT2012.Typologie
         {
             // The altitude values match GetM_BAlt for courts, and the category is ignored here as
             // well.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Alt_Inferieure_400_Metres)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_Entre_400_Et_799_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.2;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_Ou_Egale_800_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.40;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -373,8 +369,8 @@ namespace RT2012.Typologie
                 value_Result = 0.15;
             else
             {
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui
-                        && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur
+                        && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     // The bands overlap at 50, 100 and 150; the first matching branch wins, so 50
                     // gives 0.15, 100 gives 0.1 and 150 gives 0.05. Only values above 150 give 0.
@@ -399,7 +395,7 @@ namespace RT2012.Typologie
                     // heating at 40 (0.15) and cooling at 120 (0.05) gives 0.1.
                     value_Result = (valeur_Max_Ch + valeur_Max_Fr) / 2;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                         value_Result = 0.15;
@@ -410,7 +406,7 @@ namespace RT2012.Typologie
                     else if (150 <= aRT_Data_Groupe.Contenu_CO2_Reseau_Ch)
                         value_Result = 0.0;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)
                         value_Result = 0.15;

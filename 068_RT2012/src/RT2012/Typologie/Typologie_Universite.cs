@@ -1,12 +1,8 @@
 using System;
-using RT2012.Entree.AdjacenceBat;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Ecl;
 using RT2012.Entree.Eex;
-using RT2012.Entree.Pair;
 using RT2012.Extensions;
-using RT2012.Resultat;
-using RT2012.Simu.Adjacence;
 
 namespace RT2012.Typologie
 {
@@ -28,48 +24,48 @@ namespace RT2012.Typologie
             // TABLEAU 11 ET 12 DE L'ANNEXE **** Locaux d'activités ****
 
 
-            E_Locaux_Universite aLocaux_Universite = E_Locaux_Universite.Amphitheatre;
+            E_Locaux_Universite aLocaux_Universite = E_Locaux_Universite.Amphi_Conference;
             // Same layout as the court tables: five C1 coefficients indexed by (int)Gest_Ecl, and
             // an EIref stored as a double so that the cast in getEiref works.
             m_C1[aLocaux_Universite.ToString()] = new double[] { 1, 0.95, 0.9, 0.85, 0.75 };
             m_EIref[aLocaux_Universite.ToString()] = 300.0;
 
             // Banque
-            aLocaux_Universite = E_Locaux_Universite.Banque;
+            aLocaux_Universite = E_Locaux_Universite.Salle_De_Classe;
             m_C1[aLocaux_Universite.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 };
             m_EIref[aLocaux_Universite.ToString()] = 300.0;
 
             // Banque de direction
-            aLocaux_Universite = E_Locaux_Universite.Banque_Direction;
+            aLocaux_Universite = E_Locaux_Universite.Salle_Enseignement_Informatique;
             m_C1[aLocaux_Universite.ToString()] = new double[] { 1, 0.95, 0.9, 0.85, 0.75 };
             m_EIref[aLocaux_Universite.ToString()] = 300.0;
 
             // Chambre
-            aLocaux_Universite = E_Locaux_Universite.Chambre;
+            aLocaux_Universite = E_Locaux_Universite.Centre_Documentation;
             m_C1[aLocaux_Universite.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 };
             // A room type Chambre is in this table with a reference illuminance of 500, the same
             // as Commerce.
             m_EIref[aLocaux_Universite.ToString()] = 500.0;
 
             // Commerce
-            aLocaux_Universite = E_Locaux_Universite.Commerce;
+            aLocaux_Universite = E_Locaux_Universite.Bureau;
             m_C1[aLocaux_Universite.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 };
             m_EIref[aLocaux_Universite.ToString()] = 500.0;
 
             // Loges
-            aLocaux_Universite = E_Locaux_Universite.Loges;
+            aLocaux_Universite = E_Locaux_Universite.Salle_De_Reunion;
             m_C1[aLocaux_Universite.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 };
             m_EIref[aLocaux_Universite.ToString()] = 300.0;
 
             // Circulation et ascenseur
-            aLocaux_Universite = E_Locaux_Universite.Circulation_ascenseur;
+            aLocaux_Universite = E_Locaux_Universite.Acces_Hall_Circulation;
             m_C1[aLocaux_Universite.ToString()] = new double[] { 1, 0.6, 0.55, 0.5, 0.4 };
             // Circulation uses both the lowest coefficients and the lowest illuminance, 100, in
             // this table.
             m_EIref[aLocaux_Universite.ToString()] = 100.0;
 
             // Sanitaire
-            aLocaux_Universite = E_Locaux_Universite.Sanitaire;
+            aLocaux_Universite = E_Locaux_Universite.Sanitaires_Collectifs;
             m_C1[aLocaux_Universite.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[aLocaux_Universite.ToString()] = 200.0;
         }
@@ -212,16 +208,16 @@ namespace RT2012.Typologie
         {
             // Unlike courts, the altitude term depends on the category: between 400 and 799 m, CE1
             // gets 0.30 while CE2 gets 0.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Alt_Inferieure_400_Metres)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.0;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_Entre_400_Et_799_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                     return 0.30;
                 else
                     return 0.0;
             }
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_Ou_Egale_800_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
                 // At 800 m or more, CE1 gets 0.50 and CE2 gets 0.1.
                 if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
@@ -368,11 +364,11 @@ namespace RT2012.Typologie
         {
             // Every valid altitude class gives 0, so altitude never raises the Cep Max of a
             // university; only an unrecognised class still throws.
-            if (aE_Classe_Altitude == E_Classe_Altitude.Alt_Inferieure_400_Metres)
+            if (aE_Classe_Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 return 0.00;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Comprise_Entre_400_Et_799_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 return 0.00;
-            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_Ou_Egale_800_Metres)
+            else if (aE_Classe_Altitude == E_Classe_Altitude.Superieure_a_800m)
                 return 0.00;
             else
                 throw new InputDataException("L'altitude rentrée n'est pas reconnue.");
@@ -394,8 +390,8 @@ namespace RT2012.Typologie
                 value_Result = 0.15;
             else
             {
-                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui
-                        && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur
+                        && aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                         valeur_Max_Ch = 0.15;
@@ -416,7 +412,7 @@ namespace RT2012.Typologie
                     // Example: heating at 60 (0.1) and cooling at 200 (0) gives 0.05.
                     value_Result = (valeur_Max_Ch + valeur_Max_Fr) / 2;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Ch == E_Is_Reseau_Ch.Zone_raccordee_a_un_reseau_chaleur)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Ch <= 50)
                         value_Result = 0.15;
@@ -427,7 +423,7 @@ namespace RT2012.Typologie
                     else if (150 <= aRT_Data_Groupe.Contenu_CO2_Reseau_Ch)
                         value_Result = 0.0;
                 }
-                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Oui)
+                else if (aRT_Data_Groupe.Is_Reseau_Fr == E_Is_Reseau_Fr.Zone_raccordee_a_un_reseau_froid)
                 {
                     if (aRT_Data_Groupe.Contenu_CO2_Reseau_Fr <= 50)
                         value_Result = 0.15;

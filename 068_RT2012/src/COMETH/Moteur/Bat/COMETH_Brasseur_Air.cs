@@ -1,14 +1,13 @@
 namespace COMETH.Moteur.Bat {
   using COMETH.Data.Entree;
   using COMETH.Data.Sortie.Bat.Data_Brasseur_Air;
-  using COMETH.Data.Sortie.Donnee_de_Calcul;
   using System;
   using System.Linq;
   using System.Xml.Linq;
   using RT2012.Extensions;
 
   #region Classe COMETH_Brasseur_Air
-  internal class COMETH_Brasseur_Air : COMETH_Objet
+  public class COMETH_Brasseur_Air : COMETH_Objet
   {
     #region "Fields"
     /// <summary>
@@ -288,6 +287,6 @@ namespace COMETH.Moteur.Bat {
   #endregion
 
   #region Classe COMETH_Brasseur_Air_Collection
-  internal class COMETH_Brasseur_Air_Collection : COMETH_Collection_Base<COMETH_Brasseur_Air> { }
+  public class COMETH_Brasseur_Air_Collection : COMETH_Collection_Base<COMETH_Brasseur_Air> { }
   #endregion
 }

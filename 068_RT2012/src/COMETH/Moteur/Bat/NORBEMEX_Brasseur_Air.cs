@@ -1,6 +1,5 @@
 using System;
 using RT2012.Extensions;
-using RT2012.Extensions.Registrees;
 
 namespace COMETH.Moteur.Bat
 {

@@ -1,11 +1,10 @@
 using System;
 using COMETH.Moteur.Eex.Meteo;
-using COMETH.COMETH_Status;
 using COMETH.Moteur.Cadenceur;
 using RT2012.Extensions;
 
 using COMETH.Moteur.Constantes;
-using COMETH.ExtensionsManager;
+
 using RT2012.Extensions.Enums;
 
 namespace COMETH.Moteur.Cadenceur

@@ -5,7 +5,7 @@ namespace COMETH.Moteur.Event_Raiser
     /// <summary>
     /// Coordinates the calculation events of one hour; cross-group handlers are cleared each hour.
     /// </summary>
-    class COMETH_Event_Raiser : COMETH_Objet
+    public class COMETH_Event_Raiser : COMETH_Objet
     {
         public COMETH_Event_Raiser()
         {

@@ -3,7 +3,6 @@
 using System;
 using RT2012.Extensions;
 using COMETH.Data.Entree;
-using COMETH.Exceptions;
 
 #endregion
 

@@ -6,6 +6,7 @@ using System.Runtime.Serialization;
 using System.Xml.Serialization;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
 using RT2012.Extensions.ExtensionsManager;
+using Enums = RT2012.Extensions.Enums;
 
 namespace RT2012.Entree.Dis
 {

@@ -1,3 +1,4 @@
+using Enums = RT2012.Extensions.Enums;
 namespace RT2012.Entree.Dis
 {
     using RentaRo;

@@ -1,6 +1,5 @@
 using System;
 using RT2012.Extensions;
-using Store;
 
 using System.Runtime.InteropServices;
 
@@ -8,7 +7,6 @@ using System.Runtime.Serialization;
 
 using RentaRo;
 
-using RT2012.enumere;
 
 
 
@@ -424,7 +422,7 @@ namespace RT2012.Entree.Ecl
         /// applies depends on whether the object is built by code or filled from attribute
         /// defaults.
         /// </summary>
-        private E_Grad_Ecl m_Grad_Ecl = E_Grad_Ecl.ecl_SEMI_AUTOMATIQUE;
+        private E_Grad_Ecl m_Grad_Ecl = E_Grad_Ecl.Extinction_par_franchissement_seuil;
         /// <summary>
         /// Obtient ou définit le mode de régulation de l'éclairage du système
         /// </summary>
@@ -441,7 +439,7 @@ namespace RT2012.Entree.Ecl
         /// Field default Fr_2XNONE may differ from the attribute default "1" in the same way as
         /// Grad_Ecl.
         /// </summary>
-        private E_Fr_Grad_ecl m_Fr_Grad_Ecl = E_Fr_Grad_ecl.Fr_2XNONE;
+        private E_Fr_Grad_ecl m_Fr_Grad_Ecl = E_Fr_Grad_ecl.Sans_objet;
         /// <summary>
         /// Obtient ou définit le fractionnement du type de gestion en fonction de l'éclairement naturel 
         /// </summary>

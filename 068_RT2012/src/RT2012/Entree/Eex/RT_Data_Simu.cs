@@ -5,6 +5,7 @@ using RentaRo; //Envoi vers fichier
 
 using RT2012.Extensions;
 using Enums = RT2012.Extensions.Enums; 
+using RT2012.Extensions.Enums;
 
 
 //Namespace : RT2012 pour le projet EIN complet, et RT2012.Entree.Eex pour la distribution

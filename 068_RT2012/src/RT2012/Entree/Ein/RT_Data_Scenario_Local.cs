@@ -1,7 +1,6 @@
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Xml.Serialization;
-using RT2012.Entree.Zon;
 using RentaRo;
 using RT2012.Entree.Ein;
 using RT2012.Extensions;

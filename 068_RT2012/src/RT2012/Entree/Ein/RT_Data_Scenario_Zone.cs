@@ -10,7 +10,7 @@ namespace RT2012.Entree.Ein
     /// <summary>
     /// Classe des Zones (Data pure)
     /// </summary>
-    internal class RT_Data_Scenario_Zone : RT_Data_Objet_Base
+    public class RT_Data_Scenario_Zone : RT_Data_Objet_Base
     {
         #region DTO   
         /// <summary>

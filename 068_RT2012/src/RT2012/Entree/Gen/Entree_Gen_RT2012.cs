@@ -8,8 +8,6 @@ using System.Xml;
 using System.Runtime.InteropServices;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
-using RT2012.Extensions.Enums.Ecs;
-using RT2012.Extensions.Registrees;
 
 namespace RT2012.Entree.Gen
 {

@@ -5,7 +5,6 @@ using System.Runtime.InteropServices;
 using RentaRo;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
-using RT2012.Terminal;
 
 namespace RT2012.Entree.Gen
 {

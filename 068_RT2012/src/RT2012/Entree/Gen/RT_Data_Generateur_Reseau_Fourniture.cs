@@ -5,7 +5,6 @@ using System.Runtime.InteropServices;
 using RentaRo;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
-using RT2012.Terminal;
 
 namespace RT2012.Entree.Gen
 {
@@ -113,37 +112,37 @@ namespace RT2012.Entree.Gen
         {
             get
             {
-                if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Tres_bien_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Basse_Temperature)
+                if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_4_primaire_5 && m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_basse_temperature)
                     return mTableauConventionnelBss[0, 3];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Bien_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Basse_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_3_primaire_4 && m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_basse_temperature)
                     return mTableauConventionnelBss[0, 2];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Moyennement_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Basse_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_2_primaire_3 && m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_basse_temperature)
                     return mTableauConventionnelBss[0, 1];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Pas_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Basse_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_1_primaire_2 && m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_basse_temperature)
                     return mTableauConventionnelBss[0, 0];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Tres_bien_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Moyenne_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_4_primaire_5 && m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_haute_temperature)
                     return mTableauConventionnelBss[1, 3];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Bien_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Moyenne_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_3_primaire_4 && m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_haute_temperature)
                     return mTableauConventionnelBss[1, 2];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Moyennement_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Moyenne_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_2_primaire_3 && m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_haute_temperature)
                     return mTableauConventionnelBss[1, 1];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Pas_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Moyenne_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_1_primaire_2 && m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_haute_temperature)
                     return mTableauConventionnelBss[1, 0];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Tres_bien_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Haute_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_4_primaire_5 && m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_basse_pression)
                     return mTableauConventionnelBss[2, 3];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Bien_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Haute_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_3_primaire_4 && m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_basse_pression)
                     return mTableauConventionnelBss[2, 2];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Moyennement_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Haute_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_2_primaire_3 && m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_basse_pression)
                     return mTableauConventionnelBss[2, 1];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Pas_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Haute_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_1_primaire_2 && m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_basse_pression)
                     return mTableauConventionnelBss[2, 0];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Tres_bien_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Tres_Haute_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_4_primaire_5 && m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_haute_pression)
                     return mTableauConventionnelBss[3, 3];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Bien_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Tres_Haute_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_3_primaire_4 && m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_haute_pression)
                     return mTableauConventionnelBss[3, 2];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Moyennement_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Tres_Haute_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_2_primaire_3 && m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_haute_pression)
                     return mTableauConventionnelBss[3, 1];
-                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.Pas_isole && m_Reseau_Chaleur == E_Reseau_Chaleur.Tres_Haute_Temperature)
+                else if (m_Isolation_Du_Reseau == E_Isolation_Reseau_Urbain.classe_secondaire_1_primaire_2 && m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_haute_pression)
                     return mTableauConventionnelBss[3, 0];
                 else
                     throw new InputDataException("Les valeurs que vous avez rentrées ne sont pas supportées.", this);
@@ -160,13 +159,13 @@ namespace RT2012.Entree.Gen
             {
                 // Only the four temperature classes are mapped; any other value of Reseau_Chaleur
                 // throws.
-                if (m_Reseau_Chaleur == E_Reseau_Chaleur.Basse_Temperature)
+                if (m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_basse_temperature)
                     return mTableauConventionnelD_ss[0];
-                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.Moyenne_Temperature)
+                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_haute_temperature)
                     return mTableauConventionnelD_ss[1];
-                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.Haute_Temperature)
+                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_basse_pression)
                     return mTableauConventionnelD_ss[2];
-                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.Tres_Haute_Temperature)
+                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_haute_pression)
                     return mTableauConventionnelD_ss[3];
                 else
                     throw new InputDataException("Les valeurs que vous avez rentrées ne sont pas supportées.", this);
@@ -181,13 +180,13 @@ namespace RT2012.Entree.Gen
         {
             get
             {
-                if (m_Reseau_Chaleur == E_Reseau_Chaleur.Basse_Temperature)
+                if (m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_basse_temperature)
                     return mTableauConventionnelTheta_prs[0];
-                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.Moyenne_Temperature)
+                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.eau_chaude_haute_temperature)
                     return mTableauConventionnelTheta_prs[1];
-                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.Haute_Temperature)
+                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_basse_pression)
                     return mTableauConventionnelTheta_prs[2];
-                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.Tres_Haute_Temperature)
+                else if (m_Reseau_Chaleur == E_Reseau_Chaleur.vapeur_haute_pression)
                     return mTableauConventionnelTheta_prs[3];
                 else
                     throw new InputDataException("Les valeurs que vous avez rentrées ne sont pas supportées.", this);

@@ -151,11 +151,11 @@ namespace RT2012.Entree.Gen
                 // Each service mode has its own amont and aval test grids and its own pivot
                 // indices. Only heating, ECS and cooling are handled; any other Id_FouGen_Mod
                 // value throws instead of returning a point.
-                if (Id_FouGen_Mod == E_Id_FouGen_Mode7.Systeme_chauffage)
+                if (Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage)
                 {
                     switch (Sys_Thermo_Abso_Ch)
                     {
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.AirEau_classique:
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_classique:
                             // The air-water heating grids: the amont grid holds outdoor air
                             // temperatures, and the aval grid runs from 30 to 50 °C, with 60 °C
                             // added for the high-temperature variant.
@@ -164,13 +164,13 @@ namespace RT2012.Entree.Gen
                             pt.PosAval = 2;
                             pt.PosAmont = 3; // T7
                             break;
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.AirEau_haute_temperature:
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_haute_temperature:
                             Theta_Amont = new double[] { -15, -7, 2, 7, 20 }; 
                             Theta_aval = new double[] { 30, 35, 45, 50, 60 }; 
                             pt.PosAval = 2;
                             pt.PosAmont = 3; // T7
                             break;
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.EauGlycoleeEau_classique:
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_glycolee_eau_classique:
                             Theta_Amont = new double[] { -2.5, 2.5, 7.5, 12.5, 17.5 }; 
                             Theta_aval = new double[] { 30, 35, 45, 50 }; 
                             pt.PosAval = 2;
@@ -178,13 +178,13 @@ namespace RT2012.Entree.Gen
                             // -2.5 °C, while the aval pivot stays at index 2, 45 °C.
                             pt.PosAmont = 0;
                             break;
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.EauGlycoleeEau_haute_temperature:
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_glycolee_eau_haute_temperature:
                             Theta_Amont = new double[] { -2.5, 2.5, 7.5, 12.5, 17.5 };
                             Theta_aval = new double[] { 30, 35, 45, 50, 60 };
                             pt.PosAval = 2;
                             pt.PosAmont = 0;
                             break;
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.EauEau:
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_eau:
                             Theta_Amont = new double[] { 2.5, 7.5, 12.5, 17.5 }; 
                             Theta_aval = new double[] { 30, 35, 45, 50, 60 };
                             pt.PosAval = 2;
@@ -199,11 +199,11 @@ namespace RT2012.Entree.Gen
                             throw new InputDataException("Impossible de retourner la position de la valeur pivot : le type de machine n'a pas été spécifié. Remplir le champ Sys_Thermo_Abso_Ch.", this, "Sys_Thermo_Abso_Ch");
                     }
                 }
-                else if (Id_FouGen_Mod == E_Id_FouGen_Mode7.Systeme_ECS)
+                else if (Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
                 {
                     switch (Sys_Thermo_Abso_Ecs)
                     {
-                        case E_Systeme_Thermodynamique_Absorption_Ecs.AirEau:
+                        case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_air_eau_haute_temperature:
                             Theta_Amont = new double[] { -15, -7, 2, 7, 20 }; 
                             Theta_aval = new double[] { 30, 35, 45, 50, 60 }; 
                             // ECS puts the aval pivot on the last grid point, index 4 = 60 °C,
@@ -211,7 +211,7 @@ namespace RT2012.Entree.Gen
                             pt.PosAval = 4; // T60 
                             pt.PosAmont = 3; // T7
                             break;
-                        case E_Systeme_Thermodynamique_Absorption_Ecs.EauGlycolee:
+                        case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_eau_glycolee_eau_haute_temperature:
                             Theta_Amont = new double[] { -2.5, 2.5, 7.5, 12.5, 17.5 }; 
                             Theta_aval = new double[] { 30, 35, 45, 50, 60 };
                             pt.PosAval = 4; // T60 
@@ -219,7 +219,7 @@ namespace RT2012.Entree.Gen
                             // 60 °C aval.
                             pt.PosAmont = 0;
                             break;
-                        case E_Systeme_Thermodynamique_Absorption_Ecs.EauEau:
+                        case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_eau_eau:
                             Theta_Amont = new double[] { 2.5, 7.5, 12.5, 17.5 }; 
                             Theta_aval = new double[] { 30, 35, 45, 50, 60 };
                             pt.PosAval = 4; // T60 
@@ -233,11 +233,11 @@ namespace RT2012.Entree.Gen
                             throw new InputDataException("Impossible de retourner la position de la valeur pivot : le type de machine n'a pas été spécifié. Remplir le champ Sys_Thermo_Abso_Ecs.", this, "Sys_Thermo_Abso_Ecs");
                     }
                 }
-                else if (Id_FouGen_Mod == E_Id_FouGen_Mode7.Systeme_Froid)
+                else if (Id_FouGen_Mod == E_Id_FouGen_Mode7.Refroidissement)
                 {
                     switch (Sys_Thermo_Abso_Fr)
                     {
-                        case E_Systeme_Thermodynamique_Absorption_Refroidissement.AirEau:
+                        case E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_air_eau:
                             Theta_Amont = new double[] { 5, 15, 25, 35, 45 };
                             // The air-water and water-water cooling machines share the same aval
                             // grid; only their amont grids differ.
@@ -247,7 +247,7 @@ namespace RT2012.Entree.Gen
                             pt.PosAval = 1;
                             pt.PosAmont = 3; // T35
                             break;
-                        case E_Systeme_Thermodynamique_Absorption_Refroidissement.EauEau:
+                        case E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_eau_eau:
                             Theta_Amont = new double[] { 2.5, 12.5, 22.5, 32.5, 42.5 }; 
                             Theta_aval = new double[] { 4, 9.5, 15, 20.5, 26 };
                             pt.PosAval = 1;
@@ -585,47 +585,47 @@ namespace RT2012.Entree.Gen
             {
                 // Outdoor air is the amont fluid for the air-water variants only. Water,
                 // glycol-water and tower-water variants all map to Eau.
-                if (Id_FouGen_Mod == E_Id_FouGen_Mode7.Systeme_chauffage)
+                if (Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage)
                 {
                     switch (Sys_Thermo_Abso_Ch)
                     {
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.AirEau_classique:
-                            return RT_Id_Fl_Amont.Air_Exterieur;
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.AirEau_haute_temperature:
-                            return RT_Id_Fl_Amont.Air_Exterieur;
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.EauEau:
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_classique:
+                            return RT_Id_Fl_Amont.Air;
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_haute_temperature:
+                            return RT_Id_Fl_Amont.Air;
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_eau:
                             return RT_Id_Fl_Amont.Eau;
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.EauGlycoleeEau_classique:
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_glycolee_eau_classique:
                             return RT_Id_Fl_Amont.Eau;
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.EauGlycoleeEau_haute_temperature:
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_glycolee_eau_haute_temperature:
                             return RT_Id_Fl_Amont.Eau;
                     }
                 }
-                else if (Id_FouGen_Mod == E_Id_FouGen_Mode7.Systeme_ECS)
+                else if (Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
                 {
                     switch (Sys_Thermo_Abso_Ecs)
                     {
-                        case E_Systeme_Thermodynamique_Absorption_Ecs.AirEau:
-                            return RT_Id_Fl_Amont.Air_Exterieur;
-                        case E_Systeme_Thermodynamique_Absorption_Ecs.EauGlycolee:
+                        case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_air_eau_haute_temperature:
+                            return RT_Id_Fl_Amont.Air;
+                        case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_eau_glycolee_eau_haute_temperature:
                             return RT_Id_Fl_Amont.Eau;
-                        case E_Systeme_Thermodynamique_Absorption_Ecs.EauEau:
+                        case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_eau_eau:
                             return RT_Id_Fl_Amont.Eau;
                     }
                 }
-                else if (Id_FouGen_Mod == E_Id_FouGen_Mode7.Systeme_Froid)
+                else if (Id_FouGen_Mod == E_Id_FouGen_Mode7.Refroidissement)
                 {
                     switch (Sys_Thermo_Abso_Fr)
                     {
-                        case E_Systeme_Thermodynamique_Absorption_Refroidissement.AirEau:
-                            return RT_Id_Fl_Amont.Air_Exterieur;
-                        case E_Systeme_Thermodynamique_Absorption_Refroidissement.EauEau:
+                        case E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_air_eau:
+                            return RT_Id_Fl_Amont.Air;
+                        case E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_eau_eau:
                             return RT_Id_Fl_Amont.Eau;
                     }
                 }
                 // This value is reached when the service mode is not one of the three handled
                 // values, or when the system type of the chosen mode matches no case.
-                return RT_Id_Fl_Amont.Aucun;
+                return RT_Id_Fl_Amont.Sans_objet;
             }
         }
 

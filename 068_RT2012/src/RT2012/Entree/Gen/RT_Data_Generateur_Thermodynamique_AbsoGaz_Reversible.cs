@@ -4,6 +4,7 @@ using System.Xml.Serialization;
 using System.Runtime.InteropServices;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
+using Enums = RT2012.Extensions.Enums;
 
 namespace RT2012.Entree.Gen
 {
@@ -49,7 +50,7 @@ namespace RT2012.Entree.Gen
 		/// The two-way mode is fixed and cannot be set. The one-way halves get their own Mode7
 		/// values in the constructor.
 		/// </summary>
-		internal Enums.E_Id_FouGen_Mode8 Id_FouGen_Mod { get { return Enums.E_Id_FouGen_Mode8.AbsorptionGazMaisonIndividuelle; } }
+		internal Enums.E_Id_FouGen_Mode8 Id_FouGen_Mod { get { return Enums.E_Id_FouGen_Mode8.Chauffage_et_Refroidissement; } }
 
         #region Groupe Général
 
@@ -78,15 +79,15 @@ namespace RT2012.Entree.Gen
 				// The machine type is pushed down to both one-way records, so the heating and
 				// cooling halves always get the same absorption or adsorption variant. Any value
 				// other than the two handled here ends in an InputDataException.
-				if (value == Enums.E_Systeme_Thermodynamique_Gaz_Reversible.AbsorptionH2O)
+				if (value == Enums.E_Systeme_Thermodynamique_Gaz_Reversible.Machine_air_eau)
 				{
-					m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = Enums.E_Systeme_Thermodynamique_Absorption_Chauffage.AbsorptionH2O;
-					m_Generateur_Thermo_Refroidissement.Sys_Thermo_Abso_Fr = Enums.E_Systeme_Thermodynamique_Absorption_Refroidissement.AbsorptionH2O;
+					m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = Enums.E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_classique;
+					m_Generateur_Thermo_Refroidissement.Sys_Thermo_Abso_Fr = Enums.E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_air_eau;
 				}
-				else if (value == Enums.E_Systeme_Thermodynamique_Gaz_Reversible.AdsorptionSilice)
+				else if (value == Enums.E_Systeme_Thermodynamique_Gaz_Reversible.Machine_eau_eau)
 				{
-					m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = Enums.E_Systeme_Thermodynamique_Absorption_Chauffage.AdsorptionSilice;
-					m_Generateur_Thermo_Refroidissement.Sys_Thermo_Abso_Fr = Enums.E_Systeme_Thermodynamique_Absorption_Refroidissement.AdsorptionSilice;
+					m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = Enums.E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_eau;
+					m_Generateur_Thermo_Refroidissement.Sys_Thermo_Abso_Fr = Enums.E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_eau_eau;
 				}
 				else throw new InputDataException("Le type de machine thermodynamique reversible" + m_Sys_Thermo.ToString() + "n'est pas reconnu", this, "Sys_Thermo");
 			}
@@ -579,9 +580,9 @@ namespace RT2012.Entree.Gen
 			m_Generateur_Thermo_Chauffage = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
           // Each half is tagged with its own one-way mode. The heating record and the cooling
           // record are therefore told apart by this value and not by which field holds them.
-          m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.AbsorptionGazMaisonIndividuelleCh;
+          m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.Chauffage;
 			m_Generateur_Thermo_Refroidissement = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
-          m_Generateur_Thermo_Refroidissement.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.AbsorptionGazMaisonIndividuelleFr;
+          m_Generateur_Thermo_Refroidissement.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.Refroidissement;
 		}
 		/// <summary>
 		/// Destructeur.

@@ -66,13 +66,13 @@ namespace RT2012.Entree.Gen
 
                 // Once the check above has passed, both units hold the same value, so returning
                 // the cooling unit's value loses nothing.
-                return this.m_Generateur_Thermo_Refroidissement.Cat_Gen;
+                return (E_Cat_Gen_Thermo_Elec_Rev)this.m_Generateur_Thermo_Refroidissement.Cat_Gen;
             }
             // Writing sets both units, which keeps the agreement that the getter checks.
             set
             {
-                this.m_Generateur_Thermo_Chauffage.Cat_Gen = value;
-                this.m_Generateur_Thermo_Refroidissement.Cat_Gen = value;
+                this.m_Generateur_Thermo_Chauffage.Cat_Gen = (E_Generateur)value;
+                this.m_Generateur_Thermo_Refroidissement.Cat_Gen = (E_Generateur)value;
             }
         }
 
@@ -81,7 +81,7 @@ namespace RT2012.Entree.Gen
         /// </summary>
         internal E_Id_FouGen_Mode8 Id_FouGen_Mod
         {
-            get { return E_Id_FouGen_Mode8.GenNonReversible_AirEau; }
+            get { return E_Id_FouGen_Mode8.Chauffage_et_Refroidissement; }
         }
 
         /// <summary>
@@ -117,43 +117,43 @@ namespace RT2012.Entree.Gen
                 // Each reversible type is mapped onto one heating sub-type and one cooling
                 // sub-type. Adding a member to E_Systeme_Thermodynamique_Electrique_Reversible
                 // without a branch here makes setting it throw.
-                if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.SplitSystem_PAC)
+                if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Machine_eau_de_nappe_air)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.SplitSystem_PAC;
-                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.SplitSystem_PAC;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Pac_eau_de_nappe_air;
+                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Refroidisseur_eau_de_nappe_air;
                 }
-                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Monobloc)
+                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Machine_air_extrait_air_neuf)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Monobloc;
-                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Monobloc;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Pac_air_extrait_air_neuf;
+                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_extrait_air_neuf;
                 }
-                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.PAC_Air_Air)
+                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Machine_air_exterieur_air_recycle)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.PAC_Air_Air;
-                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.PAC_Air_Air;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Pac_air_exterieur_air_recycle;
+                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_exterieur_air_recycle;
                 }
-                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.PAC_Air_Eau_Collectif)
+                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Machine_air_eau)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.PAC_Air_Eau_Collectif;
-                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.PAC_Air_Eau_Collectif;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Pac_air_eau;
+                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_eau;
                 }
-                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Eau_Glycolée_Eau_Chaude)
+                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Machine_eau_glycolee_eau)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Eau_Glycolée_Eau_Chaude;
-                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Eau_Glycolée_Eau_Chaude;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Pac_eau_glycolee_eau;
+                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_eau_eau_et_eau_glycolee_eau;
                 }
-                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Eau_Eau_Collectif)
+                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Machine_eau_de_boucle_air)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Eau_Eau_Collectif;
-                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Eau_Eau_Collectif;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Pac_eau_de_boucle_air;
+                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_eau_air_et_eau_de_boucle_air;
                 }
-                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Eau_De_Nappe_Eau_Inverse)
+                else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Machine_eau_de_nappe_eau)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Eau_De_Nappe_Eau;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Pac_eau_de_nappe_eau;
                     // In this branch the heating unit takes Eau_De_Nappe_Eau while the cooling
                     // unit takes PAC_Air_Eau_Collectif, so the two sub-types differ here, unlike
                     // every other branch.
-                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.PAC_Air_Eau_Collectif;
+                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_eau;
                 }
                 else
                     throw new InputDataException("Le type de machine thermodynamique reversible" + m_Sys_Thermo.ToString() + "n'est pas reconnu", this, "Sys_Thermo");
@@ -940,9 +940,9 @@ namespace RT2012.Entree.Gen
         public RT_Data_Generateur_Thermodynamique_Elec_Autre()
         {
             this.m_Generateur_Thermo_Chauffage = new RT_Data_Generateur_Thermodynamique_Elec_NonReversible();
-            m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = E_Id_FouGen_Mode7.GenNonReversible_AirEau;
+            m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = E_Id_FouGen_Mode7.Chauffage;
             this.m_Generateur_Thermo_Refroidissement = new RT_Data_Generateur_Thermodynamique_Elec_NonReversible();
-            m_Generateur_Thermo_Refroidissement.Id_FouGen_Mod = E_Id_FouGen_Mode7.GenNonReversible_EauAir;
+            m_Generateur_Thermo_Refroidissement.Id_FouGen_Mod = E_Id_FouGen_Mode7.Refroidissement;
         }
 
         ~RT_Data_Generateur_Thermodynamique_Elec_Autre()

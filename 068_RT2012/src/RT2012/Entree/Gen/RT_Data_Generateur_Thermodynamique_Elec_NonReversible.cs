@@ -6,6 +6,7 @@ using RT2012.Extensions;
 using System.ComponentModel;
 using System.Xml.Serialization;
 using System.Runtime.Serialization;
+using Enums = RT2012.Extensions.Enums;
 
 namespace RT2012.Entree.Gen
 {
@@ -908,22 +909,22 @@ namespace RT2012.Entree.Gen
             {
                 // In heating, EE, EG and EN give AIR_AMONT; BA, BE, AE_ai and AE_Ae give
                 // EAU_AMONT; AN_ai and AN_Ae give MIXTE.
-                if (m_Id_FouGen_Mod == Enums.E_Id_FouGen_Mode7.CHAUFFAGE)
+                if (m_Id_FouGen_Mod == Enums.E_Id_FouGen_Mode7.Chauffage)
                 {
                     switch (m_Sys_Thermo_Ch)
                     {
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.EE:
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.EG:
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.EN:
-                            return RT_Id_Fl_Amont.AIR_AMONT;
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.BA:
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.BE:
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.AE_ai:
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.AE_Ae:
-                            return RT_Id_Fl_Amont.EAU_AMONT;
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.AN_ai:
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.AN_Ae:
-                            return RT_Id_Fl_Amont.MIXTE;
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_air_eau:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_air_exterieur_air_recycle:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_air_extrait_air_neuf:
+                            return RT_Id_Fl_Amont.Air;
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_eau_de_boucle_air:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_eau_de_nappe_air:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_eau_glycolee_eau:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_eau_de_nappe_eau:
+                            return RT_Id_Fl_Amont.Eau;
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_sol_eau:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_sol_sol:
+                            return RT_Id_Fl_Amont.Sol;
                     }
                 }
           
@@ -934,37 +935,37 @@ namespace RT2012.Entree.Gen
                 {
                     switch (m_Sys_Thermo_Ecs)
                     {
-                        case Enums.E_Systeme_Thermodynamique_Ecs.EE:
-                        case Enums.E_Systeme_Thermodynamique_Ecs.EN:
-                        case Enums.E_Systeme_Thermodynamique_Ecs.EG:
-                            return RT_Id_Fl_Amont.AIR_AMONT;
-                        case Enums.E_Systeme_Thermodynamique_Ecs.BAo:
-                            return RT_Id_Fl_Amont.EAU_AMONT;
-                        case Enums.E_Systeme_Thermodynamique_Ecs.AN_Ae:
-                            return RT_Id_Fl_Amont.MIXTE;
+                        case Enums.E_Systeme_Thermodynamique_Ecs.Pac_air_exterieur_eau:
+                        case Enums.E_Systeme_Thermodynamique_Ecs.Pac_air_ambiant_eau:
+                        case Enums.E_Systeme_Thermodynamique_Ecs.Pac_air_extrait_eau:
+                            return RT_Id_Fl_Amont.Air;
+                        case Enums.E_Systeme_Thermodynamique_Ecs.Pac_eau_de_nappe_eau:
+                            return RT_Id_Fl_Amont.Eau;
+                        case Enums.E_Systeme_Thermodynamique_Ecs.Pac_sol_eau:
+                            return RT_Id_Fl_Amont.Sol;
                     }
                 }
 
 
                 // In cooling there is no MIXTE case. EE, EG_AEG and EN give AIR_AMONT; AE, GW_GeWe
                 // and AW give EAU_AMONT.
-                if (m_Id_FouGen_Mod == Enums.E_Id_FouGen_Mode7.REFROIDISSEMENT)
+                if (m_Id_FouGen_Mod == Enums.E_Id_FouGen_Mode7.Refroidissement)
                 {
                     switch (m_Sys_Thermo_Fr)
                     {
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.EE:
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.EG_AEG:
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.EN:
-                            return RT_Id_Fl_Amont.AIR_AMONT;
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.AE:
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.GW_GeWe:
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.AW:
-                            return RT_Id_Fl_Amont.EAU_AMONT;
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_eau:
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_exterieur_air_recycle:
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_extrait_air_neuf:
+                            return RT_Id_Fl_Amont.Air;
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseur_eau_de_nappe_air:
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_eau_air_et_eau_de_boucle_air:
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_eau_eau_et_eau_glycolee_eau:
+                            return RT_Id_Fl_Amont.Eau;
                     }
                 }
                 // Reached when the mode matched no branch, or when the switch of the matching
                 // branch had no case for the stored system value.
-                return RT_Id_Fl_Amont.AUCUN;
+                return RT_Id_Fl_Amont.Sans_objet;
             }
         }
         /// <summary>
@@ -987,17 +988,17 @@ namespace RT2012.Entree.Gen
                 // 7, EN gives 7 and 20, BA gives 20 and 18.5, BE gives 20 and 8.5, AE_ai gives
                 // 32.5 and -1.5, AE_Ae gives 32.5 and 8.5, AN_ai gives 32.5 and 4.0, and AN_Ae
                 // gives 35.0 and 4.0.
-                if (m_Id_FouGen_Mod == Enums.E_Id_FouGen_Mode7.CHAUFFAGE)
+                if (m_Id_FouGen_Mod == Enums.E_Id_FouGen_Mode7.Chauffage)
                 {
                     switch (m_Sys_Thermo_Ch)
                     {
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.EE:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_air_eau:
                             ThetaAmont = new double[] { -15, -7, 2, 7, 20 };
                             ThetaAval = new double[] { 23.5, 32.5, 42.5, 51, 60 };
                             point.PosAval = 1;
                             point.PosAmont = 3;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.EG:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_air_exterieur_air_recycle:
                             ThetaAmont = new double[] { -15, -7, 2, 7, 20 };
                             ThetaAval = new double[] { 5, 10, 15, 20, 25 };
                             point.PosAval = 3;
@@ -1005,19 +1006,19 @@ namespace RT2012.Entree.Gen
                             break;
                         // For EN the two axes are those of EG swapped, so the pivot temperatures
                         // are swapped as well: aval 7, amont 20.
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.EN:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_air_extrait_air_neuf:
                             ThetaAmont = new double[] { 5, 10, 15, 20, 25 };
                             ThetaAval = new double[] { -15, -7, 2, 7, 20 };
                             point.PosAval = 3;
                             point.PosAmont = 3;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.BA:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_eau_de_boucle_air:
                             ThetaAmont = new double[] { 8.5, 13.5, 18.5, 23.5, 28.5 };
                             ThetaAval = new double[] { 5, 10, 15, 20, 25 };
                             point.PosAval = 3;
                             point.PosAmont = 2;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.BE:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_eau_de_nappe_air:
                             // This axis has four entries, so PosAmont must stay at most 3. The
                             // same applies to every four-entry axis below.
                             ThetaAmont = new double[] { 3.5, 8.5, 13.5, 18.5 };
@@ -1025,25 +1026,25 @@ namespace RT2012.Entree.Gen
                             point.PosAval = 3;
                             point.PosAmont = 1;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.AE_ai:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_eau_glycolee_eau:
                             ThetaAmont = new double[] { -6.5, -1.5, 3.5, 8.5, 13.5 };
                             ThetaAval = new double[] { 23.5, 32.5, 42.5, 51, 60 };
                             point.PosAval = 1;
                             point.PosAmont = 1;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.AE_Ae:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_eau_de_nappe_eau:
                             ThetaAmont = new double[] { 3.5, 8.5, 13.5, 18.5 };
                             ThetaAval = new double[] { 23.5, 32.5, 42.5, 51, 60 };
                             point.PosAval = 1;
                             point.PosAmont = 1;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.AN_ai:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_sol_eau:
                             ThetaAmont = new double[] { -4.0, 1.5, 4.0, 6.5 };
                             ThetaAval = new double[] { 23.5, 32.5, 42.5, 51, 60 };
                             point.PosAval = 1;
                             point.PosAmont = 2;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Chauffage.AN_Ae:
+                        case Enums.E_Systeme_Thermodynamique_Chauffage.Pac_sol_sol:
                             ThetaAmont = new double[] { -4.0, 1.5, 4.0, 6.5 };
                             // A single aval temperature, so PosAval must be 0. Any other index
                             // would throw IndexOutOfRangeException when the point is filled in.
@@ -1062,13 +1063,13 @@ namespace RT2012.Entree.Gen
                     // AN_Ae.
                     switch (m_Sys_Thermo_Ecs)
                     {
-                        case Enums.E_Systeme_Thermodynamique_Ecs.EE:
+                        case Enums.E_Systeme_Thermodynamique_Ecs.Pac_air_exterieur_eau:
                             ThetaAmont = new double[] { -7, 2, 7, 20, 35 };
                             ThetaAval = new double[] { 5, 15, 25, 35, 45, 55, 65 };
                             point.PosAval = 4;
                             point.PosAmont = 2;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Ecs.EN:
+                        case Enums.E_Systeme_Thermodynamique_Ecs.Pac_air_ambiant_eau:
                             // EN and EG share a six-entry amont axis and differ only in PosAmont,
                             // which is 2 for EN (15) and 3 for EG (20).
                             ThetaAmont = new double[] { 5, 10, 15, 20, 25, 30 };
@@ -1076,19 +1077,19 @@ namespace RT2012.Entree.Gen
                             point.PosAval = 4;
                             point.PosAmont = 2;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Ecs.EG:
+                        case Enums.E_Systeme_Thermodynamique_Ecs.Pac_air_extrait_eau:
                             ThetaAmont = new double[] { 5, 10, 15, 20, 25, 30 };
                             ThetaAval = new double[] { 5, 15, 25, 35, 45, 55, 65 };
                             point.PosAval = 4;
                             point.PosAmont = 3;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Ecs.BAo:
+                        case Enums.E_Systeme_Thermodynamique_Ecs.Pac_eau_de_nappe_eau:
                             ThetaAmont = new double[] { 3.5, 8.5, 13.5, 18.5 };
                             ThetaAval = new double[] { 5, 15, 25, 35, 45, 55, 65 };
                             point.PosAval = 4;
                             point.PosAmont = 1;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Ecs.AN_Ae:
+                        case Enums.E_Systeme_Thermodynamique_Ecs.Pac_sol_eau:
                             ThetaAmont = new double[] { -4.0, 1.5, 4.0, 6.5 };
                             ThetaAval = new double[] { 5, 15, 25, 35, 45, 55, 65 };
                             point.PosAval = 4;
@@ -1098,32 +1099,32 @@ namespace RT2012.Entree.Gen
                             throw new InputDataException("Impossible de retourner la position de la valeur pivot : le type de machine n'a pas été spécifié. Remplir le champ Sys_Thermo_Ecs.", this, nameof(Sys_Thermo_Ecs));
                     }
                 }
-                else if (m_Id_FouGen_Mod == Enums.E_Id_FouGen_Mode7.REFROIDISSEMENT)
+                else if (m_Id_FouGen_Mod == Enums.E_Id_FouGen_Mode7.Refroidissement)
                 {
                     // Cooling pivots, given as aval then amont: EE gives 9.5 and 35, EG_AEG gives
                     // 27 and 35, AE gives 27 and 12.5, EN gives 35 and 27, GW_GeWe gives 27 and
                     // 32.5, and AW gives 9.5 and 32.5.
                     switch (m_Sys_Thermo_Fr)
                     {
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.EE:
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_eau:
                             ThetaAmont = new double[] { 5, 15, 25, 35, 45 };
                             ThetaAval = new double[] { 4, 9.5, 15, 20.5, 26 };
                             point.PosAval = 1;
                             point.PosAmont = 3;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.EG_AEG:
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_exterieur_air_recycle:
                             ThetaAmont = new double[] { 5, 15, 25, 35, 45 };
                             ThetaAval = new double[] { 22, 27, 32, 37 };
                             point.PosAval = 1;
                             point.PosAmont = 3;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.AE:
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseur_eau_de_nappe_air:
                             ThetaAmont = new double[] { 7.5, 12.5, 17.5, 22.5 };
                             ThetaAval = new double[] { 22, 27, 32, 37 };
                             point.PosAval = 1;
                             point.PosAmont = 1;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.EN:
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_extrait_air_neuf:
                             // For EN the axes are the EG_AEG axes swapped, so PosAval is 3 and
                             // PosAmont is 1 to land on the same 35 and 27 pair in reverse.
                             ThetaAmont = new double[] { 22, 27, 32, 37};
@@ -1131,13 +1132,13 @@ namespace RT2012.Entree.Gen
                             point.PosAval = 3;
                             point.PosAmont = 1;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.GW_GeWe:
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_eau_air_et_eau_de_boucle_air:
                             ThetaAmont = new double[] { 2.5, 12.5, 22.5, 32.5, 42.5 };
                             ThetaAval = new double[] { 22, 27, 32,37 };
                             point.PosAval = 1;
                             point.PosAmont = 3;
                             break;
-                        case Enums.E_Systeme_Thermodynamique_Refroidissement.AW:
+                        case Enums.E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_eau_eau_et_eau_glycolee_eau:
                             ThetaAmont = new double[] { 2.5, 12.5, 22.5, 32.5, 42.5 };
                             ThetaAval = new double[] { 4, 9.5, 15, 20.5, 26 };
                             point.PosAval = 1;

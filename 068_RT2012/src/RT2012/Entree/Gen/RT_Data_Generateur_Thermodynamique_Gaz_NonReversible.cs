@@ -825,8 +825,8 @@ namespace RT2012.Entree.Gen
                     // water.
                     switch (this.m_Sys_Thermo_Abso_Ch)
                     {
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_classique: return RT_Id_Fl_Amont.Air_exterieur;
-                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_haute_temperature: return RT_Id_Fl_Amont.Air_exterieur;
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_classique: return RT_Id_Fl_Amont.Air;
+                        case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_haute_temperature: return RT_Id_Fl_Amont.Air;
                         case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_eau: return RT_Id_Fl_Amont.Eau;
                         case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_glycolee_eau_classique: return RT_Id_Fl_Amont.Eau;
                         case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_glycolee_eau_haute_temperature: return RT_Id_Fl_Amont.Eau;
@@ -838,7 +838,7 @@ namespace RT2012.Entree.Gen
                     // only these three values map to a fluid.
                     switch (this.m_Sys_Thermo_Abso_Ecs)
                     {
-                        case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_air_eau_haute_temperature: return RT_Id_Fl_Amont.Air_exterieur;
+                        case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_air_eau_haute_temperature: return RT_Id_Fl_Amont.Air;
                         case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_eau_eau: return RT_Id_Fl_Amont.Eau;
                         case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_eau_glycolee_eau_haute_temperature: return RT_Id_Fl_Amont.Eau;
                     }
@@ -849,14 +849,14 @@ namespace RT2012.Entree.Gen
                     // system value yields Aucun.
                     switch (this.m_Sys_Thermo_Abso_Fr)
                     {
-                        case E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_air_eau: return RT_Id_Fl_Amont.Air_exterieur;
+                        case E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_air_eau: return RT_Id_Fl_Amont.Air;
                         case E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_eau_eau: return RT_Id_Fl_Amont.Eau;
                     }
                 }
                 // Reached when the mode is none of Chauffage, ECS or Refroidissement, or when the
                 // system value of the current mode matches no listed case, so a newly added enum
                 // member falls through to Aucun until a case is written for it.
-                return RT_Id_Fl_Amont.Aucun;
+                return RT_Id_Fl_Amont.Sans_objet;
 
             }
         }

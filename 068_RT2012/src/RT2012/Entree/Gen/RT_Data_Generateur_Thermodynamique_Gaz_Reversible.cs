@@ -1,6 +1,5 @@
 using RT2012;
 using RT2012.Extensions;
-using GARTARA;
 using RentaRo;
 using System;
 using System.Xml;
@@ -8,6 +7,7 @@ using System.Xml.Linq;
 using System.Xml.Serialization;
 using System.Runtime.InteropServices;
 using RT2012.Entree.Gen;
+using RT2012.Extensions.Enums;
 #pragma warning disable 1591
 
 namespace RT2012.Entree.Gen

@@ -100,7 +100,7 @@ namespace RT2012.Entree.Gen
             // This runs before any property can be set, so m_Type_PCAD still holds the enum's
             // default value here. The central tank is created only when that default equals
             // Stock_Appoint_Dece. Changing Type_PCAD later does not create or remove it.
-            if (m_Type_PCAD == E_Type_PCAD.Stock_Appoint_Dece)
+            if (m_Type_PCAD == E_Type_PCAD.CESCAI)
                 m_Ballon_Centralise = new RT_Data_Ballon_Centralise();
         }
 
@@ -108,7 +108,7 @@ namespace RT2012.Entree.Gen
         {
             m_Boucle_Solaire_PCAD_Collection = null;
             m_Ballon_Decentralise_Collection = null;
-            if (m_Type_PCAD == E_Type_PCAD.Stock_Appoint_Dece)
+            if (m_Type_PCAD == E_Type_PCAD.CESCAI)
                 m_Ballon_Centralise = null;
         }
 

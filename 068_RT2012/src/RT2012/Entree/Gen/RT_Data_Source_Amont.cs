@@ -8,7 +8,6 @@ using System.Runtime.Serialization;
 using RentaRo;
 
 using RT2012.Extensions;
-using RT2012.Extensions.Amont;
 
 namespace RT2012.Entree.Gen
 {

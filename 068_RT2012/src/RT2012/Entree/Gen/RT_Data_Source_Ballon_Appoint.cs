@@ -4,7 +4,6 @@ using RentaRo;
 using RT2012.Extensions;
 using RT2012.Extensions.PlugOut;
 using RT2012.Extensions.Enums;
-using RT2012.Extensions.Exceptions;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;
 using System.ComponentModel.Composition;
@@ -891,7 +890,7 @@ namespace RT2012.Entree.Gen
             // created instance never carries the enum's zero default for Reseau; the cast in
             // M_Generateur succeeds here because the previous line just assigned the matching
             // generator type.
-            M_Generateur.Reseau = E_Reseau_Urbain.Rdp;
+            M_Generateur.Reseau = E_Reseau_Urbain.reseau_de_chaleur;
         }
 
         #region PROPRIETES

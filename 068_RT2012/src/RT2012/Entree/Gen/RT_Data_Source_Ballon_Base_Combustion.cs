@@ -1,5 +1,4 @@
 using RentaRo;
-using Rt2012.Moteur;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using System;

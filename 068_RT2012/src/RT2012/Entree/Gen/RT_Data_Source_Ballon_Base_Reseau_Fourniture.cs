@@ -1,5 +1,4 @@
 using RentaRo;
-using Rt2012.Moteur;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using System;
@@ -34,7 +33,7 @@ namespace RT2012.Entree.Gen
             m_generateur = new RT_Data_Generateur_Reseau_Fourniture();
             // Starts every new source with no urban network selected, overriding whatever the
             // generator's own default is.
-            M_Generateur.Reseau = E_Reseau_Urbain.Aucun;
+            M_Generateur.Reseau = E_Reseau_Urbain.reseau_de_chaleur;
         }
 
         #endregion

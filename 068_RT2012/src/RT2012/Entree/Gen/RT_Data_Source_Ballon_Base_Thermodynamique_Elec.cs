@@ -37,7 +37,7 @@ namespace RT2012.Entree.Gen
             // The mode is set once, when the object is built; a deserializer that does not run
             // this constructor, such as the data-contract serializer, leaves the mode as the
             // generator's own default.
-            M_Generateur.Id_FouGen_Mod = Extensions.Enums.E_Id_FouGen_Mode7.Pompe_Air_Air;
+            M_Generateur.Id_FouGen_Mod = Extensions.Enums.E_Id_FouGen_Mode7.ECS;
         }
         #endregion
 

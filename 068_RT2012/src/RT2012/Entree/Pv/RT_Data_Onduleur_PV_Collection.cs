@@ -3,7 +3,6 @@ using System.Xml.Serialization;
 using System.Runtime.InteropServices;
 using RentaRo;
 using RT2012.Extensions;
-using RT2012.Classe;
 
 namespace RT2012.Entree.Pv
 {

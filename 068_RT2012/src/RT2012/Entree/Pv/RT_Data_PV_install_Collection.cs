@@ -2,7 +2,6 @@ using System.Collections.Generic;
 using System.Xml.Serialization;
 using System.Runtime.InteropServices;
 using RentaRo;
-using RT2012.Classe;
 
 namespace RT2012.Entree.Pv
 {

@@ -130,7 +130,7 @@ namespace RT2012.Entree.Ven
                 // through the registered extensions.
                 if (reader.Name == "Ventilation_Mecanique")  aT = typeof(RT_Data_Ventilation_Mecanique);
                 else
-                    aT = ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypeDataVentilationMecanique(reader.Name);
+                    aT = RT2012.Extensions.ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypeDataVentilationMecanique(reader.Name);
                 // An unknown element stops the whole read instead of being skipped, because the
                 // reader could not be advanced past it safely.
                 if (aT == null) throw new InputDataException(string.Format("L'élément {0} n'est pas reconnu", reader.Name), this, reader.Name);
@@ -168,7 +168,7 @@ namespace RT2012.Entree.Ven
         {
             Dictionary<Type, string> aDictionnaireRetour = new Dictionary<Type, string>();
             aDictionnaireRetour.Add(typeof(RT_Data_Ventilation_Mecanique), "Ventilation_Mecanique");
-            foreach (KeyValuePair<Type, string> aUnExtensionData in ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypesDataVentilationMecanique())
+            foreach (KeyValuePair<Type, string> aUnExtensionData in RT2012.Extensions.ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypesDataVentilationMecanique())
                 aDictionnaireRetour.Add(aUnExtensionData.Key, aUnExtensionData.Value);
             return aDictionnaireRetour;
         }

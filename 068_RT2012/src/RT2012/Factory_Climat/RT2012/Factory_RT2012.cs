@@ -1,5 +1,6 @@
 using RT2012.Entree.Eex;
 using RT2012.Extensions;
+using COMETH;
 
 
 namespace RT2012.Factory_Climat.RT2012
@@ -11,7 +12,7 @@ namespace RT2012.Factory_Climat.RT2012
     /// department and the annual temperatures from zone and altitude class. SetUpClimat then fills
     /// the shared Climat settings, which subclasses extend with weather data.
     /// </summary>
-    abstract class Factory_RT2012 : COMETH.Moteur.COMETH_Objet, COMETH_IFactory_climat
+    abstract class Factory_RT2012 : COMETH.COMETH_Objet, COMETH_IFactory_climat
     {
         #region Attributes
         /// <summary>

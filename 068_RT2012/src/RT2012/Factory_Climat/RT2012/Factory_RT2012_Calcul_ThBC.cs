@@ -4,7 +4,6 @@ using RT2012.Extensions.Enums;
 
 namespace RT2012.Factory_Climat.RT2012
 {
-    using Meteo;
     using COMETH.Moteur.Eex.Meteo;
 
     /// <summary>

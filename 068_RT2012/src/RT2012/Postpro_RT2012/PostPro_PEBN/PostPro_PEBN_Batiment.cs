@@ -8,6 +8,7 @@ using RT2012.Sortie.RT_Data_Sortie_Periodique;
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using COMETH;
 
 namespace RT2012.Postpro_RT2012.PostPro_PEBN
 {

@@ -3,11 +3,10 @@ using System.Collections.Generic;
 using System.Linq;
 using COMETH.Moteur;
 using System.Diagnostics;
-using RT2012.Post_Pro;
 using RT2012.Sortie.RT_Data_Sortie_Periodique;
 using RT2012.Extensions.Interfaces_Extension.Enums;
-using RT2012.Extensions.Interfaces_Extension.Interfaces;
 using COMETH.Moteur.CO2;
+using COMETH;
 
 
 

@@ -1,13 +1,12 @@
 using System.Xml.Serialization;
 using COMETH.Moteur.Constantes;
-using COMETH.Moteur.Schema_Libs;
 
 
 namespace RT2012.Sortie.RT_Data_Sortie_B
 {
     [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
     [System.Runtime.InteropServices.ProgIdAttribute("RT2012.Sortie.RT_Data_Sortie_B.RT_Data_Sortie_Baie_B")]
-    public class RT_Data_Sortie_Baie_B : RT_Data_Sortie_Base.RT_Data_Sortie_Base
+    public class RT_Data_Sortie_Baie_B : RT_Data_Sortie_Base
     {
         /// <summary>
         /// COM creation through the ProgId needs this public parameterless constructor, and so does

@@ -1,7 +1,6 @@
 using System.Xml.Serialization;
 
 using COMETH.Moteur.Constantes;
-using COMETH.Moteur.Schema_Libs;
 
 
 
@@ -12,7 +11,7 @@ namespace RT2012.Sortie.RT_Data_Sortie_B
     /// </summary>
     [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
     [System.Runtime.InteropServices.ProgIdAttribute("RT2012.Sortie.RT_Data_Sortie_B.RT_Data_Sortie_Paroi_Opaque_B")]
-    public class RT_Data_Sortie_Paroi_Opaque_B : RT_Data_Sortie_Base.RT_Data_Sortie_Base
+    public class RT_Data_Sortie_Paroi_Opaque_B : RT_Data_Sortie_Base
     {
         public RT_Data_Sortie_Paroi_Opaque_B()
             : base()

@@ -1,6 +1,5 @@
 using System.Collections.Generic;
 using System.Runtime.InteropServices;
-using RentaRo_Lib;
 using System.Xml.Serialization;
 using RT2012.Sortie.RT_Data_Sortie_Periodique;
 using System;
@@ -237,7 +236,7 @@ namespace RT2012.Sortie.RT_Data_Sortie_C
             // coefficient for electricity, so it follows any later change to the final-energy
             // value. For example, 1000 kWh of final energy with a coefficient of 2 reads as 2000
             // kWh primary.
-            get { return this.O_Cef_us_mob_annuel * COMETH_Constantes.m_Coef_EP( E_Id_En_Gen.Elec); }
+            get { return this.O_Cef_us_mob_annuel * COMETH_Constantes.m_Coef_EP( E_Id_En_Gen.Electricite); }
             // Any write throws, including one made by XmlSerializer when it reads a file that
             // contains this element.
             set { throw new Exception("Property read only"); }
@@ -250,7 +249,7 @@ namespace RT2012.Sortie.RT_Data_Sortie_C
             // Derived on every read in the same way as O_Cep_us_mob_annuel, from
             // O_Cef_us_immob_annuel times the electricity primary-energy coefficient. It is never
             // stored.
-            get { return this.O_Cef_us_immob_annuel * COMETH_Constantes.m_Coef_EP( E_Id_En_Gen.Elec); }
+            get { return this.O_Cef_us_immob_annuel * COMETH_Constantes.m_Coef_EP( E_Id_En_Gen.Electricite); }
             // Any write throws, so deserialising a file that contains this element fails.
             set { throw new Exception("Property read only"); }
         }

@@ -4,28 +4,16 @@ using System.Xml.Serialization;
 using System.Xml.Linq;
 
 using RT2012.Sortie.RT_Data_Sortie_Periodique;
-using RT2012.Sortie.RT_Data_Sortie_C.Sortie_Mensuelle;
-using RT2012.Sortie.RT_Data_Sortie_Base;
-using RT2012.Sortie.RT_Data_Sortie_Baie_B;
-using RT2012.Sortie.RT_Data_Sortie_Paroi_Transparente_B;
-using RT2012.Sortie.RT_Data_Sortie_Paroi_Opaque_B;
-using RT2012.Sortie.RT_Data_Sortie_Porte;
-using RT2012.Sortie.RT_Data_Sortie_Pont_Thermique;
 
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 
-using COMETH.Moteur.Schema_Libs;
 using COMETH.Moteur.Constantes;
-using COMETH.Moteur.Utils;
-using COMETH.Outils.Logs;
 using COMETH.Moteur.CO2;
 using RT2012.Typologie;
-using COMETH.Moteur.U;
 
 using System.Xml.Schema;
 
-using GARTARA.RT.Modele.Batiment_RT;
 
 
 
@@ -38,7 +26,7 @@ namespace RT2012.Sortie.RT_Data_Sortie_C
     /// </summary>
     [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
     [System.Runtime.InteropServices.ProgIdAttribute("RT2012.Sortie.RT_Data_Sortie_C.RT_Data_Sortie_Zone_C")]
-    public class RT_Data_Sortie_Zone_C : RT_Data_Sortie_Base.RT_Data_Sortie_Base
+    public class RT_Data_Sortie_Zone_C : RT_Data_Sortie_Base
     {
 
         /// <summary>
@@ -248,7 +236,7 @@ namespace RT2012.Sortie.RT_Data_Sortie_C
             {
                 // Only these two usages get the allowance. Every other value, including the
                 // default of m_Usage, returns the plain maximum.
-                if (m_Usage == RT_Usage.MAISON || m_Usage == RT_Usage.APPARTEMENT)
+                if (m_Usage == RT_Usage.Maison_individuelle || m_Usage == RT_Usage.Residentiel_collectif)
                     return this.m_O_Cep_Max + 12.00;
                 else
                     return this.m_O_Cep_Max;
@@ -533,7 +521,7 @@ namespace RT2012.Sortie.RT_Data_Sortie_C
             // Derived from final energy with the electricity primary-energy factor. For example,
             // with 100 final and a factor of 2.58, the result is 258. Set O_Cef_us_mob_annuel
             // instead of this property.
-            get { return O_Cef_us_mob_annuel * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.ELECTRICITE); }
+            get { return O_Cef_us_mob_annuel * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite); }
             set { throw new Exception("Property read only"); }
         }
 
@@ -543,7 +531,7 @@ namespace RT2012.Sortie.RT_Data_Sortie_C
         public double O_Cep_us_immob_annuel
         {
             // Same conversion as the mobile case, applied to O_Cef_us_immob_annuel.
-            get { return O_Cef_us_immob_annuel * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.ELECTRICITE); }
+            get { return O_Cef_us_immob_annuel * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite); }
             set { throw new Exception("Property read only"); }
         }
 

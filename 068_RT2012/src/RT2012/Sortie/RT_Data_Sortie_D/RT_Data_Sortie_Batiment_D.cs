@@ -2,13 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Runtime.InteropServices;
 using System.Xml.Serialization;
-using RT2012.Sortie.RT_Data_ECS;
-using RT2012.Sortie.RT_Data_Eclairage;
-using RT2012.Sortie.RT_Data_Pont_Thermique;
-using RT2012.Sortie.RT_Data_Ventilation;
-using RT2012.Sortie.RT_Data_Autre;
-using RT2012.Sortie.RT_Data_Climatique;
-using RT2012.Sortie.RT_Data_Clim;
 
 namespace RT2012.Sortie.RT_Data_Sortie_D
 {

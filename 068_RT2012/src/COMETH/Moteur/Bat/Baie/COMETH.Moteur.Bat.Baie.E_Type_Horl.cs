@@ -8,7 +8,7 @@ namespace COMETH.Moteur.Bat.Baie
     /// <summary>
     /// Type d'horloge
     /// </summary>
-    internal enum E_Type_Horl
+    public enum E_Type_Horl
     {
         /// <summary>
         /// 0: Pas de distinction jour / nuit

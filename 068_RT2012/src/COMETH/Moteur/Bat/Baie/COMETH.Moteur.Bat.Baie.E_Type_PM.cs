@@ -8,7 +8,7 @@ namespace COMETH.Moteur.Bat.Baie
     /// <summary>
     /// Type de Protection Mobiles
     /// </summary>
-    internal enum E_Type_PM
+    public enum E_Type_PM
     {
         /// <summary>
         /// pas de PM

@@ -1,9 +1,6 @@
 using System;
 using System.Linq;
 using RT2012.Extensions.Enums;
-using RT2012.Extensions.Environnement_Proche_Du_Projet;
-using RT2012.Extensions.Baie;
-using RT2012.Extensions.ErrorReporting;
 using COMETH.Extensions.Enums.Bat;
 using COMETH.Data.Sortie.Bat.Data_Baie;
 using RT2012.Extensions.EspaceTampon;
@@ -43,7 +40,7 @@ namespace COMETH.Moteur.Bat.Baie
         private double m_Rouvmax = 0;
         private double m_A_ouv_max = 0;
         private bool m_Prot_Ext = false;
-        private COMETH.Moteur.Bat.Baie.Gestion.COMETH_CTRL_Assemblage_Gestion_PM m_Gestion_Protection_Mobile = null;
+        private COMETH.COMETH_CTRL_Assemblage_Gestion_PM m_Gestion_Protection_Mobile = null;
         private double[][] m_Cpr;
         private int m_Id_Et = 0;
         public double m_Etp_Baie = 0;
@@ -89,7 +86,7 @@ namespace COMETH.Moteur.Bat.Baie
         private double m_Rprot2_b = 0;
         private double m_Part_PM1_100_Pourcent = 0;
         private double m_Alpha_SV = 0;
-        private COMETH.Moteur.Bat.Protection_Solaire.COMETH_Protection_Mobile_Collection m_Protection_Mobile_Collection;
+        private COMETH.COMETH_Protection_Mobile_Collection m_Protection_Mobile_Collection;
         private COMETH.Moteur.Bat.Gestion_Ouverture.I_COMETH_Gestion_Ouverture_Baies m_Gestion_Ouverture;
         private COMETH_Data_Sortie_Baie m_Data_Sortie_Baie;
         public Calcul_Flux_tvc m_Calcul_Flux_tvc;
@@ -108,7 +105,7 @@ namespace COMETH.Moteur.Bat.Baie
         /// </summary>
         public COMETH_Baie(NORBEMEX_Baie aIbaie, COMETH_Data_Sortie_Baie aData_Sortie_Baie)
         {
-            m_Protection_Mobile_Collection = new COMETH.Moteur.Bat.Protection_Solaire.COMETH_Protection_Mobile_Collection();
+            m_Protection_Mobile_Collection = new COMETH.COMETH_Protection_Mobile_Collection();
             Copy(aIbaie);
             // Only these two calculation modes size the opening from the shade-corrected area;
             // every other mode uses the plain Rouv * A_ouv_max.
@@ -151,13 +148,13 @@ namespace COMETH.Moteur.Bat.Baie
 
         #region Propriétés
 
-        public COMETH.Moteur.Bat.Protection_Solaire.COMETH_Protection_Mobile_Collection
+        public COMETH.COMETH_Protection_Mobile_Collection
             Protection_Mobile_Collection
         {
             get { return m_Protection_Mobile_Collection; }
         }
 
-        internal COMETH.Moteur.Bat.Baie.Gestion.COMETH_CTRL_Assemblage_Gestion_PM Gestion_Protection_Mobile
+        internal COMETH.COMETH_CTRL_Assemblage_Gestion_PM Gestion_Protection_Mobile
         {
             get { return m_Gestion_Protection_Mobile; }
             set { m_Gestion_Protection_Mobile = value; }

@@ -1,6 +1,3 @@
-using RT2012.Extensions.Daughter;
-using RT2012.Extensions.Environnement_Proche_Du_Projet.Baie;
-using RT2012.Extensions.Baie.Savoir_Faire;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions;
 

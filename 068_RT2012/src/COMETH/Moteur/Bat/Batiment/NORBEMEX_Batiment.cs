@@ -1,9 +1,6 @@
 using COMETH.Moteur.Bat.Ascenseur;
 using COMETH.Moteur.Bat.Zone;
 using COMETH.Moteur.Eex.Meteo;
-using COMETH.Moteur.Ein.Saisons;
-using COMETH.Moteur.Emi.Cascade;
-using COMETH.Moteur.Pv.Photovoltaique;
 using RT2012.Extensions;
 using RT2012.Extensions.EspaceTampon;
 using RT2012.Extensions.PlugOut;

@@ -4,7 +4,6 @@ using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using COMETH.Moteur.Cadenceur;
 using COMETH.Moteur.Bat.Groupe;
-using COMETH.Typologie;
 
 namespace COMETH.Moteur.Bat.Gestion_Ouverture
 {
@@ -81,7 +80,7 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
         /// <summary>
         /// constructeur
         /// </summary>
-        public COMETH_Gestion_Ouverture_Baies(NORBEMEX_Gestion_Ouverture aOuverture, Typologie_Base aTypo, double aPocc, double[] aIndocc, bool aIsClim, double a_theta_iifr, float[] aIntFroid, COMETH_Calcul_Confort_Dete aIndicateurs_Confort_dete )
+        public COMETH_Gestion_Ouverture_Baies(NORBEMEX_Gestion_Ouverture aOuverture, COMETH.Typologie.Typologie_Base aTypo, double aPocc, double[] aIndocc, bool aIsClim, double a_theta_iifr, float[] aIntFroid, COMETH_Calcul_Confort_Dete aIndicateurs_Confort_dete )
         {
             m_Theta_iifr = a_theta_iifr;
             m_Indicateurs_Confort_dete = aIndicateurs_Confort_dete;

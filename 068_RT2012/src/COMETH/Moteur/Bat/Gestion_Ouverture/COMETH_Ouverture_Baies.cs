@@ -5,7 +5,6 @@ using COMETH.Moteur.Bat.Baie;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using COMETH.Moteur.Bat.Groupe;
-using COMETH.Moteur.Ven.Calcul_Ventil;
 
 namespace COMETH.Moteur.Bat.Gestion_Ouverture
 {

@@ -1,4 +1,3 @@
-using COMETH.Moteur.Ven.Calcul_Ventil;
 
 namespace COMETH.Moteur.Bat.Gestion_Ouverture
 {

@@ -1,6 +1,4 @@
 using RT2012.Extensions.Enums;
-using RT2012.Extensions.Daughter;
-using RT2012.Extensions.ErrorReporting;
 using RT2012.Extensions;
 
 namespace COMETH.Moteur.Bat.Groupe
@@ -8,7 +6,7 @@ namespace COMETH.Moteur.Bat.Groupe
     /// <summary>
     /// Sums per-group surfaces, lengths and output initialisation over the building's zone groups.
     /// </summary>
-    internal class COMETH_Groupe_Collection : COMETH_Collection_Base<COMETH_Groupe>
+    public class COMETH_Groupe_Collection : COMETH_Collection_Base<COMETH_Groupe>
     {
           #region Constructeur
 

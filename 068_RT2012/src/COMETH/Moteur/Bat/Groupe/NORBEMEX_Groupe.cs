@@ -3,18 +3,9 @@ using COMETH.Moteur.Bat.Baie;
 using COMETH.Moteur.Bat.Inertie;
 using COMETH.Moteur.Bat.Lineaire;
 using COMETH.Moteur.Ecl.Eclairage;
-using COMETH.Moteur.Ein.Apport_Interne;
-using COMETH.Moteur.Ein.Relance;
-using COMETH.Moteur.Ein.Saisons;
 using COMETH.Moteur.Emi.Emetteur;
 using COMETH.Moteur.Emi.Emetteur_ECS;
-using COMETH.Moteur.Ven.Aeration;
-using COMETH.Moteur.Ven.Bouche_Conduit;
-using COMETH.Moteur.Ven.Entree_Air;
-using COMETH.Moteur.Ven.Grille;
-using COMETH.Moteur.Ven.Permeabilite;
 using RT2012.Extensions;
-using RT2012.Extensions.Registrees;
 using System.Collections.Generic;
 
 

@@ -1,15 +1,6 @@
 using System;
-using COMETH.Data.Entree.Bat.Data_Espace_Tampon;
-using COMETH.Data.Entree.Bat.Data_Batiment.Espaces_tampons;
-using COMETH.Data.Entree.Bat.Data_Batiment.Baie;
-using COMETH.Data.Entree.Bat.Data_Batiment.Parois_Opaques;
 using COMETH.Moteur.Bat.Enveloppe;
-using COMETH.Moteur.Bat.RC.Flux;
-using COMETH.Moteur.Bat.Interfaces;
-using COMETH.Moteur.Ein.Apport_Interne;
-using COMETH.Moteur.Pertes_Recuperables;
 using COMETH.Moteur.Constantes;
-using COMETH.Moteur.Bat.Pertes_Recuperable;
 
 using RT2012.Extensions;
 using COMETH.Moteur.Cadenceur;

@@ -1,20 +1,9 @@
-using COMETH_EFF_Modele_Exceptions;
 
 using RT2012.Extensions;
 
-using COMETH.Data.Entree.Bat.Data_Espace_Tampon;
 using COMETH.Data.Sortie.Bat.Data_Espace_Tampon;
-using COMETH.Data.Entree.Ein.Data_MCP;
 
 using COMETH.Moteur.Constantes;
-using COMETH.Moteur.Bat.Interfaces;
-using COMETH.Moteur.Ein.Apport_Interne;
-using COMETH.Moteur.Ein.Interfaces;
-using COMETH.Moteur.Bat.Surventilation;
-using COMETH.Data.Entree.Bat.Data_Batiment.Baie;
-using COMETH.Moteur.Bat.Auxiliaire_Solaire;
-using COMETH.Moteur.Bat.Auxiliaire_Electrique;
-using COMETH.Moteur.Bat.Auxiliaire_Thermodynamique;
 using System.ComponentModel.Composition;
 
 /**

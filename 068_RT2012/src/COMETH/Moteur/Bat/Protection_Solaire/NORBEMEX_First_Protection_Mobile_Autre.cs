@@ -9,7 +9,7 @@ namespace COMETH.Moteur.Bat.Protection_Solaire
     /// such as Type_GPM_SE_V, Eclim_Auto and Vvent_Lim_Auto are redeclared here with the same
     /// signatures, so one implementation serves every base interface.
     /// </summary>
-    public interface NORBEMEX_First_Protection_Mobile_Autre : NORBEMEX_Protection_Mobile, IObjetBase, COMETH.Moteur.Bat.Baie.Gestion.Auto.NORBEMEX_CTRL_Gestion_Auto_PM_V, COMETH.Moteur.Bat.Baie.Gestion.Auto.NORBEMEX_CTRL_Gestion_Auto_PM_SE, COMETH.Moteur.Bat.Baie.Gestion.Manu.NORBEMEX_CTRL_Gestion_Manu_PM_V, COMETH.Moteur.Bat.Baie.Gestion.Manu.NORBEMEX_CTRL_Gestion_Manu_PM_SE
+    public interface NORBEMEX_First_Protection_Mobile_Autre : NORBEMEX_Protection_Mobile, IObjetBase, COMETH.Moteur.Bat.Baie.Gestion.Auto.NORBEMEX_CTRL_Gestion_Auto_PM_V, COMETH.NORBEMEX_CTRL_Gestion_Auto_PM_SE, COMETH.Moteur.Bat.Baie.Gestion.Manu.NORBEMEX_CTRL_Gestion_Manu_PM_V, COMETH.NORBEMEX_CTRL_Gestion_Manu_PM_SE
     {
         double Sw1
         {

@@ -3,18 +3,10 @@ using System.Collections.Generic;
 using COMETH.Data.Sortie.Bat.Data_Groupe;
 using COMETH.Moteur.Bat.Gestion_Auto_PM;
 using COMETH.Moteur.Bat.Groupe;
-using COMETH.Moteur.Ven.Calcul_Ventil;
-using COMETH.Moteur.Ven.Entree_Air;
-using COMETH.Moteur.Ven.Permeabilite;
-using COMETH.Moteur.Ven.Puits_Climatique;
 using COMETH.Moteur.Ven.Puits_Hydraulique;
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
-using COMETH.Moteur.Ven.Ventilation_Naturelle_Hybride;
-using COMETH.Moteur.Ven.Ventilation_Specifique;
-using COMETH.Typologie;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
-using COMETH.Exceptions;
 using COMETH.Data.Entree.Ven.Data_Puits_Hydraulique;
 using COMETH.Data.Sortie.Ven.Data_Puits_Hydraulique;
 using COMETH.Data.Sortie.Ven.Data_Puits_Climatique;
@@ -22,12 +14,11 @@ using COMETH.Data.Sortie.Ven.Data_Ventilations_Mecaniques;
 using COMETH.Moteur.Event_Raiser;
 using COMETH.Moteur.Eex.Masque;
 using COMETH.Data.Sortie.Bat.Data_Zone;
-using RT2012.Extensions.Interface;
 
 namespace COMETH.Moteur.Bat.Zone
 {
 
-    class COMETH_Zone : COMETH_Objet
+    public class COMETH_Zone : COMETH_Objet
     {
         private double m_Af_zone;
         private double m_At_zone;
@@ -38,7 +29,7 @@ namespace COMETH.Moteur.Bat.Zone
         private double m_Hauteur_Plafond = 0;
         private COMETH_Groupe_Collection m_Groupe_Collection;
         private COMETH_Calcul_Ventil m_Calcul_Ventil;
-        private Typologie_Base m_Typologie;
+        private COMETH.Typologie.Typologie_Base m_Typologie;
         private COMETH_Ventilation_Mecanique_Collection m_Ventilation_Mecanique_Collection;
         private COMETH_Ventilation_Naturelle_Hybride_Collection m_Ventilation_Naturelle_Hybride_Collection;
         private COMETH_Ventilation_Mecanique_Collection m_Ventilation_Mecanique_Multi_fonctions_Collection;
@@ -523,7 +514,7 @@ namespace COMETH.Moteur.Bat.Zone
                         cta.Ivent = m_Ind_Vent;
                         m_Ventilation_Mecanique_Collection.Add(cta);
                     }
-                    else if (iterVentilationMeca.Current is COMETH.Moteur.Ven.Ventilation_Mecanique.NORBEMEX_Centrale_Double_Flux_DAV)
+                    else if (iterVentilationMeca.Current is COMETH.NORBEMEX_Centrale_Double_Flux_DAV)
                     {
                         COMETH_Centrale_Double_Flux_DAV cta = null;
                         COMETH_Groupe_Collection GroupDavCollection = new COMETH_Groupe_Collection();
@@ -537,7 +528,7 @@ namespace COMETH.Moteur.Bat.Zone
                                     {
                                         if (cta == null)
                                         {
-                                            cta = new COMETH_Centrale_Double_Flux_DAV(iterVentilationMeca.Current as COMETH.Moteur.Ven.Ventilation_Mecanique.NORBEMEX_Centrale_Double_Flux_DAV, data_sortie);
+                                            cta = new COMETH_Centrale_Double_Flux_DAV(iterVentilationMeca.Current as COMETH.NORBEMEX_Centrale_Double_Flux_DAV, data_sortie);
                                         }
                                         if (ventilRepris is COMETH_Ventil_Specifique_Repris_DAV)
                                             GroupDavCollection.Add(group);

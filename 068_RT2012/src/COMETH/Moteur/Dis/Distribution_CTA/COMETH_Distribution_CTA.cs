@@ -1,16 +1,11 @@
 using System;
 using System.Collections.Generic;
 
-using RT2012.Extensions.Distribution_CTA;
-using RT2012.Extensions.Entree;
 using RT2012.Extensions.Enums;
 
-using COMETH.Data_Lib;
 
-using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_CTA;
 using COMETH.Moteur.Dis.Distribution_Groupe;
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
-using COMETH.Data.Multizone_Data_Lib.Ventilation_Mecanique.Entree;
 
 namespace COMETH.Moteur.Dis.Distribution_CTA
 {
@@ -18,7 +13,7 @@ namespace COMETH.Moteur.Dis.Distribution_CTA
     /// Base class for a secondary distribution feeding an air handling unit. The constructor picks
     /// either the fictitious or the hydraulic calculation from Type_2nd.
     /// </summary>
-    abstract class COMETH_Distribution_CTA : COMETH_Objet, OCOMETH_Distribution_CTA
+    public abstract class COMETH_Distribution_CTA : COMETH_Objet, OCOMETH_Distribution_CTA
     {
         #region Attributs
 

@@ -6,23 +6,13 @@ using RT2012.Extensions.Distribution_Groupe_Chaud;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Extensions.Distribution_Groupe;
 using COMETH.Moteur.Bat.Groupe;
-using RT2012.Extensions.Projet_batiment;
-using RT2012.Extensions.Generation;
 using RT2012.Extensions.Distribution_Intergroupe;
-using RT2012.Extensions.Ventilation_Mecanique;
-using RT2012.Extensions.Ventilation_Naturelle;
-using RT2012.Extensions.Ventilation_Mixte;
-using RT2012.Extensions.Enveloppe;
-using RT2012.Extensions.Eclairage;
-using RT2012.Extensions.Climatisation;
 using RT2012.Extensions.Emetteur_Froid;
 using RT2012.Extensions;
 
 using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_Groupe;
-using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_CTA;
 using COMETH.Moteur.Dis.Distribution_CTA;
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
-using COMETH.Moteur.Ven.Ventilation_Specifique;
 
 namespace COMETH.Moteur.Dis.Distribution_Groupe
 {

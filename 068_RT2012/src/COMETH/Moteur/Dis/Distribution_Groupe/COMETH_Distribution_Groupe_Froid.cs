@@ -1,14 +1,9 @@
 using System;
 
 using RT2012.Extensions;
-using RT2012.Extensions.Calcul_Batiment;
 using RT2012.Extensions.Distribution_Groupe_Froid;
-using RT2012.Extensions.Simulation_Horaire;
 using COMETH.Data.Sortie.Dis.Data_Distribution;
 using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_Groupe;
-using COMETH.Data.GeneriqueDistribution;
-using COMETH.Data.LibrairieClimatique;
-using COMETH.Data.Entree.Dis.Data_Distribution_Groupe;
 
 namespace COMETH.Moteur.Dis.Distribution_Groupe
 {

@@ -6,12 +6,10 @@ using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Groupe_Froid;
 using RT2012.Extensions.Distribution_Intergroupe;
 
-using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_CTA;
 using COMETH.Moteur.Dis.Distribution_CTA;
 using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_Groupe;
 using COMETH.Moteur.Bat.Groupe;
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
-using COMETH.Moteur.Ven.Ventilation_Specifique;
 
 namespace COMETH.Moteur.Dis.Distribution_Groupe
 {

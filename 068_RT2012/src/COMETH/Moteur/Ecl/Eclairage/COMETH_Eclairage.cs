@@ -2,15 +2,13 @@ namespace COMETH.Moteur.Ecl.Eclairage
 {
     using System;
     using COMETH.Data.Sortie.Ecl.Data_Eclairage;
-    using COMETH.Moteur.Ein.Apport_Interne;
-    using Math_GARTARA;
     using RT2012.Extensions;
 
     /// <summary>
     /// Lighting load of one zone: hourly consumption with occupancy and daylight correction,
     /// exposed to the internal-gains balance as convective and radiative shares.
     /// </summary>
-    internal class COMETH_Eclairage : COMETH_Objet, I_COMETH_Apport_Interne
+    public class COMETH_Eclairage : COMETH_Objet, I_COMETH_Apport_Interne
     {
 
         /// <summary>
@@ -58,7 +56,7 @@ namespace COMETH.Moteur.Ecl.Eclairage
         // Alocal 
         private double m_Ratio_ecl_nat = 0;
 
-        private Math_GARTARA.COMETH_Courbe_Affine_Morceau m_CourbeC2;
+        private RT2012.Math_GARTARA.COMETH_Courbe_Affine_Morceau m_CourbeC2;
 
         private double m_Cecl = 0;
 
@@ -341,7 +339,7 @@ namespace COMETH.Moteur.Ecl.Eclairage
         private double m_Fecl_ne = 0;
     }
 
-    internal class COMETH_Eclairage_Collection : COMETH_Collection_Base<COMETH_Eclairage>
+    public class COMETH_Eclairage_Collection : COMETH_Collection_Base<COMETH_Eclairage>
     {
 
     }

@@ -1,27 +1,14 @@
 using System;
 using System.ComponentModel.Composition;
 using System.Linq;
-using RT2012.CRep.Climat.BaseDeDonnees;
-using TypeProcedureProspective = RT2012.Batiment.TypeProcedureProspective;
-using TypeExigence = RT2012.Batiment.TypeExigence;
-using RT2012.Batiment.Projet;
+
+
 using RT2012.Extensions;
-using RT2012.MoteurPhysique;
-using RT2012.CRep.Moteur;
-using RT2012.CRep.Climat;
-using RT2012.Log;
-using RT2012.CRep.BatimentMaquette.BaseDeDonnees;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Extensions.PlugOut;
 using RT2012.Extensions.EspaceTampon;
-using GARTARA.RT2012.ToolBox.CRep.MPT;
-using GARTARA.RT2012.ToolBox.CRep.BO;
 
-using COMETH.Climat.BaseDeDonnees;
 using COMETH.Moteur.Eex.Meteo;
-using COMETH.Climat;
-using COMETH.Climat.Simplifie;
-using COMETH.Climat.Correction;
 
 namespace COMETH.Moteur.Eex.Masque
 {

@@ -3,6 +3,7 @@ using System.Text;
 
 using RT2012;
 using COMETH.Moteur.Constantes;
+using RT2012.Extensions;
 
 namespace COMETH.Moteur.Eex.Meteo
 {

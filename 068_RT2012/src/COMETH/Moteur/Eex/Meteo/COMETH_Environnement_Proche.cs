@@ -1,20 +1,11 @@
 using System;
 using System.Collections.Generic;
 using System.ComponentModel.Composition;
-using RT2012.CRep.Climat.BaseDeDonnees;
-using TypeProcedureProspective = RT2012.Batiment.TypeProcedureProspective;
-using TypeExigence = RT2012.Batiment.TypeExigence;
-using RT2012.Batiment.Projet;
-using RT2012.Extensions;
-using RT2012.MoteurPhysique;
-using System.Threading;
-using RT2012.CRep.Moteur;
-using RT2012.CRep.Climat;
-using RT2012.Log;
-using RT2012.CRep.BatimentMaquette.BaseDeDonnees;
 
-using COMETH.Climat.BaseDeDonnees;
-using GARTARA.RT2012.ToolBox.CRep.MPT;
+
+using RT2012.Extensions;
+using System.Threading;
+
 
 namespace COMETH.Moteur.Eex.Meteo
 {

@@ -8,7 +8,7 @@ namespace COMETH.Moteur.Emi.Emetteur
     /// constructor path before Copy overwrites them; the parameterless constructor uses 1 for the
     /// ratios instead.
     /// </summary>
-    internal abstract class COMETH_Emetteur : COMETH_Objet
+    public abstract class COMETH_Emetteur : COMETH_Objet
     {
         private double m_Pem_conv = 0.5;
         private double m_Psd = 0.5;
@@ -207,7 +207,7 @@ namespace COMETH.Moteur.Emi.Emetteur
         }
     }
 
-    internal class COMETH_Emetteur_Chaud : COMETH_Emetteur
+    public class COMETH_Emetteur_Chaud : COMETH_Emetteur
     {
         public COMETH_Emetteur_Chaud(NORBEMEX_Emetteur aEmetteur, NORBEMEX_Groupe aGroupe) : base(aEmetteur, aGroupe)
         {
@@ -223,7 +223,7 @@ namespace COMETH.Moteur.Emi.Emetteur
     /// <summary>
     /// Weighted collection sums use Rat_eff, so Calcul_Rat_eff must run before they are read.
     /// </summary>
-    internal class COMETH_Emetteur_Chaud_Collection : COMETH_Collection_Base<COMETH_Emetteur_Chaud>
+    public class COMETH_Emetteur_Chaud_Collection : COMETH_Collection_Base<COMETH_Emetteur_Chaud>
     {
         public double Delta_Temp_vs
         {

@@ -9,7 +9,7 @@ namespace COMETH.Moteur.Emi.Emetteur
     /// <summary>
     /// Cooling emitter; its only addition to the base is the fan-connection flag.
     /// </summary>
-    internal class COMETH_Emetteur_Froid : COMETH_Emetteur, IMoteur_Emetteur_Froid, IMoteur_Emetteur
+    public class COMETH_Emetteur_Froid : COMETH_Emetteur, IMoteur_Emetteur_Froid, IMoteur_Emetteur
     {
         private bool m_Is_Fan_Connected = false;
 
@@ -41,7 +41,7 @@ namespace COMETH.Moteur.Emi.Emetteur
     /// Same aggregation as the heating collection; Calcul_Rat_eff must be called before any
     /// weighted property or power split.
     /// </summary>
-    internal class COMETH_Emetteur_Froid_Collection : COMETH_Collection_Base<COMETH_Emetteur_Froid>
+    public class COMETH_Emetteur_Froid_Collection : COMETH_Collection_Base<COMETH_Emetteur_Froid>
     {
         public double Delta_Temp_vs
         {

@@ -8,7 +8,7 @@ namespace COMETH.Moteur.Emi.Emetteur_ECS
     /// Domestic hot-water emitter: hourly needs from the 40°C-equivalent draw volume and the
     /// cold-water temperature.
     /// </summary>
-    internal class COMETH_Emetteur_ECS : COMETH_Objet, IMoteur_Emetteur_ECS
+    public class COMETH_Emetteur_ECS : COMETH_Objet, IMoteur_Emetteur_ECS
     {
         public COMETH_Emetteur_ECS()
         {
@@ -100,7 +100,7 @@ namespace COMETH.Moteur.Emi.Emetteur_ECS
         }
     }
 
-    internal class COMETH_Emetteur_ECS_Collection : COMETH_Collection_Base<COMETH_Emetteur_ECS>
+    public class COMETH_Emetteur_ECS_Collection : COMETH_Collection_Base<COMETH_Emetteur_ECS>
     {
 
     }

@@ -2,13 +2,12 @@ using COMETH.Data.Entree.Gen.Data_Generateur;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 using RT2012.Extensions;
 using RT2012.Extensions.Production_Stockage;
-using RT2012.Fabrique;
 
 namespace COMETH.Moteur.Gen.Generateur
 {
     internal class COMETH_Assemblage_Generateur_Echangeur_Pour_Ballon : COMETH_Objet, IMoteur_Assemblage_Generateur_Echangeur_Pour_Ballon
     {
-        private Sto.Echangeur_Ballon.COMETH_Echangeur_Ballon m_Echangeur_Ballon;
+        private COMETH.COMETH_Echangeur_Ballon m_Echangeur_Ballon;
         private IMoteur_Generateur m_Generateur_Pour_Stockage;
         /// <summary>
         /// The exchanger model is chosen here. A solar loop generator or an extension gets a direct
@@ -19,11 +18,11 @@ namespace COMETH.Moteur.Gen.Generateur
             // The single | evaluates both operands; the type test and the flag are simply ORed.
             if ((aGenerateur_pour_ECS.IGenerateur_ECS as COMETH_Data_Boucle_Solaire )!= null| Is_Extension)
             {
-                m_Echangeur_Ballon = new Sto.Echangeur_Ballon.COMETH_Connexion_Hydraulique_Directe();
+                m_Echangeur_Ballon = new COMETH.COMETH_Connexion_Hydraulique_Directe();
             }
             else
             {
-                if(aGenerateur_pour_ECS.IEchangeur_Ballon!=null) m_Echangeur_Ballon = new Sto.Echangeur_Ballon.COMETH_Echangeur_Ballon(aGenerateur_pour_ECS.IEchangeur_Ballon);
+                if(aGenerateur_pour_ECS.IEchangeur_Ballon!=null) m_Echangeur_Ballon = new COMETH.COMETH_Echangeur_Ballon(aGenerateur_pour_ECS.IEchangeur_Ballon);
             }
            
             // The generator is built by the service factory, then given the assembly's generator
@@ -33,7 +32,7 @@ namespace COMETH.Moteur.Gen.Generateur
         }
 
         public IMoteur_Generateur Generateur_Pour_Stockage { get => m_Generateur_Pour_Stockage; set => m_Generateur_Pour_Stockage = value; }
-        internal Sto.Echangeur_Ballon.COMETH_Echangeur_Ballon Echangeur_Ballon { get => m_Echangeur_Ballon; set => m_Echangeur_Ballon = value; }
+        internal COMETH.COMETH_Echangeur_Ballon Echangeur_Ballon { get => m_Echangeur_Ballon; set => m_Echangeur_Ballon = value; }
 
         public double Run_Ch(double aQ_req, double aTheta_aval, double aRat_puiDispo)
         {

@@ -1,9 +1,5 @@
 using System;
-using COMETH.Moteur.SynoptiqueHydraulique;
-using RT2012.Extensions.Generateur.Thermodynamique;
 using RT2012.Extensions;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Reversible;
-using RT2012.Extensions.ElementProductionElectricite;
 using RT2012.Extensions.Enums;
 
 namespace COMETH.Moteur.Gen.Generateur
@@ -12,7 +8,7 @@ namespace COMETH.Moteur.Gen.Generateur
 	/// Base generator. Per-hour outputs are zeroed at each new hour and written to its output data
 	/// at the end of the hour.
 	/// </summary>
-	internal abstract class COMETH_Generateur : COMETH_Objet, IMoteur_Generateur, IMoteurProductionElectricite
+	public abstract class COMETH_Generateur : COMETH_Objet, IMoteur_Generateur, IMoteurProductionElectricite
 	{
 		internal int Pos_Gen
 		{
@@ -244,7 +240,7 @@ namespace COMETH.Moteur.Gen.Generateur
 		{
 		}
 
-		protected COMETH_Generateur(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur aCOMETHGenerateur, COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int aPos_Gen, int aIdraccord_Gnr)
+		protected COMETH_Generateur(COMETH.COMETH_Data_Generateur aCOMETHGenerateur, COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int aPos_Gen, int aIdraccord_Gnr)
 		{
 			// Subscribes to the hourly clock events. These subscriptions are never removed here,
 			// so the clock keeps every generator alive.
@@ -267,13 +263,13 @@ namespace COMETH.Moteur.Gen.Generateur
 			// COGENERATION
 			if (this is COMETH_Generateur_Combustion)
 			{
-				m_Data_Sortie_Generateur.Is_Cogeneration = ((COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).Is_Cogeneration;
+				m_Data_Sortie_Generateur.Is_Cogeneration = ((COMETH.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).Is_Cogeneration;
 
-				m_Data_Sortie_Generateur.Pn_th_coge = ((COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).Pn_th_coge;
-				m_Data_Sortie_Generateur.Pn_Gen = ((COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).Pn_Gen;
+				m_Data_Sortie_Generateur.Pn_th_coge = ((COMETH.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).Pn_th_coge;
+				m_Data_Sortie_Generateur.Pn_Gen = ((COMETH.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).Pn_Gen;
 
-				m_Data_Sortie_Generateur.R_activ_Prelec = ((COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).R_activ_Prelec;
-				m_Data_Sortie_Generateur.Id_app_inte = ((COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).Id_app_inte;
+				m_Data_Sortie_Generateur.R_activ_Prelec = ((COMETH.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).R_activ_Prelec;
+				m_Data_Sortie_Generateur.Id_app_inte = ((COMETH.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).Id_app_inte;
 
 				// Only the listed gas appliances go on to be marked as gas boilers with their
 				// fuel. Any other combustion generator stops after the cogeneration fields.
@@ -286,10 +282,10 @@ namespace COMETH.Moteur.Gen.Generateur
 					return;
 
 				m_Data_Sortie_Generateur.IsChaudiereGaz = true;
-				m_Data_Sortie_Generateur.Combustible_Gaz = ((COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).Combustible_Gaz;
+				m_Data_Sortie_Generateur.Combustible_Gaz = ((COMETH.COMETH_Data_Generateur_Combustion)aCOMETHGenerateur).Combustible_Gaz;
 			}
 		}
-		private void Copy(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur aCOMETHGenerateur)
+		private void Copy(COMETH.COMETH_Data_Generateur aCOMETHGenerateur)
 		{
 			m_Index = aCOMETHGenerateur.Index;
 			m_Name_Generateur = aCOMETHGenerateur.Name;

@@ -8,7 +8,7 @@ namespace COMETH.Moteur.Gen.Generateur
     /// supply-side temperatures inside the performance-table grids and gives the linear
     /// interpolation weights between the bracketing grid points.
     /// </summary>
-    internal abstract class COMETH_Generateur_Thermodynamique_MonoPoste : COMETH_Generateur, IMoteur_Generateur_Thermodynamique
+    public abstract class COMETH_Generateur_Thermodynamique_MonoPoste : COMETH_Generateur, IMoteur_Generateur_Thermodynamique
     {
         protected int m_Id_Source_Amont;
         protected RT_Id_Fl_Amont m_Id_Fl_Amont;
@@ -43,13 +43,13 @@ namespace COMETH.Moteur.Gen.Generateur
         protected double m_CTheta_Av = 0;
         
 
-        public COMETH_Generateur_Thermodynamique_MonoPoste(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Thermodynamique_MonoPoste aGenerateur, COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int aPos_Gen, int aId_raccord_gnr)
+        public COMETH_Generateur_Thermodynamique_MonoPoste(COMETH.COMETH_Data_Generateur_Thermodynamique_MonoPoste aGenerateur, COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int aPos_Gen, int aId_raccord_gnr)
             : base(aGenerateur, aData_Sortie_Generateur, aPos_Gen, aId_raccord_gnr)
         {
             Copy(aGenerateur);
         }
 
-        private void Copy(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Thermodynamique_MonoPoste aGenerateur)
+        private void Copy(COMETH.COMETH_Data_Generateur_Thermodynamique_MonoPoste aGenerateur)
         {
             // Val_Temp_Amont and Val_Temp_Aval are kept as references, not copied. The grids are
             // assumed sorted ascending and at least as long as their counts.

@@ -1,6 +1,5 @@
 using COMETH.Data.Sortie.Gen.Data_Gestion_Regulation_Generation;
 using COMETH.Data.Sortie.Gen.Data_Generation;
-using COMETH.Interface.Common;
 using COMETH.Moteur.Bat.Batiment;
 using COMETH.Moteur.Bat.Groupe;
 using COMETH.Moteur.Bat.Zone;

@@ -1,7 +1,6 @@
 using COMETH.Moteur.Constantes;
 using RT2012.Extensions;
 using System;
-using GartaraMath;
 using RT2012.Extensions.Enums;
 
 namespace COMETH.Moteur.Gen.Generateur

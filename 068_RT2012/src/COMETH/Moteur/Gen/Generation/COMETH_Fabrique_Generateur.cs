@@ -5,13 +5,9 @@ using RT2012.Extensions;
 using COMETH.Data.Entree.Gen.Data_Generateur;
 using COMETH.Data.Entree.Data_Generation.Generateurs;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Chauffage;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Refroidissement;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Ecs;
 
 using COMETH.Moteur.Gen.Generateur;
-using COMETH.Moteur.Gen.Qualif.Conso;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 
 using COMETH.Moteur.Generation.Machines_Thermodynamiques;
@@ -19,7 +15,6 @@ using COMETH.Moteur.Generation.Machines_Thermodynamiques.Reversible;
 using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT;
 using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Refroidissement;
 using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Chauffage;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Reversible;
 using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Froid;
 using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Ecs;
 
@@ -289,8 +284,8 @@ namespace COMETH.Moteur.Gen.Generation
     /// The output record here is the ballon-assembly output type, not the generator output record
     /// used by the other creators.
     /// </summary>
-    static COMETH_Generateur Create_Assemblage_Ballon_BaseSeule(COMETH.Data.Entree.Sto.Data_Eau_Chaude.COMETH_Data_Assemblage_Ballon_BaseSeule aCOMETH_Assemblage_Ballon,
-                                                                  COMETH.Data.Sortie.Sto.Data_Assemblage_Ballon_Autre.COMETH_Data_Sortie_Assemblage_Ballon_Autre aData_Sortie_Assemblage_Ballon_Autre,
+    static COMETH_Generateur Create_Assemblage_Ballon_BaseSeule(COMETH.COMETH_Data_Assemblage_Ballon_BaseSeule aCOMETH_Assemblage_Ballon,
+                                                                  COMETH.COMETH_Data_Sortie_Assemblage_Ballon_Autre aData_Sortie_Assemblage_Ballon_Autre,
                                                                   int a_Pos_Gen, int aId_raccord_gnr)
     {
       // The Data property is assigned again after construction with the same input description
@@ -304,8 +299,8 @@ namespace COMETH.Moteur.Gen.Generation
     /// Builds a storage-tank assembly with a base and a backup heater. It uses the ballon-assembly
     /// output record, like the base-only variant.
     /// </summary>
-    static COMETH_Generateur Create_Assemblage_Ballon_Base_et_Appoint(COMETH.Data.Entree.Sto.Data_Eau_Chaude.COMETH_Data_Assemblage_Ballon_Base_et_Appoint aCOMETH_Assemblage_Ballon,
-                                                                              COMETH.Data.Sortie.Sto.Data_Assemblage_Ballon_Autre.COMETH_Data_Sortie_Assemblage_Ballon_Autre aData_Sortie_Assemblage_Ballon_Autre,
+    static COMETH_Generateur Create_Assemblage_Ballon_Base_et_Appoint(COMETH.COMETH_Data_Assemblage_Ballon_Base_et_Appoint aCOMETH_Assemblage_Ballon,
+                                                                              COMETH.COMETH_Data_Sortie_Assemblage_Ballon_Autre aData_Sortie_Assemblage_Ballon_Autre,
                                                                               int a_Pos_Gen,
                                                                               int aId_raccord_gnr)
     {
@@ -392,12 +387,12 @@ namespace COMETH.Moteur.Gen.Generation
     /// Builds the solar-loop model. It is created under the storage namespace but is returned as a
     /// generator, like every other model here.
     /// </summary>
-    static COMETH_Generateur Create_Generateur_Boucle_solaire(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Boucle_Solaire NORBEMEX_BoucleSolaire,
+    static COMETH_Generateur Create_Generateur_Boucle_solaire(COMETH.COMETH_Data_Boucle_Solaire NORBEMEX_BoucleSolaire,
                                                                           COMETH_Data_Sortie_Generateur aData_Sortie_Generateur,
                                                                           int a_Pos_Gen,
                                                                           int aId_raccord_gnr)
     {
-      return new COMETH.Moteur.Sto.Eau_Chaude.COMETH_Boucle_Solaire(NORBEMEX_BoucleSolaire, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+      return new COMETH.COMETH_Boucle_Solaire(NORBEMEX_BoucleSolaire, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
     }
   }
 }

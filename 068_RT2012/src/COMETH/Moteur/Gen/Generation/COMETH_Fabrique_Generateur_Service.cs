@@ -65,11 +65,11 @@ namespace COMETH.Moteur.Gen.Generation
                 else
                     return new Generateur.Thermodynamique.Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Reversible((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible)aCOMETH_Generateur_Thermodynamique_Reversible, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
             }
-            else if (aCOMETH_Generateur_Thermodynamique_Reversible is COMETH.Data.Entree.Data_Generation.Generateurs.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Reversible)
+            else if (aCOMETH_Generateur_Thermodynamique_Reversible is COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Reversible)
             {
                 // This model and its data type come from different namespaces from the electric
                 // branch, so both casts must name those namespaces in full.
-                return new COMETH.Moteur.Generation.Machines_Thermodynamiques.Reversible.COMETH_Generateur_Thermodynamique_AbsoGaz_Reversible((COMETH.Data.Entree.Data_Generation.Generateurs.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Reversible)aCOMETH_Generateur_Thermodynamique_Reversible, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+                return new COMETH.Moteur.Generation.Machines_Thermodynamiques.Reversible.COMETH_Generateur_Thermodynamique_AbsoGaz_Reversible((COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Reversible)aCOMETH_Generateur_Thermodynamique_Reversible, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
             }
             else
                 return null;
@@ -79,37 +79,37 @@ namespace COMETH.Moteur.Gen.Generation
         /// The single-type Create methods below add no logic; they pass the input, output record,
         /// position and connection id straight to the model constructor.
         /// </summary>
-        COMETH_Generateur Create_PanneauRadiantGaz(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_PanneauRadiantGaz norbeMex_Generateur_PanneauRadiantGaz,
+        COMETH_Generateur Create_PanneauRadiantGaz(COMETH.COMETH_Data_Generateur_PanneauRadiantGaz norbeMex_Generateur_PanneauRadiantGaz,
             COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
         {
             return new COMETH_Generateur_PanneauRadiantGaz(norbeMex_Generateur_PanneauRadiantGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
         }
 
-        COMETH_Generateur Create_TubeRadiantGaz(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_TubeRadiantGaz norbeMex_Generateur_TubeRadiantGaz,
+        COMETH_Generateur Create_TubeRadiantGaz(COMETH.COMETH_Data_Generateur_TubeRadiantGaz norbeMex_Generateur_TubeRadiantGaz,
             COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
         {
             return new COMETH_Generateur_TubeRadiantGaz(norbeMex_Generateur_TubeRadiantGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
         }
 
-        COMETH_Generateur Create_GenerateurAirChaud(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_AirChaud norbeMex_Generateur_AirChaud,
+        COMETH_Generateur Create_GenerateurAirChaud(COMETH.COMETH_Data_Generateur_AirChaud norbeMex_Generateur_AirChaud,
             COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
         {
             return new COMETH_Generateur_AirChaud(norbeMex_Generateur_AirChaud, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
         }
 
-        COMETH_Generateur Create_AccumulateurGaz(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_AccumulateurGaz Generateur_AccumulateurGaz,
+        COMETH_Generateur Create_AccumulateurGaz(COMETH.COMETH_Data_Generateur_AccumulateurGaz Generateur_AccumulateurGaz,
             COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
         {
             return new COMETH_Generateur_AccumulateurGaz(Generateur_AccumulateurGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
         }
 
-        COMETH_Generateur Create_ChauffeEauGaz(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_ChauffeEauGaz norbeMex_Generateur_ChauffeEauGaz,
+        COMETH_Generateur Create_ChauffeEauGaz(COMETH.COMETH_Data_Generateur_ChauffeEauGaz norbeMex_Generateur_ChauffeEauGaz,
             COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
         {
             return new COMETH_Generateur_ChauffeEauGaz(norbeMex_Generateur_ChauffeEauGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
         }
 
-        COMETH_Generateur Create_Radiateur_Gaz(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_RadiateurGaz norbeMex_Generateur_RadiateurGaz,
+        COMETH_Generateur Create_Radiateur_Gaz(COMETH.COMETH_Data_Generateur_RadiateurGaz norbeMex_Generateur_RadiateurGaz,
             COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
         {
             return new COMETH_Generateur_RadiateurGaz(norbeMex_Generateur_RadiateurGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
@@ -165,13 +165,13 @@ namespace COMETH.Moteur.Gen.Generation
                 return new COMETH_Reseau_Chaud(aCOMETH_Generateur_Reseau_Chaleur, aData_Sortie_Generateur, aId_raccord_gnr);
         }
 
-        COMETH_Generateur Create_Generateur_Electrique(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Electrique aCOMETH_Generateur_Electrique,
+        COMETH_Generateur Create_Generateur_Electrique(COMETH.COMETH_Data_Generateur_Electrique aCOMETH_Generateur_Electrique,
             COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
         {
             return new COMETH_Generateur_Electrique(aCOMETH_Generateur_Electrique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
         }
 
-        COMETH_Generateur Create_Generateur_Matrice(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Generique_Matrice aCOMETH_Generateur_Matrice,
+        COMETH_Generateur Create_Generateur_Matrice(COMETH.COMETH_Data_Generateur_Generique_Matrice aCOMETH_Generateur_Matrice,
             COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
         {
             return new COMETH_Generateur_Matrice(aCOMETH_Generateur_Matrice, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
@@ -181,8 +181,8 @@ namespace COMETH.Moteur.Gen.Generation
         /// Storage assemblies take an assembly-specific output record rather than the generic
         /// generator output.
         /// </summary>
-        COMETH_Generateur Create_Assemblage_Ballon_BaseSeule(Data.Entree.Sto.Data_Eau_Chaude.COMETH_Data_Assemblage_Ballon_BaseSeule aCOMETH_Assemblage_Ballon,
-            Data.Sortie.Sto.Data_Assemblage_Ballon_Autre.COMETH_Data_Sortie_Assemblage_Ballon_Autre aData_Sortie_Assemblage_Ballon_Autre, int a_Pos_Gen, int aId_raccord_gnr)
+        COMETH_Generateur Create_Assemblage_Ballon_BaseSeule(COMETH.COMETH_Data_Assemblage_Ballon_BaseSeule aCOMETH_Assemblage_Ballon,
+            COMETH.COMETH_Data_Sortie_Assemblage_Ballon_Autre aData_Sortie_Assemblage_Ballon_Autre, int a_Pos_Gen, int aId_raccord_gnr)
         {
             COMETH_Generateur retour =   new Sto.Eau_Chaude.COMETH_Assemblage_Ballon_BaseSeule(aCOMETH_Assemblage_Ballon, aData_Sortie_Assemblage_Ballon_Autre, a_Pos_Gen, aId_raccord_gnr);
             // Data is assigned after construction so the model exposes the base-only assembly
@@ -192,8 +192,8 @@ namespace COMETH.Moteur.Gen.Generation
             return retour;
         }
 
-        COMETH_Generateur Create_Assemblage_Ballon_Base_et_Appoint(Data.Entree.Sto.Data_Eau_Chaude.COMETH_Data_Assemblage_Ballon_Base_et_Appoint aCOMETH_Assemblage_Ballon,
-            Data.Sortie.Sto.Data_Assemblage_Ballon_Autre.COMETH_Data_Sortie_Assemblage_Ballon_Autre aData_Sortie_Assemblage_Ballon_Autre, int a_Pos_Gen, int aId_raccord_gnr)
+        COMETH_Generateur Create_Assemblage_Ballon_Base_et_Appoint(COMETH.COMETH_Data_Assemblage_Ballon_Base_et_Appoint aCOMETH_Assemblage_Ballon,
+            COMETH.COMETH_Data_Sortie_Assemblage_Ballon_Autre aData_Sortie_Assemblage_Ballon_Autre, int a_Pos_Gen, int aId_raccord_gnr)
         {
             return new Sto.Eau_Chaude.COMETH_Assemblage_Ballon_Base_et_Appoint(aCOMETH_Assemblage_Ballon, aData_Sortie_Assemblage_Ballon_Autre, a_Pos_Gen, aId_raccord_gnr);
         }
@@ -208,26 +208,26 @@ namespace COMETH.Moteur.Gen.Generation
         /// Returns null for any single-service thermodynamic input not matched below, so callers
         /// must handle a null model.
         /// </summary>
-        COMETH_Generateur Create_Generateur_Thermodynamique(COMETH.Data.Entree.Gen.Data_Generateur.COMETH_Data_Generateur_Thermodynamique_MonoPoste aCOMETH_Generateur_Thermodynamique,
+        COMETH_Generateur Create_Generateur_Thermodynamique(COMETH.COMETH_Data_Generateur_Thermodynamique_MonoPoste aCOMETH_Generateur_Thermodynamique,
             COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
         {
 
             // Electric heating, cooling and hot-water types come first, then absorption-gas
             // heating, cold and hot-water types; each maps to the model of the same service.
-            if (aCOMETH_Generateur_Thermodynamique is COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Chauffage.COMETH_Data_Generateur_Thermodynamique_Elec_Chauffage)
-                return new Generateur.Thermodynamique.Modeles_RT.Chauffage.COMETH_Generateur_Thermodynamique_Elec_Chauffage((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Chauffage.COMETH_Data_Generateur_Thermodynamique_Elec_Chauffage)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            if (aCOMETH_Generateur_Thermodynamique is COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_Chauffage)
+                return new Generateur.Thermodynamique.Modeles_RT.Chauffage.COMETH_Generateur_Thermodynamique_Elec_Chauffage((COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_Chauffage)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
 
-            else if (aCOMETH_Generateur_Thermodynamique is COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Refroidissement.COMETH_Data_Generateur_Thermodynamique_Elec_Refroidissement)
-                return new Generateur.Thermodynamique.Modeles_RT.Refroidissement.COMETH_Generateur_Thermodynamique_Elec_Refroidissement((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Refroidissement.COMETH_Data_Generateur_Thermodynamique_Elec_Refroidissement)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
-            else if (aCOMETH_Generateur_Thermodynamique is COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Ecs.COMETH_Data_Generateur_Thermodynamique_Elec_ECS)
-                return new Generateur.Thermodynamique.Modeles_RT.ECS.COMETH_Generateur_Thermodynamique_Elec_ECS((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Ecs.COMETH_Data_Generateur_Thermodynamique_Elec_ECS)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            else if (aCOMETH_Generateur_Thermodynamique is COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_Refroidissement)
+                return new Generateur.Thermodynamique.Modeles_RT.Refroidissement.COMETH_Generateur_Thermodynamique_Elec_Refroidissement((COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_Refroidissement)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            else if (aCOMETH_Generateur_Thermodynamique is COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_ECS)
+                return new Generateur.Thermodynamique.Modeles_RT.ECS.COMETH_Generateur_Thermodynamique_Elec_ECS((COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_ECS)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
 
-            else if (aCOMETH_Generateur_Thermodynamique is COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Chauffage)
-                return new Generateur.Thermodynamique.Modeles_RT.Chauffage.COMETH_Generateur_Thermodynamique_AbsoGaz_Chauffage((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Chauffage)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
-            else if (aCOMETH_Generateur_Thermodynamique is COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Froid)
-                return new Generateur.Thermodynamique.Modeles_RT.Froid.COMETH_Generateur_Thermodynamique_AbsoGaz_Froid((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Froid)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
-            else if (aCOMETH_Generateur_Thermodynamique is COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Ecs)
-                return new Generateur.Thermodynamique.Modeles_RT.Ecs.COMETH_Generateur_Thermodynamique_AbsoGaz_Ecs((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Ecs)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            else if (aCOMETH_Generateur_Thermodynamique is COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Chauffage)
+                return new Generateur.Thermodynamique.Modeles_RT.Chauffage.COMETH_Generateur_Thermodynamique_AbsoGaz_Chauffage((COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Chauffage)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            else if (aCOMETH_Generateur_Thermodynamique is COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Froid)
+                return new Generateur.Thermodynamique.Modeles_RT.Froid.COMETH_Generateur_Thermodynamique_AbsoGaz_Froid((COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Froid)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            else if (aCOMETH_Generateur_Thermodynamique is COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Ecs)
+                return new Generateur.Thermodynamique.Modeles_RT.Ecs.COMETH_Generateur_Thermodynamique_AbsoGaz_Ecs((COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Ecs)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
 
             else
                 return null;
@@ -244,7 +244,7 @@ namespace COMETH.Moteur.Gen.Generation
         COMETH_Generateur Create_Generateur_Boucle_solaire(COMETH_Data_Boucle_Solaire NORBEMEX_BoucleSolaire,
             COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
         {
-            return new Sto.Eau_Chaude.COMETH_Boucle_Solaire(NORBEMEX_BoucleSolaire, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            return new COMETH.COMETH_Boucle_Solaire(NORBEMEX_BoucleSolaire, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
         }
 
 

@@ -1,23 +1,13 @@
 using System.Collections.Generic;
 
-using COMETH.Data.Entree.Dis.Data_Distribution_Groupe;
-using COMETH.Data.Entree.Dis.Data_Distribution_Groupe_ECS;
-using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe;
-using COMETH.Data.Entree.Dis.Data_Distribution_Intergroupe_ECS;
-using COMETH.Data.Entree.Dis.Data_Gestion_Regulation_CTA;
-using COMETH.Data.Entree.Dis.Data_Gestion_Regulation_Distribution_Intergroupe;
-using COMETH.Data.Interfaces.Dis;
+
 using COMETH.Data.Sortie.Dis.Data_Distribution;
 using COMETH.Data.Sortie.Dis.Data_Gestion_Regulation_Distribution_Intergroupe;
 using COMETH.Moteur.Dis.Distribution_CTA;
 using COMETH.Moteur.Dis.Distribution_Groupe;
-using COMETH.Moteur.Dis.Distribution_Groupe_ECS;
 using COMETH.Moteur.Dis.Distribution_Intergroupe;
-using COMETH.Moteur.Dis.Distribution_Intergroupe_ECS;
-using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_CTA;
 using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_Groupe;
-using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_Intergroupe;
-using COMETH.Moteur.Projet;
+
 
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Intergroupe;

@@ -1,33 +1,19 @@
 using RT2012.Extensions;
 using RT2012.Extensions.EspaceTampon;
 using RT2012.Extensions.Production_Stockage;
-using COMETH_Data;
-using COMETH.Exceptions;
 using COMETH.Moteur.Gen.Generateur;
-using COMETH.Moteur.Gen.Generateur.Mixte_CM;
-using COMETH.Moteur.Gen.Stockage;
 using System;
 using System.Linq;
-using RentaRo_Lib;
 using COMETH.Moteur.Dis.Distribution_Intergroupe;
-using COMETH.Moteur.Dis.Distribution_Intergroupe_ECS;
 #if FULL_MODEL || RECYCLAGE_MODEL || VEL120
-using COMETH.Recyclage.Loggers;
-using COMETH.Recyclage.Loggers.Production;
 
 #endif
 #if !VEL120
-using GARTARA.COMETH_IO.Data_Json.IO_Data;
-using RT_GestionBesoin;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Bi_service_E_Ch;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Tri_service_E_Ch;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Double_Service;
 
 #endif
 
 
 using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Reversible;
 
 
 using RT2012.Extensions.Distribution_Intergroupe;

@@ -230,7 +230,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             m_Q_req_Ch_Tot_AR = Tmp_Q_req_Ch + m_Q_rep_Ch_h_1;
             m_Q_req_Ch_Tot_SR = Tmp_Q_req_Ch;
 
-            foreach (COMETH.Moteur.Dis.Distribution_Intergroupe.COMETH_Distribution_Intergroupe_Froid Moteur in m_Dist_Primaire_Froid_Collection) Tmp_Q_req_Fr += Moteur.Phi_Sys_Prim;
+            foreach (COMETH.COMETH_Distribution_Intergroupe_Froid Moteur in m_Dist_Primaire_Froid_Collection) Tmp_Q_req_Fr += Moteur.Phi_Sys_Prim;
             // Phi_Sys_Prim is negated for cooling so that negative primary powers give a positive
             // demand total. Example: -3 and -2 give 5. The ratio calculation for cooling relies on
             // the same sign convention.
@@ -366,17 +366,17 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         {
             if (m_Q_req_Fr_Tot_SR > 0)
             {
-                foreach (COMETH.Moteur.Dis.Distribution_Intergroupe.COMETH_Distribution_Intergroupe_Froid Moteur in m_Dist_Primaire_Froid_Collection)
+                foreach (COMETH.COMETH_Distribution_Intergroupe_Froid Moteur in m_Dist_Primaire_Froid_Collection)
                     m_Rat_Bes_Gen_Fr[Moteur.Index] = ((-Moteur.Phi_Sys_Prim) / m_Q_req_Fr_Tot_SR);
             }
             else
             {
-                foreach (COMETH.Moteur.Dis.Distribution_Intergroupe.COMETH_Distribution_Intergroupe_Froid Moteur in m_Dist_Primaire_Froid_Collection)
+                foreach (COMETH.COMETH_Distribution_Intergroupe_Froid Moteur in m_Dist_Primaire_Froid_Collection)
                     m_Rat_Bes_Gen_Fr[Moteur.Index] = m_Rat_Surf_Dess_Fr[Moteur.Index];
             }
 
             foreach (Int32 Id_Groupe in m_List_Gr_Fr) m_Rat_Bes_gr_Fr[Id_Groupe] = 0;
-            foreach (COMETH.Moteur.Dis.Distribution_Intergroupe.COMETH_Distribution_Intergroupe_Froid Moteur in m_Dist_Primaire_Froid_Collection)
+            foreach (COMETH.COMETH_Distribution_Intergroupe_Froid Moteur in m_Dist_Primaire_Froid_Collection)
             {
                 foreach (KeyValuePair<Int32, Double> item in Moteur.Ges_Reg_Primaire_Froid.Rat_Bes_Gr)
                     m_Rat_Bes_gr_Fr[item.Key] += item.Value * m_Rat_Bes_Gen_Fr[Moteur.Index];
@@ -449,7 +449,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         protected void Indicateur_Relance_Fr()
         {
             m_Irelance_Fr = false;
-            foreach (COMETH.Moteur.Dis.Distribution_Intergroupe.COMETH_Distribution_Intergroupe_Froid Moteur in m_Dist_Primaire_Froid_Collection)
+            foreach (COMETH.COMETH_Distribution_Intergroupe_Froid Moteur in m_Dist_Primaire_Froid_Collection)
             {
                 // For cooling, only each primary regulation's own Irelance flag is checked.
                 if (Moteur.Ges_Reg_Primaire_Froid.Irelance)

@@ -1,11 +1,5 @@
-using ATH2012_Calculs_Et_Traitements.Tableaux;
 using RT2012.Extensions;
-using RT2012.Extensions.Climatisation;
-using RT2012.Extensions.EnergieSources;
 using RT2012.Extensions.EspaceTampon;
-using RT2012.Extensions.Resultats;
-using RT2012.Extensions.Resultats.Moteur;
-using RT2012.Extensions.Resultats.Moteurs.Data;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -200,8 +194,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 foreach (int i in m_List_Pos_Gen_Ecs)//base sum
                 {
                     IMoteur_Generateur generateur = this.m_Generateur_Collection[i];
-                    if (generateur is Sto.Eau_Chaude.COMETH_Assemblage_Ballon)
-                        (generateur as Sto.Eau_Chaude.COMETH_Assemblage_Ballon).Id_encl_e = 1;
+                    if (generateur is COMETH.COMETH_Assemblage_Ballon)
+                        (generateur as COMETH.COMETH_Assemblage_Ballon).Id_encl_e = 1;
                     if (!m_generateurs_en_froid.Contains(generateur))
                         sum_Per_Rdim += m_Rat_Pngen_Ecs[i];
                 }
@@ -235,8 +229,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 foreach (int i in m_List_Pos_Gen_Ecs)//distribute
                 {
                     IMoteur_Service_ECS generateur = this.m_Generateur_Collection[i] as IMoteur_Service_ECS;
-                    if (generateur is Sto.Eau_Chaude.COMETH_Assemblage_Ballon)
-                        (generateur as Sto.Eau_Chaude.COMETH_Assemblage_Ballon).Id_encl_e = 0;
+                    if (generateur is COMETH.COMETH_Assemblage_Ballon)
+                        (generateur as COMETH.COMETH_Assemblage_Ballon).Id_encl_e = 0;
                 }
             }
                 
@@ -431,7 +425,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                                 Current_Rdim -= (generateur as IMoteur_Service_ECS).R_fonctecs;
                             // A generator fully used for hot water (Current_Rdim <= 0) is skipped
                             // in heating, except for storage tank assemblies, which always run.
-                            if (Current_Rdim > 0|| generateur is Sto.Eau_Chaude.COMETH_Assemblage_Ballon)
+                            if (Current_Rdim > 0|| generateur is COMETH.COMETH_Assemblage_Ballon)
                             {
                                 N_Rdim = 1;
                                 if (m_Nb_Assemblage_Generateurs_Base_Appoint.ContainsKey(generateur))
@@ -519,8 +513,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 foreach (int i in m_List_Pos_Gen_Ecs)
                 {
                     IMoteur_Generateur generateur = this.m_Generateur_Collection[i];
-                    if (generateur is Sto.Eau_Chaude.COMETH_Assemblage_Ballon)
-                        (generateur as Sto.Eau_Chaude.COMETH_Assemblage_Ballon).Id_encl_e = 1;//dans le cas d'une implantation Enclosed des générateurs pour les ballons, il faut remettre l'emplacement d'appel à 1.
+                    if (generateur is COMETH.COMETH_Assemblage_Ballon)
+                        (generateur as COMETH.COMETH_Assemblage_Ballon).Id_encl_e = 1;//dans le cas d'une implantation Enclosed des générateurs pour les ballons, il faut remettre l'emplacement d'appel à 1.
 
                     if (!m_generateurs_en_froid.Contains(generateur))
                     {
@@ -531,7 +525,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                             // Pour libérer la machine d'un contexte d'attribution neuf. Intervient si le générateur n'a pas de besoin en échauffement : invitation à basculement sur chauffage pour solaire thermo.
                             (generateur as IMoteur_Service_ECS).IdEcs_Seul == 1 ||
                             // Pour assurer le bon potentiel ECS. Intervient si Q_req = 0 et le ballon de stockage est le premier de cascade. La consigne ECS est maintenue à la pdc recirculation de réseau par contre.
-                            generateur is Sto.Eau_Chaude.COMETH_Assemblage_Ballon ||
+                            generateur is COMETH.COMETH_Assemblage_Ballon ||
                             // Pour plancher chauffant et équipeemnt avec effacement semi-centralisé 
                             generateur is Production_Stockage.IMoteur_Production_Stockage)
                         {
@@ -552,8 +546,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 foreach (int i in m_List_Pos_Gen_Ecs)//distribute
                 {
                     IMoteur_Service_ECS generateur = this.m_Generateur_Collection[i] as IMoteur_Service_ECS;
-                    if (generateur is Sto.Eau_Chaude.COMETH_Assemblage_Ballon)
-                        (generateur as Sto.Eau_Chaude.COMETH_Assemblage_Ballon).Id_encl_e = 0;
+                    if (generateur is COMETH.COMETH_Assemblage_Ballon)
+                        (generateur as COMETH.COMETH_Assemblage_Ballon).Id_encl_e = 0;
                 }
             }
             // In the non-enclosed branch this keeps the full demand, so all the hot water is
@@ -688,8 +682,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 foreach (int i in m_List_Pos_Gen_Ecs)
                 {
                     IMoteur_Generateur generateur = this.m_Generateur_Collection[i];
-                    if (generateur is Sto.Eau_Chaude.COMETH_Assemblage_Ballon)
-                        (generateur as Sto.Eau_Chaude.COMETH_Assemblage_Ballon).Id_encl_e = 1;//dans le cas d'une implantation Enclosed des générateurs pour les ballons, il faut remettre l'emplacement d'appel à 1.
+                    if (generateur is COMETH.COMETH_Assemblage_Ballon)
+                        (generateur as COMETH.COMETH_Assemblage_Ballon).Id_encl_e = 1;//dans le cas d'une implantation Enclosed des générateurs pour les ballons, il faut remettre l'emplacement d'appel à 1.
 
                     if (Q_req < generateur.Data.Rdim * this.m_Pngen_Ecs[k + 1])
                         m_Nb_Basculements_Generateurs[generateur] = Math.Max(0, (m_Nb_Basculements_Generateurs[generateur] - 1));
@@ -712,8 +706,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 foreach (int i in m_List_Pos_Gen_Ecs)//distribute
                 {
                     IMoteur_Service_ECS generateur = this.m_Generateur_Collection[i] as IMoteur_Service_ECS;
-                    if (generateur is Sto.Eau_Chaude.COMETH_Assemblage_Ballon)
-                        (generateur as Sto.Eau_Chaude.COMETH_Assemblage_Ballon).Id_encl_e = 0;
+                    if (generateur is COMETH.COMETH_Assemblage_Ballon)
+                        (generateur as COMETH.COMETH_Assemblage_Ballon).Id_encl_e = 0;
                 }
             }
             this.m_Q_rep_Ecs = Q_rep;

@@ -1,21 +1,10 @@
 using System;
 using System.Collections.Generic;
-using COMETH.Moteur.Choix;
 using COMETH.Moteur.Dis.Distribution_Intergroupe;
-using COMETH.Moteur.Dis.Distribution_Intergroupe_ECS;
-using COMETH.Moteur.Ein.Saisons;
 using RT2012.Extensions;
-using RT2012.Extensions.Cadenceur;
-using RT2012.Extensions.Choix;
 using RT2012.Extensions.EspaceTampon;
 using COMETH.Data.Sortie.Gen.Data_Gestion_Regulation_Generation;
 using COMETH.Moteur.Gen.Generateur;
-using COMETH.Data.Dimensionnement.Gen.Data_Gestion_Regulation_Generation;
-using COMETH.Data.BesoinsEnergetiques.Gen.Data_Gestion_Regulation_Generation;
-using COMETH.Data.Sortie.Gen.Data_Gestion_Regulation_Generation.Data_COMETH_Gest_Reg_Gen_Data_Sortie_Besoins_Generateurs_BEnergetiques_Dim_Ch_Froid;
-using COMETH.Data.Sortie.Gen.Data_Gestion_Regulation_Generation.Data_COMETH_Gest_Reg_Gen_Data_Sortie_Besoins_Generateurs_BEnergetiques_Ecs_Dim_Ch_Froid;
-using COMETH.Data.Sortie.Gen.Data_Gestion_Regulation_Generation.Data_COMETH_Gest_Reg_Gen_Data_Sortie_Besoins_Generateurs_BEnergetiques_Ecs_Dim_Ch_Froid.Data_COMETH_Gest_Reg_Gen_Data_Sortie_Besoins_Generateurs_BEnergetiques_Ecs_Groupe_Dim_Ch_Froid;
-using COMETH.Data.Sortie.Gen.Data_Gestion_Regulation_Generation.Data_COMETH_Gest_Reg_Gen_Data_Sortie_Besoins_Generateurs_BEnergetiques_Dim_Ch_Froid.Data_COMETH_Gest_Reg_Gen_Data_Sortie_Besoins_Generateurs_BEnergetiques_Groupe_Dim_Ch_Froid;
 
 namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 {
@@ -208,25 +197,25 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         (vgenerateurs as COMETH.Moteur.Sto.Eau_Chaude.COMETH_Assemblage_Ballon_Base_et_Appoint).Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[0].theta_ch_max = m_Dist_Primaire_Chaud_Collection.Theta_Max_Ch;
                     }
                 }
-                else if (vgenerateurs is COMETH.Moteur.Sto.Eau_Chaude.COMETH_Assemblage_Ballon_AS_Instantane)
+                else if (vgenerateurs is COMETH.COMETH_Assemblage_Ballon_AS_Instantane)
                 {
                     // Single-thermostat handling: both limits are written to thermostat 0.
                     if (m_Dist_Primaire_ECS_Collection.Count > 0)
-                        (vgenerateurs as COMETH.Moteur.Sto.Eau_Chaude.COMETH_Assemblage_Ballon_AS_Instantane).Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[0].theta_ecs_max = m_Dist_Primaire_ECS_Collection.Max_Theta_moy;
+                        (vgenerateurs as COMETH.COMETH_Assemblage_Ballon_AS_Instantane).Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[0].theta_ecs_max = m_Dist_Primaire_ECS_Collection.Max_Theta_moy;
                     if (m_Dist_Primaire_Chaud_Collection.Count > 0)
-                        (vgenerateurs as COMETH.Moteur.Sto.Eau_Chaude.COMETH_Assemblage_Ballon_AS_Instantane).Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[0].theta_ch_max = m_Dist_Primaire_Chaud_Collection.Theta_Max_Ch;
+                        (vgenerateurs as COMETH.COMETH_Assemblage_Ballon_AS_Instantane).Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[0].theta_ch_max = m_Dist_Primaire_Chaud_Collection.Theta_Max_Ch;
                 }
-                else if (vgenerateurs is COMETH.Moteur.Sto.Eau_Chaude.COMETH_Assemblage_Ballon_AS_Ballon)
+                else if (vgenerateurs is COMETH.COMETH_Assemblage_Ballon_AS_Ballon)
                 {
                     // Same pattern as the two-stage assembly: the DHW maximum goes to thermostats
                     // 0 and 1, and the heating maximum goes to thermostat 0 only.
                     if (m_Dist_Primaire_ECS_Collection.Count > 0)
                     {
-                        (vgenerateurs as COMETH.Moteur.Sto.Eau_Chaude.COMETH_Assemblage_Ballon_AS_Ballon).Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[0].theta_ecs_max = m_Dist_Primaire_ECS_Collection.Max_Theta_moy;
-                        (vgenerateurs as COMETH.Moteur.Sto.Eau_Chaude.COMETH_Assemblage_Ballon_AS_Ballon).Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[1].theta_ecs_max = m_Dist_Primaire_ECS_Collection.Max_Theta_moy;
+                        (vgenerateurs as COMETH.COMETH_Assemblage_Ballon_AS_Ballon).Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[0].theta_ecs_max = m_Dist_Primaire_ECS_Collection.Max_Theta_moy;
+                        (vgenerateurs as COMETH.COMETH_Assemblage_Ballon_AS_Ballon).Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[1].theta_ecs_max = m_Dist_Primaire_ECS_Collection.Max_Theta_moy;
                     }
                     if (m_Dist_Primaire_Chaud_Collection.Count > 0)
-                        (vgenerateurs as COMETH.Moteur.Sto.Eau_Chaude.COMETH_Assemblage_Ballon_AS_Ballon).Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[0].theta_ch_max = m_Dist_Primaire_Chaud_Collection.Theta_Max_Ch;
+                        (vgenerateurs as COMETH.COMETH_Assemblage_Ballon_AS_Ballon).Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[0].theta_ch_max = m_Dist_Primaire_Chaud_Collection.Theta_Max_Ch;
                 }
                 else if (vgenerateurs is COMETH.Moteur.Sto.Eau_Chaude.COMETH_Assemblage_Ballon_SSC_ap_ch_Independant)
                 {

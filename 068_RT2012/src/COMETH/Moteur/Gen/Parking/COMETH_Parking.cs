@@ -5,7 +5,6 @@ using COMETH.Data;
 using RT2012.Extensions;
 using System.Linq;
 using COMETH.Data.Sortie.Data_Parking;
-using CLC.Export;
 
 #endregion
 
@@ -14,7 +13,7 @@ namespace COMETH.Moteur.Gen.Parking
     /// <summary>
     /// Classe interne au moteur regroupant les caracteristiques d'un parking
     /// </summary>
-    internal class COMETH_Parking : COMETH_Objet
+    public class COMETH_Parking : COMETH_Objet
     {
 
         private delegate void Calcul_Consommation_Horaire_Ventilateur();

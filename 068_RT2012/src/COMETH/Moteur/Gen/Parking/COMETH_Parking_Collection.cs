@@ -2,7 +2,6 @@
 
 using COMETH.Data;
 using RT2012.Extensions;
-using COMETH.Exceptions;
 
 #endregion
 
@@ -12,7 +11,7 @@ namespace COMETH.Moteur.Gen.Parking
     /// Cette classe permet de stocker les parkings. 
     /// Cette classe herite de la classe COMETH_Collection_Base.
     /// </summary>
-    internal class COMETH_Parking_Collection : COMETH_Collection_Base<COMETH_Parking>
+    public class COMETH_Parking_Collection : COMETH_Collection_Base<COMETH_Parking>
     {
     }
 }

@@ -2,9 +2,7 @@
 
 using System;
 
-using COMETH.Exceptions;
 using COMETH.Moteur.Gen;
-using COMETH.Data.Entree.Sto.Data_Eau_Chaude;
 using COMETH.Data.Sortie.Sto.Data_Assemblage_Ballon_Autre;
 using RT2012.Extensions;
 

@@ -2,12 +2,7 @@ using System;
 using RT2012.Extensions;
 using System.Collections.Generic;
 
-using COMETH.Moteur._Outil;
-using COMETH.Data.Entree._Outil;
 
-using COMETH.Data.Entree.Sto;
-using COMETH.Moteur.Sto.Base.I_Module;
-using COMETH.Data.Entree.Sto.Data_Eau_Chaude;
 
 using COMETH.Data.Sortie.Sto;
 using COMETH.Data.Sortie.Sto.Data_Assemblage_Ballon_Autre;

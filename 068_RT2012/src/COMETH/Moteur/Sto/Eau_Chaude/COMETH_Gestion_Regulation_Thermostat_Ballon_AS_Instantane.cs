@@ -2,6 +2,7 @@ using RT2012.Extensions;
 using RT2012.Extensions.Production_Stockage;
 using System;
 using System.Linq;
+using RT2012;
 
 namespace COMETH.Moteur.Sto.Eau_Chaude
 {

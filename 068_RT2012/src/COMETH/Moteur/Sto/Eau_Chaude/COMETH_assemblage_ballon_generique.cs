@@ -1,9 +1,7 @@
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Data.Entree.Sto.Data_Eau_Chaude;
 using COMETH.Data.Sortie.Gen.Data_Boucle_Solaire;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 using COMETH.Data.Sortie.Sto.Data_Assemblage_Ballon_Generique;
-using COMETH.Exceptions;
 using COMETH.Moteur.Gen.Generateur;
 using COMETH.Moteur.Gen.Generation;
 using RT2012.Extensions.Production_Stockage;
@@ -15,7 +13,7 @@ using System.Linq;
 
 namespace COMETH.Moteur.Sto.Eau_Chaude
 {
-    class COMETH_Assemblage_Ballon_Generique : COMETH_Objet
+    public class COMETH_Assemblage_Ballon_Generique : COMETH_Objet
     {
 
         #region Variables privees

@@ -11,7 +11,7 @@ namespace COMETH.Moteur.Ven.Puits_Hydraulique
     /// Water-loop ground exchanger: each hour it sets the loop flow by outdoor-temperature
     /// hysteresis, then the outlet temperature and pump consumption.
     /// </summary>
-    class COMETH_Puits_Hydraulique : COMETH_Puits
+    public class COMETH_Puits_Hydraulique : COMETH_Puits
     {
         #region Attributs
 

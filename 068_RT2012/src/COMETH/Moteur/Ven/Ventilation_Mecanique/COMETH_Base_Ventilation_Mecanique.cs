@@ -1,15 +1,12 @@
-using RT2012.CommonClimat.Moteur;
 using System;
 using System.Collections.Generic;
 using EC=COMETH.Data.Sortie.Ven.Data_Ventilations_Mecaniques;
-using COMETH.Exceptions;
 using RT2012.Extensions;
-using COMETH.Data.Entree.Ven.Data_Ventilations_Mecaniques;
 
 
 namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 {
-    abstract class COMETH_Base_Ventilation_Mecanique : COMETH_Objet
+    public abstract class COMETH_Base_Ventilation_Mecanique : COMETH_Objet
     {
         protected delegate void D_Calcul_Params_Rafnoc();
         protected delegate void D_Calcul_Aut_saison();

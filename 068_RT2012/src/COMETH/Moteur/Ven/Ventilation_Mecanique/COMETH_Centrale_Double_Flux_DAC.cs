@@ -3,12 +3,8 @@ using System.Collections.Generic;
 
 using RT2012.Extensions;
 
-using COMETH.Contract;
 using COMETH.Data.Sortie.Ven.Data_Ventilations_Mecaniques;
-using COMETH.Exceptions;
-using COMETH.Moteur.Ven.Puits_Climatique;
 using COMETH.Moteur.Ven.Puits_Hydraulique;
-using COMETH.Moteur.Ven.Ventilation_Specifique;
 using System.Linq;
 
 

@@ -5,11 +5,7 @@ using COMETH;
 using RentaRo;
 using RT2012.Extensions;
 using RT2012.Extensions.EspaceTampon;
-using RT2012.Moteurs;
-using COMETH.Moteur.Ven.Ventilation_Specifique;
-using RT2012.Composants.Ventilation.Systemes;
 using COMETH.Data.Sortie.Ven.Data_Ventilations_Mecaniques;
-using COMETH.Data.Donnee.Ven.Ventilation_Mecanique.Data_Ventilation_Mecanique;
 
 namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 {

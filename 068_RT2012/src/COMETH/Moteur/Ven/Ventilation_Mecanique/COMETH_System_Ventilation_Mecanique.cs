@@ -9,7 +9,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
     /// Base for systems that wrap another ventilation object. Air state, Run_System and consumption
     /// calls are forwarded to m_Systeme.
     /// </summary>
-    internal abstract class COMETH_System_Ventilation_Mecanique : COMETH_Base_Ventilation_Mecanique
+    public abstract class COMETH_System_Ventilation_Mecanique : COMETH_Base_Ventilation_Mecanique
     {
         #region Members
 

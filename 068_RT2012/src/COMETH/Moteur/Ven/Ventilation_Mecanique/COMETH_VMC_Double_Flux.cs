@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using COMETH.Data.Sortie.Ven.Data_Ventilations_Mecaniques;
-using COMETH.Moteur.Ven.Puits_Climatique;
 using COMETH.Moteur.Ven.Puits_Hydraulique;
 using RT2012.Extensions;
 

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.ComponentModel.Composition;
 using System.Linq;
 using RT2012;
-using COMETH.Moteur.Ge_Th;
 
 using RT2012.Extensions;
 

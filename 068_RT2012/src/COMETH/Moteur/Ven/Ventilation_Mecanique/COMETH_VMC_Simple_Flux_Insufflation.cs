@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using System.ComponentModel.Composition;
 using System.Linq;
 using RT2012;
-using COMETH.Moteur.Ge_Th;
-using COMETH.Moteur.Ven.Puits_Climatique;
 using COMETH.Moteur.Ven.Puits_Hydraulique;
 
 using RT2012.Extensions;

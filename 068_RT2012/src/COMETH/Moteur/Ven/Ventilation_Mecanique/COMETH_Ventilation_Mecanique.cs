@@ -8,7 +8,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
     /// <summary>
     /// Classe correspondant à la ventilation mécanique. Et qui est dérivée en versions spécialisées.
     /// </summary>
-    internal abstract class COMETH_Ventilation_Mecanique : COMETH_Base_Ventilation_Mecanique, IMoteur_Ventilation_Mecanique, IMoteur_Element_Systeme_Connecte_Espace_Tampon
+    public abstract class COMETH_Ventilation_Mecanique : COMETH_Base_Ventilation_Mecanique, IMoteur_Ventilation_Mecanique, IMoteur_Element_Systeme_Connecte_Espace_Tampon
     {
         #region Members
 

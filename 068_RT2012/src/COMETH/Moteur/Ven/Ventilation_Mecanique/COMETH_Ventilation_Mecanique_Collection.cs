@@ -7,7 +7,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
     /// Typed collection of mechanical ventilation engine objects. All behaviour comes from the base
     /// collection.
     /// </summary>
-    internal class COMETH_Ventilation_Mecanique_Collection : COMETH_Collection_Base<IMoteur_Ventilation_Mecanique>
+    public class COMETH_Ventilation_Mecanique_Collection : COMETH_Collection_Base<IMoteur_Ventilation_Mecanique>
     {
         #region Constructor
         public COMETH_Ventilation_Mecanique_Collection() : base()

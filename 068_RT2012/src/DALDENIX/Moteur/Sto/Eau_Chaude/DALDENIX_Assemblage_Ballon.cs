@@ -1,11 +1,6 @@
 using System;
 
-using DALDENIX.Moteur.Gen;
 
-using DALDENIX.Data.Sortie.Gen.Data_Generateur;
-using DALDENIX.Data.Entree.Sto.Data_Eau_Chaude;
-using DALDENIX.Moteur.Gen.Generateur;
-using DALDENIX.Exceptions;
 using RT2012.Extensions;
 using RT2012.Extensions.Production_Stockage;
 

@@ -1,11 +1,5 @@
 using System;
 
-using DALDENIX.Data.Sortie.Gen.Data_Generateur;
-using DALDENIX.Data.Sortie.Sto.Data_Assemblage_Ballon_Autre;
-using DALDENIX.Exceptions;
-using DALDENIX.Outils;
-using DALDENIX.Data.Entree.Sto.Data_Eau_Chaude;
-using DALDENIX.Moteur.Gen.Generateur;
 using RT2012.Extensions;
 
 namespace DALDENIX.Moteur.Sto.Eau_Chaude

@@ -1,4 +1,3 @@
-using DALDENIX.Data.Entree.Sto.Data_Echangeur_Ballon;
 
 namespace DALDENIX.Moteur.Sto.Echangeur_Ballon
 {

@@ -1,7 +1,6 @@
 using System;
 using System.Linq;
 
-using DALDENIX.Data.Entree.Sto.Data_Echangeur_Ballon;
 
 namespace DALDENIX.Moteur.Sto.Echangeur_Ballon
 {

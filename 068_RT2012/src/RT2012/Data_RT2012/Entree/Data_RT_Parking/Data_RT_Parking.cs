@@ -4,7 +4,6 @@ using System.Runtime.Serialization;
 using System.Xml.Serialization;
 using System.ComponentModel;
 using RentaRo;
-using RentaRo.RentaRo_Definition;
 using RT2012.Extensions;
 using System.Runtime.InteropServices;
 

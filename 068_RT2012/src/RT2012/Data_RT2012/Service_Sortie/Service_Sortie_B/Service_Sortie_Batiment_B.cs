@@ -3,6 +3,7 @@ using RT2012.Sortie.RT_Data_Sortie_B;
 using RT2012.Sortie.RT_Data_Sortie_Periodique;
 using System;
 using System.Xml.Linq;
+using RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B;
 
 namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
 {

@@ -61,21 +61,21 @@ namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
             XElement O_B_Ch_mois = new XElement("O_B_Ch_mois");
             // Each monthly list becomes a wrapper with one child per entry, kept in list order. An
             // empty list still emits the wrapper, and a null list throws.
-            foreach (RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Groupe_B.O_B_Ch_mois)
+            foreach (RT2012.Sortie.RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Groupe_B.O_B_Ch_mois)
                 O_B_Ch_mois.Add(new Service_Sortie_Periodique.Service_Sortie_Mensuelle().CreeXMLElementAPartirDe(s_mensuelle));
             result.Add(O_B_Ch_mois);
 
             //O_B_Fr_mois
             XElement O_B_Fr_mois = new XElement("O_B_Fr_mois");
             // Cooling months use the same wrapper rule as heating.
-            foreach (RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Groupe_B.O_B_Fr_mois)
+            foreach (RT2012.Sortie.RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Groupe_B.O_B_Fr_mois)
                 O_B_Fr_mois.Add(new Service_Sortie_Periodique.Service_Sortie_Mensuelle().CreeXMLElementAPartirDe(s_mensuelle));
             result.Add(O_B_Fr_mois);
 
             //O_B_Ecl_mois
             XElement O_B_Ecl_mois = new XElement("O_B_Ecl_mois");
             // Lighting months use the same rule, which keeps the heating, cooling, lighting order.
-            foreach (RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Groupe_B.O_B_Ecl_mois)
+            foreach (RT2012.Sortie.RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Groupe_B.O_B_Ecl_mois)
                 O_B_Ecl_mois.Add(new Service_Sortie_Periodique.Service_Sortie_Mensuelle().CreeXMLElementAPartirDe(s_mensuelle));
             result.Add(O_B_Ecl_mois);
 
@@ -93,7 +93,7 @@ namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
             // The Bbio points list is written between the yearly totals and the access flags. The
             // enum fields above are written as their integer values, and the boolean flags below
             // as 1 or 0.
-            foreach (RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Groupe_B.O_Bbio_pts_mois)
+            foreach (RT2012.Sortie.RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Groupe_B.O_Bbio_pts_mois)
                 O_Bbio_pts_mois.Add(new Service_Sortie_Periodique.Service_Sortie_Mensuelle().CreeXMLElementAPartirDe(s_mensuelle));
             // The three access booleans are each written as 1 or 0 rather than true or false. More
             // than one can be 1, because nothing here checks that they exclude each other.

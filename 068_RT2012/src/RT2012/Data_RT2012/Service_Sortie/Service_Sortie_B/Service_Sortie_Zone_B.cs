@@ -50,7 +50,7 @@ namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
             XElement O_B_Ch_mois = new XElement("O_B_Ch_mois");
             // Each monthly list becomes a wrapper holding one child per entry. An empty list still
             // produces the wrapper, and a null list throws.
-            foreach (RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Zone_B.O_B_Ch_mois)
+            foreach (RT2012.Sortie.RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Zone_B.O_B_Ch_mois)
                 O_B_Ch_mois.Add(new Service_Sortie_Periodique.Service_Sortie_Mensuelle().CreeXMLElementAPartirDe(s_mensuelle));
             // After this point, each area is rounded to one decimal and each Q4Pa value and
             // orientation share to two.
@@ -59,7 +59,7 @@ namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
             //O_B_Fr_mois
             XElement O_B_Fr_mois = new XElement("O_B_Fr_mois");
             // Cooling months use the same wrapper rule.
-            foreach (RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Zone_B.O_B_Fr_mois)
+            foreach (RT2012.Sortie.RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Zone_B.O_B_Fr_mois)
                 O_B_Fr_mois.Add(new Service_Sortie_Periodique.Service_Sortie_Mensuelle().CreeXMLElementAPartirDe(s_mensuelle));
             // Areas, shares and the Surf variants are doubles, so LINQ to XML writes them
             // culture-invariant, with a point as the decimal mark.
@@ -68,7 +68,7 @@ namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
             //O_B_Ecl_mois
             XElement O_B_Ecl_mois = new XElement("O_B_Ecl_mois");
             // Lighting months use the same rule, completing the heating, cooling, lighting order.
-            foreach (RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Zone_B.O_B_Ecl_mois)
+            foreach (RT2012.Sortie.RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Zone_B.O_B_Ecl_mois)
                 O_B_Ecl_mois.Add(new Service_Sortie_Periodique.Service_Sortie_Mensuelle().CreeXMLElementAPartirDe(s_mensuelle));
             // The Hg_es_hiver and H_ values further down go through string.Format with the current
             // culture. Each always shows two decimals, so 0.5 becomes "0.50", and under a French
@@ -88,7 +88,7 @@ namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
             //O_Bbio_pts_mois
             XElement O_Bbio_pts_mois = new XElement("O_Bbio_pts_mois");
             // The Bbio points list comes before the surfaces S_CE1, S_CE2 and S_Clim.
-            foreach (RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Zone_B.O_Bbio_pts_mois)
+            foreach (RT2012.Sortie.RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Zone_B.O_Bbio_pts_mois)
                 O_Bbio_pts_mois.Add(new Service_Sortie_Periodique.Service_Sortie_Mensuelle().CreeXMLElementAPartirDe(s_mensuelle));
             // The yearly Bbio points total follows, rounded to one decimal with the to-even rule.
             result.Add(O_Bbio_pts_mois);

@@ -1,6 +1,5 @@
 using System;
 using System.Xml.Linq;
-using RT2012.Data_RT2012.Entite;
 using RT2012.Data_RT2012.Sortie.Data_RT_Sortie_C;
 using RT2012.Sortie.RT_Data_Sortie_C;
 using RT2012.Sortie.RT_Data_Sortie_Periodique;

@@ -1,5 +1,4 @@
 using COMETH.Moteur.Constantes;
-using COMETH.Moteur.Gen.Generateurs.Interfaces;
 using RT2012.Extensions;
 
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz;

@@ -1,9 +1,4 @@
-using RT2012.General.Adapters;
-using RT2012.General;
-using CSTB;
-using CSTB.Data;
 using RT2012.Extensions;
-using COMETH.Moteur.Ven.Grille;
 
 namespace COMETH.Data.Entree.Ven.Data_Grille
 {

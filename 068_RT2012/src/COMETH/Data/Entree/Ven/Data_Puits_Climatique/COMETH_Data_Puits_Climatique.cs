@@ -1,9 +1,4 @@
 using RT2012.Extensions;
-using RT2012.General.Adapters;
-using RT2012.General;
-using CSTB;
-using CSTB.Data;
-using COMETH.Moteur.Ven.Puits_Climatique;
 
 namespace COMETH.Data.Entree.Ven.Data_Puits_Climatique
 {

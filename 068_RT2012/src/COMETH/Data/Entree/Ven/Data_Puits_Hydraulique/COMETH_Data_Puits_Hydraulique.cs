@@ -1,9 +1,5 @@
-using CSTB.Data;
-using CSTB;
 
 
-using RT2012.General.Adapters;
-using RT2012.General;
 using RT2012.Extensions;
 
 

@@ -1,6 +1,5 @@
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
 using RT2012.Extensions;
-using RT2012.Extensions.Ventilation_Mecanique;
 
 namespace COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique
 {

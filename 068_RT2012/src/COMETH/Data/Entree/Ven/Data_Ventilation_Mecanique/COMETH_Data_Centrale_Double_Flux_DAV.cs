@@ -2,13 +2,7 @@ using System;
 
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
 using RT2012.Extensions;
-using RT2012.Extensions.Ventilation_Mecanique;
 
-using RT2012.General.Adapters;
-using RT2012.General;
-using CSTB;
-using CSTB.Data;
-using RT2012.General_RT.Enums;
 
 namespace COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique
 {

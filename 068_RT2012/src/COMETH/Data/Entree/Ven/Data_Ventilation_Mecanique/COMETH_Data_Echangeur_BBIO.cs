@@ -1,11 +1,6 @@
-using RT2012.Extensions.Ventilation_Mecanique;
 using RT2012.Extensions;
 
 
-using RT2012.General.Adapters;
-using RT2012.General;
-using CSTB;
-using CSTB.Data;
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
 
 namespace COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique

@@ -1,9 +1,4 @@
-using RT2012.General.Adapters;
-using RT2012.General;
-using CSTB;
-using CSTB.Data;
 using RT2012.Extensions;
-using RT2012.Extensions.Ventilation_Mecanique;
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
 
 namespace COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique

@@ -1,7 +1,3 @@
-using RT2012.General.Adapters;
-using RT2012.General;
-using CSTB;
-using CSTB.Data;
 using RT2012.Extensions;
 
 namespace COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique

@@ -1,11 +1,5 @@
-using COMETH.Moteur.Ven.Ventilation_Naturelle_Hybride;
-using RT2012.General_RT.Enums;
 using RT2012.Extensions;
 
-using RT2012.General.Adapters;
-using RT2012.General;
-using CSTB;
-using CSTB.Data;
 
 namespace COMETH.Data.Entree.Ven.Data_Ventilation_Naturelle_Hybride
 {

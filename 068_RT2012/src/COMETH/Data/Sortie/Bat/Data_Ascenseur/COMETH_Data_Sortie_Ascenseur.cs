@@ -1,5 +1,3 @@
-using RT2012.General.Adapters;
-using COMETH.Moteur.Bat.Systeme;
 
 namespace COMETH.Data.Sortie.Bat.Data_Ascenseur
 {
@@ -8,7 +6,7 @@ namespace COMETH.Data.Sortie.Bat.Data_Ascenseur
     /// values are single values.
     /// </summary>
     public class COMETH_Data_Sortie_Ascenseur
-        : COMETH.Data.Objet.COMETH_Data_Objet_Base
+        : COMETH.COMETH_Data_Objet_Base
     {
         #region Constructeur
 

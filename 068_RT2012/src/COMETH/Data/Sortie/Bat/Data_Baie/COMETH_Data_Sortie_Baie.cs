@@ -1,6 +1,3 @@
-using RT2012.General.Adapters;
-using CSTB.Data;
-using COMETH.Moteur.Bat.Systeme;
 
 namespace COMETH.Data.Sortie.Bat.Data_Baie
 {
@@ -8,7 +5,7 @@ namespace COMETH.Data.Sortie.Bat.Data_Baie
     /// Glazing coefficients for the real tilt, held as single values rather than hourly arrays.
     /// </summary>
     public class COMETH_Data_Sortie_Baie
-        : COMETH.Data.Objet.COMETH_Data_Objet_Base
+        : COMETH.COMETH_Data_Objet_Base
     {
         public COMETH_Data_Sortie_Baie()
         {

@@ -1,6 +1,4 @@
 using RT2012.Extensions;
-using COMETH.Data.Entree.Bat.Data_Batiment.Parois_Optiques;
-using COMETH.Data.Entree.Bat.Data_Batiment.Baie;
 
 
 namespace COMETH.Data.Sortie.Bat.Data_Baie

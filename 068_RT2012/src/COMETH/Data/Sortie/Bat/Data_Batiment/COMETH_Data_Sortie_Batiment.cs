@@ -1,10 +1,7 @@
-using RT2012.General;
-using RT2012.General.Adapters;
 using COMETH.Moteur.Bat.Batiment;
 using COMETH.Data.Sortie.Bat.Data_Ascenseur;
 using COMETH.Data.Sortie.Bat.Data_Zone;
 using COMETH.Data.Sortie.Pv.Data_Onduleur;
-using CSTB.Data;
 
 using COMETH.Data.Sortie.Bat.Data_Espace_Tampon;
 
@@ -19,7 +16,7 @@ namespace COMETH.Data.Sortie.Bat.Data_Batiment
     /// built.
     /// </summary>
     public class COMETH_Data_Sortie_Batiment
-        : COMETH.Data.Objet.COMETH_Data_Objet_Base
+        : COMETH.COMETH_Data_Objet_Base
     {
         private System.Collections.Generic.List<COMETH_Data_Sortie_Ascenseur> m_Data_Sortie_Ascenseur_Collection;
 
@@ -35,7 +32,7 @@ namespace COMETH.Data.Sortie.Bat.Data_Batiment
             this.O_Pec_app = new double[aDuree_Simul];
             this.O_Pvent = new double[aDuree_Simul];
             this.m_Data_Sortie_Zone_Collection = new System.Collections.Generic.List<COMETH.Data.Sortie.Bat.Data_Zone.COMETH_Data_Sortie_Zone>();
-            this.m_Data_Sortie_Onduleur_Collection = new System.Collections.Generic.List<COMETH.Data.Sortie.Pv.Data_Onduleur.COMETH_Data_Sortie_Onduleur>();
+            this.m_Data_Sortie_Onduleur_Collection = new System.Collections.Generic.List<COMETH.COMETH_Data_Sortie_Onduleur>();
             this.O_Q_elecTsus_cons = new double[aDuree_Simul];
             this.m_Data_Sortie_Ascenseur_Collection = new System.Collections.Generic.List<COMETH_Data_Sortie_Ascenseur>();
         }
@@ -105,8 +102,8 @@ namespace COMETH.Data.Sortie.Bat.Data_Batiment
         }
         #endregion
 
-        private System.Collections.Generic.List<COMETH.Data.Sortie.Pv.Data_Onduleur.COMETH_Data_Sortie_Onduleur> m_Data_Sortie_Onduleur_Collection;
-        public System.Collections.Generic.List<COMETH.Data.Sortie.Pv.Data_Onduleur.COMETH_Data_Sortie_Onduleur> Data_Sortie_Onduleur_Collection
+        private System.Collections.Generic.List<COMETH.COMETH_Data_Sortie_Onduleur> m_Data_Sortie_Onduleur_Collection;
+        public System.Collections.Generic.List<COMETH.COMETH_Data_Sortie_Onduleur> Data_Sortie_Onduleur_Collection
         {
             get { return m_Data_Sortie_Onduleur_Collection; }
             set { m_Data_Sortie_Onduleur_Collection = value; }
@@ -114,12 +111,12 @@ namespace COMETH.Data.Sortie.Bat.Data_Batiment
 
         #region Data_Espace_Tampon_Collection
 
-        private System.Collections.Generic.List<COMETH.Data.Sortie.Bat.Data_Espace_Tampon.COMETH_Data_Sortie_Espace_Tampon> m_Data_Sortie_Espace_Tampon_Collection;
+        private System.Collections.Generic.List<COMETH.COMETH_Data_Sortie_Espace_Tampon> m_Data_Sortie_Espace_Tampon_Collection;
         /// <summary>
         /// Unlike the zone, inverter and lift lists, the constructor does not create this list, so
         /// it stays null until it is assigned.
         /// </summary>
-        public System.Collections.Generic.List<COMETH.Data.Sortie.Bat.Data_Espace_Tampon.COMETH_Data_Sortie_Espace_Tampon> Data_Sortie_Espace_Tampon_Collection
+        public System.Collections.Generic.List<COMETH.COMETH_Data_Sortie_Espace_Tampon> Data_Sortie_Espace_Tampon_Collection
         {
             get { return this.m_Data_Sortie_Espace_Tampon_Collection; }
             set { this.m_Data_Sortie_Espace_Tampon_Collection = value; }

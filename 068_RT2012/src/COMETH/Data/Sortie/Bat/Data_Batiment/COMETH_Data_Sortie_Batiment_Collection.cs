@@ -1,6 +1,3 @@
-using COMETH.Data.Entree.Bat.Data_Batiment.Parois_Opaques;
-using COMETH.Data.Entree.Bat.Data_Batiment.Parois_Optiques;
-using COMETH.Data.Entree.Bat.Data_Batiment.BatimentCollectif;
 using RT2012.Extensions;
 
 

@@ -1,9 +1,3 @@
-using RT2012.General;
-using RT2012.General.Adapters;
-using RT2012.General_RT.Enums;
-using COMETH.Moteur.Bat.Brasseurs_Air;
-using CSTB.Data;
-using COMETH.Moteur.Bat.Systeme;
 
 namespace COMETH.Data.Sortie.Bat.Data_Brasseur_Air
 {
@@ -12,7 +6,7 @@ namespace COMETH.Data.Sortie.Bat.Data_Brasseur_Air
     /// simulation duration, so the duration must be known before an instance is built.
     /// </summary>
     public class COMETH_Data_Sortie_Brasseur_Air
-        : COMETH.Data.Objet.COMETH_Data_Objet_Base
+        : COMETH.COMETH_Data_Objet_Base
     {
         public COMETH_Data_Sortie_Brasseur_Air()
         {

@@ -1,5 +1,4 @@
 using RT2012.Extensions;
-using COMETH.Data.Entree.Bat.Data_Espace_Tampon;
 
 namespace COMETH.Data.Sortie.Bat.Data_Espace_Tampon
 {

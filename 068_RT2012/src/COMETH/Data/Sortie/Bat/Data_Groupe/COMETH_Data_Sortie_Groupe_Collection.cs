@@ -1,4 +1,3 @@
-using COMETH.Data.Entree.Bat.Data_Groupe;
 using RT2012.Extensions;
 using COMETH.Data.Sortie.Ven.Data_Ventilations_Mecaniques;
 

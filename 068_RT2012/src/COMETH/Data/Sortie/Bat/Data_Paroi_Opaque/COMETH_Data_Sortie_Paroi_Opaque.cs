@@ -1,6 +1,3 @@
-using RT2012.General.Adapters;
-using CSTB.Data;
-using COMETH.Moteur.Bat.Systeme;
 
 namespace COMETH.Data.Sortie.Bat.Data_Paroi_Opaque
 {
@@ -8,7 +5,7 @@ namespace COMETH.Data.Sortie.Bat.Data_Paroi_Opaque
     /// Opaque wall output holding a single value that is not hourly.
     /// </summary>
     public class COMETH_Data_Sortie_Paroi_Opaque
-        : COMETH.Data.Objet.COMETH_Data_Objet_Base
+        : COMETH.COMETH_Data_Objet_Base
     {
         public COMETH_Data_Sortie_Paroi_Opaque()
         {

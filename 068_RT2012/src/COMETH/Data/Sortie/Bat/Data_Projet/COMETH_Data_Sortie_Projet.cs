@@ -2,7 +2,6 @@ using System.Collections.Generic;
 using COMETH.Data.Sortie.Bat.Data_Batiment;
 using COMETH.Data.Sortie.Gen.Data_Generation;
 using COMETH.Data.Sortie.Pv.Data_Onduleur;
-using COMETH.Data.Sortie.Sto.Data_PCAD;
 using COMETH.Data.Sortie.Data_Parking;
 
 namespace COMETH.Data.Sortie.Bat.Data_Projet

@@ -3,16 +3,11 @@ using System.Xml.Serialization;
 using RentaRo;
 using COMETH.Data.Sortie.Ven.Data_Ventilations_Mecaniques;
 using COMETH.Data.Sortie.Gen.Data_Generation;
-using COMETH.Typologie;
 using COMETH.Data.Sortie.Bat.Data_Batiment;
 using COMETH.Data.Sortie.Bat.Data_Projet;
 using COMETH.Data.Sortie.Bat.Data_Groupe;
 using COMETH.Data.Sortie.Ven.Data_Puits_Hydraulique;
 using COMETH.Data.Sortie.Ven.Data_Puits_Climatique;
-using COMETH.Data.Sortie.Sto.Data_PCAD;
-using COMETH.Data.Sortie.Gen.Data_Dithermie;
-using COMETH.Data.Sortie.EnR.Data_InterfaceReseau;
-using COMETH.Data.Sortie.Gen.Data_PACsRecuperation;
 using COMETH.Data.Sortie.Pv.Data_Onduleur;
 using COMETH.Data.Sortie.Data_Parking;
 

@@ -1,4 +1,3 @@
-using COMETH.Data.Entree.Bat.Data_Batiment.Zones;
 using RT2012.Extensions;
 
 namespace COMETH.Data.Sortie.Bat.Data_Zone

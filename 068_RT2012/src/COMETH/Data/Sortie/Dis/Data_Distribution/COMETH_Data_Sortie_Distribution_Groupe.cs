@@ -1,5 +1,4 @@
 using RentaRo;
-using RT2012.Climatb;
 
 namespace COMETH.Data.Sortie.Dis.Data_Distribution
 {

@@ -1,5 +1,4 @@
 using RentaRo;
-using RT2012.Climatb;
 using COMETH.Data.Sortie.Dis.Data_Gestion_Regulation_Distribution_Intergroupe;
 
 namespace COMETH.Data.Sortie.Dis.Data_Distribution

@@ -1,6 +1,5 @@
 using System.Collections.Generic;
 using RentaRo;
-using RT2012.Climatb;
 
 
 namespace COMETH.Data.Sortie.Dis.Data_Gestion_Regulation_Distribution_Intergroupe

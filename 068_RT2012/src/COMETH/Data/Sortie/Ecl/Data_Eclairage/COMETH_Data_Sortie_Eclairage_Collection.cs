@@ -1,4 +1,3 @@
-using COMETH.Data.Entree.Batiment.GestionScenario;
 using RT2012.Extensions;
 
 namespace COMETH.Data.Sortie.Ecl.Data_Eclairage

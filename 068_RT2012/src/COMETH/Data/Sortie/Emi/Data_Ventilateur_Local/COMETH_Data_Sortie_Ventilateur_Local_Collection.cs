@@ -1,4 +1,3 @@
-using COMETH.Data.Entree.Gen.Data_Generateur.Autre;
 using COMETH.Data.Entree.Gen.Data_Generateur;
 using RT2012.Extensions;
 

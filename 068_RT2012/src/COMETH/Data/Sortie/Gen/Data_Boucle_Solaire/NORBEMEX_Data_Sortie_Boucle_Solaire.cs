@@ -5,7 +5,7 @@ namespace COMETH.Data.Sortie.Gen.Data_Boucle_Solaire
     /// <summary>
     /// Tracks the pairing between an output solar loop and the extension engine bound to it.
     /// </summary>
-    interface NORBEMEX_Data_Sortie_Boucle_Solaire
+    public interface NORBEMEX_Data_Sortie_Boucle_Solaire
     {
         /// <summary>
         /// Associe sa boucle solaire tampon par le moteur

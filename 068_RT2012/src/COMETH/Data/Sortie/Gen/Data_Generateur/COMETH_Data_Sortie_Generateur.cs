@@ -1,5 +1,4 @@
 using RentaRo;
-using RentaRo.Temporel;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using System;

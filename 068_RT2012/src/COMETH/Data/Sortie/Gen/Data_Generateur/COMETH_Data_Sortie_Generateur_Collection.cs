@@ -1,7 +1,6 @@
 using COMETH.Data.Entree.Gen.Data_Generateur;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT;
-using COMETH.Data.Sortie.Gen.Data_Generateur.Thermodynamique;
 using RT2012.Extensions;
 
 

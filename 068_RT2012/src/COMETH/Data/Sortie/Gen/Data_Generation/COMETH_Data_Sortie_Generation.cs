@@ -1,5 +1,4 @@
 using RentaRo;
-using RT2012.Climatb;
 using COMETH.Data.Sortie.Gen.Data_Gestion_Regulation_Generation;
 
 namespace COMETH.Data.Sortie.Gen.Data_Generation

@@ -2,7 +2,6 @@ using COMETH.Data.Entree.Gen.Data_Generateur;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT;
 using RT2012.Extensions;
-using COMETH.Data.Sortie.Gen.Batterie;
 
  
 namespace COMETH.Data.Sortie.Gen.Data_Generation

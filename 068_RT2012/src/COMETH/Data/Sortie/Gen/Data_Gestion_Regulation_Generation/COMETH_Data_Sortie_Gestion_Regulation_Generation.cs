@@ -1,7 +1,5 @@
 using RentaRo;
-using RT2012.Climatb;
 using System.Collections.Generic;
-using COMETH.Algo.Gen.Gestion_Regulation_Generation.Immeuble;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 using COMETH.Data.Sortie.Sto.Data_Assemblage_Ballon_AS_Instantane;
 using COMETH.Data.Sortie.Sto.Data_Assemblage_Ballon_Autre;

@@ -1,5 +1,4 @@
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz;
-using COMETH.Data.Entree.Gen.Data_Source_Amont;
 
 using RT2012.Extensions;
 

@@ -1,5 +1,4 @@
 using COMETH.Data.Sortie.Pv;
-using COMETH.Data.Entree.Pv.Data_Onduleur;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique;
 using COMETH.Data.Entree.Gen.Data_Generateur;
 using COMETH.Data.Sortie.Gen.Data_Generateur;

@@ -1,4 +1,3 @@
-using COMETH.Data.Entree.Cst;
 using RT2012.Extensions;
 
 namespace COMETH.Data.Sortie.Sto.Data_Assemblage_Ballon_Autre

@@ -1,6 +1,4 @@
-using COMETH.Data.Entree.Ven.Puits_Climatique;
 using RT2012.Extensions;
-using COMETH.Data.Entree.Bat.Data_Groupe.Ventilation;
 
 namespace COMETH.Data.Sortie.Ven.Data_Puits_Climatique
 {

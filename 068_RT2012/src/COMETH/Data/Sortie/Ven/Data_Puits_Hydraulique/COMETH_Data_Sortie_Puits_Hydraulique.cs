@@ -1,4 +1,3 @@
-using RT2012.Climatb;
 
 
 namespace COMETH.Data.Sortie.Ven.Data_Puits_Hydraulique

@@ -1,5 +1,4 @@
 using RentaRo;
-using RT2012.Climatb;
 using System;
 using System.Xml.Serialization;
 using RT2012.Extensions;

@@ -1,12 +1,8 @@
 using COMETH.Data.Sortie.Ven;
-using COMETH.Data.Entree.Ven.Ventilation_Mecanique;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique;
 using COMETH.Data.Entree.Gen.Data_Generateur;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 using RT2012.Extensions;
-using COMETH.Moteur.Ven.Auxiliaire_Recuperateur;
-using COMETH.Data.Entree.Bat.Data_Groupe.Ventilation;
-using COMETH.Data.Entree.Ven.Auxilliaire_Recuperateur_Urbain;
 
 
 namespace COMETH.Data.Sortie.Ven.Data_Ventilations_Mecaniques

@@ -1,8 +1,5 @@
 using RentaRo;
 using RT2012;
-using RT2012.Climatb;
-using RT2012.Physics;
-using RT2012.Ventilation;
 using RT2012.Extensions;
 
 namespace COMETH.Data.Sortie.Ven.Data_Ventilations_Mecaniques
@@ -11,7 +8,7 @@ namespace COMETH.Data.Sortie.Ven.Data_Ventilations_Mecaniques
     /// The arrays hold one slot per simulation step and are sized from Cadenceur.Duree_Simul when
     /// the object is built, so the simulation length must be known before construction.
     /// </summary>
-    class COMETH_Data_Sortie_Ventilation_Naturelle_Hybride : COMETH_Data_Objet_Base, NORBEMEX_Data_Sortie_Ventilation_Mecanique
+    public class COMETH_Data_Sortie_Ventilation_Naturelle_Hybride : COMETH_Data_Objet_Base, NORBEMEX_Data_Sortie_Ventilation_Mecanique
     {
         #region Variables
 

@@ -1,5 +1,3 @@
-using RT2012.Climatb;
-using RT2012.CRE;
 
 namespace COMETH.Data.Sortie.Ven.Grille
 {

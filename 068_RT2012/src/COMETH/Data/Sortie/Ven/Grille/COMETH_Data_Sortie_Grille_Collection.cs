@@ -1,9 +1,4 @@
-using COMETH.Data.Entree.Ven.Grille;
-using COMETH.Data.Entree.Bat.Data_Groupe.Ventilation;
 using RT2012.Extensions;
-using COMETH.Moteur.Ein.Interfaces;
-using COMETH.Data.Sortie.Ven.Data_Ventilateur_Local;
-using COMETH.Data.Entree.Ven.Ventilateur_Local;
 namespace COMETH.Data.Sortie.Ven.Grille
 {
     /// <summary>

@@ -5,7 +5,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
     /// in their constructor by setting Calcul_Position_Protection_Mobile_Mode, which must be
     /// non-null before the hourly call.
     /// </summary>
-    internal abstract class COMETH_CTRL_Gestion_Manu_PM : COMETH_Objet, NORBEMEX_CTRL_Gestion_Manu_PM
+    public abstract class COMETH_CTRL_Gestion_Manu_PM : COMETH_Objet, NORBEMEX_CTRL_Gestion_Manu_PM
     {
         protected bool m_PM2;
         protected bool m_Is_PM2_active;

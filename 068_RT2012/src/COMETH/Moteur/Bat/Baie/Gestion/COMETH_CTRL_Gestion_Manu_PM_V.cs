@@ -7,7 +7,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
     /// Manual controller for the V family: picks ThBC or ThE behaviour from the climate calculation
     /// mode and reads its rates from the occupied and unoccupied tables by row and column.
     /// </summary>
-    internal class COMETH_CTRL_Gestion_Manu_PM_V :COMETH_CTRL_Gestion_Manu_PM
+    public class COMETH_CTRL_Gestion_Manu_PM_V :COMETH_CTRL_Gestion_Manu_PM
     {
         protected double m_op_lim_manu_v;
         protected double[,] m_M_Rprot1_Man_Occ_v;

@@ -1,7 +1,6 @@
 using COMETH.Moteur.Constantes;
 using COMETH.Moteur.Bat.Inertie;
 using COMETH.Moteur.Bat.Enveloppe;
-using COMETH.Moteur.Bat.RC.Erreurs;
 
 namespace COMETH.Moteur.Bat.RC.Resistance
 {

@@ -3,12 +3,10 @@ using System.Linq;
 
 using RT2012.Extensions.Enums;
 
-using COMETH.Data_Lib;
 
 using COMETH.Moteur.Emi.Emetteur;
 using COMETH.Moteur.Dis.Distribution_Intergroupe;
 using COMETH.Moteur.Bat.Groupe;
-using COMETH.Moteur.Dis.Caracteristique_Distribution_Groupe;
 
 namespace COMETH.Moteur.Dis.Distribution_Groupe.Gestion_Regulation_Groupe
 {
@@ -17,7 +15,7 @@ namespace COMETH.Moteur.Dis.Distribution_Groupe.Gestion_Regulation_Groupe
     /// secondary network. The strategies are chosen once, in the constructor, from the copied
     /// settings.
     /// </summary>
-    abstract class COMETH_Gestion_Regulation_Groupe : COMETH_Objet
+    public abstract class COMETH_Gestion_Regulation_Groupe : COMETH_Objet
     {
         #region Attribut
 

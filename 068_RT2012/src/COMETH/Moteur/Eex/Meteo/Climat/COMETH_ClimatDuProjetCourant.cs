@@ -3,7 +3,7 @@ using System.Linq;
 using System.Text;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions;
-using COMETH.ExtensionsManager;
+
 using RT2012;
 using COMETH.Moteur.Cadenceur;
 using RentaRo;

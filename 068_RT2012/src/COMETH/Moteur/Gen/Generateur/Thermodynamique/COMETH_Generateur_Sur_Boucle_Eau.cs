@@ -1,7 +1,4 @@
 using COMETH.Data.Entree.Gen.Data_Generateur;
-using COMETH.Moteur.Gen.Generateur.Sopra;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modele_Perf;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Reversible;
 using RT2012.Extensions;
 
 namespace COMETH.Moteur.Gen.Generateur.Thermodynamique

@@ -1,25 +1,18 @@
 #region
 
 using COMETH.Data;
-using COMETH.Exceptions;
 using COMETH.Moteur.Gen.Generateur;
 using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Chauffage;
 using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Froid;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Reversible;
 using RT2012.Extensions;
-using CLC.Export;
-using COMETH.Outils.Math;
 using COMETH.Data.Entree.Data_Generation.Generateurs;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT;
-using RT2012.Extensions.RDT.Physique.Performances;
-using COMETH.Pilotage;
 
 #endregion
 
 namespace COMETH.Moteur.Generation.Machines_Thermodynamiques.Reversible
 {
-    using CLC.DonneesGeneriques.ObjetEnergetique.Vecteurs.ProduitsNonEnergetiques;
 
     /// <summary>
     /// Cette classe permet d'assembler les générateurs thermodynamiques gaz 

@@ -7,7 +7,6 @@ using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Chauffage;
 using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Froid;
 
 using COMETH.Moteur.Gen.Generateur;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Reversible;
 
 using RT2012.Extensions;
 using RT2012.Extensions.Production_Stockage;

@@ -9,7 +9,6 @@ using System.Runtime.InteropServices;
 namespace RT2012.Data_RT2012.Entree.Bat.Data_RT_Ascenseur
 {
     using RentaRo;
-    using RentaRo.RentaRo_Definition;
     using RT2012.Extensions;
 
     /// <summary>

@@ -1,6 +1,6 @@
-using COMETH.Data.Entree.Data_Parking;
 using RT2012.Data_RT2012.Entree.Data_RT_Parking;
 using RT2012.Extensions;
+using COMETH;
 
 namespace RT2012.Prepro_RT.Convert_Data.Bat.Parkings
 {

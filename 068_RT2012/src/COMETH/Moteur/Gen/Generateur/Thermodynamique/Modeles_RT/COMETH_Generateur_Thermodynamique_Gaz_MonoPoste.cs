@@ -4,6 +4,7 @@ using COMETH.Moteur.Cadenceur;
 using COMETH.Moteur.Eex.Meteo;
 using System;
 using System.Linq;
+using RT2012.Extensions;
 
 namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT
 {

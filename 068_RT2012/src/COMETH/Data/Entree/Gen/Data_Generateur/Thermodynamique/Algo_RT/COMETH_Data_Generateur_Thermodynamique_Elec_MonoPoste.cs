@@ -1,13 +1,13 @@
-using COMETH.Data.Entree.Bat.Data_Batiment;
 using COMETH.Moteur.Gen.Generateur;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz;
+using RT2012.Extensions;
 
 namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT
 {
     /// <summary>
     /// Gestion des matrices de COMETH_Data_Generateur_Thermodynamique, les extensions de COMETH_Temperature_Base sont gérées dans COMETH_Temperature
     /// </summary>
-    internal class COMETH_Data_Generateur_Thermodynamique_Elec_MonoPoste : COMETH_Data_Generateur_Thermodynamique_MonoPoste
+    public class COMETH_Data_Generateur_Thermodynamique_Elec_MonoPoste : COMETH_Data_Generateur_Thermodynamique_MonoPoste
     {
         //
         // Champs
@@ -15,7 +15,7 @@ namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT
         protected double[,] m_Matrice_Puissance_Absorbee_Pleine_Charge = null;
         protected double[,] m_Matrice_Performances = null;
         protected E_Type_Lim_T m_Type_Lim_T = E_Type_Lim_T.Sans;
-        protected E_Type_Fonctionnement_Compresseur m_Fonctionnement_Compresseur;
+        protected E_Fonctionnement_Compresseur m_Fonctionnement_Compresseur;
         protected double m_LRcontmin = 0;
         protected double m_CCP_LRcontmin = 0;
         protected double m_Deq = 0; 
@@ -38,7 +38,7 @@ namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT
             get { return m_Type_Lim_T; }
             set { m_Type_Lim_T = value; }
         }
-        public E_Type_Fonctionnement_Compresseur Fonctionnement_Compresseur
+        public E_Fonctionnement_Compresseur Fonctionnement_Compresseur
         {
             get { return m_Fonctionnement_Compresseur; }
             set { m_Fonctionnement_Compresseur = value; }

@@ -1,8 +1,6 @@
 using System.Xml.Serialization;
 using RT2012.Extensions;
 
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Chauffage;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Refroidissement;
 
 namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT
 {

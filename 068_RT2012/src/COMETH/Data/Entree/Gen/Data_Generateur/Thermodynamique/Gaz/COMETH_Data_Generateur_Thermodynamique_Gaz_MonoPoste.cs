@@ -1,5 +1,5 @@
-using COMETH.Data.Entree.Bat.Data_Batiment;
 using COMETH.Moteur.Gen.Generateur;
+using RT2012.Extensions;
 
 namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz
 {

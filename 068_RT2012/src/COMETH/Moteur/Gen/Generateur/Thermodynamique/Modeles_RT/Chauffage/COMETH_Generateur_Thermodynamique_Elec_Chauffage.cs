@@ -1,12 +1,7 @@
 using System;
 
-using COMETH.Data.Entree.Gen.Data_Generateur.APAC;
-using COMETH.Data.Entree.Gen.Data_Generateur.Chauffage;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Chauffage;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
-using COMETH.Data.Sortie.Gen.Data_Generateur.Chauffage;
 
-using GARTARA.Data.Sortie.Result.Commun.Utils;
 
 using RT2012.Extensions;
 

@@ -1,7 +1,6 @@
 using System;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz;
 using COMETH.Moteur.Cadenceur;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Fluides;
 using RT2012.Extensions;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 

@@ -1,13 +1,9 @@
 using System;
 
-using COMETH.Data.Entree.Gen.Data_Generateur.Electrique;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.APAC;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 
 using RT2012.Extensions;
 
-using GARTARA.Data.Sortie.Result.Commun.Utils;
 
 namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Ecs {
 

@@ -2,7 +2,6 @@ using System;
 using System.Linq;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz;
 using COMETH.Moteur.Cadenceur;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Fluides;
 using RT2012.Extensions;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 

@@ -1,7 +1,5 @@
 using System;
 
-using COMETH.Data.Entree.Gen.Data_Generateur.Electrique;
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.AbsoGaz;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 
 using RT2012.Extensions;

@@ -1,6 +1,5 @@
 using System;
 using COMETH.Moteur.Cadenceur;
-using COMETH.Moteur.Gen.Generateur.Thermodynamique.Fluides;
 using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz;
 using RT2012.Extensions;
 using COMETH.Data.Sortie.Gen.Data_Generateur;

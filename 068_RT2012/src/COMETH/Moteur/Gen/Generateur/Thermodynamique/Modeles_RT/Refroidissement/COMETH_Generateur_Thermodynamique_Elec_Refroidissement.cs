@@ -1,6 +1,5 @@
 using System;
 
-using COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Refroidissement;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
 
 using RT2012.Extensions;

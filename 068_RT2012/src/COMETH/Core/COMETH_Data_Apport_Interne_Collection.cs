@@ -1,0 +1,19 @@
+// Brought from 046_RE2020 (Core/COMETH_Data_Apport_Interne_Collection.cs): the simulator class 068 calls stands only there; namespace RE2020.* -> COMETH, bound to RT2012.Extensions.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using RentaRo;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
+namespace COMETH
+{
+    /// <summary>
+    /// Typed collection of internal-gain records. It adds nothing to the base collection.
+    /// </summary>
+    public class COMETH_Data_Apport_Interne_Collection : COMETH_Data_Base_Collection<COMETH_Data_Apport_Interne>
+    {
+        public COMETH_Data_Apport_Interne_Collection()
+        {
+        }
+    }
+}

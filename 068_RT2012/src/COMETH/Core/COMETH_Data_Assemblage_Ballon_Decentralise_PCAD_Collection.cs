@@ -1,0 +1,23 @@
+// Brought from 046_RE2020 (Core/COMETH_Data_Assemblage_Ballon_Decentralise_PCAD_Collection.cs): the simulator class 068 calls stands only there; namespace RE2020.* -> COMETH, bound to RT2012.Extensions.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using RentaRo;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
+namespace COMETH
+{
+    /// <summary>
+    /// Typed by interface, so any NORBEMEX_Data_Assemblage_Ballon_Decentralise_PCAD implementation
+    /// can be stored.
+    /// </summary>
+    public class COMETH_Data_Assemblage_Ballon_Decentralise_PCAD_Collection : COMETH_Data_Base_Collection<NORBEMEX_Data_Assemblage_Ballon_Decentralise_PCAD>
+    {
+        #region constructeurs
+        public COMETH_Data_Assemblage_Ballon_Decentralise_PCAD_Collection()
+            : base()
+        {
+        }
+        #endregion
+    }
+}

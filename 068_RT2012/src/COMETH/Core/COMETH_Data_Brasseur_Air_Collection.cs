@@ -1,0 +1,22 @@
+// Brought from 046_RE2020 (Core/COMETH_Data_Brasseur_Air_Collection.cs): the simulator class 068 calls stands only there; namespace RE2020.* -> COMETH, bound to RT2012.Extensions.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using RentaRo;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
+using System.Xml.Serialization;
+
+namespace COMETH
+{
+    /// <summary>
+    /// Typed list of ceiling fans. The empty constructor adds nothing to the base.
+    /// </summary>
+    public class COMETH_Data_Brasseur_Air_Collection : COMETH_Data_Base_Collection<COMETH_Data_Brasseur_Air>
+    {
+        public COMETH_Data_Brasseur_Air_Collection()
+        {
+
+        }
+    }
+}

@@ -1,0 +1,23 @@
+// Brought from 046_RE2020 (Core/COMETH_Data_Lineaire_Collection.cs): the simulator class 068 calls stands only there; namespace RE2020.* -> COMETH, bound to RT2012.Extensions.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using RentaRo;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
+namespace COMETH
+{
+    /// <summary>
+    /// Typed on the concrete thermal bridge class, not on its interface.
+    /// </summary>
+    public class COMETH_Data_Lineaire_Collection : COMETH_Data_Base_Collection<COMETH_Data_Lineaire>
+    {
+        #region Constructors
+
+        public COMETH_Data_Lineaire_Collection()
+            : base()
+        {
+        }
+        #endregion
+    }
+}

@@ -1,0 +1,19 @@
+// Brought from 046_RE2020 (Core/COMETH_Data_Protection_Mobile_Collection.cs): the simulator class 068 calls stands only there; namespace RE2020.* -> COMETH, bound to RT2012.Extensions.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using RentaRo;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
+using System.Xml.Serialization;
+
+
+namespace COMETH
+{
+    /// <summary>
+    /// Stores protections by interface, so different protection classes can share one list.
+    /// </summary>
+    public class COMETH_Data_Protection_Mobile_Collection  : COMETH_Data_Base_Collection<NORBEMEX_Protection_Mobile>
+    {
+    }
+}

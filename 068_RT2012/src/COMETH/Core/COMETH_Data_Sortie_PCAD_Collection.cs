@@ -1,0 +1,22 @@
+// Brought from 046_RE2020 (Core/COMETH_Data_Sortie_PCAD_Collection.cs): the simulator class 068 calls stands only there; namespace RE2020.* -> COMETH, bound to RT2012.Extensions.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using RentaRo;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
+namespace COMETH
+{
+    /// <summary>
+    /// Classe des datas de sortie du système solaire
+    /// </summary>
+    public class COMETH_Data_Sortie_PCAD_Collection : COMETH_Data_Base_Collection<COMETH_Data_Sortie_PCAD>
+    {
+        /// <summary>
+        /// Constructeur
+        /// </summary>
+        public COMETH_Data_Sortie_PCAD_Collection()
+        {
+        }
+    }
+}

@@ -1,0 +1,77 @@
+// Brought from 046_RE2020 (Core/COMETH_Pool_ObjectFactory.cs): the simulator class 068 calls stands only there; namespace RE2020.* -> COMETH, bound to RT2012.Extensions.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using RentaRo;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
+
+using System.Collections.Generic;
+namespace COMETH
+{
+    /// <summary>
+    /// Classe COMETH_Pool_ObjectFactory.
+    /// </summary>
+    public class COMETH_Pool_ObjectFactory
+    {
+        #region Propriétés
+
+        /// <summary>
+        /// One factory per managed thread id; created on first use, so it is null until then.
+        /// </summary>
+        private static Dictionary<int, ObjectFactory> _map;
+        #endregion
+        /// <summary>
+        /// The synchronize root
+        /// </summary>
+        private static object syncRoot = new object();
+        #region Methode
+        /// <summary>
+        /// Gets the extensions manager.
+        /// </summary>
+        /// <returns>ObjectFactory.</returns>
+        /// <exception cref="COMETH.Exceptions.SimulationException"></exception>
+        public static ObjectFactory get_ExtensionsManager(int managedThreadId)
+        {
+            if (_map == null)
+                _map = new Dictionary<int, ObjectFactory>(0);
+            // A thread that never called AddExtensionsManager gets a SimulationException here
+            // rather than a null factory.
+            if (!_map.ContainsKey(managedThreadId))
+                throw new SimulationException("L'Extensions Manager " + managedThreadId + " n'a pas été initialisé." +
+                                                           "Vérifiez l'appel à la méthode ExtensionsManager.Add_ExtensionsManager().");
+            return _map[managedThreadId];
+        }
+        /// <summary>
+        /// Removes the extensions manager.
+        /// </summary>
+        public static void RemoveExtensionsManager()
+        {
+            lock (syncRoot)
+            {
+                // Removes only the calling thread's entry; nothing to do if none was ever added.
+                if (_map != null)
+                    _map.Remove(System.Threading.Thread.CurrentThread.ManagedThreadId);
+            }
+        }
+
+        /// <summary>
+        /// Adds the extensions manager.
+        /// </summary>
+        /// <param name="_ExtensionsManager">The extensions manager.</param>
+        public static void AddExtensionsManager(ObjectFactory _ExtensionsManager)
+        { 
+            lock (syncRoot)
+            {
+                if (_map == null)
+                    _map = new Dictionary<int, ObjectFactory>(0);
+                // Replaces any factory already registered for this thread instead of throwing on a
+                // duplicate key.
+                _map[System.Threading.Thread.CurrentThread.ManagedThreadId] = _ExtensionsManager;
+            }
+        }
+        
+        #endregion
+
+    }
+}

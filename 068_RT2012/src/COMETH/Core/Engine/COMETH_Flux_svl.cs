@@ -1,0 +1,42 @@
+// Brought from 046_RE2020 (Core/Engine/COMETH_Flux_svl.cs): the simulator class 068 calls stands only there; namespace RE2020.* -> COMETH, bound to RT2012.Extensions.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using RentaRo;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
+using COMETH.Moteur.Bat.Baie;
+namespace COMETH
+{
+  public class COMETH_Flux_svl 
+  {
+
+    private COMETH_Baie_Collection m_Baie_Collection;
+
+
+    public COMETH_Flux_svl()
+    {
+    }
+
+    public COMETH_Baie_Collection Baie_Collection
+    { 
+      get { return m_Baie_Collection; }
+      set { m_Baie_Collection = value; }
+    }
+
+    /// <summary>
+    /// Sums Calcul_Flux_s3_baie over every bay, giving 0 for none. COMETH_Flux_i sends the total
+    /// straight to the air node.
+    /// </summary>
+    public double Calcul_Flux_svl()
+    {
+      double sigmaphi_i_s_v_l_t = 0;
+      foreach (COMETH_Baie b in m_Baie_Collection)
+      {
+        sigmaphi_i_s_v_l_t += b.Calcul_Flux_s3_baie();
+      }
+      return sigmaphi_i_s_v_l_t;
+    }
+
+  }
+}

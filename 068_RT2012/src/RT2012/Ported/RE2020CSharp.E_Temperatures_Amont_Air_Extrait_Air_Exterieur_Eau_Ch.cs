@@ -1,0 +1,41 @@
+// Brought from 046_RE2020 (RE2020CSharp.E_Temperatures_Amont_Air_Extrait_Air_Exterieur_Eau_Ch.cs): the simulator class 068 calls stands only there; namespace RE2020 -> RT2012, bound to RT2012.Extensions.
+using COMETH;
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using RentaRo;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
+namespace RT2012;
+
+/// <summary>
+/// Six codes, each adding one temperature in the order 15, 10, 5, 20, 25, then 0°C. The _Ecs
+/// variant inserts 30°C before 0°C, so code 6 means a different set in each enum.
+/// </summary>
+[System.Runtime.Serialization.DataContractAttribute]
+public enum E_Temperatures_Amont_Air_Extrait_Air_Exterieur_Eau_Ch
+{
+    [System.Xml.Serialization.XmlEnumAttribute("0")]
+    Sans_objet,
+    [System.Xml.Serialization.XmlEnumAttribute("1")]
+    [global::RentaRo.RentaRo_EnumAttribute("15°C")]
+    Quinze_Celsius,
+    [System.Xml.Serialization.XmlEnumAttribute("2")]
+    [global::RentaRo.RentaRo_EnumAttribute("15°C, 10°C")]
+    Quinze_Dix_Celsius,
+    [System.Xml.Serialization.XmlEnumAttribute("3")]
+    [global::RentaRo.RentaRo_EnumAttribute("15°C, 10°C, 5°C")]
+    Quinze_Dix_Cinq_Celsius,
+    [System.Xml.Serialization.XmlEnumAttribute("4")]
+    [global::RentaRo.RentaRo_EnumAttribute("15°C, 10°C, 5°C, 20°C")]
+    Quinze_Dix_Cinq_Vingt_Celsius,
+    [System.Xml.Serialization.XmlEnumAttribute("5")]
+    [global::RentaRo.RentaRo_EnumAttribute("15°C, 10°C, 5°C, 20°C, 25°C")]
+    Quinze_Dix_Cinq_Vingt_Vingt_cinq_Celsius,
+    /// <summary>
+    /// Code 6 here ends with 0°C. No member exists for "7", which the _Ecs variant uses.
+    /// </summary>
+    [System.Xml.Serialization.XmlEnumAttribute("6")]
+    [global::RentaRo.RentaRo_EnumAttribute("15°C, 10°C, 5°C, 20°C, 25°C, 0°C")]
+    Quinze_Dix_Cinq_Vingt_Vingt_cinq_Zero_Celsius,
+}
