@@ -612,8 +612,8 @@ public class generateur_PAC
         
         //création des vecteurs des valeurs ECS_Indus situés en première colonne des matrices COP,Pabs
       
-        double[] Temps_Aval_ECS = Outils_Prepro_Generateur.InstancePartagee.extractTemps_Aval_Air_Ambiant_Eau_Ecs(lChoix_Temps_Aval_air);
-        double[] Temps_Amont = Outils_Prepro_Generateur.InstancePartagee.extractTemps_Amont_Air_Ambiant_Eau_Ecs(lChoix_Temps_Amont_air);
+        double[] Temps_Aval_ECS = Outils_Prepro_Generateur.InstancePartagee.extractTemps_Aval_Air_Ambiant_Eau_Ecs(lChoix_Temps_Aval_airambiant);
+        double[] Temps_Amont = Outils_Prepro_Generateur.InstancePartagee.extractTemps_Amont_Air_Ambiant_Eau_Ecs(lChoix_Temps_Amont_airambiant);
         //vérifie définit un critère sur la validité des valeurs des matrcies d'entrée
         Outils_Prepro_Generateur.InstancePartagee.checkValeursDefauts(ValCOP, Val_Temp_Aval, Val_Temp_Amont, Temps_Aval_ECS, Temps_Amont);
 

@@ -10,6 +10,8 @@ using System.ComponentModel.Composition.Hosting;
 using System.IO;
 using System.Linq;
 using System.Reflection;
+using System.Runtime.Remoting.Messaging;
+using System.Runtime.Remoting.Proxies;
 using System.Xml;
 using System.Xml.Serialization;
 using RT2012.Extensions;
@@ -83,6 +85,21 @@ namespace RT2012.Plugins.Tests
             }
         }
 
+        /// <summary>
+        /// A collection of the engine (IList of T) holding <paramref name="elements"/>, with the
+        /// extra members given in <paramref name="valeurs"/>.
+        /// </summary>
+        public static TCollection Collection<TCollection, T>(IList<T> elements, IDictionary<string, object> valeurs = null)
+        {
+            Dictionary<string, object> membres = new Dictionary<string, object>(valeurs ?? new Dictionary<string, object>())
+            {
+                { "Count", elements.Count },
+                { "Item", (Func<object[], object>)(arguments => elements[(int)arguments[0]]) },
+                { "GetEnumerator", (Func<object[], object>)(arguments => elements.GetEnumerator()) },
+            };
+            return Faux<TCollection>.Cree(membres);
+        }
+
         /// <summary>Reads a field or property of an engine class the test cannot name.</summary>
         public static object Lit(object objet, string nom)
         {
@@ -114,6 +131,8 @@ namespace RT2012.Plugins.Tests
     class Generateur : IMoteur_Generateur, IMoteur_Service_ECS, IMoteur_Service_Chauffage, IMoteur_Assemblage_Generateur_Echangeur_Pour_Ballon
     {
         public double Puissance, Rendement = 1.0, Paux;
+        /// <summary>The last need handed to Run_Ecs and to Run_Ch.</summary>
+        public double Demande_Ecs, Demande_Ch;
         public RT_Types_Energies Energie = RT_Types_Energies.Electricite;
         public RT_Types_Fonctionnements_Generateur Fonction = RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS;
 
@@ -151,7 +170,40 @@ namespace RT2012.Plugins.Tests
             return Q_fou;
         }
 
-        public double Run_Ecs(double aQreq, double aTheta_aval, double aRat_puiDispo) { return Run(aQreq, aRat_puiDispo, Q_Cef_Ecs); }
-        public double Run_Ch(double aQreq, double aTheta_aval, double aRat_puiDispo) { return Run(aQreq, aRat_puiDispo, Q_Cef_Ch); }
+        public double Run_Ecs(double aQreq, double aTheta_aval, double aRat_puiDispo) { Demande_Ecs = aQreq; return Run(aQreq, aRat_puiDispo, Q_Cef_Ecs); }
+        public double Run_Ch(double aQreq, double aTheta_aval, double aRat_puiDispo) { Demande_Ch = aQreq; return Run(aQreq, aRat_puiDispo, Q_Cef_Ch); }
+    }
+
+    /// <summary>
+    /// An engine object of interface T that the test hands to a plug-in (a ventilation, a
+    /// distribution...): its getters answer from <see cref="Valeurs"/> (or the type's default),
+    /// its setters write there, its methods do nothing; a Func&lt;object[], object&gt; value
+    /// answers with the call's arguments (an indexer, GetEnumerator).
+    /// </summary>
+    class Faux<T> : RealProxy
+    {
+        public readonly IDictionary<string, object> Valeurs;
+
+        Faux(IDictionary<string, object> valeurs) : base(typeof(T)) { Valeurs = valeurs; }
+
+        public static T Cree(IDictionary<string, object> valeurs)
+        {
+            return (T)new Faux<T>(valeurs).GetTransparentProxy();
+        }
+
+        public override IMessage Invoke(IMessage message)
+        {
+            IMethodCallMessage appel = (IMethodCallMessage)message;
+            MethodInfo methode = (MethodInfo)appel.MethodBase;
+            object valeur = null;
+            if (methode.Name.StartsWith("set_"))
+                Valeurs[methode.Name.Substring(4)] = appel.InArgs[0];
+            else if (!Valeurs.TryGetValue(methode.Name.StartsWith("get_") ? methode.Name.Substring(4) : methode.Name, out valeur)
+                && methode.ReturnType.IsValueType && methode.ReturnType != typeof(void))
+                valeur = Activator.CreateInstance(methode.ReturnType);
+            Func<object[], object> fonction = valeur as Func<object[], object>;
+            if (fonction != null) valeur = fonction(appel.InArgs);
+            return new ReturnMessage(valeur, null, 0, appel.LogicalCallContext, appel);
+        }
     }
 }

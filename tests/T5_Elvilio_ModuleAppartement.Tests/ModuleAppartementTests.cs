@@ -1,0 +1,68 @@
+using System;
+using System.Collections.Generic;
+using RT2012.Extensions;
+using RT2012.Extensions.Distribution_Groupe_ECS;
+using RT2012.Extensions.Distribution_Intergroupe_ECS;
+using RT2012.Extensions.Distribution_Intergroupe_Mixte;
+using RT2012.Plugins.Tests;
+using Xunit;
+
+namespace T5_Elvilio_ModuleAppartement.Tests
+{
+    public class ModuleAppartementTests
+    {
+        // Four apartment modules on a 60 °C loop: 40 m in the heated volume and 10 m of
+        // service ducts at 0.3 W/(m.K), a 60 W circulator at constant speed.
+        const string Xml =
+            "<T5_Elvilio_ModuleAppartement_ECS_Seul><Index>15</Index><Name>Modules</Name><Is_Maintenir_Temp_Reseau>0</Is_Maintenir_Temp_Reseau>" +
+            "<Id_Regulation_Circ>1</Id_Regulation_Circ><Statut_Donnees_Echangeur_ECS>0</Statut_Donnees_Echangeur_ECS><Theta_In_Prim_Nom>60</Theta_In_Prim_Nom>" +
+            "<Nb_Mod>4</Nb_Mod><U_ECS>0.2</U_ECS><L_ECS>2</L_ECS><P_Aux_Fct>5</P_Aux_Fct><P_Aux_Arret>1</P_Aux_Arret><q_Nom>1</q_Nom>" +
+            "<L_Vc>40</L_Vc><L_H_Vc>0</L_H_Vc><L_Vc_gaine_MTA>10</L_Vc_gaine_MTA><L_H_Vc_gaine_MTA>0</L_H_Vc_gaine_MTA><P_Aux>60</P_Aux>" +
+            "<U_Moy_Vc>0.3</U_Moy_Vc><U_Moy_H_Vc>0.3</U_Moy_H_Vc><q_Resid>0.1</q_Resid></T5_Elvilio_ModuleAppartement_ECS_Seul>";
+
+        [Fact]
+        public void Project_elements_read_as_the_module_distributions()
+        {
+            NORBEMEX_Data_Distribution_Intergroupe_ECS ecs = (NORBEMEX_Data_Distribution_Intergroupe_ECS)PluginHost.Read("ObtientTypeDataDistributionIntergroupeECS", Xml);
+            object mixte = PluginHost.Read("ObtientTypeDataDistributionIntergroupeMixte",
+                "<T5_Elvilio_ModuleAppartement_Mixte><Index>16</Index><Name>Modules mixtes</Name></T5_Elvilio_ModuleAppartement_Mixte>");
+
+            Assert.Equal("T5_Elvilio_ModuleAppartement.ModuleAppartementRT2012ECSData", ecs.GetType().FullName);
+            Assert.Equal(4.0, (double)PluginHost.Lit(ecs, "Nb_Mod"));
+            Assert.Equal("T5_Elvilio_ModuleAppartement.ModuleAppartementRT2012MixteData", mixte.GetType().FullName);
+            Assert.IsAssignableFrom<IData_Distribution_Intergroupe_Mixte_Extension>(mixte);
+        }
+
+        [Fact]
+        public void Without_draw_off_the_loop_stays_at_its_supply_temperature_and_loses_heat()
+        {
+            NORBEMEX_Data_Distribution_Intergroupe_ECS data = (NORBEMEX_Data_Distribution_Intergroupe_ECS)PluginHost.Read("ObtientTypeDataDistributionIntergroupeECS", Xml);
+            IMoteur_Distribution_Intergroupe_ECS_Extension moteur = PluginHost.Moteur<IMoteur_Distribution_Intergroupe_ECS_Extension>(data);
+            moteur.Data = data;
+            moteur.Initialise();
+            Dictionary<Enum, object> entrees = new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesClimat.Teau, 10.0 }, { RT_Types_SortiesClimat.Theta_ext, 0.0 },
+                { RT_Types_SortiesCalendrier.IMOIS, RT_Mois.Janvier }, { RT_Types_SortiesCalendrier.Jour_Mois, 1 },
+            };
+            PluginHost.Entrees(moteur, entrees);
+            IMoteur_Distribution_Groupe_ECS groupe = Faux<IMoteur_Distribution_Groupe_ECS>.Cree(new Dictionary<string, object>
+            {
+                { "theta_2nd_e", 55.0 }, { "Phi_Sys_2nd_Ecs", 0.0 }, { "i_ecs", new double[24] },
+            });
+            moteur.Dist_Second_ECS_Collection = PluginHost.Collection<IMoteur_Distribution_Groupe_ECS_Collection, IMoteur_Distribution_Groupe_ECS>(new[] { groupe });
+
+            for (int heure = 0; heure < 2; heure++)
+            {
+                entrees[RT_Types_SortiesCalendrier.T_Simul] = heure;
+                moteur.Init_OnNewHour(null, EventArgs.Empty);
+                moteur.Run();
+            }
+
+            // Only the residual flow runs, at the 60 °C supply: 0.3 × (40 + 10) × (60 - 20).
+            Assert.Equal(60.0, moteur.theta_moy_prim_e, 9);
+            Assert.Equal(0.3 * 50.0 * 40.0, moteur.phi_pertes_vc_prim_e, 9);
+            Assert.Equal(60.0, moteur.W_aux_e, 9);
+        }
+    }
+}
