@@ -563,7 +563,7 @@ namespace T5_ELTEDOR_MYRIADE
 
     public override RT2012.Extensions.RT_Types_Fonctionnements_Generateur Id_Fou_Gen
     {
-      get { return RT_Types_Fonctionnements_Generateur.Gene_GC; }
+      get { return RT_Types_Fonctionnements_Generateur.Chauffage; }
     }
 
     public double Pn_Gen_Ch

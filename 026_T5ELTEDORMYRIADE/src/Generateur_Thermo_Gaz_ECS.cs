@@ -1,10 +1,6 @@
 using System;
 using System.Linq;
 
-using RT2012.CSTB.Calcul;
-using RT2012.Batiment.Donnees.Physique;
-using RT2012.Batiment.Enums;
-using RT2012.Constants;
 using RT2012.Extensions;
 
 namespace T5_ELTEDOR_MYRIADE
@@ -354,11 +350,11 @@ namespace T5_ELTEDOR_MYRIADE
         {
             Convert_Donnees_Generateur();
 
-            if (Data.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Pac_Gaz_Service_Ecs)
+            if (Data.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
             {
                 Calcul_Performance_Charge_Partielle = Calcul_Performance_Charge_Partielle_ECS_Seule;
             }
-            else if (Data.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Pac_Gaz_Multi_Service)
+            else if (Data.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
             {
                 Calcul_Performance_Charge_Partielle = Calcul_Performance_Charge_Partielle_Double_Service;
             }
@@ -527,7 +523,7 @@ namespace T5_ELTEDOR_MYRIADE
         {
             get
             {
-                return RT_Types_Fonctionnements_Generateur.Pac_Gaz_Service_Ecs;
+                return RT_Types_Fonctionnements_Generateur.ECS;
             }
         }
 

@@ -1,9 +1,5 @@
 using System;
 
-using RT2012.CSTB.Calcul;
-using RT2012.Batiment.Donnees.Physique;
-using RT2012.Batiment.Enums;
-using RT2012.Constants;
 using RT2012.Extensions;
 
 namespace T5_ELTEDOR_MYRIADE

@@ -8,7 +8,7 @@ using System.Collections.Generic;
 using System.ComponentModel.Composition;
 using System.Linq;
 using System.Xml.Serialization;
-using Eauxgrises;
+using T5_Eaux_grises;
 using T5_ELTEDOR_MYRIADE;
 
 #endregion Using directives
@@ -37,34 +37,34 @@ namespace T5_ELTEDOR_MYRIADE
 
         #region Public Variables
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Temperature)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public static ISortieMoteur<double> Theta_ext { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Temperature_Eau_Ville)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public static ISortieMoteur<double> theta_cw { get; set; }
 
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.heure_legale)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public static ISortieMoteur<Int32> h_leg { get; set; }
 
         /// <summary>
         /// Both h_leg and heure are bound to legal hour; only the instance property heure is read
         /// in this class.
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.heure_legale)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<Int32> heure { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Mois_de_l_annee)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> mois { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_de_l_annee)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
         public ISortieMoteur<RT_Jour> jour { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_julien)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_annee)]
         public static ISortieMoteur<Int32> jour_annee { get; set; }
 
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Temps_de_simulation)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<Int32> tsimulation { get; set; }
 
         #endregion Public Variables
@@ -101,7 +101,7 @@ namespace T5_ELTEDOR_MYRIADE
         /// Cpv_eau. Rdim, aRatioCop and the operating mode are ignored. Example: Vz=0.2,
         /// thetabz=30, delta=-5 gives 0.2*25=5 for that zone.
         /// </summary>
-        double Calcul_Puissance_Fournie_Maximale_Infinie(double Rdim, double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.Chaud)
+        double Calcul_Puissance_Fournie_Maximale_Infinie(double Rdim, double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.Chauffage)
         {
             double somme_z = 0;
 
@@ -327,7 +327,7 @@ namespace T5_ELTEDOR_MYRIADE
                     _Data.ventilation.id_C4 = false;
                 }
 
-                if (_Data.eaux_grises.Type_recup_EG != RT_Recuperateur_EG.Pas_de_recuperateur)
+                if (_Data.eaux_grises.Type_recup_EG != T5_ELTEDOR_MYRIADE_Data.E_type_recup_EG.Aucune)
                 {
                     _Data.eaux_grises.conso_pompe(thetau1, _Data.ballon_sto.theta_ambiant, _Data.ventilation.T_extrait);
                 }

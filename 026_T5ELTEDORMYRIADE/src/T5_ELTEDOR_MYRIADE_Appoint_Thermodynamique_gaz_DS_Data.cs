@@ -34,9 +34,9 @@ namespace T5_ELTEDOR_MYRIADE
         [RentaRo_Property(Title = "Services assurés par le générateur", Value = "0", Min = "4")]
         public RT2012.Extensions.RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            // This is fixed to Chauffage_ECS and has no setter, so every instance reports both
+            // This is fixed to Chauffage_et_ECS and has no setter, so every instance reports both
             // heating and hot water whatever else is set. XmlIgnore keeps it out of the XML.
-            get { return RT_Types_Fonctionnements_Generateur.Chauffage_ECS; }
+            get { return RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS; }
         }
 
         [RentaRo_Property(Title = "Indice de priorité en Chauffage", Value = "1", Min = "1")]
@@ -168,7 +168,7 @@ namespace T5_ELTEDOR_MYRIADE
 
 
         /// <summary>
-        /// This only has an effect on Theta_max_av_IGen when Lim_Theta_Ch is not E_Lim_T.Non.
+        /// This only has an effect on Theta_max_av_IGen when Lim_Theta_Ch is not E_Lim_T.Pas_de_limite.
         /// </summary>
         [RentaRo_Property(Title = "Température maximale aval au delà de laquelle la machine ne peut plus fonctionner en Chauffage", Unit = "°C", Value = "0", Min = "0")]
         public double Theta_Max_Av_Ch { get; set; }
@@ -393,12 +393,12 @@ namespace T5_ELTEDOR_MYRIADE
         {
             get
             {
-                // The limit starts at 100 °C. Each service whose limit is not E_Lim_T.Non can only
-                // lower it. Example: heating 65 and hot water 55 give 55; with both at Non the
+                // The limit starts at 100 °C. Each service whose limit is not E_Lim_T.Pas_de_limite can only
+                // lower it. Example: heating 65 and hot water 55 give 55; with both at Pas_de_limite the
                 // result stays at 100.
                 double Temperature = 100;
-                if (Lim_Theta_Ch != E_Lim_T.Non) Temperature = Math.Min(Temperature, Theta_Max_Av_Ch);
-                if (Lim_Theta_Ecs != E_Lim_T.Non) Temperature = Math.Min(Temperature, Theta_Max_Av_Ecs);
+                if (Lim_Theta_Ch != E_Lim_T.Pas_de_limite) Temperature = Math.Min(Temperature, Theta_Max_Av_Ch);
+                if (Lim_Theta_Ecs != E_Lim_T.Pas_de_limite) Temperature = Math.Min(Temperature, Theta_Max_Av_Ecs);
                 return (Temperature);
             }
         }

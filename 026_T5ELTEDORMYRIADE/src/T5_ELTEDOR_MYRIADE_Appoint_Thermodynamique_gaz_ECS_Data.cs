@@ -90,8 +90,8 @@ namespace T5_ELTEDOR_MYRIADE
             get
             {
                 // Always reports the hot-water service only, whatever is set elsewhere; the engine
-                // class reports chauffage_ecs instead.
-                return RT_Types_Fonctionnements_Generateur.ecs;
+                // class reports Chauffage_et_ECS instead.
+                return RT_Types_Fonctionnements_Generateur.ECS;
             }
         }
 
@@ -523,7 +523,7 @@ namespace T5_ELTEDOR_MYRIADE
                    || (this.Sys_Thermo == E_Systeme_Thermodynamique_Double_Service.Pac_air_extrait_eau)
                    || (this.Sys_Thermo == E_Systeme_Thermodynamique_Double_Service.Pac_air_ambiant_eau))
                 {
-                    return RT_Id_Fl_Amont.air;
+                    return RT_Id_Fl_Amont.Air;
                 }
                 else if (this.Sys_Thermo == 0)
                 {
@@ -533,11 +533,11 @@ namespace T5_ELTEDOR_MYRIADE
                 }
                 else if (this.Sys_Thermo == E_Systeme_Thermodynamique_Double_Service.Pac_sol_eau)
                 {
-                    return RT_Id_Fl_Amont.saumure;
+                    return RT_Id_Fl_Amont.Sol;
                 }
                 else
                 {
-                    return RT_Id_Fl_Amont.eau;
+                    return RT_Id_Fl_Amont.Eau;
                 }
 
             }

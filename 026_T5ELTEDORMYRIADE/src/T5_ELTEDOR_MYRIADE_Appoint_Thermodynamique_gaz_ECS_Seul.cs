@@ -112,8 +112,8 @@ namespace T5_ELTEDOR_MYRIADE
             {
                 Outils_Prepro_Generateur.InstancePartagee.Create_Matrices_Gahp_eau_glycolee_eau_haute_temperature_Ecs
                     (pData.Name, (int)pData.Statut_Donnee_Ecs, (int)pData.Statut_Val_Pivot_Ecs, pData.Val_Pabs_Ecs, pData.Val_GUE_Ecs, GUE_util_max_eau_de_nappe_eau_Ecs,
-                     (int)pData.Statut_Paux_Pivot_Ecs, pData.Val_Paux_pc_Ecs, pData.Pconsgaz_Ecs, pData.Performance_Ecs, pData.ValPaux_Ecs, pData.COR_Ecs, out m_Val_Theta_Amont, out m_Val_Theta_Aval,
-                     out m_Matrice_Performances, out m_Matrice_Pconsommation_gaz_Pleine_Charge, out m_Matrice_Auxiliaires, (int)pData.Theta_Aval_Eau_Glycolee_Eau_Ecs,
+                     (int)pData.Statut_Paux_Pivot_Ecs, pData.Val_Paux_pc_Ecs, pData.Pconsgaz_Ecs, pData.Performance_Ecs, pData.ValPaux_Ecs, pData.COR_Ecs, ref m_Val_Theta_Amont, ref m_Val_Theta_Aval,
+                     ref m_Matrice_Performances, ref m_Matrice_Pconsommation_gaz_Pleine_Charge, ref m_Matrice_Auxiliaires, (int)pData.Theta_Aval_Eau_Glycolee_Eau_Ecs,
                      (int)pData.Theta_Amont_Eau_Glycolee_Eau_Ecs);
                 // The nominal cell differs with the matrix layout of each system type: row 4,
                 // column 0 here, and row 2, column 1 for groundwater.
@@ -127,8 +127,8 @@ namespace T5_ELTEDOR_MYRIADE
                 Outils_Prepro_Generateur.InstancePartagee.Create_Matrices_Gahp_eau_eau_Ecs
                     (pData.Name, (int)pData.Statut_Donnee_Ecs, (int)pData.Statut_Val_Pivot_Ecs, pData.Val_Pabs_Ecs, pData.Val_GUE_Ecs, GUE_util_max_eau_de_nappe_eau_Ecs,
                      (int)pData.Statut_Paux_Pivot_Ecs, pData.Val_Paux_pc_Ecs, pData.Pconsgaz_Ecs, pData.Performance_Ecs, pData.ValPaux_Ecs, pData.COR_Ecs,
-                     out m_Val_Theta_Amont, out m_Val_Theta_Aval,
-                     out m_Matrice_Performances, out m_Matrice_Pconsommation_gaz_Pleine_Charge, out m_Matrice_Auxiliaires, (int)pData.Theta_Aval_Eau_Eau_Ecs, (int)pData.Theta_Amont_Eau_Eau_Ecs);
+                     ref m_Val_Theta_Amont, ref m_Val_Theta_Aval,
+                     ref m_Matrice_Performances, ref m_Matrice_Pconsommation_gaz_Pleine_Charge, ref m_Matrice_Auxiliaires, (int)pData.Theta_Aval_Eau_Eau_Ecs, (int)pData.Theta_Amont_Eau_Eau_Ecs);
                 Pconsogaz_Nom = m_Matrice_Pconsommation_gaz_Pleine_Charge[2, 1];
                 Pn_Gen_Ecs = m_Matrice_Pconsommation_gaz_Pleine_Charge[2, 1] * m_Matrice_Performances[2, 1];   //Puissance de chauffage unitaire à Theta_Av_nom et Theta_Am_Nom
             };
@@ -205,11 +205,11 @@ namespace T5_ELTEDOR_MYRIADE
             Convert_Donnees_Generateur();
 
             //Récupération du mode de fonctionnement: Ecs seul ou Double_service
-            if (Data.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS_Seul)
+            if (Data.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
             {
                 Calcul_Performance_Charge_Partielle = Calcul_Performance_Charge_Partielle_ECS_Seule;
             }
-            else if (Data.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS_Seul_Thermodynamique)
+            else if (Data.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
             {
                 Calcul_Performance_Charge_Partielle = Calcul_Performance_Charge_Partielle_Double_Service;
             }
@@ -364,7 +364,7 @@ namespace T5_ELTEDOR_MYRIADE
         public int IdEcs_Seul { get; set; }
 
         //Surcharge par rapport à la surcharge dans la base (Ecs ou chauffage)
-        public override RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.ECS_Seul; } }
+        public override RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.ECS; } }
 
         //Puissance nominale d'ECS en kW
         public double Pn_Gen_Ecs { get; private set; }

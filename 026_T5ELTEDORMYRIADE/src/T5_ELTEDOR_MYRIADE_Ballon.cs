@@ -27,14 +27,14 @@ namespace T5_ELTEDOR_MYRIADE
 
     #region Properties
 
-    [RT_SortieClimat(RT_Types_SortiesClimat.Température_Extérieure)]
+    [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
     public ISortieMoteur<double> Theta_ext { get; set; }
 
-    [RT_SortieClimat(RT_Types_SortiesClimat.Température_EauReseau)]
+    [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
     public ISortieMoteur<double> theta_cw { get; set; }
 
     //% Numéro de l'heure légale
-    [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Légale)]
+    [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
     public ISortieMoteur<int> h_leg { get; set; }
 
     #endregion Properties
@@ -88,7 +88,7 @@ namespace T5_ELTEDOR_MYRIADE
       get
       {
         //Stockage = DHW storage
-        return RT_Types_Fonctionnements_Generateur.Stockage;
+        return RT_Types_Fonctionnements_Generateur.ECS;
       }
     }
 

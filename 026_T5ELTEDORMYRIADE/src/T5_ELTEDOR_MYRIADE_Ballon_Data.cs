@@ -299,6 +299,9 @@ namespace T5_ELTEDOR_MYRIADE
             [XmlEnum("2")]
             [RentaRo_Enum("2 : valeur saisie ")]
             Valeur_Saisie = 2,
+            [XmlEnum("3")]
+            [RentaRo_Enum("3 : valeur sélectionnée ")]
+            Valeur_selectionnee = 3,
         }
 
         public enum E_type_prod
@@ -321,7 +324,7 @@ namespace T5_ELTEDOR_MYRIADE
         #region DonneesGenerales
         // Donnée non saisie par l'utilisateur
         [XmlIgnore]
-        public RT2012.Extensions.Enums.RT_Id_FouGen_Mode1 Id_Fou_Sto => RT_Id_FouGen_Mode1.Ballon;
+        public RT2012.Extensions.Enums.RT_Id_FouGen_Mode1 Id_Fou_Sto => RT_Id_FouGen_Mode1.ECS;
 
         /// <summary>
         /// These are explicit interface members with their own storage, separate from the public
@@ -358,7 +361,7 @@ namespace T5_ELTEDOR_MYRIADE
         public E_Id_Fluide Id_Fl_Aval => E_Id_Fluide.Eau;
 
         [XmlIgnore]
-        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen => RT_Types_Fonctionnements_Generateur.Eau_Chaude_Sanitaire_Avec_Prestockage;
+        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen => RT_Types_Fonctionnements_Generateur.ECS;
 
 
         [XmlIgnore]

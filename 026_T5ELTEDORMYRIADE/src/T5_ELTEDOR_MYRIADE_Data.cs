@@ -5,6 +5,7 @@ using System.Linq;
 using System.Text;
 
 using RentaRo;
+using T5_Eaux_grises;
 
 using RT2012.Extensions;
 using System.ComponentModel.Composition;
@@ -561,14 +562,14 @@ namespace T5_ELTEDOR_MYRIADE
         public RT_Types_Source_Amont_Air Source_Amont_Air
         {
             // The air source is always outdoor air.
-            get { return RT_Types_Source_Amont_Air.Air_Ext; }
+            get { return RT_Types_Source_Amont_Air.Air_Exterieur; }
         }
 
         [XmlIgnore]
         public RT_Source_Amont_Eau Source_Amont_Eau
         {
             // The water source is always the statistical average for mains water.
-            get { return RT_Source_Amont_Eau.Eau_Ville_Moyenne_Stat; }
+            get { return RT_Source_Amont_Eau.Autre; }
         }
 
         /// <summary>

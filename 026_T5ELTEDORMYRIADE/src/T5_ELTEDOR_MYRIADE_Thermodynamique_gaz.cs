@@ -77,7 +77,7 @@ namespace T5_ELTEDOR_MYRIADE
         /// <summary>
         /// Histogramme des heures légionnelle
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.ECS_H_legio)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> Hleg { get; set; }
         /// <summary>
         /// Sous-moteur
@@ -281,7 +281,7 @@ namespace T5_ELTEDOR_MYRIADE
         /// </summary>
         [XmlIgnore]
         [RentaRo_Property(Title = "Services assurés par le générateur", Value = "0", Min = "4")]
-        public new RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.Chauffage_Ecs; } }
+        public new RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS; } }
 
         /// <summary>
         /// Indice de priorité en Chauffage
@@ -541,7 +541,7 @@ namespace T5_ELTEDOR_MYRIADE
         /// </summary>
         [XmlIgnore]
         [RentaRo_Property(Title = "Services assurés par le générateur", Value = "0", Min = "4")]
-        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.Ecs; } }
+        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.ECS; } }
 
         /// <summary>
         /// Nombre de générateurs identiques
@@ -842,12 +842,12 @@ namespace T5_ELTEDOR_MYRIADE
                 else if (Sys_Thermo == 0)
                 {
                     // Zero means no system type has been chosen yet, so the upstream fluid is
-                    // reported as Multiple rather than guessed.
-                    return RT_Id_Fl_Amont.Multiple;
+                    // reported as Sans_objet rather than guessed.
+                    return RT_Id_Fl_Amont.Sans_objet;
                 }
                 else if (Sys_Thermo == E_Systeme_Thermodynamique_Double_Service.Pac_sol_eau)
                 {
-                    return RT_Id_Fl_Amont.Eau_glycolee;
+                    return RT_Id_Fl_Amont.Sol;
                 }
                 else
                 {

@@ -130,7 +130,7 @@ namespace T5_ELTEDOR_MYRIADE
         /// <summary>
         /// Calendrier de logement 
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Log)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> Hleg { get; set; }
 
         #endregion
@@ -198,7 +198,7 @@ namespace T5_ELTEDOR_MYRIADE
         {
             get
             {
-                return RT_Types_Energies.gaz;
+                return RT_Types_Energies.Gaz;
             }
         }
 
@@ -214,7 +214,7 @@ namespace T5_ELTEDOR_MYRIADE
         {
             get
             {
-                return RT_Types_Fonctionnements_Generateur.chauffage_ecs;
+                return RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS;
             }
         }
         /// <summary>

@@ -1,7 +1,7 @@
 using System;
 using System.Linq;
 using System.Xml.Serialization;
-using T5_ELTEDOR_MYRIADE_Data;
+using static T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Data;
 
 namespace T5_ELTEDOR_MYRIADE
 {

@@ -1,6 +1,7 @@
 using System;
 using System.Xml.Serialization;
 using RentaRo;
+using T5_Eaux_grises;
 
 
 namespace T5_ELTEDOR_MYRIADE
@@ -81,7 +82,7 @@ namespace T5_ELTEDOR_MYRIADE
         {
 
 
-            if (Type_recup_EG == T5_ELTEDOR_MYRIADE_Data.E_type_recup_EG.Sans_recup_EG) //Pas de récupération des eaux grises
+            if (Type_recup_EG == T5_ELTEDOR_MYRIADE_Data.E_type_recup_EG.Aucune) //Pas de récupération des eaux grises
             {
                 return;
             }
@@ -165,7 +166,7 @@ namespace T5_ELTEDOR_MYRIADE
         /// </summary>
         internal void conso_pompe(double T_17, double Theta_amb, double T_extrait)
         {
-            if (Type_recup_EG == T5_ELTEDOR_MYRIADE_Data.E_type_recup_EG.Sans_recup_EG)//Pas de récupération des eaux grises
+            if (Type_recup_EG == T5_ELTEDOR_MYRIADE_Data.E_type_recup_EG.Aucune)//Pas de récupération des eaux grises
                 id_EG = false;
             else if (Type_recup_EG == T5_ELTEDOR_MYRIADE_Data.E_type_recup_EG.Recuperation_instantanee)//Récupération instantanée des eaux grises 
             {

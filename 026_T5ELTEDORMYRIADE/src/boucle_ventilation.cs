@@ -1,6 +1,7 @@
 using System;
 using System.Linq;
 using System.Xml.Serialization;
+using static T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE;
 
 namespace T5_ELTEDOR_MYRIADE
 {

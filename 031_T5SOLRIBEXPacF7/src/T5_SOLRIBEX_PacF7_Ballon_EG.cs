@@ -44,7 +44,7 @@ namespace T5_SOLRIBEX_PacF7
         /// <summary>
         /// température de l'eau froide
         /// </summary>
-        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_cw)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double>
             theta_cw
         { get; set; }
@@ -52,7 +52,7 @@ namespace T5_SOLRIBEX_PacF7
         /// <summary>
         /// heure : Top horaire d'entrée de boucle
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.heure)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int>
             heure
         { get; set; }
@@ -60,7 +60,7 @@ namespace T5_SOLRIBEX_PacF7
         /// <summary>
         /// mois de l'annee
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Mois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois>
             mois
         { get; set; }
@@ -73,7 +73,7 @@ namespace T5_SOLRIBEX_PacF7
         /// <summary>
         /// jour: calendrier du jour du mois :1:dimanche..7 samedi
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
         public ISortieMoteur<RT_Jour>
             jour
         { get; set; }
@@ -81,7 +81,7 @@ namespace T5_SOLRIBEX_PacF7
         /// <summary>
         /// Jour du mois :le 1er janvier j=1 et le dernier j=365
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.jour_mois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<int>
             jour_mois
         { get; set; }
@@ -89,7 +89,7 @@ namespace T5_SOLRIBEX_PacF7
         /// <summary>
         /// dernier pas horaire de boucle
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int>
             tsimulation
         { get; set; }
@@ -109,7 +109,7 @@ namespace T5_SOLRIBEX_PacF7
         /// <summary>
         /// The source never limits delivered power, whatever the COP ratio or mode.
         /// </summary>
-        double Calcul_Puissance_Fournie_Maximale_Infinie(double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.Chauff)
+        double Calcul_Puissance_Fournie_Maximale_Infinie(double Rdim, double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.Chauffage)
         {
             return double.PositiveInfinity;
         }
@@ -344,9 +344,9 @@ namespace T5_SOLRIBEX_PacF7
             // four weeks.
             h = (Convert.ToInt32((jour_mois.Valeur) / 7) + 1);
 
-            if (mois.Valeur == RT_Mois.Jan || mois.Valeur == RT_Mois.Fev || mois.Valeur == RT_Mois.Avr ||
-                mois.Valeur == RT_Mois.Jun || mois.Valeur == RT_Mois.Juill || mois.Valeur == RT_Mois.Sept ||
-                mois.Valeur == RT_Mois.Oct || mois.Valeur == RT_Mois.Dec)
+            if (mois.Valeur == RT_Mois.Janvier || mois.Valeur == RT_Mois.Fevrier || mois.Valeur == RT_Mois.Avril ||
+                mois.Valeur == RT_Mois.Juin || mois.Valeur == RT_Mois.Juillet || mois.Valeur == RT_Mois.Septembre ||
+                mois.Valeur == RT_Mois.Octobre || mois.Valeur == RT_Mois.Decembre)
             {
                 if (h == 5)
                 {

@@ -6,12 +6,9 @@ using System.Collections.Generic;
 using System.ComponentModel;
 using System.ComponentModel.Composition;
 using System.Linq;
-using CSTB;
-using CSTB.RT2012;
 using RT2012.Extensions;
-using CSTB.RT2012.ThBCE2012;
-using CSTB.Xml;
 using RentaRo;
+using T5_Eaux_grises;
 
 namespace T5_SOLRIBEX_PacF7
 {
@@ -61,7 +58,7 @@ namespace T5_SOLRIBEX_PacF7
         {
             get
             {
-                return RT_Types_Fonctionnements_Generateur.Thermodynamique;
+                return RT_Types_Fonctionnements_Generateur.ECS;
             }
         }
 
@@ -73,7 +70,7 @@ namespace T5_SOLRIBEX_PacF7
         #region IData_Generateur
 
         /// <summary>
-        /// Fixed to electric supply, with nothing stored.
+        /// Fixed to water (the grey-water tank upstream), with nothing stored.
         /// </summary>
         [RentaRo_Property(Title = "Type de fluide amont")]
         [XmlIgnore]
@@ -81,7 +78,7 @@ namespace T5_SOLRIBEX_PacF7
         {
             get
             {
-                return RT_Id_Fl_Amont.Energie_Electrique;
+                return RT_Id_Fl_Amont.Eau;
             }
         }
 

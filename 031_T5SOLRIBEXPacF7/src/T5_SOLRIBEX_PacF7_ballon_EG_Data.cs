@@ -10,6 +10,7 @@ using RT2012.Extensions;
 using System.Xml.Serialization;
 using System.Globalization;
 using RentaRo;
+using T5_Eaux_grises;
 
 namespace T5_SOLRIBEX_PacF7
 {
@@ -39,13 +40,13 @@ namespace T5_SOLRIBEX_PacF7
         [XmlIgnore]
         public RT_Types_Source_Amont_Air Source_Amont_Air
         {
-            get { return RT_Types_Source_Amont_Air.AucuneSourceAmont; }
+            get { return RT_Types_Source_Amont_Air.Sans_objet; }
         }
 
         [XmlIgnore]
         public RT_Source_Amont_Eau Source_Amont_Eau
         {
-            get { return RT_Source_Amont_Eau.SousSol_AncVMC; }
+            get { return RT_Source_Amont_Eau.Autre; }
         }
 
 

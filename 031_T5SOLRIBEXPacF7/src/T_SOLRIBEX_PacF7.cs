@@ -9,7 +9,7 @@ namespace T5_SOLRIBEX_PacF7
 {
     [Export(typeof(RT2012.Extensions.IMoteur_Generateur_Extension))]
     [System.ComponentModel.Composition.ExportMetadata("DataType", "T5_SOLRIBEX_PacF7.T5_SOLRIBEX_PacF7_Data")]
-    class T_SOLRIBEX_PacF7: RT2012.Extensions.IMoteur_Generateur_Thermodynamique
+    class T_SOLRIBEX_PacF7: RT2012.Extensions.IMoteur_Generateur_Extension, RT2012.Extensions.IMoteur_Generateur_Thermodynamique, RT2012.Extensions.IMoteur_Service_ECS
     {
         /// <summary>
         /// c_w is used as energy per litre per kelvin of water, so a volume times c_w times a
@@ -35,22 +35,22 @@ namespace T5_SOLRIBEX_PacF7
         int m = 1;
 
 
-        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.HEURE)]
+        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.Heure_Legal)]
         public RT2012.Extensions.ISortieMoteur<int> heure { get; set; }
 
-        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.MOIS)]
+        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.IMOIS)]
         public RT2012.Extensions.ISortieMoteur<RT2012.Extensions.RT_Mois> mois { get; set; }
         
-        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.JOUR)]
+        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.Jsem)]
         public RT2012.Extensions.ISortieMoteur<RT2012.Extensions.RT_Jour> jour { get; set; }
 
-        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.JOUR_ANNEE)]
+        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.Jour_annee)]
         public RT2012.Extensions.ISortieMoteur<int> jour_annee { get; set; }
 
-        [RT2012.Extensions.RT_SortieClimat(RT2012.Extensions.RT_Types_SortiesClimat.THETA_CW)]
+        [RT2012.Extensions.RT_SortieClimat(RT2012.Extensions.RT_Types_SortiesClimat.Teau)]
         public RT2012.Extensions.ISortieMoteur<double> theta_cw { get; set; }
 
-        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.TSIMULATION)]
+        [RT2012.Extensions.RT_SortieCalendrier(RT2012.Extensions.RT_Types_SortiesCalendrier.T_Simul)]
         public RT2012.Extensions.ISortieMoteur<int> tsimulation { get; set; }
 
         public T_SOLRIBEX_PacF7()
@@ -109,8 +109,8 @@ namespace T5_SOLRIBEX_PacF7
         public double Pn_Gen_Ecs { get { return 15*1000.0; } }
         public RT2012.Extensions.RT_Consommations_Energies Q_Cef_Ecs { get; private set; }
         public double R_fonctecs { get { return 0.0; } }
-        public RT2012.Extensions.RT_Types_Energies Id_En_Gen { get { return RT2012.Extensions.RT_Types_Energies.ELECTRICITE; } }
-        public RT2012.Extensions.RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT2012.Extensions.RT_Types_Fonctionnements_Generateur.THERMODYNAMIQUE_ECS; } }
+        public RT2012.Extensions.RT_Types_Energies Id_En_Gen { get { return RT2012.Extensions.RT_Types_Energies.Electricite; } }
+        public RT2012.Extensions.RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT2012.Extensions.RT_Types_Fonctionnements_Generateur.ECS; } }
 
         #endregion
 
@@ -457,7 +457,7 @@ namespace T5_SOLRIBEX_PacF7
             // COP_pc is 1 in hours without charge, so these divisions stay finite when P_fou_pc is
             // zero.
             Q_cons = (P_fou_pc / COP_pc / _Data.Rdim); //Q_cons en kWh
-            Q_Cef_Ecs[RT2012.Extensions.RT_Types_Energies.ELECTRICITE] = (P_fou_pc / COP_pc + C_pompe) ; //Q_Cef_Ecs en kWh
+            Q_Cef_Ecs[RT2012.Extensions.RT_Types_Energies.Electricite] = (P_fou_pc / COP_pc + C_pompe) ; //Q_Cef_Ecs en kWh
 
             return aQreq;
         }
@@ -490,7 +490,7 @@ namespace T5_SOLRIBEX_PacF7
                 _iecs = _Data.ballon_ECS_EG._iecs;
             }
             // On Sundays a positive _iecs_1 replaces the weekday value.
-            if (_Data.ballon_ECS_EG._iecs_1 > 0 && jour.Valeur == RT2012.Extensions.RT_Jour.DIMANCHE)
+            if (_Data.ballon_ECS_EG._iecs_1 > 0 && jour.Valeur == RT2012.Extensions.RT_Jour.Dimanche)
             {
                 _iecs = _Data.ballon_ECS_EG._iecs_1;
             }

@@ -44,7 +44,7 @@ namespace T5_Elvilio_SThG_Source_am
         #region Propriétés
 
         /// <summary>
-        /// The getter always returns ECS whatever was set. The backing field is written but never
+        /// The getter always returns Eau whatever was set. The backing field is written but never
         /// read, and the property is not serialized.
         /// </summary>
         [XmlIgnore]
@@ -52,7 +52,7 @@ namespace T5_Elvilio_SThG_Source_am
         {
             get
             {
-                return RT_Type_Fluide.ECS;
+                return RT_Type_Fluide.Eau;
             }
             private set
             {
@@ -60,7 +60,7 @@ namespace T5_Elvilio_SThG_Source_am
             }
         }
         /// <summary>
-        /// The getter always returns T5_Elvilio_SThG, so this source always reports itself as this
+        /// The getter always returns Autre, so this source always reports itself as this
         /// air-side type.
         /// </summary>
         [XmlIgnore]
@@ -68,7 +68,7 @@ namespace T5_Elvilio_SThG_Source_am
         {
             get
             {
-                return RT_Types_Source_Amont_Air.T5_Elvilio_SThG;
+                return RT_Types_Source_Amont_Air.Autre;
             }
             private set
             {
@@ -77,14 +77,14 @@ namespace T5_Elvilio_SThG_Source_am
         }
 
         /// <summary>
-        /// The getter always returns T5_Elvilio_SThG on the water side as well.
+        /// The getter always returns Autre on the water side as well.
         /// </summary>
         [XmlIgnore]
         public RT_Source_Amont_Eau Source_Amont_Eau
         {
             get
             {
-                return RT_Source_Amont_Eau.T5_Elvilio_SThG;
+                return RT_Source_Amont_Eau.Autre;
             }
             private set
             {

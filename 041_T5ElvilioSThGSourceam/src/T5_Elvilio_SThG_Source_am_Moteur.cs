@@ -347,26 +347,26 @@ namespace T5_Elvilio_SThG_Source_am
             get { return _Data.Index; }
         }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Text)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Text { get; set; }
 
         public double Theta_ET{ get; set; }
 
         public double B2nd{ get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_legale)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> Heure_legal { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Mois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> NumMois { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<int> NumJour { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Semaine_Complet)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
         public ISortieMoteur<RT_Jour> NumJour_sem { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Numero_de_pas_de_temps)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> Pastemps { get; set; }
 
         public double Theta_Amont_Gnr
@@ -795,7 +795,7 @@ namespace T5_Elvilio_SThG_Source_am
 
         #region Traitement des calculs spécifiques
 
-        private double Mon_Calcul_Puissance_Fournie_Maximale(double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_Gen = default(RT_Types_Fonctionnements_Generateur))
+        private double Mon_Calcul_Puissance_Fournie_Maximale(double Rdim, double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_Gen = default(RT_Types_Fonctionnements_Generateur))
         {
             // A very large value stands for no cap on the power this source can supply.
             return 1000000.0;// en fait Infini

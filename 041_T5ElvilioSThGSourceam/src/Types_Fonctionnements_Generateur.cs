@@ -1,9 +1,6 @@
 using System.ComponentModel.Composition;
 using System.Xml.Serialization;
 using RentaRo;
-using RT2012.Extensions.Addins.dev;
-using RT2012.Extensions.DPE;
-using RT2012.Extensions.Methode_Th_BCE_2012;
 namespace T5_Elvilio_SThG_Source_am
 {
 	/// <summary>

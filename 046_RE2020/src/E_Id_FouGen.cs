@@ -1,5 +1,5 @@
 using System.Xml.Serialization;
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 
 namespace RE2020 {
     /// <summary>

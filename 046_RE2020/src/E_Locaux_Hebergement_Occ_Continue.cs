@@ -1,4 +1,4 @@
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 using System.Xml.Serialization;
 
 namespace RE2020

@@ -1,5 +1,4 @@
 using RE2020.GARTARADecoration;
-using RE2020.LexiqueEnumeration;
 using System.Xml.Serialization;
 
 namespace RE2020

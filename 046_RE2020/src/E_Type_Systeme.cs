@@ -1,6 +1,5 @@
-using System.ComponentModel.DataAnnotations;
 using System.Xml.Serialization;
-using RE2020.CSTBDecoration;
+using RE2020.GARTARADecoration;
 
 namespace RE2020
 {

@@ -1,6 +1,4 @@
-using COMETH.Data.Interface;
 using RE2020.GARTARADecoration;
-using RE2020_Serializer;
 
 namespace RE2020
 {

@@ -1,6 +1,4 @@
-using COMETH.Moteur;
 using RE2020.GARTARADecoration;
-using RE2020_Serializer;
 
 namespace RE2020
 {

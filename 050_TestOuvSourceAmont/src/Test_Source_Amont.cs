@@ -155,25 +155,25 @@ namespace Test_Ouv_Source_Amont
         /// <summary>
         /// Donne la valeur de l'heure du jour courant (0>=heure<=23).
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.heure)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> heure { get; set; }
 
         /// <summary>
         /// Donne la valeur du mois du jour courant (1>=mois<=12).
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.mois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> mois { get; set; }
 
         /// <summary>
         /// Donne la valeur du jour courant (1 : lundi; 2 : mardi; 3 : mercredi; 4 : jeudi; 5 : vendredi; 6 : samedi; 7 : dimanche).
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.type_jour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
         public ISortieMoteur<RT_Jour> jour { get; set; }
 
         /// <summary>
         /// Donne la valeur du numéro du jour de l'année (de 1 à 365).
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.jour_annee)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_annee)]
         public ISortieMoteur<int> jour_annee { get; set; }
 
         #endregion
@@ -184,7 +184,7 @@ namespace Test_Ouv_Source_Amont
         /// Donne la valeur de la température de l'eau d'alimentation des sources amont de type réseau [°C].
         /// <remarks>Programmé uniquement pour les sources amont de type réseau</remarks>
         /// </summary>
-        [RT_SortieClimat(RT_Types_SortiesClimat.eau_Cw)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> theta_cw { get; set; }
 
         #endregion
@@ -196,7 +196,7 @@ namespace Test_Ouv_Source_Amont
         /// <summary>
         /// Donne le numéro de l'étape de la simulation en cours ['1'->'nbPasSimu'].
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.etape)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> tsimulation { get; set; }
 
 
@@ -213,7 +213,7 @@ namespace Test_Ouv_Source_Amont
 
         }
 
-        private double Calcul_Puissance_Fournie_Maximale_Infinie(double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.Chaud_Et_Froid)
+        private double Calcul_Puissance_Fournie_Maximale_Infinie(double Rdim, double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement)
         {
 			// Maximum power is the smaller of 2000 W per exchange element and the heat stored in
 			// the exchanger zone above 8 °C, floored at 0 and then divided by the first
@@ -273,7 +273,7 @@ namespace Test_Ouv_Source_Amont
         /// </summary>
         public int Id_Fl_Amont
         {
-            get { return (int)RT_Type_Fluide.EAU; }
+            get { return (int)RT_Type_Fluide.Eau; }
         }
 
         /// <summary>
@@ -621,7 +621,7 @@ namespace Test_Ouv_Source_Amont
         [XmlIgnore]
         public RT_Types_Source_Amont_Air Source_Amont_Air
         {
-            get { return RT_Types_Source_Amont_Air.DEFAUT; }
+            get { return RT_Types_Source_Amont_Air.Sans_objet; }
         }
 
         /// <summary>
@@ -630,7 +630,7 @@ namespace Test_Ouv_Source_Amont
         [XmlIgnore]
         public RT_Type_Fluide Id_Fl_Amont
         {
-            get { return RT_Type_Fluide.EAU; }
+            get { return RT_Type_Fluide.Eau; }
         }
 
         /// <summary>
@@ -639,7 +639,7 @@ namespace Test_Ouv_Source_Amont
         [XmlIgnore]
         public RT_Source_Amont_Eau Source_Amont_Eau
         {
-            get { return RT_Source_Amont_Eau.USAGE_ECS; }
+            get { return RT_Source_Amont_Eau.Autre; }
         }
 
         #region Methode

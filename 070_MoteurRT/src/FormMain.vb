@@ -185,28 +185,28 @@ End Sub
                 ' Modifications utilisateurs
                 Select Case _calculationMode
                     ' There is no Case Else, so other values keep the mode read from Entree.xml.
-                    ' Without a second argument the field is 0, so Type_B is forced.
+                    ' Without a second argument the field is 0, so Th_B is forced.
                     case 0 
-                        _rtDataProject.Simu.Mode = RT_Mode_de_calcul.Type_B
+                        _rtDataProject.Simu.Mode = RT_Mode_de_calcul.Th_B
                     case 1 
-                        _rtDataProject.Simu.Mode = RT_Mode_de_calcul.Type_BM
+                        _rtDataProject.Simu.Mode = RT_Mode_de_calcul.Th_D
                     case 2 
-                        _rtDataProject.Simu.Mode = RT_Mode_de_calcul.ThBCE
+                        _rtDataProject.Simu.Mode = RT_Mode_de_calcul.Th_D_et_C
                     case 3
-                        _rtDataProject.Simu.Mode = RT_Mode_de_calcul.Type_C
+                        _rtDataProject.Simu.Mode = RT_Mode_de_calcul.Th_DBC
                 End Select
                 
                 ' Same rule: without a third argument the value is 0, so sensitivity is forced to
-                ' Aucune.
+                ' Sans_Etude_Sensibilite.
                 Select Case _sensitivityMode
                     case 0 
-                        _rtDataProject.Simu.Option_Sensibilite = E_Option_Sensibilite.Aucune
+                        _rtDataProject.Simu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite
                     case 1 
-                        _rtDataProject.Simu.Option_Sensibilite = E_Option_Sensibilite.Cubage_X_09
+                        _rtDataProject.Simu.Option_Sensibilite = E_Option_Sensibilite.Etude_Sensibilite_Bbio_Sans_Apport_Solaire_Lumineux
                     case 2 
-                        _rtDataProject.Simu.Option_Sensibilite = E_Option_Sensibilite.Surfaces_X_09
+                        _rtDataProject.Simu.Option_Sensibilite = E_Option_Sensibilite.Etude_Sensibilite_Bbio
                     case 3
-                        _rtDataProject.Simu.Option_Sensibilite = E_Option_Sensibilite.Statistiques
+                        _rtDataProject.Simu.Option_Sensibilite = E_Option_Sensibilite.Etude_Sensibilite_Complete
                 End Select
                 
                 ' With /S the input is only rewritten as EntreeM.xml and no calculation runs. The
@@ -236,14 +236,14 @@ End Sub
 
                     ' Message de réussite affichée dans le log
                     ' Cas du Type B
-                    If _rtDataProject.Simu.Mode = RT_Mode_de_calcul.Type_B Then
-                        ' Only Type_B and Type_C log a result line. Type_BM and ThBCE finish
+                    If _rtDataProject.Simu.Mode = RT_Mode_de_calcul.Th_B Then
+                        ' Only Th_B and Th_DBC log a result line. Th_D and Th_D_et_C finish
                         ' without one.
                         for each lccdata As RT_Data_Sortie_Batiment_B in TheDataSortieProjet.Data_Sortie_Batiment_B_Collection
                             AppendLogMessage(String.Format("Résultat ({0}) : {1:0.00} Points", lcModeReCalc.Replace("_", "-"), lccdata.O_Bbio_pts_annuel))
                         next
                     ' Autres cas
-                    Else If _rtDataProject.Simu.Mode = RT_Mode_de_calcul.Type_C Then
+                    Else If _rtDataProject.Simu.Mode = RT_Mode_de_calcul.Th_DBC Then
                         for each lccdata As RT_Data_Sortie_Batiment_C in TheDataSortieProjet.Data_Sortie_Batiment_C_Collection
                             AppendLogMessage(String.Format("Résultat ({0}) : {1:0.00} kWh/m2/An", lcModeReCalc.Replace("_", "-"), lccdata.O_Cep_annuel))
                         next
@@ -284,6 +284,12 @@ End Function
     Private Sub FormMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Configurer la gestion des exceptions non gérées pour éviter le déclenchement du débogueur en mode release
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
+    End Sub
+
+    ' Une exception non gérée est écrite dans le journal et le programme se termine en erreur (code 2).
+    Private Sub CurrentDomain_UnhandledException(sender As Object, e As UnhandledExceptionEventArgs)
+        AppendLogMessage(e.ExceptionObject.ToString())
+        Environment.ExitCode = 2
     End Sub
 
     Private Async Sub RunCalculationEventHandler(sender As Object, e As EventArgs)

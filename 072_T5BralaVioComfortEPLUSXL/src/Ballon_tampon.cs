@@ -2,8 +2,8 @@ using System;
 using System.Linq;
 using System.Xml.Serialization;
 using RT2012.Extensions;
-using T5_BralaVio_Comfort_E_PLUS_XL_Data;
-using T5_BralaVio_Comfort_E_PLUS_XL_Moteur;
+using static T5_BralaVio_Comfort_E_PLUS_XL.T5_BralaVio_Comfort_E_PLUS_XL_Data;
+using static T5_BralaVio_Comfort_E_PLUS_XL.T5_BralaVio_Comfort_E_PLUS_XL_Moteur;
 
 namespace T5_BralaVio_Comfort_E_PLUS_XL
 {

@@ -3,8 +3,7 @@ using System.Xml.Serialization;
 using RT2012.Extensions;
 using System.Linq;
 using System.ComponentModel.Composition;
-using T5_BralaVio_Comfort_E_PLUS_XL_Data;
-using RentaRo_Lib;
+using static T5_BralaVio_Comfort_E_PLUS_XL.T5_BralaVio_Comfort_E_PLUS_XL_Data;
 
 namespace T5_BralaVio_Comfort_E_PLUS_XL
 {

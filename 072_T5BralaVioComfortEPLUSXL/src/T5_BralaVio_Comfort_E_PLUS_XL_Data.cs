@@ -70,6 +70,18 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
 			[RentaRo_Enum("4 : Module FWM 30i en cascade")]
 			[XmlEnum("4")]
 			Module_FWM_30i_casc = 4,
+			/// <summary>
+			/// 5 : Module FWM 225 Centra
+			/// </summary>
+			[RentaRo_Enum("5 : Module FWM 225 Centra")]
+			[XmlEnum("5")]
+			Module_FWM_225Centra = 5,
+			/// <summary>
+			/// 6 : Aucun module FWM
+			/// </summary>
+			[RentaRo_Enum("6 : Aucun module")]
+			[XmlEnum("6")]
+			Aucun_module = 6,
         }
 
         /// <summary>
@@ -101,6 +113,12 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
 			[RentaRo_Enum("3 : Module SLM300HE")]
 			[XmlEnum("3")]
 			Module_SLM300HE = 3,
+			/// <summary>
+			/// 4 : Module PS20
+			/// </summary>
+			[RentaRo_Enum("4 : Module PS20")]
+			[XmlEnum("4")]
+			PS20 = 4,
         }
 
         /// <summary>
@@ -336,6 +354,12 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
 			[RentaRo_Enum("1 : Réseau intergroupe ECS bouclé")]
 			[XmlEnum("1")]
 			Reseau_intergroupe_ecs_boucle  = 1,
+			/// <summary>
+			/// 2 : Réseau intergroupe ECS non bouclé
+			/// </summary>
+			[RentaRo_Enum("2 : Réseau intergroupe ECS non bouclé")]
+			[XmlEnum("2")]
+			Reseau_intergroupe_ecs_non_boucle = 2,
         }
 
         /// <summary>
@@ -364,7 +388,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             // The downstream fluid is fixed to the heating network's heat-transfer fluid; the
             // setter is private and the property is not serialized, so this constructor is where
             // the value comes from.
-            this.Id_Fl_Aval = E_Id_Fluide.Fluide_Caloporteur_Reseau_Chauffage_E;
+            this.Id_Fl_Aval = E_Id_Fluide.Eau;
         }
 
         /// <summary>
@@ -443,17 +467,17 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             // ignored.
             get
             {
-                // CESI maps to the ECS_CS storage mode; every other value, SSC today and any value
-                // added to E_configuration_choisie later, falls into the ECS_CH branch below.
+                // CESI maps to the ECS storage mode; every other value, SSC today and any value
+                // added to E_configuration_choisie later, falls into the heating-and-ECS branch below.
                 if (Configuration_choisie == E_configuration_choisie.CESI)
                 {
-                    return RT_Id_FouGen_Mode1.Stockage_Consommation_ECS_CS;
+                    return RT_Id_FouGen_Mode1.ECS;
                 }
                 else
                 {
                     // Reached for SSC and for any other configuration value, including an
                     // out-of-range integer cast into the enum.
-                    return RT_Id_FouGen_Mode1.Stockage_Consommation_ECS_CH;
+                    return RT_Id_FouGen_Mode1.Chauffage_et_ECS;
                 }
             }
             // The value stored here is never read back: the getter ignores _Id_Fou_Sto, so
@@ -471,8 +495,8 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             // Id_Fou_Gen has no storage of its own; reading it returns Id_Fou_Sto, so it also
             // follows Configuration_choisie, and assigning it only reaches the private Id_Fou_Sto
             // setter.
-            get { return this.Id_Fou_Sto; }
-            set { this.Id_Fou_Sto = value; }
+            get { return (RT_Types_Fonctionnements_Generateur)this.Id_Fou_Sto; }
+            set { this.Id_Fou_Sto = (RT_Id_FouGen_Mode1)value; }
         }
 
         /// <summary>
@@ -526,7 +550,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
         /// <summary>
         /// Type de réseau intergroupe ECS
         /// </summary>
-		[RentaRo_Property(Title = "Type de réseau intergroupe ECS", Unit = "-", Min = "0", Max = "1")]
+		[RentaRo_Property(Title = "Type de réseau intergroupe ECS", Unit = "-", Min = "0", Max = "2")]
         public E_type_res_inter_gr_ecs type_res_inter_gr_ecs { get; set; }
 
         /// <summary>
@@ -568,7 +592,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
         /// <summary>
         /// Type de module FWM
         /// </summary>
-		[RentaRo_Property(Title = "Type de module FWM", Unit = "-", Min = "0", Max = "4")]
+		[RentaRo_Property(Title = "Type de module FWM", Unit = "-", Min = "0", Max = "6")]
         public E_Type_module_FWM Type_module_FWM { get; set; }
 
         /// <summary>

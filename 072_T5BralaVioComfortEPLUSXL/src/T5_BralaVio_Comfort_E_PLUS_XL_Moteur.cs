@@ -161,28 +161,28 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
         #endregion
         #region Input/Output
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Text)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Text { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Tcw)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> theta_cw { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heurelegal)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<Int32> Heure_legal { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Hauteursoleil)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Hs)]
         public ISortieMoteur<double> hauteur_soleil { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Azimutsoleil)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.As)]
         public ISortieMoteur<double> azimut_soleil { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Mois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> NumMois { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jourdumois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<Int32> NumJour { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.ItPasTemps)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<Int32> Pastemps { get; set; }
         #endregion
         #region Sorties non chauffage et ECS
@@ -290,7 +290,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             double[] Pp_bouclage = new double[4] { 130, 130, 42, 42 };
             double[] UA_FWM = new double[4] { 43554.2, 65588.5, 4465, 8930.2 };
             // Any fresh-water module type not tested here falls through to the last column.
-            if (_Data.Type_module_FWM == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_Type_module_FWM.Module_FWM_195)
+            if (_Data.Type_module_FWM == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_Type_module_FWM.Module_FWM_150)
             {
                 mBallon_tampon.lambda_isolant_FWM = lambda_isolant_FWM[0];
                 mBallon_tampon.e_isolant_FWM = e_isolant_FWM[0];
@@ -345,7 +345,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             double[] UA_SLM = new double[4] { 3404.45, 9996, 20030, 29964 };
             double[] Pp_charge_SLM = new double[4] { 70, 130, 130, 130 };
             double[] Pp_solaire = new double[4] { 70, 310, 310, 310 };
-            if (_Data.Type_module_SLM == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_Type_module_SLM.Module_SLM50)
+            if (_Data.Type_module_SLM == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_Type_module_SLM.Module_SLM50HE)
             {
                 mBallon_tampon.lambda_isolant_SLM = lambda_isolant_SLM[0];
                 mBallon_tampon.e_isolant_SLM = e_isolant_SLM[0];
@@ -394,7 +394,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             double[] deb_sol_nom_capteur = new double[12] { 20, 20, 20, 30, 20, 20, 30, 30, 20, 20, 20, 20 };
             // If the collector reference matches none of these branches, the collector fields are
             // left unset.
-            if (_Data.Reference_capteurs == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_reference_capteurs.Param_non_certifies)
+            if (_Data.Reference_capteurs == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_reference_capteurs.SK500N_eco_AL)
             {
                 mBallon_tampon.i_meandre = i_meandre[0];
                 mBallon_tampon.alb = alb[0];
@@ -520,7 +520,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             double[] f_aux = new double[8] { 0.5, 0.5, 0.5, 0.5, 0.5, 0.5, 0.5, 0.5 };
             E_statut_donnee_UA[] donnee_UA = new E_statut_donnee_UA[8] { E_statut_donnee_UA.Valeur_par_defaut_ballon, E_statut_donnee_UA.Valeur_par_defaut_ballon, E_statut_donnee_UA.Valeur_par_defaut_ballon, E_statut_donnee_UA.Valeur_par_defaut_ballon, E_statut_donnee_UA.Valeur_par_defaut_ballon, E_statut_donnee_UA.Valeur_par_defaut_ballon, E_statut_donnee_UA.Valeur_par_defaut_ballon, E_statut_donnee_UA.Valeur_certifiee_ballon };
             double[] UA_s = new double[] { 3.12, 3.46, 3.57, 4.03, 4.2, 4.93, 3.12, 3.46 };
-            if (_Data.Reference_ballon == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_reference_ballon.Param_non_certifies)
+            if (_Data.Reference_ballon == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_reference_ballon.PS800_E)
             {
                 // Volume is per tank, multiplied by the number of tanks.
                 mBallon_tampon.V_tot = V_tot[0] * _Data.Nb_ballons;
@@ -592,7 +592,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             Id_chauf_on = 1;
             Q_cons_ecs_report = 0;
             Waux_Pro_ecs_report = 0;
-            if (_Data.Id_pos_gen == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_Id_pos_gen.Env_chauffe)
+            if (_Data.Id_pos_gen == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_position_generation.En_volume_chauffe)
             {
                 Id_pos_gen = 0;
             }
@@ -600,7 +600,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             {
                 Id_pos_gen = 1;
             }
-            if (_Data.Type_module_FWM == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_Type_module_FWM.Module_FWM_195 || _Data.Type_module_FWM == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_Type_module_FWM.Module_FWM_225)
+            if (_Data.Type_module_FWM == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_Type_module_FWM.Module_FWM_150 || _Data.Type_module_FWM == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_Type_module_FWM.Module_FWM_225)
             {
                 if (_Data.type_res_inter_gr_ecs == T5_BralaVio_Comfort_E_PLUS_XL_Data.E_type_res_inter_gr_ecs.Reseau_intergroupe_ecs_non_boucle)
                 {
@@ -648,11 +648,11 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             // Generator 1 is the backup. For this generator type it is forced into hot-water-only
             // mode. When this engine is the E variant, the engine's own IdEcs_Seul is passed to
             // it.
-            if (Generateur_Ballon[1].Generateur_Pour_Stockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.PAC_inversee_radiateur_Hotte_X_XL)
+            if (Generateur_Ballon[1].Generateur_Pour_Stockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
             {
                 (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = 1;
             }
-            else if (this.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.PAC_inversee_radiateur_Hotte_X_XL_E)
+            else if (this.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
             {
                 (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = IdEcs_Seul;
             }
@@ -790,7 +790,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             Qw_gr = Qprelec_app;
             // Tank, solar-module and fresh-water-module losses are added to the recoverable losses
             // only when Id_pos_gen is 1, which Initialise sets for a position other than
-            // Env_chauffe.
+            // En_volume_chauffe.
             phi_vc_bal_tot = Phi_vc_app + phi_vc_boucle_solaire + Id_pos_gen * (m_Pertes_FWM + Pertes_SLM + Pertes_ballon);
             Waux_Pro_ecs = Waux_Pro_app + W_aux_boucl + m_W_aux_FWM;
             Pmax = T_en_entree_app;
@@ -809,18 +809,18 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
                 Q_Cef_Ecs[Id_En_Gen] = Q_cons;
                 // For an electric backup, auxiliary power is added to the same electric entry.
                 // Otherwise it goes to the electric entry on its own.
-                if (Id_En_Gen == RT_Types_Energies.RT_El)
+                if (Id_En_Gen == RT_Types_Energies.Electricite)
                 {
-                    Q_Cef_Ecs[RT_Types_Energies.RT_El] = Q_cons + Waux_Pro_ecs;
+                    Q_Cef_Ecs[RT_Types_Energies.Electricite] = Q_cons + Waux_Pro_ecs;
                 }
                 else
                 {
-                    Q_Cef_Ecs[RT_Types_Energies.RT_El] = Waux_Pro_ecs;
+                    Q_Cef_Ecs[RT_Types_Energies.Electricite] = Waux_Pro_ecs;
                 }
                 // The running totals are in thousandths of the unit, and electricity is weighted
                 // by 2.58. Example: 1000 Wh of electricity adds 2.58.
                 Waux_Pro_ecs_cumul = Waux_Pro_ecs_cumul + Waux_Pro_ecs / 1000 * 2.58;
-                if (Id_En_Gen == RT_Types_Energies.RT_El)
+                if (Id_En_Gen == RT_Types_Energies.Electricite)
                 {
                     Q_cons_ecs_cumul = Q_cons_ecs_cumul + Q_cons / 1000 * 2.58;
                 }
@@ -839,18 +839,18 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
                 // this call, so the figures from this call are used only for the tank temperatures
                 // and the outputs Q_cons, Q_fou and Pmax.
                 Q_Cef_Ecs[Id_En_Gen] = Q_cons_ecs_report;
-                if (Id_En_Gen == RT_Types_Energies.RT_El)
+                if (Id_En_Gen == RT_Types_Energies.Electricite)
                 {
-                    Q_Cef_Ecs[RT_Types_Energies.RT_El] = Q_cons_ecs_report + Waux_Pro_ecs_report;
+                    Q_Cef_Ecs[RT_Types_Energies.Electricite] = Q_cons_ecs_report + Waux_Pro_ecs_report;
                 }
                 else
                 {
-                    Q_Cef_Ecs[RT_Types_Energies.RT_El] = Waux_Pro_ecs_report;
+                    Q_Cef_Ecs[RT_Types_Energies.Electricite] = Waux_Pro_ecs_report;
                 }
                 Q_cons_ecs = Q_cons_ecs_report;
                 Waux_Pro_ecs = Waux_Pro_ecs_report;
                 Waux_Pro_ecs_cumul = Waux_Pro_ecs_cumul + Waux_Pro_ecs_report / 1000 * 2.58;
-                if (Id_En_Gen == RT_Types_Energies.RT_El)
+                if (Id_En_Gen == RT_Types_Energies.Electricite)
                 {
                     Q_cons_ecs_cumul = Q_cons_ecs_cumul + Q_cons_ecs_report / 1000 * 2.58;
                 }
@@ -984,8 +984,8 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
                     phi_vc_bal_tot = Phi_vc_app_Ch;
                     Waux_Pro_ch = Waux_Pro_app_Ch_fin;
                 }
-                Q_Cef_Ch[RT_Types_Energies.RT_El] = Waux_Pro_ch;
-                if (Id_En_Gen == RT_Types_Energies.RT_El)
+                Q_Cef_Ch[RT_Types_Energies.Electricite] = Waux_Pro_ch;
+                if (Id_En_Gen == RT_Types_Energies.Electricite)
                 {
                     Q_Cef_Ch[Id_En_Gen] = Q_cons_app_Ch_bis + Waux_Pro_ch;
                 }
@@ -1024,7 +1024,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
                 Phi_vc = phi_vc_bal_tot + Id_pos_gen * (m_Pertes_FWM + Pertes_SLM + Pertes_ballon);
                 Waux_Pro = Waux_Pro_ecs + Waux_Pro_ch;
                 Waux_Pro_ch_cumul = Waux_Pro_ch_cumul + Waux_Pro_ch / 1000 * 2.58;
-                if (Id_En_Gen == RT_Types_Energies.RT_El)
+                if (Id_En_Gen == RT_Types_Energies.Electricite)
                 {
                     Q_cons_ch_cumul = Q_cons_ch_cumul + Q_cons_ch / 1000 * 2.58;
                 }

@@ -210,8 +210,8 @@ namespace T5_Eaux_grises
 
         // Nouveau
         // Variable pour les indicateurs de fonctionnement chauffage et Intermittence
-        internal double _iecs;
-        internal double _iecs_1;
+        public double _iecs;
+        public double _iecs_1;
 
         #region "Correction mothode eau grise "
 
@@ -252,7 +252,7 @@ namespace T5_Eaux_grises
          #region "RESSOURCE MOTEUR"
 
         #region "Collection"
-        internal List<groupe> Groupe_Collection { get; set; }
+        public List<groupe> Groupe_Collection { get; set; }
         #endregion
 
 
@@ -263,7 +263,7 @@ namespace T5_Eaux_grises
         /// Builds every constant table once. Result arrays are sized [100, 3], which limits the
         /// calculation to 100 groups of at most 3 emitters each.
         /// </summary>
-        internal Eauxgrises()
+        public Eauxgrises()
         {
             Groupe_Collection = new List<groupe>();
 
@@ -1949,7 +1949,7 @@ namespace T5_Eaux_grises
         /// temperature of that hour in T_hor. j indexes the day table (1..7); m and s are passed on
         /// to the weekly correction tables.
         /// </summary>
-        internal double calcul_ECS(int heure, int j, int m, int s)
+        public double calcul_ECS(int heure, int j, int m, int s)
         {
             // These three are running sums that Calcul_final adds to for every emitter. They must
             // be reset here, or one hour's volume would carry into the next.

@@ -21,25 +21,25 @@ namespace T5_Eaux_grises
     {
         internal T5_BELDAVIO_PACF7_Ballon_stockage_Data _Data;
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.heure)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> heure { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.mois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> mois { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.jour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
         public ISortieMoteur<RT_Jour> jour { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.jour_annee)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_annee)]
         public ISortieMoteur<int> jour_annee { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.mode_climat)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Mode)]
         public ISortieMoteur<E_Mode_de_calcul> mode { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.theta_cw_climat)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> theta_cw { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.tsimulation)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> tsimulation { get; set; }
 
         internal StreamWriter sw_PACF7;

@@ -104,7 +104,7 @@ namespace T5_Eaux_grises
         /// <summary>Getter générique sur le type de générateur.</summary>
         [XmlIgnore]
         [RentaRo.RentaRo_Property(Title = "Id_Fou_Gen")]
-        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen => RT_Types_Fonctionnements_Generateur.Thermodynamique_electrique;
+        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen => RT_Types_Fonctionnements_Generateur.ECS;
 
         /// <summary>Getter/setter sur l'entier "priorité de l'équipement générateur pour satisfaire le service ECS (attention : ne peut pas avoir la même priorité qu'un autre service ECS)".</summary>
         [RentaRo.RentaRo_Property(Title = "Priorité ECS", Unit = "-", Min = "1", Max = "+infini")]
@@ -113,12 +113,12 @@ namespace T5_Eaux_grises
         /// <summary>Identifie le fluide en amont comme étant de l'air.</summary>
         [XmlIgnore]
         [RentaRo.RentaRo_Property(Title = "Type de fluide amont")]
-        public RT_Id_Fl_Amont Id_Fl_Amont => RT_Id_Fl_Amont.air;
+        public RT_Id_Fl_Amont Id_Fl_Amont => RT_Id_Fl_Amont.Air;
 
         /// <summary>Retourne le fluide de sortie de l'échangeur côté service : eau/Glycol.</summary>
         [RentaRo.RentaRo_Property(Title = "Fluide aval : eau")]
         [XmlIgnore]
-        public E_Id_Fluide Id_Fl_Aval => E_Id_Fluide.eau;
+        public E_Id_Fluide Id_Fl_Aval => E_Id_Fluide.Eau;
         /// <summary>Enumération des statuts possibles des valeurs certifiées et déclarées pour la configuration du ballon seul.</summary>
         public enum E_Val_Certifiee_Declaree_Defaut_Ballon
         {
@@ -175,7 +175,7 @@ namespace T5_Eaux_grises
 
         /// <summary>Getter sur le mode de fonctionnement stockage.</summary>
         [XmlIgnore]
-        public RT_Id_FouGen_Mode1 Id_Fou_Sto => RT_Id_FouGen_Mode1.stockage;
+        public RT_Id_FouGen_Mode1 Id_Fou_Sto => RT_Id_FouGen_Mode1.ECS;
 
         /// <summary>Getter/setter de la liste des assemblages connectés ou non à la production et au stockage.</summary>
         [XmlIgnore]

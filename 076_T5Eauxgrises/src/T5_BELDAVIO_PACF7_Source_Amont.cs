@@ -67,7 +67,7 @@ namespace T5_Eaux_grises
         /// spread over Rdim; for example 500 l at 25 °C gives 500 × 1.163 × 20 = 11630 Wh before
         /// dividing by Rdim.
         /// </summary>
-        private double Calcul_Puissance_Fournie_Maximale_Infinie(double Rdim, double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.RT_Mode_Chauffage)
+        private double Calcul_Puissance_Fournie_Maximale_Infinie(double Rdim, double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.Chauffage)
         {
 
             return V_z_GW * rho_w * c_w * (T_z_GW - 5) / Rdim;
@@ -82,19 +82,19 @@ namespace T5_Eaux_grises
         public int Id_Fl_Amont => 1;
         public RT_Types_Source_Amont_Air Idamont_Air_Type => _Data.Source_Amont_Air;
         public RT_Source_Amont_Eau Idamont_Eau_Type => _Data.Source_Amont_Eau;
-        [RT_SortieClimat(RT_Types_SortiesClimat.Temperature_Eau_Reseau_ier_Vecteur)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> theta_cw { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_stepcalcul)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> heure { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Mois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> mois { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_JourAnnee)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_annee)]
         public ISortieMoteur<int> jour_annee { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Jour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
         public ISortieMoteur<RT_Jour> jour { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_JourMois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_Mois)]
         public ISortieMoteur<int> jour_mois { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.tsimulation)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> tsimulation { get; set; }
         double IMoteur_Source_Amont.Theta_Amont_Gnr
         {

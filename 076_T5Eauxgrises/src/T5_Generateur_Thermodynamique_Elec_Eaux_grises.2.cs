@@ -2,7 +2,6 @@ using System;
 using System.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
-using CSTB.RT2012.Thermics;
 using Donnees = T5_Eaux_grises.T5_Generateur_Thermodynamique_Elec_Eaux_grises_Data;
 
 namespace T5_Eaux_grises
@@ -67,13 +66,13 @@ namespace T5_Eaux_grises
             if (m_COP_LR == 0)
             {
                 Q_cons = 0;
-                Q_Cef_Ecs[RT_Types_Energies.Ecs_Electricité_Specifique] = 0;
+                Q_Cef_Ecs[RT_Types_Energies.Electricite] = 0;
             }
 
             else
             {   //Il s'agit du calcul de la Puissance Fou_LR en charge partielle
                 Q_cons = (m_Pfou_LR / m_COP_LR) * _Data.Rdim;
-                Q_Cef_Ecs[RT_Types_Energies.Ecs_Electricité_Specifique] = ((m_Pfou_LR * _Data.Rdim) / m_COP_LR);
+                Q_Cef_Ecs[RT_Types_Energies.Electricite] = ((m_Pfou_LR * _Data.Rdim) / m_COP_LR);
             }
             Q_fou = m_Pfou_LR * _Data.Rdim;
             // Unmet demand stays per unit in aQrest and is scaled only here.
@@ -188,7 +187,7 @@ namespace T5_Eaux_grises
                 P_fou_pc_brut = Pabs_pc * COP_pc;
 
                 // Vérifie que la puissance fournie par la PAC est disponible dans la source amont
-                P_fou_pc = Math.Min(Pabs_pc * COP_pc, Source_Amont.Calcul_Puissance_Fournie_Maximale(_Data.Rdim, 1, RT_Types_Fonctionnements_Generateur.Cycle_combine));
+                P_fou_pc = Math.Min(Pabs_pc * COP_pc, Source_Amont.Calcul_Puissance_Fournie_Maximale(_Data.Rdim, 1, RT_Types_Fonctionnements_Generateur.ECS));
 
                 // Les consommations de la PAC en charge partielle
                 /*

@@ -3,7 +3,6 @@ using System.IO;
 using System.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
-using CSTB.RT2012.Thermics;
 using System.ComponentModel.Composition;
 using Donnees = T5_Eaux_grises.T5_Generateur_Thermodynamique_Elec_Eaux_grises_Data;
 
@@ -11,7 +10,7 @@ namespace T5_Eaux_grises
 {
     [Export(typeof(IMoteur_Generateur_Extension))]
     [ExportMetadata("DataType", "T5_Eaux_grises.T5_Generateur_Thermodynamique_Elec_Eaux_grises_Data")]
-    internal partial class T5_Generateur_Thermodynamique_Elec_Eaux_grises : IMoteur_Generateur_Thermodynamique
+    internal partial class T5_Generateur_Thermodynamique_Elec_Eaux_grises : IMoteur_Generateur_Extension, IMoteur_Generateur_Thermodynamique, IMoteur_Service_ECS
     {
         /// <summary>
         /// Données techniques du générateur thermodynamique electrique eaux grises 
@@ -23,28 +22,28 @@ namespace T5_Eaux_grises
         ///Ibération du calendrier horaire, affichée en sortie sur l'IHM, pour l'affichage des résultats d'une 
         /// simulation en cours horaire
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.heure)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> heure { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.MoisDelannee)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> mois { get; set; }
         /// <summary>
         /// Libération du calendrier journalier, affichée en sortie sur l'IHM, pour l'affichage des résultats d'une
         /// simulation en cours horaire
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
         public ISortieMoteur<RT_Jour> jour { get; set; }
         /// <summary>
         /// Libération du calendrier journalier numérique pour l'affichage des résultats d'une simulation en cours horaire
         /// </summary>
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.jour_annee)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_annee)]
         public ISortieMoteur<int> jour_annee { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Mode_de_calcul)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Mode)]
         public ISortieMoteur<E_Mode_de_calcul> mode { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.theta_cw)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> theta_cw { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.tsimulation)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> tsimulation { get; set; }
 
         #endregion
@@ -72,8 +71,8 @@ namespace T5_Eaux_grises
         /// <summary>
         /// constante nominale du procédé Eaux Grises
         /// </summary>
-        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Ecs_Electricité_Specifique; } }
-        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.Cycle_combine; } }
+        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Electricite; } }
+        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.ECS; } }
 
         #endregion IMoteur_Generateur_Extension
 

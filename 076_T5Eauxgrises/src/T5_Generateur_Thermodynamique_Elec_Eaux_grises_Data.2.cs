@@ -31,7 +31,7 @@ namespace T5_Eaux_grises
         /// <summary>Getter sur le mode de fonctionnement thermodynamique.</summary>
         [RentaRo.RentaRo_Property(Title = "Id_Fou_Gen")]
         [XmlIgnore]
-        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen => RT_Types_Fonctionnements_Generateur.Thermodynamique_electrique;
+        public RT_Types_Fonctionnements_Generateur Id_Fou_Gen => RT_Types_Fonctionnements_Generateur.ECS;
         /// <summary>Getter/setter sur l'entier "priorité de l'équipement générateur pour satisfaire le service ECS (attention : ne peut pas avoir la même priorité qu'un autre service ECS)".</summary>
         [RentaRo.RentaRo_Property(Title = "Priorité ECS", Unit = "-", Min = "1", Max = "+infini")]
         public int Idpriorite_Ecs { get; set; }
@@ -39,7 +39,7 @@ namespace T5_Eaux_grises
         /// <summary>Identifie le fluide en amont comme étant de l'air.</summary>
         [XmlIgnore]
         [RentaRo.RentaRo_Property(Title = "Type de fluide amont")]
-        public RT_Id_Fl_Amont Id_Fl_Amont => RT_Id_Fl_Amont.air;
+        public RT_Id_Fl_Amont Id_Fl_Amont => RT_Id_Fl_Amont.Air;
         /// <summary>Getter/setter sur l'Identifiant de la ressource EnR externe, pour le type de générateur correspondant</summary>
         [RentaRo.RentaRo_Link(Title = "Identifiant de la source amont", Link = "projet/generation/source_amont")]
         public int Id_Source_Amont { get; set; }
@@ -47,7 +47,7 @@ namespace T5_Eaux_grises
         /// <summary>Retourne le fluide de sortie de l'échangeur côté service : eau/Glycol.</summary>
         [RentaRo.RentaRo_Property(Title = "Fluide aval : eau")]
         [XmlIgnore]
-        public E_Id_Fluide Id_Fl_Aval => E_Id_Fluide.eau;
+        public E_Id_Fluide Id_Fl_Aval => E_Id_Fluide.Eau;
 
         /// <summary>Enumération des différents statuts possibles des performances (veille, arrêté, performance pivot, ...).</summary>
         public enum E_Ex_Valeur_Certifiee

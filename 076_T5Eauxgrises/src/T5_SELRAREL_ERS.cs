@@ -50,22 +50,22 @@ namespace T5_Eaux_grises
             
 
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.heure)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> heure { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.mois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> mois { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.jour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
         public ISortieMoteur<RT_Jour> jour { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.jour_annee)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_annee)]
         public ISortieMoteur<int> jour_annee { get; set; }
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.theta_cw_climat)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> theta_cw { get; set; }
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.tsimulation)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> tsimulation { get; set; }
 
 
@@ -123,7 +123,7 @@ namespace T5_Eaux_grises
         /// <param name="Rdim">Ratio de dimensionement par rapport au dimensionnement de base</param>
         /// <param name="aRatioCop">Coefficient de performance calculé</param>
         /// <returns></returns>
-        private double Calcul_Puissance_Fournie_Maximale_Infinie(double Rdim, double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.Aucun)
+        private double Calcul_Puissance_Fournie_Maximale_Infinie(double Rdim, double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.Sans_objet)
         {
             // compte_test is computed but not returned.
             compte_test = Math.Max(0, _Data.V_ech * cp * (theta_ech - 8)) / Rdim;

@@ -92,11 +92,11 @@ namespace T5_Eaux_grises
        
 
         [XmlIgnore]
-        public RT_Types_Source_Amont_Air Source_Amont_Air => RT_Types_Source_Amont_Air.RT_Source_Amont_Air_NonRenseigne;
+        public RT_Types_Source_Amont_Air Source_Amont_Air => RT_Types_Source_Amont_Air.Sans_objet;
         [XmlIgnore]
-        public RT_Type_Fluide Id_Fl_Amont => RT_Type_Fluide.RT_Type_Fluide_Eau;
+        public RT_Type_Fluide Id_Fl_Amont => RT_Type_Fluide.Eau;
         [XmlIgnore]
-        public RT_Source_Amont_Eau Source_Amont_Eau => RT_Source_Amont_Eau.RT_Source_Amont_Eau_Eau_Glycolee;
+        public RT_Source_Amont_Eau Source_Amont_Eau => RT_Source_Amont_Eau.Boucle_Eau;
 
         /// <summary>
         /// Row layout: column 0 is usage, column 1 is the area, and each emitter then takes 8

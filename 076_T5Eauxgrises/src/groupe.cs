@@ -7,13 +7,13 @@ namespace T5_Eaux_grises
     /// <summary>
     /// A zone group: its surfaces, its usage and the hot-water emitters attached to it.
     /// </summary>
-    class groupe
+    public class groupe
     {
         /// <summary>
         /// The list is created here so callers can add emitters without a null check; an empty list
         /// means the group has no emitter.
         /// </summary>
-        internal groupe()
+        public groupe()
         {
             Emetteur_ECS_Collection = new List<emetteur_ECS>();
         }
@@ -22,15 +22,15 @@ namespace T5_Eaux_grises
         /// </summary>
         [System.Xml.Serialization.XmlIgnore]
         [RentaRo_PropertyAttribute(Title = "Surface SHAB", Unit = "m²", Min = "0", Max = "+infini")]
-        internal double SHAB { get; set; }
+        public double SHAB { get; set; }
         [System.Xml.Serialization.XmlIgnore]
         [RentaRo_PropertyAttribute(Title = "Surface utile pour le tertiaire au sens de la méthode de calcul Th-BCE 2012", Unit = "m²", Min = "0", Max = "+infini")]
-        internal double SURT { get; set; }
+        public double SURT { get; set; }
         [System.Xml.Serialization.XmlIgnore]
         [RentaRo_PropertyAttribute(Title = "Type d'usage de la zone", Unit = "-", Min = "1", Max = "+infini")]
-        internal Eauxgrises.E_Usage_zone Usage { get; set; }
+        public Eauxgrises.E_Usage_zone Usage { get; set; }
         [System.Xml.Serialization.XmlIgnore]
         [RentaRo_PropertyAttribute(Title = "Référence pour la collection d'émetteur ECS", Unit = "-", Min = "0", Max = "+infini")]
-        internal List<emetteur_ECS> Emetteur_ECS_Collection { get; set; }
+        public List<emetteur_ECS> Emetteur_ECS_Collection { get; set; }
     }
 }

@@ -5,7 +5,6 @@ using System.Collections.Generic;
 using System.ComponentModel.Composition;
 using System.Xml.Serialization; 
 
-using CSTB.RT2012.WrapperLib;
 using RentaRo;
 
 #endregion

@@ -261,8 +261,8 @@ namespace T5_Elvilio_IxneRa_Gen_BE
         [XmlIgnore]
         public RT_Id_Fl_Amont Id_Fl_Amont
         {
-            // The getter always returns Liquide; the value stored by the setter is never read.
-            get { return RT_Id_Fl_Amont.Liquide; }
+            // The getter always returns Eau; the value stored by the setter is never read.
+            get { return RT_Id_Fl_Amont.Eau; }
             private set { _Id_Fl_Amont = value; }
         }
 
@@ -271,7 +271,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE
         [XmlIgnore]
         public E_Id_Fluide Id_Fl_Aval
         {
-            get { return E_Id_Fluide.Liquide; }
+            get { return E_Id_Fluide.Eau; }
             private set { _Id_Fl_Aval = value; }
         }
 
@@ -280,7 +280,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE
         [XmlIgnore]
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
         {
-            get { return RT_Types_Fonctionnements_Generateur.Geothermique; }
+            get { return RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement; }
             private set { _Id_Fou_Gen = value; }
         }
 

@@ -8,7 +8,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE
     [Export(typeof(IMoteur_Generateur_Extension)),
     ExportMetadata("DataType", "T5_Elvilio_IxneRa_Gen_BE.T5_Elvilio_IxneRa_Gen_BE_Data")]
 
-    class T5_Elvilio_IxneRa_Gen_BE_Moteur : IMoteur_Generateur_Extension
+    class T5_Elvilio_IxneRa_Gen_BE_Moteur : IMoteur_Generateur_Extension, IMoteur_Generateur_Thermodynamique, IMoteur_Service_Chauffage, IMoteur_Service_Refroidissement
     {
         #region Variables
 
@@ -168,31 +168,31 @@ namespace T5_Elvilio_IxneRa_Gen_BE
         #region IMoteur_Extension
 
         // Météo
-        [RT2012.Extensions.RT_SortieClimatAttribute(RT2012.Extensions.RT_Types_SortiesClimat.Text)]
+        [RT2012.Extensions.RT_SortieClimat(RT2012.Extensions.RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Text { get; set; }
 
-        [RT2012.Extensions.RT_SortieClimatAttribute(RT2012.Extensions.RT_Types_SortiesClimat.HumAbsolue)]
+        [RT2012.Extensions.RT_SortieClimat(RT2012.Extensions.RT_Types_SortiesClimat.Wesite)]
         public ISortieMoteur<double> Wext { get; set; }
 
         // Calendrier
-        [RT_SortieCalendrierAttribute(RT_Types_SortiesCalendrier.HeureLegale)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> Heure_legal { get; set; }
 
-        [RT_SortieCalendrierAttribute(RT_Types_SortiesCalendrier.NumeroMois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> NumMois { get; set; }
 
-        [RT_SortieCalendrierAttribute(RT_Types_SortiesCalendrier.NumeroJourAnnee)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_annee)]
         public ISortieMoteur<int> NumJour { get; set; }
 
-        [RT_SortieCalendrierAttribute(RT_Types_SortiesCalendrier.NumeroJourSemaine)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jsem)]
         public ISortieMoteur<RT_Jour> NumJour_sem { get; set; }
 
-        [RT_SortieCalendrierAttribute(RT_Types_SortiesCalendrier.PasTemps)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> Pastemps { get; set; }
 
         public void Initialise()
         {
-            Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chaud_et_Froid;
+            Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement;
             Id_En_Gen = RT_Types_Energies.Electricite;
 
 
@@ -343,7 +343,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE
                 throw new ArgumentException("La température maximale annuelle de l'eau de la boucle ne peut être inférieure à la température minimale.");
             }
 
-            if (_Data.Id_appoint_froid_boucle == T5_Elvilio_IxneRa_Gen_BE_Data.E_type_appoint_froid_boucle.None)
+            if (_Data.Id_appoint_froid_boucle == T5_Elvilio_IxneRa_Gen_BE_Data.E_type_appoint_froid_boucle.Pas_appoint_froid)
             {
                 // With no cooling back-up, Run_froid never sets Pn_gen_fr, so a nominal cooling
                 // power of 1 is reported instead of 0.

@@ -118,7 +118,7 @@ namespace RE2020_Console
                 Console.WriteLine("Starting the RT calculation");
                 RT_Facade lRT_Facade_Run = new RT_Facade("Extensions");
                 lRT_Facade_Run.OutputPath = lOutputFolder;
-                lRT_Facade_Run.Is_AutoWriting_XMLFile = true;
+                lRT_Facade_Run.Is_AutoWriting_XMLFile = lIsWriteData;
                 // Subscribed before the run so status messages are printed while the calculation
                 // progresses.
                 lRT_Facade_Run.ReceiveStatusMessage += Write_RE2020_Status;
@@ -138,8 +138,9 @@ namespace RE2020_Console
                         Console.ReadLine();
                     }
                     // The exception's HResult becomes the process exit code, so the calling tool
-                    // can tell a failure from the 0 returned on success.
-                    return ex.HResult;
+                    // can tell a failure from the 0 returned on success. On Unix only its low byte
+                    // reaches the caller, and that byte is 0 for most .NET exceptions (0x80131500).
+                    return Environment.OSVersion.Platform == PlatformID.Unix && (ex.HResult & 0xFF) == 0 ? 1 : ex.HResult;
                 }
             }
             // Outside the two launch modes an exception is not reported, and the process still

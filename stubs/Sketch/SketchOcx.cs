@@ -22,6 +22,7 @@ namespace Sketch
         private string _command = "";
         private int _level, _buildingIndex, _blockIndex, _zoneIndex;
         private readonly List<int[]> _lineTargets = new List<int[]>();
+        private float _lineHeight = 1;
 
         public Site Site { get; private set; }
 
@@ -130,7 +131,7 @@ namespace Sketch
         protected override void OnMouseClick(MouseEventArgs e)
         {
             base.OnMouseClick(e);
-            int line = (e.Y - 8) / Font.Height;
+            int line = (int)((e.Y - 8) / _lineHeight);
             if (line >= 0 && line < _lineTargets.Count && _lineTargets[line] != null)
             {
                 int[] target = _lineTargets[line];
@@ -203,6 +204,7 @@ namespace Sketch
                     }
                 }
             }
+            _lineHeight = Font.GetHeight(e.Graphics);
             e.Graphics.DrawString(string.Join(Environment.NewLine, lines), Font, Brushes.Black, 8, 8);
         }
     }

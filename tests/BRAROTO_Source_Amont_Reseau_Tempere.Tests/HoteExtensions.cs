@@ -99,6 +99,7 @@ namespace RT2012.Extensions.Tests
         public ISortieMoteur<int> Heure_Legal { get; } = new Sortie<int>();
         public ISortieMoteur<RT_Mois> IMOIS { get; } = new Sortie<RT_Mois>();
         public ISortieMoteur<int> Jour_Mois { get; } = new Sortie<int>();
+        public ISortieMoteur<int> Jour_annee { get; } = new Sortie<int>();
         public ISortieMoteur<RT_Jour> Jsem { get; } = new Sortie<RT_Jour>();
         public ISortieMoteur<double> Theta_ext { get; } = new Sortie<double>();
         public ISortieMoteur<double> Temp_Ciel { get; } = new Sortie<double>();

@@ -35,6 +35,10 @@ namespace RT2012.Tests
                 var lGroupe = (RT_Data_Groupe)lZone.Groupe_Collection.Get_At(0);
                 Assert.Equal(110.4, lGroupe.SHAB, 6);
                 Assert.Equal("Groupe chauffé", lGroupe.Name);
+                var lBaie = lGroupe.Baie_Collection[0];
+                Assert.Equal(2.4, lBaie.Ab, 6);
+                Assert.Equal(RT_Ouvrable.Ouvrable, lBaie.Baie_ouvrable);
+                Assert.Equal(new double[] { 1, 2, 24, 1, 10, 26 }, lBaie.Param_OuvBaie_Hiver);
             }
             finally
             {

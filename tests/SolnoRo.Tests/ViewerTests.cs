@@ -55,8 +55,11 @@ namespace SolnoRo.Tests
         private static void WaitFor(Func<bool> condition)
         {
             var watch = Stopwatch.StartNew();
-            while (!condition() && watch.ElapsedMilliseconds < 20000)
+            while (!condition() && watch.ElapsedMilliseconds < 60000)
+            {
+                System.Windows.Forms.Application.DoEvents();
                 Thread.Sleep(100);
+            }
         }
 
         [Fact]

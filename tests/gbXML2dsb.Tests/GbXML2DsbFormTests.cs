@@ -7,9 +7,19 @@ using Microsoft.Win32;
 using SKETCHLib;
 using Xunit;
 
-public class GbXML2DsbFormTests
+public class GbXML2DsbFormTests : IDisposable
 {
     private static readonly string Folder = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar);
+    private readonly object _installPath = Registry.LocalMachine.CreateSubKey(@"Software\SyraTix\Init").GetValue("Path");
+
+    /// <summary>Puts back the install folder that the machine's registry named before the test.</summary>
+    public void Dispose()
+    {
+        if (_installPath != null)
+        {
+            Registry.LocalMachine.CreateSubKey(@"Software\SyraTix\Init").SetValue("Path", _installPath);
+        }
+    }
 
     /// <summary>Opens the form on a gbXML file the way Program.Main does; showing it runs its Shown handler.</summary>
     private static GbXML2DsbForm Open(string gbXMLFile)

@@ -40,5 +40,12 @@ namespace RT2012.Extensions
         [RentaRo.RentaRo_Enum("Sol")]
         Sol = 3,
 
+        /// <summary>
+        /// Air et eau (source amont récupérant sur l'air et sur l'eau)
+        /// </summary>
+        [XmlEnum("4")]
+        [RentaRo.RentaRo_Enum("Air et eau")]
+        Air_et_Eau = 4,
+
     }
 }

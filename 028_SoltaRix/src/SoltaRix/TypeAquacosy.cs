@@ -12,6 +12,10 @@ namespace SoltaRix
         [DisplayText("Sans")]
         Sans,
         [DisplayText("200L")]
-        L200
+        L200,
+        [DisplayText("Aucun")]
+        Aucun,
+        [DisplayText("Collectif")]
+        Collectif
     }
 }

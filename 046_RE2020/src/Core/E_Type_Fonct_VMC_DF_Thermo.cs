@@ -1,5 +1,4 @@
 using RE2020.GARTARADecoration;
-using Vertigo.Decoration;
 
 namespace RE2020.Core
 {

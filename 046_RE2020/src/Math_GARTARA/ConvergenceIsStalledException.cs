@@ -1,3 +1,4 @@
+using System;
 namespace RE2020.Math_GARTARA;
 
 	/// <summary>

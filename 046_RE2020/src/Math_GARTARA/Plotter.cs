@@ -1,3 +1,5 @@
+using System;
+using System.IO;
 using RE2020.Core.Exceptions ;
 
 namespace RE2020.Math_GARTARA ;

@@ -313,7 +313,7 @@ public class CalculService
         }
 
         // 4) Lancer les calculs des débits maxi/mini d'insufflation si le système d'extraction est double flux. 
-        if (etude.TypeFlux != TypeFlux.Extraction) 
+        if (etude.TypeFlux != TypeFlux.SimpleFlux) 
         {
             CalculeDebitInsufflation(etude, ref qMinIns, ref qMaxIns);
         }
@@ -331,7 +331,7 @@ public class CalculService
             debitMoyen = (22 * qMin + 2 * qMax) / (24 * nbTotalBouche);
             // The returned values are not stored on this path. The split return airflows are
             // zeroed because they only come from DebitReprise.
-            _luaService.CalculDonneesAeraulix(etude.Regle, TypeAquacosy.Standard, debitMoyen, etude.Domaine);
+            _luaService.CalculDonneesAeraulix(etude.Regle, TypeAquacosy.L100, debitMoyen, etude.Domaine);
             etude.Debits.DebitRep1 = 0.0;
             etude.Debits.DebitRep2 = 0.0;
             etude.Debits.DebitRep3A = 0.0;
@@ -372,7 +372,7 @@ public class CalculService
 
         if (etude.Domaine == Domaine.Logements)
         {
-            TypeLogement logementType = TypeLogement.Studio;
+            TypeLogement logementType = TypeLogement.T1;
             int nbSde = 0;
             int nbSdb = 0;
             int nbWc = 0;
@@ -538,7 +538,7 @@ public class CalculService
 
         switch (etude.TypeFlux) 
         {
-            case TypeFlux.Extraction:
+            case TypeFlux.SimpleFlux:
                 numSegmentation += "1";
                 break;
             case TypeFlux.DoubleFlux:
@@ -585,7 +585,7 @@ public class CalculService
     private int CalculeDebitMax(Etude etude, Logement logement) 
     {
         // Dans le cas des logements uniquement bouche extraction   
-        TypeFlux type = TypeFlux.Extraction;
+        TypeFlux type = TypeFlux.SimpleFlux;
 
         double puissanceMotor = 0.0; // unused
         double qmini = 0.0; // unused
@@ -798,7 +798,7 @@ public class CalculService
                 {
                     if (aquacosy.aqua == currentLogement.TypeAquacosy) 
                     {
-                        if (currentLogement.TypeAquacosy == TypeAquacosy.Standard) 
+                        if (currentLogement.TypeAquacosy == TypeAquacosy.L100) 
                         {
                             debitForctClima100 += aquacosy.debit * currentLogement.Quantite;
                             qteForctClima100 += currentLogement.Quantite;
@@ -817,7 +817,7 @@ public class CalculService
             // Turns the quantity-weighted sum into a mean per dwelling. It is only done when the
             // count is positive, so there is never a zero divisor.
             debitForctClima100 /= qteForctClima100;
-            InfoAquacosy infoAquacosy = _luaService.CalculDonneesAeraulix(etude.Regle, TypeAquacosy.Standard, debitForctClima100, etude.Domaine);
+            InfoAquacosy infoAquacosy = _luaService.CalculDonneesAeraulix(etude.Regle, TypeAquacosy.L100, debitForctClima100, etude.Domaine);
             uaAquacosy100 = infoAquacosy.ua;
             copAquacosy100 = infoAquacosy.cop;
             paAquacosy100 = infoAquacosy.pabs;
@@ -827,7 +827,7 @@ public class CalculService
         if (qteForctClima200 > 0) 
         {
             debitForctClima200 /= qteForctClima200;
-            InfoAquacosy infoAquacosy2 = _luaService.CalculDonneesAeraulix(etude.Regle, TypeAquacosy.Hydraulique, debitForctClima200, etude.Domaine);   
+            InfoAquacosy infoAquacosy2 = _luaService.CalculDonneesAeraulix(etude.Regle, TypeAquacosy.L200, debitForctClima200, etude.Domaine);   
             uaAquacosy200 = infoAquacosy2.ua;
             copAquacosy200 = infoAquacosy2.cop;
             paAquacosy200 = infoAquacosy2.pabs;

@@ -19,14 +19,14 @@ public class HygrogeniusService
         // Only tertiary extraction studies under a humidity-controlled rule get units, and any
         // other study yields an empty list.
         if (etude.Domaine != Domaine.Tertiaire
-            || etude.TypeFlux != TypeFlux.Extraction
+            || etude.TypeFlux != TypeFlux.SimpleFlux
             || etude.Regle == Regle.VMC)
         {
             return caissons;
         }
         // The flux test repeats the one above, so only the Aquacosy flag can still end the method
         // here.
-        if (etude.TypeFlux != TypeFlux.Extraction
+        if (etude.TypeFlux != TypeFlux.SimpleFlux
             || etude.Aquacosy)
         {
             return caissons;

@@ -27,7 +27,7 @@ public class InputOutputService
         int nbNiveaux = 1;
         int nbColonnes = 0;
         int pressionExtraction = 0;
-        Models.Data.TypeFlux type = Models.Data.TypeFlux.Extraction;
+        Models.Data.TypeFlux type = Models.Data.TypeFlux.SimpleFlux;
         double qMin = 0, qMax = 0, qvRep = 0, qMinIns = 0, qMaxIns = 0;
         int pressionInsufflation = 0;
         double crbBnr = 1;
@@ -204,7 +204,7 @@ public class InputOutputService
         double puissanceBaseIs = 0;
 
         // In pure extraction the insufflation fields are sent as -1.
-        if (etude.TypeFlux == TypeFlux.Extraction)
+        if (etude.TypeFlux == TypeFlux.SimpleFlux)
         {
             puissanceBaseI = -1;
             puissancePointeI = -1;
@@ -426,14 +426,14 @@ public class InputOutputService
             typeEchangeur = "2";
             echangeurEteHiverEfficacite = "1.1";
         }
-        else if (domaine == Domaine.Tertiaire && typeFlux == TypeFlux.Extraction && typeVentilation == Regle.VMC)
+        else if (domaine == Domaine.Tertiaire && typeFlux == TypeFlux.SimpleFlux && typeVentilation == Regle.VMC)
         {
             typeEchangeur = "2"; //2 si G6
         }
 
         string file = string.Empty;
 
-        if (typeFlux == TypeFlux.Extraction)
+        if (typeFlux == TypeFlux.SimpleFlux)
         {
             // For G6 the extraction power and flow move to the L3 and L2 fields, and the regular
             // fields are set to -1.

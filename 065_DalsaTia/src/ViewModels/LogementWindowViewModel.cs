@@ -89,18 +89,18 @@ namespace DalsaTia.ViewModels
                 switch (logement.TypeLogement)
                 {
                     case TypeLogement.T1:
-                        types = new List<TypeAquacosy> { TypeAquacosy.NonUtilise };
+                        types = new List<TypeAquacosy> { TypeAquacosy.Sans };
                         break;
 
                     case TypeLogement.T3:
-                        types = new List<TypeAquacosy> { TypeAquacosy.NonUtilise, TypeAquacosy.Simplifie };
+                        types = new List<TypeAquacosy> { TypeAquacosy.Sans, TypeAquacosy.L200 };
                         break;
 
-                    case TypeLogement.F4:
-                    case TypeLogement.F5:
-                    case TypeLogement.F6:
-                    case TypeLogement.F7:
-                        types = new List<TypeAquacosy> { TypeAquacosy.Simplifie };
+                    case TypeLogement.T4:
+                    case TypeLogement.T5:
+                    case TypeLogement.T6:
+                    case TypeLogement.T7:
+                        types = new List<TypeAquacosy> { TypeAquacosy.L200 };
                         break;
 
                     case TypeLogement.T2:
@@ -114,16 +114,16 @@ namespace DalsaTia.ViewModels
                         {
                             if (list.Any(x => x.debit > 50))
                             {
-                                types = new List<TypeAquacosy> { TypeAquacosy.NonUtilise, TypeAquacosy.Simplifie };
+                                types = new List<TypeAquacosy> { TypeAquacosy.Sans, TypeAquacosy.L200 };
                             }
                             else
                             {
-                                types = new List<TypeAquacosy> { TypeAquacosy.NonUtilise };
+                                types = new List<TypeAquacosy> { TypeAquacosy.Sans };
                             }
                         }
                         else
                         {
-                            types = new List<TypeAquacosy> { TypeAquacosy.NonUtilise };
+                            types = new List<TypeAquacosy> { TypeAquacosy.Sans };
                         }
                         break;
 
@@ -210,7 +210,7 @@ namespace DalsaTia.ViewModels
         {
             // A configuration counts as known when the Lua rules return supply vent data for the
             // dwelling code at index 0.
-            return this._luaService.GetInfoBouche(TypeFlux.Soufflage, etude.Regle, logement.Code, 0, etude.Domaine, false) != null;
+            return this._luaService.GetInfoBouche(TypeFlux.Insufflation, etude.Regle, logement.Code, 0, etude.Domaine, false) != null;
         }
 
         public void ValiderAction()

@@ -58,7 +58,7 @@ namespace DalsaTia.ViewModels
 
             foreach (var logement in Etude.Logements)
             {
-                if (this._luaService.GetInfoBouche(TypeFlux.Soufflage, Etude.Regle, logement.Code, 0, Etude.Domaine, false) == null)
+                if (this._luaService.GetInfoBouche(TypeFlux.Insufflation, Etude.Regle, logement.Code, 0, Etude.Domaine, false) == null)
                 {
                     logementTodelete.Add(logement);
                 }

@@ -16,6 +16,7 @@ using RT2012.Factory_Climat.RT2012;
 using RT2012.Prepro_RT;
 using RT2012.Simu;
 using RT2012.Sortie;
+using COMETH;
 
 namespace RT2012
 {
@@ -108,10 +109,10 @@ namespace RT2012
                 E_Mode_Calcul_D lModeIter_Conventionnel_D = E_Mode_Calcul_D.Iterations_depuis_Ete;
 
                 // Détermination itérations sables flottant
-                if ((aData_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Non &&
-                     (aData_Projet.Simu.Mode == RT_Mode_de_calcul.CalculE_Seul ||
-                      aData_Projet.Simu.Mode == RT_Mode_de_calcul.CalculBCE ||
-                      aData_Projet.Simu.Mode == RT_Mode_de_calcul.CalculBCED)) ||
+                if ((aData_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite &&
+                     (aData_Projet.Simu.Mode == RT_Mode_de_calcul.Th_E ||
+                      aData_Projet.Simu.Mode == RT_Mode_de_calcul.Th_BCE ||
+                      aData_Projet.Simu.Mode == RT_Mode_de_calcul.Th_BCDE)) ||
                     (aData_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Par_Groupe_CE2_ECS))
                 {
 
@@ -135,7 +136,7 @@ namespace RT2012
 
                     // The D iteration mode follows the same rule, but only in BCED mode, since
                     // that is the only mode shown that produces D passes alongside E.
-                    if (aData_Projet.Simu.Mode == RT_Mode_de_calcul.CalculBCED)
+                    if (aData_Projet.Simu.Mode == RT_Mode_de_calcul.Th_BCDE)
                     {
                         if ((lHasGroupe_CE1NonClimatise && lHasGroupe_CE1Climatise) || (lHasGroupe_CE1NonClimatise && lHasGroupe_CE2))
                             lModeIter_Conventionnel_D = E_Mode_Calcul_D.Iterations_depuis_Hiver_et_Ete;
@@ -185,7 +186,7 @@ namespace RT2012
                         Status.Declenche_Status("Etude de sensibilité en cours : " + data_Simu.Mode_Calcul_RT.ToString().Replace("_", "-") + " - " + data_Simu.Type_Etude_Sensibilite.ToString().Replace("_", " "));
 
                     // Attachement du cadenceur du projet courant
-                    bool lCadenceurDynamique = (aData_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Non);
+                    bool lCadenceurDynamique = (aData_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite);
                     m_Cadenceur = new COMETH_CadenceurDuProjetCourant(aData_Projet.Simu.Mode_Calcul_RT, lCadenceurDynamique);
                     // The scheduler, climate, near-environment and extensions manager are all
                     // indexed by the managed thread id. The pools seem to resolve the current
@@ -205,8 +206,8 @@ namespace RT2012
                     COMETH_Environnement_Proche.AddEnvironnementProche(lEnvProx);
 
                     // Instance des extensions
-                    COMETH.ExtensionsManager.ExtensionsManager lExtensionsManager = new COMETH.ExtensionsManager.ExtensionsManager(Thread.CurrentThread.ManagedThreadId);
-                    COMETH.ExtensionsManager.COMETH_Pool_ExtensionsManager.AddExtensionsManager(lExtensionsManager);
+                    RT2012.Extensions.ExtensionsManager.ExtensionsManager.ExtensionsManager lExtensionsManager = new RT2012.Extensions.ExtensionsManager.ExtensionsManager.ExtensionsManager(Thread.CurrentThread.ManagedThreadId);
+                    RT2012.Extensions.ExtensionsManager.ExtensionsManager.COMETH_Pool_ExtensionsManager.AddExtensionsManager(lExtensionsManager);
 
                     // Associations dans le cadenceur
                     m_Cadenceur.Attach(mClimat);
@@ -291,7 +292,7 @@ namespace RT2012
                         // output. The match is on the exact message text, so any change to a
                         // message in the simulation core silently moves that error into the
                         // swallowed group.
-                        if (aData_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Non)
+                        if (aData_Projet.Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite)
                         {
                             switch (aEx.Message)
                             {
@@ -408,19 +409,19 @@ namespace RT2012
             // passes are gathered in one tree.
             switch (aData_Projet.Simu.Mode)
             {
-                case RT_Mode_de_calcul.CalculB_Seul:
+                case RT_Mode_de_calcul.Th_B:
                     if (lNbrBatParInput != lNbrBatParOutputB)
                         throw new Exception(string.Format("Le nombre de bâtiments en entrée ({0}) est différent de celui de sortie dans le mode {1} ({2})", lNbrBatParInput, aData_Projet.Simu.Mode, lNbrBatParOutputB));
                     break;
-                case RT_Mode_de_calcul.CalculC_Seul:
+                case RT_Mode_de_calcul.Th_C:
                     if (lNbrBatParInput != lNbrBatParOutputC)
                         throw new Exception(string.Format("Le nombre de bâtiments en entrée ({0}) est différent de celui de sortie dans le mode {1} ({2})", lNbrBatParInput, aData_Projet.Simu.Mode, lNbrBatParOutputC));
                     break;
-                case RT_Mode_de_calcul.CalculE_Seul:
+                case RT_Mode_de_calcul.Th_E:
                     if (lNbrBatParInput != lNbrBatParOutputE)
                         throw new Exception(string.Format("Le nombre de bâtiments en entrée ({0}) est différent de celui de sortie dans le mode {1} ({2})", lNbrBatParInput, aData_Projet.Simu.Mode, lNbrBatParOutputE));
                     break;
-                case RT_Mode_de_calcul.CalculBCE:
+                case RT_Mode_de_calcul.Th_BCE:
                     if (lNbrBatParInput != lNbrBatParOutputB)
                         throw new Exception(string.Format("Le nombre de bâtiments en entrée ({0}) est différent de celui de sortie dans le mode {1} pour B ({2})", lNbrBatParInput, aData_Projet.Simu.Mode, lNbrBatParOutputB));
                     if (lNbrBatParInput != lNbrBatParOutputC)
@@ -428,11 +429,11 @@ namespace RT2012
                     if (lNbrBatParInput != lNbrBatParOutputE)
                         throw new Exception(string.Format("Le nombre de bâtiments en entrée ({0}) est différent de celui de sortie dans le mode {1} pour E ({2})", lNbrBatParInput, aData_Projet.Simu.Mode, lNbrBatParOutputE));
                     break;
-                case RT_Mode_de_calcul.CalculD_Seul:
+                case RT_Mode_de_calcul.Th_D:
                     if (lNbrBatParInput != lNbrBatParOutputD)
                         throw new Exception(string.Format("Le nombre de bâtiments en entrée ({0}) est différent de celui de sortie dans le mode {1} ({2})", lNbrBatParInput, aData_Projet.Simu.Mode, lNbrBatParOutputD));
                     break;
-                case RT_Mode_de_calcul.CalculBCED:
+                case RT_Mode_de_calcul.Th_BCDE:
                     if (lNbrBatParInput != lNbrBatParOutputB)
                         throw new Exception(string.Format("Le nombre de bâtiments en entrée ({0}) est différent de celui de sortie dans le mode {1} pour B ({2})", lNbrBatParInput, aData_Projet.Simu.Mode, lNbrBatParOutputB));
                     if (lNbrBatParInput != lNbrBatParOutputC)
@@ -566,7 +567,7 @@ namespace RT2012
                     foreach (RT_Data_Groupe lRT_Data_Groupe in lRT_Data_Zone.Groupe_Collection)
                     {
                         // A group in neither category sets no flag.
-                        if (lRT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Groupe_CE1)
+                        if (lRT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                         {
                             // Any value other than Oui counts as non-air-conditioned.
                             if (lRT_Data_Groupe.Is_Climatise == RT_Oui_Non.Oui)
@@ -574,7 +575,7 @@ namespace RT2012
                             else
                                 HasGroupe_CE1NonClimatise = true;
                         }
-                        else if (lRT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Groupe_CE2)
+                        else if (lRT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                             HasGroupe_CE2 = true;
                     }
                 }
@@ -602,8 +603,8 @@ namespace RT2012
             // the run loop performs no pass.
             switch (aRT_Data_Projet.Simu.Mode)
             {
-                case RT_Mode_de_calcul.CalculB_Seul:
-                    if (lOptionDeSensibilite == E_Option_Sensibilite.Non)
+                case RT_Mode_de_calcul.Th_B:
+                    if (lOptionDeSensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite)
                     {
                         RT_Data_Simu lSimu = new RT_Data_Simu();
                         lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
@@ -626,7 +627,7 @@ namespace RT2012
                         }
                         RT_Data_Simu lSimuBC = new RT_Data_Simu();
                         lSimuBC.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
-                        lSimuBC.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuBC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuBC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuBC);
                     }
@@ -652,7 +653,7 @@ namespace RT2012
                         }
                         RT_Data_Simu lSimuBC = new RT_Data_Simu();
                         lSimuBC.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
-                        lSimuBC.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuBC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuBC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuBC);
                     }
@@ -661,8 +662,8 @@ namespace RT2012
                         throw new Exception("Impossible d'avoir E_Option_Sensibilite différent de 0,1,2 en mode ThB seul !");
                     }
                     break;
-                case RT_Mode_de_calcul.CalculC_Seul:
-                    if (lOptionDeSensibilite == E_Option_Sensibilite.Non)
+                case RT_Mode_de_calcul.Th_C:
+                    if (lOptionDeSensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite)
                     {
                         RT_Data_Simu lSimu = new RT_Data_Simu();
                         lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
@@ -675,8 +676,8 @@ namespace RT2012
                         throw new Exception("Impossible d'avoir E_Option_Sensibilite différent de 0 en mode ThC seul !");
                     }
                     break;
-                case RT_Mode_de_calcul.CalculE_Seul:
-                    if (lOptionDeSensibilite == E_Option_Sensibilite.Non)
+                case RT_Mode_de_calcul.Th_E:
+                    if (lOptionDeSensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite)
                     {
                         // E_CE1 is planned when any CE1 group exists. Winter needs
                         // non-air-conditioned CE1. Summer needs air-conditioned CE1 or CE2. These
@@ -711,8 +712,8 @@ namespace RT2012
                         throw new Exception("Impossible d'avoir E_Option_Sensibilite différent de 0 en mode ThE seul !");
                     }
                     break;
-                case RT_Mode_de_calcul.CalculD_Seul:
-                    if (lOptionDeSensibilite == E_Option_Sensibilite.Non)
+                case RT_Mode_de_calcul.Th_D:
+                    if (lOptionDeSensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite)
                     {
                         // D_Seul always runs D and adds D_CE1 only when a CE1 group exists.
                         RT_Data_Simu lSimu = new RT_Data_Simu();
@@ -735,12 +736,12 @@ namespace RT2012
                         throw new Exception("Impossible d'avoir E_Option_Sensibilite différent de 0 en mode ThD seul !");
                     }
                     break;
-                case RT_Mode_de_calcul.CalculBCE:
+                case RT_Mode_de_calcul.Th_BCE:
                     // For BCE, option Non is planned exactly like Par_Poste. The no-solar/light B
                     // variants are tagged Par_Poste even when the caller asked for no sensitivity,
                     // so a plain BCE run still includes sensitivity passes with a dynamic
                     // scheduler.
-                    if (lOptionDeSensibilite == E_Option_Sensibilite.Non || lOptionDeSensibilite == E_Option_Sensibilite.Par_Poste)
+                    if (lOptionDeSensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite || lOptionDeSensibilite == E_Option_Sensibilite.Par_Poste)
                     {
                         foreach (E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum itemam in Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)))
                         {
@@ -754,20 +755,20 @@ namespace RT2012
                         }
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
-                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
-                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -775,7 +776,7 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -783,7 +784,7 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -811,20 +812,20 @@ namespace RT2012
 
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
-                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
-                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -832,7 +833,7 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -840,7 +841,7 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -905,20 +906,20 @@ namespace RT2012
 
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
-                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
-                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -926,7 +927,7 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -934,16 +935,16 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                     }
                     break;
-                case RT_Mode_de_calcul.CalculBCED:
+                case RT_Mode_de_calcul.Th_BCDE:
                     // BCED follows the BCE lists but adds D after C. When CE1 groups exist, D_CE1
                     // is added before E_CE1.
-                    if (lOptionDeSensibilite == E_Option_Sensibilite.Non || lOptionDeSensibilite == E_Option_Sensibilite.Par_Poste)
+                    if (lOptionDeSensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite || lOptionDeSensibilite == E_Option_Sensibilite.Par_Poste)
                     {
                         foreach (E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum itemam in Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)))
                         {
@@ -955,32 +956,32 @@ namespace RT2012
                         }
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
-                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
-                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
 
                         RT_Data_Simu lSimuD = new RT_Data_Simu();
                         lSimuD.Mode_Calcul_RT = E_Mode_de_calcul.CalculD;
-                        lSimuD.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuD.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuD.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuD);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculD_CE1;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
 
                             RT_Data_Simu lSimu1 = new RT_Data_Simu();
                             lSimu1.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
-                            lSimu1.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu1.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu1.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu1);
                         }
@@ -988,7 +989,7 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -996,7 +997,7 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -1024,32 +1025,32 @@ namespace RT2012
 
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
-                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
-                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
 
                         RT_Data_Simu lSimuD = new RT_Data_Simu();
                         lSimuD.Mode_Calcul_RT = E_Mode_de_calcul.CalculD;
-                        lSimuD.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuD.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuD.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuD);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculD_CE1;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
 
                             RT_Data_Simu lSimu1 = new RT_Data_Simu();
                             lSimu1.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
-                            lSimu1.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu1.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu1.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu1);
                         }
@@ -1057,7 +1058,7 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -1065,7 +1066,7 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -1127,32 +1128,32 @@ namespace RT2012
 
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
-                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
-                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
 
                         RT_Data_Simu lSimuD = new RT_Data_Simu();
                         lSimuD.Mode_Calcul_RT = E_Mode_de_calcul.CalculD;
-                        lSimuD.Option_Sensibilite = E_Option_Sensibilite.Non;
+                        lSimuD.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                         lSimuD.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuD);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculD_CE1;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
 
                             RT_Data_Simu lSimu1 = new RT_Data_Simu();
                             lSimu1.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
-                            lSimu1.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu1.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu1.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu1);
                         }
@@ -1160,7 +1161,7 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -1168,7 +1169,7 @@ namespace RT2012
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Non;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
                             lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }

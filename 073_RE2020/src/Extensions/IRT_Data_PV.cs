@@ -1,4 +1,3 @@
-using RE2020.Entree.Pv;
 using RE2020.Extensions.Enums;
 using RE2020.Extensions.PlugOut;
 using System.Xml.Serialization;

@@ -28,7 +28,7 @@ namespace RE2020.Extensions
             set;
         }
 
-        Distribution_Intergroupe_Chaud.NORBEMEX_Distribution_Intergroupe_Chaud Distribution_Intergroupe_Chaud
+        RE2020.NORBEMEX_Distribution_Intergroupe_Chaud Distribution_Intergroupe_Chaud
         {
             get;
             set;

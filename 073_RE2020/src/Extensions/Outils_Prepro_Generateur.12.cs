@@ -1,5 +1,3 @@
-using MoteurPRE.Class;
-using MoteurPRE.PRE_1d;
 using System;
 
 namespace RE2020.Extensions

@@ -1,19 +1,3 @@
-using CSTB.PrimEnergieEauxChaudesSanitaires.Data.CoeffEnergiePrimaireEao;
-using CSTB.PrimEnergieEauxChaudesSanitaires.Data.Table2_ValeursUtiEclairage;
-using CSTB.RE2020.Chauffage.Data;
-using CSTB.RE2020.Climatisation.Data;
-using CSTB.RE2020.Climatisation.Data.Prepro;
-using CSTB.RE2020.ECS.Climatisation.Calculs.Rge;
-using CSTB.RE2020.ECS.Data;
-using CSTB.RE2020.Ventilation.Data;
-using CSTB.RE2020.Ventilation.Data.CompVentilateur;
-using CSTB.RE2020.Ventilation.Data.DonneesPreProVentilo;
-using CSTB.RE2020.Ventilation.Data.DonneesPreProVentilo.Enums;
-using RentaRo_Lib.Data;
-using RentaRo_Lib.Transverse;
-using RentaRo_Lib.Transverse.DataValidation;
-using RentaRo_Lib.Transverse.Tools;
-using RE2020.Extensions.Api;
 
 namespace RE2020.Extensions
 {

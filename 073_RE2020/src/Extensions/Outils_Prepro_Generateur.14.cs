@@ -3,7 +3,7 @@ using System;
 
 namespace RE2020.Extensions
 {
-    public class Outils_Prepro_Generateur
+    public partial class Outils_Prepro_Generateur
     {
         #region Méthodes qui extraient les températures d'amont en fonction du nb de descriptifs
 

@@ -1,6 +1,5 @@
 using System;
 using System.Linq;
-using GARTARA.RE2020;
 
 namespace RE2020.Extensions
 {

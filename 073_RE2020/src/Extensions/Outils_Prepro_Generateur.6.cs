@@ -1,13 +1,5 @@
 using System;
 using System.Linq;
-using GARTARA.RE2020.Data.Entity;
-using GARTARA.RE2020.Data.Entity.Blocks.EquipementsDefinition;
-using GARTARA.RE2020.Data.Entity.Blocks.EquipementsEvaluation;
-using GARTARA.RE2020.Data.Entity.Blocks.Usages;
-using GARTARA.RE2020.Data.Entity.Reference.GenerateurReference;
-using GARTARA.RE2020.Data.Entity.Reference.MeteoReference;
-using GARTARA.RE2020.Data.Entity.Reference.TypeReference;
-using Pellenex_GARTARA_Utils_Lib;
 
 namespace RE2020.Extensions {
     public partial class Outils_Prepro_Generateur {

@@ -1,5 +1,4 @@
 using System;
-using CSTB.Sim;
 
 namespace RE2020.Extensions
 {

@@ -1,5 +1,4 @@
 using System;
-using RentaRo_Lib;
 
 namespace RE2020.Extensions
 {

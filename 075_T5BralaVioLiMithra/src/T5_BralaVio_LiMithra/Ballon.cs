@@ -1,11 +1,9 @@
 using System;
 using System.Linq;
 using System.Xml.Serialization;
-using CSTB;
-using T5_BralaVio_LiMithra_Data;
+using static T5_BralaVio_LiMithra.T5_BralaVio_LiMithra_Data;
+using T5_BralaVio_TorviTia;
 using RT2012.Extensions;
-using CSTB.RT.Params.Meteo;
-using CSTB.RT.Common.Model;
 
 
 namespace T5_BralaVio_LiMithra
@@ -153,7 +151,7 @@ namespace T5_BralaVio_LiMithra
         
             // UA SI ou UA justifié
             double UAconv_sto;
-            if (statut_donnee_UA == E_statut_donnee_UA.Valeur_issue_librairie)
+            if (statut_donnee_UA == E_statut_donnee_UA.Valeur_certifiee_ballon)
             {
                 UAconv_sto = UA_s;
             }
@@ -171,7 +169,7 @@ namespace T5_BralaVio_LiMithra
             if (ECS_et_chauffage == E_ECS_et_chauffage.avec_chauffage)
             {
                 double UAconv_sto_ch;
-                if (statut_donnee_UA_ch == E_statut_donnee_UA_chauffage.Valeur_issue_librairie)
+                if (statut_donnee_UA_ch == E_statut_donnee_UA_chauffage.Valeur_certifiee_ballon)
                 {
                     UAconv_sto_ch = UA_chauffage;
                 }

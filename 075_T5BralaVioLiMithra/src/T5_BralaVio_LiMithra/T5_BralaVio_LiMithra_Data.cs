@@ -29,7 +29,7 @@ namespace T5_BralaVio_LiMithra
         _Source_Ballon_Appoint_Collection = new Data_Source_Ballon_Appoint_Collection();
         // The downstream fluid is fixed to domestic hot water and cannot be changed from outside
         // the class.
-        Id_Fl_Aval = E_Id_Fluide.Eau_chaude_sanitaire;
+        Id_Fl_Aval = E_Id_Fluide.Eau;
         // Domestic hot water priority 1 against heating priority 99 puts this generator first for
         // hot water and effectively last for heating.
         Idpriorite_Ecs = 1;
@@ -117,11 +117,11 @@ namespace T5_BralaVio_LiMithra
         [XmlIgnore]
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen {
             get {
-                return Id_Fou_Sto;
+                return (RT_Types_Fonctionnements_Generateur)Id_Fou_Sto;
             }
 
             set {
-                Id_Fou_Sto = value;
+                Id_Fou_Sto = (RT_Id_FouGen_Mode1)value;
             }
         }
 

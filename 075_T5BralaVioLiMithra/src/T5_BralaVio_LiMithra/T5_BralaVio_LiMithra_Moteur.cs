@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Xml.Serialization;
 using RT2012.Extensions;
 using RT2012.Extensions.Production_Stockage;
+using T5_BralaVio_TorviTia;
 
 
 
@@ -137,30 +138,30 @@ namespace T5_BralaVio_LiMithra
 
         #region Variables climatiques
 
-        [RT_SortieClimat(RT_Types_SortiesClimat.Text)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Theta_ext)]
         public ISortieMoteur<double> Text { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.Tciel)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Temp_Ciel)]
         public ISortieMoteur<double> Te_ciel { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.Tcw)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Teau)]
         public ISortieMoteur<double> theta_cw { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.Vvent)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Vent)]
         public ISortieMoteur<double> vitesse_vent { get; set; }
 
         #endregion
 
         #region Cst_Variables CSTB Calendrier
 
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.HeureLeg)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Heure_Legal)]
         public ISortieMoteur<int> Heure_legal { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.Hsoleil)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.Hs)]
         public ISortieMoteur<double> hauteur_soleil { get; set; }
-        [RT_SortieClimat(RT_Types_SortiesClimat.Asoleil)]
+        [RT_SortieClimat(RT_Types_SortiesClimat.As)]
         public ISortieMoteur<double> azimut_soleil { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.NumMois)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.IMOIS)]
         public ISortieMoteur<RT_Mois> NumMois { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.NumJour)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Jour_annee)]
         public ISortieMoteur<int> NumJour { get; set; }
-        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.Pas)]
+        [RT_SortieCalendrier(RT_Types_SortiesCalendrier.T_Simul)]
         public ISortieMoteur<int> Pastemps { get; set; }
        
 
@@ -747,7 +748,7 @@ namespace T5_BralaVio_LiMithra
             {
                 (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = 1;                
             }
-            else if (this.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.CES)
+            else if (this.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
             {
                 (Generateur_Ballon[1].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = IdEcs_Seul;
             }
@@ -1315,7 +1316,7 @@ namespace T5_BralaVio_LiMithra
 
             // The part-load correction uses the summed load, delivered power and consumption, so
             // the base and bonus run times are treated as one operating period.
-            this.mPAC.PAC_charge_partielle_LiMithra(
+            this.mPAC.PAC_charge_partielle_TorviTia(
                 m_taux_charge_ECS_Final, 
                 m_P_fournie_PAC_ECS_Final, 
                 Q_cons_PAC_ECS_Final,aRat_puiDispo );
@@ -1365,10 +1366,10 @@ namespace T5_BralaVio_LiMithra
             // Electric backup: the electricity entry holds everything, consumption and
             // auxiliaries. In the other case it holds only the heat pump part-load input × Rdim
             // plus auxiliaries, and the fuel stays under its own carrier.
-            if (this.Id_En_Gen == RT_Types_Energies.Elec)
+            if (this.Id_En_Gen == RT_Types_Energies.Electricite)
             {
                 //ValeurCEF_fondamental = 2.58
-                this.Q_Cef_Ecs[RT_Types_Energies.Elec] =
+                this.Q_Cef_Ecs[RT_Types_Energies.Electricite] =
                     this.Q_cons_ecs + // Consommation ECS
                     this.Waux_Pro_ecs;          // consommation auxiliaire
                 // Cumulated totals apply 2.58 to electricity and divide by 1000. For example, 1000
@@ -1378,7 +1379,7 @@ namespace T5_BralaVio_LiMithra
             }
             else
             {
-                this.Q_Cef_Ecs[RT_Types_Energies.Elec] =
+                this.Q_Cef_Ecs[RT_Types_Energies.Electricite] =
                         this.m_P_abs_LR * _Data.Rdim +//Conso ECS
                         this.Waux_Pro_ecs;       // Conso auxliaires
 
@@ -2017,10 +2018,10 @@ namespace T5_BralaVio_LiMithra
 
             // Same split as on the ECS side: electric backup puts everything under electricity,
             // while fuel backup leaves only heat pump input and auxiliaries under electricity.
-            if (this.Id_En_Gen == RT_Types_Energies.Elec)
+            if (this.Id_En_Gen == RT_Types_Energies.Electricite)
             {
                 //ValeurCEF_fondamental = 2.58
-                this.Q_Cef_Ch[RT_Types_Energies.Elec] =
+                this.Q_Cef_Ch[RT_Types_Energies.Electricite] =
                     this.Q_cons_ch +    // Quté conso ECS
                     this.Waux_Pro_ch;          // consommation auxiliaire
                 //Appoint chauffage éventuel
@@ -2030,7 +2031,7 @@ namespace T5_BralaVio_LiMithra
             }
             else
             {
-                this.Q_Cef_Ch[RT_Types_Energies.Elec] =
+                this.Q_Cef_Ch[RT_Types_Energies.Electricite] =
                         this.m_P_conso_PAC_ch_Final * _Data.Rdim +
                         this.Waux_Pro_ch;       // Conso auxliaires
 

@@ -95,7 +95,7 @@ namespace RE2020.Core.Engine
                     m_Ventilateur_local_Collection.Add(lVL);
             }
             // In these modes the no-emitter routine is used even when the group has cold emitters.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC ||
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_B ||
                 Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB ||
                 Climat.Mode.Valeur == E_Mode_de_calcul.Th_ERef ||
                 Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB)

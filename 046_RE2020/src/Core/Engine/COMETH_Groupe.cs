@@ -386,10 +386,10 @@ namespace RE2020.Core.Engine
         /// <exception cref="NotSupportedException"></exception>
         private void Choix_Mode_Calcul()
         {
-            // Starting authorisations per mode: Th_E, Th_DB, Th_C and Th_DC start with heating
+            // Starting authorisations per mode: Th_B, Th_DB, Th_C and Th_DC start with heating
             // effective and cooling not. Th_EB, Th_ERef and Th_EC start with neither effective and
             // cooling allowed in prospect. Any other mode throws.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_B || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB)
             {
                 m_Aut_Ch_Eff = 1;
                 m_Aut_Fr_Eff = 0;

@@ -1,6 +1,3 @@
-using RE2020.Core.Envelope;
-using RE2020.Core.Services;
-using RE2020.Core.Utilities;
 using System;
 using System.Xml.Serialization;
 

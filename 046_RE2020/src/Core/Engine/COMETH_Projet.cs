@@ -1214,7 +1214,7 @@ namespace RE2020.Core.Engine
 			}
 			// The calculation mode picks the hourly consumption routine once, here. An unknown
 			// mode throws, so DoStep always has a routine to call after Initialize.
-			if (this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_ERef || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB)
+			if (this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_B || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_ERef || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB)
 			{
 				this.D_Calcul_Consommations = new COMETH_Projet.Delegate_Calcul_Consommations(this.Calcul_Consommations_B);
 				return;

@@ -9,6 +9,11 @@ internal class COMETH_Matrice_Meteo_H2a_Rennes : NORBEMEX_Matrice_Meteo
     /// </summary>
     public double[,] Matrice_Meteo => m_Matrice_Meteo;
 
+    public COMETH_Matrice_Meteo_H2a_Rennes()
+    {
+        m_Matrice_Meteo = COMETH_Matrice_Meteo_Fichier.Lire("H2a_Rennes", false);
+    }
+
     ~COMETH_Matrice_Meteo_H2a_Rennes()
     {
         m_Matrice_Meteo = null;

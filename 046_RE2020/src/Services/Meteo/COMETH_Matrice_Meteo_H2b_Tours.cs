@@ -9,6 +9,11 @@ internal class COMETH_Matrice_Meteo_H2b_Tours : NORBEMEX_Matrice_Meteo
     /// </summary>
     public double[,] Matrice_Meteo => m_Matrice_Meteo;
 
+    public COMETH_Matrice_Meteo_H2b_Tours()
+    {
+        m_Matrice_Meteo = COMETH_Matrice_Meteo_Fichier.Lire("H2b_Tours", false);
+    }
+
     ~COMETH_Matrice_Meteo_H2b_Tours()
     {
         m_Matrice_Meteo = null;

@@ -9,6 +9,11 @@ internal class COMETH_Matrice_Meteo_H2c_Agen_extreme : NORBEMEX_Matrice_Meteo
     /// </summary>
     public double[,] Matrice_Meteo => m_Matrice_Meteo;
 
+    public COMETH_Matrice_Meteo_H2c_Agen_extreme()
+    {
+        m_Matrice_Meteo = COMETH_Matrice_Meteo_Fichier.Lire("H2c_Agen", true);
+    }
+
     ~COMETH_Matrice_Meteo_H2c_Agen_extreme()
     {
         m_Matrice_Meteo = null;

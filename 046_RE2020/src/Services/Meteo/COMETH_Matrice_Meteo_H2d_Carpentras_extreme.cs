@@ -9,6 +9,11 @@ internal class COMETH_Matrice_Meteo_H2d_Carpentras_extreme : NORBEMEX_Matrice_Me
     /// </summary>
     public double[,] Matrice_Meteo => m_Matrice_Meteo;
 
+    public COMETH_Matrice_Meteo_H2d_Carpentras_extreme()
+    {
+        m_Matrice_Meteo = COMETH_Matrice_Meteo_Fichier.Lire("H2d_Carpentras", true);
+    }
+
     ~COMETH_Matrice_Meteo_H2d_Carpentras_extreme()
     {
         m_Matrice_Meteo = null;

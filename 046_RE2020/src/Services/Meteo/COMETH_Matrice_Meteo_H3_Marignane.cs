@@ -9,6 +9,11 @@ internal class COMETH_Matrice_Meteo_H3_Marignane : NORBEMEX_Matrice_Meteo
     /// </summary>
     public double[,] Matrice_Meteo => m_Matrice_Meteo;
 
+    public COMETH_Matrice_Meteo_H3_Marignane()
+    {
+        m_Matrice_Meteo = COMETH_Matrice_Meteo_Fichier.Lire("H3_Marignane", false);
+    }
+
     ~COMETH_Matrice_Meteo_H3_Marignane()
     {
         m_Matrice_Meteo = null;

@@ -9,6 +9,11 @@ internal class COMETH_Matrice_Meteo_H3_Marignane_extreme : NORBEMEX_Matrice_Mete
     /// </summary>
     public double[,] Matrice_Meteo => m_Matrice_Meteo;
 
+    public COMETH_Matrice_Meteo_H3_Marignane_extreme()
+    {
+        m_Matrice_Meteo = COMETH_Matrice_Meteo_Fichier.Lire("H3_Marignane", true);
+    }
+
     ~COMETH_Matrice_Meteo_H3_Marignane_extreme()
     {
         m_Matrice_Meteo = null;

@@ -367,7 +367,7 @@ namespace RE2020.Services.PostProcessing
                         // This value depends only on the zone, so every group of the zone receives
                         // the same furniture term. It uses the total primary-energy coefficient
                         // for electricity.
-                        double elec_mobilier = Zone.O_Cef_elec_cons_mobilier_annuel * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite);
+                        double elec_mobilier = Zone.O_Cef_elec_cons_mobilier_annuel * RT_Coefficients_EP.m_Coef_EP(E_Id_En_Gen.Electricite);
 
                         Groupe.O_BilanBEPOS_max_1 = Groupe.m_BilanBEPOS_max_1_intermediaire + elec_mobilier;
                         Groupe.O_BilanBEPOS_max_2 = Groupe.m_BilanBEPOS_max_2_intermediaire + elec_mobilier;

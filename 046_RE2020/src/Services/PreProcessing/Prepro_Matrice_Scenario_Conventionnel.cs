@@ -1,5 +1,4 @@
 using System;
-using Exchange.Exceptions;
 
 namespace RE2020.Services.PreProcessing
 {

@@ -1,5 +1,3 @@
-using E_Lot_HE_ExclusifPrive;
-
 namespace RE2020.Services.Typologie
 {
     /// <summary>

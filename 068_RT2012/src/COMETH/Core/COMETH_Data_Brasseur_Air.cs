@@ -22,9 +22,9 @@ namespace COMETH
 
         public double Rat_Us { get; set; }
 
-        public E_Jour_Nuit Us { get; set; }
+        public int Us { get; set; }
 
-        public E_Mode_gestion_brasseur Mode_gestion_brasseur { get; set; }
+        public int Mode_gestion_brasseur { get; set; }
 
         public double DTheta_op1 { get; set; }
 

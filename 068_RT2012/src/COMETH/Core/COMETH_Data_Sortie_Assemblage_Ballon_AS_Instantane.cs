@@ -65,7 +65,7 @@ namespace COMETH
         /// <summary>
         /// Holds the enum's zero value until assigned.
         /// </summary>
-        public E_Id_En_Gen O_Id_En_Gen { get; set; }
+        public RT_Types_Energies O_Id_En_Gen { get; set; }
 
         #endregion
 

@@ -33,6 +33,6 @@ namespace COMETH
         /// </summary>
         public IMoteur_Generateur Generateur_Extension_Associe { get; set; }
         public bool IsAssociatedToGenerateurExtension { get; set; }
-        public E_Id_En_Gen O_Id_En_Gen { get; set; }
+        public RT_Types_Energies O_Id_En_Gen { get; set; }
     }
 }

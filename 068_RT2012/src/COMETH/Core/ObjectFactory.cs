@@ -20,6 +20,7 @@ using RT2012.Extensions.Production_Stockage;
 using COMETH.Data.Sortie.Gen.Data_Boucle_Solaire;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012;
+using COMETH.Moteur.Eex.Masque;
 
 namespace COMETH
 {

@@ -103,7 +103,7 @@ namespace RT2012.PostPro_RT
             DataSortieProjet.Name = aRT_Data_Projet.Name;
             DataSortieProjet.Departement = (int)aRT_Data_Projet.Simu.Departement;
             DataSortieProjet.Version = aRT_Data_Projet.Version;
-            if ((aRT_Data_Projet.Simu.Option_Sensibilite != RT2012.Extensions.Enums.E_Option_Sensibilite._aucune || aRT_Data_Projet.Simu.Mode == RT2012.Extensions.Enums.RT_Mode_de_calcul.RT_MC_RE2012)
+            if ((aRT_Data_Projet.Simu.Option_Sensibilite != RT2012.Extensions.Enums.E_Option_Sensibilite.Sans_Etude_Sensibilite || aRT_Data_Projet.Simu.Mode == RT2012.Extensions.Enums.RT_Mode_de_calcul.RT_MC_RE2012)
                 || aRT_Data_Projet.Simu.Mode == RT2012.Extensions.Enums.RT_Mode_de_calcul.RT_MC_EnergiePositive
                 )
             {
@@ -136,7 +136,7 @@ namespace RT2012.PostPro_RT
                                                                  aRT_Data_Sortie_Projet.Data_Sortie_Batiment_B_Collection);
                 // Runs only after the residential results are filled, since the sensitivity study
                 // reads Data_Sortie_Batiment_B_Collection as its input.
-                if (aRT_Data_Projet.Simu.Option_Sensibilite != RT2012.Extensions.Enums.E_Option_Sensibilite._aucune)
+                if (aRT_Data_Projet.Simu.Option_Sensibilite != RT2012.Extensions.Enums.E_Option_Sensibilite.Sans_Etude_Sensibilite)
                     m_Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection,
                                                    aRT_Data_Sortie_Projet.Data_Sortie_Batiment_B_Collection,
                                                    aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
@@ -164,7 +164,7 @@ namespace RT2012.PostPro_RT
                 m_PostPro_RT_Gen.Clear();
                 m_PostPro_RT_C.Clear();
 
-                if (aRT_Data_Projet.Simu.Option_Sensibilite != RT2012.Extensions.Enums.E_Option_Sensibilite._aucune)
+                if (aRT_Data_Projet.Simu.Option_Sensibilite != RT2012.Extensions.Enums.E_Option_Sensibilite.Sans_Etude_Sensibilite)
                     m_Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection,
                                                    aRT_Data_Sortie_Projet.Data_Sortie_Batiment_C_Collection,
                                                    aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
@@ -182,7 +182,7 @@ namespace RT2012.PostPro_RT
                 // receives the mode to tell them apart.
                 m_PostPro_RT_E.Run(aRT_Data_Projet, aData_Sortie_Projet, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection,
                     aRT_Data_Projet.Simu.Mode_Calcul_RT);
-                if (aRT_Data_Projet.Simu.Option_Sensibilite != RT2012.Extensions.Enums.E_Option_Sensibilite._aucune)
+                if (aRT_Data_Projet.Simu.Option_Sensibilite != RT2012.Extensions.Enums.E_Option_Sensibilite.Sans_Etude_Sensibilite)
                     m_Postpro_RT_Sensibilite.Run(aRT_Data_Sortie_Projet.Data_Sortie_Sensibilite_Batiment_Collection,
                                                    aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection,
                                                    aRT_Data_Projet.Simu.Type_Etude_Sensibilite);

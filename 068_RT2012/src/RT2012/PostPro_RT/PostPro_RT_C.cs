@@ -502,7 +502,7 @@ namespace RT2012.PostPro_RT
                                 // PCEF[Itag][3][Pass[2]]+PCEF[Itag][1][Pass[2]]+PCEF[Itag][7][Pass[2]]
                                 item.O_Q_Cef[lTsimul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.P_AUXILIAIRES] +
                                 item.O_Q_Cef[lTsimul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.P_AUXILIAIRES] +
-                                item.O_Q_Cef[lTsimul][E_Fonction_Generateur.Ecs, E_Id_En_Gen.P_AUXILIAIRES] +
+                                item.O_Q_Cef[lTsimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.P_AUXILIAIRES] +
                                 item.O_B_Ecl_Horaire[lTsimul] +
                                 item.O_Q_Cef_aux_ventilateur[lTsimul] +
                                 item.O_Q_Cef_aux_distribution[lTsimul];
@@ -697,12 +697,12 @@ namespace RT2012.PostPro_RT
             // The zone counts as Ce1 as soon as any one of its groups is Ce1, and as Ce2
             // otherwise. Only the surface modulation uses this zone category; the other
             // coefficients use each group's own category.
-            E_Categorie_Ce1_Ce2 lE_Categorie_Ce1_Ce2_Zone = E_Categorie_Ce1_Ce2.Ce2;
+            E_Categorie_Ce1_Ce2 lE_Categorie_Ce1_Ce2_Zone = E_Categorie_Ce1_Ce2.CE2;
             foreach (RT_Data_Groupe lGroupe in aRT_Data_Zone.Groupe_Collection)
             {
-                if (lGroupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1)
+                if (lGroupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
                 {
-                    lE_Categorie_Ce1_Ce2_Zone = E_Categorie_Ce1_Ce2.Ce1;
+                    lE_Categorie_Ce1_Ce2_Zone = E_Categorie_Ce1_Ce2.CE1;
                     break;
                 }
             }

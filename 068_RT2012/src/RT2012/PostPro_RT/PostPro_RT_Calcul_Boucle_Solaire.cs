@@ -59,7 +59,7 @@ namespace RT2012.PostPro_RT
         public double Aepenr_Boucle_Solaire(RT_Data_Sortie_Batiment_C aRT_Data_Batiment_C)
         {
             double lRes = 0;
-            lRes = Math.Max(0, aRT_Data_Batiment_C.O_E_Sol_bat - COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Elec) * aRT_Data_Batiment_C.O_E_ef_aux_bat) / (aRT_Data_Batiment_C.O_Shon_RT * 1000);
+            lRes = Math.Max(0, aRT_Data_Batiment_C.O_E_Sol_bat - COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite) * aRT_Data_Batiment_C.O_E_ef_aux_bat) / (aRT_Data_Batiment_C.O_Shon_RT * 1000);
             return lRes;
         }
         /// <summary>
@@ -77,7 +77,7 @@ namespace RT2012.PostPro_RT
         /// </summary>
         public double Aepenr_Boucle_Solaire_Zone(RT_Data_Sortie_Zone_C aRT_Data_Zone_C)
         {
-            return Math.Max(0, aRT_Data_Zone_C.O_E_Sol_zone - COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Elec) * aRT_Data_Zone_C.O_E_ef_aux_zone) / (aRT_Data_Zone_C.O_Shon_RT * 1000);
+            return Math.Max(0, aRT_Data_Zone_C.O_E_Sol_zone - COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite) * aRT_Data_Zone_C.O_E_ef_aux_zone) / (aRT_Data_Zone_C.O_Shon_RT * 1000);
         }
 
         #endregion

@@ -44,12 +44,12 @@ namespace RT2012.PostPro_RT
             {
                 //calcul of cef
                 // calcul des consommations d'énergies finales. 
-                aRT_Data_Sortie_Generateur.O_Cef_ch_mois[lMois] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen];
-                aRT_Data_Sortie_Generateur.O_Cef_fr_mois[lMois] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Froid, Id_En_Gen];
+                aRT_Data_Sortie_Generateur.O_Cef_ch_mois[lMois] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen];
+                aRT_Data_Sortie_Generateur.O_Cef_fr_mois[lMois] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Refroidissement, Id_En_Gen];
                 aRT_Data_Sortie_Generateur.O_Cef_ecs_mois[lMois] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, Id_En_Gen];
                 // calcul des consommations d'énergies primaires.
-                aRT_Data_Sortie_Generateur.O_Cep_ch_mois[lMois] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen];
-                aRT_Data_Sortie_Generateur.O_Cep_fr_mois[lMois] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.Froid, Id_En_Gen];
+                aRT_Data_Sortie_Generateur.O_Cep_ch_mois[lMois] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen];
+                aRT_Data_Sortie_Generateur.O_Cep_fr_mois[lMois] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.Refroidissement, Id_En_Gen];
                 aRT_Data_Sortie_Generateur.O_Cep_ecs_mois[lMois] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.ECS, Id_En_Gen];
             }
             // Per-carrier final energy sums over all services. These stay in raw units until
@@ -58,23 +58,23 @@ namespace RT2012.PostPro_RT
             {
                 // sauvegarde des consommation pour usage
                 aRT_Data_Sortie_Generateur.O_Cef_gaz += aData_Sortie_Generateur.O_Q_Cef[lTSimul][Id_fonction_Generateur, E_Id_En_Gen.Gaz];
-                aRT_Data_Sortie_Generateur.O_Cef_fod += aData_Sortie_Generateur.O_Q_Cef[lTSimul][Id_fonction_Generateur, E_Id_En_Gen.Fod];
+                aRT_Data_Sortie_Generateur.O_Cef_fod += aData_Sortie_Generateur.O_Q_Cef[lTSimul][Id_fonction_Generateur, E_Id_En_Gen.Fioul];
                 aRT_Data_Sortie_Generateur.O_Cef_cha += aData_Sortie_Generateur.O_Q_Cef[lTSimul][Id_fonction_Generateur, E_Id_En_Gen.Charbon];
                 aRT_Data_Sortie_Generateur.O_Cef_boi += aData_Sortie_Generateur.O_Q_Cef[lTSimul][Id_fonction_Generateur, E_Id_En_Gen.Bois];
                 aRT_Data_Sortie_Generateur.O_Cef_ele += aData_Sortie_Generateur.O_Q_Cef[lTSimul][Id_fonction_Generateur, E_Id_En_Gen.Electricite];
-                aRT_Data_Sortie_Generateur.O_Cef_rdc += aData_Sortie_Generateur.O_Q_Cef[lTSimul][Id_fonction_Generateur, E_Id_En_Gen.ResauUrbin];
+                aRT_Data_Sortie_Generateur.O_Cef_rdc += aData_Sortie_Generateur.O_Q_Cef[lTSimul][Id_fonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture];
 
             }
             // Only combustibles (wood, coal, fuel oil, gas) are counted here. Electricity and
             // district heating are excluded.
-            aRT_Data_Sortie_Generateur.O_Cef_Ch_comb_annuel += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, E_Id_En_Gen.Bois]
-                              + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, E_Id_En_Gen.Charbon]
-                              + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, E_Id_En_Gen.Fod]
-                              + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, E_Id_En_Gen.Gaz];
+            aRT_Data_Sortie_Generateur.O_Cef_Ch_comb_annuel += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Bois]
+                              + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Charbon]
+                              + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Fioul]
+                              + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Gaz];
 
             aRT_Data_Sortie_Generateur.O_Cef_ECS_comb_annuel += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Bois]
                                                   + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Charbon]
-                                                  + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Fod]
+                                                  + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Fioul]
                                                   + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Gaz];
 
 
@@ -211,13 +211,13 @@ namespace RT2012.PostPro_RT
                 // calcul des consommations d'énergies finales. 
                 if (aRT_Data_Sortie_Generateur.O_Cef_ch_bat.ContainsKey(aBatId))
                 {
-                    aRT_Data_Sortie_Generateur.O_Cef_ch_bat[aBatId] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen] * aRatCh;
-                    aRT_Data_Sortie_Generateur.O_Cep_ch_bat[aBatId] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen] * aRatCh;
+                    aRT_Data_Sortie_Generateur.O_Cef_ch_bat[aBatId] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh;
+                    aRT_Data_Sortie_Generateur.O_Cep_ch_bat[aBatId] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh;
                 }
                 if (aRT_Data_Sortie_Generateur.O_Cef_fr_bat.ContainsKey(aBatId))
                 {
-                    aRT_Data_Sortie_Generateur.O_Cef_fr_bat[aBatId] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Froid, Id_En_Gen] * aRatFr;
-                    aRT_Data_Sortie_Generateur.O_Cep_fr_bat[aBatId] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.Froid, Id_En_Gen] * aRatFr;
+                    aRT_Data_Sortie_Generateur.O_Cef_fr_bat[aBatId] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Refroidissement, Id_En_Gen] * aRatFr;
+                    aRT_Data_Sortie_Generateur.O_Cep_fr_bat[aBatId] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.Refroidissement, Id_En_Gen] * aRatFr;
                 }
                 if (aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.ContainsKey(aBatId))
                 {
@@ -234,13 +234,13 @@ namespace RT2012.PostPro_RT
 
                 if (RT_Oui_Non.Oui == aRT_Data_Sortie_Generateur.Is_Cogeneration)
                 {
-                    double aCef_coge_ch = aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, E_Id_En_Gen.Gaz]
-                                   + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, E_Id_En_Gen.Fod]
-                                   + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, E_Id_En_Gen.Bois]
-                                   + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, E_Id_En_Gen.Charbon];
+                    double aCef_coge_ch = aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Gaz]
+                                   + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Fioul]
+                                   + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Bois]
+                                   + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Charbon];
 
                     double aCef_coge_ecs = aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Gaz]
-                                   + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Fod]
+                                   + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Fioul]
                                    + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Bois]
                                    + aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Charbon];
 
@@ -313,8 +313,8 @@ namespace RT2012.PostPro_RT
                 // calcul des consommations d'énergies finales. 
                 if (aRT_Data_Sortie_Generateur.O_Cef_ch_zone.ContainsKey(aZoneId))
                 {
-                    aRT_Data_Sortie_Generateur.O_Cef_ch_zone[aZoneId] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen] * aRatCh;
-                    aRT_Data_Sortie_Generateur.O_Cep_ch_zone[aZoneId] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen] * aRatCh;
+                    aRT_Data_Sortie_Generateur.O_Cef_ch_zone[aZoneId] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh;
+                    aRT_Data_Sortie_Generateur.O_Cep_ch_zone[aZoneId] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh;
                     if (E_Id_En_Gen.Bois == Id_En_Gen) //conso pour categ usage
                     {
                         // A nb_assembl of 0 is treated as 1, so the matrix contribution is never
@@ -328,15 +328,15 @@ namespace RT2012.PostPro_RT
                             case RT_TypesCombustiblesBois.Bois_ordinaire:
                                     // O_Shon_RT of zero would make this entry infinite. A wood
                                     // type of Aucun adds nothing.
-                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 6] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen] * aRatCh
+                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 6] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                         / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl ;
                                     break;
                             case RT_TypesCombustiblesBois.Granules_ou_Pellets:
-                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 7] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen] * aRatCh
+                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 7] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                         / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl ;
                                     break;
                             case RT_TypesCombustiblesBois.Plaquette_forestiere:
-                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 8] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen] * aRatCh
+                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 8] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                         / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl;
                                     break;
                         }
@@ -346,15 +346,15 @@ namespace RT2012.PostPro_RT
                             case RT_TypesCombustiblesBois.Aucun:
                                 break;
                             case RT_TypesCombustiblesBois.Bois_ordinaire:
-                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 3] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen] * aRatCh
+                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 3] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                     / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl;
                                     break;
                             case RT_TypesCombustiblesBois.Granules_ou_Pellets:  
-                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 4] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen] * aRatCh
+                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 4] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                     / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl;
                                     break;
                             case RT_TypesCombustiblesBois.Plaquette_forestiere:
-                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 5] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.chauffage, Id_En_Gen] * aRatCh
+                                    aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 5] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                     / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl;
                                     break;
                         }
@@ -362,8 +362,8 @@ namespace RT2012.PostPro_RT
                 }
                 if (aRT_Data_Sortie_Generateur.O_Cef_fr_zone.ContainsKey(aZoneId))
                 {
-                    aRT_Data_Sortie_Generateur.O_Cef_fr_zone[aZoneId] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Froid, Id_En_Gen] * aRatFr;
-                    aRT_Data_Sortie_Generateur.O_Cep_fr_zone[aZoneId] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.Froid, Id_En_Gen] * aRatFr;
+                    aRT_Data_Sortie_Generateur.O_Cef_fr_zone[aZoneId] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Refroidissement, Id_En_Gen] * aRatFr;
+                    aRT_Data_Sortie_Generateur.O_Cep_fr_zone[aZoneId] += aData_Sortie_Generateur.O_Q_Cep[lTSimul][E_Fonction_Generateur.Refroidissement, Id_En_Gen] * aRatFr;
                 }
                 if (aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.ContainsKey(aZoneId))
                 {
@@ -454,11 +454,11 @@ namespace RT2012.PostPro_RT
             aRT_Data_Sortie_Generateur.O_Cef_ele /= aShon_Totale;
             aRT_Data_Sortie_Generateur.O_Cef_rdc /= aShon_Totale;
             aRT_Data_Sortie_Generateur.O_Cep_gaz = aRT_Data_Sortie_Generateur.O_Cef_gaz * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Gaz);
-            aRT_Data_Sortie_Generateur.O_Cep_fod = aRT_Data_Sortie_Generateur.O_Cef_fod * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Fod);
+            aRT_Data_Sortie_Generateur.O_Cep_fod = aRT_Data_Sortie_Generateur.O_Cef_fod * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Fioul);
             aRT_Data_Sortie_Generateur.O_Cep_cha = aRT_Data_Sortie_Generateur.O_Cef_cha * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Charbon);
             aRT_Data_Sortie_Generateur.O_Cep_boi = aRT_Data_Sortie_Generateur.O_Cef_boi * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Bois);
             aRT_Data_Sortie_Generateur.O_Cep_ele = aRT_Data_Sortie_Generateur.O_Cef_ele * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite);
-            aRT_Data_Sortie_Generateur.O_Cep_rdc = aRT_Data_Sortie_Generateur.O_Cef_rdc * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.ResauUrbin);
+            aRT_Data_Sortie_Generateur.O_Cep_rdc = aRT_Data_Sortie_Generateur.O_Cef_rdc * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Reseau_de_fourniture);
 
             // calcul des consommation d'énergie finale et énergie primaire pour l'énergie PréLec.
 
@@ -694,8 +694,8 @@ namespace RT2012.PostPro_RT
                     {
                         for (int t = 0; t < lDureeSimu; t++)
                         {
-                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.postechauffage] += item.O_Q_Cef[t][E_Fonction_Generateur.chauffage, E_Id_En_Gen.Electricite];
-                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.postefroid] += item.O_Q_Cef[t][E_Fonction_Generateur.Froid, E_Id_En_Gen.Electricite];
+                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.postechauffage] += item.O_Q_Cef[t][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Electricite];
+                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.postefroid] += item.O_Q_Cef[t][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Electricite];
                             EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.posteECS] += item.O_Q_Cef[t][E_Fonction_Generateur.ECS, E_Id_En_Gen.Electricite];
                             EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.posteEclairage] += item.O_B_Ecl_Horaire[t];
                             EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.posteAuxiliairesVentilation] += item.O_Q_Cef_aux_ventilateur[t];

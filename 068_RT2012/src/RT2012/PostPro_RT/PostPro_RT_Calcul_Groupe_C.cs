@@ -53,46 +53,46 @@ namespace RT2012.PostPro_RT
 
             // These are annual primary-energy values per use and per carrier. They stay unscaled
             // here and are each divided once by Shon_RT_x1000 at year end.
-            aRT_Data_Sortie_Groupe_C.O_Cep_ch_gaz_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Gaz_Propane_Butane];
-            aRT_Data_Sortie_Groupe_C.O_Cep_fr_gaz_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Gaz_Propane_Butane];
-            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_gaz_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Gaz_Propane_Butane];
+            aRT_Data_Sortie_Groupe_C.O_Cep_ch_gaz_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Gaz];
+            aRT_Data_Sortie_Groupe_C.O_Cep_fr_gaz_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Gaz];
+            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_gaz_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Gaz];
             aRT_Data_Sortie_Groupe_C.O_Cep_ch_fioul_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Fioul];
-            aRT_Data_Sortie_Groupe_C.O_Cep_fr_fioul_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Fioul];
-            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_fioul_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Fioul];
+            aRT_Data_Sortie_Groupe_C.O_Cep_fr_fioul_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Fioul];
+            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_fioul_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Fioul];
             aRT_Data_Sortie_Groupe_C.O_Cep_ch_charbon_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Charbon];
-            aRT_Data_Sortie_Groupe_C.O_Cep_fr_charbon_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Charbon];
-            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_charbon_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Charbon];
+            aRT_Data_Sortie_Groupe_C.O_Cep_fr_charbon_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Charbon];
+            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_charbon_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Charbon];
             aRT_Data_Sortie_Groupe_C.O_Cep_ch_bois_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Bois];
-            aRT_Data_Sortie_Groupe_C.O_Cep_fr_bois_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Bois];
-            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_bois_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Bois];
+            aRT_Data_Sortie_Groupe_C.O_Cep_fr_bois_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Bois];
+            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_bois_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Bois];
             aRT_Data_Sortie_Groupe_C.O_Cep_ch_elec_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Electricite];
-            aRT_Data_Sortie_Groupe_C.O_Cep_fr_elec_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Electricite];
-            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_elec_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Electricite];
-            aRT_Data_Sortie_Groupe_C.O_Cep_ch_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Reseau_Chaleur];
-            aRT_Data_Sortie_Groupe_C.O_Cep_fr_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Reseau_Chaleur];
-            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Reseau_Chaleur];
+            aRT_Data_Sortie_Groupe_C.O_Cep_fr_elec_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Electricite];
+            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_elec_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Electricite];
+            aRT_Data_Sortie_Groupe_C.O_Cep_ch_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Reseau_de_fourniture];
+            aRT_Data_Sortie_Groupe_C.O_Cep_fr_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Reseau_de_fourniture];
+            aRT_Data_Sortie_Groupe_C.O_Cep_ecs_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Reseau_de_fourniture];
 
             // These are annual final-energy values per use and per carrier. Like the
             // primary-energy values above, they are divided once at year end, after the carrier
             // totals have been built.
-            aRT_Data_Sortie_Groupe_C.O_Cef_ch_gaz_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Gaz_Propane_Butane];
-            aRT_Data_Sortie_Groupe_C.O_Cef_fr_gaz_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Gaz_Propane_Butane];
-            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_gaz_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Gaz_Propane_Butane];
+            aRT_Data_Sortie_Groupe_C.O_Cef_ch_gaz_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Gaz];
+            aRT_Data_Sortie_Groupe_C.O_Cef_fr_gaz_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Gaz];
+            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_gaz_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Gaz];
             aRT_Data_Sortie_Groupe_C.O_Cef_ch_fioul_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Fioul];
-            aRT_Data_Sortie_Groupe_C.O_Cef_fr_fioul_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Fioul];
-            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_fioul_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Fioul];
+            aRT_Data_Sortie_Groupe_C.O_Cef_fr_fioul_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Fioul];
+            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_fioul_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Fioul];
             aRT_Data_Sortie_Groupe_C.O_Cef_ch_charbon_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Charbon];
-            aRT_Data_Sortie_Groupe_C.O_Cef_fr_charbon_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Charbon];
-            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_charbon_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Charbon];
+            aRT_Data_Sortie_Groupe_C.O_Cef_fr_charbon_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Charbon];
+            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_charbon_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Charbon];
             aRT_Data_Sortie_Groupe_C.O_Cef_ch_bois_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Bois];
-            aRT_Data_Sortie_Groupe_C.O_Cef_fr_bois_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Bois];
-            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_bois_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Bois];
+            aRT_Data_Sortie_Groupe_C.O_Cef_fr_bois_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Bois];
+            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_bois_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Bois];
             aRT_Data_Sortie_Groupe_C.O_Cef_ch_elec_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Electricite];
-            aRT_Data_Sortie_Groupe_C.O_Cef_fr_elec_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Electricite];
-            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_elec_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Electricite];
-            aRT_Data_Sortie_Groupe_C.O_Cef_ch_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Reseau_Chaleur];
-            aRT_Data_Sortie_Groupe_C.O_Cef_fr_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Froid, E_Id_En_Gen.Reseau_Chaleur];
-            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, E_Id_En_Gen.Reseau_Chaleur];
+            aRT_Data_Sortie_Groupe_C.O_Cef_fr_elec_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Electricite];
+            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_elec_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Electricite];
+            aRT_Data_Sortie_Groupe_C.O_Cef_ch_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Reseau_de_fourniture];
+            aRT_Data_Sortie_Groupe_C.O_Cef_fr_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Reseau_de_fourniture];
+            aRT_Data_Sortie_Groupe_C.O_Cef_ecs_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Reseau_de_fourniture];
 
 
             // The monthly totals run over every value of E_Id_En_Gen, not just the six carriers
@@ -101,23 +101,23 @@ namespace RT2012.PostPro_RT
             foreach (var v_Id_En_Gen in Enum.GetValues(typeof(E_Id_En_Gen)).Cast<E_Id_En_Gen>())
             {
                 aRT_Data_Sortie_Groupe_C.O_Cef_ch_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Chauffage, v_Id_En_Gen];
-                aRT_Data_Sortie_Groupe_C.O_Cef_fr_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Froid, v_Id_En_Gen];
-                aRT_Data_Sortie_Groupe_C.O_Cef_ecs_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, v_Id_En_Gen];
+                aRT_Data_Sortie_Groupe_C.O_Cef_fr_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.Refroidissement, v_Id_En_Gen];
+                aRT_Data_Sortie_Groupe_C.O_Cef_ecs_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][E_Fonction_Generateur.ECS, v_Id_En_Gen];
 
                 aRT_Data_Sortie_Groupe_C.O_Cep_ch_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Chauffage, v_Id_En_Gen];
-                aRT_Data_Sortie_Groupe_C.O_Cep_fr_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Froid, v_Id_En_Gen];
-                aRT_Data_Sortie_Groupe_C.O_Cep_ecs_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Echauffement_Eau, v_Id_En_Gen];
+                aRT_Data_Sortie_Groupe_C.O_Cep_fr_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.Refroidissement, v_Id_En_Gen];
+                aRT_Data_Sortie_Groupe_C.O_Cep_ecs_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cep[i_T_Simul][E_Fonction_Generateur.ECS, v_Id_En_Gen];
             }
             // The per-carrier annual totals run over every value of E_Fonction_Generateur. They
             // can therefore include functions other than heating, cooling and hot water.
             foreach (var v_Fonction_Generateur in Enum.GetValues(typeof(E_Fonction_Generateur)).Cast<E_Fonction_Generateur>())
             {
-                aRT_Data_Sortie_Groupe_C.O_Cef_gaz_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][v_Fonction_Generateur, E_Id_En_Gen.Gaz_Propane_Butane];
+                aRT_Data_Sortie_Groupe_C.O_Cef_gaz_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][v_Fonction_Generateur, E_Id_En_Gen.Gaz];
                 aRT_Data_Sortie_Groupe_C.O_Cef_fioul_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][v_Fonction_Generateur, E_Id_En_Gen.Fioul];
                 aRT_Data_Sortie_Groupe_C.O_Cef_charbon_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][v_Fonction_Generateur, E_Id_En_Gen.Charbon];
                 aRT_Data_Sortie_Groupe_C.O_Cef_bois_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][v_Fonction_Generateur, E_Id_En_Gen.Bois];
                 aRT_Data_Sortie_Groupe_C.O_Cef_elec_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][v_Fonction_Generateur, E_Id_En_Gen.Electricite];
-                aRT_Data_Sortie_Groupe_C.O_Cef_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][v_Fonction_Generateur, E_Id_En_Gen.Reseau_Chaleur];
+                aRT_Data_Sortie_Groupe_C.O_Cef_reseau_chaleur_annuel += aData_Sortie_Groupe.O_Q_Cef[i_T_Simul][v_Fonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture];
             }
             #endregion
         }
@@ -236,12 +236,12 @@ namespace RT2012.PostPro_RT
             // Carrier primary energy is the scaled final energy times the carrier coefficient. It
             // must follow lines 158 to 163, and for electricity it includes lighting and
             // auxiliaries through line 162.
-            aRT_Data_Sortie_Groupe_C.O_Cep_gaz_annuel = aRT_Data_Sortie_Groupe_C.O_Cef_gaz_annuel * COMETH.Moteur.Constantes.COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Gaz_Propane_Butane);
+            aRT_Data_Sortie_Groupe_C.O_Cep_gaz_annuel = aRT_Data_Sortie_Groupe_C.O_Cef_gaz_annuel * COMETH.Moteur.Constantes.COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Gaz);
             aRT_Data_Sortie_Groupe_C.O_Cep_fioul_annuel = aRT_Data_Sortie_Groupe_C.O_Cef_fioul_annuel * COMETH.Moteur.Constantes.COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Fioul);
             aRT_Data_Sortie_Groupe_C.O_Cep_charbon_annuel = aRT_Data_Sortie_Groupe_C.O_Cef_charbon_annuel * COMETH.Moteur.Constantes.COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Charbon);
             aRT_Data_Sortie_Groupe_C.O_Cep_bois_annuel = aRT_Data_Sortie_Groupe_C.O_Cef_bois_annuel * COMETH.Moteur.Constantes.COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Bois);
             aRT_Data_Sortie_Groupe_C.O_Cep_elec_annuel = aRT_Data_Sortie_Groupe_C.O_Cef_elec_annuel * COMETH.Moteur.Constantes.COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite);
-            aRT_Data_Sortie_Groupe_C.O_Cep_reseau_chaleur_annuel = aRT_Data_Sortie_Groupe_C.O_Cef_reseau_chaleur_annuel * COMETH.Moteur.Constantes.COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Reseau_Chaleur);
+            aRT_Data_Sortie_Groupe_C.O_Cep_reseau_chaleur_annuel = aRT_Data_Sortie_Groupe_C.O_Cef_reseau_chaleur_annuel * COMETH.Moteur.Constantes.COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Reseau_de_fourniture);
 
             // The annual primary energy is the sum of the six use totals built in the monthly
             // loop, all already per square metre.

@@ -39,7 +39,7 @@ namespace RT2012.PostPro_RT
             for (int i = 0; i < 12; i++)
             {
                 aRT_Data_Sortie_Groupe_D.O_Cef_BA_mois[i].Valeur /= SHONsurTGV;
-                aRT_Data_Sortie_Groupe_D.O_Cep_BA_mois[i].Valeur = aRT_Data_Sortie_Groupe_D.O_Cef_BA_mois[i].Valeur * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite_Locale);
+                aRT_Data_Sortie_Groupe_D.O_Cep_BA_mois[i].Valeur = aRT_Data_Sortie_Groupe_D.O_Cef_BA_mois[i].Valeur * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite);
                 aRT_Data_Sortie_Groupe_D.O_Cep_BA_annuel += aRT_Data_Sortie_Groupe_D.O_Cep_BA_mois[i].Valeur;
                 aRT_Data_Sortie_Groupe_D.O_Cef_BA_annuel += aRT_Data_Sortie_Groupe_D.O_Cef_BA_mois[i].Valeur;
             }

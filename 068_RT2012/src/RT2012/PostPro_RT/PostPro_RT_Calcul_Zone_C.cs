@@ -164,7 +164,7 @@ namespace RT2012.PostPro_RT
 		{
 			aRT_Data_Sortie_Zone_C.O_E_ef_PV = aRT_Data_Sortie_Zone_C.O_Shon_RT * aRT_Data_Sortie_Batiment_C.O_ef_Pro_PV_annuel / aRT_Data_Sortie_Batiment_C.O_Shon_RT;
 			// Converts final energy to primary energy using the local-electricity coefficient.
-			aRT_Data_Sortie_Zone_C.O_E_ep_PV = COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite_Locale)* aRT_Data_Sortie_Zone_C.O_E_ef_PV;
+			aRT_Data_Sortie_Zone_C.O_E_ep_PV = COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite)* aRT_Data_Sortie_Zone_C.O_E_ef_PV;
 		}
 	}
 }

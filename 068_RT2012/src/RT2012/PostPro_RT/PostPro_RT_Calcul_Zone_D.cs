@@ -60,7 +60,7 @@ namespace RT2012.PostPro_RT
                 aRT_Data_Sortie_Zone_D.O_Cef_PH_mois[i].Valeur /= SHONsurTGV;
 
                 // Primary energy uses the local-electricity coefficient.
-                aRT_Data_Sortie_Zone_D.O_Cep_PH_mois[i].Valeur = aRT_Data_Sortie_Zone_D.O_Cef_PH_mois[i].Valeur * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite_Locale);
+                aRT_Data_Sortie_Zone_D.O_Cep_PH_mois[i].Valeur = aRT_Data_Sortie_Zone_D.O_Cef_PH_mois[i].Valeur * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite);
 
                 aRT_Data_Sortie_Zone_D.O_Cef_PH_annuel += aRT_Data_Sortie_Zone_D.O_Cef_PH_mois[i].Valeur;
                 aRT_Data_Sortie_Zone_D.O_Cep_PH_annuel += aRT_Data_Sortie_Zone_D.O_Cep_PH_mois[i].Valeur;

@@ -85,13 +85,13 @@ namespace RT2012.PostPro_RT
             aZone_D.O_SURT += itemGroupe.SURT;
             // A Ce1 group is typed by its Is_Climatise flag. Any other category becomes Ce2,
             // whatever that flag says.
-            if ((itemGroupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1))
+            if ((itemGroupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1))
               if (itemGroupe.Is_Climatise == RT2012.Extensions.RT_Oui_Non.Non)
                 aGroupe_D.O_Type_Groupe = E_Type_Groupe.NonClimatise;
               else
                 aGroupe_D.O_Type_Groupe = E_Type_Groupe.Climatise;
             else
-              aGroupe_D.O_Type_Groupe = E_Type_Groupe.Ce2;
+              aGroupe_D.O_Type_Groupe = E_Type_Groupe.CE2;
             aZone_D.Data_Sortie_Groupe_D_Collection.Add(aGroupe_D);
             m_RT_Data_Sortie_Groupe_D_Global_Collection.Add(aGroupe_D);
           }
@@ -213,7 +213,7 @@ namespace RT2012.PostPro_RT
             lZone_Num++;
           }
 
-          if (itemZone.Usage != RT_Usage.Maison_Individuelle && itemZone.Usage != RT_Usage.Logement_Collectif)
+          if (itemZone.Usage != RT_Usage.Maison_individuelle && itemZone.Usage != RT_Usage.Logement_Collectif)
             m_RT_Data_Sortie_Zone_D_Global_Collection[lZone_Num].O_Shon_RT = m_RT_Data_Sortie_Zone_D_Global_Collection[lZone_Num].O_SURT * m_RT_Data_Sortie_Zone_D_Global_Collection[lZone_Num].Typologie.Get_Coefficient_Multiplicatif_De_Surface();
           else
             m_RT_Data_Sortie_Zone_D_Global_Collection[lZone_Num].O_Shon_RT = itemZone.SHON_RT; //Correction1.13.5 Debut
@@ -228,7 +228,7 @@ namespace RT2012.PostPro_RT
               lGroupe_Num++;
             }
 
-            if (itemZone.Usage != RT_Usage.Maison_Individuelle && itemZone.Usage != RT_Usage.Logement_Collectif)
+            if (itemZone.Usage != RT_Usage.Maison_individuelle && itemZone.Usage != RT_Usage.Logement_Collectif)
               m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Shon_RT = 
                 m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_SURT * m_RT_Data_Sortie_Zone_D_Global_Collection[lZone_Num].Typologie.Get_Coefficient_Multiplicatif_De_Surface();
             else
@@ -293,7 +293,7 @@ namespace RT2012.PostPro_RT
             m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_NbDegresHeures = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_NbDegresHeures_ThDB;
             m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_PPDMoyen = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_PPDMoyen_ThDB;
             break;
-          case E_Type_Groupe.Ce2:
+          case E_Type_Groupe.CE2:
             // Ce2 groups have no comfort indicator. -1 marks O_Dies as not applicable, and the
             // other two indicators are left as they are.
             m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Dies = -1;

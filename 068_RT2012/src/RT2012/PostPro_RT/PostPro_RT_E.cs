@@ -79,7 +79,7 @@ namespace RT2012.PostPro_RT
                         // A Ce1 group is typed by whether it is air-conditioned. Every other
                         // category becomes CE2 whatever its air-conditioning flag. This type later
                         // decides which calculation modes produce final indicators for the group.
-                        if (lGroupe.Categorie_Ce1_Ce2 == RT2012.Entree.Bat.E_Categorie_Ce1_Ce2.Ce1)
+                        if (lGroupe.Categorie_Ce1_Ce2 == RT2012.Entree.Bat.E_Categorie_Ce1_Ce2.CE1)
                         {
                             if (lGroupe.Is_Climatise == RT_Oui_Non.Oui)
                                 lSortie_Groupe_E.O_Type_Groupe = E_Type_Groupe.OuiCE1;

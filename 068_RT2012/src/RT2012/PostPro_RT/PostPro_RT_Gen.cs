@@ -136,7 +136,7 @@ namespace RT2012.PostPro_RT
 
                 // Long undersizing is fatal only in the Standard sensitivity option. In other
                 // options the flags are copied but not checked.
-                if (aSimu.Option_Sensibilite == E_Option_Sensibilite.Standard)
+                if (aSimu.Option_Sensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite)
                 {
                     if (lRT_Data_Sortie_Generation.O_Idsousdim_Long_Ch)
                         throw new InputDataException("Les besoins conventionnels en chauffage et/ou ECS de la génération ne peuvent pas être assurés par les générateurs définis (nombre d'heures à puissance fournie insuffisante supérieur à 72h). Vérifier la saisie des puissances fournies, coefficients de performance et limites de fonctionnements des générateurs de cette génération.", lRT_Data_Sortie_Generation);

@@ -22,7 +22,7 @@ namespace RT2012.Postpro_RT2012
 
         //Creation du fichier de sortie.csv qui servira pour le moteur d'export RT2012
         public static void Write_RT2012_Output(RT2012.Sortie.RT_Data_Sortie_Projet aSortie_Projet
-            , Entree.Eex.E_Mode_de_calcul aMode, Entree.Eex.E_Type_Etude_Sensibilite aType_Etude_Sensibilite
+            , RT2012.Extensions.Enums.E_Mode_de_calcul aMode, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite
             , string anOutput_Directory)
         {
             // Tic_ref produces no results file at all, neither the detailed one nor the summary

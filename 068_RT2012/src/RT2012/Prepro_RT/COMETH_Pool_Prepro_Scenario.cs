@@ -1,4 +1,5 @@
 using System.Collections.Generic;
+using COMETH;
 
 namespace RT2012.Prepro_RT
 {

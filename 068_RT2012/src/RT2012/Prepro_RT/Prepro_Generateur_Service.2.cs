@@ -39,16 +39,16 @@ namespace RT2012.Prepro_RT
             var Rendement_Min = 40.0;
 
             // Calculs des paramètres par défaut (tout générateur à combustion)
-            if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Bois)
+            if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_bois)
             {
                 l_Theta_Fonc_Max = 100.0;
                 l_Theta_Fonc_Min = 70.0;
             }
             else if (
                 (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Air_Chaud)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_Radiant)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_Gaz)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_radiant)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_radiant)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_gaz)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant_condensation)
                 )
             {
@@ -77,8 +77,8 @@ namespace RT2012.Prepro_RT
                     {
                         l_Theta_Fonc_Min = 40.0;
                     }
-                    else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Standard)
-                        || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Standard))
+                    else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_standard)
+                        || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_standard))
                     {
                         l_Theta_Fonc_Min = 50.0;
                     }
@@ -89,10 +89,10 @@ namespace RT2012.Prepro_RT
                 }
             }
 
-            if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Standard)
+            if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_BT)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Condensation_Standard)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Standard)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_BT)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Condensation_Standard))
             {
@@ -107,7 +107,7 @@ namespace RT2012.Prepro_RT
             }
 
             // Création générateur
-            if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Standard)
+            if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Condensation_Standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_BT)
                 )
@@ -132,7 +132,7 @@ namespace RT2012.Prepro_RT
                     l_Q_po_30_b = -0.55;
                 }
 
-                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Standard)
+                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_standard)
                 {
                     l_R_pn_str = 84.0;
                     l_R_pn_cte = 2.0;
@@ -178,7 +178,7 @@ namespace RT2012.Prepro_RT
                     l_Puissance_nominale = a_RT_Data_Generateur_combustion.Pn_gen;
                 }
             }
-            else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Standard)
+            else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Condensation_Standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_BT)
                 )
@@ -189,7 +189,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Generateur.P_Qp_g = Get_P_Qp_g(a_RT_Data_Generateur_combustion.Ventilation);
                 l_COMETH_Data_Generateur.P_Qp_g_fonc = 0.3;
                 l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau_Chauffage;
-                l_COMETH_Data_Generateur.Id_En_Gen = RT_Types_Energies.Fuel;
+                l_COMETH_Data_Generateur.Id_En_Gen = RT_Types_Energies.Fioul;
 
                 if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation_Generateur_Combustion.Naturelle)
                 {
@@ -202,7 +202,7 @@ namespace RT2012.Prepro_RT
                     l_Q_po_30_b = -0.55;
                 }
 
-                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Standard)
+                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_standard)
                 {
                     l_R_pn_str = 84.0;
                     l_R_pn_cte = 2.0;
@@ -246,7 +246,7 @@ namespace RT2012.Prepro_RT
                     l_Puissance_nominale = a_RT_Data_Generateur_combustion.Pn_gen;
                 }
             }
-            else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Bois)
+            else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_bois)
             {
                 // Default class coefficients are only looked up when one of the two efficiencies
                 // is at its default. An unknown class then throws, even if the other efficiency is
@@ -384,7 +384,7 @@ namespace RT2012.Prepro_RT
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_ChaudiereBois).TypeCombustibleBois = a_RT_Data_Generateur_combustion.TypeCombustibleBois;
                 }
             }
-            else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_Gaz)
+            else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_gaz)
             {
                 // Calcul de la puissance du générateur pour forfaits
                 if (a_RT_Data_Generateur_combustion.Pn_gen < 5)
@@ -450,7 +450,7 @@ namespace RT2012.Prepro_RT
 
                 l_Puissance_nominale = a_RT_Data_Generateur_combustion.Pn_gen;
             }
-            else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_Eau_Gaz)
+            else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
             {
                 // Calcul de la puissance du générateur pour forfaits
                 if (a_RT_Data_Generateur_combustion.Pn_gen < 10)
@@ -580,7 +580,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Air;
                 l_COMETH_Data_Generateur.Id_En_Gen = RT_Types_Energies.Gaz;
             }
-            else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant)
+            else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_radiant)
             {
                 l_R_pn_str = 85.0;
                 l_R_pn_cte = 0;
@@ -607,7 +607,7 @@ namespace RT2012.Prepro_RT
 
                 l_Puissance_nominale = a_RT_Data_Generateur_combustion.Pn_gen;
             }
-            else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_Radiant)
+            else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_radiant)
             {
                 l_R_pn_str = 90.0;
                 l_R_pn_cte = 0;
@@ -661,15 +661,15 @@ namespace RT2012.Prepro_RT
             l_COMETH_Data_Generateur.Idpriorite_Ecs = a_RT_Data_Generateur_combustion.Idpriorite_Ecs;
             // The supplier id field is picked by family: radiant and warm-air types, then water
             // heaters and storage units, then boilers.
-            if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_Radiant)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_Gaz)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant)
+            if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_radiant)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_gaz)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_radiant)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Air_Chaud)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant_condensation))
             {
                 l_COMETH_Data_Generateur.Id_Fou_Gen = a_RT_Data_Generateur_combustion.Id_Fou_Gen_4;
             }
-            else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_Eau_Gaz)
+            else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse))
             {
@@ -690,14 +690,14 @@ namespace RT2012.Prepro_RT
             l_COMETH_Data_Generateur.P_abs_veilleuse = 0.0;     // Plus besoin de renseigner
 
             // Calcul de R_pn
-            if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.VALEUR_CERTIFIEE)
+            if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Certifiee)
             {
                 if (a_RT_Data_Generateur_combustion.R_pn < Rendement_Min) throw new InputDataException($"Le calcul ne tolère pas des rendements inférieurs à {Rendement_Min}%.", a_RT_Data_Generateur_combustion, "R_pn");
                 l_COMETH_Data_Generateur.R_pn = a_RT_Data_Generateur_combustion.R_pn;
             }
-            else if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.VALEUR_JUSTIFIEE)
+            else if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Justifiee)
             {
-                if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_Eau_Gaz)
+                if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
                     || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
                     || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse))
                 {
@@ -709,9 +709,9 @@ namespace RT2012.Prepro_RT
                 // applies to the value as entered, not to the reduced one.
                 l_COMETH_Data_Generateur.R_pn = 0.9 * a_RT_Data_Generateur_combustion.R_pn;
             }
-            else if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.VALEUR_DECLAREE)
+            else if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Declaree)
             {
-                if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_Eau_Gaz)
+                if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
                     || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
                     || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse))
                 {
@@ -719,7 +719,7 @@ namespace RT2012.Prepro_RT
                 }
 
                 Double l_R_pn_max;
-                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Bois)
+                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_bois)
                 {
                     l_R_pn_max = 70;
                 }
@@ -728,9 +728,9 @@ namespace RT2012.Prepro_RT
                 {
                     l_R_pn_max = 86;
                 }
-                else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_Gaz)
-                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant)
-                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_Radiant)
+                else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_gaz)
+                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_radiant)
+                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_radiant)
                     )
                 {
                     l_R_pn_max = 90;
@@ -749,7 +749,7 @@ namespace RT2012.Prepro_RT
             {
                 // Cogeneration cannot use the default formula, so a manufacturer value of at least
                 // the declared status is required.
-                if (a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.OUI)
+                if (a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.Oui)
                 {
                     throw new InputDataException("Cogénérateur: les valeurs par défaut de rendement thermique ne peuvent pas être utilisées pour un module de cogénération. Un rendement déclaré par le fabricant est a minima nécessaire.", a_RT_Data_Generateur_combustion, "R_pn");
                 }
@@ -758,28 +758,28 @@ namespace RT2012.Prepro_RT
             }
 
             // Calcul de R_Pint
-            if ((a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Radiateur_Gaz)
-                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Tube_Radiant)
-                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Panneau_Radiant)
-                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Chauffe_Eau_Gaz)
+            if ((a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Radiateur_gaz)
+                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Tube_radiant)
+                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Panneau_radiant)
+                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
                 && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
                 && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse)
                 )
             {
-                if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_Pint == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.VALEUR_CERTIFIEE)
+                if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_Pint == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Certifiee)
                 {
                     if (a_RT_Data_Generateur_combustion.R_Pint < Rendement_Min) throw new InputDataException($"Le calcul ne tolère pas des rendements inférieurs à {Rendement_Min}%.", a_RT_Data_Generateur_combustion, "R_Pint");
                     l_COMETH_Data_Generateur.R_Pint = a_RT_Data_Generateur_combustion.R_Pint;
                 }
-                else if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_Pint == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.VALEUR_JUSTIFIEE)
+                else if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_Pint == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Justifiee)
                 {
                     if (a_RT_Data_Generateur_combustion.R_Pint < Rendement_Min) throw new InputDataException($"Le calcul ne tolère pas des rendements inférieurs à {Rendement_Min}%.", a_RT_Data_Generateur_combustion, "R_Pint");
                     l_COMETH_Data_Generateur.R_Pint = 0.9 * a_RT_Data_Generateur_combustion.R_Pint;
                 }
-                else if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_Pint == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.VALEUR_DECLAREE)
+                else if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_Pint == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Declaree)
                 {
                     Double l_R_Pint_max;
-                    if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Bois)
+                    if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_bois)
                     {
                         l_R_Pint_max = 60;
                     }
@@ -800,7 +800,7 @@ namespace RT2012.Prepro_RT
                 }
                 else
                 {
-                    if (a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.OUI)
+                    if (a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.Oui)
                     {
                         throw new InputDataException("Cogénérateur: les valeurs par défaut de rendement thermique ne peuvent pas être utilisées pour un module de cogénération. Un rendement déclaré par le fabricant est a minima nécessaire.", a_RT_Data_Generateur_combustion, "R_Pint");
                     }
@@ -816,7 +816,7 @@ namespace RT2012.Prepro_RT
             }
             else
             {
-                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Bois)
+                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_bois)
                 {
                     // Wood boilers use a power law, a × P^b percent of P, in kW, converted to W. P
                     // (l_Puissance_nominale) is capped at 70 kW, while the exponent base
@@ -836,15 +836,15 @@ namespace RT2012.Prepro_RT
             }
 
             // Calcul de W_aux_nom
-            if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_Eau_Gaz)
+            if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant_condensation)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Air_Chaud)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_Radiant)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Bois)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_Gaz)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_radiant)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_bois)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_radiant)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_gaz)
                 )
             {
                 // These types derive auxiliary power from a + b·P when no measured value is given.
@@ -866,12 +866,12 @@ namespace RT2012.Prepro_RT
             }
 
             // Cogeneration
-            if ((a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Radiateur_Gaz)
-                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Tube_Radiant)
-                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Panneau_Radiant)
+            if ((a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Radiateur_gaz)
+                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Tube_radiant)
+                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Panneau_radiant)
                 )
             {
-                if (a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.OUI)
+                if (a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.Oui)
                 {
                     // Données d'entrées
                     l_COMETH_Data_Generateur.Is_Cogeneration = a_RT_Data_Generateur_combustion.Is_Cogeneration;
@@ -909,7 +909,7 @@ namespace RT2012.Prepro_RT
             if (Math.Max(l_COMETH_Data_Generateur.R_pn, l_COMETH_Data_Generateur.R_Pint) / l_COMETH_Data_Generateur.PCSI > 100) throw new InputDataException("Générateur à combustion: la saisie des performances du générateur à combustion conduit à des rendements sur PCS égaux ou supérieurs à l’unité. Modifier les paramètres de rendement thermique.", a_RT_Data_Generateur_combustion);
 
             // Test cogenerateur
-            if (a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.OUI)
+            if (a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.Oui)
             {
                 // Only reached when cogeneration is on. It rebuilds the fuel input from the final
                 // R_pn and R_Pint (percent), adds the electrical output (R_Prelec percent of that

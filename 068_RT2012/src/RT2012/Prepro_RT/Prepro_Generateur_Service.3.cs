@@ -113,7 +113,7 @@ namespace RT2012.Prepro_RT
 
             // Valeur certifiée ou Défaut
             if (aRT_Data_Base_Generateur_Boucle_Solaire.Valeur_Certifiee_Defaut_Boucle_Solaire
-            == E_Valeur_Certifiee_Defaut_Boucle_Solaire.Valeur_certifiee)
+            == E_Valeur_Certifiee_Defaut_Boucle_Solaire.Valeur_Certifiee_Boucle_Solaire)
             {
                 lData_Boucle_Solaire.Eta = aRT_Data_Base_Generateur_Boucle_Solaire.Eta;
                 lData_Boucle_Solaire.a_1 = aRT_Data_Base_Generateur_Boucle_Solaire.a1;
@@ -218,7 +218,7 @@ namespace RT2012.Prepro_RT
 
             // Valeur certifiée ou Défaut
             if (aRT_Data_Base_Generateur_Boucle_Solaire.Valeur_Certifiee_Defaut_Boucle_Solaire
-            == E_Valeur_Certifiee_Defaut_Boucle_Solaire.Valeur_certifiee)
+            == E_Valeur_Certifiee_Defaut_Boucle_Solaire.Valeur_Certifiee_Boucle_Solaire)
             {
                 lData_Boucle_Solaire.Eta = aRT_Data_Base_Generateur_Boucle_Solaire.Eta;
                 lData_Boucle_Solaire.a_1 = aRT_Data_Base_Generateur_Boucle_Solaire.a1;

@@ -194,7 +194,7 @@ namespace RT2012.Prepro_RT
 
         private COMETH.COMETH_Data_Generateur Create_Generateur_Thermodynamique_Reversible(RT_Data_Generateur_Thermodynamique_Elec_Autre aT_Data_Generateur_Thermodynamique_Reversible)
         {
-            COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible lCOMETH_Generateur_Thermodynamique_Reversible = new COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible();
+            COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible lCOMETH_Generateur_Thermodynamique_Reversible = new COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible();
 
             lCOMETH_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Chauffage = (COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_Chauffage)Create_Generateur_Thermodynamique(aT_Data_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Chauffage);
             lCOMETH_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Refroidissement = (COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_Refroidissement)Create_Generateur_Thermodynamique(aT_Data_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Refroidissement);

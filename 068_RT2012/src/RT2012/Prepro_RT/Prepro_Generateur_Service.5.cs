@@ -477,7 +477,7 @@ namespace RT2012.Prepro_RT
                                 }
                                 else throw new InputDataException("La valeur 'pivot' de la matrice  des puissances absorbées à pleine charge est nulle", aRT_Generateur_Thermodynamique);
 
-                                if (aRT_Generateur_Thermodynamique.Statut_GUE_Pivot == RT_Valeur_Declaree_Defaut.Valeur_declaree)
+                                if (aRT_Generateur_Thermodynamique.Statut_GUE_Pivot == RT_Valeur_Declaree_Defaut.Valeur_Declaree)
                                 {
                                     if (aRT_Generateur_Thermodynamique.Val_GUE == 0) throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle", aRT_Generateur_Thermodynamique);
                                     // The declared value is reduced by 20 % and then capped. For
@@ -488,7 +488,7 @@ namespace RT2012.Prepro_RT
                                 else
                                     lGene.Matrice_Performances[1, 3] = 0.8 * lCoef_EER_20;
 
-                                if (aRT_Generateur_Thermodynamique.Statut_Paux_Pivot == RT_Valeur_Declaree_Defaut.Valeur_declaree)
+                                if (aRT_Generateur_Thermodynamique.Statut_Paux_Pivot == RT_Valeur_Declaree_Defaut.Valeur_Declaree)
                                 {
                                     if (aRT_Generateur_Thermodynamique.Val_Paux_pc == 0) throw new InputDataException("La valeur 'pivot' de la matrice des puissances d'auxiliares à pleine charge est nulle", aRT_Generateur_Thermodynamique);
                                     // The declared auxiliary power is raised by 20 % and floored
@@ -665,7 +665,7 @@ namespace RT2012.Prepro_RT
                                 }
                                 else throw new InputDataException("La valeur 'pivot' de la matrice  des puissances absorbées à pleine charge est nulle", aRT_Generateur_Thermodynamique);
 
-                                if (aRT_Generateur_Thermodynamique.Statut_GUE_Pivot == RT_Valeur_Declaree_Defaut.Valeur_declaree)
+                                if (aRT_Generateur_Thermodynamique.Statut_GUE_Pivot == RT_Valeur_Declaree_Defaut.Valeur_Declaree)
                                 {
                                     if (aRT_Generateur_Thermodynamique.Val_GUE == 0) throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle", aRT_Generateur_Thermodynamique);
                                     lGene.Matrice_Performances[1, 3] = Math.Min(0.8 * aRT_Generateur_Thermodynamique.Val_GUE, lCoef_EER_20);
@@ -673,7 +673,7 @@ namespace RT2012.Prepro_RT
                                 else
                                     lGene.Matrice_Performances[1, 3] = 0.8 * lCoef_EER_20;
 
-                                if (aRT_Generateur_Thermodynamique.Statut_Paux_Pivot == RT_Valeur_Declaree_Defaut.Valeur_declaree)
+                                if (aRT_Generateur_Thermodynamique.Statut_Paux_Pivot == RT_Valeur_Declaree_Defaut.Valeur_Declaree)
                                 {
                                     if (aRT_Generateur_Thermodynamique.Val_Paux_pc == 0) throw new InputDataException("La valeur 'pivot' de la matrice des puissances d'auxiliares à pleine charge est nulle", aRT_Generateur_Thermodynamique);
                                     lGene.Matrice_Puissance_Auxi_Pleine_Charge[1, 3] = Math.Max(1.2 * aRT_Generateur_Thermodynamique.Val_Paux_pc, 0.0416 * aRT_Generateur_Thermodynamique.Val_Pabs);

@@ -257,7 +257,7 @@ namespace RT2012.Prepro_RT
             // A district cooling network must be declared for cooling and is forced to cold
             // operation; its substation values are set to zero because they are only meaningful
             // for heat.
-            if (a_RT_Data_Generateur_Reseau_Chaleur.Reseau == RT2012.Extensions.Enums.E_Reseau_Urbain.RU_Reseau_de_froid_urbain)
+            if (a_RT_Data_Generateur_Reseau_Chaleur.Reseau == RT2012.Extensions.Enums.E_Reseau_Urbain.reseau_de_froid)
             {
                 if (a_RT_Data_Generateur_Reseau_Chaleur.Id_Fou_Gen != RT2012.Extensions.Enums.E_Id_FouGen_Mod3.Refroidissement)
                     throw new RT2012.Extensions.InputDataException("L'Id_Fou_Gen du réseau de froid doit être Refroidissement");

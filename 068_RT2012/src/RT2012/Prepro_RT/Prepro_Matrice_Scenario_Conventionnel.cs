@@ -119,7 +119,7 @@ namespace RT2012.Prepro_RT
                 case RT_Usage.Bureau:
                     Cpt_Matrice_Scenario_Conventionnel_Bureau();
                     break;
-                case RT_Usage.Ecole_primaire:
+                case RT_Usage.Ecole_Primaire:
                     break;
             }
 

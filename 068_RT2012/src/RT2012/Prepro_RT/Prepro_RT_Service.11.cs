@@ -44,7 +44,7 @@ namespace RT2012.Prepro_RT
             result.Qv_air_max = a_RT_Data_Brasseur_Air.Qv_air_max;
             result.Qv_air_int = (a_RT_Data_Brasseur_Air.Qv_air_max + a_RT_Data_Brasseur_Air.Qv_air_min) / 2.0;
             // A fan can only be activated in a Ce1 group that is not air-conditioned.
-            result.Is_activable = a_RT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Ce1 && a_RT_Data_Groupe.Is_Climatise == RT_Oui_Non.Non;
+            result.Is_activable = a_RT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1 && a_RT_Data_Groupe.Is_Climatise == RT_Oui_Non.Non;
             if (a_RT_Data_Brasseur_Air.Mode_gestion_brasseur == E_Mode_gestion_brasseur.Forfaitaire)
             {
                 // Both branches set the same values, so Us currently has no effect in the

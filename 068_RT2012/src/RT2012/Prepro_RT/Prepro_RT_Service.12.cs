@@ -79,13 +79,13 @@ namespace RT2012.Prepro_RT
                     }
                     // Low pressure is only accepted for residential buildings. This check runs
                     // after the fan powers have been chosen, but it still aborts the conversion.
-                    if (a_RT_Data_Ven_Meca.Niveau_Pression == E_Niveau_Pression.basse_pression) throw new InputDataException("Une ventilation basse pression ne peut être utilisée que dans un bâtiment de type résidentiel");
+                    if (a_RT_Data_Ven_Meca.Niveau_Pression == E_Niveau_Pression.Basse_Pression) throw new InputDataException("Une ventilation basse pression ne peut être utilisée que dans un bâtiment de type résidentiel");
                 }
                 else
                 {
 
                     //Correction du débit pour les basses pressions
-                    if (a_RT_Data_Ven_Meca.Niveau_Pression == E_Niveau_Pression.basse_pression)
+                    if (a_RT_Data_Ven_Meca.Niveau_Pression == E_Niveau_Pression.Basse_Pression)
                     {
 
                         foreach (RT_Data_Bouche_Conduit aBouche in aBouche_Conduit_Collection)

@@ -56,7 +56,7 @@ namespace RT2012.Prepro_RT
                 // manual-operation tables filled further down. For MIXTE_VOLET_AUVENT_MOBILE,
                 // M_Rprot1_Man_Occ and M_Rprot1_Man_Inocc keep whatever the constructor put in
                 // them.
-                case E_Type_PM.VOLET:
+                case E_Type_PM.Volet:
                 case E_Type_PM.AUVENT:
                 case E_Type_PM.MIXTE_VOLET_AUVENT_MOBILE:
                     COMETH_Data_Protection_Mobile_Autre aVolet = new COMETH_Data_Protection_Mobile_Autre();
@@ -147,7 +147,7 @@ namespace RT2012.Prepro_RT
                     // on aVolet. So it runs even in mode 4, where those inputs are replaced by
                     // reference values, and it ignores any sensitivity scaling. It only runs with
                     // option STANDART. Equal values pass; only Tlid_ap greater than Tli_ap throws.
-                    if (aSimu.Option_Sensibilite == E_Option_Sensibilite.STANDART)
+                    if (aSimu.Option_Sensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite)
                     {
                         if (a_RT_Data_Baie.Tli_ap < a_RT_Data_Baie.Tlid_ap)
                             throw new InputDataException("Dans la protection mobile de la baie, Tlid_ap ne peut pas être supérieur a Tli_ap.", a_RT_Data_Baie, "Tli_ap");
@@ -168,7 +168,7 @@ namespace RT2012.Prepro_RT
                     aVolet.M_Rprot1_Auto = a_RT_Data_Baie.M_Rprot1_Auto;
                     aVolet.M_Horl_Jour = a_RT_Data_Baie.M_Horl_Jour;
                     aVolet.Type_Horl = a_RT_Data_Baie.Type_Horl;
-                    aVolet.Detec_Pres = a_RT_Data_Baie.Detec_Pres == RT_Oui_Non.OUI;
+                    aVolet.Detec_Pres = a_RT_Data_Baie.Detec_Pres == RT_Oui_Non.Oui;
                     aVolet.Temp_Op_Limb = a_RT_Data_Baie.Temp_Op_Limb_Auto;
                     aVolet.Temp_Op_Limh = a_RT_Data_Baie.Temp_Op_Limh_Auto;
                     aVolet.Temp_Op_Lim_Manu = aTemp_Op_Lim_Manu;
@@ -181,7 +181,7 @@ namespace RT2012.Prepro_RT
                     // unoccupied one is [row 0..7, column 0..2]. In M_Rprot1_Man_Occ, column 1
                     // holds values in the tens of thousands, while the other columns hold
                     // fractions between 0 and 1. Keep that scale difference when you edit a row.
-                    if (a_RT_Data_Baie.Type_PM == E_Type_PM.VOLET)
+                    if (a_RT_Data_Baie.Type_PM == E_Type_PM.Volet)
                     {
                         // The order of the case labels does not matter in C#. The MATERNELLE and
                         // SPORTIF cases after default still match their own usage, and default
@@ -2113,7 +2113,7 @@ namespace RT2012.Prepro_RT
             // A second protection is added only when a main protection type is declared; PM2 is
             // ignored when Type_PM is SANS. It is added even when Type_PM is a value the main
             // switch skipped.
-            if (a_RT_Data_Baie.PM2 == RT_Oui_Non.OUI && a_RT_Data_Baie.Type_PM != E_Type_PM.SANS)
+            if (a_RT_Data_Baie.PM2 == RT_Oui_Non.Oui && a_RT_Data_Baie.Type_PM != E_Type_PM.SANS)
             {
 
                 COMETH_Data_Second_Protection_Mobile aPM2 = new COMETH_Data_Second_Protection_Mobile();
@@ -2125,7 +2125,7 @@ namespace RT2012.Prepro_RT
 
                 // M_Ecl2_Occ is filled only for VOLET, AUVENT, TENTV and VOLET_BSO_SEUL_HORAIRE.
                 // For MIXTE_VOLET_AUVENT_MOBILE it keeps its constructed contents.
-                if (a_RT_Data_Baie.Type_PM == E_Type_PM.VOLET)
+                if (a_RT_Data_Baie.Type_PM == E_Type_PM.Volet)
                 {
                     switch (aUsage)
                     {

@@ -62,9 +62,9 @@ namespace RT2012.Prepro_RT
                     && a_RT_Data_Zone.Usage != RT_Usage.Exposition
                     && a_RT_Data_Zone.Usage != RT_Usage.Sante
                     )
-                    a_RT_Data_Zone.Is_Traversant = RT_Oui_Non.OUI;
+                    a_RT_Data_Zone.Is_Traversant = RT_Oui_Non.Oui;
                 else
-                    a_RT_Data_Zone.Is_Traversant = RT_Oui_Non.NON;
+                    a_RT_Data_Zone.Is_Traversant = RT_Oui_Non.Non;
             }
             // From here on the input zone is only read, except for its Typologie, which is set
             // further down and later passed to the EA, permeability and ventilation conversions.
@@ -261,7 +261,7 @@ namespace RT2012.Prepro_RT
                         , a_RT_Data_Zone.Usage,
                         aAltitude, is_GroupeTraiteParCTA));
 
-                    if (l_rt_groupe.Is_Hall == RT_Oui_Non.OUI)
+                    if (l_rt_groupe.Is_Hall == RT_Oui_Non.Oui)
                     {
                         // At most one hall per zone; a second hall aborts the conversion.
                         if (has_Hall)
@@ -275,7 +275,7 @@ namespace RT2012.Prepro_RT
                 // A zone with a single non-hall group treats that group as the hall. Hall_Index
                 // keeps its prior value in that case.
                 if (a_RT_Data_Zone.Groupe_Collection.Count == 1
-                    && (a_RT_Data_Zone.Groupe_Collection[0].Is_Hall == RT_Oui_Non.NON))
+                    && (a_RT_Data_Zone.Groupe_Collection[0].Is_Hall == RT_Oui_Non.Non))
                 {
                     l_zone.Groupe_Collection[0].Is_Hall = true;
                 }

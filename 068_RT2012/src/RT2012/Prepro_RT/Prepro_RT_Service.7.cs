@@ -224,7 +224,7 @@ namespace RT2012.Prepro_RT
             aRes.jour_debut_vrai_fr = 182;
 
             // These uses get comfort category 3 and all other uses get 1.
-            if (aTypologie.Usage == RT_Usage.Residentiel_AvecOccupation || aTypologie.Usage == RT_Usage.Residentiel_SansOccupation || aTypologie.Usage == RT_Usage.Enseignement || aTypologie.Usage == RT_Usage.CentreCommercial_Magasin_ZI || aTypologie.Usage == RT_Usage.Restauration_Collective)
+            if (aTypologie.Usage == RT_Usage.Residentiel_AvecOccupation || aTypologie.Usage == RT_Usage.Residentiel_SansOccupation || aTypologie.Usage == RT_Usage.Enseignement || aTypologie.Usage == RT_Usage.Centre_commercial_Magasin_ZI || aTypologie.Usage == RT_Usage.Restauration_Collective)
                 aRes.cat_amb = 3;
             else
                 aRes.cat_amb = 1;

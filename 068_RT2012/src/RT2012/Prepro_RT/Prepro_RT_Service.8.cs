@@ -373,7 +373,7 @@ namespace RT2012.Prepro_RT
                 // An extracted-air source, when no bifluid generator is present, must have exactly
                 // one connection. For example, two heat pumps on the same extracted-air source
                 // give a count of 2 and are rejected.
-                if (!lwSourceAmontBifluideUtilisee && lIRT_Data_Source.Id_Fl_Amont == RT_Type_Fluide.air && lIRT_Data_Source.Source_Amont_Air == RT_Types_Source_Amont_Air.extrait && lFluide_Amont_List.Count != 1)
+                if (!lwSourceAmontBifluideUtilisee && lIRT_Data_Source.Id_Fl_Amont == RT_Type_Fluide.Air && lIRT_Data_Source.Source_Amont_Air == RT_Types_Source_Amont_Air.extrait && lFluide_Amont_List.Count != 1)
                 {
                     throw new InputDataException("Il faut brancher un et un seul générateur thermodynamique sur une source amont air extrait", a_RTData_Generation);
 

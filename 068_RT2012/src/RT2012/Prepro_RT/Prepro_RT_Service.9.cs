@@ -362,10 +362,10 @@ namespace RT2012.Prepro_RT
                 case E_Type_Techno_Capteur.A_films_minces_Cdte:
                     valeur_defaut_Mu = 0.00208;
                     break;
-                case E_Type_Techno_Capteur.Monocristallin:
+                case E_Type_Techno_Capteur.Mono_Cristallin:
                     valeur_defaut_Mu = 0.00325;
                     break;
-                case E_Type_Techno_Capteur.Multicristallin:
+                case E_Type_Techno_Capteur.Multi_Cristallin:
                     valeur_defaut_Mu = 0.00425;
                     break;
                 case E_Type_Techno_Capteur.Polycristallin:
@@ -432,10 +432,10 @@ namespace RT2012.Prepro_RT
                 case E_Type_Techno_Capteur.A_films_minces_Cdte:
                     result.CorBasseLumiere = 0.00;
                     break;
-                case E_Type_Techno_Capteur.Monocristallin:
+                case E_Type_Techno_Capteur.Mono_Cristallin:
                     result.CorBasseLumiere = 0.07;
                     break;
-                case E_Type_Techno_Capteur.Multicristallin:
+                case E_Type_Techno_Capteur.Multi_Cristallin:
                     result.CorBasseLumiere = 0.07;
                     break;
                 case E_Type_Techno_Capteur.Polycristallin:

@@ -134,7 +134,7 @@ namespace RT2012.Prepro_RT
             // sensitivity option other than _0.
             bool lIs1001 = (aRT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CE1CE2) ||
                 (aRT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Enumeration) && (a_RT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Sans_PDJ_Sans_PC) ||
-                aRT_Data_Simu.Option_Sensibilite != E_Option_Sensibilite._0;
+                aRT_Data_Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite;
 
             // In these cases the air temperature bounds are widened to plus or minus 10000 so they
             // never clip the computed temperature.

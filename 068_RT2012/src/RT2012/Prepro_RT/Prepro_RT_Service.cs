@@ -218,7 +218,7 @@ namespace RT2012.Prepro_RT
             }
 
             //vérification que la trans lum diffuse n'est pas supérieure à la trans lum
-            if (aSimu.Option_Sensibilite == ENUMS.E_Option_Sensibilite.Aucune)
+            if (aSimu.Option_Sensibilite == ENUMS.E_Option_Sensibilite.Sans_Etude_Sensibilite)
             {
                 // Equal values pass; only a diffuse transmission strictly greater than the direct
                 // one is rejected.
@@ -235,7 +235,7 @@ namespace RT2012.Prepro_RT
             if (aData_Baie.Baie_ouvrable == RT_Ouvrable.Oui)//IFSOAR0002
             {
                 //par défaut
-                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)ENUMS.E_Saison.Intersaison] = aData_Baie.Mode_Gestion_Hiver;
+                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = aData_Baie.Mode_Gestion_Hiver;
                 l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[1] = aData_Baie.Mode_Gestion_MiSaison;
                 // Checked against the raw summer mode before any override, so a cooled group with
                 // manual summer opening is rejected in these two modes even though later steps
@@ -246,19 +246,19 @@ namespace RT2012.Prepro_RT
                 // the E modes the dedicated Mode_Gestion_E input is used, otherwise
                 // Mode_Gestion_Ete.
                 if (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Somme_Conso)
-                    l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)ENUMS.E_Saison.Ete] = RT_Type_Gestion_Ouverture_Baie.Manuelle;
+                    l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Refroidissement] = RT_Type_Gestion_Ouverture_Baie.Manuelle;
                 else if ((aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Chauffage_E) || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Refroidissement_E))
-                    l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)ENUMS.E_Saison.Ete] = aData_Baie.Mode_Gestion_E;
+                    l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Mode_Gestion_E;
                 else
-                    l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)ENUMS.E_Saison.Ete] = aData_Baie.Mode_Gestion_Ete;
+                    l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Mode_Gestion_Ete;
             }
             else
             {
                 // A window that cannot be opened is closed in all three seasons, and none of the
                 // opening parameters or non-override shares are computed for it.
-                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)ENUMS.E_Saison.Intersaison] = RT_Type_Gestion_Ouverture_Baie.Fermee;
-                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)ENUMS.E_Saison.Miyc] = RT_Type_Gestion_Ouverture_Baie.Fermee;
-                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)ENUMS.E_Saison.Ete] = RT_Type_Gestion_Ouverture_Baie.Fermee;
+                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = RT_Type_Gestion_Ouverture_Baie.Fermee;
+                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.MiSaison] = RT_Type_Gestion_Ouverture_Baie.Fermee;
+                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Refroidissement] = RT_Type_Gestion_Ouverture_Baie.Fermee;
             }
 
             if (aData_Baie.Baie_ouvrable == RT_Ouvrable.Oui)//IFSOAR0002
@@ -267,16 +267,16 @@ namespace RT2012.Prepro_RT
                 // set before that loop runs.
                 l_COMETH_Data_Gestion_Ouverture.Pderog_Ouv = 0.5;
                 //cas ouverture auto
-                RT_Type_Gestion_Ouverture_Baie l_Mode_Gestion_Hiver = l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)ENUMS.E_Saison.Intersaison];
-                RT_Type_Gestion_Ouverture_Baie l_Mode_Gestion_MiSaison = l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)ENUMS.E_Saison.Miyc];
-                RT_Type_Gestion_Ouverture_Baie l_Mode_Gestion_Ete = l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)ENUMS.E_Saison.Ete];
+                RT_Type_Gestion_Ouverture_Baie l_Mode_Gestion_Hiver = l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement];
+                RT_Type_Gestion_Ouverture_Baie l_Mode_Gestion_MiSaison = l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.MiSaison];
+                RT_Type_Gestion_Ouverture_Baie l_Mode_Gestion_Ete = l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Refroidissement];
 
                 Prepro_Ouverture_Baie_Manuel_Conventionnelle l_Prepro_Baie = new Prepro_Ouverture_Baie_Manuel_Conventionnelle();
 
                 // Row 0 of each parameter array holds the conventional manual-opening values for
                 // every season. Row 1 holds the automatic-opening values and is filled below only
                 // for seasons set to Ouverture_Auto.
-                for (int i = 0; i < (int)ENUMS.E_Saison.Nombre_Valeurs; i++)
+                for (int i = 0; i < (int)RT2012.Extensions.E_Saison.Nombre_Valeurs; i++)
                 {
                     l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[0, i] = l_Prepro_Baie.Delta_Theta_op_1();
                     l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[0, i] = l_Prepro_Baie.Delta_Theta_op_2();
@@ -296,12 +296,12 @@ namespace RT2012.Prepro_RT
                     {
                         // Default regulatory values for automatic opening in winter. Summer uses a
                         // lower base (22 instead of 24) and thresholds 8/16 instead of 10/18.
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)ENUMS.E_Saison.Intersaison] = 3.0;
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)ENUMS.E_Saison.Intersaison] = 1.0;
-                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)ENUMS.E_Saison.Intersaison] = 24.0;
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)ENUMS.E_Saison.Intersaison] = 2.0;
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)ENUMS.E_Saison.Intersaison] = 10.0;
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)ENUMS.E_Saison.Intersaison] = 18.0;
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = 3.0;
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = 1.0;
+                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = 24.0;
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = 2.0;
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = 10.0;
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = 18.0;
                     }
                     else
                     {                       
@@ -311,12 +311,12 @@ namespace RT2012.Prepro_RT
                         // before indexing.
                         if (aData_Baie.Param_OuvBaie_Hiver.Length != 6)
                             throw new InputDataException("Le tableau de paramètres pour la gestion automatique de l'ouverture des baies en hiver n'est pas dimensionné correctement", aData_Baie, "Param_OuvBaie_Hiver");
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)ENUMS.E_Saison.Intersaison] = aData_Baie.Param_OuvBaie_Hiver[0];
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)ENUMS.E_Saison.Intersaison] = aData_Baie.Param_OuvBaie_Hiver[1];
-                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)ENUMS.E_Saison.Intersaison] = aData_Baie.Param_OuvBaie_Hiver[2];
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)ENUMS.E_Saison.Intersaison] = aData_Baie.Param_OuvBaie_Hiver[3];
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)ENUMS.E_Saison.Intersaison] = aData_Baie.Param_OuvBaie_Hiver[4];
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)ENUMS.E_Saison.Intersaison] =aData_Baie.Param_OuvBaie_Hiver[5];                       
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = aData_Baie.Param_OuvBaie_Hiver[0];
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = aData_Baie.Param_OuvBaie_Hiver[1];
+                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = aData_Baie.Param_OuvBaie_Hiver[2];
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = aData_Baie.Param_OuvBaie_Hiver[3];
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = aData_Baie.Param_OuvBaie_Hiver[4];
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] =aData_Baie.Param_OuvBaie_Hiver[5];                       
                     }
                 }
 
@@ -326,12 +326,12 @@ namespace RT2012.Prepro_RT
                         aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_GARTARA
                         )
                     {
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)ENUMS.E_Saison.Miyc] = 3.0;
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)ENUMS.E_Saison.Miyc] = 1.0;
-                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)ENUMS.E_Saison.Miyc] = 24.0;
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)ENUMS.E_Saison.Miyc] = 2.0;
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)ENUMS.E_Saison.Miyc] = 10.0;
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)ENUMS.E_Saison.Miyc] = 18.0;
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)RT2012.Extensions.E_Saison.MiSaison] = 3.0;
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)RT2012.Extensions.E_Saison.MiSaison] = 1.0;
+                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)RT2012.Extensions.E_Saison.MiSaison] = 24.0;
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)RT2012.Extensions.E_Saison.MiSaison] = 2.0;
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)RT2012.Extensions.E_Saison.MiSaison] = 10.0;
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)RT2012.Extensions.E_Saison.MiSaison] = 18.0;
                     }
                     else
                     {
@@ -340,12 +340,12 @@ namespace RT2012.Prepro_RT
                         // mid-season column.
                         if (aData_Baie.Param_OuvBaie_MiSaison.Length != 6)
                             throw new InputDataException("Le tableau de paramètres pour la gestion automatique de l'ouverture des baies en mi-saison n'est pas dimensionné correctement", aData_Baie, "Param_OuvBaie_MiSaison");
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)ENUMS.E_Saison.Miyc] = aData_Baie.Param_OuvBaie_MiSaison[0];
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)ENUMS.E_Saison.Miyc] = aData_Baie.Param_OuvBaie_MiSaison[1];
-                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)ENUMS.E_Saison.Miyc] = aData_Baie.Param_OuvBaie_MiSaison[2];
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)ENUMS.E_Saison.Miyc] = aData_Baie.Param_OuvBaie_MiSaison[3];
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)ENUMS.E_Saison.Miyc] = aData_Baie.Param_OuvBaie_MiSaison[4];
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)ENUMS.E_Saison.Miyc] = aData_Baie.Param_OuvBaie_MiSaison[5];
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)RT2012.Extensions.E_Saison.MiSaison] = aData_Baie.Param_OuvBaie_MiSaison[0];
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)RT2012.Extensions.E_Saison.MiSaison] = aData_Baie.Param_OuvBaie_MiSaison[1];
+                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)RT2012.Extensions.E_Saison.MiSaison] = aData_Baie.Param_OuvBaie_MiSaison[2];
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)RT2012.Extensions.E_Saison.MiSaison] = aData_Baie.Param_OuvBaie_MiSaison[3];
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)RT2012.Extensions.E_Saison.MiSaison] = aData_Baie.Param_OuvBaie_MiSaison[4];
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)RT2012.Extensions.E_Saison.MiSaison] = aData_Baie.Param_OuvBaie_MiSaison[5];
                     }
                 }
 
@@ -365,24 +365,24 @@ namespace RT2012.Prepro_RT
                             (aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_GARTARA)
                             )
                         {
-                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)ENUMS.E_Saison.Ete] = 3.0;
-                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)ENUMS.E_Saison.Ete] = 1.0;
-                            l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)ENUMS.E_Saison.Ete] = 22.0;
-                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)ENUMS.E_Saison.Ete] = 2.0;
-                            l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)ENUMS.E_Saison.Ete] = 8.0;
-                            l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)ENUMS.E_Saison.Ete] = 16.0;
+                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 3.0;
+                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 1.0;
+                            l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 22.0;
+                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 2.0;
+                            l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 8.0;
+                            l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 16.0;
                         }
                         else
                         {                           
                             // Same six-value layout, checked for the summer column.
                             if (aData_Baie.Param_OuvBaie_Ete.Length != 6)
                                 throw new InputDataException("Baie: le tableau de paramètres pour la gestion automatique de l'ouverture des baies en été n'est pas dimensionné correctement", aData_Baie, "Param_OuvBaie_Ete");
-                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_Ete[0];
-                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_Ete[1];
-                            l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_Ete[2];
-                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_Ete[3];
-                            l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_Ete[4];
-                            l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_Ete[5];
+                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_Ete[0];
+                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_Ete[1];
+                            l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_Ete[2];
+                            l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_Ete[3];
+                            l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_Ete[4];
+                            l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_Ete[5];
                         }
                     }
                 }
@@ -395,12 +395,12 @@ namespace RT2012.Prepro_RT
                 {
                     if (aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_GARTARA)
                     {
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)ENUMS.E_Saison.Ete] = 3.0;
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)ENUMS.E_Saison.Ete] = 1.0;
-                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)ENUMS.E_Saison.Ete] = 22.0;
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)ENUMS.E_Saison.Ete] = 2.0;
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)ENUMS.E_Saison.Ete] = 8.0;
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)ENUMS.E_Saison.Ete] = 16.0;
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 3.0;
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 1.0;
+                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 22.0;
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 2.0;
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 8.0;
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 16.0;
                     }
                     else
                     {
@@ -408,12 +408,12 @@ namespace RT2012.Prepro_RT
                         // values replace the summer column.
                         if (aData_Baie.Param_OuvBaie_E.Length != 6)
                             throw new InputDataException("Le tableau de paramètres pour la gestion automatique de l'ouverture des baies en calcul de la TIC n'est pas dimensionné correctement", aData_Baie, "Param_OuvBaie_E");
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_E[0];
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_E[1];
-                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_E[2];
-                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_E[3];
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_E[4];
-                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)ENUMS.E_Saison.Ete] = aData_Baie.Param_OuvBaie_E[5];
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_E[0];
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_E[1];
+                        l_COMETH_Data_Gestion_Ouverture.Theta_op_base[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_E[2];
+                        l_COMETH_Data_Gestion_Ouverture.Delta_Theta[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_E[3];
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Bas[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_E[4];
+                        l_COMETH_Data_Gestion_Ouverture.Theta_ei_Seuil_Haut[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Param_OuvBaie_E[5];
                     }
                 }
 

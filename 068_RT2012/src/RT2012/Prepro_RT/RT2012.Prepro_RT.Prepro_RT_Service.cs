@@ -454,11 +454,11 @@ namespace RT2012.Prepro_RT
 
             // The first group covers the coldest combinations: H1a/H2a at any altitude, b zones
             // from 400 m, and c zones above 800 m. These get the highest reference factors.
-            if ((lZone_Climatique_SwTli == E_Zone_Climatique.H1a || lZone_Climatique_SwTli == E_Zone_Climatique.H2a) ||
-                 ((lZone_Climatique_SwTli == E_Zone_Climatique.H1b || lZone_Climatique_SwTli == E_Zone_Climatique.H2b) &&
-                   (aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Between_400m_and_800m || aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.More_800m)) ||
-                 ((lZone_Climatique_SwTli == E_Zone_Climatique.H1c || lZone_Climatique_SwTli == E_Zone_Climatique.H2c) &&
-                   aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.More_800m))
+            if ((lZone_Climatique_SwTli == E_Zone_Climatique.H1A || lZone_Climatique_SwTli == E_Zone_Climatique.H2A) ||
+                 ((lZone_Climatique_SwTli == E_Zone_Climatique.H1B || lZone_Climatique_SwTli == E_Zone_Climatique.H2B) &&
+                   (aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus || aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieure_a_800m)) ||
+                 ((lZone_Climatique_SwTli == E_Zone_Climatique.H1C || lZone_Climatique_SwTli == E_Zone_Climatique.H2C) &&
+                   aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieure_a_800m))
             {
                 if (aLoc_Occ_Pass == 0) //Baie verticale
                 {
@@ -496,12 +496,12 @@ namespace RT2012.Prepro_RT
                     throw new InputDataException("La valeur du Loc_Occ_Pass dans les baies doit être 0 (Faux) ou 1 (Vrai)");
             }
 
-            else if (((lZone_Climatique_SwTli == E_Zone_Climatique.H1b || lZone_Climatique_SwTli == E_Zone_Climatique.H2b) &&
-                       aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Less_400m) ||
-                     ((lZone_Climatique_SwTli == E_Zone_Climatique.H1c || lZone_Climatique_SwTli == E_Zone_Climatique.H2c) &&
-                       (aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Less_400m || aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Between_400m_and_800m)) ||
-                     ((lZone_Climatique_SwTli == E_Zone_Climatique.H2d || lZone_Climatique_SwTli == E_Zone_Climatique.H3) &&
-                       (aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.More_800m || aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Between_400m_and_800m)))
+            else if (((lZone_Climatique_SwTli == E_Zone_Climatique.H1B || lZone_Climatique_SwTli == E_Zone_Climatique.H2B) &&
+                       aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus) ||
+                     ((lZone_Climatique_SwTli == E_Zone_Climatique.H1C || lZone_Climatique_SwTli == E_Zone_Climatique.H2C) &&
+                       (aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus || aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)) ||
+                     ((lZone_Climatique_SwTli == E_Zone_Climatique.H2D || lZone_Climatique_SwTli == E_Zone_Climatique.H3) &&
+                       (aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Superieure_a_800m || aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_400m_et_800m_inclus)))
             {
                 if (aLoc_Occ_Pass == 0) //Baie verticale
                 {
@@ -535,8 +535,8 @@ namespace RT2012.Prepro_RT
                 }
             }
 
-            else if ((lZone_Climatique_SwTli == E_Zone_Climatique.H2d || lZone_Climatique_SwTli == E_Zone_Climatique.H3) &&
-                      aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Less_400m)
+            else if ((lZone_Climatique_SwTli == E_Zone_Climatique.H2D || lZone_Climatique_SwTli == E_Zone_Climatique.H3) &&
+                      aAltitude == RT2012.Entree.Eex.E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (aLoc_Occ_Pass == 0) //Baie verticale
                 {

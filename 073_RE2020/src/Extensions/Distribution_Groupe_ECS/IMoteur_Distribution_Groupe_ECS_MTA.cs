@@ -1,11 +1,8 @@
 using COMETH.Extensions.Interfaces_Extension.Enums;
-using RE2020.Extensions.BorneGroupe;
 using RE2020.Extensions.EspaceTampon;
 using RE2020.Extensions.Emetteur_ECS;
 using RE2020.Extensions.Enums;
-using RE2020.Extensions.Generateurs;
 using RE2020.Extensions.Groupe;
-using RE2020.Extensions.Traceur;
 using System.Collections.Generic;
 using System.Xml.Serialization;
 

@@ -1,5 +1,4 @@
 using RE2020.Extensions.Constantes;
-using RE2020.Extensions.Distribution_Intergroupe_Froid;
 using RE2020.Extensions.Enums;
 using RE2020.Extensions.EspaceTampon;
 using System.ComponentModel.Composition;

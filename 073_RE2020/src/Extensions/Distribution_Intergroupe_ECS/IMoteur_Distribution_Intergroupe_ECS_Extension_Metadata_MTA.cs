@@ -1,5 +1,4 @@
 using RE2020.Extensions.Distribution_Intergroupe_ECS_MTA;
-using RE2020.Extensions.PCAD;
 using System.ComponentModel.Composition;
 
 namespace RE2020.Extensions.Distribution_Intergroupe_ECS

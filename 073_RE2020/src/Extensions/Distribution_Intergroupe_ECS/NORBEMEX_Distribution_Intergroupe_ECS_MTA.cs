@@ -2,7 +2,6 @@ using COMETH.Extensions.Interfaces_Extension.Enums.DistributionIntergroupeEcsMTA
 using RentaRo;
 using RE2020.Extensions.Distribution_Groupe_ECS;
 using RE2020.Extensions.Distribution_Intergroupe_ECS_MTA;
-using RE2020.Extensions.PCAD;
 using System.Collections.Generic;
 using System.Xml.Serialization;
 

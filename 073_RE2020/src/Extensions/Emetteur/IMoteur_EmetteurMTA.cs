@@ -1,4 +1,3 @@
-using RentaRo_RE2020.Entree.Emetteurs;
 using System.Xml.Serialization;
 
 namespace RE2020.Extensions.Emetteur

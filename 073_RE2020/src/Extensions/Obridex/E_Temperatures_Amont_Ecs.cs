@@ -1,5 +1,4 @@
 using RentaRo;
-using RentaRo.Interfaces;
 using System.Xml.Serialization;
 
 namespace RE2020.Extensions.Obridex

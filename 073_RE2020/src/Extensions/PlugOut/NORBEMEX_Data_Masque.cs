@@ -1,10 +1,8 @@
 using RE2020.Extensions.Base;
-using RE2020.Extensions.Production_Stockage.Data;
 using RE2020.Extensions.Interfaces_Extension.Production_Stockage.Data;
 using RE2020.Extensions.Boucle_Solaire;
 using RE2020.Extensions.EspaceTampon;
 using RE2020.Extensions.PlugOut;
-using RE2020.Extensions.PlugOut.Data;
 
 namespace RE2020.Extensions.PlugOut
 {

@@ -1,8 +1,6 @@
 using RE2020.Extensions.Base;
 using System.Collections.Generic;
-using RE2020.Extensions.Production_Stockage.Data;
 using RE2020.Extensions.Interfaces_Extension.Production_Stockage.Data;
-using RE2020.Extensions.PlugOut.Data;
 using RE2020.Extensions.EspaceTampon;
 using RE2020.Extensions.PlugOut;
 

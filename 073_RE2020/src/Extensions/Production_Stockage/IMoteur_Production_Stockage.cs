@@ -1,20 +1,7 @@
-using ANO_Createur_Acteur;
-using ANO_Createur_Acteur_WPF;
-using ANO_Dimelec;
-using ANO_DimElec_Network;
-using ANO_DimElec_Network_WPF;
-using ANO_Outils;
-using ANO_Outils_WPF;
-using ANO_Projet;
-using ANO_Projet_WPF;
 using System.Collections.Generic;
 using System.ComponentModel.Composition;
-using ANO_Range;
-using ANO_Range_WPF;
 using System.Xml.Serialization;
 using RentaRo;
-using RentaRoWPF;
-using CSTB_Generic_CalculationService_WPF;
 using RE2020.Extensions.Base;
 using RE2020.Extensions.Interfaces_Extension.Production_Stockage;
 

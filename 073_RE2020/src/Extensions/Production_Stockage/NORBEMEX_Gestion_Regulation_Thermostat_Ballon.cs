@@ -1,20 +1,6 @@
-using ANO_Createur_Acteur;
-using ANO_Createur_Acteur_WPF;
-using ANO_Dimelec;
-using ANO_DimElec_Network;
-using ANO_DimElec_Network_WPF;
-using ANO_Outils;
-using ANO_Outils_WPF;
-using ANO_Projet;
-using ANO_Projet_WPF;
-using ANO_Range;
-using ANO_Range_WPF;
 using System.Xml.Serialization;
 using RentaRo;
-using RentaRoWPF;
-using CSTB_Generic_CalculationService_WPF;
 using RE2020.Extensions.Interfaces_Extension.Production_Stockage;
-using RE2020.Extensions.Production_Stockage.Data.COMETH;
 
 namespace RE2020.Extensions.Production_Stockage
 {

@@ -1,25 +1,7 @@
 using System;
-using ANO_Createur_Acteur;
-using ANO_Createur_Acteur_WPF;
-using ANO_Dimelec;
-using ANO_DimElec_Network;
-using ANO_DimElec_Network_WPF;
-using ANO_Outils;
-using ANO_Outils_WPF;
-using ANO_Projet;
-using ANO_Projet_WPF;
-using ANO_Range;
-using ANO_Range_WPF;
 using RentaRo;
-using RentaRoWPF;
-using CSTB_Generic_CalculationService_WPF;
 using RE2020.Extensions.Base;
 using RE2020.Extensions.Emetteur_Froid;
-using RE2020.Extensions.Interfaces_Extension.Ventilateur_Local.Data.COMETH;
-using RE2020.Extensions.MoteurInterface_ActeurDesignAssistant;
-using RE2020.Postpro_RE2020.Data.COMETH;
-using RE2020.Sortie.RT_Data_Sortie;
-using RE2020.Sortie.RT_Data_Sortie_E.Collection;
 using RE2020.Extensions.Production_Stockage;
 
 namespace RE2020.Extensions.Ventilateur_Local

@@ -13,5 +13,11 @@ namespace DalsaTia.Models.Data
         HygroA = 1,
         [DisplayText("Hygro B")]
         HygroB = 2,
+        [DisplayText("VMC")]
+        VMC = 3,
+        [DisplayText("APS 2008")]
+        APS2008 = 4,
+        [DisplayText("R3 2015 ART BB")]
+        R32015ARTBB = 5,
     }
 }

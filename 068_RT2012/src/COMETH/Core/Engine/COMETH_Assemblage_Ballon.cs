@@ -9,6 +9,7 @@ using System;
 using COMETH.Moteur.Gen.Generateur;
 using COMETH.Moteur.Sto.Eau_Chaude;
 using COMETH.Data.Sortie.Gen.Data_Generateur;
+using RT2012.Extensions.Production_Stockage;
 
 namespace COMETH
 {

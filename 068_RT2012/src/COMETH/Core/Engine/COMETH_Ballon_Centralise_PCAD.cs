@@ -9,6 +9,9 @@ using System;
 using System.Collections.Generic;
 using COMETH.Moteur.Gen.Generateur;
 using COMETH.Moteur.Sto.Eau_Chaude;
+using RT2012.Extensions.Distribution_Intergroupe_ECS;
+using COMETH.Data.Sortie.Dis.Data_Distribution;
+using RT2012.Extensions.Distribution_Groupe_ECS;
 
 namespace COMETH
 {

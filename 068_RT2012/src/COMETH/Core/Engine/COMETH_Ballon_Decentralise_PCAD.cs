@@ -10,6 +10,12 @@ using System.Collections.Generic;
 using COMETH.Moteur.Gen.Generateur;
 using COMETH.Moteur.Sto.Eau_Chaude;
 using COMETH;
+using RT2012.Extensions.Production_Stockage;
+using COMETH.Data.Sortie.Dis.Data_Distribution;
+using COMETH.Data.Sortie.Dis.Data_Gestion_Regulation_Distribution_Intergroupe;
+using RT2012.Extensions.Distribution_Intergroupe_ECS;
+using RT2012.Extensions.Distribution_Intergroupe_Chaud;
+using RT2012.Extensions.Distribution_Groupe_ECS;
 
 namespace COMETH
 {

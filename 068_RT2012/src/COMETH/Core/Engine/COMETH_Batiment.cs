@@ -15,6 +15,10 @@ using RT2012.Extensions.EspaceTampon;
 using COMETH.Moteur.Bat.Batiment;
 using COMETH.Moteur.Event_Raiser;
 using COMETH.Moteur.Gen.Parking;
+using COMETH.Moteur.Bat.Zone;
+using COMETH.Moteur.Eex.Masque;
+using RT2012.Extensions.PlugOut;
+using COMETH.Data.Sortie.Bat.Data_Zone;
 
 #endregion
 namespace COMETH;

@@ -7,6 +7,7 @@ using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using System;
 using COMETH.Moteur.Emi.Emetteur;
+using RT2012.Extensions.Ventilateur_Local;
 
 namespace COMETH
 {

@@ -7,6 +7,7 @@ using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using COMETH.Moteur.Bat.Baie.Gestion;
 using COMETH.Moteur.Bat.Baie;
+using COMETH.Extensions.Enums.Bat;
 
 namespace COMETH
 {

@@ -133,7 +133,7 @@ namespace COMETH
 			var lPlageHoraire = this.Cadenceur.T_Simul.Valeur;
 			// For residential uses, only legal hours 7 to 22 allow the +2 margin. At night the
 			// threshold is the setpoint itself.
-			if ((m_Usage == RT_Usage.Maison_individuelle) || (m_Usage == RT_Usage.Residentiel_collectif) || (m_Usage == RT_Usage.Residence_Medicalisee))
+			if ((m_Usage == RT_Usage.Maison_individuelle) || (m_Usage == RT_Usage.Residentiel_collectif) || (m_Usage == RT_Usage.Residence_medicalisee))
 			{
 				if (this.Cadenceur.Heure_Legal.Valeur > 6 && this.Cadenceur.Heure_Legal.Valeur <= 22)
 				{

@@ -87,6 +87,15 @@ namespace COMETH
         public double Phi_int_conv { get { return m_Phi_int_conv; } }
         public double Phi_int_rad { get { return m_Phi_int_rad; } }
 
+        /// <summary>
+        /// Sommation des puissances thermiques des VHV du GRS (the group's local fans), as COMETH_Groupe
+        /// does through Phi_Vent_loc_amb.
+        /// </summary>
+        public void Get_Phi_From_Vent_Loc(IMoteur_Groupe a_COMETH_Groupe)
+        {
+            m_Phi_Vent_loc_amb = a_COMETH_Groupe.Ventilateur_local_Collection.Phi_Vent_Loc_vc;
+        }
+
         public double Phi_Vent_loc_amb { get => m_Phi_Vent_loc_amb; set => m_Phi_Vent_loc_amb = value; }
         /// <summary>
         /// Phi_th_BA_vc is not cleared by Reset_Entree_composant. It keeps its value across hours

@@ -10,6 +10,7 @@ using System.Collections.Generic;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
 using COMETH.Moteur.Gen.Generateur;
 using COMETH;
+using RT2012.Extensions.Distribution_Groupe_ECS;
 
 namespace COMETH
 {

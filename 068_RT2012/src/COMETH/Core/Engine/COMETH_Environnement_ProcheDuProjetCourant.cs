@@ -10,6 +10,8 @@ using System.Collections.Generic;
 using System.Diagnostics.CodeAnalysis;
 using COMETH.Moteur.Bat.Baie;
 using COMETH.Moteur.Eex.Meteo.Climat;
+using RT2012.Extensions.PlugOut;
+using RT2012.Extensions.Boucle_Solaire;
 
 namespace COMETH;
 // COMETH - Environnement Proche du Projet courant 

@@ -9,6 +9,7 @@ using System;
 using System.Collections.Generic;
 using RT2012.Extensions.EspaceTampon;
 using RT2012.Extensions.Groupe;
+using COMETH.Moteur.Bat.Baie;
 
 namespace COMETH
 {

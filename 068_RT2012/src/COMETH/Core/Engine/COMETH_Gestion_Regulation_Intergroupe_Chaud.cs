@@ -10,6 +10,8 @@ using System.Linq;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Extensions.Distribution_Groupe_Chaud;
 using COMETH.Data.Sortie.Dis.Data_Gestion_Regulation_Distribution_Intergroupe;
+using COMETH.Moteur.Dis.Distribution_Groupe;
+using COMETH.Data.Sortie.Dis.Data_Distribution;
 
 // Code généré à l'aide d'EA-Studio
 namespace COMETH

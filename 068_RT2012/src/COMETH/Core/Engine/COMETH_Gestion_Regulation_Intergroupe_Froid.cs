@@ -9,6 +9,8 @@ using System;
 using System.Linq;
 using RT2012.Extensions.Distribution_Groupe_Froid;
 using COMETH.Data.Sortie.Dis.Data_Gestion_Regulation_Distribution_Intergroupe;
+using COMETH.Data.Sortie.Dis.Data_Distribution;
+using COMETH.Moteur.Dis.Distribution_Groupe;
 
 // Code généré à l'aide d'EA-Studio
 namespace COMETH

@@ -8,6 +8,7 @@ using RT2012.Extensions.Enums;
 using System;
 using System.Linq;
 using RT2012.Extensions.Production_Stockage;
+using RT2012.Extensions.Interfaces_Extension.Enums.RT2012.Extensions.Enums;
 
 namespace COMETH
 {

@@ -21,6 +21,16 @@ using COMETH.Moteur.Bat;
 using COMETH.Moteur.Bat.Zone;
 using COMETH.Moteur.Bat.Groupe;
 using COMETH.Moteur.Bat.Gestion_Auto_PM;
+using COMETH.Moteur.Bat.Lineaire;
+using COMETH.Data.Sortie.Bat.Data_Baie;
+using COMETH.Moteur.Bat.Protection_Solaire;
+using COMETH.Moteur.Bat.Baie.Gestion.Auto;
+using COMETH.Moteur.Bat.Baie.Gestion.Manu;
+using COMETH.Moteur.Bat.Baie.Gestion;
+using COMETH.Data.Sortie.Bat.Data_Paroi_Opaque;
+using COMETH.Data.Sortie.Ven.Grille;
+using COMETH.Data.Sortie.Emi.Data_Ventilateur_Local;
+using COMETH.Data.Sortie.Bat.Data_Brasseur_Air;
 
 namespace COMETH
 {

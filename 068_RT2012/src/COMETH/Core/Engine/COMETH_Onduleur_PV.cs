@@ -7,6 +7,7 @@ using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using System;
 using System.Xml.Serialization;
+using RT2012.Math_GARTARA;
 
 
 namespace COMETH

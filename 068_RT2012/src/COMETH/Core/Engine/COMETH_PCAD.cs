@@ -10,6 +10,12 @@ using System.Collections;
 using System.Collections.Generic;
 using RT2012.Extensions.Boucle_Solaire;
 using COMETH.Moteur.Gen.Generateur;
+using COMETH.Data.Sortie.Gen.Data_Generateur;
+using COMETH.Data.Sortie.Gen.Data_Boucle_Solaire;
+using RT2012.Extensions.Distribution_Intergroupe_ECS;
+using RT2012.Extensions.Distribution_Groupe_ECS;
+using RT2012.Extensions.Distribution_Intergroupe_Chaud;
+using RT2012.Extensions.Distribution_Groupe_Chaud;
 namespace COMETH;
 
 	

@@ -7,6 +7,7 @@ using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using System;
 using System.Collections.Generic;
+using RT2012.Extensions.Distribution_Intergroupe_ECS;
 
 namespace COMETH;
 

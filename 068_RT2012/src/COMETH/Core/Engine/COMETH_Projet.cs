@@ -14,6 +14,27 @@ using COMETH.Moteur.Event_Raiser;
 using COMETH.Moteur.Gen.Generateur;
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
 using COMETH.Moteur.Gen.Parking;
+using RT2012.Extensions.Distribution_Intergroupe_ECS;
+using COMETH.Moteur.Emi.Emetteur_ECS;
+using COMETH.Data.Sortie.Bat.Data_Batiment;
+using RT2012.Extensions.EspaceTampon;
+using RT2012.Extensions.Distribution_Intergroupe_Chaud;
+using RT2012.Extensions.Distribution_Groupe_Chaud;
+using RT2012.Extensions.Distribution_Groupe_Froid;
+using RT2012.Extensions.Distribution_Groupe_ECS;
+using COMETH.Moteur.Bat.Zone;
+using COMETH.Moteur.Bat.Baie;
+using RT2012.Extensions.PlugOut;
+using COMETH.Moteur.Bat.Groupe;
+using COMETH.Moteur.Eex.Masque;
+using COMETH.Data.Sortie.Gen.Data_Generation;
+using COMETH.Data.Sortie.Data_Parking;
+using COMETH.Moteur.Gen.Gestion_Regulation_Generation;
+using COMETH.Moteur.Emi.Emetteur;
+using COMETH.Moteur.Dis.Distribution_Groupe;
+using COMETH.Data.Sortie.Emi.Data_Echangeur_EG;
+using COMETH.Moteur.Sto.Eau_Chaude;
+using COMETH.Moteur.Bat.Batiment;
 
 namespace COMETH
 {
@@ -223,7 +244,7 @@ namespace COMETH
 				}
 				else
 				{
-					throw new COMETH.Exceptions.SimulationException("Le montage PCAD n'est pas connu au niveau du moteur de calcul!");
+					throw new COMETH.SimulationException("Le montage PCAD n'est pas connu au niveau du moteur de calcul!");
 				}
 				// PCAD entries are added to the collection only after their own Transfert_Data has
 				// completed.
@@ -779,7 +800,7 @@ namespace COMETH
 				// after Transfert_Data has filled it in.
 				if (cometh_Distribution_Evacuation_EG_Intergroupe.Echangeur == null)
 				{
-					throw new COMETH.Exceptions.SimulationException("Une distribution intergroupe d'évacuation des eaux grises n'est pas reliée à un échangeur");
+					throw new COMETH.SimulationException("Une distribution intergroupe d'évacuation des eaux grises n'est pas reliée à un échangeur");
 				}
 			}
 			foreach (COMETH_Batiment cometh_Batiment4 in this.Batiment_Collection)
@@ -809,14 +830,14 @@ namespace COMETH
 									}
 									catch
 									{
-										throw new COMETH.Exceptions.SimulationException("Un récupérateur d'eau grise n'est relié ni à un échangeur ni à une distribution intergroupe");
+										throw new COMETH.SimulationException("Un récupérateur d'eau grise n'est relié ni à un échangeur ni à une distribution intergroupe");
 									}
 								}
 								// A recovery with its own exchanger must leave
 								// Id_distribution_inter at 0. Both links at once are rejected.
 								if (cometh_Emetteur_ECS4.Evacuation_eg.Echangeur != null && cometh_Emetteur_ECS4.Evacuation_eg.Id_distribution_inter != 0)
 								{
-									throw new COMETH.Exceptions.SimulationException("Un récupérateur d'eau grise ne peut pas être relié à la fois à un échangeur et à une distribution intergroupe d'évacuation");
+									throw new COMETH.SimulationException("Un récupérateur d'eau grise ne peut pas être relié à la fois à un échangeur et à une distribution intergroupe d'évacuation");
 								}
 							}
 						}
@@ -1163,7 +1184,7 @@ namespace COMETH
 						// element.
 						if (!espaceTamponConnecte)
 						{
-							throw new COMETH.Exceptions.SimulationException("Un espace tampon doit être connecté à au moins un élément du bâti (paroi opaque, baie ou linéaire)");
+							throw new COMETH.SimulationException("Un espace tampon doit être connecté à au moins un élément du bâti (paroi opaque, baie ou linéaire)");
 						}
 					}
 				}
@@ -1178,7 +1199,7 @@ namespace COMETH
 					COMETH_Batiment cometh_Batiment8 = this.Batiment_Collection.Find(COMETH_Search<COMETH_Batiment>.AtIndex(cometh_Generation9.Gestion_Regulation_Generation.Id_Bat));
 					if (cometh_Batiment8 == null)
 					{
-						throw new COMETH.Exceptions.SimulationException("L'indice Id_Bat du bâtiment où est située la génération (en volume chauffé), n'a pas été défini");
+						throw new COMETH.SimulationException("L'indice Id_Bat du bâtiment où est située la génération (en volume chauffé), n'a pas été défini");
 					}
 					using (COMETH_Zone_Collection.Enumerator zoneEnumerator = cometh_Batiment8.Zone_Collection.GetEnumerator())
 					{

@@ -7,6 +7,8 @@ using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using System.Linq;
 using System.Timers;
+using COMETH.Moteur.Bat.Baie;
+using COMETH.Moteur.Ecl.Eclairage;
 
 namespace COMETH
 {

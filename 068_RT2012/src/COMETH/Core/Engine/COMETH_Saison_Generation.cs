@@ -8,6 +8,7 @@ using RT2012.Extensions.Enums;
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 
 
 

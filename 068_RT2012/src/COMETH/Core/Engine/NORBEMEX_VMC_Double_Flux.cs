@@ -14,9 +14,7 @@ namespace COMETH
     /// </summary>
     public interface NORBEMEX_VMC_Double_Flux:NORBEMEX_Data_Ventilation_Mecanique
     {
-        double Pch {get;set;}      //intégré par COMETH_Batiment lors de la lecture des entrées
 
-        double Pfr {get;set;}      //intégré par COMETH_Batiment lors de la lecture des entrées
 
 
 

@@ -3,6 +3,7 @@ using System;
 using System.Xml.Serialization;
 using RentaRo;
 using RT2012.Extensions.Interfaces_Extension.Enums;
+using RT2012.Extensions;
 
 namespace COMETH.Moteur.CO2
 {

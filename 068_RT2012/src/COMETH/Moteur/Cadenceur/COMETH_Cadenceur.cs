@@ -344,12 +344,12 @@ namespace COMETH.Moteur.Cadenceur
         {
             ((SortieMoteur<int>)T_Simul).Valeur = 0;
 
-            ((SortieMoteur<RT_Jour>)Jsem_Legal).Valeur = RT_Jour.lundi;
+            ((SortieMoteur<RT_Jour>)Jsem_Legal).Valeur = RT_Jour.Lundi;
 
             m_EOF = false;
 
             //Défini la période du jour de l'heure précédente pour les calculs de ventilation hivernal
-            m_Periode_Journee_Heure_Precedente = RT_Periode_Journee.nuit;
+            m_Periode_Journee_Heure_Precedente = RT_Periode_Journee.Nuit;
 
             //Rempli le cadenceur avec les première valeurs
             Fill_Data_Cadenceur();
@@ -514,9 +514,9 @@ namespace COMETH.Moteur.Cadenceur
                 //Si on est à 24h on avance d'un jour au cas ou le fichier météo ne considère pas l'heure légale en hivers.
                 ((SortieMoteur<RT_Jour>)Jsem_Legal).Valeur++;
                 //On se cale sur un lundi
-                if (Jsem_Legal.Valeur > RT_Jour.dimanche)
+                if (Jsem_Legal.Valeur > RT_Jour.Dimanche)
                 {
-                    ((SortieMoteur<RT_Jour>)Jsem_Legal).Valeur = RT_Jour.lundi;
+                    ((SortieMoteur<RT_Jour>)Jsem_Legal).Valeur = RT_Jour.Lundi;
                 }
             }
 
@@ -528,7 +528,7 @@ namespace COMETH.Moteur.Cadenceur
             // nuit.
             if (Heure_Legal.Valeur < 7)
             {
-                ((SortieMoteur<RT_Periode_Journee>)Periode_Journee).Valeur = RT_Periode_Journee.nuit;
+                ((SortieMoteur<RT_Periode_Journee>)Periode_Journee).Valeur = RT_Periode_Journee.Nuit;
             }
             else if (Heure_Legal.Valeur < 9)
             {
@@ -544,7 +544,7 @@ namespace COMETH.Moteur.Cadenceur
             }
             else
             {
-                ((SortieMoteur<RT_Periode_Journee>)Periode_Journee).Valeur = RT_Periode_Journee.nuit;
+                ((SortieMoteur<RT_Periode_Journee>)Periode_Journee).Valeur = RT_Periode_Journee.Nuit;
             }
 
 
@@ -564,7 +564,7 @@ namespace COMETH.Moteur.Cadenceur
         {
             ((SortieMoteur<int>)T_Simul).Valeur = -1;
 
-            ((SortieMoteur<RT_Jour>)Jsem_Legal).Valeur = RT_Jour.lundi;
+            ((SortieMoteur<RT_Jour>)Jsem_Legal).Valeur = RT_Jour.Lundi;
 
             m_EOF = false;
     

@@ -38,11 +38,11 @@ namespace RT2012.Factory_Climat.RT2012
         {
             // Each altitude class maps to one fixed correction value. Any other class is rejected
             // with an InputDataException naming the Altitude field.
-            if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.De_0_a_400_m)
+            if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
                 Climat.CorrAlt = 100;
-            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.De_400_a_800_m)
+            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
                 Climat.CorrAlt = 500;
-            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.Superieure_a_800_m)
+            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.Superieure_a_800m)
                 Climat.CorrAlt = 900;
             else
                 throw new InputDataException("La classe d'altitude choisie n'est pas valable du point de vu de la RT2012", m_RT_Data_Simu, "Altitude");
@@ -68,132 +68,132 @@ namespace RT2012.Factory_Climat.RT2012
         {
             #region Température annuelle et moyenne
             // In the first two altitude classes, a zone outside the eight listed ones throws.
-            if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.De_0_a_400_m)
+            if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.Entre_0m_et_400m_inclus)
             {
                 if (Zone_Climatique_Th_BC == E_Zone_Climatique.H3)
                 {
                     Climat.TAM = 15.445505968382;
                     Climat.Delta_Ta = 8.11809811827951;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2b)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2B)
                 {
                     Climat.TAM = 12.7316880440348;
                     Climat.Delta_Ta = 6.80039122503844;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2a)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2A)
                 {
                     Climat.TAM = 11.8047234623016;
                     Climat.Delta_Ta = 6.51070564516131;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2c)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2C)
                 {
                     Climat.TAM = 12.9603096091483;
                     Climat.Delta_Ta = 8.33844086021509;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1b)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1B)
                 {
                     Climat.TAM = 11.2521580687831;
                     Climat.Delta_Ta = 8.36602150537632;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1c)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1C)
                 {
                     Climat.TAM = 12.3779680432881;
                     Climat.Delta_Ta = 9.06666666666662;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1a)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1A)
                 {
                     Climat.TAM = 11.5523767067759;
                     Climat.Delta_Ta = 7.17149865591396;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2d)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2D)
                 {
                     Climat.TAM = 14.2442620781064;
                     Climat.Delta_Ta = 9.13399193548389;
                 }
                 else throw new InputDataException("Vous n'avez pas choisi une zone météorologique de France métropolitaine.\nVeuillez au préalable charger votre fichier météo *.Ray");
             }
-            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.De_400_a_800_m)
+            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.Entre_400m_et_800m_inclus)
             {
                 if (Zone_Climatique_Th_BC == E_Zone_Climatique.H3)
                 {
                     Climat.TAM = 13.445505968382;
                     Climat.Delta_Ta = 8.11809811827953;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2b)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2B)
                 {
                     Climat.TAM = 10.7316880440348;
                     Climat.Delta_Ta = 6.80039122503844;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2a)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2A)
                 {
                     Climat.TAM = 9.8047234623016;
                     Climat.Delta_Ta = 6.51070564516131;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2c)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2C)
                 {
                     Climat.TAM = 10.9603096091483;
                     Climat.Delta_Ta = 8.33844086021508;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1b)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1B)
                 {
                     Climat.TAM = 9.25215806878306;
                     Climat.Delta_Ta = 8.36602150537633;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1c)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1C)
                 {
                     Climat.TAM = 10.3779680432881;
                     Climat.Delta_Ta = 9.06666666666663;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1a)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1A)
                 {
                     Climat.TAM = 9.5523767067759;
                     Climat.Delta_Ta = 7.17149865591397;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2d)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2D)
                 {
                     Climat.TAM = 12.2442620781064;
                     Climat.Delta_Ta = 9.1339919354839;
                 }
                 else throw new InputDataException("Vous n'avez pas choisi une zone météorologique de France métropolitaine.\nVeuillez au préalable charger votre fichier météo *.Ray");
             }
-            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.Superieure_a_800_m)
+            else if (m_RT_Data_Simu.Altitude == E_Classe_Altitude.Superieure_a_800m)
             {
                 if (Zone_Climatique_Th_BC == E_Zone_Climatique.H3)
                 {
                     Climat.TAM = 11.445505968382;
                     Climat.Delta_Ta = 8.11809811827953;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2b)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2B)
                 {
                     Climat.TAM = 8.73168804403481;
                     Climat.Delta_Ta = 6.80039122503841;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2a)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2A)
                 {
                     Climat.TAM = 7.8047234623016;
                     Climat.Delta_Ta = 6.51070564516131;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2c)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2C)
                 {
                     Climat.TAM = 8.96030960914832;
                     Climat.Delta_Ta = 8.33844086021507;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1b)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1B)
                 {
                     Climat.TAM = 7.25215806878307;
                     Climat.Delta_Ta = 8.36602150537634;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1c)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1C)
                 {
                     Climat.TAM = 8.37796804328809;
                     Climat.Delta_Ta = 9.06666666666663;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1a)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1A)
                 {
                     Climat.TAM = 7.55237670677591;
                     Climat.Delta_Ta = 7.17149865591398;
                 }
-                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2d)
+                else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2D)
                 {
                     Climat.TAM = 10.2442620781064;
                     Climat.Delta_Ta = 9.13399193548389;

@@ -1,6 +1,8 @@
 using RT2012.Entree.Eex;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
+using COMETH;
+using RT2012.Meteo;
 
 namespace RT2012.Factory_Climat.RT2012
 {
@@ -26,38 +28,38 @@ namespace RT2012.Factory_Climat.RT2012
             // Data_Meteo is replaced on the matrix Climat already holds, not on a new matrix.
             COMETH_Matrice_Meteo lMatrice_Meteo = Climat.Matrice_Meteo;
 
-            if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1a)
+            if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1A)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_78621001_Trappes().Matrice_Meteo;
                 // Base temperature is -9 for the H1 zones, -6 for H2 and -3 for H3.
                 Climat.Temp_Base.Valeur = -9;
             }
-            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1b)
+            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1B)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_54526001_Nancy().Matrice_Meteo;
                 Climat.Temp_Base.Valeur = -9;
             }
-            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1c)
+            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1C)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_71105001_Macon().Matrice_Meteo;
                 Climat.Temp_Base.Valeur = -9;
             }
-            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2a)
+            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2A)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_35202001_Rennes().Matrice_Meteo;
                 Climat.Temp_Base.Valeur = -6;
             }
-            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2b)
+            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2B)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_17306004_La_Rochelle().Matrice_Meteo;
                 Climat.Temp_Base.Valeur = -6;
             }
-            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2c)
+            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2C)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_47091001_Agen().Matrice_Meteo;
                 Climat.Temp_Base.Valeur = -6;
             }
-            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2d)
+            else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2D)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_84031001_Carpentras().Matrice_Meteo;
                 Climat.Temp_Base.Valeur = -6;

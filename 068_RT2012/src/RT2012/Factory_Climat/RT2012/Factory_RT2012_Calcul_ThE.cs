@@ -6,6 +6,7 @@ using RT2012.Entree.Eex;
 using RT2012.Extensions;
 using COMETH.Moteur.Eex.Meteo;
 using RT2012.Extensions.Enums;
+using COMETH;
 
 namespace RT2012.Factory_Climat.RT2012
 {

@@ -372,90 +372,90 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
 
             #region Energie_Importe_Gaz
 
-            aRT_Data_Sortie_Batiment_C.O_Cef_gaz_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.chauffage, E_PEBN_EnergieCO2.gaz);
-            aRT_Data_Sortie_Batiment_C.O_Cef_gaz_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.gaz);
-            aRT_Data_Sortie_Batiment_C.O_Cef_gaz_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.refroidissement, E_PEBN_EnergieCO2.gaz);
+            aRT_Data_Sortie_Batiment_C.O_Cef_gaz_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Gaz);
+            aRT_Data_Sortie_Batiment_C.O_Cef_gaz_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.Gaz);
+            aRT_Data_Sortie_Batiment_C.O_Cef_gaz_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Gaz);
             #endregion "Energie_Importe_Gaz"
 
             #region "Energie_Importe_Fioul"
-            aRT_Data_Sortie_Batiment_C.O_Cef_fioul_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.chauffage, E_PEBN_EnergieCO2.fioul);
+            aRT_Data_Sortie_Batiment_C.O_Cef_fioul_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Fioul);
             #endregion "Energie_Importe_Fioul"
 
             #region "Energie_Importe_Charbon"
-            aRT_Data_Sortie_Batiment_C.O_Cef_charbon_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.chauffage, E_PEBN_EnergieCO2.charbon);
+            aRT_Data_Sortie_Batiment_C.O_Cef_charbon_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Charbon);
             #endregion "Energie_Importe_Charbon"                                                                                                                                
 
             #region "Energie_Importe_Boisgran"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisgran_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.chauffage, E_PEBN_EnergieCO2.boisgran);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisgran_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisgran);
             #endregion "Energie_Importe_Boisgran"
 
             #region "Energie_Importe_Boisbuch"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuch_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.chauffage, E_PEBN_EnergieCO2.boisbuch);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuch_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisbuch);
             #endregion "Energie_Importe_Boisbuch"
 
             #region "Energie_Importe_Boisplaq"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaq_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.chauffage, E_PEBN_EnergieCO2.boisplaq);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaq_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisplaq);
             #endregion "Energie_Importe_Boisplaq"
 
             #region "Energie_Importe_Boisgranpoel"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisgranpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.chauffage, E_PEBN_EnergieCO2.boisgranpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisgranpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisgranpoel);
             #endregion "Energie_Importe_Boisgranpoel"
 
             #region "Energie_Importe_Boisbuchpoel"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuchpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.chauffage, E_PEBN_EnergieCO2.boisbuchpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuchpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisbuchpoel);
             #endregion "Energie_Importe_Boisbuchpoel"
 
             #region "Energie_Importe_Boisplaqpoel"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaqpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.chauffage, E_PEBN_EnergieCO2.boisplaqpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaqpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisplaqpoel);
             #endregion "Energie_Importe_Boisplaqpoel"
 
             #region "Energie_Importe_reseau_chaleur"
-            aRT_Data_Sortie_Batiment_C.O_Cef_reseau_chaleur_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.chauffage, E_PEBN_EnergieCO2.reseau_chaleur);
+            aRT_Data_Sortie_Batiment_C.O_Cef_reseau_chaleur_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.reseau_chaleur);
             #endregion "Energie_Importe_reseau_chaleur"
 
 
             #region "Energie_Importe_Fioul_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_fioul_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.refroidissement, E_PEBN_EnergieCO2.fioul);
+            aRT_Data_Sortie_Batiment_C.O_Cef_fioul_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Fioul);
             #endregion "Energie_Importe_Fioul_FR"
 
             #region "Energie_Importe_Charbon_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_charbon_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.refroidissement, E_PEBN_EnergieCO2.charbon);
+            aRT_Data_Sortie_Batiment_C.O_Cef_charbon_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Charbon);
             #endregion "Energie_Importe_Charbon_FR"
 
             #region "Energie_Importe_Boisgran_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisgran_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.refroidissement, E_PEBN_EnergieCO2.boisgran);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisgran_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisgran);
             #endregion "Energie_Importe_Boisgran_FR"
 
             #region "Energie_Importe_Boisbuch_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuch_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.refroidissement, E_PEBN_EnergieCO2.boisbuch);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuch_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisbuch);
             #endregion "Energie_Importe_Boisbuch_FR"
 
             #region "Energie_Importe_Boisplaq_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaq_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.refroidissement, E_PEBN_EnergieCO2.boisplaq);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaq_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisplaq);
             #endregion "Energie_Importe_Boisplaq_FR"
 
             #region "Energie_Importe_Boisgranpoel_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisgranpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.refroidissement, E_PEBN_EnergieCO2.boisgranpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisgranpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisgranpoel);
             #endregion "Energie_Importe_Boisgranpoel_FR"
 
             #region "Energie_Importe_Boisbuchpoel_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuchpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.refroidissement, E_PEBN_EnergieCO2.boisbuchpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuchpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisbuchpoel);
             #endregion "Energie_Importe_Boisbuchpoel_FR"
 
             #region "Energie_Importe_Boisplaqpoel_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaqpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.refroidissement, E_PEBN_EnergieCO2.boisplaqpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaqpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisplaqpoel);
             #endregion "Energie_Importe_Boisplaqpoel_FR"
 
             #region "Energie_Importe_reseau_chaleur_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_reseau_chaleur_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.refroidissement, E_PEBN_EnergieCO2.reseau_chaleur);
+            aRT_Data_Sortie_Batiment_C.O_Cef_reseau_chaleur_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.reseau_chaleur);
             #endregion "Energie_Importe_reseau_chaleur_FR"
 
             #region "Energie_Importe_Fioul_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_fioul_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.fioul);
+            aRT_Data_Sortie_Batiment_C.O_Cef_fioul_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.Fioul);
             #endregion "Energie_Importe_Fioul_ECS"
 
             #region "Energie_Importe_Charbon_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_charbon_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.charbon);
+            aRT_Data_Sortie_Batiment_C.O_Cef_charbon_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.Charbon);
             #endregion "Energie_Importe_Charbon_ECS"
 
             #region "Energie_Importe_Boisgran_ECS"
@@ -488,11 +488,11 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
             #endregion "Energie_Importe_reseau_chaleur_ECS"
 
             #region "Energie_Importe_Elec"
-            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.chauffage, E_PEBN_EnergieCO2.electricite_reseau);
+            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.electricite_reseau);
             #endregion "Energie_Importe_Elec"
 
             #region "Energie_Importe_Elec_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.refroidissement, E_PEBN_EnergieCO2.electricite_reseau);
+            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.electricite_reseau);
             #endregion "Energie_Importe_Elec_FR"
 
             #region "Energie_Importe_Elec_ECS"
@@ -500,7 +500,7 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
             #endregion "Energie_Importe_Elec_ECS"
 
             #region "Energie_Importe_Elec_ECL"
-            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_ecl_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.eclairage, E_PEBN_EnergieCO2.electricite_reseau);
+            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_ecl_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Eclairage, E_PEBN_EnergieCO2.electricite_reseau);
             #endregion "Energie_Importe_Elec_ECL"
 
             #region "Energie_Importe_Elec_AUX_S"

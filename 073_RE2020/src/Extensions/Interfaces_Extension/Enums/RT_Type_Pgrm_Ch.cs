@@ -1,5 +1,4 @@
 using RentaRo;
-using RentaRo.Interfaces;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;
 

@@ -675,7 +675,7 @@ namespace COMETH.Moteur.Bat.Baie
                 lTlid2 = 1;
                 for (int i = 0; i < m_Protection_Mobile_Collection.Count; i++)
                 {
-                    COMETH.Moteur.Bat.Protection_Solaire.I_COMETH_Protection_Mobile lPMob = m_Protection_Mobile_Collection[i];
+                    COMETH.I_COMETH_Protection_Mobile lPMob = m_Protection_Mobile_Collection[i];
                     // Only shades with inclinable slats depend on the slat angle; every other type
                     // is computed at angle 0.
                     if (m_Gestion_Protection_Mobile.Type_PM == E_Type_PM.A_LAMES_INCLINEES_MOBILES)

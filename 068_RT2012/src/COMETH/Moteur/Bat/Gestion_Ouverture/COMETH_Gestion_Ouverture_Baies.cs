@@ -23,7 +23,7 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
         private double m_Theta_op_h_1 = 18.0;
 
         private RT_Type_Gestion_Ouverture_Baie[] m_Mode_Gestion;
-        private E_Saison m_Saison = E_Saison.Hiver;
+        private E_Saison m_Saison = E_Saison.Chauffage_Sans_Refroidissement;
         private double m_Pocc;
         private double m_Pderog_Ouv;
         /// <summary>
@@ -150,8 +150,8 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
             // automatic control can still apply the cooling exception in mid-season.
             set
             {
-                if (value == E_Saison.Intersaison)
-                    m_Saison = E_Saison.Hiver;
+                if (value == E_Saison.Chauffage_Sans_Refroidissement)
+                    m_Saison = E_Saison.Chauffage_Sans_Refroidissement;
                 else
                     m_Saison = value;
                 m_Saison_Réelle = value;
@@ -360,7 +360,7 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
         {
             // An air-conditioned zone that is in cold demand during summer or mid-season keeps its
             // windows closed under automatic control.
-            if ((m_Saison_Réelle == E_Saison.Ete || m_Saison_Réelle == E_Saison.Intersaison) && (m_Pfr_s[m_T_simul] == 1) && (m_Is_climatise))
+            if ((m_Saison_Réelle == E_Saison.Refroidissement || m_Saison_Réelle == E_Saison.Chauffage_Sans_Refroidissement) && (m_Pfr_s[m_T_simul] == 1) && (m_Is_climatise))
             {
                 double lRouv_Pderog_Ouv = 0;
                 return lRouv_Pderog_Ouv;

@@ -20,7 +20,7 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
         private Calcul_Debit_Type Calcul_Debit;
 
         protected COMETH_Baie_Collection m_Baie_collection;
-        private E_Saison m_Saison = E_Saison.Hiver;
+        private E_Saison m_Saison = E_Saison.Chauffage_Sans_Refroidissement;
         private bool m_Is_Traversant;
         protected double m_A_ouv;
         private double m_Theta_i;
@@ -76,8 +76,8 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
             }
             set
             {
-                if(value == E_Saison.Intersaison)
-                    m_Saison = E_Saison.Hiver;
+                if(value == E_Saison.Chauffage_Sans_Refroidissement)
+                    m_Saison = E_Saison.Chauffage_Sans_Refroidissement;
                 else
                     m_Saison = value;
             }

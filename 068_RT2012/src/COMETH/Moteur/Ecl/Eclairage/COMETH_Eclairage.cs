@@ -1,3 +1,4 @@
+using RT2012.Math_GARTARA;
 namespace COMETH.Moteur.Ecl.Eclairage
 {
     using System;

@@ -4,6 +4,7 @@ using System.Text;
 using RT2012;
 using COMETH.Moteur.Constantes;
 using RT2012.Extensions;
+using RT2012.Extensions.ExtensionsManager;
 
 namespace COMETH.Moteur.Eex.Meteo
 {

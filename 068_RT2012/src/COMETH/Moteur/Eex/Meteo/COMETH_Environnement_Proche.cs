@@ -33,7 +33,7 @@ namespace COMETH.Moteur.Eex.Meteo
             lock (syncRoot)
             {
                 if (_map == null) _map = new Dictionary<int, COMETH_Environnement_ProcheDuProjetCourant>(0);
-                if (!_map.ContainsKey(managedThreadId)) throw new COMETH.Exceptions.SimulationException("L'environnement proche " + managedThreadId + " n'a pas été initialisé.Vérifiez l'appel à la méthode COMETH_PoolDeCadenceur.Add_Cadenceur().");
+                if (!_map.ContainsKey(managedThreadId)) throw new COMETH.SimulationException("L'environnement proche " + managedThreadId + " n'a pas été initialisé.Vérifiez l'appel à la méthode COMETH_PoolDeCadenceur.Add_Cadenceur().");
                 return _map[managedThreadId];
             }
         }

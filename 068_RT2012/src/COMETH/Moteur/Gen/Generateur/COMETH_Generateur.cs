@@ -412,7 +412,7 @@ namespace COMETH.Moteur.Gen.Generateur
 
 			if (this is RT2012.Extensions.IMoteur_Service_ECS)
 			{
-				m_Data_Sortie_Generateur.O_Qcons[valeur] += m_Data_Sortie_Generateur.O_Q_Cef[valeur][E_Fonction_Generateur.Ecs, (E_Id_En_Gen)num];
+				m_Data_Sortie_Generateur.O_Qcons[valeur] += m_Data_Sortie_Generateur.O_Q_Cef[valeur][E_Fonction_Generateur.ECS, (E_Id_En_Gen)num];
 			}
 
 			m_Data_Sortie_Generateur.O_Waux[valeur] = m_Waux;

@@ -7,7 +7,7 @@ namespace COMETH.Moteur.Gen.Generateur
 	/// <summary>
 	/// Collection of the building's generators, indexed by generator position.
 	/// </summary>
-	internal class COMETH_Generateur_Collection : COMETH_Collection_Base<IMoteur_Generateur>
+	public class COMETH_Generateur_Collection : COMETH_Collection_Base<IMoteur_Generateur>
 	{
 	}
 }

@@ -64,7 +64,7 @@ namespace COMETH.Moteur.Gen.Generateur
                 Run(aQreq);
 
                 //On ajoute l'energie fournie aux conso
-                this.Q_Cef_Ch[RT_Types_Energies.Elec] += m_Q_fou;
+                this.Q_Cef_Ch[RT_Types_Energies.Electricite] += m_Q_fou;
 
                 return m_Q_fou;
             }
@@ -91,7 +91,7 @@ namespace COMETH.Moteur.Gen.Generateur
                 Run(aQreq);
 
                 //On ajoute l'energie fournie aux conso
-                this.Q_Cef_Ecs[RT_Types_Energies.Elec] += m_Q_fou;
+                this.Q_Cef_Ecs[RT_Types_Energies.Electricite] += m_Q_fou;
 
                 //On sauvegarde les valeurs pour le bilan par type de service
                 int indice_t = Cadenceur.T_Simul.Valeur;

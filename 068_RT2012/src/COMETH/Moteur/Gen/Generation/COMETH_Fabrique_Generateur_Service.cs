@@ -55,15 +55,15 @@ namespace COMETH.Moteur.Gen.Generation
         COMETH_Generateur Create_Generateur_Thermodynamique_Reversible(COMETH_Data_Generateur_Thermodynamique_Reversible aCOMETH_Generateur_Thermodynamique_Reversible,
             COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
         {
-            if (aCOMETH_Generateur_Thermodynamique_Reversible is COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible)
+            if (aCOMETH_Generateur_Thermodynamique_Reversible is COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible)
             {
                 // Type ids 508 and 509 get the ambiance model; every other electric reversible id
                 // gets the generic reversible model.
                 if ((int)aCOMETH_Generateur_Thermodynamique_Reversible.Id_type == 508
                     || (int)aCOMETH_Generateur_Thermodynamique_Reversible.Id_type == 509)
-                    return new Generateur.Thermodynamique.Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible)aCOMETH_Generateur_Thermodynamique_Reversible, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+                    return new Generateur.Thermodynamique.Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible)aCOMETH_Generateur_Thermodynamique_Reversible, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
                 else
-                    return new Generateur.Thermodynamique.Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Reversible((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible)aCOMETH_Generateur_Thermodynamique_Reversible, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+                    return new Generateur.Thermodynamique.Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Reversible((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible)aCOMETH_Generateur_Thermodynamique_Reversible, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
             }
             else if (aCOMETH_Generateur_Thermodynamique_Reversible is COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Reversible)
             {

@@ -18,7 +18,7 @@ using RT2012.Extensions.EspaceTampon;
 
 namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 {
-    internal partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
+    public partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
 	{
         /// <summary>
         /// Each CTA heating distribution gets a primary heating network of its own, built from its

@@ -23,7 +23,7 @@ using COMETH.Moteur.Sto.Eau_Chaude;
 
 namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 {
-	partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
+	public partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
 	{
         #region private void TranfertGenerateurs(NORBEMEX_Gestion_Regulation_Generation aGestionRegulationGeneration, IEnumerator<NORBEMEX_Data_Generateur> lEnum_Generateur)
         /// <summary>
@@ -87,7 +87,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     {
                         if (lAssemblageBallonBaseSeule.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurGenerateur);
-                        else if (lAssemblageBallonBaseSeule.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.CHAUFFAGE)
+                        else if (lAssemblageBallonBaseSeule.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage)
                             m_Generateurs_Base_Appoint_CH.Add(lMoteurGenerateur);
                         else
                         {
@@ -252,7 +252,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     {
                         if (lAssemblageBaseEtAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurGenerateur);
-                        else if (lAssemblageBaseEtAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.CHAUFFAGE)
+                        else if (lAssemblageBaseEtAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage)
                             m_Generateurs_Base_Appoint_CH.Add(lMoteurGenerateur);
                         else
                         {
@@ -274,7 +274,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     {
                         if (lAssemblageBaseEtAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurAppoint);
-                        else if (lAssemblageBaseEtAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.CHAUFFAGE)
+                        else if (lAssemblageBaseEtAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage)
                             m_Generateurs_Base_Appoint_CH.Add(lMoteurAppoint);
                         else
                         {

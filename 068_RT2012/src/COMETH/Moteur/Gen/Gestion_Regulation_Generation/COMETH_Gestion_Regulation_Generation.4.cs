@@ -27,7 +27,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
     /// en fonction des besoins nets et des puissances de sorties des générateurs.
     /// Cet objet sert aussi pour recharger le stockage mutualisé dans le cas échéant.
     /// </summary>
-    partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
+    public partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
     {
         #region Méthodes
 

@@ -11,7 +11,7 @@ using RT2012.Extensions.EspaceTampon;
 
 namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 {
-    internal partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
+    public partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
     {
         public virtual void Init()
         {

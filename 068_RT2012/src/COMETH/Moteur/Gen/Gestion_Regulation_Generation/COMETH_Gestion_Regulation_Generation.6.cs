@@ -10,7 +10,7 @@ using Production_Stockage = RT2012.Extensions.Production_Stockage;
 
 namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 {
-    partial class COMETH_Gestion_Regulation_Generation :COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
+    public partial class COMETH_Gestion_Regulation_Generation :COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
     {
         public void Calcul_Temperatures_Fonctionnement_Generation_Fictif_Froid()
         {
@@ -134,7 +134,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                                 if (Current_Rdim>0)
                                 {
                                     (generateur as IMoteur_Service_Chauffage).Run_Ch(Q_req, this.m_Theta_Aval_Ch, Current_Rdim);
-                                    this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.CHAUFFAGE, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
+                                    this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Chauffage, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
                                     this.m_Phi_Vc_Tot += generateur.Phi_vc;
                                     this.m_Qprelec_Tot += generateur.Qprelec;
                                     Q_rep_transitoire = generateur.Qrest;
@@ -151,12 +151,12 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                                  // residual is counted as zero.
                                  if (Q_req> reversible.Phi_Rejet_Exp_Ch || (Q_req==0 && reversible.Phi_Rejet_Exp_Ch==0))
                                  {
-                                    this.m_Q_Cef_Gen.Clear(E_Fonction_Generateur.REFROIDISSEMENT);
+                                    this.m_Q_Cef_Gen.Clear(E_Fonction_Generateur.Refroidissement);
                                     this.m_Phi_Vc_Tot -= generateur.Phi_vc;
                                     this.m_Qprelec_Tot -= generateur.Qprelec;
                                     Current_Rdim = 1;
                                     double Q_galaxie_ch = (generateur as IMoteur_Service_Chauffage).Run_Ch(Q_req, this.m_Theta_Aval_Ch, Current_Rdim);
-                                    this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.CHAUFFAGE, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
+                                    this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Chauffage, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
                                     this.m_Phi_Vc_Tot += generateur.Phi_vc;
                                     this.m_Qprelec_Tot += generateur.Qprelec;
                                     reversible.Phi_Rejet -= reversible.Generateur_Thermo_Refroidissement.Q_fou ;
@@ -285,7 +285,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         double Q_galaxie_fr = (generateur as IMoteur_Service_Refroidissement).Run_Fr(Q_req, this.m_Theta_Aval_Fr, Current_Rdim);
                         if (generateur is Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance)
                             (generateur as Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Phi_Rejet_Exp_Ch = Q_galaxie_fr + generateur.Q_cons * (generateur as Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Ret_Gnr;
-                        this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.REFROIDISSEMENT, (generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr);
+                        this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Refroidissement, (generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr);
                         this.m_Phi_Vc_Tot += generateur.Phi_vc;
                         this.m_Qprelec_Tot += generateur.Qprelec;
                     }
@@ -379,7 +379,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         // heating pass later compares its demand with this value.
                         if (generateur is Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance)
                             (generateur as Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Phi_Rejet_Exp_Ch =this.m_Q_fou_gnr_fr + generateur.Q_cons * (generateur as Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Ret_Gnr;
-                        this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.REFROIDISSEMENT, (generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr);
+                        this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Refroidissement, (generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr);
 
                         this.m_Phi_Vc_Tot += generateur.Phi_vc*N_Rdim;
                         this.m_Qprelec_Tot += generateur.Qprelec* N_Rdim;
@@ -433,7 +433,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                                 // De l'intérêt de la répartition binaire... Au générateur i.
                                 (generateur as IMoteur_Service_Chauffage).Run_Ch((Q_req / N_Rdim ), this.m_Theta_Aval_Ch, Current_Rdim);
                                 (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch.Multiply(N_Rdim);
-                                this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.CHAUFFAGE, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
+                                this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Chauffage, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
                                 // These tank assemblies with heating back-up also produce hot
                                 // water during the heating run, so their hot-water consumption is
                                 // added here as well.
@@ -463,12 +463,12 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                             // cooling consumption is therefore cleared, and the unit's losses and
                             // auxiliary consumption are subtracted before they are added again
                             // after the heating run.
-                            this.m_Q_Cef_Gen.Clear(E_Fonction_Generateur.REFROIDISSEMENT);
+                            this.m_Q_Cef_Gen.Clear(E_Fonction_Generateur.Refroidissement);
                             this.m_Phi_Vc_Tot -= generateur.Phi_vc;
                             this.m_Qprelec_Tot -= generateur.Qprelec;
                             Current_Rdim = 1;
                             double Q_galaxie_ch = reversible.Run_Ch(Q_req, this.m_Theta_Aval_Ch, Current_Rdim);
-                            this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.CHAUFFAGE, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
+                            this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Chauffage, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
                             this.m_Phi_Vc_Tot += generateur.Phi_vc;
                             this.m_Qprelec_Tot += generateur.Qprelec;
                             reversible.Phi_Rejet += reversible.Generateur_Thermo_Refroidissement.Q_fou;
@@ -606,7 +606,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         Q_rep = generateur.Qrest * N_Rdim;
                         Q_req = Q_rep;
                         (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch.Multiply(N_Rdim);
-                        this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.CHAUFFAGE, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
+                        this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Chauffage, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
                         this.m_Phi_Vc_Tot += generateur.Phi_vc* N_Rdim;
                         this.m_Qprelec_Tot += generateur.Qprelec* N_Rdim;
                     }
@@ -652,7 +652,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         double Q_galaxie_fr = (generateur as IMoteur_Service_Refroidissement).Run_Fr(Q_req, this.m_Theta_Aval_Fr, Current_Rdim);
                         Q_rep = generateur.Qrest;
                         Q_req = Q_rep;
-                        this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.REFROIDISSEMENT, (generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr);
+                        this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Refroidissement, (generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr);
                         this.m_Phi_Vc_Tot += generateur.Phi_vc;
                         this.m_Qprelec_Tot += generateur.Qprelec;
                     }
@@ -779,7 +779,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                             Q_rep_transitoire = generateur.Qrest* N_Rdim;
                             Q_req_chauffage = Q_rep_transitoire;
                             (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch.Multiply(N_Rdim);
-                            this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.CHAUFFAGE, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
+                            this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Chauffage, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
                             this.m_Phi_Vc_Tot += generateur.Phi_vc* N_Rdim;
                             this.m_Qprelec_Tot += generateur.Qprelec* N_Rdim;
                         }

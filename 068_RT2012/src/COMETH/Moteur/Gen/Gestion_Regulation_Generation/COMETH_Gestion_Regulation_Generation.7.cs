@@ -14,7 +14,7 @@ using RT2012.Extensions.Boucle_Solaire;
 
 namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 {
-    internal partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
+    public partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
     {
 		internal delegate void Broadcast_Matrice_Conso(Dictionary<int, COMETH_Matrice_Consommation> aQ_cef);
 
@@ -112,7 +112,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 					qRep_Ecs = generateur.Qrest * nb_Assemblage;
 					qReq_Ecs = qRep_Ecs * nb_Assemblage;
 					(generateur as IMoteur_Service_ECS).Q_Cef_Ecs.Multiply(nb_Assemblage);
-					m_Q_Cef_Gen.Add(E_Fonction_Generateur.Ecs, (generateur as IMoteur_Service_ECS).Q_Cef_Ecs);
+					m_Q_Cef_Gen.Add(E_Fonction_Generateur.ECS, (generateur as IMoteur_Service_ECS).Q_Cef_Ecs);
 					m_Phi_Vc_Tot += generateur.Phi_vc * nb_Assemblage;
 					m_Qprelec_Tot += generateur.Qprelec * nb_Assemblage;
 					if (generateur is IMoteur_Generateur_Thermodynamique_Triple_service)
@@ -192,7 +192,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
 		private void Calcul_Conso_Rechauf_Boucle_Dist1re_ECS()
 		{
-			m_Q_Cef_Gen[E_Fonction_Generateur.Ecs, E_Id_En_Gen.ClimEloecs_VDist_1] += m_Dist_Primaire_ECS_Collection.W_rechauf_e;
+			m_Q_Cef_Gen[E_Fonction_Generateur.ECS, E_Id_En_Gen.ClimEloecs_VDist_1] += m_Dist_Primaire_ECS_Collection.W_rechauf_e;
 		}
 
 		/// <summary>

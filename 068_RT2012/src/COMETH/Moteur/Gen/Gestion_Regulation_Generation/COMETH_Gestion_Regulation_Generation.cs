@@ -8,7 +8,7 @@ using COMETH.Moteur.Gen.Generateur;
 
 namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 {
-    partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
+    public partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
     {
         #region Variables de la classe <<COMETH_Gestion_Regulation_Generation>>
 
@@ -310,6 +310,13 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         {
             get { return m_Generateur_Collection; }
             set { m_Generateur_Collection = value; }
+        }
+
+        public double B2nd
+        {
+            // B2nd reads and writes m_Btherm, which the constructor sets to 1.
+            get { return m_Btherm; }
+            set { m_Btherm = value; }
         }
 
         internal Source_Amont.COMETH_Source_Amont_Collection Source_Amont_Collection

@@ -93,6 +93,17 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
         }
 
         // Simulation de l'assemblage en ECS : retourne la quantité d'énergie produite par le système en ECS sur le pas de temps Wh
+        public double Pn_Gen_Ch
+        {
+            // As in the other storage assemblies: no nominal heating power of its own.
+            get { throw new NotSupportedException(); }
+        }
+
+        public double Pn_Gen_Ecs
+        {
+            get { throw new NotSupportedException(); }
+        }
+
         public double Run_Ecs(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {
             Q_Cef_Ch.Clear();

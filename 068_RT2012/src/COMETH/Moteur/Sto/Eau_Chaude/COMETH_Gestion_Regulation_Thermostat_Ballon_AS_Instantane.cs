@@ -18,7 +18,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
 
         }
         // Calcul du volume puisé dans les zones 
-        public override void Calcul_Volume_puise(RT_Types_Fonctionnements_Generateur Id_Fou_sto)
+        public void Calcul_Volume_puise(RT_Types_Fonctionnements_Generateur Id_Fou_sto)
         {
             ForceArretPuisage = false;
             // La température de l'eau froide si Régul_ECS = 1

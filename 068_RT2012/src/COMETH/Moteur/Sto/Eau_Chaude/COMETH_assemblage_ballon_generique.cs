@@ -10,6 +10,7 @@ using RT2012.Extensions.Boucle_Solaire;
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using RT2012;
 
 namespace COMETH.Moteur.Sto.Eau_Chaude
 {
@@ -808,7 +809,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             {
                 // The draw decision is based on the downstream tank's outlet zone, but both tanks
                 // draw the same volume.
-                Une_Iteration_De_Puisage_Generique(Theta_Cons_Sortie, Theta_Eau_Entrant, zp_2, E_Ballon.Secondaire);
+                Une_Iteration_De_Puisage_Generique(Theta_Cons_Sortie, Theta_Eau_Entrant, zp_2, E_Ballon.Appoint);
 
                 Theta_Eau_Entrant_S = Theta_Eau_Entrant;
 

@@ -275,7 +275,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
             }
             else
             {
-                if (aCentrale_Double_Flux_DAC.Type_Regulation == E_Type_Regulation.Regulation_Optimisee)
+                if (aCentrale_Double_Flux_DAC.Type_Regulation == E_Type_Regulation.Regulation_optimisee)
                 {
                     Calcul_Taux_DAC_Regulation = Calcul_Taux_CTA_DF_Recyclage_Regulation_Optimisee;
                 }
@@ -1052,5 +1052,14 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
         private delegate void D_Calcul_T_Puits_Hydraulique();
 
         #endregion
+    
+        /// <summary>
+        /// Ventilation heat-loss coefficient: |Qv| x 1006 on the first supply terminal, times the part the
+        /// frost-protection exchanger does not recover.
+        /// </summary>
+        public override double H_vent
+        {
+            get { return Math.Abs(m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection[0].Qv_souf_cond) * 1006 * (1 - m_Echangeur_Securite_Antigel.Echangeur.Epsilon); }
+        }
     }
 }

@@ -31,7 +31,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
         protected double m_Qm_Air_Repris = 0;
         protected double m_Qm_Air_Neuf = 0;
         protected double m_T_air_int_moy = 0;
-        protected E_Type_Humidification_Ete m_Type_Humidification_Ete = E_Type_Humidification_Ete.Aucun;
+        protected E_Type_Humidification_Ete m_Type_Humidification_Ete = E_Type_Humidification_Ete.Aucun_Humidificateur_Ete;
         protected double m_Theta_i_base = 0;
         protected double m_Delta_Theta_i_1 = 0;
         protected double m_Delta_Theta_i_2 = 0;
@@ -452,7 +452,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
         {
             // Summer humidification is refused as soon as any terminal is linked to a cooled
             // group.
-            if (this.Check_IsRelieClim() && this.m_Humidificateur_Ete.Type_Humidification_Ete != E_Type_Humidification_Ete.Aucun)
+            if (this.Check_IsRelieClim() && this.m_Humidificateur_Ete.Type_Humidification_Ete != E_Type_Humidification_Ete.Aucun_Humidificateur_Ete)
             {
                 throw new Exceptions.SimulationException("La ventilation contient un humidificateur d'été qui ne peut pas être relié à un groupe climatisé");
             }

@@ -376,5 +376,17 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
                 return aQm;
             }
         }
+    
+        /// <summary>
+        /// Ventilation heat-loss coefficient: |Qv| x Rho_Int / Rho_ext x 1006 on the first extract terminal.
+        /// </summary>
+        public override double H_vent
+        {
+            get { return Math.Abs(m_Ventilateur_Extraction.Ventil_Specifique_Repris_Collection[0].Qv_rep_cond) * m_Ventilateur_Extraction.Ventil_Specifique_Repris_Collection[0].Rho_Int / Climat.Rho_ext.Valeur * 1006 * 1; }
+        }
+        public override int[] Ivent { get => m_Ivent; set => m_Ivent = value; }
+        public override double Q_Chaud_Antigel { get { return 0; } }
+        public override double Q_Chaud_Humidificateur { get { return 0; } }
+        public override double Q_Chaud_Prechaud { get { return 0; } }
     }
 }

@@ -587,5 +587,17 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
                 return 0;
             }
         }
+    
+        /// <summary>
+        /// Ventilation heat-loss coefficient: |Qv| x 1006 on the first supply terminal.
+        /// </summary>
+        public override double H_vent
+        {
+            get { return Math.Abs(m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection[0].Qv_souf_cond) * 1006 * 1; }
+        }
+        public override int[] Ivent { get => m_Ivent; set => m_Ivent = value; }
+        public override double Q_Chaud_Antigel { get { return 0; } }
+        public override double Q_Chaud_Humidificateur { get { return 0; } }
+        public override double Q_Chaud_Prechaud { get { return 0; } }
     }
 }

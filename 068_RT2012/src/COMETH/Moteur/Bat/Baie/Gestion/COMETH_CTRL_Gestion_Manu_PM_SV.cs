@@ -239,11 +239,11 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         }
         private int getLineInocc()
         {
-            if (m_Saison == E_Saison.ETE)
+            if (m_Saison == E_Saison.Refroidissement)
             {
                 return 3;
             }
-            else if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS)
+            else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
             {
                 return 4;
             }
@@ -265,11 +265,11 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         /// </summary>
         private int getLineOcc()
         {
-            if (m_Saison == E_Saison.ETE)
+            if (m_Saison == E_Saison.Refroidissement)
             {
                 return 0;
             }
-            else if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS)
+            else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
             {
                 return 1;
             }
@@ -292,23 +292,23 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         {
             if (m_Type_GPM_SV == E_Type_GPM_SV.PROTECTION_MOBILES_FERMEES)
             {
-                if (m_Saison == E_Saison.HIVER) { return 6; }
-                if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS) { return 7; }
-                if (m_Saison == E_Saison.ETE) { return 8; }
+                if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 6; }
+                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 7; }
+                if (m_Saison == E_Saison.Refroidissement) { return 8; }
             }
             if (m_Type_GPM_SV == E_Type_GPM_SV.SE_SP_DP)
             {
-                if (m_Saison == E_Saison.HIVER) { return 3; }
-                if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS) { return 4; }
-                if (m_Saison == E_Saison.ETE) { return 5; }
+                if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 3; }
+                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 4; }
+                if (m_Saison == E_Saison.Refroidissement) { return 5; }
             }
             if (m_Type_GPM_SV == E_Type_GPM_SV.SV_SP_DP)
             {
-                if (m_Saison == E_Saison.HIVER) { return 0; }
-                if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS) { return 1; }
-                if (m_Saison == E_Saison.ETE) { return 2; }
+                if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 0; }
+                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 1; }
+                if (m_Saison == E_Saison.Refroidissement) { return 2; }
             }
-            throw new COMETH.Exceptions.SimulationException("Gestion Protection mobile PM2 :Cas non prévu");
+            throw new COMETH.SimulationException("Gestion Protection mobile PM2 :Cas non prévu");
         }
 
     }

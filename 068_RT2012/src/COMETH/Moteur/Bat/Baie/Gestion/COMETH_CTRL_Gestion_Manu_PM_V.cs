@@ -221,11 +221,11 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
             switch (m_Type_GPM_Manu)
             {
                 case E_Type_GPM_Manu_SE_V.SE_AP_SDP:
-                    if (m_Saison == E_Saison.ETE)
+                    if (m_Saison == E_Saison.Refroidissement)
                         return 12;
-                    else if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS)
+                    else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
                         return 13;
-                    else if (m_Saison == E_Saison.HIVER)
+                    else if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
                     {
                         if (m_Topj_1_max < m_Temp_Op_Lim_Manu)
                             return 14;
@@ -235,11 +235,11 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                     break;
 
                 case E_Type_GPM_Manu_SE_V.SE_AP_DP:
-                    if (m_Saison == E_Saison.ETE)
+                    if (m_Saison == E_Saison.Refroidissement)
                         return 8;
-                    else if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS)
+                    else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
                         return 9;
-                    else if (m_Saison == E_Saison.HIVER)
+                    else if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
                     {
                         if (m_Topj_1_max < m_Temp_Op_Lim_Manu)
                             return 10;
@@ -249,11 +249,11 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                     break;
 
                 case E_Type_GPM_Manu_SE_V.SE_SP_DP:
-                    if (m_Saison == E_Saison.ETE)
+                    if (m_Saison == E_Saison.Refroidissement)
                         return 0;
-                    else if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS)
+                    else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
                         return 1;
-                    else if (m_Saison == E_Saison.HIVER)
+                    else if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
                     {
                         if (m_Topj_1_max < m_Temp_Op_Lim_Manu)
                             return 2;
@@ -263,11 +263,11 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                     break;
 
                 case E_Type_GPM_Manu_SE_V.ECLAIRAGE_ARTIFICIEL:
-                    if (m_Saison == E_Saison.ETE)
+                    if (m_Saison == E_Saison.Refroidissement)
                         return 4;
-                    else if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS)
+                    else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
                         return 5;
-                    else if (m_Saison == E_Saison.HIVER)
+                    else if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
                     {
                         if (m_Topj_1_max < m_Temp_Op_Lim_Manu)
                             return 6;
@@ -312,23 +312,23 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         {
             if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.SE_SO_SANS_PRESENCE)
             {
-                if (m_Saison == E_Saison.HIVER) { return 0; }
-                if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS) { return 1; }
-                if (m_Saison == E_Saison.ETE) { return 2; }
+                if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 0; }
+                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 1; }
+                if (m_Saison == E_Saison.Refroidissement) { return 2; }
             }
             if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.SE_SO_AVEC_PRESENCE)
             {
-                if (m_Saison == E_Saison.HIVER) { return 3; }
-                if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS) { return 4; }
-                if (m_Saison == E_Saison.ETE) { return 5; }
+                if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 3; }
+                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 4; }
+                if (m_Saison == E_Saison.Refroidissement) { return 5; }
             }
             if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.ECLAIRAGE_ARTIFICIEL)
             {
-                if (m_Saison == E_Saison.HIVER) { return 6; }
-                if (m_Saison == E_Saison.DEMI_SAISON_AUTOMNE || m_Saison == E_Saison.DEMI_SAISON_PRINTEMPS) { return 7; }
-                if (m_Saison == E_Saison.ETE) { return 8; }
+                if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 6; }
+                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 7; }
+                if (m_Saison == E_Saison.Refroidissement) { return 8; }
             }
-            throw new COMETH.Exceptions.SimulationException("Gestion Protection mobile PM2 :Cas non prévu");
+            throw new COMETH.SimulationException("Gestion Protection mobile PM2 :Cas non prévu");
         }
         #endregion Fonctions privées
     }

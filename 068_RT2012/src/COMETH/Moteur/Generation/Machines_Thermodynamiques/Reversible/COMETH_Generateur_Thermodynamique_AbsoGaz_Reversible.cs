@@ -116,7 +116,7 @@ namespace COMETH.Moteur.Generation.Machines_Thermodynamiques.Reversible
             // Gas goes under the generator's energy type and auxiliaries under electricity, each
             // multiplied by Rdim to scale the unit result to the installed size.
             Q_Cef_Ch[Id_En_Gen] = m_Generateur_Thermo_Chauffage.Pgaz_Cons_LR * Data.Rdim;
-            Q_Cef_Ch[RT_Types_Energies.Auxiliaires_Electrique] = m_Generateur_Thermo_Chauffage.Paux_LR * Data.Rdim;
+            Q_Cef_Ch[RT_Types_Energies.Electricite] = m_Generateur_Thermo_Chauffage.Paux_LR * Data.Rdim;
 
             int pasDeTempCourant = this.Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_fou_Ch[pasDeTempCourant] = m_Q_fou;
@@ -142,7 +142,7 @@ namespace COMETH.Moteur.Generation.Machines_Thermodynamiques.Reversible
             Calcul_Final_Donnees_Sortie(aQreq);
 
             Q_Cef_Fr[Id_En_Gen] = m_Generateur_Thermo_Refroidissement.Pgaz_Cons_LR * Data.Rdim;
-            Q_Cef_Fr[RT_Types_Energies.Auxiliaires_Electrique] = m_Generateur_Thermo_Refroidissement.Paux_LR * Data.Rdim;
+            Q_Cef_Fr[RT_Types_Energies.Electricite] = m_Generateur_Thermo_Refroidissement.Paux_LR * Data.Rdim;
 
             int pasDeTempCourant = this.Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_fou_Fr[pasDeTempCourant] = m_Q_fou;

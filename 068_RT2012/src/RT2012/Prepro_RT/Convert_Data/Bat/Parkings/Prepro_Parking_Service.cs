@@ -21,16 +21,16 @@ namespace RT2012.Prepro_RT.Convert_Data.Bat.Parkings
             // Any type other than open is treated as closed.
             lCOMETH_Data_Parking.Type_Parking = a_RT_Data_Parking.Type_Parking == E_Type_Parking.Type_parking_ouvert ? E_Type_Parking.Type_parking_ouvert : E_Type_Parking.Type_parking_ferme;
             // Note the inversion: OUI maps to 0 and every other value maps to 1.
-            lCOMETH_Data_Parking.Ex = a_RT_Data_Parking.Ex == RT_Oui_Non.OUI ? 0 : 1;
+            lCOMETH_Data_Parking.Ex = a_RT_Data_Parking.Ex == RT_Oui_Non.Oui ? 0 : 1;
             // Pec_ins is scaled by 1000 for the engine, e.g. 2.5 becomes 2500.
             lCOMETH_Data_Parking.Pec_ins = 1000 * a_RT_Data_Parking.Pec_ins;
-            lCOMETH_Data_Parking.IsParamEclJoDefaut = a_RT_Data_Parking.IsParamEclJoDefaut == RT_Oui_Non.OUI ? true : false;
-            lCOMETH_Data_Parking.IsParamEclHoDefaut = a_RT_Data_Parking.IsParamEclHoDefaut == RT_Oui_Non.OUI ? true : false;
-            lCOMETH_Data_Parking.IsParamEclHdDefaut = a_RT_Data_Parking.IsParamEclHdDefaut == RT_Oui_Non.OUI ? true : false;
-            lCOMETH_Data_Parking.IsParamEclPuisDefaut = a_RT_Data_Parking.IsParamEclPuisDefaut == RT_Oui_Non.OUI ? true : false;
-            lCOMETH_Data_Parking.IsVent = a_RT_Data_Parking.Vent == RT_Oui_Non.OUI ? true : false;
-            lCOMETH_Data_Parking.IsParamVentilationDefaut = a_RT_Data_Parking.IsParamVentilationDefaut == RT_Oui_Non.OUI ? true : false;
-            lCOMETH_Data_Parking.IsParamVentilationHabDefaut = a_RT_Data_Parking.IsParamVentilationHabDefaut == RT_Oui_Non.OUI ? true : false;
+            lCOMETH_Data_Parking.IsParamEclJoDefaut = a_RT_Data_Parking.IsParamEclJoDefaut == RT_Oui_Non.Oui ? true : false;
+            lCOMETH_Data_Parking.IsParamEclHoDefaut = a_RT_Data_Parking.IsParamEclHoDefaut == RT_Oui_Non.Oui ? true : false;
+            lCOMETH_Data_Parking.IsParamEclHdDefaut = a_RT_Data_Parking.IsParamEclHdDefaut == RT_Oui_Non.Oui ? true : false;
+            lCOMETH_Data_Parking.IsParamEclPuisDefaut = a_RT_Data_Parking.IsParamEclPuisDefaut == RT_Oui_Non.Oui ? true : false;
+            lCOMETH_Data_Parking.IsVent = a_RT_Data_Parking.Vent == RT_Oui_Non.Oui ? true : false;
+            lCOMETH_Data_Parking.IsParamVentilationDefaut = a_RT_Data_Parking.IsParamVentilationDefaut == RT_Oui_Non.Oui ? true : false;
+            lCOMETH_Data_Parking.IsParamVentilationHabDefaut = a_RT_Data_Parking.IsParamVentilationHabDefaut == RT_Oui_Non.Oui ? true : false;
             // Net must be at least 1. The check runs after the earlier fields are copied, but on
             // failure the object is never returned.
             if (a_RT_Data_Parking.Net < 1)
@@ -52,7 +52,7 @@ namespace RT2012.Prepro_RT.Convert_Data.Bat.Parkings
             E_Type_Plage_Horaire mtypePlageDwe = a_RT_Data_Parking.Type_PlagDwe;
             // Time ranges are converted only when the default parameters are not used. Otherwise
             // PlagOse and PlagOwe are left unassigned.
-            if (a_RT_Data_Parking.IsParamEclHoDefaut == RT_Oui_Non.NON)
+            if (a_RT_Data_Parking.IsParamEclHoDefaut == RT_Oui_Non.Non)
             {
                 if (mtypePlageOse == E_Type_Plage_Horaire.Plage_Horaire_Day_Ma)
                 {
@@ -89,7 +89,7 @@ namespace RT2012.Prepro_RT.Convert_Data.Bat.Parkings
                 }
             }
             // Detection ranges are converted only when their default parameters are not used.
-            if (a_RT_Data_Parking.IsParamEclHdDefaut == RT_Oui_Non.NON)
+            if (a_RT_Data_Parking.IsParamEclHdDefaut == RT_Oui_Non.Non)
             {
                 if (mtypePlageDse == E_Type_Plage_Horaire.Plage_Horaire_Day_Ma)
                 {

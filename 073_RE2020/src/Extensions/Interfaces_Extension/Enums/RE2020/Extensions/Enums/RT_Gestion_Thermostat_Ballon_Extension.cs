@@ -1,4 +1,3 @@
-using RentaRo.Interfaces;
 using RentaRo;
 using RE2020.Extensions.Interfaces_Extension.Enums;
 using System.Runtime.Serialization;

@@ -8,7 +8,7 @@ namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT
 	/// Reversible electric generator built from one heating part and one cooling part, both created
 	/// in the constructor, so neither is null unless a setter assigns null.
 	/// </summary>
-	internal class COMETH_Data_Generateur_Thermodynamique_Elec_Reversible : COMETH_Data_Generateur_Thermodynamique_Reversible
+	public class COMETH_Data_Generateur_Thermodynamique_Elec_Reversible : COMETH_Data_Generateur_Thermodynamique_Reversible
 	{
 		// Généralisé theta 29/10/2013
 		// Jeu de données thermodynamique Réversibles électires

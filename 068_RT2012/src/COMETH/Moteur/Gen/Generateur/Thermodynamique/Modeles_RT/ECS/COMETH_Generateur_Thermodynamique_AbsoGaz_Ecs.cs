@@ -73,7 +73,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Ecs {
             Calcul_Final_Donnees_Sortie(aQreq);
 
             Q_Cef_Ecs[Id_En_Gen] = m_Pgaz_Cons_LR * Data.Rdim;
-            Q_Cef_Ecs[RT_Types_Energies.Electricité] = gb;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] = gb;
             int lt_T_Simul = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[lt_T_Simul].Add(E_Fonction_Generateur.ECS, Q_Cef_Ecs);
             m_Data_Sortie_Generateur.O_Q_Cep[lt_T_Simul].AddToCep(E_Fonction_Generateur.ECS, Q_Cef_Ecs);

@@ -56,7 +56,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Froid {
             // Gas use at the chosen load ratio is scaled by Rdim so the consumption covers every
             // unit the generator represents.
             Q_Cef_Fr[Id_En_Gen] = m_Pgaz_Cons_LR * this.Data.Rdim;
-            Q_Cef_Fr[RT_Types_Energies.Electricité] = gb;
+            Q_Cef_Fr[RT_Types_Energies.Electricite] = gb;
             int lt_T_Simul = Cadenceur.T_Simul.Valeur;
             // The same consumption object feeds both final and primary energy for this time step
             // under the cooling function.

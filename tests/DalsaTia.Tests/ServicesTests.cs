@@ -1,0 +1,50 @@
+using System;
+using System.IO;
+using System.Linq;
+using DalsaTia.Models;
+using DalsaTia.Services;
+using LandaNia;
+using Xunit;
+
+namespace DalsaTia.Tests
+{
+    /// <summary>
+    /// The services behind the main window, run headless the way MainWindowViewModel chains them:
+    /// read Batiment.txt, calculate, search the units, write result.xml for the chosen one.
+    /// </summary>
+    public class ServicesTests
+    {
+        static readonly LuaService lua = new LuaService(new LuaRepository());
+
+        [Fact]
+        public void BatimentTxt_IsCalculated_AndTheChosenUnitIsWritten()
+        {
+            var io = new InputOutputService();
+            var calcul = new CalculService(lua, new HygrogeniusService());
+            string dossier = Path.Combine(Path.GetTempPath(), "dalsatia-test");
+            Directory.CreateDirectory(dossier);
+            string resultat = Path.Combine(dossier, "result.xml");
+
+            Etude etude = io.LireDonneesEntrees(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Batiment.txt"));
+            Assert.Equal(2, etude.Logements.Count);
+            Assert.Equal(0, calcul.RealiseCalculs(etude));
+            var caissons = calcul.Rechercher(etude);
+            Assert.NotEmpty(caissons);
+
+            etude.Caisson = caissons[0];
+            Assert.True(io.EcrireDonneesSorties(etude, resultat));
+            string xml = File.ReadAllText(resultat);
+            Assert.Contains(caissons[0].Nom, xml);
+            Directory.Delete(dossier, true);
+        }
+
+        [Fact]
+        public void MalformedDwellingLine_GivesNoStudy()
+        {
+            string fichier = Path.Combine(Path.GetTempPath(), "dalsatia-malforme.txt");
+            File.WriteAllText(fichier, "HYGROB;3;11;5;2;120;0;0;0;0\nT2;0;1;1;0;4\nT3;0;un;1;0;6\n");
+            Assert.Null(new InputOutputService().LireDonneesEntrees(fichier));
+            File.Delete(fichier);
+        }
+    }
+}

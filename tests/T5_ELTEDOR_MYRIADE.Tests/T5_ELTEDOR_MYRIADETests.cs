@@ -1,0 +1,95 @@
+using System;
+using System.Collections.Generic;
+using RT2012.Extensions;
+using RT2012.Extensions.Tests;
+using Xunit;
+using Faux = RT2012.Plugins.Tests.Faux<RT2012.Extensions.IMoteur_Ventilation_Mecanique>;
+
+namespace T5_ELTEDOR_MYRIADE.Tests
+{
+    public class T5_ELTEDOR_MYRIADETests
+    {
+        // The storage tank source of the gas heat pumps: 300 l in five zones, declared losses
+        // 2 W/K, the heat pumps return it 5 K colder, plain water, no recovery (ventilation, grey water or
+        // mains water).
+        const string Source =
+            "<T5_ELTEDOR_MYRIADE><Index>8</Index><Name>Ballon source</Name><Delta_Theta_Evap_Ch>5</Delta_Theta_Evap_Ch>" +
+            "<Is_eau_glycolee>0</Is_eau_glycolee><V_tot>300</V_tot><UA_s>2</UA_s><Theta_Max>60</Theta_Max>" +
+            "<Is_recup_eau_de_ville>0</Is_recup_eau_de_ville><Is_recup_ventilation>0</Is_recup_ventilation><Type_recup_EG>0</Type_recup_EG>" +
+            "</T5_ELTEDOR_MYRIADE>";
+
+        /// <summary>The gas heat pump drawing on the tank (stand-in for the engine's generator).</summary>
+        class Pac : IMoteur_Generateur_Thermodynamique
+        {
+            public NORBEMEX_Data_Generateur Data { get; set; }
+            public double Theta_amb { get; set; }
+            public double Qrest { get; set; }
+            public double Phi_vc { get; set; }
+            public double Qprelec { get; set; }
+            public double Waux_Pro { get; set; }
+            public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Gaz; } }
+            public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.ECS; } }
+            public double Pmax { get; set; }
+            public double Q_cons { get; set; }
+            public double Taux_Charge { get; set; }
+            public double Q_fou { get; set; }
+            public IMoteur_Source_Amont Source_Amont { get; set; }
+            public double Theta_amont { get; set; }
+            public double Waux_Am { get; set; }
+            public double Phi_Rejet { get; set; }
+        }
+
+        static IMoteur_Source_Amont_Extension Cree(Pac pac, Horloge horloge)
+        {
+            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Source);
+            IMoteur_Source_Amont_Extension source = HoteExtensions.CreeMoteur<IMoteur_Source_Amont_Extension>(data);
+            source.Data = (NORBEMEX_Data_Source_Amont)data;
+            HoteExtensions.AjouteEntrees(source, horloge);
+            source.VMC_DF_SF_Extraction = Faux.Cree(new Dictionary<string, object>());
+            source.Generateurs_Thermodynamiques_connectes = new List<IMoteur_Generateur_Thermodynamique> { pac };
+            source.Initialise();
+            return source;
+        }
+
+        [Fact]
+        public void Project_elements_read_as_the_six_data_classes_of_the_suite()
+        {
+            Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Data",
+                HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Source).GetType().FullName);
+            Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Ballon_Data",
+                HoteExtensions.LitDonnee("ObtientTypeDataProductionStockage", "<T5_ELTEDOR_MYRIADE_Ballon><Index>1</Index></T5_ELTEDOR_MYRIADE_Ballon>").GetType().FullName);
+            Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_ECS_Data",
+                HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", "<T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_ECS><Index>2</Index></T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_ECS>").GetType().FullName);
+            Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_DS_Data",
+                HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", "<T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_DS><Index>3</Index></T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_DS>").GetType().FullName);
+            Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_ECS_Data",
+                HoteExtensions.LitDonnee("ObtientTypeDataSourceBallonAppoint", "<T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_ECS><Index>4</Index></T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_ECS>").GetType().FullName);
+            object ds = HoteExtensions.LitDonnee("ObtientTypeDataSourceBallonAppoint", "<T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_DS><Index>5</Index></T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_DS>");
+            Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_DS_Data", ds.GetType().FullName);
+            Assert.Equal(RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS, ((NORBEMEX_Data_Generateur)ds).Id_Fou_Gen);
+        }
+
+        [Fact]
+        public void Heat_pump_draw_cools_the_tank_it_takes_its_upstream_temperature_from()
+        {
+            Horloge horloge = new Horloge();
+            // The pump takes 1000 W from the tank (a negative rejection).
+            Pac pac = new Pac { Phi_Rejet = -1000 };
+            IMoteur_Source_Amont_Extension source = Cree(pac, horloge);
+
+            // At the start all five 60 l zones are at 10 °C; the upper three can give down to -5 °C.
+            Assert.Equal(1.163 * 3 * 60 * (10 + 5), source.Calcul_Puissance_Fournie_Maximale(1, 1, RT_Types_Fonctionnements_Generateur.ECS), 9);
+
+            horloge.Heure(0);
+            ((Sortie<RT_Jour>)horloge.Jsem).Valeur = RT_Jour.Lundi;
+            source.Init_OnNewHour(this, EventArgs.Empty);
+            source.Run_Temp_Amont();
+
+            // 1000 Wh taken from 300 l: the mean tank temperature falls by 1000 / (300 × 1.163) K;
+            // the pumps see the mean of the tank before and after the hour.
+            double attendu = 10 - 1000 / (2 * 300 * 1.163);
+            Assert.Equal(attendu, source.Theta_Amont_Gnr, 9);
+            Assert.Equal(attendu, pac.Theta_amont, 9);
+        }
+    }
+}

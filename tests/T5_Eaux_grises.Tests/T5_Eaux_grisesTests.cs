@@ -1,0 +1,85 @@
+using System;
+using System.Collections.Generic;
+using RT2012.Extensions;
+using RT2012.Extensions.Tests;
+using Xunit;
+
+namespace T5_Eaux_grises.Tests
+{
+    public class T5_Eaux_grisesTests
+    {
+        /// <summary>The grey-water heat pump drawing on the tank (stand-in for the engine's generator).</summary>
+        class Pac : IMoteur_Generateur_Thermodynamique
+        {
+            public NORBEMEX_Data_Generateur Data { get; set; }
+            public double Theta_amb { get; set; }
+            public double Qrest { get; set; }
+            public double Phi_vc { get; set; }
+            public double Qprelec { get; set; }
+            public double Waux_Pro { get; set; }
+            public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Electricite; } }
+            public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.ECS; } }
+            public double Pmax { get; set; }
+            public double Q_cons { get; set; }
+            public double Taux_Charge { get; set; }
+            public double Q_fou { get; set; }
+            public IMoteur_Source_Amont Source_Amont { get; set; }
+            public double Theta_amont { get; set; }
+            public double Waux_Am { get; set; }
+            public double Phi_Rejet { get; set; }
+        }
+
+        [Fact]
+        public void Project_elements_read_as_the_four_grey_water_data_classes()
+        {
+            object generateur = HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon",
+                "<T5_Generateur_Thermodynamique_Elec_Eaux_grises><Index>1</Index></T5_Generateur_Thermodynamique_Elec_Eaux_grises>");
+            object ballon = HoteExtensions.LitDonnee("ObtientTypeDataProductionStockage",
+                "<T5_BELDAVIO_PACF7_Ballon_stockage><Index>2</Index></T5_BELDAVIO_PACF7_Ballon_stockage>");
+            object source = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont",
+                "<T5_BELDAVIO_PACF7_Source_Amont><Index>3</Index></T5_BELDAVIO_PACF7_Source_Amont>");
+            object ers = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont",
+                "<T5_SELRAREL_ERS_Source_Amont><Index>4</Index></T5_SELRAREL_ERS_Source_Amont>");
+
+            Assert.Equal("T5_Eaux_grises.T5_Generateur_Thermodynamique_Elec_Eaux_grises_Data", generateur.GetType().FullName);
+            Assert.Equal("T5_Eaux_grises.T5_BELDAVIO_PACF7_Ballon_stockage_Data", ballon.GetType().FullName);
+            Assert.Equal("T5_Eaux_grises.T5_BELDAVIO_PACF7_Source_Amont_Data", source.GetType().FullName);
+            Assert.Equal("T5_Eaux_grises.T5_SELRAREL_ERS_Data", ers.GetType().FullName);
+            Assert.Equal(4, ((IRT_Data_Source_Amont)ers).Index);
+            // The heat pump engine is found under its generator contract and serves DHW.
+            Assert.IsAssignableFrom<IMoteur_Service_ECS>(HoteExtensions.CreeMoteur<IMoteur_Generateur_Extension>(generateur));
+        }
+
+        [Fact]
+        public void Tank_temperature_sets_the_heat_pump_inlet_through_the_exchanger()
+        {
+            // A 1000 l recovery tank, default losses, fed by no group (no grey water this hour).
+            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont",
+                "<T5_BELDAVIO_PACF7_Source_Amont><Index>3</Index><V_tot_GW>1000</V_tot_GW><Statut_donnee_UA_s_GW>1</Statut_donnee_UA_s_GW></T5_BELDAVIO_PACF7_Source_Amont>");
+            IMoteur_Source_Amont_Extension source = HoteExtensions.CreeMoteur<IMoteur_Source_Amont_Extension>(data);
+            source.Data = (NORBEMEX_Data_Source_Amont)data;
+            Horloge horloge = new Horloge();
+            HoteExtensions.AjouteEntrees(source, horloge);
+            source.Generateurs_Thermodynamiques_connectes = new List<IMoteur_Generateur_Thermodynamique>();
+            Pac pac = new Pac();
+            source.Generateurs_Thermodynamiques_connectes.Add(pac);
+            source.Initialise();
+            try
+            {
+                horloge.Heure(0);
+                ((Sortie<RT_Jour>)horloge.Jsem).Valeur = RT_Jour.Lundi;
+                source.Init_OnNewHour(this, EventArgs.Empty);
+                source.Run_Temp_Amont();
+
+                // The tank starts at 32 °C; the exchanger's hot side is (32 + 10) / 5 and the pump
+                // sees the mean of the tank and that.
+                Assert.Equal(32.0, source.Theta_Amont_Gnr, 9);
+                Assert.Equal((32.0 + (32.0 + 10) / 5) / 2, pac.Theta_amont, 9);
+            }
+            finally
+            {
+                source.Termine(this, EventArgs.Empty);
+            }
+        }
+    }
+}

@@ -1,0 +1,49 @@
+using System;
+using System.Reflection;
+using Xunit;
+
+namespace T5_SELRAREL_ERS.Tests
+{
+    public class EauxgrisesTests
+    {
+        const BindingFlags Interne = BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public;
+
+        static object Cree(Type type)
+        {
+            return Activator.CreateInstance(type, true);
+        }
+
+        static void Ecrit(object objet, string nom, object valeur)
+        {
+            objet.GetType().GetProperty(nom, Interne).SetValue(objet, valeur, null);
+        }
+
+        static object Champ(object objet, string nom)
+        {
+            return objet.GetType().GetField(nom, Interne).GetValue(objet);
+        }
+
+        [Fact]
+        public void Hourly_draw_follows_the_weekly_volume_the_profiles_and_the_thermostatic_mixers()
+        {
+            // One continuous-service restaurant group (usage 16) with one emitter of 10 units whose
+            // taps all have thermostatic mixers (5 % saved).
+            Eauxgrises ecs = (Eauxgrises)Cree(typeof(Eauxgrises));
+            groupe groupe = (groupe)Cree(typeof(groupe));
+            Ecrit(groupe, "Usage", Eauxgrises.E_Usage_zone.Restauration_continue);
+            Ecrit(groupe, "SURT", 200.0);
+            emetteur_ECS emetteur = new emetteur_ECS { Rat_em_e = 1, nu_gr_em_e = 10, part_em_e_mitigeur_thermo = 1 };
+            ((System.Collections.IList)groupe.GetType().GetProperty("Emetteur_ECS_Collection", Interne).GetValue(groupe, null)).Add(emetteur);
+            ecs.Groupe_Collection.Add(groupe);
+
+            // Wednesday (3), 9 h, first week of January.
+            double volume = (double)typeof(Eauxgrises).GetMethod("calcul_ECS", Interne).Invoke(ecs, new object[] { 9, 3, 1, 1 });
+
+            double[,,] ah = (double[,,])Champ(ecs, "ah");
+            double[,,] f_cor_sem = (double[,,])Champ(ecs, "f_cor_sem");
+            double attendu = 189 * 10 * 0.95 * ah[16, 3, 10] * f_cor_sem[16, 1, 1];
+            Assert.True(attendu > 0);
+            Assert.Equal(attendu, volume, 9);
+        }
+    }
+}

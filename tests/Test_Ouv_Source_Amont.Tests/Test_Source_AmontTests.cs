@@ -1,0 +1,86 @@
+using System;
+using System.Collections.Generic;
+using RT2012.Extensions;
+using RT2012.Extensions.Tests;
+using Xunit;
+
+namespace Test_Ouv_Source_Amont.Tests
+{
+    public class Test_Source_AmontTests
+    {
+        // A grey-water tank of 2 exchange elements, 300 l settler, 200 l exchanger, fed by one group
+        // (usage 25, airport: no weekly DHW volume, so no draw) with one emitter.
+        const string Projet =
+            "<Test_Source_Amont><ECS_EG>25 100 1 1 1 0 0 0 1 1</ECS_EG><Index>4</Index><Name>Cuve ERS</Name>" +
+            "<Nb_element>2</Nb_element><V_dec>300</V_dec><V_ech>200</V_ech></Test_Source_Amont>";
+
+        /// <summary>The heat pump drawing on the tank (stand-in for the engine's generator).</summary>
+        class Pac : IMoteur_Generateur_Thermodynamique
+        {
+            public NORBEMEX_Data_Generateur Data { get; set; }
+            public double Theta_amb { get; set; }
+            public double Qrest { get; set; }
+            public double Phi_vc { get; set; }
+            public double Qprelec { get; set; }
+            public double Waux_Pro { get; set; }
+            public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Electricite; } }
+            public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.ECS; } }
+            public double Pmax { get; set; }
+            public double Q_cons { get; set; }
+            public double Taux_Charge { get; set; }
+            public double Q_fou { get; set; }
+            public IMoteur_Source_Amont Source_Amont { get; set; }
+            public double Theta_amont { get; set; }
+            public double Waux_Am { get; set; }
+            public double Phi_Rejet { get; set; }
+        }
+
+        class PacData : NORBEMEX_Data_Generateur
+        {
+            public int Index { get; set; }
+            public string Name { get; set; }
+            public int Rdim { get; set; }
+            public E_Id_Fluide Id_Fl_Aval { get { return E_Id_Fluide.Eau; } }
+            public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.ECS; } }
+        }
+
+        [Fact]
+        public void Project_element_reads_as_the_grey_water_tank()
+        {
+            IRT_Data_Source_Amont data = (IRT_Data_Source_Amont)HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Projet);
+
+            Assert.Equal("Test_Ouv_Source_Amont.Test_Source_Amont_Data", data.GetType().FullName);
+            Assert.Equal(4, data.Index);
+            Assert.Equal(RT_Type_Fluide.Eau, data.Id_Fl_Amont);
+        }
+
+        [Fact]
+        public void Tank_cools_by_its_losses_and_the_heat_pump_draw()
+        {
+            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Projet);
+            IMoteur_Source_Amont_Extension source = HoteExtensions.CreeMoteur<IMoteur_Source_Amont_Extension>(data);
+            source.Data = (NORBEMEX_Data_Source_Amont)data;
+            Horloge horloge = new Horloge();
+            HoteExtensions.AjouteEntrees(source, horloge);
+            source.Initialise();
+            Pac pac = new Pac { Data = new PacData { Rdim = 1 }, Pmax = 1000, Taux_Charge = 0.5, Theta_amb = 20 };
+            source.Generateurs_Thermodynamiques_connectes.Add(pac);
+
+            horloge.Heure(0);
+            ((Sortie<RT_Jour>)horloge.Jsem).Valeur = RT_Jour.Lundi;
+            source.Init_OnNewHour(this, EventArgs.Empty);
+            source.Run_Conso_Aux(0, 0, 0, new List<IMoteur_Generateur>());
+            source.Run_Temp_Amont();
+
+            // No draw: the exchanger (33 °C) loses 1.6 × 2 × 13 W to the room and gives 500 W
+            // (1000 W × 0.5) to the pump; the pump sees the mean over the hour less the approach.
+            double theta_ech = 33 - (3.2 * 13 + 500) / (1.163 * 200);
+            double attendu = (33 + theta_ech) / 2 - 500 / (170.0 * 2);
+            Assert.Equal(attendu, source.Theta_Amont_Gnr, 9);
+            Assert.Equal(attendu, pac.Theta_amont, 9);
+            // The maximum power: the heat stored above 8 °C in the exchanger (about 5200 W) capped at
+            // 2000 W per element.
+            Assert.Equal(4000.0, source.Calcul_Puissance_Fournie_Maximale(1, 3, RT_Types_Fonctionnements_Generateur.ECS), 9);
+        }
+    }
+}
