@@ -116,7 +116,7 @@ namespace FendeVio
                 doc.Save(DBPath);
 
                 // launch gbxml2db tool
-                String DBConverter = SyraTixPanel.GetDBProgramFolder() + "\\Lib\\gbXML2dsb.exe";
+                String DBConverter = Path.Combine(SyraTixPanel.GetDBProgramFolder(), "Lib", "gbXML2dsb.exe");
                 // Both paths are quoted because titles and temp folders can contain spaces; the
                 // process is not awaited, so success means only that it launched.
                 Process.Start(DBConverter, "\"" + RevitPath + "\" \"" + DBPath + "\"");

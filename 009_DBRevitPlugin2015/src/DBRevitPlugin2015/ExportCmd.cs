@@ -112,7 +112,7 @@ namespace DBRevitPlugin2015
                 doc1.Save(dbXMLFile);
 
                 // launch gbXml2dsb converter
-                var program = SyraTixPanel.GetDBProgramFolder() + @"\Lib\gbXML2dsb.exe";
+                var program = Path.Combine(SyraTixPanel.GetDBProgramFolder(), "Lib", "gbXML2dsb.exe");
                 // Both paths are quoted because the temp folder and the document title may contain
                 // spaces.
                 var parameters = "\"" + gbXMLFile + "\" \"" + dbXMLFile + "\"";

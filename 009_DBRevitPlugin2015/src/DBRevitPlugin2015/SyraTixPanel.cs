@@ -1,6 +1,5 @@
 using System;
 using System.IO;
-using System.Windows.Controls;
 using System.Windows.Media.Imaging;
 using Autodesk.Revit.Attributes;
 using Autodesk.Revit.UI;
