@@ -17,6 +17,7 @@ using RT2012.Prepro_RT;
 using RT2012.Simu;
 using RT2012.Sortie;
 using COMETH;
+using static COMETH.COMETH_Status;
 
 namespace RT2012
 {

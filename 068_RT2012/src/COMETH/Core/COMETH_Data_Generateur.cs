@@ -16,7 +16,7 @@ namespace COMETH
     public class COMETH_Data_Generateur : COMETH_Data_Input_Base, IData_Service_Chauffage, NORBEMEX_Data_Generateur, IData_Service_ECS, IData_Service_Refroidissement
     {
         public int Id_Parent_Production_Stockage { get; set; }
-        public E_Id_En_Gen Id_En_Gen { get; set; }
+        public RT_Types_Energies Id_En_Gen { get; set; }
         public E_Id_Fluide Id_Fl_Aval { get; set; }
         public int Nb_Temp_Aval { get; set; }
         public double[] Val_Temp_Aval { get; set; }

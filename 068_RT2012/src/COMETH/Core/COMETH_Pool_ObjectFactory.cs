@@ -30,7 +30,7 @@ namespace COMETH
         /// Gets the extensions manager.
         /// </summary>
         /// <returns>ObjectFactory.</returns>
-        /// <exception cref="COMETH.Exceptions.SimulationException"></exception>
+        /// <exception cref="COMETH.SimulationException"></exception>
         public static ObjectFactory get_ExtensionsManager(int managedThreadId)
         {
             if (_map == null)

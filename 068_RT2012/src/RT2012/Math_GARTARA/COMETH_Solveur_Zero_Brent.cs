@@ -135,7 +135,7 @@ namespace RT2012.Math_GARTARA
                 i++;
                 if (i == 100 || double.IsNaN(m_a[0]) == true)
                 {
-                    throw new COMETH.Exceptions.SimulationException("Un paramétrage incohérent rend le calcul impossible sur une des zones du projet.\n"+
+                    throw new COMETH.SimulationException("Un paramétrage incohérent rend le calcul impossible sur une des zones du projet.\n"+
                     "Il peut s'agir d'un déséquilibre important des paramètres de débits repris et soufflé non-compensé par une perméabilité suffisante et des entrées d'air ou de valeurs de paramètres d'inertie aberrantes.\n"+
                     " Vérifier votre saisie.\n" +
                     this.m_CallerMsg);
@@ -143,7 +143,7 @@ namespace RT2012.Math_GARTARA
 
 
                 m_xmin += Math.Sign(m_b[1]) * m_Param_Recherche_Interval;
-                if (double.IsNaN(m_a[0])== true ) throw new COMETH.Exceptions.SimulationException("Une erreur de convergence est levée !");
+                if (double.IsNaN(m_a[0])== true ) throw new COMETH.SimulationException("Une erreur de convergence est levée !");
 
 
 

@@ -15,6 +15,12 @@ namespace RT2012.Meteo
             }
         }
         //------------------------------------------
+        // The year of the station, 8760 hours: file H3_Marignane.txt.gz (see COMETH_Matrice_Meteo_Fichier).
+        public COMETH_Matrice_Meteo_THC2012_13054001_Bouches_du_Rhone()
+        {
+            m_Matrice_Meteo = COMETH_Matrice_Meteo_Fichier.Lire("H3_Marignane", 8760, 10);
+        }
+        //------------------------------------------
         ~COMETH_Matrice_Meteo_THC2012_13054001_Bouches_du_Rhone()
         {
             m_Matrice_Meteo = null;

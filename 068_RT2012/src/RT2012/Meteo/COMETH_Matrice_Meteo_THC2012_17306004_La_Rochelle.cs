@@ -15,6 +15,12 @@ namespace RT2012.Meteo
             }
         }
         //------------------------------------------
+        // The year of the station, 8760 hours: file H2b_La_Rochelle.txt.gz (see COMETH_Matrice_Meteo_Fichier).
+        public COMETH_Matrice_Meteo_THC2012_17306004_La_Rochelle()
+        {
+            m_Matrice_Meteo = COMETH_Matrice_Meteo_Fichier.Lire("H2b_La_Rochelle", 8760, 10);
+        }
+        //------------------------------------------
         ~COMETH_Matrice_Meteo_THC2012_17306004_La_Rochelle()
         {
             m_Matrice_Meteo = null;

@@ -15,6 +15,12 @@ namespace RT2012.Meteo
             }
         }
         //------------------------------------------
+        // The year of the station, 8760 hours: file H2a_Rennes.txt.gz (see COMETH_Matrice_Meteo_Fichier).
+        public COMETH_Matrice_Meteo_THC2012_35202001_Rennes()
+        {
+            m_Matrice_Meteo = COMETH_Matrice_Meteo_Fichier.Lire("H2a_Rennes", 8760, 10);
+        }
+        //------------------------------------------
         ~COMETH_Matrice_Meteo_THC2012_35202001_Rennes()
         {
             m_Matrice_Meteo = null;

@@ -15,6 +15,12 @@ namespace RT2012.Meteo
             }
         }
         //------------------------------------------
+        // The year of the station, 8760 hours: file H1c_Macon.txt.gz (see COMETH_Matrice_Meteo_Fichier).
+        public COMETH_Matrice_Meteo_THC2012_71105001_Macon()
+        {
+            m_Matrice_Meteo = COMETH_Matrice_Meteo_Fichier.Lire("H1c_Macon", 8760, 10);
+        }
+        //------------------------------------------
         ~COMETH_Matrice_Meteo_THC2012_71105001_Macon()
         {
             m_Matrice_Meteo = null;

@@ -35,6 +35,7 @@ using COMETH.Data.Sortie.Dis.Data_Distribution;
 using COMETH.Data.Sortie.Gen.Data_Boucle_Solaire;
 using COMETH.Moteur.Gen.Generateur;
 using COMETH;
+using static COMETH.COMETH_Status;
 
 
 

@@ -215,7 +215,7 @@ namespace RT2012.Prepro_RT
             // sub-generators built above.
             lCOMETH_Generateur_Thermodynamique_Reversible.Pn_Gen = 0;
             lCOMETH_Generateur_Thermodynamique_Reversible.Ret_Gnr = 0.6;
-            lCOMETH_Generateur_Thermodynamique_Reversible.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Thermodynamique;
+            lCOMETH_Generateur_Thermodynamique_Reversible.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement;
 
             // The reversible record keeps only two downstream temperatures: the first from the
             // cooling generator and the last from the heating generator. Nb_Temp_Aval is set to 2

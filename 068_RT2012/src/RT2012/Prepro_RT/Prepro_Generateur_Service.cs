@@ -262,7 +262,7 @@ namespace RT2012.Prepro_RT
                 if (a_RT_Data_Generateur_Reseau_Chaleur.Id_Fou_Gen != RT2012.Extensions.Enums.E_Id_FouGen_Mod3.Refroidissement)
                     throw new RT2012.Extensions.InputDataException("L'Id_Fou_Gen du réseau de froid doit être Refroidissement");
 
-                data_gen_instant.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Froid;
+                data_gen_instant.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Refroidissement;
                 data_gen_instant.B_ss = 0;
                 data_gen_instant.D_ss = 0;
                 data_gen_instant.Theta_prs = 0;

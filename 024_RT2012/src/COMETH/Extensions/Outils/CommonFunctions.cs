@@ -157,8 +157,8 @@ namespace COMETH.Extensions.Outils
                 default:
                     break;
             }
-            // Returns the root ENTREE_DONNEES element; callers read the USAGE attributes and ZONE
-            // children from it.
+            // Returns the root <scenario> element; Prepro_Scenario_RT.From_Xml reads its nom,
+            // occupation, consigne, ecs and local_collection children.
             XElement myScenarioXML = XElement.Parse(myScenario);
 
             return myScenarioXML;

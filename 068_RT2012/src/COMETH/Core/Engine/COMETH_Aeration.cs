@@ -3,6 +3,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using RentaRo;
+using RT2012;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using System;

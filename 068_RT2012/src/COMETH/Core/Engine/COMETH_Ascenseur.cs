@@ -92,7 +92,7 @@ namespace COMETH {
                 m_Pti = Pman(E_Etat_Ascenseur.Immobile) + (Data.Netage + 1) * (Pboutonpal(E_Etat_Ascenseur.Immobile) + Pindpal(E_Etat_Ascenseur.Immobile)) + Pfrein(E_Etat_Ascenseur.Immobile) + m_Pveilleporte + Pindcab(E_Etat_Ascenseur.Immobile) + m_Pec + Palarm(E_Etat_Ascenseur.Immobile);
             }
             // vérification de la configuration de veille
-            if ((m_Pti - m_dP1 - m_dP2) < 0) throw new Exceptions.SimulationException("données incompatibles la puissance de veille après le second décrement de puissance ne pas pas être négative");
+            if ((m_Pti - m_dP1 - m_dP2) < 0) throw new COMETH.SimulationException("données incompatibles la puissance de veille après le second décrement de puissance ne pas pas être négative");
         }
         #endregion
 
@@ -426,7 +426,7 @@ namespace COMETH {
                 // Throws unless exactly one connected zone has this index.
                 var zone_connect = Data.ZonesConnect.Single(n => n.Index == zone_sortie.Index);
                 // Split by useful-mass share. The += lets several lifts add into the same zone.
-                zone_sortie.O_Wascenseurs[i] += m_Data_Sortie_Ascenseur.O_Pcab[i] * zone_connect.Masses_Utiles.Sum() / ms;
+                zone_sortie.O_Pcab[i] += m_Data_Sortie_Ascenseur.O_Pcab[i] * zone_connect.Masses_Utiles.Sum() / ms;
             }
         }
         #endregion

@@ -53,7 +53,7 @@ namespace COMETH
 			// in that mode.
 			if (aAssemblage_Ballon.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
 			{
-				throw new Exceptions.SimulationException("Le ballon base & appoint séparé stockage ne fonctionne pas en mode chauffage et ECS");
+				throw new COMETH.SimulationException("Le ballon base & appoint séparé stockage ne fonctionne pas en mode chauffage et ECS");
 			}
 
 			m_Data_Sortie_Assemblage_Ballon_Autre = aData_Sortie_Assemblage_Ballon_Autre;
@@ -163,7 +163,7 @@ namespace COMETH
 
 			//Calcul des consommations auxiliaires
 			m_Waux_Pro += m_Assemblage_Ballon_Generique.Waux;
-			Q_Cef_Ecs[E_Id_En_Gen.Electricite] += m_Waux_Pro;
+			Q_Cef_Ecs[RT_Types_Energies.Electricite] += m_Waux_Pro;
 
 			// Delivered heat is demand minus unmet demand. For example, 5 requested with 1.2 unmet
 			// gives 3.8.
@@ -213,7 +213,7 @@ namespace COMETH
 			// A count above 168, i.e. a 169th hour, throws unless a sensitivity study is running.
 			if (!Cadenceur.IsEtudeSensibilite && m_Assemblage_Ballon_Generique.Data_Sortie_Assemblage_Ballon_Generique.O_Nbh_Ap_Temp_sto_insuff[index_h] > 168)
 			{
-				throw new Exceptions.SimulationException("Sur les 168 dernières heures, le ballon n'a jamais atteint sa température de consigne)");
+				throw new COMETH.SimulationException("Sur les 168 dernières heures, le ballon n'a jamais atteint sa température de consigne)");
 			}
 		}
 

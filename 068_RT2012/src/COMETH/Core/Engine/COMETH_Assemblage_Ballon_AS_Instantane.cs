@@ -50,7 +50,7 @@ namespace COMETH
 
 			if (aAssemblage_Ballon.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
 			{
-				throw new Exceptions.SimulationException("Le ballon base et appoint séparé instantané ne fonctionne pas en mode chauffage et ECS");
+				throw new COMETH.SimulationException("Le ballon base et appoint séparé instantané ne fonctionne pas en mode chauffage et ECS");
 			}
 
 			m_Data_Sortie_Assemblage_Ballon_AS_Instantane = aData_Sortie_Assemblage_Ballon_AS_Instantane;
@@ -135,7 +135,7 @@ namespace COMETH
 
 			//Calcul des consommations auxiliaires
 			m_Waux_Pro += m_Assemblage_Ballon_Generique.Waux;
-			Q_Cef_Ecs[E_Id_En_Gen.Electricite] += m_Waux_Pro;
+			Q_Cef_Ecs[RT_Types_Energies.Electricite] += m_Waux_Pro;
 
 			// Unmet demand is read after the base generator step. Delivered heat is demand minus
 			// it: for example, 4 requested with 0.5 unmet gives 3.5.

@@ -256,10 +256,10 @@ namespace COMETH
             m_theta_ee = m_theta_m + m_p_sol / (2.0 * m_mCp);
             m_theta_se = m_theta_m - m_p_sol / (2.0 * m_mCp);
 
-            Q_Cef_Ecs[E_Id_En_Gen.Electricite] = m_p_p;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] = m_p_p;
             m_Waux = m_p_p;
             m_Pthrecact = m_p_sol;
-            gk = m_p_p;
+            m_Waux_Pro = m_p_p;
 
             m_Rat_Fonct_ECS = 1;
 
@@ -298,7 +298,7 @@ namespace COMETH
                 }
                 else
                 {
-                    throw new Core.Exceptions.SimulationException($"La boucle solaire ne connait pas ce mode de fonctionnement générateur");
+                    throw new COMETH.SimulationException($"La boucle solaire ne connait pas ce mode de fonctionnement générateur");
                 }
             }
         }
@@ -361,7 +361,7 @@ namespace COMETH
             Calcul_Puissance_Solaire_Intermediaire();
             Calcul_Puissance_Solaire();
 
-            Q_Cef_Ch[E_Id_En_Gen.Electricite] = m_p_p;
+            Q_Cef_Ch[RT_Types_Energies.Electricite] = m_p_p;
             m_Waux = m_p_p;
 
             Calcul_Pertes_vers_Ambiance();
@@ -373,7 +373,7 @@ namespace COMETH
             m_theta_se = m_theta_m - m_p_sol / (2.0 * m_mCp);
 
             m_Pthrecact = m_p_sol;
-            gk = m_p_p;
+            m_Waux_Pro = m_p_p;
             m_Q_fou = m_p_sol;
             m_Q_rest = Math.Max(aQreq - m_Q_fou, 0);
 

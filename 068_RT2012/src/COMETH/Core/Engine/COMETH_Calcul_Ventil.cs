@@ -3,6 +3,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using RentaRo;
+using RT2012;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using System;
@@ -53,7 +54,7 @@ namespace COMETH
         /// A NaN total means the balance could not be computed. The simulation stops here with a
         /// message to the user instead of carrying the NaN into later hours.
         /// </summary>
-        public double Debit_Massique_Total { get => m_Debit_Massique_Total; set { if (double.IsNaN(value)) throw new Exceptions.SimulationException("Un paramétrage incohérent rend le calcul impossible sur une des zones du projet.\nIl peut s'agir d'un déséquilibre important des paramètres de débits repris et soufflé non-compensé par une perméabilité suffisante et des entrées d'air ou de valeurs de paramètres d'inertie aberrantes.\n Vérifier votre saisie.\n"); m_Debit_Massique_Total = value; } }
+        public double Debit_Massique_Total { get => m_Debit_Massique_Total; set { if (double.IsNaN(value)) throw new COMETH.SimulationException("Un paramétrage incohérent rend le calcul impossible sur une des zones du projet.\nIl peut s'agir d'un déséquilibre important des paramètres de débits repris et soufflé non-compensé par une perméabilité suffisante et des entrées d'air ou de valeurs de paramètres d'inertie aberrantes.\n Vérifier votre saisie.\n"); m_Debit_Massique_Total = value; } }
 
         public double Pib
         {

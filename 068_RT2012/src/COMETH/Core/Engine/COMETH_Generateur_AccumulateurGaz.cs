@@ -65,9 +65,9 @@ namespace COMETH
 
             Q_Cef_Ecs[Id_En_Gen] = m_Q_cons; //passage en J
 
-            // If Id_En_Gen is electricity, gk is added to the consumption just written rather than
+            // If Id_En_Gen is electricity, m_Waux_Pro is added to the consumption just written rather than
             // replacing it.
-            Q_Cef_Ecs[E_Id_En_Gen.Electricite] += gk;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] += m_Waux_Pro;
 
             //Restitution des totaux sur la période
             int iTsmd = Cadenceur.T_Simul.Valeur;

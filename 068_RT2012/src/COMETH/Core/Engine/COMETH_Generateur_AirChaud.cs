@@ -56,7 +56,7 @@ namespace COMETH
 
             Q_Cef_Ch[Id_En_Gen] = m_Q_cons; //passage en J
 
-            Q_Cef_Ch[E_Id_En_Gen.Electricite] += gk;    
+            Q_Cef_Ch[RT_Types_Energies.Electricite] += m_Waux_Pro;    
         
             //Restitution des totaux sur la période
             int iTsmd = Cadenceur.T_Simul.Valeur;

@@ -50,7 +50,7 @@ namespace COMETH
             m_Data_Sortie_Generateur.TypeCombustibleBois = TypeCombustibleBois;
 
             // These objects are created once and reused every step. Run_Ch assigns the fuel entry
-            // but adds gk to the Electricite entry, so whatever that entry already holds is kept.
+            // but adds m_Waux_Pro to the Electricite entry, so whatever that entry already holds is kept.
             Q_Cef_Ch = new RT_Consommations_Energies();
             Q_Cef_Ecs = new RT_Consommations_Energies();
         }
@@ -73,7 +73,7 @@ namespace COMETH
             Calcul_Final_Donnees_Sortie(aQreq);
 
             Q_Cef_Ch[Id_En_Gen] = m_Q_cons;
-            Q_Cef_Ch[E_Id_En_Gen.Electricite] += gk;
+            Q_Cef_Ch[RT_Types_Energies.Electricite] += m_Waux_Pro;
             // Output slot of the current simulation step. The totals use +=, so several calls
             // within one step add up.
             int i = Cadenceur.T_Simul.Valeur;
@@ -94,7 +94,7 @@ namespace COMETH
             Calcul_Final_Donnees_Sortie(aQreq);
 
             Q_Cef_Ecs[Id_En_Gen] = m_Q_cons;
-            Q_Cef_Ecs[E_Id_En_Gen.Electricite] += gk;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] += m_Waux_Pro;
             int i = Cadenceur.T_Simul.Valeur;
 
             m_Data_Sortie_Generateur.O_Q_Cef[i].Add(E_Fonction_Generateur.ECS, Q_Cef_Ecs);

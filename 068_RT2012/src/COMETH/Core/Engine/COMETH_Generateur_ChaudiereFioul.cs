@@ -53,7 +53,7 @@ namespace COMETH
         public int IdGnr_ecs_saisonnier { get; set; }
 
         /// <summary>
-        /// Same step order as the other boilers. The fuel entry is assigned, gk is added to
+        /// Same step order as the other boilers. The fuel entry is assigned, m_Waux_Pro is added to
         /// electricity, and the step totals accumulate.
         /// </summary>
         public double Run_Ch(double aQreq, double aTheta_aval, double aRat_puiDispo)
@@ -66,7 +66,7 @@ namespace COMETH
             Calcul_Final_Donnees_Sortie(aQreq);
 
             Q_Cef_Ch[Id_En_Gen] = m_Q_cons;
-            Q_Cef_Ch[E_Id_En_Gen.Electricite] += gk;
+            Q_Cef_Ch[RT_Types_Energies.Electricite] += m_Waux_Pro;
             int i = Cadenceur.T_Simul.Valeur;
 
             m_Data_Sortie_Generateur.O_Q_Cef[i].Add(E_Fonction_Generateur.Chauffage, Q_Cef_Ch);
@@ -85,7 +85,7 @@ namespace COMETH
             Calcul_Final_Donnees_Sortie(aQreq);
 
             Q_Cef_Ecs[Id_En_Gen] = m_Q_cons;
-            Q_Cef_Ecs[E_Id_En_Gen.Electricite] += gk;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] += m_Waux_Pro;
             int i = Cadenceur.T_Simul.Valeur;
 
             m_Data_Sortie_Generateur.O_Q_Cef[i].Add(E_Fonction_Generateur.ECS, Q_Cef_Ecs);

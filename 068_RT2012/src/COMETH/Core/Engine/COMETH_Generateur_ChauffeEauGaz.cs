@@ -44,7 +44,7 @@ namespace COMETH
         
         public double Run_Ecs(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {        
-            // Clearing first means the electricity entry starts from zero each call before gk is
+            // Clearing first means the electricity entry starts from zero each call before m_Waux_Pro is
             // added.
             Q_Cef_Ecs.Clear();
             Init_Variables();
@@ -55,7 +55,7 @@ namespace COMETH
             Calcul_Final_Donnees_Sortie(aQreq);
 
             Q_Cef_Ecs[Id_En_Gen] = m_Q_cons;
-            Q_Cef_Ecs[E_Id_En_Gen.Electricite] += gk;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] += m_Waux_Pro;
             int i = Cadenceur.T_Simul.Valeur;
 
             m_Data_Sortie_Generateur.O_Q_Cef[i].Add(E_Fonction_Generateur.ECS, Q_Cef_Ecs);

@@ -112,7 +112,7 @@ namespace COMETH
         public double Fx { get { return m_Fx; } }
         public double Parret { get { return m_Parret; } }
         public double Tcharge { get { return m_Taux_Charge; } }
-        public double Waux_pro { get { return gk; } }
+        public double Waux_pro { get { return m_Waux_Pro; } }
 
 
         // Constructeur, Destructeur
@@ -519,7 +519,7 @@ namespace COMETH
             // 6000 W.
             m_Q_rest = Data.Rdim * (m_Qreqact - m_Qfouact);
             m_Q_cons = m_Qconsact * Data.Rdim;
-            gk = m_Wauxact * Data.Rdim;
+            m_Waux_Pro = m_Wauxact * Data.Rdim;
             m_Q_fou = m_Qfouact * Data.Rdim;
             // Converted from percent to a fraction.
             m_Eta_eff = m_ETAeff_pc / 100;

@@ -1023,7 +1023,7 @@ namespace COMETH
             Q_Cef_Ch[Id_En_Gen] += m_Q_cons;
             // m_Id_com_pertes_caux multiplies the auxiliary electricity, so 0 leaves it out of
             // consumption and out of m_Phi_vc.
-            Q_Cef_Ch[E_Id_En_Gen.Electricite] += m_Id_com_pertes_caux * Data.Rdim * m_Wauxact;
+            Q_Cef_Ch[RT_Types_Energies.Electricite] += m_Id_com_pertes_caux * Data.Rdim * m_Wauxact;
 
             int II = Cadenceur.T_Simul.Valeur;
             // Q_Cef_Ch is created once in the constructor and only added to, so the object passed
@@ -1068,7 +1068,7 @@ namespace COMETH
             // Energie consommée par heure (en mode rafraichissement)
 
             Q_Cef_Fr[Id_En_Gen] += m_Q_cons;
-            Q_Cef_Fr[E_Id_En_Gen.Electricite] += m_Id_com_pertes_caux * Data.Rdim * m_Wauxact;
+            Q_Cef_Fr[RT_Types_Energies.Electricite] += m_Id_com_pertes_caux * Data.Rdim * m_Wauxact;
 
             int II = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[II].Add(E_Fonction_Generateur.Refroidissement, Q_Cef_Fr);
@@ -1119,7 +1119,7 @@ namespace COMETH
             // Energie consommée par heure
 
             Q_Cef_Ecs[Id_En_Gen] += m_Q_cons;
-            Q_Cef_Ecs[E_Id_En_Gen.Electricite] += m_Id_com_pertes_caux * Data.Rdim * m_Wauxact;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] += m_Id_com_pertes_caux * Data.Rdim * m_Wauxact;
 
 
             int II = Cadenceur.T_Simul.Valeur;
@@ -1156,7 +1156,7 @@ namespace COMETH
             }
 
             // Same product that the Run methods add as electricity.
-            gk = m_Wauxact * Data.Rdim * m_Id_com_pertes_caux;
+            m_Waux_Pro = m_Wauxact * Data.Rdim * m_Id_com_pertes_caux;
             m_Qprelec = m_Qprelecact * Data.Rdim;
 
             m_Q_fou = Data.Rdim * m_Qfouact;

@@ -135,7 +135,7 @@ namespace COMETH
         protected override void Calcul_Final_Donnees_Sortie(double aQreq)//ADSI Calcul_Final_Donnees_Sortie
         {
             m_Phi_vc = 0; // Pertes récupérables Id_Pos_gen = 0 Pas de récupération des pertes
-            gk = 0;// Consommation électrique
+            m_Waux_Pro = 0;// Consommation électrique
         }
         #endregion
     }

@@ -76,7 +76,7 @@ namespace COMETH
             // electricity carrier. Both are assigned after Clear, so each step replaces the
             // previous values.
             Q_Cef_Ch[Id_En_Gen] = m_Pgaz_Cons_LR * Data.Rdim;
-            Q_Cef_Ch[E_Id_En_Gen.Electricite] = Waux_Pro;
+            Q_Cef_Ch[RT_Types_Energies.Electricite] = Waux_Pro;
 
             int tick = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[tick].Add(E_Fonction_Generateur.Chauffage, Q_Cef_Ch);

@@ -500,7 +500,7 @@ namespace COMETH
             // Per-unit powers are multiplied by Rdim to give totals for the sized generator.
             // m_Q_rest is the demand left unmet.
             m_Eta_eff = m_GUE_LR;
-            gk = Data.Rdim * m_Paux;
+            m_Waux_Pro = Data.Rdim * m_Paux;
             m_Q_fou = Data.Rdim * m_Pfou_LR;
             m_Q_rest = Data.Rdim * (Qreqact - m_Pfou_LR);
             m_Q_cons = Data.Rdim * m_Pgaz_Cons_LR;

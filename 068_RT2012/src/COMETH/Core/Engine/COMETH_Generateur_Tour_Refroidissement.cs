@@ -76,7 +76,7 @@ namespace COMETH
             double Welec_pompes = m_Source_Amont_Boucle_Eau.Ppompes_Tour * m_Taux_Charge;
             double Welec_vent = m_Source_Amont_Boucle_Eau.Pvent_Tour * m_Taux_Charge;
             m_Q_cons = Welec_pompes + Welec_vent;
-            Q_Cef_Fr[E_Id_En_Gen.Electricite] = m_Q_cons;
+            Q_Cef_Fr[RT_Types_Energies.Electricite] = m_Q_cons;
             Calcul_Final_Donnees_Sortie(aQreq);
             int t = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[t].Add(E_Fonction_Generateur.Refroidissement, Q_Cef_Fr);

@@ -45,7 +45,7 @@ namespace COMETH
 
             #region MAJ Data_Sortie
             Q_Cef_Ch[Id_En_Gen] = m_Q_cons;
-            Q_Cef_Ch[E_Id_En_Gen.Electricite] += gk;
+            Q_Cef_Ch[RT_Types_Energies.Electricite] += m_Waux_Pro;
 
             int aT = base.Cadenceur.T_Simul.Valeur; ;
             m_Data_Sortie_Generateur.O_Q_Cef[aT].Add(E_Fonction_Generateur.Chauffage, Q_Cef_Ch);

@@ -4,6 +4,7 @@ using System.Collections.Generic;
 using System.Linq;
 using RentaRo;
 using RT2012.Extensions;
+using COMETH.Moteur.Ven.Ventilation_Mecanique;
 using RT2012.Extensions.Enums;
 using System;
 using RT2012.Extensions.Distribution_Groupe;
@@ -100,18 +101,11 @@ namespace COMETH
 
 		public override void Start_Horaire_Gestion_Regulation()
 		{
-			if (((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VMC_Double_Flux || ((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAC || base.Ventilation_Mecanique is IMoteur_Ventilation_Mecanique_Extension)
+			// In RT2012 each air-handling unit gives its heating parts itself (antifreeze, humidifier, preheat coil).
+			// The Is_ flags are integers used as multipliers, so a 0 drops that term.
+			if (base.Ventilation_Mecanique is COMETH_Ventilation_Mecanique lVentilation_Mecanique)
 			{
-				// The Is_ flags are integers used as multipliers, so a 0 drops that term. Only
-				// these unit types add the heat-recovery term.
-				this.m_Q = this.m_Is_Antigel * ((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).W_ag + this.m_Is_ChaudHR * ((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Q_HR + this.m_Is_Prechaud * ((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Q_prechaud;
-				return;
-			}
-			if (((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAC_TV || ((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAV)
-			{
-				// Variable-flow and dual-duct types use the recalculated preheat instead of
-				// Q_prechaud, and have no heat-recovery term.
-				this.m_Q = this.m_Is_Antigel * ((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).W_ag + this.m_Is_Prechaud * ((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Q_chaud_recalc;
+				this.m_Q = this.m_Is_Antigel * lVentilation_Mecanique.Q_Chaud_Antigel + this.m_Is_ChaudHR * lVentilation_Mecanique.Q_Chaud_Humidificateur + this.m_Is_Prechaud * lVentilation_Mecanique.Q_Chaud_Prechaud;
 				return;
 			}
 			// Every other ventilation type takes its heating load unchanged.

@@ -66,17 +66,7 @@ namespace COMETH
 
 		public override void Start_Horaire_Gestion_Regulation()
 		{
-			// Uses the same unit-type split as heating, but takes only the precooling load.
-			if (((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VMC_Double_Flux || ((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAC || base.Ventilation_Mecanique is IMoteur_Ventilation_Mecanique_Extension)
-			{
-				this.m_Q = ((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Q_prefroid;
-				return;
-			}
-			if (((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAC_TV || ((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAV)
-			{
-				this.m_Q = ((COMETH_Ventilation_Mecanique_Lorvolia)base.Ventilation_Mecanique).Q_froid_recalc;
-				return;
-			}
+			// In RT2012 the unit's cooling load is the load of its precooling coil.
 			this.m_Q = base.Ventilation_Mecanique.Q_Froid;
 		}
 

@@ -6,6 +6,7 @@ using RentaRo;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using COMETH.Moteur.Bat.Zone;
+using COMETH.Moteur.Eex.Meteo;
 using COMETH.Moteur.Eex.Meteo.Climat;
 namespace COMETH {
     using System;

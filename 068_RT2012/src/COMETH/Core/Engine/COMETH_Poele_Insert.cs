@@ -94,8 +94,8 @@ namespace COMETH
             Calcul_Eficacité();
             Calcul_Report();
             // Assigned, not added, so each call replaces the figures.
-            Q_Cef_Ch[E_Id_En_Gen.Bois] = m_Q_cons;
-            Q_Cef_Ch[E_Id_En_Gen.Electricite] = gk;
+            Q_Cef_Ch[RT_Types_Energies.Bois] = m_Q_cons;
+            Q_Cef_Ch[RT_Types_Energies.Electricite] = m_Waux_Pro;
             Calcul_Final_Donnees_Sortie(aQreq);
             int t = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[t].Add(E_Fonction_Generateur.Chauffage, Q_Cef_Ch);
@@ -138,7 +138,7 @@ namespace COMETH
         private void Calculs_consommation_auxiliaire()
         {
             // Fan electricity follows the load rate.
-            gk = Data.Rdim * m_Taux_Charge * m_Pauxvent;
+            m_Waux_Pro = Data.Rdim * m_Taux_Charge * m_Pauxvent;
         }
         private void Calcul_des_pertes()
         {

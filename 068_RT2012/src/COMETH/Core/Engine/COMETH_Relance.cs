@@ -90,9 +90,7 @@ namespace COMETH
 				case RT_Type_Pgrm_Fr.Horloge_Heure_Fixe_Avec_Controle_Ambiance:
 					Calcul_Duree_Relance_Froid = Calcul_Duree_Relance_Froid_Horloge_Heure_Fixe_Et_Controlleur_Ambiance;
 					break;
-				case RT_Type_Pgrm_Fr.Optimiseur:
-					Calcul_Duree_Relance_Froid = Calcul_Duree_Relance_Froid_Optimiseur;
-					break;
+				// RT2012's cooling programme has no optimiser (RT_Type_Pgrm_Fr), unlike heating.
 			}
 
 			// Heating restart is enabled only for Th_B, Th_C, Th_DB and Th_DC. Cooling restart

@@ -87,7 +87,7 @@ namespace COMETH
             Calcul_Final_Donnees_Sortie(aQreq);
             // The network-supply entry is set to this step's consumption, replacing any earlier
             // value, before the record is stored for the tick.
-            Q_Cef_Ch[E_Id_En_Gen.Reseau_de_fourniture] = m_Q_cons;       
+            Q_Cef_Ch[RT_Types_Energies.Reseau_de_fourniture] = m_Q_cons;       
             int tick = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[tick].Add(E_Fonction_Generateur.Chauffage, Q_Cef_Ch);
             m_Data_Sortie_Generateur.O_Q_fou_Ch[tick] += m_Q_fou;
@@ -111,7 +111,7 @@ namespace COMETH
             m_Taux_Charge = m_Q_fou / (m_Pn_Gen * Data.Rdim * aRat_puiDispo);
 
             Calcul_Final_Donnees_Sortie(aQreq);
-            Q_Cef_Ecs[E_Id_En_Gen.Reseau_de_fourniture] = m_Q_cons;
+            Q_Cef_Ecs[RT_Types_Energies.Reseau_de_fourniture] = m_Q_cons;
 
             int tick = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[tick].Add(E_Fonction_Generateur.ECS, Q_Cef_Ecs);

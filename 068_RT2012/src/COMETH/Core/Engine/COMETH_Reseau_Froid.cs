@@ -62,7 +62,7 @@ namespace COMETH
 
             Calcul_Final_Donnees_Sortie(aQreq);
 
-            Q_Cef_Fr[E_Id_En_Gen.Reseau_de_fourniture] = m_Q_cons;
+            Q_Cef_Fr[RT_Types_Energies.Reseau_de_fourniture] = m_Q_cons;
 
             int tick = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[tick].Add(E_Fonction_Generateur.Refroidissement, Q_Cef_Fr);

@@ -1635,15 +1635,15 @@ namespace COMETH
                     // in ECS mode is charged to ECS even if it also implements heating or cooling.
                     if (generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                     {
-                        (generateur as IMoteur_Service_ECS).Q_Cef_Ecs[E_Id_En_Gen.Electricite] += generateur.Waux_Am;
+                        (generateur as IMoteur_Service_ECS).Q_Cef_Ecs[RT_Types_Energies.Electricite] += generateur.Waux_Am;
                     }
                     else if (generateur is IMoteur_Service_Refroidissement)
                     {
-                        (generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr[E_Id_En_Gen.Electricite] += generateur.Waux_Am;
+                        (generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr[RT_Types_Energies.Electricite] += generateur.Waux_Am;
                     }
                     else if (generateur is IMoteur_Service_Chauffage)
                     {
-                        (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch[E_Id_En_Gen.Electricite] += generateur.Waux_Am;
+                        (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch[RT_Types_Energies.Electricite] += generateur.Waux_Am;
                     }
                 }
 

@@ -67,13 +67,13 @@ namespace COMETH
             m_Qv_rep_avec_rafnoc = aBouche_Conduit.Qrep_rafnoc + m_Ratfuitevc * aBouche_Conduit.Qv_rep_fuites;
             m_Qv_rep_cond_avec_rafnoc = aBouche_Conduit.Qrep_rafnoc + aBouche_Conduit.Qv_rep_fuites;
      
-            m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Inoccupation] = aBouche_Conduit.Qv_rep_dep_inocc + m_Ratfuitevc * aBouche_Conduit.Qv_rep_fuites;
+            m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Innocupation] = aBouche_Conduit.Qv_rep_dep_inocc + m_Ratfuitevc * aBouche_Conduit.Qv_rep_fuites;
             m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Occupation] = aBouche_Conduit.Qv_rep_dep_occ + m_Ratfuitevc * aBouche_Conduit.Qv_rep_fuites;
             // Taken from the raw occupied flow, before leakage is added and before the zero
             // replacement below.
             Qv_rep_max = aBouche_Conduit.Qv_rep_dep_occ;
 
-            m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Inoccupation] = aBouche_Conduit.Qv_rep_dep_inocc + aBouche_Conduit.Qv_rep_fuites;
+            m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Innocupation] = aBouche_Conduit.Qv_rep_dep_inocc + aBouche_Conduit.Qv_rep_fuites;
             m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Occupation] = aBouche_Conduit.Qv_rep_dep_occ + aBouche_Conduit.Qv_rep_fuites;
 
             // When the demand flow is zero, the leakage term is dropped and the slot holds -1e-6
@@ -82,13 +82,13 @@ namespace COMETH
             {
                 if (m_Ratfuitevc != 0)
                 {
-                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Inoccupation] = m_Ratfuitevc * -Math.Pow(10, -6);
+                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Innocupation] = m_Ratfuitevc * -Math.Pow(10, -6);
                 }
                 else
                 {
-                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Inoccupation] = -Math.Pow(10, -6);
+                    m_Qv_rep_tab[(int)E_Mode_Fonctionnement.Innocupation] = -Math.Pow(10, -6);
                 }
-                m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Inoccupation] = -Math.Pow(10, -6);
+                m_Qv_rep_cond_tab[(int)E_Mode_Fonctionnement.Innocupation] = -Math.Pow(10, -6);
             }
 
             if (aBouche_Conduit.Qv_rep_dep_occ == 0)

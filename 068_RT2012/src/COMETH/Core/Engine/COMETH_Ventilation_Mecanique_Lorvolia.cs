@@ -747,7 +747,7 @@ namespace COMETH
             // reach at least the base flows, or the run stops.
             if (Synchro_Surventil_Puits == RT_Type_Surventilation_Puits.Surventilation_Puits && sumVentillesDAVC < sumCTrulesDABC)
             {
-                throw new COMETH.Exceptions.SimulationException("Centrale de traitement d'air DAC (index: " + Index + "): la centrale possède une fonction de surventilation d'été synchronisée au fonctionnement d'un puits hydraulique. Or, les débits de surventilation des bouches-conduits de cette centrale sont nuls ou inférieurs aux débits de ventilation de base. Corriger la saisie de ces débits.");
+                throw new COMETH.SimulationException("Centrale de traitement d'air DAC (index: " + Index + "): la centrale possède une fonction de surventilation d'été synchronisée au fonctionnement d'un puits hydraulique. Or, les débits de surventilation des bouches-conduits de cette centrale sont nuls ou inférieurs aux débits de ventilation de base. Corriger la saisie de ces débits.");
             }
 
             if (Type_eff_echangeur == RT_Type_Efficacite_Echangeur.Valeur_Saisie_Par_Utilisateur)

@@ -139,7 +139,7 @@ namespace COMETH.Moteur.Bat {
     public void Copy(NORBEMEX_Brasseur_Air aBrasseur_Air)
     {
       //record copy
-      ga = aBrasseur_Air.Index;
+      Index = aBrasseur_Air.Index;
       m_Nb = aBrasseur_Air.Nb;
       m_P_elec_int = aBrasseur_Air.P_elec_int;
       m_P_elec_max = aBrasseur_Air.P_elec_max;

@@ -287,7 +287,7 @@ namespace COMETH.Moteur.Cadenceur
             //Initialisation de l'Environnement Proche
             COMETH_Environnement_Proche.get_Environnement_Proche().Init();
             //Initialisation du timer pour les messages
-            COMETH_Status.Status.Init_Timer();
+            COMETH_Status.Status.Init_Timer(get_Cadenceur().Duree_Simul.Valeur);
 
             COMETH_Status.Status.Declenche_Status("Démarrage du moteur");
 

@@ -23,6 +23,15 @@ namespace COMETH.Moteur.Cadenceur
         }
 
         /// <summary>
+        /// The annual calendar of the RT2012 extensions (COMETH.Extensions.Cadenceur), the same table
+        /// as the RE2020 engine's: one row per hour, columns 0 Htsmd to 9 Jour_annee.
+        /// </summary>
+        public COMETH_Matrice_Cadenceur_Fr_Metro()
+        {
+            m_Matrice_Cadenceur = new COMETH.Extensions.Cadenceur.COMETH_Matrice_Cadenceur_Fr_Metro().Matrice_Cadenceur;
+        }
+
+        /// <summary>
         /// Destructeur de la classe COMETH_Matrice_Cadenceur_Fr_Metro
         /// </summary>
         ~COMETH_Matrice_Cadenceur_Fr_Metro()

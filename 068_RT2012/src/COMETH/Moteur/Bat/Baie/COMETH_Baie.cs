@@ -346,7 +346,7 @@ namespace COMETH.Moteur.Bat.Baie
         /// </summary>
         public void Copy(NORBEMEX_Baie aBaie)
         {
-            this.ga = aBaie.Index;
+            this.Index = aBaie.Index;
             m_Ab = aBaie.Ab;
             m_Bb = aBaie.Bb;
             m_Id_Ori = aBaie.Id_Ori;

@@ -72,11 +72,11 @@ namespace COMETH.Moteur.Ecl.Eclairage
 
             // Only the two split modes are accepted; any other value throws here, so Calcul_C2 is
             // never left null.
-            if (aEclairage.Nb_Gest_Ecl == E_Fr_Grad_ecl.E_Fr_Grad_ecl1)
+            if (aEclairage.Nb_Gest_Ecl == E_Fr_Grad_ecl.Gestion_non_fractionnee)
             {
                 Calcul_C2 = Calcul_C2_Gestion_non_fractionnee;
             }
-            else if (aEclairage.Nb_Gest_Ecl == E_Fr_Grad_ecl.E_Fr_Grad_ecl2)
+            else if (aEclairage.Nb_Gest_Ecl == E_Fr_Grad_ecl.Gestion_fractionnee)
             {
                 Calcul_C2 = Calcul_C2_Gestion_fractionnee;
             }
@@ -88,7 +88,7 @@ namespace COMETH.Moteur.Ecl.Eclairage
 
         private void Copy(NORBEMEX_Eclairage aEclairage)
         {
-            ga = aEclairage.Index;
+            Index = aEclairage.Index;
             m_Pecl_tot = aEclairage.Pecl_tot;
             m_Pecl_aux = aEclairage.Pecl_aux;
             m_Crec_ecl_conv = aEclairage.Crec_ecl_conv;

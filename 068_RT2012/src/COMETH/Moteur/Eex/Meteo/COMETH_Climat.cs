@@ -36,17 +36,17 @@ namespace COMETH.Moteur.Eex.Meteo
         {
             m_Zone_Solaire = new StringBuilder();
             Matrice_Meteo = new COMETH_Matrice_Meteo();
-            Mode = new ExtensionsManager.SortieMoteur<RT2012.Extensions.Enums.E_Mode_de_calcul>();
-            Vent = new ExtensionsManager.SortieMoteur<double>();
-            Theta_ext = new ExtensionsManager.SortieMoteur<double>();
-            Wesite = new ExtensionsManager.SortieMoteur<double>();
-            Temp_Ciel = new ExtensionsManager.SortieMoteur<double>();
-            Vent = new ExtensionsManager.SortieMoteur<double>();
-            Teau = new ExtensionsManager.SortieMoteur<double>();
-            Hs = new ExtensionsManager.SortieMoteur<double>();
-            As = new ExtensionsManager.SortieMoteur<double>();
-            Temp_Base = new ExtensionsManager.SortieMoteur<double>();
-            Rho_ext = new ExtensionsManager.SortieMoteur<double>();
+            Mode = new SortieMoteur<RT2012.Extensions.Enums.E_Mode_de_calcul>();
+            Vent = new SortieMoteur<double>();
+            Theta_ext = new SortieMoteur<double>();
+            Wesite = new SortieMoteur<double>();
+            Temp_Ciel = new SortieMoteur<double>();
+            Vent = new SortieMoteur<double>();
+            Teau = new SortieMoteur<double>();
+            Hs = new SortieMoteur<double>();
+            As = new SortieMoteur<double>();
+            Temp_Base = new SortieMoteur<double>();
+            Rho_ext = new SortieMoteur<double>();
             m_IsCorrectionMeteo = true;
         }
 
@@ -271,12 +271,12 @@ namespace COMETH.Moteur.Eex.Meteo
             if (this.IsCorrectionMeteo)
             {
                 //RT2012 : 5,76 :  SI ZONE-ETE-INT-LIT ET AFOREE (..) 
-                ((ExtensionsManager.SortieMoteur<double>)Temp_Base).Valeur = Temp_Base.Valeur - 0.005 * m_Alt;
+                ((SortieMoteur<double>)Temp_Base).Valeur = Temp_Base.Valeur - 0.005 * m_Alt;
             }
             else
             {
                 //Si la correction n'est pas faite on prend la météo locale
-                ((ExtensionsManager.SortieMoteur<double>)Temp_Base).Valeur = Temp_Base.Valeur;
+                ((SortieMoteur<double>)Temp_Base).Valeur = Temp_Base.Valeur;
             }
         }
 
@@ -290,15 +290,15 @@ namespace COMETH.Moteur.Eex.Meteo
             // only after T_Simul has been advanced and checked against Duree_Simul.
             int _T_Simul = COMETH.Moteur.Cadenceur.COMETH_Cadenceur.get_Cadenceur().T_Simul.Valeur;
             //Récupère dans la matrice des données de la météo les valeurs correspondant à l'heure en cours.
-            ((ExtensionsManager.SortieMoteur<double>)Theta_ext).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 0 + 1];
-            ((ExtensionsManager.SortieMoteur<double>)Wesite).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 1 + 1];
+            ((SortieMoteur<double>)Theta_ext).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 0 + 1];
+            ((SortieMoteur<double>)Wesite).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 1 + 1];
             Idn = m_Matrice_Meteo.Data_Meteo[_T_Simul, 2 + 1];
             Idi = m_Matrice_Meteo.Data_Meteo[_T_Simul, 3 + 1];
-            ((ExtensionsManager.SortieMoteur<double>)Temp_Ciel).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 4 + 1];
-            ((ExtensionsManager.SortieMoteur<double>)Vent).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 5 + 1] * Cven;
-            ((ExtensionsManager.SortieMoteur<double>)Teau).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 6 + 1];
-            ((ExtensionsManager.SortieMoteur<double>)Hs).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 7 + 1];
-            ((ExtensionsManager.SortieMoteur<double>)As).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 8 + 1];
+            ((SortieMoteur<double>)Temp_Ciel).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 4 + 1];
+            ((SortieMoteur<double>)Vent).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 5 + 1] * Cven;
+            ((SortieMoteur<double>)Teau).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 6 + 1];
+            ((SortieMoteur<double>)Hs).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 7 + 1];
+            ((SortieMoteur<double>)As).Valeur = m_Matrice_Meteo.Data_Meteo[_T_Simul, 8 + 1];
             //RT2005 A3.3.8 Calcul de Jourastro
             if (Hs.Valeur * Math.PI / 180 >= 0.0001)
             {
@@ -339,15 +339,15 @@ namespace COMETH.Moteur.Eex.Meteo
         public void Traitement_Climat(double aCorrectionAltitude)
         {
             //RT2012 : 5,76 :  si zone-ete-int-lit et AFOREE (C1)
-            ((ExtensionsManager.SortieMoteur<double>)Theta_ext).Valeur = Theta_ext.Valeur - 0.005 * aCorrectionAltitude;
+            ((SortieMoteur<double>)Theta_ext).Valeur = Theta_ext.Valeur - 0.005 * aCorrectionAltitude;
 
             //RT2012 : 5,76 :  si zone-ete-int-lit et AFOREE (C1)         
-            ((ExtensionsManager.SortieMoteur<double>)Wesite).Valeur = (Wesite.Valeur - 0.0025 * aCorrectionAltitude) / 1000 ;
+            ((SortieMoteur<double>)Wesite).Valeur = (Wesite.Valeur - 0.0025 * aCorrectionAltitude) / 1000 ;
             // RT2012 : 5.76 : TEMP(Eau)-gly = TEMP(Eau)-ext - 0.005 X altitude ==> Correction altitude de la météo
-            ((ExtensionsManager.SortieMoteur<double>)Teau).Valeur = Teau.Valeur - 0.005 * aCorrectionAltitude;
+            ((SortieMoteur<double>)Teau).Valeur = Teau.Valeur - 0.005 * aCorrectionAltitude;
 
             //Variabilité de la masse volumique avec la température A3.10.3.d
-            ((ExtensionsManager.SortieMoteur<double>)Rho_ext).Valeur = COMETH_Constantes.m_Rho_Ref * (273 + COMETH_Constantes.m_Temp_Ref) / (273 + Theta_ext.Valeur);
+            ((SortieMoteur<double>)Rho_ext).Valeur = COMETH_Constantes.m_Rho_Ref * (273 + COMETH_Constantes.m_Temp_Ref) / (273 + Theta_ext.Valeur);
         }
     }
 }

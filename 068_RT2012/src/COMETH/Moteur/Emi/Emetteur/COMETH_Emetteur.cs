@@ -201,7 +201,7 @@ namespace COMETH.Moteur.Emi.Emetteur
             m_Dela_Temp_vt = aEmetteur.Delta_Temp_vt;
             m_Per_dos = aEmetteur.Per_dos;
             m_Rat_em = aEmetteur.Rat_em;
-            ga = aEmetteur.Index;
+            Index = aEmetteur.Index;
             m_IdBoucheConduit = aEmetteur.IdBoucheConduit;
             m_IsConnectedToBoucheConduit = aEmetteur.IsConnectedToBoucheConduit;
         }

@@ -23,7 +23,7 @@ namespace COMETH.Moteur.Emi.Emetteur_ECS
 
         public void Copy(NORBEMEX_Emetteur_ECS aEmetteur_ECS)
         {
-            ga = aEmetteur_ECS.Index;
+            Index = aEmetteur_ECS.Index;
             m_V40_h = aEmetteur_ECS.V40_h;
             m_corr_em_e = aEmetteur_ECS.corr_em_e;
             m_i_ecs = aEmetteur_ECS.i_ecs;

@@ -287,7 +287,7 @@ namespace COMETH.Moteur.Gen.Generateur
 		}
 		private void Copy(COMETH.COMETH_Data_Generateur aCOMETHGenerateur)
 		{
-			m_Index = aCOMETHGenerateur.Index;
+			Index = aCOMETHGenerateur.Index;
 			m_Name_Generateur = aCOMETHGenerateur.Name;
 			Id_Fou_Gen = aCOMETHGenerateur.Id_Fou_Gen;
 			m_Pmax = aCOMETHGenerateur.Pn_Gen;
@@ -347,7 +347,7 @@ namespace COMETH.Moteur.Gen.Generateur
 			{
 				m_Data_Sortie_Generateur.O_Taux_Charge_Ch[valeur] = Taux_Charge;
 			}
-			else if (Id_Fou_Gen == RT2012.Extensions.RT_Types_Fonctionnements_Generateur.Chauffage_ECS)
+			else if (Id_Fou_Gen == RT2012.Extensions.RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
 			{
 				if (m_Rat_Fonct_ECS < 1.0)
 				{
@@ -379,7 +379,7 @@ namespace COMETH.Moteur.Gen.Generateur
 			{
 				m_Data_Sortie_Generateur.O_Taux_Charge_Ecs[valeur] = Taux_Charge;
 			}
-			else if (Id_Fou_Gen == RT2012.Extensions.RT_Types_Fonctionnements_Generateur.Chauffage_ECS)
+			else if (Id_Fou_Gen == RT2012.Extensions.RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
 			{
 				m_Data_Sortie_Generateur.O_Taux_Charge_Ecs[valeur] = m_Rat_Fonct_ECS;
 			}

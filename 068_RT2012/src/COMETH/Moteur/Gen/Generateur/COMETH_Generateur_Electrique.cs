@@ -129,7 +129,7 @@ namespace COMETH.Moteur.Gen.Generateur
                 m_Taux_Charge = m_Q_fou / m_Pmax;
 
                  //Les generateurs chauffage electrique n'ont pas de PRE mais un facteur Gb
-                gb = 0;
+                m_Waux_Pro = 0;
 
                 //Pas de PRE
                 m_Qprelec = 0;

@@ -103,7 +103,7 @@ namespace COMETH.Moteur.Gen.Generateur
 
         private void Copy(NORBEMEX_Generation aGeneration)
         {
-            ga = aGeneration.Index;
+            Index = aGeneration.Index;
             m_Name = aGeneration.Name;
         }
 
@@ -122,9 +122,9 @@ namespace COMETH.Moteur.Gen.Generateur
             // Water-loop regulation gets its own subclass. Any other input type gets the base
             // regulation.
             if (aCOMETH_Generation.IGestion_Regulation_Generation is NORBEMEX_Gestion_Regulation_Boucle_Eau)
-                m_Gestion_Regulation_Generation = new COMETH_Gestion_Regulation_Boucle_Eau(aCOMETH_Generation.IGestion_Regulation_Generation, lData_Sortie_Gestion_Regulation_Generation, ga);
+                m_Gestion_Regulation_Generation = new COMETH_Gestion_Regulation_Boucle_Eau(aCOMETH_Generation.IGestion_Regulation_Generation, lData_Sortie_Gestion_Regulation_Generation, Index);
             else
-                m_Gestion_Regulation_Generation = new COMETH_Gestion_Regulation_Generation(aCOMETH_Generation.IGestion_Regulation_Generation, lData_Sortie_Gestion_Regulation_Generation, ga);
+                m_Gestion_Regulation_Generation = new COMETH_Gestion_Regulation_Generation(aCOMETH_Generation.IGestion_Regulation_Generation, lData_Sortie_Gestion_Regulation_Generation, Index);
             m_Gestion_Regulation_Generation.Transfert_Data(aCOMETH_Generation.IGestion_Regulation_Generation, aVentilation_Mecanique_Projet_Collection);
 
             if (aCOMETH_Generation.Dist_Raf_Direct != null)

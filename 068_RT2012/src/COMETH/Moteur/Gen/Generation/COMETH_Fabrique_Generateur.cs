@@ -245,7 +245,7 @@ namespace COMETH.Moteur.Gen.Generation
     {
       // Only a Froid operating mode gives the cold-network model. Every other value of Id_Fou_Gen,
       // including any mode added later, gives the hot-network model.
-      if (aCOMETH_Generateur_Reseau_Chaleur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Froid)
+      if (aCOMETH_Generateur_Reseau_Chaleur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Refroidissement)
       {
         return new COMETH_Reseau_Froid(aCOMETH_Generateur_Reseau_Chaleur, aData_Sortie_Generateur, aId_raccord_gnr);
       }

@@ -125,7 +125,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 // The alternating mode looks only at the last generator's Id_Fou_Gen, so at least
                 // one generator is required. Every generator is routed as if it shared that
                 // operating type.
-                if (m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ou_Refroidissement_mono_post || m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ou_Refroidissement_mono_post_deux_volumes || m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_seulement)
+                if (m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ou_Refroidissement_mono_post || m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ou_Refroidissement_mono_post_deux_volumes || m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage)
                 {
                     Tri_Generateur_Ch_Fr_Ecs();
                     Tri_Generateurs_Selon_Puissances_Nominales();
@@ -141,7 +141,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     if (m_Dist_Primaire_ECS_Collection.Count != 0) m_Gestion_Alterne_Avec_Sans_Ecs_Mono_Poste = Gestion_Alterne_Ecs_Mono_Poste;
                     else m_Gestion_Alterne_Avec_Sans_Ecs_Mono_Poste = Gestion_Sans_Priorite_Sans_Generateur;
                 }
-                else if (m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_Ecs)
+                else if (m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                 {
                     Tri_Generateur_Ch_Ecs();
                     Tri_Generateurs_Ch_Ecs_Selon_Puissances_Nominales();

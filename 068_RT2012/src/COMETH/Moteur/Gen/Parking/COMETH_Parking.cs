@@ -120,7 +120,7 @@ namespace COMETH.Moteur.Gen.Parking
 
         public void Copy(NORBEMEX_Parking aParking)
         {
-            ga = aParking.Index;
+            Index = aParking.Index;
             m_Type_Parking = aParking.Type_Parking;
             m_Ex = aParking.Ex;
             m_NbjO = aParking.NbjO;
@@ -174,7 +174,7 @@ namespace COMETH.Moteur.Gen.Parking
                 }
                 else
                 {
-                    throw new Exceptions.SimulationException("Type parking non reconnu");
+                    throw new COMETH.SimulationException("Type parking non reconnu");
                 }
             }
 

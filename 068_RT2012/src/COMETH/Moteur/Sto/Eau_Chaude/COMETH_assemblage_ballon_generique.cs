@@ -198,7 +198,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             // value.
             if (aAssemblage_Ballon.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage)
                 m_Id_Fou_Default_mixte = E_Fonction_Generateur.Chauffage;
-            else if (aAssemblage_Ballon.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ECS || aAssemblage_Ballon.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
+            else if (aAssemblage_Ballon.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || aAssemblage_Ballon.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                 m_Id_Fou_Default_mixte = E_Fonction_Generateur.ECS;
 
             m_Phi_Cef_Appoint = new COMETH_Matrice_Consommation();
@@ -313,7 +313,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
                             Data_Sortie_BS.GetRatio = Data_Sortie_BS.GetRatioFr;
                         else if (Id_Fou == RT_Types_Fonctionnements_Generateur.ECS)
                             Data_Sortie_BS.GetRatio = Data_Sortie_BS.GetRatioECS;
-                        else if (Id_Fou == RT_Types_Fonctionnements_Generateur.Chauffage_ECS)
+                        else if (Id_Fou == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                             Data_Sortie_BS.GetRatio = Data_Sortie_BS.GetRatioChECS;
                         else
                             throw new SimulationException("La boucle solaire ne connait pas ce mode de fonctionnement générateur");
@@ -409,7 +409,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             // unchanged.
             if (Generateur_Ballon[0].Generateur_Pour_Stockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                 (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = 1;
-            else if (Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ECS)
+            else if (Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                 (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_ECS).IdEcs_Seul = IdEcs_Seul;
         }
 
@@ -432,12 +432,12 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             if (aQ_Cef_Ch != null)
             {
                 aQ_Cef_Ch[Id_En] += (m_nb_assembl * m_Generateur_Base.Q_cons);
-                aQ_Cef_Ch[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Base.Waux_Pro);
+                aQ_Cef_Ch[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Base.Waux_Pro);
             }
             else if (aQ_Cef_Ecs != null)
             {
                 aQ_Cef_Ecs[Id_En] += (m_nb_assembl * m_Generateur_Base.Q_cons);
-                aQ_Cef_Ecs[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Base.Waux_Pro);
+                aQ_Cef_Ecs[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Base.Waux_Pro);
             }
 
             aQ_fou += m_Q_fou_base;
@@ -464,12 +464,12 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             if (aQ_Cef_Ch != null)
             {
                 aQ_Cef_Ch[Id_En] += (m_nb_assembl * m_Generateur_Appoint.Q_cons);
-                aQ_Cef_Ch[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro);
+                aQ_Cef_Ch[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro);
             }
             else if (aQ_Cef_Ecs != null)
             {
                 aQ_Cef_Ecs[Id_En] += (m_nb_assembl * m_Generateur_Appoint.Q_cons);
-                aQ_Cef_Ecs[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro);
+                aQ_Cef_Ecs[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro);
             }
 
             aQ_fou += m_Q_fou_app;
@@ -498,21 +498,21 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             if (aQ_req != 0)
             {
                 aQ_Cef_Ecs[Id_En] += (m_nb_assembl * m_Generateur_Base.Q_cons) * (aQ_req_ecs / aQ_req);
-                aQ_Cef_Ecs[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Base.Waux_Pro) * (aQ_req_ecs / aQ_req);
+                aQ_Cef_Ecs[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Base.Waux_Pro) * (aQ_req_ecs / aQ_req);
                 aQ_Cef_Ch[Id_En] += (m_nb_assembl * m_Generateur_Base.Q_cons) * (aQ_req_ch / aQ_req);
-                aQ_Cef_Ch[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Base.Waux_Pro) * (aQ_req_ch / aQ_req);
+                aQ_Cef_Ch[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Base.Waux_Pro) * (aQ_req_ch / aQ_req);
             }
             else
             {
                 if (m_Id_Fou_Default_mixte == E_Fonction_Generateur.Chauffage)
                 {
                     aQ_Cef_Ch[Id_En] += (m_nb_assembl * m_Generateur_Base.Q_cons);
-                    aQ_Cef_Ch[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Base.Waux_Pro);
+                    aQ_Cef_Ch[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Base.Waux_Pro);
                 }
                 else
                 {
                     aQ_Cef_Ecs[Id_En] += (m_nb_assembl * m_Generateur_Base.Q_cons);
-                    aQ_Cef_Ecs[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Base.Waux_Pro);
+                    aQ_Cef_Ecs[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Base.Waux_Pro);
                 }
             }
 
@@ -542,21 +542,21 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             if (aQ_req != 0)
             {
                 aQ_Cef_Ecs[Id_En] += (m_nb_assembl * m_Generateur_Appoint.Q_cons) * (aQ_req_ecs / aQ_req);
-                aQ_Cef_Ecs[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro) * (aQ_req_ecs / aQ_req);
+                aQ_Cef_Ecs[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro) * (aQ_req_ecs / aQ_req);
                 aQ_Cef_Ch[Id_En] += (m_nb_assembl * m_Generateur_Appoint.Q_cons) * (aQ_req_ch / aQ_req);
-                aQ_Cef_Ch[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro) * (aQ_req_ch / aQ_req);
+                aQ_Cef_Ch[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro) * (aQ_req_ch / aQ_req);
             }
             else
             {
                 if (m_Id_Fou_Default_mixte == E_Fonction_Generateur.Chauffage)
                 {
                     aQ_Cef_Ch[Id_En] += (m_nb_assembl * m_Generateur_Appoint.Q_cons);
-                    aQ_Cef_Ch[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro);
+                    aQ_Cef_Ch[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro);
                 }
                 else
                 {
                     aQ_Cef_Ecs[Id_En] += (m_nb_assembl * m_Generateur_Appoint.Q_cons);
-                    aQ_Cef_Ecs[RT_Types_Energies.Auxiliaires] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro);
+                    aQ_Cef_Ecs[RT_Types_Energies.Electricite] += (m_nb_assembl * m_Generateur_Appoint.Waux_Pro);
                 }
             }
 

@@ -163,7 +163,7 @@ namespace COMETH.Moteur.Ven.Puits_Hydraulique
                                         COMETH_Data_Sortie_Puits_Hydraulique aData_Sortie_Puits_Hydraulique)
         {
             // Index must be copied before the data transfer so the instance is identified.
-            ga = aPuits_Hydraulique.Index;
+            Index = aPuits_Hydraulique.Index;
  
             m_Ventil_Specifique_Souffle_Collection = new List<IMoteur_Ventil_Specifique_Souffle>();
 

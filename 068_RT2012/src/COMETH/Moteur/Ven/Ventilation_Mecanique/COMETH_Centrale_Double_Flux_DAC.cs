@@ -424,7 +424,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
         {
             // The exchanger must already exist here because bypass thresholds are set on it.
             // base.Copy runs last.
-            ga = aCentrale_Double_Flux_DAC.Index;
+            Index = aCentrale_Double_Flux_DAC.Index;
 
             m_Id_Et = aCentrale_Double_Flux_DAC.Id_Et;
             m_T_sec_h_rep_LIM = aCentrale_Double_Flux_DAC.T_sec_h_rep_LIM;

@@ -444,7 +444,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 		// !! Important de passer le premier Chassis pour la création du référentiel
 		public void Copy(NORBEMEX_Centrale_Double_Flux_DAV aCentrale_Double_Flux_DAV)
 		{
-			ga = aCentrale_Double_Flux_DAV.Index;
+			Index = aCentrale_Double_Flux_DAV.Index;
 			m_Id_Et = aCentrale_Double_Flux_DAV.Id_Et;
 
 			#region Récupération des variables sur lesquelles on n'appelle pas de fonction set

@@ -170,9 +170,9 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
         #region Méthodes privées
         public void Copy(NORBEMEX_Echangeur_BBIO anEchangeur_BBIO)
         {
-            // Stores the source index in the inherited field ga and the exchanger efficiency in
+            // Stores the source index in the inherited Index and the exchanger efficiency in
             // the simple exchanger.
-            ga = anEchangeur_BBIO.Index;
+            Index = anEchangeur_BBIO.Index;
             m_Echangeur.Epsilon = anEchangeur_BBIO.Epsilon;
         }
 

@@ -100,7 +100,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
                     {
                         // Only the three flow arrangements are accepted. Any other value stops
                         // construction.
-                        throw new Exceptions.SimulationException("Le type d'échangeur détaillé n'est pas reconnu");
+                        throw new COMETH.SimulationException("Le type d'échangeur détaillé n'est pas reconnu");
                     }
                 }
                 else
@@ -121,7 +121,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
                     }
                     else
                     {
-                        throw new Exceptions.SimulationException("Le type d'échangeur détaillé n'est pas reconnu");
+                        throw new COMETH.SimulationException("Le type d'échangeur détaillé n'est pas reconnu");
                     }
                 }
                 ((I_COMETH_Echangeur_Detaille)m_Echangeur).UA = aVMC_Double_Flux.UA;
@@ -396,7 +396,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
         public void Copy(NORBEMEX_VMC_Double_Flux aVMC_Double_Flux)
         {
-            this.ga = aVMC_Double_Flux.Index;
+            this.Index = aVMC_Double_Flux.Index;
             this.m_Id_Et = aVMC_Double_Flux.Id_Et;
             // Bypass thresholds exist only for bypass exchangers, simple or detailed.
             if (this.m_Echangeur is I_COMETH_Echangeur_ByPass)
@@ -454,7 +454,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
             // group.
             if (this.Check_IsRelieClim() && this.m_Humidificateur_Ete.Type_Humidification_Ete != E_Type_Humidification_Ete.Aucun_Humidificateur_Ete)
             {
-                throw new Exceptions.SimulationException("La ventilation contient un humidificateur d'été qui ne peut pas être relié à un groupe climatisé");
+                throw new COMETH.SimulationException("La ventilation contient un humidificateur d'été qui ne peut pas être relié à un groupe climatisé");
             }
         }
 

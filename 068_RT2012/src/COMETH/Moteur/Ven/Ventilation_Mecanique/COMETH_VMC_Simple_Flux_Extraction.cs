@@ -260,9 +260,9 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
         public void Copy(NORBEMEX_VMC_Simple_Flux aVMC_Simple_Flux)
         {
-            // ga, Cvent and Id_Et are set before base.Copy, so the base sees them already filled
+            // Index, Cvent and Id_Et are set before base.Copy, so the base sees them already filled
             // in.
-            ga = aVMC_Simple_Flux.Index;
+            Index = aVMC_Simple_Flux.Index;
 
             // Ventilations
             m_C_vent = aVMC_Simple_Flux.Cvent;

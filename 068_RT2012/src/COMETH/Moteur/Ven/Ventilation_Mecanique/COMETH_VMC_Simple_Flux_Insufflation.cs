@@ -350,7 +350,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
         public void Copy(NORBEMEX_VMC_Simple_Flux aVMC_Simple_Flux)
         {
-            ga = aVMC_Simple_Flux.Index;
+            Index = aVMC_Simple_Flux.Index;
 
             // Ventilations
             m_C_vent = aVMC_Simple_Flux.Cvent;

@@ -39,7 +39,7 @@ namespace COMETH.Data.Entree.Data_Generation.Generateurs
             m_Generateur_Thermo_Refroidissement = new COMETH_Data_Generateur_Thermodynamique_Gaz_Froid();
 
             // Le Id_Fou_Gen est à thermop, par defaut
-            Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Thermodynamique;
+            Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement;
 
             // Le Id_En_Gen est à gaz, par defaut
             Id_En_Gen = RT_Types_Energies.Gaz;

@@ -400,7 +400,7 @@ namespace COMETH.Data.Sortie.Gen.Data_Generateur
                     O_Waux_Am[t_Simul] = (Generateur_Extension_Associe as IMoteur_Generateur_Thermodynamique_Triple_service).Generateur_Thermo_ECS.Waux_Am + (Generateur_Extension_Associe as IMoteur_Generateur_Thermodynamique_Triple_service).Generateur_Thermo_Chauffage.Waux_Am + (Generateur_Extension_Associe as IMoteur_Generateur_Thermodynamique_Triple_service).Generateur_Thermo_Refroidissement.Waux_Am;
                 }
 
-                else if (Generateur_Extension_Associe.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS_Chauffage)
+                else if (Generateur_Extension_Associe.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                 {
                     O_Q_Cef[t_Simul].Add(E_Fonction_Generateur.Chauffage, (Generateur_Extension_Associe as IMoteur_Service_Chauffage).Q_Cef_Ch);
                     O_Q_Cef[t_Simul].Add(E_Fonction_Generateur.ECS, (Generateur_Extension_Associe as IMoteur_Service_ECS).Q_Cef_Ecs);
@@ -421,7 +421,7 @@ namespace COMETH.Data.Sortie.Gen.Data_Generateur
                     O_Taux_Charge_Ecs[t_Simul] = Generateur_Extension_Associe.Taux_Charge * (Generateur_Extension_Associe as IMoteur_Service_ECS).R_fonctecs;
 
                 }
-                else if (Generateur_Extension_Associe.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_Refroidissement)
+                else if (Generateur_Extension_Associe.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement)
                 {
                     O_Q_Cef[t_Simul].Add(E_Fonction_Generateur.Chauffage, (Generateur_Extension_Associe as IMoteur_Service_Chauffage).Q_Cef_Ch);
                     O_Q_Cef[t_Simul].Add(E_Fonction_Generateur.Refroidissement, (Generateur_Extension_Associe as IMoteur_Service_Refroidissement).Q_Cef_Fr);
@@ -440,7 +440,7 @@ namespace COMETH.Data.Sortie.Gen.Data_Generateur
                     O_Q_fou_Fr[t_Simul] += Generateur_Extension_Associe.Q_fou * (Generateur_Extension_Associe as IMoteur_Service_Refroidissement).Id_Refroidi;
                     O_Taux_Charge_Fr[t_Simul] = Generateur_Extension_Associe.Taux_Charge * (Generateur_Extension_Associe as IMoteur_Service_Refroidissement).Id_Refroidi;
                 }
-                else if (Generateur_Extension_Associe.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ECS_Refroidissement)
+                else if (Generateur_Extension_Associe.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                 {
                     O_Q_Cef[t_Simul].Add(E_Fonction_Generateur.Chauffage, (Generateur_Extension_Associe as IMoteur_Service_Chauffage).Q_Cef_Ch);
                     O_Q_Cef[t_Simul].Add(E_Fonction_Generateur.ECS, (Generateur_Extension_Associe as IMoteur_Service_ECS).Q_Cef_Ecs);

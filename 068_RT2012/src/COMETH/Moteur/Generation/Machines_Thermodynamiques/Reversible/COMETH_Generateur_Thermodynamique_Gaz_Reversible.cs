@@ -93,7 +93,7 @@ namespace COMETH.Moteur.Generation.Machines_Thermodynamiques.Reversible
             // Consommation d'énergie en sortie du générateur
             Q_Cef_Ch[Id_En_Gen] = (m_Generateur_Thermo_Chauffage.Pgaz_Cons_LR * this.Data.Rdim);
             // Sub-generator values are per block and are scaled by Rdim for the whole generator.
-            Q_Cef_Ch[RT_Types_Energies.Aux_Fioul] = (m_Generateur_Thermo_Chauffage.Paux_LR * this.Data.Rdim);
+            Q_Cef_Ch[RT_Types_Energies.Electricite] = (m_Generateur_Thermo_Chauffage.Paux_LR * this.Data.Rdim);
 
             return m_Q_fou;
         }
@@ -119,7 +119,7 @@ namespace COMETH.Moteur.Generation.Machines_Thermodynamiques.Reversible
 
             // Consommation d'énergie en sortie du générateur
             Q_Cef_Fr[Id_En_Gen] = (m_Generateur_Thermo_Refroidissement.Pgaz_Cons_LR * this.Data.Rdim);
-            Q_Cef_Fr[RT_Types_Energies.Aux_Fioul] = (m_Generateur_Thermo_Refroidissement.Paux_LR * this.Data.Rdim);
+            Q_Cef_Fr[RT_Types_Energies.Electricite] = (m_Generateur_Thermo_Refroidissement.Paux_LR * this.Data.Rdim);
 
             return m_Q_fou;
         }

@@ -14,7 +14,7 @@ namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT
         //
         protected double[,] m_Matrice_Puissance_Absorbee_Pleine_Charge = null;
         protected double[,] m_Matrice_Performances = null;
-        protected E_Type_Lim_T m_Type_Lim_T = E_Type_Lim_T.Sans;
+        protected E_Type_Lim_T m_Type_Lim_T = E_Type_Lim_T.Pas_de_limite;
         protected E_Fonctionnement_Compresseur m_Fonctionnement_Compresseur;
         protected double m_LRcontmin = 0;
         protected double m_CCP_LRcontmin = 0;

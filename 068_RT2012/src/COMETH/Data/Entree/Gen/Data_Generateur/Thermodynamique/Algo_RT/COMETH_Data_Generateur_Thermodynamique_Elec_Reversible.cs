@@ -24,7 +24,7 @@ namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT
 			m_Generateur_Thermo_Refroidissement = new COMETH_Data_Generateur_Thermodynamique_Elec_Refroidissement();
             // Both operating modes and the energy type are fixed here; the heating and cooling
             // parts do not set them for this object.
-            Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chaud_Froid;
+            Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement;
             Id_En_Gen = RT_Types_Energies.Electricite;
 		}
 		/// <summary>

@@ -1,3 +1,4 @@
+using RT2012.Extensions;
 using COMETH.Moteur.Gen.Generateur;
 
 namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz
@@ -36,7 +37,7 @@ namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz
             {
                 // Without a limit type, a fixed 100.0 is returned instead of Theta_Max_Av, so the
                 // configured value only counts once a limit type is set.
-                if ( Type_Lim_T != E_Type_Lim_T.Sans)
+                if ( Type_Lim_T != E_Type_Lim_T.Pas_de_limite)
                     return Theta_Max_Av;
                 else 
                     return 100.0;

@@ -1,3 +1,4 @@
+using RT2012.Extensions;
 using COMETH.Moteur.Gen.Generateur;
 
 namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz
@@ -35,7 +36,7 @@ namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz
             get
             {
                 // Without a limit type, 0.0 is returned instead of Theta_Min_Av.
-                if (Type_Lim_T != E_Type_Lim_T.Sans)
+                if (Type_Lim_T != E_Type_Lim_T.Pas_de_limite)
                     return Theta_Min_Av;
                 else
                     return 0.0;

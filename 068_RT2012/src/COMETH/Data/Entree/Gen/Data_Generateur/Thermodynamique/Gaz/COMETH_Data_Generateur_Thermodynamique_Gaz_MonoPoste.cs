@@ -15,7 +15,7 @@ namespace COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Gaz
         /// With the default Sans, the derived gas heating and cooling generators ignore their
         /// configured temperature limits.
         /// </summary>
-        protected E_Type_Lim_T m_Type_Lim_T = E_Type_Lim_T.Sans;
+        protected E_Type_Lim_T m_Type_Lim_T = E_Type_Lim_T.Pas_de_limite;
         protected E_Fonctionnement_Bruleur m_Fonctionnement_Bruleur;
         protected double m_LRcontmin = 0;
         protected double m_CCP_LRcontmin = 0;

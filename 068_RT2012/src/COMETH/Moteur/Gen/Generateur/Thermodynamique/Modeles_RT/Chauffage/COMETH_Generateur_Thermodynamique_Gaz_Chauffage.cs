@@ -82,7 +82,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Chauffage
 
             // Gas consumption is scaled by Rdim, but auxiliaries are recorded unscaled.
             Q_Cef_Ch[Id_En_Gen] = m_Pgaz_Cons_LR*Data.Rdim;
-            Q_Cef_Ch[RT_Types_Energies.Auxiliaires] = m_Waux_Pro;
+            Q_Cef_Ch[RT_Types_Energies.Electricite] = m_Waux_Pro;
 
             // Results are stored in the current step's slot. Delivered energy is accumulated with
             // += across calls within the step.
@@ -102,7 +102,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Chauffage
             {
                 #region "Aucune gestion des bornes de fonctionnement"
 
-                case E_Type_Lim_T.Illimite:
+                case E_Type_Lim_T.Pas_de_limite:
                     m_Pfou_pc = m_Pfou_pc_Brut;
                     m_Q_rest = Math.Max(0,aQreq - m_Pfou_pc);
 

@@ -73,7 +73,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Ecs {
             Calcul_Final_Donnees_Sortie(aQreq);
 
             Q_Cef_Ecs[Id_En_Gen] = m_Pgaz_Cons_LR * Data.Rdim;
-            Q_Cef_Ecs[RT_Types_Energies.Electricite] = gb;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] = m_Waux_Pro;
             int lt_T_Simul = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[lt_T_Simul].Add(E_Fonction_Generateur.ECS, Q_Cef_Ecs);
             m_Data_Sortie_Generateur.O_Q_Cep[lt_T_Simul].AddToCep(E_Fonction_Generateur.ECS, Q_Cef_Ecs);
@@ -83,11 +83,11 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Ecs {
 
         protected override void Calcul_Puissance_Fournie_Pleine_Charge(double aQreq, double aTheta_aval, double aRat_puiDispo = 1.0) {
             m_Pfou_pc_Brut = m_Pgaz_Cons_pc * m_GUE_pc;
-            if(m_Type_Lim_T== E_Type_Lim_T.Sans_limitation) {
+            if(m_Type_Lim_T== E_Type_Lim_T.Pas_de_limite) {
                 m_Pfou_pc = m_Pfou_pc_Brut;
                 m_Q_rest = Math.Max(0,aQreq - aRat_puiDispo * m_Pfou_pc);
             }
-            if(m_Type_Lim_T == E_Type_Lim_T.Theta_Am_Av) {
+            if(m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_ou_Tmin) {
                 // For heating the limits are reversed from cooling: inlet too cold or outlet too
                 // hot stops the unit.
                 if(m_Theta_amont < m_Theta_Min_Am || aTheta_aval > m_Theta_Max_Av) {
@@ -97,7 +97,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Ecs {
                 else
                     m_Pfou_pc = m_Pfou_pc_Brut;
             }
-            else if(m_Type_Lim_T == E_Type_Lim_T.Theta_Am_ET_Av) {
+            else if(m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_et_Tmin) {
 
                 if(m_Theta_amont < m_Theta_Min_Am && aTheta_aval > m_Theta_Max_Av) {
                     m_Q_rest = aQreq;

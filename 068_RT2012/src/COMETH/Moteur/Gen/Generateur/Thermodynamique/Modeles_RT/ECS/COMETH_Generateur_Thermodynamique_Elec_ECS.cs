@@ -73,13 +73,13 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.ECS {
             // COP/(COP-1) converts output to source heat; for example COP 3 gives 1.5, and COP 1
             // divides by zero.
             m_Pfou_pc = aRat_puiDispo * Math.Min(m_Pabs_pc * m_COP_pc,
-                                        mSourceAmont.Calcul_Puissance_Fournie_Maximale(Data.Rdim, m_COP_pc / (m_COP_pc - 1), RT_Types_Fonctionnements_Generateur.Chaud));
-            if(m_Type_Lim_T == E_Type_Lim_T.Theta_Am_Av) {
+                                        mSourceAmont.Calcul_Puissance_Fournie_Maximale(Data.Rdim, m_COP_pc / (m_COP_pc - 1), RT_Types_Fonctionnements_Generateur.Chauffage));
+            if(m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_ou_Tmin) {
                 if(m_Theta_amont < m_Theta_Min_Am || aTheta_aval > m_Theta_Max_Av) {
                     m_Pfou_pc = 0;
                 }
             }
-            else if(m_Type_Lim_T == E_Type_Lim_T.Theta_Am_ET_Av) {
+            else if(m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_et_Tmin) {
                 if(m_Theta_amont < m_Theta_Min_Am && aTheta_aval > m_Theta_Max_Av) {
                     m_Pfou_pc = 0;
                 }

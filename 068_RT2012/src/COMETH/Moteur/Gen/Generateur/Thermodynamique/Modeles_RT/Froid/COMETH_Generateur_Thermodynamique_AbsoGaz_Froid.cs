@@ -56,7 +56,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Froid {
             // Gas use at the chosen load ratio is scaled by Rdim so the consumption covers every
             // unit the generator represents.
             Q_Cef_Fr[Id_En_Gen] = m_Pgaz_Cons_LR * this.Data.Rdim;
-            Q_Cef_Fr[RT_Types_Energies.Electricite] = gb;
+            Q_Cef_Fr[RT_Types_Energies.Electricite] = m_Waux_Pro;
             int lt_T_Simul = Cadenceur.T_Simul.Valeur;
             // The same consumption object feeds both final and primary energy for this time step
             // under the cooling function.
@@ -72,13 +72,13 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Froid {
         /// </summary>
         protected override void Calcul_Puissance_Fournie_Pleine_Charge(double aQreq, double aTheta_aval, double aRat_puiDispo = 1.0) {
             m_Pfou_pc_Brut = m_Pgaz_Cons_pc * m_GUE_pc;
-            if(m_Type_Lim_T == E_Type_Lim_T.Sans_limitation) {
+            if(m_Type_Lim_T == E_Type_Lim_T.Pas_de_limite) {
                 m_Pfou_pc = m_Pfou_pc_Brut;
                 m_Q_rest = Math.Max(0, aQreq - aRat_puiDispo * m_Pfou_pc);
             }
             // Either condition is enough to stop the unit: inlet too hot or outlet below its
             // minimum gives zero output and leaves the whole demand unmet.
-            if(m_Type_Lim_T == E_Type_Lim_T.Theta_Am_Av) {
+            if(m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_ou_Tmin) {
                 if(m_Theta_amont > m_Theta_Max_Am || aTheta_aval < m_Theta_Min_Av) {
                     m_Q_rest = aQreq;
                     m_Pfou_pc = 0;
@@ -86,7 +86,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Froid {
                 else
                     m_Pfou_pc = m_Pfou_pc_Brut;
             }
-            else if(m_Type_Lim_T == E_Type_Lim_T.Theta_Am_ET_Av) {
+            else if(m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_et_Tmin) {
 
                 // Both conditions must hold at once before the unit is stopped; if only one holds,
                 // it still delivers its raw full-load power.

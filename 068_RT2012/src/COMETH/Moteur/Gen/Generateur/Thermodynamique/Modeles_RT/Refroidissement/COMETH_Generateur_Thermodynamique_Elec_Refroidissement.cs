@@ -64,15 +64,15 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Refroidissemen
             // Output is capped by what the upstream source can give; EER/(EER+1) is the share of
             // rejected heat that is cooling, so EER 3 gives 0.75.
             m_Pfou_pc = aRat_puiDispo * Math.Min(m_Pabs_pc * m_EER_pc,
-                                        mSourceAmont.Calcul_Puissance_Fournie_Maximale(Data.Rdim, m_EER_pc / (m_EER_pc + 1), RT_Types_Fonctionnements_Generateur.Froid));
+                                        mSourceAmont.Calcul_Puissance_Fournie_Maximale(Data.Rdim, m_EER_pc / (m_EER_pc + 1), RT_Types_Fonctionnements_Generateur.Refroidissement));
 
             // With either limit exceeded the output is zero, but the raw value from above is kept.
-            if(m_Type_Lim_T == E_Type_Lim_T.Theta_Am_Av) {
+            if(m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_ou_Tmin) {
                 if(m_Theta_amont > m_Theta_Max_Am || aTheta_aval < m_Theta_Min_Av) {
                     m_Pfou_pc = 0;
                 }
             }
-            else if(m_Type_Lim_T == E_Type_Lim_T.Theta_Am_ET_Av) {
+            else if(m_Type_Lim_T == E_Type_Lim_T.Limite_sur_Tmax_et_Tmin) {
 
                 if(m_Theta_amont > m_Theta_Max_Am && aTheta_aval < m_Theta_Min_Av) {
                     m_Pfou_pc = 0;
