@@ -1,5 +1,5 @@
 Imports DevExpress.XtraEditors
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 Imports Drabetec.Cheetah2
 
 Public Class clsGlobal
@@ -123,7 +123,7 @@ Public Class clsGlobal
     End Function
 
     Public Shared Sub GetLookUps()
-        Dim oConn As New OleDbConnection(My.Settings.ElteDorConnectionString)
+        Dim oConn As New SqliteConnection(My.Settings.ElteDorConnectionString)
         ' Replaced before the connection opens, so a failure leaves an empty or partial list, not
         ' the old one.
         LookUps = New LookUps

@@ -125,7 +125,7 @@ Public Class clsReportManager
     Public Sub New(ByVal Project As Drabetec.Cheetah2.ElteDor.Project, ByVal PrintTypes As List(Of clsReportManager.PrintType))
 
         _Project = Project
-        _Fans = Project.Items()
+        _Fans = Project.Items
         _PrintTypes = PrintTypes
 
     End Sub
@@ -260,7 +260,7 @@ Public Class clsReportManager
     ''' <remarks>Builds up a string from the user's fields, or falls back to the global address</remarks>
     Private Function GenerateAddress() As String
         Dim _retVal As String
-        Dim _Address As New Text.StringBuilder
+        Dim _Address As New System.Text.StringBuilder
 
         ' Only Nothing counts as missing. An empty string is still appended with its ", "
         ' separator. City, state and zip are ignored entirely when fAddress is Nothing. Example:
@@ -690,7 +690,7 @@ Public Class clsReportManager
             Dim da As New DataLayer
             ' This must run before the file check and the dimension loop below, which read
             ' Fan.DrawingEMF and Fan.DrawingDimensions.
-            da.GetDrawingAndDimensions(New Selection().Connection, Fan)
+            da.GetDrawingAndDimensions(New Drabetec.Cheetah2.ElteDor.Selection().Connection, Fan)
 
             ' When the EMF file is missing, the drawing field keeps no picture of its own, and the
             ' dimension table is still built below it.

@@ -1,7 +1,7 @@
 Imports Drabetec.Cheetah2
 Imports Drabetec.Cheetah2.ElteDor
 Imports System.Text
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 
 Public Class frmAccessories
 
@@ -71,8 +71,8 @@ Public Class frmAccessories
         ' The group list is written into the SQL text through {0}, and the single "?" is filled by
         ' the one positional drabetecer. Any literal braces added to this SQL must be doubled for
         ' String.Format.
-        Using da As New OleDbDataAdapter(String.Format(SB.ToString, _FanGroupsCSV), My.Settings.ElteDorConnectionString)
-            da.SelectCommand.Parameters.AddWithValue("?", EvacuationTemperature)
+        Using da As New SqliteDataAdapter(String.Format(SB.ToString, _FanGroupsCSV), My.Settings.ElteDorConnectionString)
+            da.SelectCommand.Parameters.AddWithValue("", EvacuationTemperature)
             _AccessoriesData = New ElteDorDataSet.tAccessoryDataTable
             da.Fill(_AccessoriesData)
             ' Added without a type, so fQty holds strings. The check editor's "1"/"0", the "0"
@@ -222,7 +222,7 @@ Public Class frmAccessories
         ' This uses the same group list that was built when the grid was set up.
         SQL.AppendLine("WHERE (fFanGroupId IN ({0})) AND COMPILE = True")
 
-        Using da As New OleDbDataAdapter(String.Format(SQL.ToString, _FanGroupsCSV), My.Settings.ElteDorConnectionString)
+        Using da As New SqliteDataAdapter(String.Format(SQL.ToString, _FanGroupsCSV), My.Settings.ElteDorConnectionString)
             Using tAccessoryAutomation As New ElteDor.ElteDorDataSet.tAccessoryAutomationDataTable
                 da.Fill(tAccessoryAutomation)
                 For Each AutoRow As ElteDorDataSet.tAccessoryAutomationRow In tAccessoryAutomation

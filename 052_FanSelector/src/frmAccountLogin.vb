@@ -8,7 +8,7 @@ Public Class frmAccountLogin
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkRegister.LinkClicked
-        Process.Start("https://accounts.example/register?mode=" & If(My.Settings.ProgramMode = FanSelector.enumMode.FAP, "FAP", "FA") & "&lang=" & cmbLanguage.SelectedValue.fLanguageKey)
+        Process.Start("https://accounts.example/register?mode=" & If(My.Settings.ProgramMode = FanSelector.frmMain.eProgramMode.ElteDorPortugal, "FAP", "FA") & "&lang=" & cmbLanguage.SelectedValue.fLanguageKey)
     End Sub
 
     Private Sub AccountFields_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEmailAddress.TextChanged, txtPassword.TextChanged

@@ -12,7 +12,7 @@ Imports Drabetec.Cheetah2.ElteDor.ElteDorDataSetTableAdapters
 Imports Drabetec.Cheetah2.Tools
 Imports Drabetec.Cheetah2.Tools.AirDistributionCalculator.clsOffsetCalculator
 Imports System.ComponentModel
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 
 Partial Public Class frmFanSelection
     Inherits System.Windows.Forms.Form
@@ -89,9 +89,9 @@ Partial Public Class frmFanSelection
         ' groups give "?,?,?".
         query = query.Replace("@FanGroups", ss)
 
-        Using da As New OleDbDataAdapter(query, New OleDbConnection(My.Settings.ElteDorConnectionString))
+        Using da As New SqliteDataAdapter(query, New SqliteConnection(My.Settings.ElteDorConnectionString))
             For Each FanGroupId As Object In FanGroups
-                da.SelectCommand.Parameters.AddWithValue("?", CStr(FanGroupId))
+                da.SelectCommand.Parameters.AddWithValue("", CStr(FanGroupId))
             Next
 
             Dim dt As New ElteDorDataSet.tSmokeSpillDataTable
@@ -146,13 +146,13 @@ Partial Public Class frmFanSelection
 
         query = sb.ToString.Replace("@FanGroups", ss)
 
-        Using da As New OleDbDataAdapter(query, New OleDbConnection(My.Settings.ElteDorConnectionString))
+        Using da As New SqliteDataAdapter(query, New SqliteConnection(My.Settings.ElteDorConnectionString))
             ' The IN list appears three times in the union query, and OLE DB binds "?" drabetecers
             ' by position, so the full set of ids is added once per occurrence, in the same order
             ' each time.
             For i As Integer = 1 To 3
                 For Each FanGroupId As Object In FanGroups
-                    da.SelectCommand.Parameters.AddWithValue("?", CStr(FanGroupId))
+                    da.SelectCommand.Parameters.AddWithValue("", CStr(FanGroupId))
                 Next
             Next
 

@@ -469,7 +469,11 @@ Partial Public Class frmFanSelection
     ''' Auto-import from the startup file is skipped once RTHandled is True. If auto startup is on
     ''' but the file is missing, nothing changes.
     ''' </summary>
+    Private ShownQueued As Boolean = False
     Private Sub frmFanSelection_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' Mono raises Shown inside Show(), before the caller's next lines (ResetInputs); .NET raises it
+        ' afterwards from the message queue. Queue it so both run in the .NET order.
+        If Not ShownQueued Then ShownQueued = True : BeginInvoke(New EventHandler(AddressOf frmFanSelection_Shown), sender, e) : Return
         If My.Application.RTAutoStartup AndAlso Not RTHandled Then
             If My.Application.RTImportFileLocation.Length > 0 AndAlso IO.File.Exists(My.Application.RTImportFileLocation) Then
                 Dim contents As String

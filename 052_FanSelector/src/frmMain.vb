@@ -185,6 +185,8 @@ Public Class frmMain
     ''' child was found and changed, False otherwise; only the first one is touched.
     ''' </summary>
     Public Function SetBevel(ByVal show As Boolean) As Boolean
+        ' user32 exists only on Windows; elsewhere the MDI client keeps its own border.
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return False
         For Each ctl As Control In Me.Controls
             If TypeOf ctl Is MdiClient Then
                 Dim windowLong As Integer

@@ -100,7 +100,7 @@ Public Class frmProducts
 
                 ' Range images are looked up by the upper-cased id after CorrectFileName; a
                 ' missing file leaves the label without a picture.
-                Dim corrImageName As String = CorrectFileName(Range.fFanRangeId.ToUpper)
+                Dim corrImageName As String = clsGlobal.CorrectFileName(Range.fFanRangeId.ToUpper)
                 Dim imagePath As String = My.Application.Info.DirectoryPath & String.Format("\images\ranges\{0}.png", corrImageName)
                 If System.IO.File.Exists(imagePath) Then
                     labFanRange.Appearance.Image = Drawing.Image.FromFile(imagePath)
@@ -196,7 +196,7 @@ Public Class frmProducts
             ' Redraw is switched off while every row's border and button colour is reset, so the
             ' list repaints once instead of flickering. The Finally sends a non-zero wParam and
             ' refreshes, so the panel is never left frozen if a step throws.
-            SendMessage(pnlProducts.Handle, WM_SETREDRAW, New IntPtr(0), IntPtr.Zero)
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then SendMessage(pnlProducts.Handle, WM_SETREDRAW, New IntPtr(0), IntPtr.Zero)
             Dim btn As DevExpress.XtraEditors.SimpleButton = CType(sender, DevExpress.XtraEditors.SimpleButton)
 
             ' Each child of pnlProducts must be a Panel or this cast throws; only ReloadRanges
@@ -221,7 +221,7 @@ Public Class frmProducts
 
         Finally
 
-            SendMessage(pnlProducts.Handle, WM_SETREDRAW, New IntPtr(-1), IntPtr.Zero)
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then SendMessage(pnlProducts.Handle, WM_SETREDRAW, New IntPtr(-1), IntPtr.Zero)
             pnlProducts.Refresh()
 
         End Try
@@ -275,7 +275,7 @@ Public Class frmProducts
                         ' image when checked, the "_u" image when unchecked. Images/noimage.png
                         ' must exist or Image.FromFile throws.
                         subCatCheck.Properties.CheckStyle = DevExpress.XtraEditors.Controls.CheckStyles.UserDefined
-                        Dim corrImageName As String = CorrectFileName(frfcids.fFanGroupId.ToUpper)
+                        Dim corrImageName As String = clsGlobal.CorrectFileName(frfcids.fFanGroupId.ToUpper)
                         Dim imageback As String = System.IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, String.Format("Images/Products/{0}.png", corrImageName))
                         Dim imagehover As String = System.IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, String.Format("Images/Products/{0}_u.png", corrImageName))
                         If System.IO.File.Exists(imageback) Then
@@ -473,7 +473,11 @@ Public Class frmProducts
         System.Diagnostics.Process.Start(sender.tag)
     End Sub
 
+    Private ShownQueued As Boolean = False
     Private Sub frmProducts_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+        ' Mono raises Shown inside Show(); .NET raises it afterwards from the message queue. Queue it
+        ' so the RT start runs after the form has been brought to the front, as on .NET.
+        If Not ShownQueued Then ShownQueued = True : BeginInvoke(New EventHandler(AddressOf frmProducts_Shown), sender, e) : Return
         ' Runs in Shown, after Load has built the rows. When started in RT mode it picks the
         ' VMC_HABIT_COLLECT range, comparing ids case-insensitively, then presses Continue with
         ' its default ticks. If that range is absent nothing happens.

@@ -64,7 +64,7 @@ Public Class frmProject
 
             ' Convert Grid Row to Technical Information
             frmTechnical.ProcessFan(tlProject.FocusedNode.Tag)
-            SwitchForm(frmTechnical)
+            clsGlobal.SwitchForm(frmTechnical)
         End If
     End Sub
 
@@ -580,7 +580,7 @@ Public Class frmProject
         colTotalPrice.Visible = False
 
         ' Set selected power to the power summary
-        If frmMain.ProgramMode = ProgramModeType.Selection Then
+        If frmMain.ProgramMode = Drabetec.Cheetah2.Constants.ProgramMode.Default Then
             ' In Selection mode the power column shows no footer summary.
             colPower.SummaryFooter = DevExpress.XtraTreeList.SummaryItemType.None
         End If

@@ -58,7 +58,7 @@ Partial Public Class frmTechnical
             ' Assumes myFan is set. Its description is recorded before the project form takes
             ' over.
             Metrics.Record(Metrics.ElementType.FanAddedToProject, Me.myFan.Description, -1)
-            SwitchForm(frmProject)
+            clsGlobal.SwitchForm(frmProject)
             frmProject.AddFan(myFan)
         Finally
             Me.Cursor = Cursors.Default

@@ -61,7 +61,7 @@ Partial Public Class frmTechnical
                     .FontSpec.Size = 10
                     .Tag = "MaxPointLabel"
                     .FontSpec.IsBold = True
-                    .PreventOverlap = True
+                    ' (PreventOverlap: not in ZedGraph 5.2.1, the package version; the label keeps its own position)
                 End With
                 myPane.GraphObjList.Add(txtMax)
 
@@ -76,7 +76,7 @@ Partial Public Class frmTechnical
                     .FontSpec.Size = 10
                     .FontSpec.IsBold = True
                     .Tag = "MinPointLabel"
-                    .PreventOverlap = True
+                    ' (PreventOverlap: not in ZedGraph 5.2.1, the package version; the label keeps its own position)
                 End With
                 myPane.GraphObjList.Add(txtMin)
             End If

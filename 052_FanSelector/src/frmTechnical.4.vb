@@ -127,7 +127,7 @@ Partial Public Class frmTechnical
             ' info is used without a Nothing check, so SelectionInformation must be a
             ' ElteDorSelectionInformation here.
             Me.lblSmokeVentingValue.Text = clsLanguageEngine.Lang(info.SmokeVentingId, "+|+")
-            If My.Forms.frmMain.ProgramMode = FanSelector.frmMain.enumMode.ERDesign Then
+            If My.Forms.frmMain.ProgramMode = FanSelector.frmMain.eProgramMode.ElteDor Then
                 LayoutRangeVisible(tblTechInfo.GetPositionFromControl(lblERPValue).Row, 0, False)
             Else
                 Me.lblERPValue.Text = myFan.ERP
@@ -217,7 +217,7 @@ Partial Public Class frmTechnical
         ' The specification is online only; ERDesign mode opens SpecificationURL and every other
         ' mode SpecificationURL_PT.
         If My.Forms.frmMain.User.Online Then
-            If My.Forms.frmMain.ProgramMode = FanSelector.frmMain.enumMode.ERDesign Then
+            If My.Forms.frmMain.ProgramMode = FanSelector.frmMain.eProgramMode.ElteDor Then
                 Me.webSpecification.Navigate(myFan.SpecificationURL)
             Else
                 Me.webSpecification.Navigate(myFan.SpecificationURL_PT)

@@ -122,6 +122,8 @@ Namespace Constants
     Public Enum SoundPropagationType
         FreeField = 0
         Duct = 1
+        ''' <summary>Every propagation (inlet, outlet and breakout).</summary>
+        Everything = 8
     End Enum
 
     Public Enum OctaveBand
@@ -149,6 +151,9 @@ Namespace Constants
         Axial = 0
         Centrifugal = 1
         MixedFlow = 2
+        PlugFan = 3
+        PlugForRadialAxialFans = 4
+        CentrifugalExplosionProof = 5
     End Enum
 
     Public Enum ChartType
@@ -162,6 +167,16 @@ Namespace Constants
         IsoEfficiency = 7
         CustomisedIso = 8
         InputPower = 9
+        ''' <summary>Pressure against volume with the power below (the standard technical sheet chart).</summary>
+        PressureVolume = 10
+        Standard = 10
+        ''' <summary>Pressure (head) against volume for plug fans.</summary>
+        HeadVolume = 11
+        AxialEfficiency = 12
+        ''' <summary>Power coefficient chart (shaft power when no input power is measured).</summary>
+        Coefficient = 13
+        ''' <summary>The pane of a chart that holds the performance curves and duty points.</summary>
+        Performance = 14
     End Enum
 
     Public Enum ScaleType

@@ -16,6 +16,13 @@ End Class
 ''' </summary>
 <Serializable()>
 Public Class Curve
+    ''' <summary>What a curve stands for: a test curve, or the best-efficiency line of a variable-drive selection.</summary>
+    Public Enum TypeOfCurve
+        Standard = 0
+        vdBestEfficiency = 1
+    End Enum
+
+    Public CurveType As TypeOfCurve = TypeOfCurve.Standard
     Public Index As Integer
     Public CurveId As Double
     Public PitchAngle1 As Double

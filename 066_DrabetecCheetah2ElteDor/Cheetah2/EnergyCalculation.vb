@@ -16,10 +16,15 @@ Public Class EnergyCalculation
         BackwardCurvedContraRotating = 7
         ConicalWheel = 8
         VerticalMixedFlow = 9
+        ''' <summary>No ErP data for the fan.</summary>
+        ErPNotAvail = 10
+        ''' <summary>Outside the ErP regulation.</summary>
+        notErP = 11
     End Enum
 
     Public Enum ErPMethod
         Default_V1_0 = 0
+        ErP2015 = 1
     End Enum
 
     <Serializable()>
@@ -41,6 +46,13 @@ Public Class EnergyCalculation
         ''' <summary>The efficiency grade N the fan reaches (0 when not rated).</summary>
         Public FMEGRating As Double
         Public FMEGRatingString As String = ""
+
+        ''' <summary>The compliance figures as text, for the debug view.</summary>
+        Public Function ShowDebug(ByVal Fan As Fan) As String
+            Return String.Format("{0}{1}Efficiency: {2:0.0} %{1}Target 2013: {3:0.0} % ({4}){1}Target 2015: {5:0.0} % ({6}){1}{7}{1}Exempt: {8}",
+                                 Fan.Description, Environment.NewLine, Efficiency, TargetEfficiency2013, If(ErPComplient2013, "compliant", "not compliant"),
+                                 TargetEfficiency2015, If(ErPComplient2015, "compliant", "not compliant"), FMEGRatingString, ErPExempt)
+        End Function
     End Class
 
     Public Output As New clsEnergyOutput
@@ -75,7 +87,8 @@ Public Class EnergyCalculation
         Return Conversion.ChangePowerUnit(Fan.SelectionPower, Unit, Constants.PowerUnit.kW) / 0.8
     End Function
 
-    Public Sub CalculateEnergy(ByVal Fan As Fan)
+    ''' <summary>Energy per hour, per year and its cost; Options is accepted for callers that pass one and is not used.</summary>
+    Public Sub CalculateEnergy(ByVal Fan As Fan, Optional ByVal Options As Object = Nothing)
         Output.KWh = ElectricalInput(Fan) * Quantity
         Output.KWhPerYear = Output.KWh * HoursPerYear
         Output.KWhCostPerYear = Output.KWhPerYear * EnergyCost

@@ -6,7 +6,7 @@ Imports System.Drawing
 ''' </summary>
 <Serializable()>
 Public Class BaseItem
-    Public Guid As Guid = System.Guid.NewGuid()
+    Public Guid As String = System.Guid.NewGuid().ToString()
     Public Description As String = ""
     Public Reference As String = ""
     Public Quantity As Integer = 1
@@ -35,6 +35,19 @@ Public Class CheetahCollection
             Return DirectCast(List(index), IndexItem)
         End Get
     End Property
+
+    Public Function IndexOf(ByVal Item As IndexItem) As Integer
+        Return List.IndexOf(Item)
+    End Function
+
+    ''' <summary>Puts the items in the order of their Index (the position each had when added or saved).</summary>
+    Public Sub SortByOrder()
+        Dim Sorted As List(Of IndexItem) = List.Cast(Of IndexItem)().OrderBy(Function(i) i.Index).ToList()
+        List.Clear()
+        For Each Item As IndexItem In Sorted
+            List.Add(Item)
+        Next
+    End Sub
 End Class
 
 ''' <summary>
@@ -88,11 +101,74 @@ Public Class Fan
     Public InletSpectrum As SoundSpectrum
     Public OutletSpectrum As SoundSpectrum
     Public BreakoutSpectrum As SoundSpectrum
+
+    Public FanType As Constants.FanType
+    Public SKU As String = ""
+    ''' <summary>Unit price; a negative price means "on enquiry".</summary>
+    Public Price As Double
+
+    ''' <summary>The selected speed in rpm: the selected curve's intercept rpm, else the selection speed.</summary>
+    Public ReadOnly Property SelectionRPM As Double
+        Get
+            If Curves.SelectedCurve IsNot Nothing AndAlso Curves.SelectedCurve.InterceptRPM > 0 Then Return Curves.SelectedCurve.InterceptRPM
+            Return SelectionSpeed
+        End Get
+    End Property
+
+    ''' <summary>The value the curves were interpolated at: the pitch angle for pitch interpolation, else the speed.</summary>
+    Public ReadOnly Property InterpolationValue As Double
+        Get
+            Return If(SelectionInformation.InterpolationType = Constants.InterpolationType.None, SelectionSpeed, SelectionPitchAngle)
+        End Get
+    End Property
+
+    ''' <summary>What the active duty point was selected at.</summary>
+    Public ReadOnly Property SelectionData As SelectionData
+        Get
+            Return SelectionInformation.Advanced.ActiveDutyPoint.SelectionData
+        End Get
+    End Property
+
+    ''' <summary>Air power at the total pressure over the shaft power, in %.</summary>
+    Public ReadOnly Property SelectionTotalEfficiency As Double
+        Get
+            Return AirEfficiency(SelectionTotalPressure)
+        End Get
+    End Property
+
+    ''' <summary>Air power at the static pressure over the shaft power, in %.</summary>
+    Public ReadOnly Property SelectionStaticEfficiency As Double
+        Get
+            Return AirEfficiency(SelectionStaticPressure)
+        End Get
+    End Property
+
+    Private Function AirEfficiency(ByVal Pressure As Double) As Double
+        Dim Info As SelectionInformation = SelectionInformation
+        Dim Power As Double = Conversion.ChangePowerUnit(SelectionPower, Info.PowerUnit, Constants.PowerUnit.Watt)
+        If Power <= 0 Then Return 0
+        Dim Volume As Double = Conversion.ChangeVolumeUnit(SelectionVolume, Info.VolumeUnit, Constants.VolumeUnit.cmps)
+        Return Volume * Conversion.ChangePressureUnit(Pressure, Info.PressureUnit, Constants.PressureUnit.Pascal) / Power * 100
+    End Function
+
+    ''' <summary>A deep copy (through serialization), with a Guid of its own.</summary>
+    Public Function Clone() As Fan
+        Using Stream As New IO.MemoryStream
+            Dim Formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            Formatter.Serialize(Stream, Me)
+            Stream.Position = 0
+            Dim Copy As Fan = DirectCast(Formatter.Deserialize(Stream), Fan)
+            Copy.Guid = System.Guid.NewGuid().ToString()
+            Return Copy
+        End Using
+    End Function
 End Class
 
 ''' <summary>How a fan's chart is drawn: colours of each curve kind, the chart type and pane layout, labels.</summary>
 <Serializable()>
 Public Class FanChartOptions
+    Inherits ChartOptions
+
     Public ColorPressure As Color = Color.Blue
     Public ColorPower As Color = Color.Blue
     Public ColorInputPower As Color = Color.Blue
@@ -104,7 +180,6 @@ Public Class FanChartOptions
     Public ColorDutyPointRequested As Color = Color.Red
     Public ColorDutyPointSelected As Color = Color.Blue
     Public ColorMaxSpeed As Color = Color.Pink
-    Public ChartType As Integer
     Public CustomCombinedPaneList As New List(Of Constants.ChartType)
     Public CustomCombinedProportions As New List(Of Single)
     Public LimitSFPByMinumumVolume As Boolean
@@ -114,6 +189,31 @@ Public Class FanChartOptions
     Public PitchAngleLabelFormat As String = ""
     Public ScaleChart As Boolean = True
     Public CurveReferenceSuffix As String = ""
+
+    Public Shadows Function Clone() As FanChartOptions
+        Return DirectCast(MemberwiseClone(), FanChartOptions)
+    End Function
+End Class
+
+''' <summary>What a chart shows (Constants.ChartType), its scale and sizes, and the texts of its axes and labels.</summary>
+<Serializable()>
+Public Class ChartOptions
+    Public ChartType As Constants.ChartType = Constants.ChartType.PressureVolume
+    Public ScaleType As Constants.ScaleType = Constants.ScaleType.Linear
+    Public EfficiencyType As Constants.PressureType = Constants.PressureType.Total
+    Public ColorSelected As Color = Color.Red
+    Public SymbolSize As Single = 7
+    Public FontSize As Single = 10
+    Public LangVolumeAxis As String = "Volume"
+    Public LangPressureAxis As String = "Pressure"
+    Public LangStaticPressureLabel As String = "Static pressure"
+    Public LangPowerLabel As String = "Shaft power"
+    Public LangInputPowerLabel As String = "Input power"
+    Public LangEfficiencyAxis As String = "Efficiency"
+
+    Public Function Clone() As ChartOptions
+        Return DirectCast(MemberwiseClone(), ChartOptions)
+    End Function
 End Class
 
 ''' <summary>A motor; powers are in kW, speeds in rpm.</summary>
@@ -165,6 +265,8 @@ Public Class Accessory
     Inherits BaseItem
     Public SKU As String = ""
     Public KFactor As Double
+    ''' <summary>Unit price; a negative price means "on enquiry".</summary>
+    Public Price As Double
 End Class
 
 <Serializable()>
@@ -173,6 +275,10 @@ Public Class Accessories
 
     Public Sub Add(ByVal Accessory As Accessory)
         Accessories.Add(Accessory)
+    End Sub
+
+    Public Sub Clear()
+        Accessories.Clear()
     End Sub
 
     Public ReadOnly Property Count As Integer
@@ -208,6 +314,17 @@ Public Class Conditions
     Public Property RelativeHumidity As Double = 0.0
     Public Property DensityUnit As Constants.DensityUnit = Constants.DensityUnit.kg_m3
     Public Property CalculatedDensityOverride As Double
+    ''' <summary>Density and temperature the fan curves were tested at (kg/m³, °C), and standard air density (kg/m³).</summary>
+    Public Property cTestDensity As Double = 1.2
+    Public Property cTestTemperature As Double = 20.0
+    Public Property StandardDensity As Double = 1.2
+
+    ''' <summary>The density of these conditions; with InDensityUnit, in DensityUnit, else in kg/m³.</summary>
+    Public Function ComputeDensity(Optional ByVal InDensityUnit As Boolean = False) As Double
+        Dim Density As Double = CalculatedDensity
+        If InDensityUnit AndAlso DensityUnit = Constants.DensityUnit.lb_ft3 Then Density *= 0.062428
+        Return Density
+    End Function
 
     ''' <summary>In kg/m³; 1.204 for dry air at 20 °C at sea level.</summary>
     Public ReadOnly Property CalculatedDensity As Double
@@ -241,6 +358,9 @@ End Class
 Public Class DutyPoint
     Public Volume As Double
     Public Pressure As Double
+    ''' <summary>Whether the chart marks this point, and draws a system curve of its own through it.</summary>
+    Public ShowChartPoint As Boolean = True
+    Public SeparateSystemCurve As Boolean
     Public PreventRecalculation As Boolean
     Public SelectionData As New SelectionData
 End Class
@@ -255,13 +375,12 @@ Public Class AdvancedSelection
         ActiveDutyPoint = New DutyPoint
         DutyPoints.Add(ActiveDutyPoint)
     End Sub
+
+    Public Sub AddDutyPoint(ByVal DutyPoint As DutyPoint)
+        DutyPoints.Add(DutyPoint)
+    End Sub
 End Class
 
-<Serializable()>
-Public Class FanType
-    Public Property Id As Integer
-    Public Property Description As String = ""
-End Class
 
 ''' <summary>
 ''' What the user asks of a selection: the duty (Volume and Pressure are those of the active duty
@@ -298,6 +417,12 @@ Public Class SelectionInformation
     Public Property PressureType As Constants.PressureType = Constants.PressureType.Static
     Public Property SoundPropergation As Constants.SoundPropagationType = Constants.SoundPropagationType.FreeField
     Public Property SoundDistanceUnit As Constants.DistanceUnit = Constants.DistanceUnit.Metre
+    ''' <summary>Distance of the sound pressure levels, in SoundDistanceUnit.</summary>
+    Public Property SoundDistance As Double = 1.0
+    ''' <summary>The duty range a fan may be selected in (% of the requested duty) and the highest blade tip speed (m/s; 0 = any).</summary>
+    Public Property MinimumDuty As Double = 80
+    Public Property MaximumDuty As Double = 120
+    Public Property MaximumTipSpeed As Double
     Public Property InterceptionType As Constants.InterceptionType = Constants.InterceptionType.x_at_Design_Static_Pressure
     Public Property InterpolationType As Constants.InterpolationType = Constants.InterpolationType.None
     Public Property SelectionType As Constants.SelectionType = Constants.SelectionType.Simple

@@ -12,6 +12,11 @@ Public Class SoundSpectrum
         Hemispherical = 2
         QuarterSpherical = 4
         EighthSpherical = 8
+        Unknown = 0
+        sphere = 1
+        FreeField = 2
+        Quarter = 4
+        eighth = 8
     End Enum
 
     ''' <summary>A-weighting of the octave bands 63 Hz to 8 kHz.</summary>
@@ -55,7 +60,7 @@ Public Class SoundSpectrum
     ''' speed by the fan law (50·log10 of the speed ratio), then propagated to the distance with the
     ''' directivity and A-weighted as the unit asks.
     ''' </summary>
-    Public Function CalculateSpectrum(ByVal ToUnit As Constants.SoundUnit, ByVal ToSpeed As Double, ByVal ToDistance As Double, ByVal ToDistanceUnit As Constants.DistanceUnit, ByVal Directivity As eDirectivityConstant) As SoundSpectrum
+    Public Function CalculateSpectrum(ByVal ToUnit As Constants.SoundUnit, ByVal ToSpeed As Double, Optional ByVal ToDistance As Double = 1.0, Optional ByVal ToDistanceUnit As Constants.DistanceUnit = Constants.DistanceUnit.Metre, Optional ByVal Directivity As eDirectivityConstant = eDirectivityConstant.Impeller) As SoundSpectrum
         Dim Result As New SoundSpectrum(ToUnit) With {.Description = Description, .Speed = ToSpeed, .Diameter = Diameter,
                                                        .Distance = ToDistance, .DistanceUnit = ToDistanceUnit, .DirectivityConstant = Directivity}
         Dim Offset As Double = 0

@@ -196,7 +196,7 @@ Public Class Selection
                 End With
 
                 'ERPCalculation
-                ECalc.CalculateErP(Fan, selInfo.SmokeVentingId = 100, (selInfo.InterpolationType = Constants.InterpolationType.X_At_Design_Volume Or selInfo.InterpolationType = Constants.InterpolationType.X_At_Specified_Volume), False)
+                ECalc.CalculateErP(Fan, selInfo.SmokeVentingId = "100", (selInfo.InterpolationType = Constants.InterpolationType.X_At_Design_Volume Or selInfo.InterpolationType = Constants.InterpolationType.X_At_Specified_Volume), False)
 
                 With ECalc.ErPOutput
 

@@ -114,15 +114,54 @@ namespace C1.C1Preview
 
 namespace C1.Win.C1Preview
 {
-    /// <summary>Shows a C1MultiDocument's pages in WinForms' PrintPreviewControl.</summary>
-    public class C1PrintPreviewControl : PrintPreviewControl
+    /// <summary>Shows a C1MultiDocument's pages one under the other (scrolling, zoom); PrintDocument prints them.</summary>
+    public class C1PrintPreviewControl : Panel
     {
         object _document;
-        public new object Document
+        List<Image> _pages = new List<Image>();
+        double _zoom = 1.0;
+        public C1PrintPreviewControl() { AutoScroll = true; BackColor = SystemColors.AppWorkspace; }
+        public object Document
         {
             get => _document;
-            set { _document = value; base.Document = value is C1.C1Preview.C1MultiDocument md ? md.MakePrintDocument() : value as PrintDocument; }
+            set
+            {
+                _document = value;
+                _pages = value is C1.C1Preview.C1MultiDocument md ? md.Generate() : new List<Image>();
+                ShowPages();
+            }
         }
-        public PrintDocument PrintDocument => base.Document;
+        public double Zoom { get => _zoom; set { _zoom = Math.Max(0.1, Math.Min(value, 8.0)); ShowPages(); } }
+        public PrintDocument PrintDocument
+        {
+            get
+            {
+                int index = 0;
+                var doc = new PrintDocument();
+                doc.BeginPrint += (s, e) => index = 0;
+                doc.PrintPage += (s, e) =>
+                {
+                    if (index < _pages.Count) e.Graphics.DrawImage(_pages[index], e.PageBounds);
+                    index++;
+                    e.HasMorePages = index < _pages.Count;
+                };
+                return doc;
+            }
+        }
+        void ShowPages()
+        {
+            SuspendLayout();
+            Controls.Clear();
+            int y = 10;
+            foreach (var page in _pages)
+            {
+                var box = new PictureBox { Image = page, SizeMode = PictureBoxSizeMode.Zoom, BorderStyle = BorderStyle.FixedSingle, BackColor = Color.White };
+                box.Size = new Size((int)(page.Width * _zoom), (int)(page.Height * _zoom));
+                box.Location = new Point(10, y + AutoScrollPosition.Y);
+                Controls.Add(box);
+                y += box.Height + 10;
+            }
+            ResumeLayout();
+        }
     }
 }

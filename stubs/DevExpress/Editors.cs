@@ -614,7 +614,8 @@ namespace DevExpress.XtraEditors
                 ImageList.ImageCollection images = (ImageList as ImageCollection)?.ImageList.Images ?? (ImageList as ImageList)?.Images;
                 if (images != null && li.ImageIndex < images.Count) { var img = images[li.ImageIndex]; e.Graphics.DrawImage(img, x, e.Bounds.Y + 1); x += img.Width + 4; }
             }
-            TextRenderer.DrawText(e.Graphics, Convert.ToString(item), e.Font, new Point(x, e.Bounds.Y + 2), e.ForeColor);
+            var textBounds = new Rectangle(x, e.Bounds.Y, Math.Max(0, e.Bounds.Right - x), e.Bounds.Height);
+            TextRenderer.DrawText(e.Graphics, Convert.ToString(item), e.Font, textBounds, e.ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis);
             e.DrawFocusRectangle();
         }
     }

@@ -157,7 +157,7 @@ Public Class SelectionTests
             Dim Loaded = CType(Reopened, Project)
             Loaded.UpgradeProject()
 
-            Dim LoadedFan = CType(Loaded.FindByGuid(Fan.Guid), ElteDorFan)
+            Dim LoadedFan = CType(Loaded.FindByGuid(New Guid(Fan.Guid)), ElteDorFan)
             Assert.Equal("School", Loaded.Name)
             Assert.Equal("EDA 400/4", LoadedFan.Description)
             Assert.Equal(Fan.SelectionVolume, LoadedFan.SelectionVolume)
