@@ -181,7 +181,7 @@ namespace RT2012
                     Status.Declenche_Status("SIMULATION : " + lNbrSimu.ToString() + " SUR " + lAllMethodsOfCalcul_ForOneProject.Count.ToString());
                     lNbrSimu++;
 
-                    if (aData_Projet.Simu.Type_Etude_Sensibilite == E_Type_Etude_Sensibilite.Non)
+                    if (aData_Projet.Simu.Type_Etude_Sensibilite == E_Type_Etude_Sensibilite.Etude_Conventionnelle)
                         Status.Declenche_Status("Calcul conventionel en cours : " + data_Simu.Mode_Calcul_RT.ToString().Replace("_", "-"));
                     else
                         Status.Declenche_Status("Etude de sensibilité en cours : " + data_Simu.Mode_Calcul_RT.ToString().Replace("_", "-") + " - " + data_Simu.Type_Etude_Sensibilite.ToString().Replace("_", " "));
@@ -336,7 +336,7 @@ namespace RT2012
 
                     //RAZ des collections physiquement stockées dans la data de sortie
                     //sauf pour les generateurs avec les iterations
-                    if (aData_Projet.Simu.Type_Etude_Sensibilite != E_Type_Etude_Sensibilite.Non &&
+                    if (aData_Projet.Simu.Type_Etude_Sensibilite != E_Type_Etude_Sensibilite.Etude_Conventionnelle &&
                         (!(lModeIter_Conventionnel_BC == E_Mode_Calcul_E.Iterations_depuis_Hiver_et_Ete && (aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Ete ||
                                     aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Hiver))))
                     {
@@ -346,7 +346,7 @@ namespace RT2012
                     // Same rule for the D passes: collections survive only for D and D_CE1 when D
                     // iterates from both winter and summer. When both conditions fail,
                     // Init_Collections runs twice in one pass.
-                    if (aData_Projet.Simu.Type_Etude_Sensibilite != E_Type_Etude_Sensibilite.Non &&
+                    if (aData_Projet.Simu.Type_Etude_Sensibilite != E_Type_Etude_Sensibilite.Etude_Conventionnelle &&
                         (!(lModeIter_Conventionnel_D == E_Mode_Calcul_D.Iterations_depuis_Hiver_et_Ete && (aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD ||
                                     aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD_CE1))))
                     {
@@ -610,7 +610,7 @@ namespace RT2012
                         RT_Data_Simu lSimu = new RT_Data_Simu();
                         lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                         lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                        lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                     }
                     else if (lOptionDeSensibilite == E_Option_Sensibilite.Par_Poste)
@@ -623,13 +623,13 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = itemam;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)itemam;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         RT_Data_Simu lSimuBC = new RT_Data_Simu();
                         lSimuBC.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                         lSimuBC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuBC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuBC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuBC);
                     }
                     else if (lOptionDeSensibilite == E_Option_Sensibilite.Par_Groupe_CE2)
@@ -639,7 +639,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = itemam;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)itemam;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         // Par_Groupe_CE2 adds the B study types on top of the no-solar/light ones,
@@ -649,13 +649,13 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = item;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)item;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         RT_Data_Simu lSimuBC = new RT_Data_Simu();
                         lSimuBC.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                         lSimuBC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuBC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuBC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuBC);
                     }
                     else
@@ -669,7 +669,7 @@ namespace RT2012
                         RT_Data_Simu lSimu = new RT_Data_Simu();
                         lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
                         lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                        lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                     }
                     else
@@ -688,7 +688,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         if (HasGroupe_CE1NonClimatise)
@@ -696,7 +696,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         if (HasGroupe_CE1Climatise || HasGroupe_CE2)
@@ -704,7 +704,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                     }
@@ -720,7 +720,7 @@ namespace RT2012
                         RT_Data_Simu lSimu = new RT_Data_Simu();
                         lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculD;
                         lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                        lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
 
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
@@ -728,7 +728,7 @@ namespace RT2012
                             RT_Data_Simu lSimu1 = new RT_Data_Simu();
                             lSimu1.Mode_Calcul_RT = E_Mode_de_calcul.CalculD_CE1;
                             lSimu1.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu1.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu1.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu1);
                         }
                     }
@@ -751,26 +751,26 @@ namespace RT2012
                             // The option is forced to Par_Poste rather than copied, so these
                             // passes are recognised as sensitivity passes in the run loop.
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Par_Poste;
-                            lSimu.Type_Etude_Sensibilite = itemam;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)itemam;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                         lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
                         lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         if (HasGroupe_CE1NonClimatise)
@@ -778,7 +778,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         if (HasGroupe_CE1Climatise || HasGroupe_CE2)
@@ -786,7 +786,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                     }
@@ -798,7 +798,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = itemam;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)itemam;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
 
@@ -807,27 +807,27 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = item;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)item;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
 
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                         lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
                         lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         if (HasGroupe_CE1NonClimatise)
@@ -835,7 +835,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         if (HasGroupe_CE1Climatise || HasGroupe_CE2)
@@ -843,7 +843,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                     }
@@ -855,7 +855,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = itemam;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)itemam;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
 
@@ -864,7 +864,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = item;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)item;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
 
@@ -876,7 +876,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = item;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)item;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
 
@@ -887,7 +887,7 @@ namespace RT2012
                                 RT_Data_Simu lSimu = new RT_Data_Simu();
                                 lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
                                 lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                                lSimu.Type_Etude_Sensibilite = item;
+                                lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)item;
                                 lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                             }
                         }
@@ -898,7 +898,7 @@ namespace RT2012
                                 RT_Data_Simu lSimu = new RT_Data_Simu();
                                 lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
                                 lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                                lSimu.Type_Etude_Sensibilite = item;
+                                lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)item;
                                 lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                             }
                         }
@@ -908,20 +908,20 @@ namespace RT2012
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                         lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
                         lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         if (HasGroupe_CE1NonClimatise)
@@ -929,7 +929,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         if (HasGroupe_CE1Climatise || HasGroupe_CE2)
@@ -937,7 +937,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                     }
@@ -952,38 +952,38 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Par_Poste;
-                            lSimu.Type_Etude_Sensibilite = itemam;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)itemam;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                         lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
                         lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
 
                         RT_Data_Simu lSimuD = new RT_Data_Simu();
                         lSimuD.Mode_Calcul_RT = E_Mode_de_calcul.CalculD;
                         lSimuD.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuD.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuD.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuD);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculD_CE1;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
 
                             RT_Data_Simu lSimu1 = new RT_Data_Simu();
                             lSimu1.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
                             lSimu1.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu1.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu1.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu1);
                         }
                         if (HasGroupe_CE1NonClimatise)
@@ -991,7 +991,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         if (HasGroupe_CE1Climatise || HasGroupe_CE2)
@@ -999,7 +999,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                     }
@@ -1011,7 +1011,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = itemam;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)itemam;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
 
@@ -1020,39 +1020,39 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = item;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)item;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
 
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                         lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
                         lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
 
                         RT_Data_Simu lSimuD = new RT_Data_Simu();
                         lSimuD.Mode_Calcul_RT = E_Mode_de_calcul.CalculD;
                         lSimuD.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuD.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuD.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuD);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculD_CE1;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
 
                             RT_Data_Simu lSimu1 = new RT_Data_Simu();
                             lSimu1.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
                             lSimu1.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu1.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu1.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu1);
                         }
                         if (HasGroupe_CE1NonClimatise)
@@ -1060,7 +1060,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         if (HasGroupe_CE1Climatise || HasGroupe_CE2)
@@ -1068,7 +1068,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                     }
@@ -1080,7 +1080,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = itemam;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)itemam;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
 
@@ -1089,7 +1089,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = item;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)item;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
 
@@ -1098,7 +1098,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
                             lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                            lSimu.Type_Etude_Sensibilite = item;
+                            lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)item;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
 
@@ -1109,7 +1109,7 @@ namespace RT2012
                                 RT_Data_Simu lSimu = new RT_Data_Simu();
                                 lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
                                 lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                                lSimu.Type_Etude_Sensibilite = item;
+                                lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)item;
                                 lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                             }
                         }
@@ -1120,7 +1120,7 @@ namespace RT2012
                                 RT_Data_Simu lSimu = new RT_Data_Simu();
                                 lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
                                 lSimu.Option_Sensibilite = lOptionDeSensibilite;
-                                lSimu.Type_Etude_Sensibilite = item;
+                                lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)item;
                                 lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                             }
                         }
@@ -1130,32 +1130,32 @@ namespace RT2012
                         RT_Data_Simu lSimuB = new RT_Data_Simu();
                         lSimuB.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                         lSimuB.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuB.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuB);
 
                         RT_Data_Simu lSimuC = new RT_Data_Simu();
                         lSimuC.Mode_Calcul_RT = E_Mode_de_calcul.CalculC;
                         lSimuC.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuC);
 
                         RT_Data_Simu lSimuD = new RT_Data_Simu();
                         lSimuD.Mode_Calcul_RT = E_Mode_de_calcul.CalculD;
                         lSimuD.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                        lSimuD.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                        lSimuD.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuD);
                         if (HasGroupe_CE1NonClimatise || HasGroupe_CE1Climatise)
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculD_CE1;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
 
                             RT_Data_Simu lSimu1 = new RT_Data_Simu();
                             lSimu1.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_CE1;
                             lSimu1.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu1.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu1.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu1);
                         }
                         if (HasGroupe_CE1NonClimatise)
@@ -1163,7 +1163,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Hiver;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                         if (HasGroupe_CE1Climatise || HasGroupe_CE2)
@@ -1171,7 +1171,7 @@ namespace RT2012
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculE_Ete;
                             lSimu.Option_Sensibilite = E_Option_Sensibilite.Sans_Etude_Sensibilite;
-                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Non;
+                            lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
 

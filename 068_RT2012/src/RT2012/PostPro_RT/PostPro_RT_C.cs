@@ -179,7 +179,7 @@ namespace RT2012.PostPro_RT
                         // Only one of SHAB or SURT is filled per group, depending on zone usage;
                         // the other stays 0. The zone sums and the group SHON share below rely on
                         // this.
-                        if (lZone.Usage == RT_Usage.Habitation || lZone.Usage == RT_Usage.Bureau)
+                        if (lZone.Usage == RT_Usage.Habitation || lZone.Usage == RT_Usage.Bureaux)
                         {
                             Shab = lGroupe.SHAB;
                             lSortieGroupe_C.O_SHAB = Shab;
@@ -242,7 +242,7 @@ namespace RT2012.PostPro_RT
                     // typology's surface coefficient. For example, SURT 100 + 50 with a
                     // coefficient of 1.1 gives 165. Housing and offices take the zone's SHON_RT as
                     // given.
-                    if (!(lZone.Usage == RT_Usage.Habitation) && !(lZone.Usage == RT_Usage.Bureau))
+                    if (!(lZone.Usage == RT_Usage.Habitation) && !(lZone.Usage == RT_Usage.Bureaux))
                     {
                         foreach (RT_Data_Groupe lGroupe in lZone.Groupe_Collection)
                             m_RT_Data_Sortie_Zone_C_Global_Collection[i].O_Shon_RT += lGroupe.SURT;
@@ -461,7 +461,7 @@ namespace RT2012.PostPro_RT
                             lCOMETH_Data_Sortie_Zone.Data_Sortie_Groupe_Collection.Find(e =>
                                 e.Index == lRT_Data_Sortie_Groupe_C.Index);
 
-                        if (lRT_Data_Sortie_Zone_C.Typologie.Usage == RT_Usage.Bureau ||
+                        if (lRT_Data_Sortie_Zone_C.Typologie.Usage == RT_Usage.Bureaux ||
                             lRT_Data_Sortie_Zone_C.Typologie.Usage == RT_Usage.Habitation)
                             lRT_Data_Sortie_Groupe_C.O_Shon_RT = lRT_Data_Sortie_Groupe_C.O_SHAB *
                                                                   lRT_Data_Sortie_Zone_C.O_Shon_RT /

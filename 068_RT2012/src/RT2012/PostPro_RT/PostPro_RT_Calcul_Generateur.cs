@@ -323,19 +323,19 @@ namespace RT2012.PostPro_RT
                         if(aRT_Data_Sortie_Generateur.Is_Generateur_Poel)
                         switch (aRT_Data_Sortie_Generateur.TypeCombustibleBois)
                         {
-                            case RT_TypesCombustiblesBois.Aucun:
+                            case RT_TypesCombustiblesBois.sansObjet:
                                 break;
-                            case RT_TypesCombustiblesBois.Bois_ordinaire:
+                            case RT_TypesCombustiblesBois.BoisBuches:
                                     // O_Shon_RT of zero would make this entry infinite. A wood
                                     // type of Aucun adds nothing.
                                     aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 6] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                         / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl ;
                                     break;
-                            case RT_TypesCombustiblesBois.Granules_ou_Pellets:
+                            case RT_TypesCombustiblesBois.BoisGranules:
                                     aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 7] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                         / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl ;
                                     break;
-                            case RT_TypesCombustiblesBois.Plaquette_forestiere:
+                            case RT_TypesCombustiblesBois.BoisPlaquettes:
                                     aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 8] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                         / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl;
                                     break;
@@ -343,17 +343,17 @@ namespace RT2012.PostPro_RT
                         else
                         switch (aRT_Data_Sortie_Generateur.TypeCombustibleBois)
                         {
-                            case RT_TypesCombustiblesBois.Aucun:
+                            case RT_TypesCombustiblesBois.sansObjet:
                                 break;
-                            case RT_TypesCombustiblesBois.Bois_ordinaire:
+                            case RT_TypesCombustiblesBois.BoisBuches:
                                     aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 3] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                     / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl;
                                     break;
-                            case RT_TypesCombustiblesBois.Granules_ou_Pellets:  
+                            case RT_TypesCombustiblesBois.BoisGranules:  
                                     aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 4] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                     / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl;
                                     break;
-                            case RT_TypesCombustiblesBois.Plaquette_forestiere:
+                            case RT_TypesCombustiblesBois.BoisPlaquettes:
                                     aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 5] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.Chauffage, Id_En_Gen] * aRatCh
                                     / aData_Sortie_Zone_C.O_Shon_RT /1000  * nb_assembl;
                                     break;
@@ -375,18 +375,18 @@ namespace RT2012.PostPro_RT
                         if (aRT_Data_Sortie_Generateur.Is_Generateur_Poel)
                             switch (aRT_Data_Sortie_Generateur.TypeCombustibleBois)
                             {
-                                case RT_TypesCombustiblesBois.Aucun:
+                                case RT_TypesCombustiblesBois.sansObjet:
                                     break;
-                                case RT_TypesCombustiblesBois.Bois_ordinaire:
+                                case RT_TypesCombustiblesBois.BoisBuches:
                                     
                                                 aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[2, 6] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, Id_En_Gen] * aRatECS
                                                  / aData_Sortie_Zone_C.O_Shon_RT /1000 * nb_assembl  ;
                                     break;
-                                case RT_TypesCombustiblesBois.Granules_ou_Pellets:
+                                case RT_TypesCombustiblesBois.BoisGranules:
                                                 aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[2, 7] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, Id_En_Gen] * aRatECS
                                                 / aData_Sortie_Zone_C.O_Shon_RT /1000 * nb_assembl  ;
                                     break;
-                                case RT_TypesCombustiblesBois.Plaquette_forestiere:
+                                case RT_TypesCombustiblesBois.BoisPlaquettes:
                                                 aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[2, 8] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, Id_En_Gen] * aRatECS
                                                 / aData_Sortie_Zone_C.O_Shon_RT /1000 * nb_assembl  ;
                                     break;
@@ -394,17 +394,17 @@ namespace RT2012.PostPro_RT
                         else
                         switch (aRT_Data_Sortie_Generateur.TypeCombustibleBois)
                         {
-                            case RT_TypesCombustiblesBois.Aucun:
+                            case RT_TypesCombustiblesBois.sansObjet:
                                 break;
-                            case RT_TypesCombustiblesBois.Bois_ordinaire:
+                            case RT_TypesCombustiblesBois.BoisBuches:
                                     aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[2, 3] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, Id_En_Gen] * aRatECS
                                     / aData_Sortie_Zone_C.O_Shon_RT /1000 * nb_assembl  ;
                                     break;
-                            case RT_TypesCombustiblesBois.Granules_ou_Pellets:
+                            case RT_TypesCombustiblesBois.BoisGranules:
                                     aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[2, 4] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, Id_En_Gen] * aRatECS
                                     / aData_Sortie_Zone_C.O_Shon_RT /1000 * nb_assembl  ;
                                     break;
-                            case RT_TypesCombustiblesBois.Plaquette_forestiere:
+                            case RT_TypesCombustiblesBois.BoisPlaquettes:
                                     aData_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[2, 5] += aData_Sortie_Generateur.O_Q_Cef[lTSimul][E_Fonction_Generateur.ECS, Id_En_Gen] * aRatECS
                                     / aData_Sortie_Zone_C.O_Shon_RT /1000 * nb_assembl ;
                                     break;
@@ -694,12 +694,12 @@ namespace RT2012.PostPro_RT
                     {
                         for (int t = 0; t < lDureeSimu; t++)
                         {
-                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.postechauffage] += item.O_Q_Cef[t][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Electricite];
-                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.postefroid] += item.O_Q_Cef[t][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Electricite];
-                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.posteECS] += item.O_Q_Cef[t][E_Fonction_Generateur.ECS, E_Id_En_Gen.Electricite];
-                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.posteEclairage] += item.O_B_Ecl_Horaire[t];
-                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.posteAuxiliairesVentilation] += item.O_Q_Cef_aux_ventilateur[t];
-                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.posteAuxiliairesdistribution] += item.O_Q_Cef_aux_distribution[t];
+                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.Chauffage] += item.O_Q_Cef[t][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Electricite];
+                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.Refroidissement] += item.O_Q_Cef[t][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Electricite];
+                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.ECS] += item.O_Q_Cef[t][E_Fonction_Generateur.ECS, E_Id_En_Gen.Electricite];
+                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.Eclairage] += item.O_B_Ecl_Horaire[t];
+                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.AuxVentilation] += item.O_Q_Cef_aux_ventilateur[t];
+                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.AuxDistribution] += item.O_Q_Cef_aux_distribution[t];
                         }
                     }
                 });
@@ -765,14 +765,14 @@ namespace RT2012.PostPro_RT
                         // serve for this building.
                         postProPEBNbat.I_prodElec.Add(new PostPro_ProductionElectriciteGenerateur(Cadenceur.Index, E_PostProTypeProductionElectrique.CogeneManuelle.ToString(), generateur.O_Ef_prelec_ch_bat.ContainsKey(aBatId)?generateur.O_Ef_prelec_ch_bat[aBatId]:new double[tSimul], generateur.O_Ef_prelec_ecs_bat.ContainsKey(aBatId) ? generateur.O_Ef_prelec_ecs_bat[aBatId] : new double[tSimul],
                             aRT_Data_Batiment_C.O_Cef_Ch_comb_bat, aRT_Data_Batiment_C.O_Cef_ECS_comb_bat,
-                            generateur.TypeCombustibleBois == RT_TypesCombustiblesBois.Aucun ? false : true, generateur.TypeCombustibleBois));
+                            generateur.TypeCombustibleBois == RT_TypesCombustiblesBois.sansObjet ? false : true, generateur.TypeCombustibleBois));
                     }
                 }
                 else if (generateur.ProdElecCh != null && generateur.ProdElecCh.Sum() > 0 || (generateur.ProdElecEcs != null && generateur.ProdElecEcs.Sum()>0))
                 {
                     postProPEBNbat.I_prodElec.Add(new PostPro_ProductionElectriciteGenerateur(Cadenceur.Index, generateur.ProdElecName, generateur.O_Ef_prelec_ch_bat.ContainsKey(aBatId) ? generateur.O_Ef_prelec_ch_bat[aBatId] : new double[tSimul], generateur.O_Ef_prelec_ecs_bat.ContainsKey(aBatId) ? generateur.O_Ef_prelec_ecs_bat[aBatId] : new double[tSimul], 
                         generateur.O_Cef_ch_bat.ContainsKey(aBatId)?generateur.O_Cef_ch_bat[aBatId]:0.0, generateur.O_Cef_ecs_bat.ContainsKey(aBatId) ? generateur.O_Cef_ecs_bat[aBatId]:0.0,
-                        generateur.TypeCombustibleBois == RT_TypesCombustiblesBois.Aucun ? false : true, generateur.TypeCombustibleBois));
+                        generateur.TypeCombustibleBois == RT_TypesCombustiblesBois.sansObjet ? false : true, generateur.TypeCombustibleBois));
                 }
             }
             aRT_Data_Batiment_C.Data_Sortie_Zone_C_Collection.ForEach(z => {

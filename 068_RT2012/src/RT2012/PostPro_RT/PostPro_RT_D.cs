@@ -213,7 +213,7 @@ namespace RT2012.PostPro_RT
             lZone_Num++;
           }
 
-          if (itemZone.Usage != RT_Usage.Maison_individuelle && itemZone.Usage != RT_Usage.Logement_Collectif)
+          if (itemZone.Usage != RT_Usage.Maison_individuelle && itemZone.Usage != RT_Usage.Residentiel_collectif)
             m_RT_Data_Sortie_Zone_D_Global_Collection[lZone_Num].O_Shon_RT = m_RT_Data_Sortie_Zone_D_Global_Collection[lZone_Num].O_SURT * m_RT_Data_Sortie_Zone_D_Global_Collection[lZone_Num].Typologie.Get_Coefficient_Multiplicatif_De_Surface();
           else
             m_RT_Data_Sortie_Zone_D_Global_Collection[lZone_Num].O_Shon_RT = itemZone.SHON_RT; //Correction1.13.5 Debut
@@ -228,7 +228,7 @@ namespace RT2012.PostPro_RT
               lGroupe_Num++;
             }
 
-            if (itemZone.Usage != RT_Usage.Maison_individuelle && itemZone.Usage != RT_Usage.Logement_Collectif)
+            if (itemZone.Usage != RT_Usage.Maison_individuelle && itemZone.Usage != RT_Usage.Residentiel_collectif)
               m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Shon_RT = 
                 m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_SURT * m_RT_Data_Sortie_Zone_D_Global_Collection[lZone_Num].Typologie.Get_Coefficient_Multiplicatif_De_Surface();
             else

@@ -72,7 +72,7 @@ namespace RT2012.PostPro_RT
                         // Residential zones (collective or individual housing) report the group's
                         // SHAB and a SURT of zero. All other usages report SURT and a SHAB of
                         // zero, so only one area is ever non-zero per group.
-                        bool auxDons = lZone.Usage == RT2012.Extensions.RT_Usage.Hab_Coll || lZone.Usage == RT2012.Extensions.RT_Usage.Hab_Indiv;
+                        bool auxDons = lZone.Usage == RT2012.Extensions.RT_Usage.Residentiel_collectif || lZone.Usage == RT2012.Extensions.RT_Usage.Maison_individuelle;
                         lSortie_Groupe_E.O_SHAB = auxDons ? lGroupe.SHAB : 0;
                         lSortie_Groupe_E.O_SURT = auxDons ? 0 : lGroupe.SURT;
 

@@ -797,7 +797,7 @@ namespace RT2012.PostPro_RT
 
                         // Overwritten by each cogeneration generator in turn. The last one in the
                         // collection decides the flag, even if its type is not for this building.
-                        lRT_Data_Sortie_Batiment_C.m_IsProdCogeEnr = lRT_Data_Sortie_Generateur.TypeCombustibleBois != RT_TypesCombustiblesBois.Aucun;
+                        lRT_Data_Sortie_Batiment_C.m_IsProdCogeEnr = lRT_Data_Sortie_Generateur.TypeCombustibleBois != RT_TypesCombustiblesBois.sansObjet;
                     }
                 }
             }

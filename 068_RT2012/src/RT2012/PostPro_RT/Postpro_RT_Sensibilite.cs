@@ -94,9 +94,9 @@ namespace RT2012.PostPro_RT
             switch (aType_Etude_Sensibilite)
             {
                 // Aucun leaves the collection untouched and does not throw.
-                case E_Type_Etude_Sensibilite.Aucun:
+                case E_Type_Etude_Sensibilite.Etude_Conventionnelle:
                     break;
-                case E_Type_Etude_Sensibilite.Permeabilite_MI:
+                case E_Type_Etude_Sensibilite.Impact_Permea_MI:
                     {
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -112,7 +112,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Permeabilite_LC:
+                case E_Type_Etude_Sensibilite.Impact_Permea_LC:
                     {
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -121,7 +121,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Permeabilite_Tertiaire:
+                case E_Type_Etude_Sensibilite.Impact_Permea_Tertiaire:
                     {
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -130,7 +130,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Apport_Sw_Sp_Aug:
+                case E_Type_Etude_Sensibilite.Impact_Apport_Sw_Sp_Aug:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -139,7 +139,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Apport_Sw_Sp_Dim:
+                case E_Type_Etude_Sensibilite.Impact_Apport_Sw_Sp_Dim:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -148,7 +148,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Apport_Sw_Ap_Aug:
+                case E_Type_Etude_Sensibilite.Impact_Apport_Sw_Ap_Aug:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -157,7 +157,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Apport_Sw_Ap_Dim:
+                case E_Type_Etude_Sensibilite.Impact_Apport_Sw_Ap_Dim:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -166,7 +166,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Facteur_Tt_Lum:
+                case E_Type_Etude_Sensibilite.Impact_Facteur_Tt_Lum:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -175,7 +175,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Valeurs_U:
+                case E_Type_Etude_Sensibilite.Impact_Valeurs_U:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -184,7 +184,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Valeur_Usp_Uap:
+                case E_Type_Etude_Sensibilite.Impact_Valeur_Usp_Uap:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -193,7 +193,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Valeurs_Ponts_Th:
+                case E_Type_Etude_Sensibilite.Impact_Valeurs_Ponts_Th:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -202,7 +202,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Inertie_Tres_Legere:
+                case E_Type_Etude_Sensibilite.Impact_Inertie_Tres_Legere:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -211,7 +211,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Inertie_Tres_Lourde:
+                case E_Type_Etude_Sensibilite.Impact_Inertie_Tres_Lourde:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -220,7 +220,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Ss_Apports_Solaires_par_UPSLEG:
+                case E_Type_Etude_Sensibilite.Impact_Ss_Apports_Sol:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -234,7 +234,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Ss_Apports_Solaires_Lum_par_UPSLEG:
+                case E_Type_Etude_Sensibilite.Impact_Ss_Apports_Sol_Lum:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_B lRT_Data_Sortie_Batiment_B in aRT_Data_Sortie_Batiment_B_Collection)
                         {
@@ -269,9 +269,9 @@ namespace RT2012.PostPro_RT
             switch (aType_Etude_Sensibilite)
             {
                 // Aucun leaves the collection untouched and does not throw.
-                case E_Type_Etude_Sensibilite.Aucun:
+                case E_Type_Etude_Sensibilite.Etude_Conventionnelle:
                     break;
-                case E_Type_Etude_Sensibilite.Permeabilite_MI:
+                case E_Type_Etude_Sensibilite.Impact_Permea_MI:
                     {
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -283,7 +283,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Permeabilite_LC:
+                case E_Type_Etude_Sensibilite.Impact_Permea_LC:
                     {
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -292,7 +292,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Permeabilite_Tertiaire:
+                case E_Type_Etude_Sensibilite.Impact_Permea_Tertiaire:
                     {
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -301,7 +301,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Apport_Sw_Sp_Aug:
+                case E_Type_Etude_Sensibilite.Impact_Apport_Sw_Sp_Aug:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -310,7 +310,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Apport_Sw_Sp_Dim:
+                case E_Type_Etude_Sensibilite.Impact_Apport_Sw_Sp_Dim:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -319,7 +319,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Apport_Sw_Ap_Aug:
+                case E_Type_Etude_Sensibilite.Impact_Apport_Sw_Ap_Aug:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -328,7 +328,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Apport_Sw_Ap_Dim:
+                case E_Type_Etude_Sensibilite.Impact_Apport_Sw_Ap_Dim:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -337,7 +337,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Facteur_Tt_Lum:
+                case E_Type_Etude_Sensibilite.Impact_Facteur_Tt_Lum:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -346,7 +346,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Valeurs_U:
+                case E_Type_Etude_Sensibilite.Impact_Valeurs_U:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -355,7 +355,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Valeur_Usp_Uap:
+                case E_Type_Etude_Sensibilite.Impact_Valeur_Usp_Uap:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -364,7 +364,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Valeurs_Ponts_Th:
+                case E_Type_Etude_Sensibilite.Impact_Valeurs_Ponts_Th:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -373,7 +373,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Inertie_Tres_Legere:
+                case E_Type_Etude_Sensibilite.Impact_Inertie_Tres_Legere:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -382,7 +382,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Inertie_Tres_Lourde:
+                case E_Type_Etude_Sensibilite.Impact_Inertie_Tres_Lourde:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -391,7 +391,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Ventilation_Pena:
+                case E_Type_Etude_Sensibilite.Impact_Ventilation_Penal:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -400,7 +400,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Ventilation_Classe_B:
+                case E_Type_Etude_Sensibilite.Impact_Ventilation_Classe_B:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -409,7 +409,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Ventilation_Amelio:
+                case E_Type_Etude_Sensibilite.Impact_Ventilation_Amelio:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -418,7 +418,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.PPPE_Classe_Varia_Spa_Chaud:
+                case E_Type_Etude_Sensibilite.Impact_Classe_Varia_Spa_Chaud:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -429,7 +429,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.PPPE_Classe_Varia_Spa_Froid:
+                case E_Type_Etude_Sensibilite.Impact_Classe_Varia_Spa_Froid:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -438,7 +438,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.PPPE_Reseau_Distrib_Chauff:
+                case E_Type_Etude_Sensibilite.Impact_Reseau_Distrib_Chauff:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -447,7 +447,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.PPPE_Reseau_Distrib_Froid:
+                case E_Type_Etude_Sensibilite.Impact_Reseau_Distrib_Froid:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -456,7 +456,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.PPPE_Eclairage_Locaux:
+                case E_Type_Etude_Sensibilite.Impact_Eclairage_Locaux:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -465,7 +465,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.PPPE_ECS_Perte_UAs:
+                case E_Type_Etude_Sensibilite.Impact_ECS_Perte_UAs:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -474,7 +474,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.PPPE_Reseau_ECS:
+                case E_Type_Etude_Sensibilite.Impact_Reseau_ECS:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -483,7 +483,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Surf_Capteur_Sol_Aug:
+                case E_Type_Etude_Sensibilite.Impact_Surf_Capteur_Sol_Aug:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -492,7 +492,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Surf_Capteur_Sol_Dim:
+                case E_Type_Etude_Sensibilite.Impact_Surf_Capteur_Sol_Dim:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -501,7 +501,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Scenario_Pessimiste:
+                case E_Type_Etude_Sensibilite.Impact_Scenario_Pessimiste:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -520,7 +520,7 @@ namespace RT2012.PostPro_RT
                          }
                     }
                     break;
-                case E_Type_Etude_Sensibilite.Scenario_Optimiste:
+                case E_Type_Etude_Sensibilite.Impact_Scenario_Optimiste:
                     {                        
                         foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in aRT_Data_Sortie_Batiment_C_Collection)
                         {
@@ -572,10 +572,10 @@ namespace RT2012.PostPro_RT
             switch (aType_Etude_Sensibilite)
             {
                 // Aucun returns without writing any Tic value.
-                case E_Type_Etude_Sensibilite.Aucun:
+                case E_Type_Etude_Sensibilite.Etude_Conventionnelle:
                     break;
 
-                case E_Type_Etude_Sensibilite.Sw_Baies_Aug:
+                case E_Type_Etude_Sensibilite.Impact_E_Sw_Baies_Aug:
                     {
                         // This walks the sensitivity tree, unlike the Th-B and Th-C overloads,
                         // which walk the engine output. Every sensitivity group must therefore
@@ -600,7 +600,7 @@ namespace RT2012.PostPro_RT
                     }
                     break;
 
-                case E_Type_Etude_Sensibilite.Sw_Baies_Dim:
+                case E_Type_Etude_Sensibilite.Impact_E_Sw_Baies_Dim:
                     {
                         foreach (RT_Data_Sortie_Sensibilite_Batiment lData_Sortie_Sensibilite_Batiment in aData_Sortie_Sensibilite_Batiment_Collection)
                         {
@@ -617,7 +617,7 @@ namespace RT2012.PostPro_RT
                     }
                     break;
 
-                case E_Type_Etude_Sensibilite.Transm_Lum_Global:
+                case E_Type_Etude_Sensibilite.Impact_E_Transm_Lum_Global:
                     {
                         foreach (RT_Data_Sortie_Sensibilite_Batiment lData_Sortie_Sensibilite_Batiment in aData_Sortie_Sensibilite_Batiment_Collection)
                         {
@@ -634,7 +634,7 @@ namespace RT2012.PostPro_RT
                     }
                     break;
 
-                case E_Type_Etude_Sensibilite.Valeurs_U_Tic:
+                case E_Type_Etude_Sensibilite.Impact_E_Valeurs_U:
                     {
                         foreach (RT_Data_Sortie_Sensibilite_Batiment lData_Sortie_Sensibilite_Batiment in aData_Sortie_Sensibilite_Batiment_Collection)
                         {
@@ -651,7 +651,7 @@ namespace RT2012.PostPro_RT
                     }
                     break;
 
-                case E_Type_Etude_Sensibilite.Valeurs_Usp_Uap:
+                case E_Type_Etude_Sensibilite.Impact_E_Valeurs_Usp_Uap:
                     {
                         foreach (RT_Data_Sortie_Sensibilite_Batiment lData_Sortie_Sensibilite_Batiment in aData_Sortie_Sensibilite_Batiment_Collection)
                         {
@@ -668,7 +668,7 @@ namespace RT2012.PostPro_RT
                     }
                     break;
 
-                case E_Type_Etude_Sensibilite.Inertie_Tres_Legere_Tic:
+                case E_Type_Etude_Sensibilite.Impact_E_Inertie_Tres_Legere:
                     {
                         foreach (RT_Data_Sortie_Sensibilite_Batiment lData_Sortie_Sensibilite_Batiment in aData_Sortie_Sensibilite_Batiment_Collection)
                         {
@@ -685,7 +685,7 @@ namespace RT2012.PostPro_RT
                     }
                     break;
 
-                case E_Type_Etude_Sensibilite.Inertie_Tres_Lourde_Tic:
+                case E_Type_Etude_Sensibilite.Impact_E_Inertie_Tres_Lourde:
                     {
                         foreach (RT_Data_Sortie_Sensibilite_Batiment lData_Sortie_Sensibilite_Batiment in aData_Sortie_Sensibilite_Batiment_Collection)
                         {
@@ -702,7 +702,7 @@ namespace RT2012.PostPro_RT
                     }
                     break;
 
-                case E_Type_Etude_Sensibilite.Puiss_Eclair_Locaux:
+                case E_Type_Etude_Sensibilite.Impact_E_Puiss_Eclair_Locaux:
                     {
                         foreach (RT_Data_Sortie_Sensibilite_Batiment lData_Sortie_Sensibilite_Batiment in aData_Sortie_Sensibilite_Batiment_Collection)
                         {

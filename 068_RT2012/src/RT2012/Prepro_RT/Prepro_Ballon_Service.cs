@@ -42,7 +42,7 @@ namespace RT2012.Prepro_RT
 
             if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Tabule_Pret_Monter)
                 l_UA_S = a_RT_Data_Ballon.UA_S;
-            else if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Par_Defaut)
+            else if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Par_Defaut_Ballon)
                 l_UA_S = 1.1 * a_RT_Data_Ballon.UA_S;
             else
             {
@@ -115,7 +115,7 @@ namespace RT2012.Prepro_RT
 
             if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Tabule_Pret_Monter)
                 l_UA_S = a_RT_Data_Ballon.UA_S;
-            else if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Par_Defaut)
+            else if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Par_Defaut_Ballon)
                 l_UA_S = 1.1 * a_RT_Data_Ballon.UA_S;
             else
             {
@@ -182,7 +182,7 @@ namespace RT2012.Prepro_RT
             }
             if (l_Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Tabule_Pret_Monter)
                 l_UA_S = a_RT_Data_Ballon.UA_S_appoint;
-            else if (l_Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Par_Defaut)
+            else if (l_Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Par_Defaut_Ballon)
                 l_UA_S = 1.1 * a_RT_Data_Ballon.UA_S_appoint;
             else
             {
@@ -309,7 +309,7 @@ namespace RT2012.Prepro_RT
         {
             COMETH_Data_Assemblage_Ballon l_Assemblage_Ballon = new COMETH_Data_Assemblage_Ballon();
             l_Assemblage_Ballon.Index = a_RT_Data_Ballon.Index;
-            l_Assemblage_Ballon.Id_Fou_Gen = a_RT_Data_Ballon.Id_Fou_Sto;
+            l_Assemblage_Ballon.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Ballon.Id_Fou_Sto;
             l_Assemblage_Ballon.Rdim = 1;
             l_Assemblage_Ballon.Theta_max_av_IGen = 1000;
             l_Assemblage_Ballon.Nb_Temp_Aval = 2;
@@ -345,7 +345,7 @@ namespace RT2012.Prepro_RT
         {
             COMETH_Data_Assemblage_Ballon l_Assemblage_Ballon = new COMETH_Data_Assemblage_Ballon();
             l_Assemblage_Ballon.Index = a_RT_Data_Ballon.Index;
-            l_Assemblage_Ballon.Id_Fou_Gen = a_RT_Data_Ballon.Id_Fou_Sto;
+            l_Assemblage_Ballon.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Ballon.Id_Fou_Sto;
             l_Assemblage_Ballon.Rdim = 1;
             l_Assemblage_Ballon.Theta_max_av_IGen = 1000;
             l_Assemblage_Ballon.Nb_Temp_Aval = 2;
@@ -639,7 +639,7 @@ namespace RT2012.Prepro_RT
                     case E_Mode_Generateur_Combustion.HPE_basse_temperature:
                     case E_Mode_Generateur_Combustion.HPE_condensation:
                     case E_Mode_Generateur_Combustion.Basse_temperature:
-                        l_IdFouGen_Source_Appoint = (l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Combustion).Id_Fou_Gen_1;
+                        l_IdFouGen_Source_Appoint = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)(l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Combustion).Id_Fou_Gen_1;
                         break;
 
                     case E_Mode_Generateur_Combustion.VEC_combustion:
@@ -647,12 +647,12 @@ namespace RT2012.Prepro_RT
                     case E_Mode_Generateur_Combustion.VEC_HPE_Condensation:
                     case E_Mode_Generateur_Combustion.BOIS_BUCHE_INSERT:
                     case E_Mode_Generateur_Combustion.BOIS_CHAUDIERE_Hauteperformance:
-                        l_IdFouGen_Source_Appoint = (l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Combustion).Id_Fou_Gen_4;
+                        l_IdFouGen_Source_Appoint = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)(l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Combustion).Id_Fou_Gen_4;
                         break;
                     case E_Mode_Generateur_Combustion.MIXTE_Ballon_A_Accumulation_CHAUDIERE_MIXTE:
                     case E_Mode_Generateur_Combustion.MIXTE_Ballon_A_Accumulation_GENERATEUR_MIXTE:
                     case E_Mode_Generateur_Combustion.MIXTE_Ballon_Independant_CHAUDIERE_MIXTE:
-                        l_IdFouGen_Source_Appoint = (l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Combustion).Id_Fou_Gen_5;
+                        l_IdFouGen_Source_Appoint = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)(l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Combustion).Id_Fou_Gen_5;
                         break;
                     default:
                         throw new InputDataException("Test de cohérence de la PCAD impossible car le générateur n'est pas connu");
@@ -663,13 +663,13 @@ namespace RT2012.Prepro_RT
             }
             else if (l_Source_Appoint is Entree.Gen.RT_Data_Source_Ballon_Appoint_Effet_Joule)
             {
-                RT_Types_Fonctionnements_Generateur l_IdFouGen_Source_Appoint = (l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Effet_Joule).Id_Fou_Gen;
+                RT_Types_Fonctionnements_Generateur l_IdFouGen_Source_Appoint = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)(l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Effet_Joule).Id_Fou_Gen;
                 if (l_Assemblage.Id_Fou_Gen != l_IdFouGen_Source_Appoint)
                     throw new InputDataException("L'IdFouGen de la source n'est pas cohérent avec celui de la PCAD");
             }
             else if (l_Source_Appoint is Entree.Gen.RT_Data_Source_Ballon_Appoint_Reseau_Fourniture)
             {
-                RT_Types_Fonctionnements_Generateur l_IdFouGen_Source_Appoint = (l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Reseau_Fourniture).Id_Fou_Gen;
+                RT_Types_Fonctionnements_Generateur l_IdFouGen_Source_Appoint = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)(l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Reseau_Fourniture).Id_Fou_Gen;
                 if (l_Assemblage.Id_Fou_Gen != l_IdFouGen_Source_Appoint)
                     throw new InputDataException("L'IdFouGen de la source n'est pas cohérent avec celui de la PCAD");
             }
@@ -837,7 +837,7 @@ namespace RT2012.Prepro_RT
 
             COMETH_Data_Assemblage_Ballon_BaseSeule l_Assemblage = new COMETH_Data_Assemblage_Ballon_BaseSeule();
             l_Assemblage.Index = a_RT_Data_Production_Stockage_ECS.Index;
-            l_Assemblage.Id_Fou_Gen = a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto;
+            l_Assemblage.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto;
 
             l_Assemblage.Assemblage_Ballon = Create_Assemblage_Ballon(a_RT_Data_Production_Stockage_ECS, aType_Etude_Sensibilite);
 
@@ -878,7 +878,7 @@ namespace RT2012.Prepro_RT
 
             COMETH_Data_Assemblage_Ballon_AS_Instantane l_Assemblage = new COMETH_Data_Assemblage_Ballon_AS_Instantane();
             l_Assemblage.Index = a_RT_Data_Production_Stockage.Index;
-            l_Assemblage.Id_Fou_Gen = a_RT_Data_Production_Stockage.Id_Fou_Sto;
+            l_Assemblage.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Production_Stockage.Id_Fou_Sto;
 
             l_Assemblage.Assemblage_Ballon = Create_Assemblage_Ballon(a_RT_Data_Production_Stockage, aType_Etude_Sensibilite);
 
@@ -917,7 +917,7 @@ namespace RT2012.Prepro_RT
 
             COMETH_Data_Assemblage_Ballon_Base_et_Appoint l_Assemblage = new COMETH_Data_Assemblage_Ballon_Base_et_Appoint();
             l_Assemblage.Index = a_RT_Data_Production_Stockage_ECS.Index;
-            l_Assemblage.Id_Fou_Gen = a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto;
+            l_Assemblage.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto;
 
             l_Assemblage.Assemblage_Ballon = Create_Assemblage_Ballon(a_RT_Data_Production_Stockage_ECS, aType_Etude_Sensibilite);
 
@@ -1139,7 +1139,7 @@ namespace RT2012.Prepro_RT
 
             COMETH_Data_Assemblage_Ballon_AS_Ballon l_Assemblage = new COMETH_Data_Assemblage_Ballon_AS_Ballon();
             l_Assemblage.Index = a_RT_Data_Production_Stockage_ECS.Index;
-            l_Assemblage.Id_Fou_Gen = a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto;
+            l_Assemblage.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto;
 
             l_Assemblage.Theta_max_av_IGen = 1000;
             l_Assemblage.Nb_Temp_Aval = 2;

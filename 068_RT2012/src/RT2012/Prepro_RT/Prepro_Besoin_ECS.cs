@@ -102,10 +102,10 @@ namespace RT2012.Prepro_RT
         {
             switch (m_Usage)
             {
-                case RT_Usage.CONV_RES_INDIV:
+                case RT_Usage.Maison_individuelle:
                     this.Init_En_Residentiel_Individuel();
                     break;
-                case RT_Usage.CONV_RES_COLLEC:
+                case RT_Usage.Residentiel_collectif:
                     this.Init_En_Residentiel_Collectif();
                     break;
                 default:

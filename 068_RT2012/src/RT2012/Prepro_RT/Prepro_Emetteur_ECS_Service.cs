@@ -112,7 +112,7 @@ namespace RT2012.Prepro_RT
             // For these non-residential and school usages, hot water is drawn only in hours marked
             // as occupied. Any nonzero value in aInd_Vac counts as a draw. aInd_Vac must hold at
             // least DureeSimu entries.
-            if (aUsage == RT_Usage.CONV_ENS_PRIMAIRE | aUsage == RT_Usage.CONV_ENS_SECONDAIRE_JOUR | aUsage == RT_Usage.CONV_NRES_RDC | aUsage == RT_Usage.CONV_NRES_AUT)
+            if (aUsage == RT_Usage.Ecole_Primaire | aUsage == RT_Usage.Secondaire_partie_jour | aUsage == RT_Usage.CONV_NRES_RDC | aUsage == RT_Usage.CONV_NRES_AUT)
             {
                 for (int h = 0; h < this.DureeSimu; h++)
                 {
@@ -154,8 +154,8 @@ namespace RT2012.Prepro_RT
 
             // The engine data receives the same array instance that besoin_ECS filled, not a copy.
             data_Em_ECS.V40_h = besoin_ECS.V40_h;
-            data_Em_ECS.corr_em_e = besoin_ECS.corr_em_e;
-            data_Em_ECS.agr_em_e = besoin_ECS.agr_em_e;
+            data_Em_ECS.Corr_em_e = besoin_ECS.corr_em_e;
+            data_Em_ECS.Agr_em_e = besoin_ECS.agr_em_e;
             return data_Em_ECS;
         }
     }

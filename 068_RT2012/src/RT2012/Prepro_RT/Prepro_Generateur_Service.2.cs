@@ -72,8 +72,8 @@ namespace RT2012.Prepro_RT
                     {
                         l_Theta_Fonc_Min = 30.0;
                     }
-                    else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_BT)
-                        || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_BT))
+                    else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_basse_temperature)
+                        || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_basse_temperature))
                     {
                         l_Theta_Fonc_Min = 40.0;
                     }
@@ -90,14 +90,14 @@ namespace RT2012.Prepro_RT
             }
 
             if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_standard)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_BT)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_basse_temperature)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Condensation_Standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_standard)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_BT)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_basse_temperature)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Condensation_Standard))
             {
                 // Puissance auxiliaires charge nominale reseignée
-                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.VALEUR_DEFAUT)
+                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                 {
                     // Gas and oil boilers have no default auxiliary power, so a measured Q_aux_nom
                     // is mandatory. Without this check, W_aux_nom would take an unfilled value
@@ -109,7 +109,7 @@ namespace RT2012.Prepro_RT
             // Création générateur
             if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Condensation_Standard)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_BT)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_basse_temperature)
                 )
             {
                 l_COMETH_Data_Generateur = new COMETH_Data_Generateur_ChaudiereGaz();
@@ -118,7 +118,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Generateur.PCSI = Get_PCSI_Gaz(a_RT_Data_Generateur_combustion.Combustible_Gaz);
                 l_COMETH_Data_Generateur.P_Qp_g = Get_P_Qp_g(a_RT_Data_Generateur_combustion.Ventilation);
                 l_COMETH_Data_Generateur.P_Qp_g_fonc = 0.3;
-                l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau_Chauffage;
+                l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau;
                 l_COMETH_Data_Generateur.Id_En_Gen = RT_Types_Energies.Gaz;
 
                 if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation_Generateur_Combustion.Naturelle)
@@ -143,7 +143,7 @@ namespace RT2012.Prepro_RT
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_ChaudiereGaz).a_int = 0.05;
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_ChaudiereGaz).Theta_mes_int = 50.0;
                 }
-                else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_BT)
+                else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_basse_temperature)
                 {
                     l_R_pn_str = 87.5;
                     l_R_pn_cte = 1.5;
@@ -180,7 +180,7 @@ namespace RT2012.Prepro_RT
             }
             else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Condensation_Standard)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_BT)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_basse_temperature)
                 )
             {
                 l_COMETH_Data_Generateur = new COMETH_Data_Generateur_ChaudiereFioul();
@@ -188,7 +188,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Generateur.PCSI = 1.07;
                 l_COMETH_Data_Generateur.P_Qp_g = Get_P_Qp_g(a_RT_Data_Generateur_combustion.Ventilation);
                 l_COMETH_Data_Generateur.P_Qp_g_fonc = 0.3;
-                l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau_Chauffage;
+                l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau;
                 l_COMETH_Data_Generateur.Id_En_Gen = RT_Types_Energies.Fioul;
 
                 if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation_Generateur_Combustion.Naturelle)
@@ -213,7 +213,7 @@ namespace RT2012.Prepro_RT
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_ChaudiereFioul).a_int = 0.05;
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_ChaudiereFioul).Theta_mes_int = 50.0;
                 }
-                else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_BT)
+                else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_basse_temperature)
                 {
                     l_R_pn_str = 87.5;
                     l_R_pn_cte = 1.5;
@@ -297,7 +297,7 @@ namespace RT2012.Prepro_RT
 
                 // The default standby loss depends on the loading mode. An unknown mode only
                 // throws when the default is actually needed.
-                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.VALEUR_DEFAUT)
+                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                 {
                     if ((a_RT_Data_Generateur_combustion.Chargement_Chaudiere_Bois == E_Chargement_Chaudiere_Bois.Silo_manuel)
                         || (a_RT_Data_Generateur_combustion.Chargement_Chaudiere_Bois == E_Chargement_Chaudiere_Bois.Silo_automatique))
@@ -316,7 +316,7 @@ namespace RT2012.Prepro_RT
                     }
                 }
 
-                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.VALEUR_DEFAUT)
+                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                 {
                     if (a_RT_Data_Generateur_combustion.Alim_Chaudiere_Bois == E_Chaudiere_Bois.Silo_manuel)
                     {
@@ -370,7 +370,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Generateur.PCSI = 1.30;
                 l_COMETH_Data_Generateur.P_Qp_g = Get_P_Qp_g(a_RT_Data_Generateur_combustion.Ventilation);
                 l_COMETH_Data_Generateur.P_Qp_g_fonc = 0.25;
-                l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau_Chauffage;
+                l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau;
                 l_COMETH_Data_Generateur.Id_En_Gen = RT_Types_Energies.Bois;
 
 
@@ -381,7 +381,7 @@ namespace RT2012.Prepro_RT
                 }
                 else
                 {
-                    (l_COMETH_Data_Generateur as COMETH_Data_Generateur_ChaudiereBois).TypeCombustibleBois = a_RT_Data_Generateur_combustion.TypeCombustibleBois;
+                    (l_COMETH_Data_Generateur as COMETH_Data_Generateur_ChaudiereBois).TypeCombustibleBois = (RT2012.Extensions.Enums.RT_TypesCombustiblesBois)a_RT_Data_Generateur_combustion.TypeCombustibleBois;
                 }
             }
             else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_gaz)
@@ -475,7 +475,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Generateur.PCSI = Get_PCSI_Gaz(a_RT_Data_Generateur_combustion.Combustible_Gaz);
                 l_COMETH_Data_Generateur.P_Qp_g = Get_P_Qp_g(a_RT_Data_Generateur_combustion.Ventilation);
                 l_COMETH_Data_Generateur.P_Qp_g_fonc = 0.3;
-                l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau_Chauffage;
+                l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau;
                 l_COMETH_Data_Generateur.Id_En_Gen = RT_Types_Energies.Gaz;
 
                 l_Puissance_nominale = a_RT_Data_Generateur_combustion.Pn_gen;
@@ -484,7 +484,7 @@ namespace RT2012.Prepro_RT
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse))
             {
                 // Pertes à l'arrêt
-                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.VALEUR_DEFAUT)
+                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                 {
                     if (a_RT_Data_Generateur_combustion.Accumulateur_Gaz == E_Accumulateur_Gaz.Type_1)
                     {
@@ -525,7 +525,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Generateur.PCSI = Get_PCSI_Gaz(a_RT_Data_Generateur_combustion.Combustible_Gaz);
                 l_COMETH_Data_Generateur.P_Qp_g = Get_P_Qp_g(a_RT_Data_Generateur_combustion.Ventilation);
                 l_COMETH_Data_Generateur.P_Qp_g_fonc = 0.3;
-                l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau_Chauffage;
+                l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau;
                 l_COMETH_Data_Generateur.Id_En_Gen = RT_Types_Energies.Gaz;
 
                 l_Puissance_nominale = a_RT_Data_Generateur_combustion.Pn_gen;
@@ -637,14 +637,14 @@ namespace RT2012.Prepro_RT
                 throw new InputDataException("Le type de votre générateur à combustion n'est pas connu", a_RT_Data_Generateur_combustion, "Générateur");
             }
 
-            l_COMETH_Data_Generateur.Combustible_Gaz = a_RT_Data_Generateur_combustion.Combustible_Gaz;
+            l_COMETH_Data_Generateur.Combustible_Gaz = (RT2012.Extensions.Enums.E_Combustible_Gaz)a_RT_Data_Generateur_combustion.Combustible_Gaz;
             l_COMETH_Data_Generateur.Index = a_RT_Data_Generateur_combustion.Index;
             l_COMETH_Data_Generateur.Name = a_RT_Data_Generateur_combustion.Name;
 
             // Water-side generators cap the downstream temperature at the maximum operating
             // temperature. Air-side ones use 100. The lower bound of -273 effectively leaves the
             // minimum unbounded.
-            if (l_COMETH_Data_Generateur.Id_Fl_Aval == E_Id_Fluide.Eau_Chauffage)
+            if (l_COMETH_Data_Generateur.Id_Fl_Aval == E_Id_Fluide.Eau)
             {
                 l_COMETH_Data_Generateur.Theta_max_av_IGen = l_Theta_Fonc_Max;
                 l_COMETH_Data_Generateur.Theta_min_av_IGen = -273.0;
@@ -667,17 +667,17 @@ namespace RT2012.Prepro_RT
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Air_Chaud)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant_condensation))
             {
-                l_COMETH_Data_Generateur.Id_Fou_Gen = a_RT_Data_Generateur_combustion.Id_Fou_Gen_4;
+                l_COMETH_Data_Generateur.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Generateur_combustion.Id_Fou_Gen_4;
             }
             else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse))
             {
-                l_COMETH_Data_Generateur.Id_Fou_Gen = a_RT_Data_Generateur_combustion.Id_Fou_Gen_5;
+                l_COMETH_Data_Generateur.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Generateur_combustion.Id_Fou_Gen_5;
             }
             else
             {
-                l_COMETH_Data_Generateur.Id_Fou_Gen = a_RT_Data_Generateur_combustion.Id_Fou_Gen_1;
+                l_COMETH_Data_Generateur.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Generateur_combustion.Id_Fou_Gen_1;
             }
 
             l_COMETH_Data_Generateur.Generateur = a_RT_Data_Generateur_combustion.Generateur;
@@ -882,7 +882,7 @@ namespace RT2012.Prepro_RT
                     // Module de Cogeneration
                     COMETH_Data_Module_Cogeneration l_COMETH_Data_Module_Cogeneration = new COMETH_Data_Module_Cogeneration();
                     l_COMETH_Data_Generateur.Module_Cogeneration = l_COMETH_Data_Module_Cogeneration;
-                    l_COMETH_Data_Module_Cogeneration.Id_app_inte = a_RT_Data_Generateur_combustion.Id_app_inte;
+                    l_COMETH_Data_Module_Cogeneration.Id_app_inte = (RT2012.Extensions.E_Type_Appoint)a_RT_Data_Generateur_combustion.Id_app_inte;
                     l_COMETH_Data_Module_Cogeneration.Pn_Prelec = a_RT_Data_Generateur_combustion.Pn_Prelec * 1000.0;       // Conversion de kW en W
 
                     // Puissance nominale séparé ou intégré

@@ -295,7 +295,7 @@ namespace RT2012.Prepro_RT
             lData_Generateur_Electrique.Rdim = aRT_Data_Generateur_Electrique.Rdim;
             lData_Generateur_Electrique.Id_type = E_Generateur.Gen_Generique_EJ;
             lData_Generateur_Electrique.Id_En_Gen = RT_Types_Energies.Thermique;
-            lData_Generateur_Electrique.Id_Fou_Gen = aRT_Data_Generateur_Electrique.Id_Fou_Gen;
+            lData_Generateur_Electrique.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)aRT_Data_Generateur_Electrique.Id_Fou_Gen;
             lData_Generateur_Electrique.Nb_Temp_Aval = 2;
             // Extreme bounds of 1000 and -273 mean the downstream temperature never limits this
             // generator.
@@ -333,7 +333,7 @@ namespace RT2012.Prepro_RT
             // Param2 : Test des paramètres point de charge
             Test_Param_Point_de_charge(aRT_Generateur_Thermodynamique);
 
-            if (aRT_Generateur_Thermodynamique.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Defaut)
+            if (aRT_Generateur_Thermodynamique.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
             {
                 // Continuous-operation parameters are only filled for a default calculation when
                 // the compressor is declared continuous. Justified values are corrected, by an
@@ -348,7 +348,7 @@ namespace RT2012.Prepro_RT
                         aData_Generateur_Thermodynamique.CCP_LRcontmin = m_CCP_LRContMin_Elec_Default;
                     }
                     else if (aRT_Generateur_Thermodynamique.Statut_Fonctionnement_Continu ==
-                             E_Valeur_Certifie_Justifiee_Defaut.Justifiee)
+                             E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
                     {
                         aData_Generateur_Thermodynamique.LRcontmin =
                             aRT_Generateur_Thermodynamique.LRcontmin + m_LRContMin_Correction;
@@ -380,7 +380,7 @@ namespace RT2012.Prepro_RT
                 if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ChaudiereCollective)
                     aData_Generateur_Thermodynamique.Taux = m_Taux_Fr_Default;
             }
-            else if (aRT_Generateur_Thermodynamique.Statut_Taux == E_Valeur_Certifie_Justifiee_Defaut.Justifiee)
+            else if (aRT_Generateur_Thermodynamique.Statut_Taux == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
                 aData_Generateur_Thermodynamique.Taux = aRT_Generateur_Thermodynamique.Taux * m_Taux_Correction;
             else if (aRT_Generateur_Thermodynamique.Statut_Taux == E_Valeur_Certifie_Justifiee_Defaut.Certifiee)
                 aData_Generateur_Thermodynamique.Taux = aRT_Generateur_Thermodynamique.Taux;
@@ -393,7 +393,7 @@ namespace RT2012.Prepro_RT
             // object, so it must run after the two status blocks above. When the compressor is not
             // in continuous operation, LRcontmin and CCP_LRcontmin are never assigned here, so the
             // check uses whatever values the output object already holds.
-            if (aRT_Generateur_Thermodynamique.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Defaut)
+            if (aRT_Generateur_Thermodynamique.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
             {
                 double Lcc;
                 // With default values, the load ratio at the minimum continuous-operation point
@@ -424,14 +424,14 @@ namespace RT2012.Prepro_RT
             }
 
             // Si on fait un calcul défaut alors la machine est forcément en marche continue
-            if (aRT_Generateur_Thermodynamique.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Defaut)
+            if (aRT_Generateur_Thermodynamique.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
                 aData_Generateur_Thermodynamique.Fonctionnement_Compresseur =
                     E_Fonctionnement_Compresseur.Marche_continue;
             else
                 aData_Generateur_Thermodynamique.Fonctionnement_Compresseur =
                     aRT_Generateur_Thermodynamique.Fonctionnement_Compresseur;
 
-            aData_Generateur_Thermodynamique.Type_Lim_T = aRT_Generateur_Thermodynamique.Lim_Theta;
+            aData_Generateur_Thermodynamique.Type_Lim_T = (RT2012.Extensions.E_Type_Lim_T)aRT_Generateur_Thermodynamique.Lim_Theta;
             aData_Generateur_Thermodynamique.Rdim = aRT_Generateur_Thermodynamique.Rdim;
 
             // Dfou0 is only set for the wall and collective boiler modes with one of the four

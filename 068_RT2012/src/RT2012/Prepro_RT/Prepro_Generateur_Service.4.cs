@@ -301,7 +301,7 @@ namespace RT2012.Prepro_RT
             aData_Generateur_Thermodynamique.Id_Source_Amont = aRT_Generateur_Thermodynamique.Id_Source_Amont;
             aData_Generateur_Thermodynamique.LRcontmin = aRT_Generateur_Thermodynamique.LRcontmin;
             aData_Generateur_Thermodynamique.CCP_LRcontmin = aRT_Generateur_Thermodynamique.CCP_LRcontmin;
-            aData_Generateur_Thermodynamique.Type_Lim_T = aRT_Generateur_Thermodynamique.Lim_Theta;
+            aData_Generateur_Thermodynamique.Type_Lim_T = (RT2012.Extensions.E_Type_Lim_T)aRT_Generateur_Thermodynamique.Lim_Theta;
             aData_Generateur_Thermodynamique.Paux0 = aRT_Generateur_Thermodynamique.Paux0;
             aData_Generateur_Thermodynamique.Pertes_40deg = aRT_Generateur_Thermodynamique.Pertes_40deg;
             // The input is a percentage and the output a fraction, so 95 becomes 0.95.

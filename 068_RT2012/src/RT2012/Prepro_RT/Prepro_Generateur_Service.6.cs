@@ -48,7 +48,7 @@ namespace RT2012.Prepro_RT
 
             // Justifiee means no declared efficiency is used. Any other Id_FouGen_Mod leaves
             // Rdt_Comp unchanged.
-            if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Justifiee)
+            if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
             {
                 if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chaudiere_Condensation)
                 {
@@ -76,7 +76,7 @@ namespace RT2012.Prepro_RT
             // Default auxiliary power and 40-degree losses follow the nominal power Pn_Gen. Each
             // value is constant below the lower bound, linear between the bounds, and constant
             // above the upper bound.
-            if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Justifiee)
+            if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
             {
                 if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chaudiere_Condensation)
                 {
@@ -283,7 +283,7 @@ namespace RT2012.Prepro_RT
                 {
                     if (lData_Gene_Abso.Fonctionnement_Bruleur == E_Fonctionnement_Bruleur.Modulante)
                     {
-                        if (lData_Gene_Abso.Statut_Autres_Donnees != E_Valeur_Certifie_Justifiee_Defaut.Justifiee)
+                        if (lData_Gene_Abso.Statut_Autres_Donnees != E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
                         {
                             if (lData_Gene_Abso.LRcontmin <= 0)
                                 aOk = false;
@@ -306,7 +306,7 @@ namespace RT2012.Prepro_RT
 
                         if (lData_Gene_Elec.Fonctionnement_Compresseur == E_Fonctionnement_Compresseur.Modulante)
                         {
-                            if (lData_Gene_Elec.Statut_Fonctionnement_Continu != E_Valeur_Certifie_Justifiee_Defaut.Justifiee)
+                            if (lData_Gene_Elec.Statut_Fonctionnement_Continu != E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
                             {
                                 if (lData_Gene_Elec.LRcontmin <= 0)
                                     aOk = false;

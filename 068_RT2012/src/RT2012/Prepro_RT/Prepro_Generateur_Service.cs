@@ -230,13 +230,13 @@ namespace RT2012.Prepro_RT
 
             // A stove with no wood fuel type is rejected and named in the message, because no
             // default fuel is assumed.
-            if (aRT_Data_Generateur_Poele_Insert.TypeCombustibleBois == RT2012.Extensions.Enums.RT_TypesCombustiblesBois.Aucun)
+            if (aRT_Data_Generateur_Poele_Insert.TypeCombustibleBois == RT2012.Extensions.Enums.RT_TypesCombustiblesBois.sansObjet)
             {
                 throw new InputDataException(
                     "Poêle à bois (" + aRT_Data_Generateur_Poele_Insert.Name + "): le type de combustible bois n'est pas défini.", aRT_Data_Generateur_Poele_Insert);
             }
 
-            data_gen_instant.TypeCombustibleBois = aRT_Data_Generateur_Poele_Insert.TypeCombustibleBois;
+            data_gen_instant.TypeCombustibleBois = (RT2012.Extensions.Enums.RT_TypesCombustiblesBois)aRT_Data_Generateur_Poele_Insert.TypeCombustibleBois;
 
             return data_gen_instant;
         }
@@ -275,7 +275,7 @@ namespace RT2012.Prepro_RT
                 if (a_RT_Data_Generateur_Reseau_Chaleur.Id_Fou_Gen == RT2012.Extensions.Enums.E_Id_FouGen_Mod3.Refroidissement)
                     throw new RT2012.Extensions.InputDataException("L'Id_Fou_Gen du réseau de chaleur ne peut pas être Refroidissement");
 
-                data_gen_instant.Id_Fou_Gen = a_RT_Data_Generateur_Reseau_Chaleur.Id_Fou_Gen;
+                data_gen_instant.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Generateur_Reseau_Chaleur.Id_Fou_Gen;
                 
                 #region Caracteristiques de sous station
                 data_gen_instant.B_ss = a_RT_Data_Generateur_Reseau_Chaleur.B_ss;

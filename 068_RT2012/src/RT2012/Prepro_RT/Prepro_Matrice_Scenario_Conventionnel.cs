@@ -116,7 +116,7 @@ namespace RT2012.Prepro_RT
 
             switch (aScenario)
             {
-                case RT_Usage.Bureau:
+                case RT_Usage.Bureaux:
                     Cpt_Matrice_Scenario_Conventionnel_Bureau();
                     break;
                 case RT_Usage.Ecole_Primaire:

@@ -324,7 +324,7 @@ namespace RT2012.Prepro_RT
                 //soit par défaut au niveau de la zone
 
                 if (lRT_DataGroupe.Permeabilite.Valeur_Saisie_Defaut_Q4PaSurf != RT_Valeur_Saisie_Defaut.par_defaut ||
-                    aTypologie.Usage == RT_Usage.Logement || aTypologie.Usage == RT_Usage.Bureau_BBC)
+                    aTypologie.Usage == RT_Usage.Logement || aTypologie.Usage == RT_Usage.Bureaux)
                     ld_Permeabilite = lRT_DataGroupe.Permeabilite.Q4PaSurf;
                 else
                     ld_Permeabilite = aTypologie.Q4PaSurf_Defaut();
@@ -338,12 +338,12 @@ namespace RT2012.Prepro_RT
                     ldTemp_permeabilite = 0.2;
                 }
                 else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Loi_Thermique_Chauffagiste_Ventilation &&
-                    aRT_Data_Zone.Usage == RT_Usage.Bureau_BBC)
+                    aRT_Data_Zone.Usage == RT_Usage.Bureaux)
                 {
                     ldTemp_permeabilite = 0.6;
                 }
                 else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Loi_Thermique_Regle_De_Proportion &&
-                    aRT_Data_Zone.Usage != RT_Usage.Bureau_BBC && aRT_Data_Zone.Usage != RT_Usage.Logement)
+                    aRT_Data_Zone.Usage != RT_Usage.Bureaux && aRT_Data_Zone.Usage != RT_Usage.Logement)
                 {
                     ldTemp_permeabilite = 0.5 * ld_Permeabilite;
                 }

@@ -26,7 +26,7 @@ namespace RT2012.Prepro_RT
             lData_Gestion_Regulation_Distribution_CTA_Chaud.Lvc = aData_Gestion_Regulation_Distribution_CTA.Lvc;
             lData_Gestion_Regulation_Distribution_CTA_Chaud.Lhvc = aData_Gestion_Regulation_Distribution_CTA.Lhvc;
             lData_Gestion_Regulation_Distribution_CTA_Chaud.Id_Et = aData_Gestion_Regulation_Distribution_CTA.Id_Et;
-            lData_Gestion_Regulation_Distribution_CTA_Chaud.Type_2nd = aData_Gestion_Regulation_Distribution_CTA.Type_2nd;
+            lData_Gestion_Regulation_Distribution_CTA_Chaud.Type_2nd = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution_CTA.Type_2nd;
             lData_Gestion_Regulation_Distribution_CTA_Chaud.Pcirculateur = aData_Gestion_Regulation_Distribution_CTA.Pcirculateur_Ch;
             lData_Gestion_Regulation_Distribution_CTA_Chaud.Umoyen_Vc = aData_Gestion_Regulation_Distribution_CTA.Umoyen_Vc_Ch;
             lData_Gestion_Regulation_Distribution_CTA_Chaud.Umoyen_Hvc = aData_Gestion_Regulation_Distribution_CTA.Umoyen_Hvc_Ch;
@@ -70,7 +70,7 @@ namespace RT2012.Prepro_RT
             lData_Gestion_Regulation_Distribution_CTA_Froid.Lvc = aData_Gestion_Regulation_Distribution_CTA.Lvc;
             lData_Gestion_Regulation_Distribution_CTA_Froid.Lhvc = aData_Gestion_Regulation_Distribution_CTA.Lhvc;
             lData_Gestion_Regulation_Distribution_CTA_Froid.Id_Et = aData_Gestion_Regulation_Distribution_CTA.Id_Et;
-            lData_Gestion_Regulation_Distribution_CTA_Froid.Type_2nd = aData_Gestion_Regulation_Distribution_CTA.Type_2nd;
+            lData_Gestion_Regulation_Distribution_CTA_Froid.Type_2nd = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution_CTA.Type_2nd;
             lData_Gestion_Regulation_Distribution_CTA_Froid.Pcirculateur = aData_Gestion_Regulation_Distribution_CTA.Pcirculateur_Fr;
             lData_Gestion_Regulation_Distribution_CTA_Froid.Umoyen_Vc = aData_Gestion_Regulation_Distribution_CTA.Umoyen_Vc_Fr;
             lData_Gestion_Regulation_Distribution_CTA_Froid.Umoyen_Hvc = aData_Gestion_Regulation_Distribution_CTA.Umoyen_Hvc_Fr;
@@ -121,7 +121,7 @@ namespace RT2012.Prepro_RT
             lData_Gestion_Regulation_Distribution.Lvc = aData_Gestion_Regulation_Distribution.Lvc;
             lData_Gestion_Regulation_Distribution.Lhvc = aData_Gestion_Regulation_Distribution.Lhvc;
             lData_Gestion_Regulation_Distribution.Id_Et = aData_Gestion_Regulation_Distribution.Id_Et;
-            lData_Gestion_Regulation_Distribution.Type_2nd = aData_Gestion_Regulation_Distribution.Type_2nd;
+            lData_Gestion_Regulation_Distribution.Type_2nd = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution.Type_2nd;
             lData_Gestion_Regulation_Distribution.Pcirculateur = aData_Gestion_Regulation_Distribution.Pcirculateur_Ch;
 
             //jurry
@@ -190,7 +190,7 @@ namespace RT2012.Prepro_RT
                 switch (aUsage)
                 {
                     case RT_Usage.Enseignement:
-                    case RT_Usage.Bureau:
+                    case RT_Usage.Bureaux:
                         {
                             lData_Dist_Second_Chaud.l_vc_2nd_e = 6d * agr_em_e / 80d;
                             break;
@@ -246,7 +246,7 @@ namespace RT2012.Prepro_RT
             lData_Gestion_Regulation_Distribution.Lvc = aData_Gestion_Regulation_Distribution.Lvc;
             lData_Gestion_Regulation_Distribution.Lhvc = aData_Gestion_Regulation_Distribution.Lhvc;
             lData_Gestion_Regulation_Distribution.Id_Et = aData_Gestion_Regulation_Distribution.Id_Et;
-            lData_Gestion_Regulation_Distribution.Type_2nd = aData_Gestion_Regulation_Distribution.Type_2nd;
+            lData_Gestion_Regulation_Distribution.Type_2nd = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution.Type_2nd;
             lData_Gestion_Regulation_Distribution.Pcirculateur = aData_Gestion_Regulation_Distribution.Pcirculateur_Fr;
             //jurry
             if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.SENSIBILITE_JURY_BAT_FRAIS)

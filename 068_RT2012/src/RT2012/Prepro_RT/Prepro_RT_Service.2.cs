@@ -190,15 +190,15 @@ namespace RT2012.Prepro_RT
                         {
                             // Residential, office, education and short-stay health usages share
                             // one table set.
-                            case RT_Usage.BUREAU:
+                            case RT_Usage.Bureaux:
                             case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
                             case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
                             case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
-                            case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__DORTOIR__RESIDENCE_UNIVERSITAIRE:
+                            case RT_Usage.Residence_Etudiante:
                             case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
                             case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
                             case RT_Usage.LOGEMENT_AUTRES:
-                            case RT_Usage.LOGEMENT_COLLECTIF_OU_MIXTE:
+                            case RT_Usage.Residentiel_collectif:
                                 aVolet.M_Rprot1_Man_Occ[0, 0] = 0.15;
                                 aVolet.M_Rprot1_Man_Occ[1, 0] = 0.15;
                                 aVolet.M_Rprot1_Man_Occ[2, 0] = 0.20;
@@ -845,15 +845,15 @@ namespace RT2012.Prepro_RT
                     {
                         switch (aUsage)
                         {
-                            case RT_Usage.BUREAU:
+                            case RT_Usage.Bureaux:
                             case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
                             case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
                             case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
-                            case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__DORTOIR__RESIDENCE_UNIVERSITAIRE:
+                            case RT_Usage.Residence_Etudiante:
                             case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
                             case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
                             case RT_Usage.LOGEMENT_AUTRES:
-                            case RT_Usage.LOGEMENT_COLLECTIF_OU_MIXTE:
+                            case RT_Usage.Residentiel_collectif:
                                 aVolet.M_Rprot1_Man_Occ[0, 0] = 0.15;
                                 aVolet.M_Rprot1_Man_Occ[1, 0] = 0.15;
                                 aVolet.M_Rprot1_Man_Occ[2, 0] = 0.20;
@@ -1518,15 +1518,15 @@ namespace RT2012.Prepro_RT
                     // share identical values.
                     switch (aUsage)
                     {
-                        case RT_Usage.BUREAU:
+                        case RT_Usage.Bureaux:
                         case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
                         case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
                         case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__DORTOIR__RESIDENCE_UNIVERSITAIRE:
+                        case RT_Usage.Residence_Etudiante:
                         case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
                         case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
                         case RT_Usage.LOGEMENT_AUTRES:
-                        case RT_Usage.LOGEMENT_COLLECTIF_OU_MIXTE:
+                        case RT_Usage.Residentiel_collectif:
                             //[TYPE TEMP][TYPE ECL]
                             aStore.M_Rprot1_Manu[0, 0] = 0.2;   //Fixe basse T<19
                             aStore.M_Rprot1_Manu[1, 0] = 0.1;   //Fixe haute T>26
@@ -2129,15 +2129,15 @@ namespace RT2012.Prepro_RT
                 {
                     switch (aUsage)
                     {
-                        case RT_Usage.BUREAU:
+                        case RT_Usage.Bureaux:
                         case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
                         case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
                         case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__DORTOIR__RESIDENCE_UNIVERSITAIRE:
+                        case RT_Usage.Residence_Etudiante:
                         case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
                         case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
                         case RT_Usage.LOGEMENT_AUTRES:
-                        case RT_Usage.LOGEMENT_COLLECTIF_OU_MIXTE:
+                        case RT_Usage.Residentiel_collectif:
                             aPM2.M_Ecl2_Occ[0] = 100000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 30000;
@@ -2206,15 +2206,15 @@ namespace RT2012.Prepro_RT
                 {
                     switch (aUsage)
                     {
-                        case RT_Usage.BUREAU:
+                        case RT_Usage.Bureaux:
                         case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
                         case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
                         case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__DORTOIR__RESIDENCE_UNIVERSITAIRE:
+                        case RT_Usage.Residence_Etudiante:
                         case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
                         case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
                         case RT_Usage.LOGEMENT_AUTRES:
-                        case RT_Usage.LOGEMENT_COLLECTIF_OU_MIXTE:
+                        case RT_Usage.Residentiel_collectif:
                             aPM2.M_Ecl2_Occ[0] = 100000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 30000;
@@ -2279,15 +2279,15 @@ namespace RT2012.Prepro_RT
                 {
                     switch (aUsage)
                     {
-                        case RT_Usage.BUREAU:
+                        case RT_Usage.Bureaux:
                         case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
                         case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
                         case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__DORTOIR__RESIDENCE_UNIVERSITAIRE:
+                        case RT_Usage.Residence_Etudiante:
                         case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
                         case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
                         case RT_Usage.LOGEMENT_AUTRES:
-                        case RT_Usage.LOGEMENT_COLLECTIF_OU_MIXTE:
+                        case RT_Usage.Residentiel_collectif:
                             aPM2.M_Ecl2_Occ[0] = 100000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 30000;

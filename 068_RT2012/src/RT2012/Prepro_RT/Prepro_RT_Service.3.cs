@@ -222,7 +222,7 @@ namespace RT2012.Prepro_RT
                             }
                         }
                         // Only houses and apartments count as residential lift users.
-                        zone.IsResidentiel = (rt_zone.Usage == RT_Usage.Maison || rt_zone.Usage == RT_Usage.Appartement);
+                        zone.IsResidentiel = (rt_zone.Usage == RT_Usage.Maison_individuelle || rt_zone.Usage == RT_Usage.Appartement);
                         zone_connect.Add(zone);
                     }
                 }
@@ -245,7 +245,7 @@ namespace RT2012.Prepro_RT
 
             switch (e_Usage)
             {
-                case RT_Usage.Maison:
+                case RT_Usage.Maison_individuelle:
                     d = 1582.4;
                     break;
                 case RT_Usage.Ecole:

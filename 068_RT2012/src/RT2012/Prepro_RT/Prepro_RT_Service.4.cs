@@ -40,7 +40,7 @@ namespace RT2012.Prepro_RT
             //Mode standard conventionnel
             if (aMode == E_Mode_de_calcul.RT_Conventionnel)
             {
-                l_Type_Inertie_Quotidienne = E_Inertie_Quotidienne.Moyen;
+                l_Type_Inertie_Quotidienne = E_Inertie_Quotidienne.Moyenne;
                 l_Type_Inertie_Sequentielle = E_Inertie_Sequentielle.Tres_Lourde;
                 l_Type_Inertie_Annuelle = E_Inertie_Annuelle.Tres_Lourde;
             }
@@ -68,15 +68,15 @@ namespace RT2012.Prepro_RT
             {
                 // Very heavy and light inertia studies override all three classes regardless of
                 // the input.
-                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Inertie_Tres_Lourde || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Inertie_Impact_Brasseurs)
+                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Inertie_Tres_Lourde || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Inertie_Impact_Brasseurs)
                 {
-                    l_Type_Inertie_Quotidienne = E_Inertie_Quotidienne.Tres_Lourd;
+                    l_Type_Inertie_Quotidienne = E_Inertie_Quotidienne.Tres_Lourde;
                     l_Type_Inertie_Sequentielle = E_Inertie_Sequentielle.Tres_Lourde;
                     l_Type_Inertie_Annuelle = E_Inertie_Annuelle.Tres_Lourde;
                 }
                 else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Inertie_Legere || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Inertie_Confort)
                 {
-                    l_Type_Inertie_Quotidienne = E_Inertie_Quotidienne.Tres_Leger;
+                    l_Type_Inertie_Quotidienne = E_Inertie_Quotidienne.Tres_Legere;
                     l_Type_Inertie_Sequentielle = E_Inertie_Sequentielle.Legere;
                     l_Type_Inertie_Annuelle = E_Inertie_Annuelle.Tres_Lourde;
                 }
@@ -94,29 +94,29 @@ namespace RT2012.Prepro_RT
             //Capacité thermique de la paroi au sens de l'inertie quotidienne
 
             //Les valeurs sont multipliées par le zoning a_Agr.
-            if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Tres_Lourd)
+            if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Tres_Lourde)
             {
                 // Each value is per unit area, multiplied by the zoning factor. For example, Moyen
                 // with a_Agr 2 gives Cmq 330 and Amq 5.
                 l_COMETH_Data_Inertie.Cmq = 80.0f * a_Agr;
                 l_COMETH_Data_Inertie.Amq = 2.5f * a_Agr;
             }
-            else if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Lourd)
+            else if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Lourde)
             {
                 l_COMETH_Data_Inertie.Cmq = 110.0f * a_Agr;
                 l_COMETH_Data_Inertie.Amq = 2.5f * a_Agr;
             }
-            else if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Moyen)
+            else if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Moyenne)
             {
                 l_COMETH_Data_Inertie.Cmq = 165.0f * a_Agr;
                 l_COMETH_Data_Inertie.Amq = 2.5f * a_Agr;
             }
-            else if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Leger)
+            else if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Legere)
             {
                 l_COMETH_Data_Inertie.Cmq = 260.0f * a_Agr;
                 l_COMETH_Data_Inertie.Amq = 3.0f * a_Agr;
             }
-            else if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Tres_Leger)
+            else if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Tres_Legere)
             {
                 l_COMETH_Data_Inertie.Cmq = 370.0f * a_Agr;
                 l_COMETH_Data_Inertie.Amq = 3.5f * a_Agr;

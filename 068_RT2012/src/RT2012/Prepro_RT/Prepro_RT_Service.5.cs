@@ -200,12 +200,12 @@ namespace RT2012.Prepro_RT
                 {
                     l_Tjusth = 0.7; l_Tt = 0.25;
                 }
-                else if (a_RT_Data_Zone.Usage == RT_Usage.Eco_Mat || a_RT_Data_Zone.Usage == RT_Usage.Eco_Prim || a_RT_Data_Zone.Usage == RT_Usage.Eco_Sec
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Eco_Mat || a_RT_Data_Zone.Usage == RT_Usage.Ecole_Primaire || a_RT_Data_Zone.Usage == RT_Usage.Secondaire_partie_jour
                     || a_RT_Data_Zone.Usage == RT_Usage.Hosto)
                 {
                     l_Tjusth = 0.7; l_Tt = 0.4;
                 }
-                else if (a_RT_Data_Zone.Usage == RT_Usage.Bureau || a_RT_Data_Zone.Usage == RT_Usage.Cir_Cial
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Bureaux || a_RT_Data_Zone.Usage == RT_Usage.Cir_Cial
                ||
                a_RT_Data_Zone.Usage == RT_Usage.Etab_Tertiaire_Autre || a_RT_Data_Zone.Usage == RT_Usage.preschool
                || a_RT_Data_Zone.Usage == RT_Usage.Ecriture_Lecture || a_RT_Data_Zone.Usage == RT_Usage.SCAPEM

@@ -69,7 +69,7 @@ namespace RT2012.Prepro_RT
                 // This test applies the same rule to the default values just set in aECL, so a
                 // reference building never carries auxiliary power with on/off dimming.
                 if ((aECL.Gest_Ecl == E_Gest_Ecl.Manuel || aECL.Gest_Ecl == E_Gest_Ecl.Temporisation || aECL.Gest_Ecl == E_Gest_Ecl.GTB)
-                    && (aECL.Grad_Ecl == E_Grad_Ecl.Aucun || aECL.Grad_Ecl == E_Grad_Ecl.Tout_ou_Rien))
+                    && (aECL.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel || aECL.Grad_Ecl == E_Grad_Ecl.Tout_ou_Rien))
                     aECL.Pecl_aux = 0;
             }
             else if (aMode == E_Mode_de_calcul.ProjetScenario || aMode == E_Mode_de_calcul.ProjetRT2012 || aMode == E_Mode_de_calcul.ProjetScenarioSensi)
@@ -172,7 +172,7 @@ namespace RT2012.Prepro_RT
             // written into aECL above. Manual, timed or building-management control with on/off or
             // no dimming always forces zero auxiliary power, in every mode.
             if ((aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Manuel || aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Temporisation || aRT_Ecl.Gest_Ecl == E_Gest_Ecl.GTB)
-                    && (aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Tout_ou_Rien || aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Aucun))
+                    && (aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Tout_ou_Rien || aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel))
                     aECL.Pecl_aux = 0;
 
             aECL.Ratio_ecl_nat = aECL.Ratio_ecl_nat;

@@ -162,10 +162,10 @@ namespace RT2012.Prepro_RT
 
             COMETH_Data_Gestion_Regulation_CTA_Chaud lData_Gestion_Regulation_Distribution_CTA_Chaud = new COMETH_Data_Gestion_Regulation_CTA_Chaud();
 
-            lData_Gestion_Regulation_Distribution_CTA_Chaud.Type_2nd              = aData_Gestion_Regulation_Distribution_CTA.Type_2nd;
+            lData_Gestion_Regulation_Distribution_CTA_Chaud.Type_2nd              = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution_CTA.Type_2nd;
             lData_Gestion_Regulation_Distribution_CTA_Chaud.Gest_2nd_Ch           = aData_Gestion_Regulation_Distribution_CTA.Gest_2nd_Ch;
-            lData_Gestion_Regulation_Distribution_CTA_Chaud.Gest_Circ_2nd         = aData_Gestion_Regulation_Distribution_CTA.Gest_Circ_2nd_Ch;
-            lData_Gestion_Regulation_Distribution_CTA_Chaud.Mode_Reg_Debit        = aData_Gestion_Regulation_Distribution_CTA.Mode_Reg_Debit_Ch;
+            lData_Gestion_Regulation_Distribution_CTA_Chaud.Gest_Circ_2nd         = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution_CTA.Gest_Circ_2nd_Ch;
+            lData_Gestion_Regulation_Distribution_CTA_Chaud.Mode_Reg_Debit        = (RT2012.Extensions.Enums.RT_Mode_Reg_Debit_CTA)aData_Gestion_Regulation_Distribution_CTA.Mode_Reg_Debit_Ch;
             // Only the temperature that matches the regulation mode is kept. The other is set to
             // 0: return temperature for return regulation, supply temperature otherwise.
             if (lData_Gestion_Regulation_Distribution_CTA_Chaud.Gest_2nd_Ch == RT_Gest_2nd_Ch.Regulation_Retour)
@@ -206,10 +206,10 @@ namespace RT2012.Prepro_RT
 
             COMETH_Data_Gestion_Regulation_CTA_Froid lData_Gestion_Regulation_Distribution_CTA_Froid = new COMETH_Data_Gestion_Regulation_CTA_Froid();
 
-            lData_Gestion_Regulation_Distribution_CTA_Froid.Type_2nd              = aData_Gestion_Regulation_Distribution_CTA.Type_2nd;
+            lData_Gestion_Regulation_Distribution_CTA_Froid.Type_2nd              = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution_CTA.Type_2nd;
             lData_Gestion_Regulation_Distribution_CTA_Froid.Gest_2nd_Fr           = aData_Gestion_Regulation_Distribution_CTA.Gest_2nd_Fr;
-            lData_Gestion_Regulation_Distribution_CTA_Froid.Gest_Circ_2nd         = aData_Gestion_Regulation_Distribution_CTA.Gest_Circ_2nd_Fr;
-            lData_Gestion_Regulation_Distribution_CTA_Froid.Mode_Reg_Debit        = aData_Gestion_Regulation_Distribution_CTA.Mode_Reg_Debit_Fr;
+            lData_Gestion_Regulation_Distribution_CTA_Froid.Gest_Circ_2nd         = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution_CTA.Gest_Circ_2nd_Fr;
+            lData_Gestion_Regulation_Distribution_CTA_Froid.Mode_Reg_Debit        = (RT2012.Extensions.Enums.RT_Mode_Reg_Debit_CTA)aData_Gestion_Regulation_Distribution_CTA.Mode_Reg_Debit_Fr;
             // For cooling, the unused temperature is set to 100 instead of 0.
             if (lData_Gestion_Regulation_Distribution_CTA_Froid.Gest_2nd_Fr == RT_Gest_2nd_Fr.Regulation_Retour)
             {
@@ -247,9 +247,9 @@ namespace RT2012.Prepro_RT
 
             COMETH_Data_Gestion_Regulation_Groupe_Chaud lData_Gestion_Regulation_Distribution_Chaud = new COMETH_Data_Gestion_Regulation_Groupe_Chaud();
 
-            lData_Gestion_Regulation_Distribution_Chaud.Type_2nd              = aData_Gestion_Regulation_Distribution.Type_2nd;
+            lData_Gestion_Regulation_Distribution_Chaud.Type_2nd              = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution.Type_2nd;
             lData_Gestion_Regulation_Distribution_Chaud.Gest_2nd_Ch           = aData_Gestion_Regulation_Distribution.Gest_2nd_Ch;
-            lData_Gestion_Regulation_Distribution_Chaud.Gest_Circ_2nd         = aData_Gestion_Regulation_Distribution.Gest_Circ_2nd_Ch;
+            lData_Gestion_Regulation_Distribution_Chaud.Gest_Circ_2nd         = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution.Gest_Circ_2nd_Ch;
             lData_Gestion_Regulation_Distribution_Chaud.Mode_Reg_Debit        = aData_Gestion_Regulation_Distribution.Mode_Reg_Debit_Ch;
             // This follows the same rule as the unit version: only the temperature matching the
             // regulation mode is kept, and the other is 0.
@@ -295,9 +295,9 @@ namespace RT2012.Prepro_RT
 
             COMETH_Data_Gestion_Regulation_Groupe_Froid lData_Gestion_Regulation_Distribution_Froid = new COMETH_Data_Gestion_Regulation_Groupe_Froid();
 
-            lData_Gestion_Regulation_Distribution_Froid.Type_2nd              = aData_Gestion_Regulation_Distribution.Type_2nd;
+            lData_Gestion_Regulation_Distribution_Froid.Type_2nd              = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution.Type_2nd;
             lData_Gestion_Regulation_Distribution_Froid.Gest_2nd_Fr           = aData_Gestion_Regulation_Distribution.Gest_2nd_Fr;
-            lData_Gestion_Regulation_Distribution_Froid.Gest_Circ_2nd         = aData_Gestion_Regulation_Distribution.Gest_Circ_2nd_Fr;
+            lData_Gestion_Regulation_Distribution_Froid.Gest_Circ_2nd         = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution.Gest_Circ_2nd_Fr;
             lData_Gestion_Regulation_Distribution_Froid.Mode_Reg_Debit        = aData_Gestion_Regulation_Distribution.Mode_Reg_Debit_Fr;
             // The unused temperature is set to 100, as for cooling units.
             if (lData_Gestion_Regulation_Distribution_Froid.Gest_2nd_Fr == RT_Gest_2nd_Fr.Regulation_Retour)
@@ -344,7 +344,7 @@ namespace RT2012.Prepro_RT
             }
             // Heating intergroup regulation is always marked as primary.
             lData_Gestion_Regulation_Distribution_Chaud.Fonction_Prim             = E_Fonction_Prim.Primaire;
-            lData_Gestion_Regulation_Distribution_Chaud.Gest_Circ_Prim            = aData_Gestion_Regulation_Distribution.Gest_Circ_Prim_Ch;
+            lData_Gestion_Regulation_Distribution_Chaud.Gest_Circ_Prim            = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution.Gest_Circ_Prim_Ch;
             lData_Gestion_Regulation_Distribution_Chaud.Index                     = aData_Gestion_Regulation_Distribution.Index;
 
             return lData_Gestion_Regulation_Distribution_Chaud;
@@ -371,7 +371,7 @@ namespace RT2012.Prepro_RT
             }
             // This record is marked as secondary, and no Index is copied onto it.
             lData_Gestion_Regulation_Distribution_Froid.Fonction_Prim             = E_Fonction_Prim.Secondaire;
-            lData_Gestion_Regulation_Distribution_Froid.Gest_Circ_Prim            = aData_Gestion_Regulation_Distribution.Gest_Circ_Prim_Fr;
+            lData_Gestion_Regulation_Distribution_Froid.Gest_Circ_Prim            = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution.Gest_Circ_Prim_Fr;
 
             return lData_Gestion_Regulation_Distribution_Froid;
         }

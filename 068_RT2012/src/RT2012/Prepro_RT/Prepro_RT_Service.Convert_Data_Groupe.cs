@@ -150,13 +150,13 @@ namespace RT2012.Prepro_RT
             // steps it runs from 8688 to 8712.
             if (aTypologie is Typologie_Residentiel)
             {
-                aCOMETH_Data_Groupe.Tic_Start = COMETH.Moteur.Cadenceur.Duree_Simul.Valeur - 24;
-                aCOMETH_Data_Groupe.Tic_End = COMETH.Moteur.Cadenceur.Duree_Simul.Valeur;
+                aCOMETH_Data_Groupe.Tic_Start = Cadenceur.Duree_Simul.Valeur - 24;
+                aCOMETH_Data_Groupe.Tic_End = Cadenceur.Duree_Simul.Valeur;
             }
             else
             {
-                aCOMETH_Data_Groupe.Tic_Start = COMETH.Moteur.Cadenceur.Duree_Simul.Valeur - 72;
-                aCOMETH_Data_Groupe.Tic_End = COMETH.Moteur.Cadenceur.Duree_Simul.Valeur - 48;
+                aCOMETH_Data_Groupe.Tic_Start = Cadenceur.Duree_Simul.Valeur - 72;
+                aCOMETH_Data_Groupe.Tic_End = Cadenceur.Duree_Simul.Valeur - 48;
             }
             aCOMETH_Data_Groupe.Fsa = 0.1;
 
@@ -420,7 +420,7 @@ namespace RT2012.Prepro_RT
 
                         lSum += lRT_Data_Emetteur_ECS.Rat_em_e;
 
-                        COMETH_Data_Emetteur_ECS lCOMETH_Data_Emetteur_ECS = new Prepro_Emetteur_ECS_Service(COMETH.Moteur.Cadenceur.Duree_Simul.Valeur)
+                        COMETH_Data_Emetteur_ECS lCOMETH_Data_Emetteur_ECS = new Prepro_Emetteur_ECS_Service(Cadenceur.Duree_Simul.Valeur)
                         .Convert_Data_Emetteur_ECS(lRT_Data_Emetteur_ECS, aTypologie, 
                         aUsage, Convert_Double(aTypologie.Ind_vac_ECS), (lRT_Data_Emetteur_ECS.Rat_em_e * lCalc_Surf), lType_Etude_Sensibilite);
 

@@ -290,7 +290,7 @@ namespace RT2012.Prepro_RT
                 // The season modes are read from Mode_Gestion as it was filled above, not from the
                 // raw input, so a summer mode forced to Manuelle in Somme_Conso mode never
                 // triggers the automatic branch.
-                if (l_Mode_Gestion_Hiver == RT_Type_Gestion_Ouverture_Baie.Ouverture_Auto)
+                if (l_Mode_Gestion_Hiver == RT_Type_Gestion_Ouverture_Baie.Gestion_Auto)
                 {
                     if (aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_GARTARA)
                     {
@@ -320,7 +320,7 @@ namespace RT2012.Prepro_RT
                     }
                 }
 
-                if (l_Mode_Gestion_MiSaison == RT_Type_Gestion_Ouverture_Baie.Ouverture_Auto)
+                if (l_Mode_Gestion_MiSaison == RT_Type_Gestion_Ouverture_Baie.Gestion_Auto)
                 {
                     if (
                         aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_GARTARA
@@ -359,7 +359,7 @@ namespace RT2012.Prepro_RT
                     || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Refroidissement_Fret_E)
                     )
                 {
-                    if (l_Mode_Gestion_Ete == RT_Type_Gestion_Ouverture_Baie.Ouverture_Auto)
+                    if (l_Mode_Gestion_Ete == RT_Type_Gestion_Ouverture_Baie.Gestion_Auto)
                     {
                         if (
                             (aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_GARTARA)
@@ -391,7 +391,7 @@ namespace RT2012.Prepro_RT
                 // so in Chauffage_E or Refroidissement_E with a cooled group the Mode_Gestion_E
                 // parameters are the ones that reach the engine.
                 if (((aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Chauffage_E) ||
-                    (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Refroidissement_E)) && (aData_Baie.Mode_Gestion_E == RT_Type_Gestion_Ouverture_Baie.Ouverture_Auto) && aIs_Climatise)
+                    (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Refroidissement_E)) && (aData_Baie.Mode_Gestion_E == RT_Type_Gestion_Ouverture_Baie.Gestion_Auto) && aIs_Climatise)
                 {
                     if (aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_GARTARA)
                     {

@@ -524,7 +524,7 @@ namespace RT2012.Prepro_RT
             // read from the XML are overwritten. Every indicator is forced to 1. Hot-water demand
             // is 0.95 for month indices 3 to 8 (April to September) and 1.05 for the other months.
             // This must run after From_Xml, or the file values would replace the override.
-            if ((aUsage == Extensions.RT_Usage.Enseignement || aUsage == Extensions.RT_Usage.Bureau) && (mMode == Extensions.Enums.E_Mode_de_calcul.ThCE2012_Tech_Etude || mMode == Extensions.Enums.E_Mode_de_calcul.ThCEE2012_Tech_Etude))
+            if ((aUsage == Extensions.RT_Usage.Enseignement || aUsage == Extensions.RT_Usage.Bureaux) && (mMode == Extensions.Enums.E_Mode_de_calcul.ThCE2012_Tech_Etude || mMode == Extensions.Enums.E_Mode_de_calcul.ThCEE2012_Tech_Etude))
             {
                 // All 12 months and all 5 week slots are set, including a fifth week that some
                 // months never reach.

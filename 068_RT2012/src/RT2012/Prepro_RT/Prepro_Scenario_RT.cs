@@ -47,7 +47,7 @@ namespace RT2012.Prepro_RT
             // When either the cached or the new sensitivity study type is NON or
             // PARAMETRE_INVENTAIRE_CUSTOM, reconversion is always forced and the cache is never
             // reused.
-            if ((mType_Etude_Sensibilite == E_Type_Etude_Sensibilite.NON) || (mType_Etude_Sensibilite == E_Type_Etude_Sensibilite.PARAMETRE_INVENTAIRE_CUSTOM) || (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.NON) || (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.PARAMETRE_INVENTAIRE_CUSTOM)) 
+            if ((mType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Etude_Conventionnelle) || (mType_Etude_Sensibilite == E_Type_Etude_Sensibilite.PARAMETRE_INVENTAIRE_CUSTOM) || (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Etude_Conventionnelle) || (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.PARAMETRE_INVENTAIRE_CUSTOM)) 
             {
                  return true;
             }
@@ -213,7 +213,7 @@ namespace RT2012.Prepro_RT
                 // For housing, the nominal occupancy comes from m_Al_Nadeq[0] spread over the room
                 // area. For example, 3 with Rat_loc 0.5 and Azone 100 gives 3 / 50 = 0.06. Rooms
                 // whose name does not contain "logement" (case-sensitive) get no occupants.
-                if ( (m_Typologie.Usage == RT_Usage.Logement_Collectif) || (m_Typologie.Usage == RT_Usage.Logement_Individuel) )
+                if ( (m_Typologie.Usage == RT_Usage.Residentiel_collectif) || (m_Typologie.Usage == RT_Usage.Maison_individuelle) )
                 {
                     if (aRT_Data_Scenario_Local.Name.Contains("logement")) 
                     {

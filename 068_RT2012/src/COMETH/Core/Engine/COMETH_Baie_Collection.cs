@@ -265,13 +265,13 @@ namespace COMETH
 
             // Modes in this group recompute the position each step; the Th_E group below always
             // sets 1; every other mode throws, so no instance exists without a mode delegate.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_B || Climat.Mode.Valeur == E_Mode_de_calcul.Th_C || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculB || Climat.Mode.Valeur == E_Mode_de_calcul.CalculC || Climat.Mode.Valeur == E_Mode_de_calcul.CalculD || Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
             {
                 Calcul_Position_Protection_Mobile_Mode = Calcul_Position_Protection_Mobile_ThBC;
                 return;
             }
 
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC || Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_ERef)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver || Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1 || Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Ete)
             {
                 Calcul_Position_Protection_Mobile_Mode = Calcul_Position_Protection_Mobile_ThE;
                 // Gives 1 before the first step; afterwards the ThE delegate sets 1 on every call
@@ -369,13 +369,13 @@ namespace COMETH
             Copy(aCOMETH_CTRL_Gestion_Auto_PM_V);
             m_CTRL_Gestion_PM_Service = new COMETH_CTRL_Gestion_PM_Service();
             // Same mode dispatch as the SV class; an unknown mode throws here.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_B || Climat.Mode.Valeur == E_Mode_de_calcul.Th_C || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculB || Climat.Mode.Valeur == E_Mode_de_calcul.CalculC || Climat.Mode.Valeur == E_Mode_de_calcul.CalculD || Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
             {
                 Calcul_Position_Protection_Mobile_Mode = Calcul_Position_Protection_Mobile_ThBC;
                 return;
             }
 
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC || Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_ERef)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver || Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1 || Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Ete)
             {
                 Calcul_Position_Protection_Mobile_Mode = Calcul_Position_Protection_Mobile_ThE;
                 // The type is read from the input object, since Copy does not keep it on this

@@ -311,13 +311,13 @@ namespace COMETH
         /// </summary>
         public void Load_Data_Cadenceur(E_Mode_de_calcul aMode)
         {
-            if (aMode == E_Mode_de_calcul.Th_B || aMode == E_Mode_de_calcul.Th_C || 
-                aMode == E_Mode_de_calcul.Th_DB || aMode == E_Mode_de_calcul.Th_DC) 
+            if (aMode == E_Mode_de_calcul.CalculB || aMode == E_Mode_de_calcul.CalculC || 
+                aMode == E_Mode_de_calcul.CalculD || aMode == E_Mode_de_calcul.CalculD_CE1) 
             {
                 m_Data_Cadenceur = (new COMETH_Matrice_Cadenceur_Fr_Metro()).Matrice_Cadenceur;
     
             }
-            else if (aMode == E_Mode_de_calcul.Th_EB || aMode == E_Mode_de_calcul.Th_EC || aMode == E_Mode_de_calcul.Th_ERef)
+            else if (aMode == E_Mode_de_calcul.CalculE_CE1 || aMode == E_Mode_de_calcul.CalculE_Hiver || aMode == E_Mode_de_calcul.CalculE_Ete)
             {
                 m_Data_Cadenceur = (new COMETH_Matrice_Cadenceur_Fr_Metro_ThE()).Matrice_Cadenceur;
 

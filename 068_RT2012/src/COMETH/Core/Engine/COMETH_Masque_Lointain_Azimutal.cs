@@ -161,9 +161,9 @@ public partial class COMETH_Masque_Lointain_Azimutal : COMETH_Objet, IMoteur_Mas
         // 1 and Hs and Az_rel keep their last values.
         if (((Cadenceur.T_Simul.Valeur >= this.Debut_Vegetation)
              && (Cadenceur.T_Simul.Valeur <= this.Fin_Vegetation))
-            || (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB)
-            || (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC)
-            || (Climat.Mode.Valeur == E_Mode_de_calcul.Th_ERef)
+            || (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1)
+            || (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver)
+            || (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Ete)
            )
         {
             calcul_coefficient_affaiblissement_solaire(aId_Ori);

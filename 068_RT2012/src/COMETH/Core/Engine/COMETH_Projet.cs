@@ -877,7 +877,7 @@ namespace COMETH
 														COMETH_Assemblage_Ballon_Generique assemblage_Ballon_Generique = ((COMETH_Assemblage_Ballon)(cometh_Generateur as COMETH_Assemblage_Ballon)).Assemblage_Ballon_Generique;
 														assemblage_Ballon_Generique.Evacuation_Eaux_Grise = true;
 														assemblage_Ballon_Generique.V40_h = cometh_Emetteur_ECS5.V40_h;
-														assemblage_Ballon_Generique.Corr_em_e = cometh_Emetteur_ECS5.Corr_em_e;
+														assemblage_Ballon_Generique.Corr_em_e = cometh_Emetteur_ECS5.corr_em_e;
 														cometh_Emetteur_ECS5.Assemblage_Ballon_Generique = assemblage_Ballon_Generique;
 													}
 													else
@@ -913,7 +913,7 @@ namespace COMETH
 														COMETH_Assemblage_Ballon_Generique assemblage_Ballon_Generique2 = ((COMETH_Assemblage_Ballon)(cometh_Generateur2 as COMETH_Assemblage_Ballon)).Assemblage_Ballon_Generique;
 														assemblage_Ballon_Generique2.Evacuation_Eaux_Grise = true;
 														assemblage_Ballon_Generique2.V40_h = cometh_Emetteur_ECS5.V40_h;
-														assemblage_Ballon_Generique2.Corr_em_e = cometh_Emetteur_ECS5.Corr_em_e;
+														assemblage_Ballon_Generique2.Corr_em_e = cometh_Emetteur_ECS5.corr_em_e;
 														cometh_Emetteur_ECS5.Assemblage_Ballon_Generique = assemblage_Ballon_Generique2;
 														cometh_Emetteur_ECS5.Distribution_Evacuation_EG_Intergroupe = cometh_Distribution_Evacuation_EG_Intergroupe2;
 													}

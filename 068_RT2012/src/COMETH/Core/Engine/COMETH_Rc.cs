@@ -410,9 +410,9 @@ namespace COMETH
             // unless an earlier step ran in another mode.
             switch(Climat.Mode.Valeur)
             {
-                case E_Mode_de_calcul.Th_EB:
-                case E_Mode_de_calcul.Th_EC:
-                case E_Mode_de_calcul.Th_ERef:
+                case E_Mode_de_calcul.CalculE_CE1:
+                case E_Mode_de_calcul.CalculE_Hiver:
+                case E_Mode_de_calcul.CalculE_Ete:
                     break;
                 default:
                     #region Temperature d'air moyen sur une journee

@@ -216,14 +216,14 @@ namespace COMETH
 
             // The mode sets the starting season: Th_B, Th_C, Th_DB and Th_DC start in heating
             // without cooling; Th_EC, Th_EB and Th_ERef start in cooling. Any other mode throws.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_B ||
-               Climat.Mode.Valeur == E_Mode_de_calcul.Th_C ||
-               Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB ||
-               Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculB ||
+               Climat.Mode.Valeur == E_Mode_de_calcul.CalculC ||
+               Climat.Mode.Valeur == E_Mode_de_calcul.CalculD ||
+               Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
                 m_saison_propre_au_groupe = E_Saison.Chauffage_Sans_Refroidissement;
-            else if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC ||
-                     Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB ||
-                     Climat.Mode.Valeur == E_Mode_de_calcul.Th_ERef)
+            else if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver ||
+                     Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1 ||
+                     Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Ete)
                 m_saison_propre_au_groupe = E_Saison.Refroidissement;
             else
                 throw new NotSupportedException("Mode de calcul non supporté");
@@ -242,9 +242,9 @@ namespace COMETH
                 case E_Mode_de_calcul.Th_DC:
                     Calcul_Moyenne_Glissante = new D_Calcul_Moyenne_Glissante(Calcul_Moyenne_Glissante_Th_C);
                     break;
-                case E_Mode_de_calcul.Th_EB:
-                case E_Mode_de_calcul.Th_EC:
-                case E_Mode_de_calcul.Th_ERef:
+                case E_Mode_de_calcul.CalculE_CE1:
+                case E_Mode_de_calcul.CalculE_Hiver:
+                case E_Mode_de_calcul.CalculE_Ete:
                     Calcul_Moyenne_Glissante = new D_Calcul_Moyenne_Glissante(Calcul_Moyenne_Glissante_Th_E);
                     break;
                 default:

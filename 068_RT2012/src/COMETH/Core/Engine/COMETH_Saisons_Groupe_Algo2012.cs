@@ -93,7 +93,7 @@ namespace COMETH
 
   			m_Aut_ch_pro[7] = 1;
 
-  			if ((this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC) && this.Climat.Is_Conf_Adapt)
+  			if ((this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1) && this.Climat.Is_Conf_Adapt)
 
   			{
 
@@ -179,7 +179,7 @@ namespace COMETH
 
   			}
 
-  			if ((this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC) && this.Climat.Is_Conf_Adapt)
+  			if ((this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1) && this.Climat.Is_Conf_Adapt)
 
   			{
 
@@ -231,7 +231,7 @@ namespace COMETH
   		}
 
   		// This runs last, so it overrides every branch above.
-  		if (this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
+  		if (this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
 
   		{
 
@@ -296,7 +296,7 @@ namespace COMETH
 
   				// Non-climatised groups in Th_DB or Th_DC with Is_Conf_Adapt are forced on,
   				// checked only when cooling was off.
-  				if (m_Is_Climatise != 1 && (this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC) && this.Climat.Is_Conf_Adapt)
+  				if (m_Is_Climatise != 1 && (this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1) && this.Climat.Is_Conf_Adapt)
 
   				{
 
@@ -344,7 +344,7 @@ namespace COMETH
 
   			}
 
-  			if (m_Is_Climatise != 1 && (this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC) && this.Climat.Is_Conf_Adapt)
+  			if (m_Is_Climatise != 1 && (this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1) && this.Climat.Is_Conf_Adapt)
 
   			{
 

@@ -272,7 +272,7 @@ namespace COMETH
 
   			{
 
-  				if (this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
+  				if (this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
 
   				{
 

@@ -95,16 +95,16 @@ namespace COMETH
 			// any other mode is rejected.
 			switch (Climat.Mode.Valeur)
 			{
-				case E_Mode_de_calcul.Th_B:
-				case E_Mode_de_calcul.Th_C:
-				case E_Mode_de_calcul.Th_DB:
-				case E_Mode_de_calcul.Th_DC:
+				case E_Mode_de_calcul.CalculB:
+				case E_Mode_de_calcul.CalculC:
+				case E_Mode_de_calcul.CalculD:
+				case E_Mode_de_calcul.CalculD_CE1:
 					m_Aut_ch_eff = true;
 					m_Aut_fr_eff = false;
 					break;
-				case E_Mode_de_calcul.Th_EB:
-				case E_Mode_de_calcul.Th_EC:
-				case E_Mode_de_calcul.Th_ERef:
+				case E_Mode_de_calcul.CalculE_CE1:
+				case E_Mode_de_calcul.CalculE_Hiver:
+				case E_Mode_de_calcul.CalculE_Ete:
 					m_Aut_ch_eff = false;
 					m_Aut_fr_eff = false;
 					break;

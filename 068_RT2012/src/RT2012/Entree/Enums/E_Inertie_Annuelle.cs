@@ -21,6 +21,10 @@ namespace RT2012.Extensions.Enums
         [XmlEnum("3"), RentaRo_Enum("Légère")]
         Legere = 3,
         [XmlEnum("4"), RentaRo_Enum("Moyenne")]
-        Moyenne = 4
+        Moyenne = 4,
+        [XmlEnum("5"), RentaRo_Enum("Lourde")]
+        Lourde = 5,
+        [XmlEnum("6"), RentaRo_Enum("Très lourde")]
+        Tres_Lourde = 6
     }
 }

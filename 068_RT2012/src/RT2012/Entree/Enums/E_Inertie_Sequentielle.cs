@@ -7,7 +7,7 @@ using RentaRo;
 namespace RT2012.Extensions.Enums
 {
     /// <summary>
-    /// Codes 0 to 4 match E_Inertie_Annuelle. An unset field holds 0, which is Custom, not
+    /// Codes 0 to 6 match E_Inertie_Annuelle. An unset field holds 0, which is Custom, not
     /// ParDefaut.
     /// </summary>
     public enum E_Inertie_Sequentielle
@@ -23,6 +23,8 @@ namespace RT2012.Extensions.Enums
         [XmlEnum("4"), RentaRo_Enum("Moyenne")]
         Moyenne = 4,
         [XmlEnum("5"), RentaRo_Enum("Lourde")]
-        Lourde = 5
+        Lourde = 5,
+        [XmlEnum("6"), RentaRo_Enum("Très lourde")]
+        Tres_Lourde = 6
     }
 }

@@ -163,7 +163,7 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
             // Only the first 10 kWh/m² of renewable export is weighted by the primary-energy
             // coefficient of grid electricity; the rest counts one for one. Example: 15 kWh/m²
             // exported gives 10 × coefficient + 5.
-            O_Eep_elec_exp_tot_annuel_niv_3_4 = Math.Min(O_E_ef_exp_Energie_Renouvelable_annuel, 10) * COMETH_PEBN_Matrice.getCoefEnergiePrimaire(E_PEBN_EnergieCO2.electricite_reseau) + Math.Max(O_E_ef_exp_Energie_Renouvelable_annuel - 10, 0);
+            O_Eep_elec_exp_tot_annuel_niv_3_4 = Math.Min(O_E_ef_exp_Energie_Renouvelable_annuel, 10) * COMETH_PEBN_Matrice.getCoefEnergiePrimaire(E_PEBN_EnergieCO2.Electricite) + Math.Max(O_E_ef_exp_Energie_Renouvelable_annuel - 10, 0);
 
             // The rate needs the annual self-consumption that Calcul_AC has stored on each
             // producer.
@@ -373,7 +373,7 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
             #region Energie_Importe_Gaz
 
             aRT_Data_Sortie_Batiment_C.O_Cef_gaz_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Gaz);
-            aRT_Data_Sortie_Batiment_C.O_Cef_gaz_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.Gaz);
+            aRT_Data_Sortie_Batiment_C.O_Cef_gaz_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.ECS, E_PEBN_EnergieCO2.Gaz);
             aRT_Data_Sortie_Batiment_C.O_Cef_gaz_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Gaz);
             #endregion "Energie_Importe_Gaz"
 
@@ -386,31 +386,31 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
             #endregion "Energie_Importe_Charbon"                                                                                                                                
 
             #region "Energie_Importe_Boisgran"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisgran_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisgran);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisgran_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Bois_granules);
             #endregion "Energie_Importe_Boisgran"
 
             #region "Energie_Importe_Boisbuch"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuch_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisbuch);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuch_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Bois_buches);
             #endregion "Energie_Importe_Boisbuch"
 
             #region "Energie_Importe_Boisplaq"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaq_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisplaq);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaq_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Bois_plaquettes);
             #endregion "Energie_Importe_Boisplaq"
 
             #region "Energie_Importe_Boisgranpoel"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisgranpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisgranpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisgranpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Bois_granules_poel);
             #endregion "Energie_Importe_Boisgranpoel"
 
             #region "Energie_Importe_Boisbuchpoel"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuchpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisbuchpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuchpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Bois_buches_poel);
             #endregion "Energie_Importe_Boisbuchpoel"
 
             #region "Energie_Importe_Boisplaqpoel"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaqpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.boisplaqpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaqpoel_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Bois_plaquettes_poel);
             #endregion "Energie_Importe_Boisplaqpoel"
 
             #region "Energie_Importe_reseau_chaleur"
-            aRT_Data_Sortie_Batiment_C.O_Cef_reseau_chaleur_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.reseau_chaleur);
+            aRT_Data_Sortie_Batiment_C.O_Cef_reseau_chaleur_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Reseau_de_chaleur);
             #endregion "Energie_Importe_reseau_chaleur"
 
 
@@ -423,96 +423,96 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
             #endregion "Energie_Importe_Charbon_FR"
 
             #region "Energie_Importe_Boisgran_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisgran_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisgran);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisgran_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Bois_granules);
             #endregion "Energie_Importe_Boisgran_FR"
 
             #region "Energie_Importe_Boisbuch_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuch_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisbuch);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuch_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Bois_buches);
             #endregion "Energie_Importe_Boisbuch_FR"
 
             #region "Energie_Importe_Boisplaq_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaq_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisplaq);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaq_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Bois_plaquettes);
             #endregion "Energie_Importe_Boisplaq_FR"
 
             #region "Energie_Importe_Boisgranpoel_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisgranpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisgranpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisgranpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Bois_granules_poel);
             #endregion "Energie_Importe_Boisgranpoel_FR"
 
             #region "Energie_Importe_Boisbuchpoel_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuchpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisbuchpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuchpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Bois_buches_poel);
             #endregion "Energie_Importe_Boisbuchpoel_FR"
 
             #region "Energie_Importe_Boisplaqpoel_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaqpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.boisplaqpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaqpoel_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Bois_plaquettes_poel);
             #endregion "Energie_Importe_Boisplaqpoel_FR"
 
             #region "Energie_Importe_reseau_chaleur_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_reseau_chaleur_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.reseau_chaleur);
+            aRT_Data_Sortie_Batiment_C.O_Cef_reseau_chaleur_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Reseau_de_chaleur);
             #endregion "Energie_Importe_reseau_chaleur_FR"
 
             #region "Energie_Importe_Fioul_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_fioul_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.Fioul);
+            aRT_Data_Sortie_Batiment_C.O_Cef_fioul_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.ECS, E_PEBN_EnergieCO2.Fioul);
             #endregion "Energie_Importe_Fioul_ECS"
 
             #region "Energie_Importe_Charbon_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_charbon_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.Charbon);
+            aRT_Data_Sortie_Batiment_C.O_Cef_charbon_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.ECS, E_PEBN_EnergieCO2.Charbon);
             #endregion "Energie_Importe_Charbon_ECS"
 
             #region "Energie_Importe_Boisgran_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisgran_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.boisgran);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisgran_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.ECS, E_PEBN_EnergieCO2.Bois_granules);
             #endregion "Energie_Importe_Boisgran_ECS"
 
             #region "Energie_Importe_Boisbuch_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuch_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.boisbuch);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuch_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.ECS, E_PEBN_EnergieCO2.Bois_buches);
             #endregion "Energie_Importe_Boisbuch_ECS"
 
 
             #region "Energie_Importe_Boisplaq_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaq_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.boisplaq);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaq_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.ECS, E_PEBN_EnergieCO2.Bois_plaquettes);
             #endregion "Energie_Importe_Boisplaq_ECS"
 
             #region "Energie_Importe_Boisgranpoel_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisgranpoel_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.boisgranpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisgranpoel_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.ECS, E_PEBN_EnergieCO2.Bois_granules_poel);
             #endregion "Energie_Importe_Boisgranpoel_ECS"
 
             #region "Energie_Importe_Boisbuchpoel_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuchpoel_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.boisbuchpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisbuchpoel_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.ECS, E_PEBN_EnergieCO2.Bois_buches_poel);
             #endregion "Energie_Importe_Boisbuchpoel_ECS"
 
             #region "Energie_Importe_Boisplaqpoel_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaqpoel_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.boisplaqpoel);
+            aRT_Data_Sortie_Batiment_C.O_Cef_boisplaqpoel_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.ECS, E_PEBN_EnergieCO2.Bois_plaquettes_poel);
             #endregion "Energie_Importe_Boisplaqpoel_ECS"
 
             #region "Energie_Importe_reseau_chaleur_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_reseau_chaleur_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.reseau_chaleur);
+            aRT_Data_Sortie_Batiment_C.O_Cef_reseau_chaleur_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.ECS, E_PEBN_EnergieCO2.Reseau_de_chaleur);
             #endregion "Energie_Importe_reseau_chaleur_ECS"
 
             #region "Energie_Importe_Elec"
-            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.electricite_reseau);
+            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_ch_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Chauffage, E_PEBN_EnergieCO2.Electricite);
             #endregion "Energie_Importe_Elec"
 
             #region "Energie_Importe_Elec_FR"
-            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.electricite_reseau);
+            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_fr_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Refroidissement, E_PEBN_EnergieCO2.Electricite);
             #endregion "Energie_Importe_Elec_FR"
 
             #region "Energie_Importe_Elec_ECS"
-            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.production_eau_chaude, E_PEBN_EnergieCO2.electricite_reseau);
+            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_ecs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.ECS, E_PEBN_EnergieCO2.Electricite);
             #endregion "Energie_Importe_Elec_ECS"
 
             #region "Energie_Importe_Elec_ECL"
-            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_ecl_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Eclairage, E_PEBN_EnergieCO2.electricite_reseau);
+            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_ecl_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.Eclairage, E_PEBN_EnergieCO2.Electricite);
             #endregion "Energie_Importe_Elec_ECL"
 
             #region "Energie_Importe_Elec_AUX_S"
-            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_auxs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.auxiliaire_ventilation, E_PEBN_EnergieCO2.electricite_reseau);
+            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_auxs_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.AuxVentilation, E_PEBN_EnergieCO2.Electricite);
             #endregion "Energie_Importe_Elec_AUX_S"
 
             #region "Energie_Importe_Elec_AUX_V"
-            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_auxv_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.auxiliaire_generation, E_PEBN_EnergieCO2.electricite_reseau);
+            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_auxv_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.auxiliaire_generation, E_PEBN_EnergieCO2.Electricite);
             #endregion "Energie_Importe_Elec_AUX_V"
 
             #region "Energie_Importe_Elec_AUE"
-            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_AUE_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.auxiliaire_distribution, E_PEBN_EnergieCO2.electricite_reseau);
+            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_AUE_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.AuxDistribution, E_PEBN_EnergieCO2.Electricite);
             #endregion "Energie_Importe_Elec_AUE"
 
             aRT_Data_Sortie_Batiment_C.Data_Sortie_Zone_C_Collection.ForEach(zRT =>

@@ -75,7 +75,7 @@ namespace COMETH.Moteur.Gen.Generateur
                                         = Math.Max(
                                          lGroupe.Aut_Ch_Eff,
                                          aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Idraccord_Reseau_Gen
-                                         * aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Autorisation_gen_ch);
+                                         * aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Aut_eff_gen_ch);
                                     //permet de transmetre au generateur les autorisations finale de la generation d un groupe donner
                                     //bien qu il n'y a qu un seul generateur en chaud ici
                                     lGroupe.Transmet_Saison();
@@ -88,7 +88,7 @@ namespace COMETH.Moteur.Gen.Generateur
                                     lGroupe.Aut_Ch_Eff
                                    );
                             }
-                            else if (lCOMETH_Distribution_Groupe_Chaud is Dis.Distribution_CTA.COMETH_Distribution_CTA_Chaud)
+                            else if (lCOMETH_Distribution_Groupe_Chaud is COMETH.COMETH_Distribution_CTA_Chaud)
                             {
                                 COMETH_Gestion_Regulation_CTA_Chaud lGes_Reg_CTA_Chaud = (COMETH_Gestion_Regulation_CTA_Chaud)lCOMETH_Distribution_Groupe_Chaud.Gestion_Regulation_Chaud;
                                 //boucle sur les groupes connecté au moins une fois à ce reseau
@@ -100,7 +100,7 @@ namespace COMETH.Moteur.Gen.Generateur
                                             = Math.Max(
                                                 lCOMETH_Groupe.Aut_Ch_Eff
                                                 , aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Idraccord_Reseau_Gen
-                                                    * aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Autorisation_gen_ch
+                                                    * aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Aut_eff_gen_ch
                                                  );
                                         //permet de transmetre au generateur les autorisations finale de la generation d un groupe donner
                                         //bien qu il n'y a qu un seul generateur en chaud ici
@@ -125,10 +125,10 @@ namespace COMETH.Moteur.Gen.Generateur
                             {
                                 COMETH_Groupe aGroupe = ((COMETH_Gestion_Regulation_Chaud)(aGr_Ch.Gestion_Regulation_Chaud)).Groupe;
 
-                                aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Autorisation_gen_ch =
+                                aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Aut_eff_gen_ch =
                                      Math.Max(
                                      aGroupe.Aut_Ch_Eff
-                                     , aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Autorisation_gen_ch
+                                     , aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Aut_eff_gen_ch
                                     );
                             }
                         }
@@ -171,10 +171,10 @@ namespace COMETH.Moteur.Gen.Generateur
                                         = Math.Max(
                                          lGroupe.Aut_Fr_Eff,
                                          aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Idraccord_Reseau_Gen
-                                         * aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Autorisation_gen_fr);
+                                         * aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Aut_eff_gen_fr);
                                 }
                             }
-                            else if (lCOMETH_Distribution_Groupe_Froid is Dis.Distribution_CTA.COMETH_Distribution_CTA_Froid)
+                            else if (lCOMETH_Distribution_Groupe_Froid is COMETH.COMETH_Distribution_CTA_Froid)
                             {
                                 COMETH_Gestion_Regulation_CTA_Froid lGes_Reg_CTA_Froid = (COMETH_Gestion_Regulation_CTA_Froid)lCOMETH_Distribution_Groupe_Froid.Gestion_Regulation_Froid;
                                 //boucle sur les groupes connecté au moins une fois à ce reseau
@@ -186,7 +186,7 @@ namespace COMETH.Moteur.Gen.Generateur
                                             = Math.Max(
                                                 lCOMETH_Groupe.Aut_Fr_Eff
                                                 , aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Idraccord_Reseau_Gen
-                                                    * aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Autorisation_gen_fr
+                                                    * aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Aut_eff_gen_fr
                                                  );
                                     }
                                 }
@@ -206,10 +206,10 @@ namespace COMETH.Moteur.Gen.Generateur
                             if (aGr_Fr is COMETH_Distribution_Groupe_Froid)
                             {
                                 COMETH_Groupe aGroupe = ((COMETH_Gestion_Regulation_Groupe_Froid)(aGr_Fr.Gestion_Regulation_Froid)).Groupe;
-                                aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Autorisation_gen_fr =
+                                aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Aut_eff_gen_fr =
                                      Math.Max(
                                     aGroupe.Aut_Fr_Eff,
-                                    aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Autorisation_gen_fr
+                                    aCOMETH_Generation.Gestion_Regulation_Generation.Saison_Generation.Aut_eff_gen_fr
                                    );
                             }
                         }

@@ -148,7 +148,7 @@ namespace COMETH.Moteur.Gen.Generation
     {
       // The full namespace names the engine model class explicitly, so it is not confused with a
       // type of the same short name in the imported data or model namespaces.
-      return new COMETH.Moteur.Gen.Generateur.COMETH_Generateur_PanneauRadiantGaz(norbeMex_Generateur_PanneauRadiantGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+      return new COMETH.COMETH_Generateur_PanneauRadiantGaz(norbeMex_Generateur_PanneauRadiantGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
     }
 
 
@@ -157,7 +157,7 @@ namespace COMETH.Moteur.Gen.Generation
                                                    int a_Pos_Gen,
                                                    int aId_raccord_gnr)
     {
-      return new COMETH.Moteur.Gen.Generateur.COMETH_Generateur_TubeRadiantGaz(norbeMex_Generateur_TubeRadiantGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+      return new COMETH.COMETH_Generateur_TubeRadiantGaz(norbeMex_Generateur_TubeRadiantGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
     }
 
 
@@ -166,7 +166,7 @@ namespace COMETH.Moteur.Gen.Generation
                                                        int a_Pos_Gen,
                                                        int aId_raccord_gnr)
     {
-      return new COMETH.Moteur.Gen.Generateur.COMETH_Generateur_AirChaud(norbeMex_Generateur_AirChaud, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+      return new COMETH.COMETH_Generateur_AirChaud(norbeMex_Generateur_AirChaud, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
     }
 
 
@@ -175,7 +175,7 @@ namespace COMETH.Moteur.Gen.Generation
                                                                       int a_Pos_Gen,
                                                                       int aId_raccord_gnr)
     {
-      return new COMETH.Moteur.Gen.Generateur.COMETH_Generateur_AccumulateurGaz(Generateur_AccumulateurGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+      return new COMETH.COMETH_Generateur_AccumulateurGaz(Generateur_AccumulateurGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
     }
 
 
@@ -184,7 +184,7 @@ namespace COMETH.Moteur.Gen.Generation
                                                   int a_Pos_Gen,
                                                   int aId_raccord_gnr)
     {
-      return new COMETH.Moteur.Gen.Generateur.COMETH_Generateur_ChauffeEauGaz(norbeMex_Generateur_ChauffeEauGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+      return new COMETH.COMETH_Generateur_ChauffeEauGaz(norbeMex_Generateur_ChauffeEauGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
     }
 
 
@@ -193,7 +193,7 @@ namespace COMETH.Moteur.Gen.Generation
                                                                 int a_Pos_Gen,
                                                                 int aId_raccord_gnr)
     {
-      return new COMETH.Moteur.Gen.Generateur.COMETH_Generateur_RadiateurGaz(norbeMex_Generateur_RadiateurGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+      return new COMETH.COMETH_Generateur_RadiateurGaz(norbeMex_Generateur_RadiateurGaz, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
     }
 
     static COMETH_Generateur Create_Chaudiere_Gaz(COMETH_Data_Generateur_ChaudiereGaz aCOMETH_Generateur_ChaudiereGaz,
@@ -201,7 +201,7 @@ namespace COMETH.Moteur.Gen.Generation
                                                   int a_Pos_Gen,
                                                   int Id_raccord_gnr)
     {
-      return new COMETH.Moteur.Gen.Generateur.COMETH_Generateur_ChaudiereGaz(aCOMETH_Generateur_ChaudiereGaz, aData_Sortie_Generateur, a_Pos_Gen, Id_raccord_gnr);
+      return new COMETH.COMETH_Generateur_ChaudiereGaz(aCOMETH_Generateur_ChaudiereGaz, aData_Sortie_Generateur, a_Pos_Gen, Id_raccord_gnr);
     }
 
     /// <summary>
@@ -212,7 +212,7 @@ namespace COMETH.Moteur.Gen.Generation
                                                     int a_Pos_Gen,
                                                     int Id_raccord_gnr)
     {
-      return new COMETH.Moteur.Gen.Generateur.COMETH_Generateur_ChaudiereFioul(aCOMETH_Generateur_ChaudiereFioul, aData_Sortie_Generateur, a_Pos_Gen, Id_raccord_gnr);
+      return new COMETH.COMETH_Generateur_ChaudiereFioul(aCOMETH_Generateur_ChaudiereFioul, aData_Sortie_Generateur, a_Pos_Gen, Id_raccord_gnr);
     }
 
 
@@ -221,7 +221,7 @@ namespace COMETH.Moteur.Gen.Generation
                                                    int a_Pos_Gen,
                                                    int Id_raccord_gnr)
     {
-      return new COMETH.Moteur.Gen.Generateur.COMETH_Generateur_ChaudiereBois(aCOMETH_Generateur_ChaudiereBois, aData_Sortie_Generateur, a_Pos_Gen, Id_raccord_gnr);
+      return new COMETH.COMETH_Generateur_ChaudiereBois(aCOMETH_Generateur_ChaudiereBois, aData_Sortie_Generateur, a_Pos_Gen, Id_raccord_gnr);
     }
 
 
@@ -232,7 +232,7 @@ namespace COMETH.Moteur.Gen.Generation
     {
       // The position argument is accepted for a uniform signature but is not passed to this
       // model's constructor.
-      return new COMETH.Moteur.Gen.Generateur.COMETH_Poele_Insert(par1, aData_Sortie_Generateur, aId_raccord_gnr);
+      return new COMETH.COMETH_Poele_Insert(par1, aData_Sortie_Generateur, aId_raccord_gnr);
     }
 
 

@@ -61,9 +61,9 @@ namespace COMETH.Moteur.Gen.Generation
                 // gets the generic reversible model.
                 if ((int)aCOMETH_Generateur_Thermodynamique_Reversible.Id_type == 508
                     || (int)aCOMETH_Generateur_Thermodynamique_Reversible.Id_type == 509)
-                    return new Generateur.Thermodynamique.Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible)aCOMETH_Generateur_Thermodynamique_Reversible, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+                    return new COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible)aCOMETH_Generateur_Thermodynamique_Reversible, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
                 else
-                    return new Generateur.Thermodynamique.Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Reversible((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible)aCOMETH_Generateur_Thermodynamique_Reversible, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+                    return new COMETH.COMETH_Generateur_Thermodynamique_Elec_Reversible((COMETH.Data.Entree.Gen.Data_Generateur.Thermodynamique.Algo_RT.COMETH_Data_Generateur_Thermodynamique_Elec_Reversible)aCOMETH_Generateur_Thermodynamique_Reversible, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
             }
             else if (aCOMETH_Generateur_Thermodynamique_Reversible is COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Reversible)
             {
@@ -223,7 +223,7 @@ namespace COMETH.Moteur.Gen.Generation
                 return new Generateur.Thermodynamique.Modeles_RT.ECS.COMETH_Generateur_Thermodynamique_Elec_ECS((COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_ECS)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
 
             else if (aCOMETH_Generateur_Thermodynamique is COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Chauffage)
-                return new Generateur.Thermodynamique.Modeles_RT.Chauffage.COMETH_Generateur_Thermodynamique_AbsoGaz_Chauffage((COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Chauffage)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+                return new COMETH.COMETH_Generateur_Thermodynamique_AbsoGaz_Chauffage((COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Chauffage)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
             else if (aCOMETH_Generateur_Thermodynamique is COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Froid)
                 return new Generateur.Thermodynamique.Modeles_RT.Froid.COMETH_Generateur_Thermodynamique_AbsoGaz_Froid((COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Froid)aCOMETH_Generateur_Thermodynamique, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
             else if (aCOMETH_Generateur_Thermodynamique is COMETH.COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Ecs)

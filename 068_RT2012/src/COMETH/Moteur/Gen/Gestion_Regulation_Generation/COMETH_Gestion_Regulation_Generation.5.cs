@@ -491,7 +491,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
                 // Run_Conso_Aux must run before Waux_Am and the consumption matrices are read
                 // below.
-                Moteur.Run_Conso_Aux(m_Saison_Generation.Autorisation_gen_ch, m_Saison_Generation.Autorisation_gen_fr, m_Dist_Primaire_ECS_Collection.Id_encl_e, m_generateurs_en_froid);
+                Moteur.Run_Conso_Aux(m_Saison_Generation.Aut_eff_gen_ch, m_Saison_Generation.Aut_eff_gen_fr, m_Dist_Primaire_ECS_Collection.Id_encl_e, m_generateurs_en_froid);
 
                 foreach (RT2012.Extensions.IMoteur_Generateur_Thermodynamique Gen in Moteur.Generateurs_Thermodynamiques_connectes)
                 {

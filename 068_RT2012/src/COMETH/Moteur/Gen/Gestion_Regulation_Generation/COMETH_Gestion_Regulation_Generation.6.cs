@@ -83,13 +83,13 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             double Q_rep_transitoire = 0;
             double Current_Rdim;
             this.m_Q_rep_Ch = 0;
-            if (this.m_Saison_Generation.Autorisation_gen_ch == 1)
+            if (this.m_Saison_Generation.Aut_eff_gen_ch == 1)
             {
                 double sum_Per_Rdim = 0;
                 foreach (int i in m_List_Pos_Gen_Ch)
                 {
                     IMoteur_Generateur generateur = this.m_Generateur_Collection[i];
-                    if (!m_generateurs_en_froid.Contains(generateur)|| generateur is Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance) 
+                    if (!m_generateurs_en_froid.Contains(generateur)|| generateur is COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance) 
                     {
                         if (generateur is IMoteur_Service_ECS)
                             sum_Per_Rdim += (1-(generateur as IMoteur_Service_ECS).R_fonctecs) * m_Rat_Pngen_Ch[i];
@@ -114,7 +114,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     {
                         IMoteur_Generateur generateur = this.m_Generateur_Collection[i];
                         Q_req = 0;
-                        if (!m_generateurs_en_froid.Contains(generateur )|| generateur is Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance) 
+                        if (!m_generateurs_en_froid.Contains(generateur )|| generateur is COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance) 
                         {
                             if (generateur is IMoteur_Service_ECS)
                                 Q_req = (1-(generateur as IMoteur_Service_ECS).R_fonctecs) * m_Rat_Pngen_Ch[i] * this.m_Q_req_Ch_Tot_AR / sum_Per_Rdim;
@@ -123,7 +123,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         }
                         
                         
-                        if (!(generateur is Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance))
+                        if (!(generateur is COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance))
                         {
                             if ( !m_generateurs_en_froid.Contains(generateur))
                             {
@@ -144,7 +144,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         }
                         else
                         {
-                            Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance reversible =( generateur as Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance);
+                            COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance reversible =( generateur as COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance);
                                  // The same switching test as in the cascade. Here the rejected
                                  // heat is reduced by the cooling supply rather than increased,
                                  // and when the rejected heat covers the demand this generator's
@@ -246,7 +246,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             double Q_req = 0;
             double Current_Rdim;
             this.m_Q_rep_Fr = 0;
-            if (this.m_Saison_Generation.Autorisation_gen_fr == 1)
+            if (this.m_Saison_Generation.Aut_eff_gen_fr == 1)
             {
                 double sum_Per_Rdim = 0;
                 foreach (int i in m_List_Pos_Gen_Fr)//base sum
@@ -265,7 +265,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
                     IMoteur_Generateur generateur = this.m_Generateur_Collection[i];
                     // The same rule for the electric back-up generator as in the cooling cascade.
-                    if (!(Q_req <= 0 && generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.GENERATEUR_APPOINT_ELECTRIQUE) || !(this.m_Saison_Generation.Autorisation_gen_ch == 1))
+                    if (!(Q_req <= 0 && generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.GENERATEUR_APPOINT_ELECTRIQUE) || !(this.m_Saison_Generation.Aut_eff_gen_ch == 1))
                     {
                         if (generateur is IMoteur_Generateur_Thermodynamique_Triple_service)
                         {
@@ -283,8 +283,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                             (generateur as IMoteur_Service_Refroidissement).Id_Refroidi = 1;
                         }
                         double Q_galaxie_fr = (generateur as IMoteur_Service_Refroidissement).Run_Fr(Q_req, this.m_Theta_Aval_Fr, Current_Rdim);
-                        if (generateur is Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance)
-                            (generateur as Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Phi_Rejet_Exp_Ch = Q_galaxie_fr + generateur.Q_cons * (generateur as Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Ret_Gnr;
+                        if (generateur is COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance)
+                            (generateur as COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Phi_Rejet_Exp_Ch = Q_galaxie_fr + generateur.Q_cons * (generateur as COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Ret_Gnr;
                         this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Refroidissement, (generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr);
                         this.m_Phi_Vc_Tot += generateur.Phi_vc;
                         this.m_Qprelec_Tot += generateur.Qprelec;
@@ -331,7 +331,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             Q_req = this.m_Q_req_Fr_Tot_AR;
             /// Valeur d'initiation de la cascade.
             Q_rep = this.m_Q_req_Fr_Tot_AR;
-            if (this.m_Saison_Generation.Autorisation_gen_fr == 1)
+            if (this.m_Saison_Generation.Aut_eff_gen_fr == 1)
             {
                 // The cooling marks from the previous step are cleared first, so that only the
                 // generators that cool in this step are excluded from heating and hot water.
@@ -344,7 +344,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 {
                     IMoteur_Generateur generateur = this.m_Generateur_Collection[i];
                     // On évite de considéré la pompe à chaleur appoint dans les phases de calcul tant que le générateur de froid à besoin de refroidir
-                    if (!(Q_req <= 0 && generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.GENERATEUR_APPOINT_ELECTRIQUE) || !(this.m_Saison_Generation.Autorisation_gen_ch == 1))
+                    if (!(Q_req <= 0 && generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.GENERATEUR_APPOINT_ELECTRIQUE) || !(this.m_Saison_Generation.Aut_eff_gen_ch == 1))
                     {
                         if ( generateur is IMoteur_Generateur_Thermodynamique_Triple_service)
                         {
@@ -377,8 +377,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         // For the ambient reversible unit, the heat rejected by cooling is taken
                         // as the energy supplied plus its consumption weighted by Ret_Gnr. The
                         // heating pass later compares its demand with this value.
-                        if (generateur is Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance)
-                            (generateur as Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Phi_Rejet_Exp_Ch =this.m_Q_fou_gnr_fr + generateur.Q_cons * (generateur as Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Ret_Gnr;
+                        if (generateur is COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance)
+                            (generateur as COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Phi_Rejet_Exp_Ch =this.m_Q_fou_gnr_fr + generateur.Q_cons * (generateur as COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance).Ret_Gnr;
                         this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Refroidissement, (generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr);
 
                         this.m_Phi_Vc_Tot += generateur.Phi_vc*N_Rdim;
@@ -411,12 +411,12 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             // Valeur d'initiation de la cascade
             Q_req = this.m_Q_req_Ch_Tot_AR;
             Q_rep = this.m_Q_req_Ch_Tot_AR;
-            if (this.m_Saison_Generation.Autorisation_gen_ch == 1)
+            if (this.m_Saison_Generation.Aut_eff_gen_ch == 1)
             {
                 foreach (int i in m_List_Pos_Gen_Ch)
                 {
                     IMoteur_Generateur generateur = this.m_Generateur_Collection[i];
-                    if (!(generateur is Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance))
+                    if (!(generateur is COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance))
                     {
                         if (!m_generateurs_en_froid.Contains(generateur))
                         {
@@ -453,7 +453,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         //CAS BESOIN CHAUD - Générateur réversible à ambiance ventillé - (GT / PAC)
                         //Attention l'assemblage réversible est considéré comme en refroidissement si le Phi_rejet >0, en fonctionnement chaud i.e. : si la quantité de besoin chaud est supérieure au rejet disponible.
                         // On retire le rejet éventuel lié à l'implantation en ambiance ventilée à l'exterieur.
-                        Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance reversible = (generateur as Modeles_RT.Reversible.COMETH_Generateur_Thermodynamique_Elec_Ambiance);
+                        COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance reversible = (generateur as COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance);
                         // The reversible unit switches to heating only if the heating demand
                         // exceeds the heat rejected during cooling, or if both are zero. Otherwise
                         // the rejected heat covers the demand on its own and nothing is run.
@@ -580,7 +580,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             k = 0;
             Q_req = this.m_Q_req_Ch_Tot_AR;
             Q_rep = this.m_Q_req_Ch_Tot_AR;
-            if (this.m_Saison_Generation.Autorisation_gen_ch == 1)
+            if (this.m_Saison_Generation.Aut_eff_gen_ch == 1)
             {
                 Current_Rdim = 1;
                 foreach (int i in m_List_Pos_Gen_Ch)
@@ -633,7 +633,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             k = 0;
             Q_req = this.m_Q_req_Fr_Tot_AR;
             Q_rep = this.m_Q_req_Fr_Tot_AR;
-            if (this.m_Saison_Generation.Autorisation_gen_fr == 1)
+            if (this.m_Saison_Generation.Aut_eff_gen_fr == 1)
             {
                 Current_Rdim = 1;
                 foreach (int i in m_List_Pos_Gen_Fr)
@@ -747,7 +747,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             
             // Both services go through the same loop as soon as either one is allowed. The
             // switching test uses the sum of the two remaining demands.
-            if (this.m_Saison_Generation.Autorisation_gen_ch == 1||this.m_Dist_Primaire_ECS_Collection.Id_encl_e==1)
+            if (this.m_Saison_Generation.Aut_eff_gen_ch == 1||this.m_Dist_Primaire_ECS_Collection.Id_encl_e==1)
             {
                 
                     foreach (int i in m_List_Pos_Gen_Ch_Ecs)

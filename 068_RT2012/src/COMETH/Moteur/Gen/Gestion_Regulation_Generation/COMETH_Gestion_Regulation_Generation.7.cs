@@ -81,7 +81,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 			qRep_Fr = m_Q_req_Fr_Tot_AR;
 			// Runs only when cooling generation is allowed or the primary ECS distribution reports
 			// Id_encl_e == 1. Otherwise m_Q_rep_Fr and m_Q_rep_Ecs keep their previous values.
-			if (m_Saison_Generation.Autorisation_gen_fr != 1 && m_Dist_Primaire_ECS_Collection.Id_encl_e != 1)
+			if (m_Saison_Generation.Aut_eff_gen_fr != 1 && m_Dist_Primaire_ECS_Collection.Id_encl_e != 1)
 			{
 				return;
 			}
@@ -226,7 +226,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 			Calcul_Conso_Rechauf_Boucle_Dist1re_ECS();
 			// Heating shortfall counts only while heating generation is authorised (factor 0 or
 			// 1), and ECS shortfall is always added. Both feed the same undersizing counter.
-			double aQrep = m_Q_rep_Ch * (double)m_Saison_Generation.Autorisation_gen_ch + m_Q_rep_Ecs;
+			double aQrep = m_Q_rep_Ch * (double)m_Saison_Generation.Aut_eff_gen_ch + m_Q_rep_Ecs;
 			Sous_Dimensionnement_Generation_Ch_Ecs(aQrep);
 			Sous_Dimensionnement_Generation_Fr(m_Q_rep_Fr);
 			Repartition_Conso();
@@ -322,8 +322,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 			m_Data_Sortie_Gestion_Regulation_Generation.O_Idsousdim_Long_Fr_BE = Idsousdim_Long_Fr_BE;
 			foreach (COMETH_Data_Sortie_Generateur data_Gen in m_Data_Sortie_Gestion_Regulation_Generation.Data_Sortie_Generateur_Collection)
 			{
-				data_Gen.O_Autorisation_Gen_Ch[valeur] = m_Saison_Generation.Autorisation_gen_ch;
-				data_Gen.O_Autorisation_Gen_Fr[valeur] = m_Saison_Generation.Autorisation_gen_fr;
+				data_Gen.O_Autorisation_Gen_Ch[valeur] = m_Saison_Generation.Aut_eff_gen_ch;
+				data_Gen.O_Autorisation_Gen_Fr[valeur] = m_Saison_Generation.Aut_eff_gen_fr;
 				data_Gen.O_Id_encl_e[valeur] = m_Dist_Primaire_ECS_Collection.Id_encl_e;
 			}
 			foreach (COMETH_Data_Sortie_Assemblage_Ballon_Autre data_Ballon_Autre in m_Data_Sortie_Gestion_Regulation_Generation.Data_Sortie_Assemblage_Ballon_Autre_Collection)
@@ -331,8 +331,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 				foreach (COMETH_Data_Sortie_Generateur data_Gen_Ballon in data_Ballon_Autre.Data_Sortie_Assemblage_Ballon_Generique.Data_Generateur_Ballon_Collection)
 				{
 					data_Gen_Ballon.O_Id_encl_e[valeur] = m_Dist_Primaire_ECS_Collection.Id_encl_e;
-					data_Gen_Ballon.O_Autorisation_Gen_Ch[valeur] = m_Saison_Generation.Autorisation_gen_ch;
-					data_Gen_Ballon.O_Autorisation_Gen_Fr[valeur] = m_Saison_Generation.Autorisation_gen_fr;
+					data_Gen_Ballon.O_Autorisation_Gen_Ch[valeur] = m_Saison_Generation.Aut_eff_gen_ch;
+					data_Gen_Ballon.O_Autorisation_Gen_Fr[valeur] = m_Saison_Generation.Aut_eff_gen_fr;
 				}
 			}
 			foreach (COMETH_Data_Sortie_Assemblage_Ballon_AS_Instantane data_Ballon_Instantane in m_Data_Sortie_Gestion_Regulation_Generation.Data_Sortie_Assemblage_Ballon_AS_Instantane_Collection)
@@ -340,8 +340,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 				foreach (COMETH_Data_Sortie_Generateur data_Gen_Instantane in data_Ballon_Instantane.Data_Sortie_Assemblage_Ballon_Generique.Data_Generateur_Ballon_Collection)
 				{
 					data_Gen_Instantane.O_Id_encl_e[valeur] = m_Dist_Primaire_ECS_Collection.Id_encl_e;
-					data_Gen_Instantane.O_Autorisation_Gen_Ch[valeur] = m_Saison_Generation.Autorisation_gen_ch;
-					data_Gen_Instantane.O_Autorisation_Gen_Fr[valeur] = m_Saison_Generation.Autorisation_gen_fr;
+					data_Gen_Instantane.O_Autorisation_Gen_Ch[valeur] = m_Saison_Generation.Aut_eff_gen_ch;
+					data_Gen_Instantane.O_Autorisation_Gen_Fr[valeur] = m_Saison_Generation.Aut_eff_gen_fr;
 				}
 			}
 		}

@@ -281,9 +281,9 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     // other operating type stays at 0.
                     if (vgenerateurs.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.T24)
                         (vgenerateurs as IMoteur_Service_ECS).IdEcs_Seul = 1;
-                    else if (vgenerateurs.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.T44 && m_Saison_Generation.Autorisation_gen_ch == 0)
+                    else if (vgenerateurs.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.T44 && m_Saison_Generation.Aut_eff_gen_ch == 0)
                         (vgenerateurs as IMoteur_Service_ECS).IdEcs_Seul = 1;
-                    else if (vgenerateurs.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.T84 && m_Saison_Generation.Autorisation_gen_ch == 0 && m_Saison_Generation.Autorisation_gen_fr == 0)
+                    else if (vgenerateurs.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.T84 && m_Saison_Generation.Aut_eff_gen_ch == 0 && m_Saison_Generation.Aut_eff_gen_fr == 0)
                         (vgenerateurs as IMoteur_Service_ECS).IdEcs_Seul = 1;
 
                 }
@@ -631,6 +631,33 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         internal event Broadcast_Qrep_Ch_Fr Broadcast_Qrep;
         internal event Broadcast_Matrice_Conso Broadcast_Cef;
         #endregion
+
+        #endregion
+            #region Accès aux données de la gestion / régulation de la génération
+
+        public List<int> List_Gr_Ch { get => m_List_Gr_Ch; set => m_List_Gr_Ch = value; }
+        public List<int> List_Gr_Fr { get => m_List_Gr_Fr; set => m_List_Gr_Fr = value; }
+
+        public Dictionary<int, double> Rat_Surf_Dess_Ch => m_Rat_Surf_Dess_Ch;
+        public Dictionary<int, double> Rat_Surf_Dess_Fr => m_Rat_Surf_Dess_Fr;
+        public Dictionary<int, double> Rat_Surf_Dess_Ecs => m_Rat_Surf_Dess_Ecs;
+        public Dictionary<int, double> Rat_Surf_Gen { get => m_Rat_Surf_Gen; set => m_Rat_Surf_Gen = value; }
+
+        public COMETH_Matrice_Consommation Q_Cef_Gen => m_Q_Cef_Gen;
+        public double Sum_Agr_Gen { get => m_Sum_Agr_Gen; set => m_Sum_Agr_Gen = value; }
+        public Dictionary<int, double> Rat_Bes_Gen_Ch => m_Rat_Bes_Gen_Ch;
+        public Dictionary<int, double> Rat_Bes_Gen_Fr => m_Rat_Bes_Gen_Fr;
+        public Dictionary<int, double> Rat_Bes_Gen_Ecs => m_Rat_Bes_Gen_Ecs;
+
+        public double Phi_Vc_Tot { get => m_Phi_Vc_Tot; }
+        public virtual double Qprelec_Tot { get => m_Qprelec_Tot; set => m_Qprelec_Tot = value; }
+
+        public bool Idsousdim_Court_Ch { get => m_Idsousdim_Court_Ch; }
+        public bool Idsousdim_Long_Ch { get => m_Idsousdim_Long_Ch; }
+        public bool Idsousdim_Court_Fr { get => m_Idsousdim_Court_Fr; }
+        public bool Idsousdim_Long_Fr { get => m_Idsousdim_Long_Fr; }
+
+        public Dictionary<int, COMETH_Matrice_Consommation> Q_Cef_gr => m_Q_Cef_gr;
 
         #endregion
     }

@@ -82,17 +82,17 @@ namespace COMETH.Moteur.Gen.Parking
 
             // Open car parks and car parks without ventilation always get zero fan power; the
             // other branches select a formula by usage and by regulation flag Reg.
-            if (m_Type_Parking == E_Type_Parking.Parking_Ouvert || !aParking.IsVent)
+            if (m_Type_Parking == E_Type_Parking.Exterieur || !aParking.IsVent)
             {
                 m_Calcul_Pvent = new Calcul_Consommation_Horaire_Ventilateur(Calcul_Pvent_Nul);
             }
             else
             {
-                if (m_Type_Parking == E_Type_Parking.Parking_Ferme && (m_Type_Usage == E_Typologie_Parking.BureauHorsHabitation || m_Type_Usage == E_Typologie_Parking.Autre))
+                if (m_Type_Parking == E_Type_Parking.Interieur && (m_Type_Usage == E_Typologie_Parking.BureauHorsHabitation || m_Type_Usage == E_Typologie_Parking.Autre))
                     m_Calcul_Pvent = new Calcul_Consommation_Horaire_Ventilateur(Calcul_Pvent_Parking_Ferme_Hors_Habitat);
-                else if (m_Type_Parking == E_Type_Parking.Parking_Ferme && m_Type_Usage == E_Typologie_Parking.Habitat && m_Reg == 1)
+                else if (m_Type_Parking == E_Type_Parking.Interieur && m_Type_Usage == E_Typologie_Parking.Habitat && m_Reg == 1)
                     m_Calcul_Pvent = new Calcul_Consommation_Horaire_Ventilateur(Calcul_Pvent_Parking_Ferme_Habitat_Regule);
-                else if (m_Type_Parking == E_Type_Parking.Parking_Ferme && m_Type_Usage == E_Typologie_Parking.Habitat && m_Reg == 0)
+                else if (m_Type_Parking == E_Type_Parking.Interieur && m_Type_Usage == E_Typologie_Parking.Habitat && m_Reg == 0)
                     m_Calcul_Pvent = new Calcul_Consommation_Horaire_Ventilateur(Calcul_Pvent_Parking_Ferme_Habitat_Non_Regule);
                 else
                 {
@@ -162,13 +162,13 @@ namespace COMETH.Moteur.Gen.Parking
 
             if (aParking.IsParamEclPuisDefaut)
             {
-                if (m_Type_Parking == E_Type_Parking.Parking_Ferme)
+                if (m_Type_Parking == E_Type_Parking.Interieur)
                 {
                     // Default installed lighting power is per space and per level, and an open car
                     // park gets half the value of a closed one.
                     m_Pec_ins = m_Npl * m_Net * 16;
                 }
-                else if (m_Type_Parking == E_Type_Parking.Parking_Ouvert)
+                else if (m_Type_Parking == E_Type_Parking.Exterieur)
                 {
                     m_Pec_ins = m_Npl * m_Net * 8;
                 }
@@ -178,7 +178,7 @@ namespace COMETH.Moteur.Gen.Parking
                 }
             }
 
-            if (m_Type_Parking == E_Type_Parking.Parking_Ferme && aParking.IsVent)
+            if (m_Type_Parking == E_Type_Parking.Interieur && aParking.IsVent)
             {
                 if (aParking.IsParamVentilationDefaut)
                 {
@@ -198,7 +198,7 @@ namespace COMETH.Moteur.Gen.Parking
 
         private void Calcul_Fh(E_Type_Parking typeParking)
         {
-            if (typeParking == E_Type_Parking.Parking_Ferme)
+            if (typeParking == E_Type_Parking.Interieur)
             {
                 for (int i = 0; i < 24; ++i)
                 {

@@ -19,7 +19,7 @@ namespace RT2012.Prepro_RT.Convert_Data.Bat.Parkings
             lCOMETH_Data_Parking.Index = a_RT_Data_Parking.Index;
             lCOMETH_Data_Parking.NbjO = a_RT_Data_Parking.NbjO;
             // Any type other than open is treated as closed.
-            lCOMETH_Data_Parking.Type_Parking = a_RT_Data_Parking.Type_Parking == E_Type_Parking.Type_parking_ouvert ? E_Type_Parking.Type_parking_ouvert : E_Type_Parking.Type_parking_ferme;
+            lCOMETH_Data_Parking.Type_Parking = a_RT_Data_Parking.Type_Parking == E_Type_Parking.Exterieur ? E_Type_Parking.Exterieur : E_Type_Parking.Interieur;
             // Note the inversion: OUI maps to 0 and every other value maps to 1.
             lCOMETH_Data_Parking.Ex = a_RT_Data_Parking.Ex == RT_Oui_Non.Oui ? 0 : 1;
             // Pec_ins is scaled by 1000 for the engine, e.g. 2.5 becomes 2500.
