@@ -773,6 +773,10 @@ namespace RT2012.Extensions
         Impact_Ss_Apports_Sol,
         [XmlEnum("36")]
         Impact_Ss_Apports_Sol_Lum,
+        [XmlEnum("37")]
+        Puiss_Ecl_plus_04,
+        [XmlEnum("38")]
+        Puiss_Ecl_moins_04,
     }
 
     /// <summary>

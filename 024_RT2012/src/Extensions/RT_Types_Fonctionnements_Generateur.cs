@@ -57,5 +57,11 @@ namespace RT2012.Extensions
         /// <summary>Chaudières d'appoint non traitées séparément (082, fuel cell)</summary>
         [XmlEnum("9")]
         CHAUDIERES_D_APPOINT_NON_TRAITEES_SEPAREMENT = 9,
+        /// <summary>Géocooling seul (068 engine: load rate reported as heating or cooling by Id_Refroidi)</summary>
+        Geocooling_seul = 10,
+        /// <summary>Générateur d'appoint électrique (068 engine: cascade rule of the electric back-up)</summary>
+        GENERATEUR_APPOINT_ELECTRIQUE = 11,
+        /// <summary>Refroidissement et ECS (068 pre-processing of the generators)</summary>
+        Refroidissement_et_ECS = 12,
     }
 }

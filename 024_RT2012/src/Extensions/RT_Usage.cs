@@ -14,6 +14,11 @@ namespace RT2012.Extensions
     public enum RT_Usage
     {
         /// <summary>
+        /// Usage not filled in (the pre-processing checks for it)
+        /// </summary>
+        [XmlEnum("0")]
+        Non_Renseigne = 0,
+        /// <summary>
         /// 1 Bâtiment à usage d’habitation - maison individuelle et accolée
         /// </summary>
         [XmlEnum("1")]

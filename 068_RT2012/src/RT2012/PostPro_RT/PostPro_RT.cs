@@ -103,8 +103,8 @@ namespace RT2012.PostPro_RT
             DataSortieProjet.Name = aRT_Data_Projet.Name;
             DataSortieProjet.Departement = (int)aRT_Data_Projet.Simu.Departement;
             DataSortieProjet.Version = aRT_Data_Projet.Version;
-            if ((aRT_Data_Projet.Simu.Option_Sensibilite != RT2012.Extensions.Enums.E_Option_Sensibilite.Sans_Etude_Sensibilite || aRT_Data_Projet.Simu.Mode == RT2012.Extensions.Enums.RT_Mode_de_calcul.RT_MC_RE2012)
-                || aRT_Data_Projet.Simu.Mode == RT2012.Extensions.Enums.RT_Mode_de_calcul.RT_MC_EnergiePositive
+            if ((aRT_Data_Projet.Simu.Option_Sensibilite != RT2012.Extensions.Enums.E_Option_Sensibilite.Sans_Etude_Sensibilite || aRT_Data_Projet.Simu.Mode == RT2012.Extensions.Enums.RT_Mode_de_calcul.Th_BCDE)
+                || aRT_Data_Projet.Simu.Mode == RT2012.Extensions.Enums.RT_Mode_de_calcul.Th_D
                 )
             {
                 // The sensitivity collection is created here for any sensitivity option and also
@@ -130,7 +130,7 @@ namespace RT2012.PostPro_RT
 
             // Branches test Mode_Calcul_RT, while Creation_Data_Sortie tests Simu.Mode; both must
             // agree for the sensitivity collection to exist when these branches use it.
-            if (aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.RT_MC_ResidentiellePrescDTR)
+            if (aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculB)
             {
                 m_PostPro_RT_B.Run(aRT_Data_Projet, aData_Sortie_Projet,
                                                                  aRT_Data_Sortie_Projet.Data_Sortie_Batiment_B_Collection);
@@ -141,7 +141,7 @@ namespace RT2012.PostPro_RT
                                                    aRT_Data_Sortie_Projet.Data_Sortie_Batiment_B_Collection,
                                                    aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
             }
-            else if (aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.RT_MC_Tertiaire)
+            else if (aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculC)
             {
 
                 // The tertiary branch initialises PostPro_RT_C twice, once for the parking
@@ -169,14 +169,14 @@ namespace RT2012.PostPro_RT
                                                    aRT_Data_Sortie_Projet.Data_Sortie_Batiment_C_Collection,
                                                    aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
             }
-            else if (aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.RT_MC_RE2012)
+            else if (aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_CE1)
             {
                 // The yearly reference mode gets the whole output record and runs no sensitivity
                 // study here.
                 m_PostPro_RT_ERef.Run(aRT_Data_Projet, aData_Sortie_Projet, aRT_Data_Sortie_Projet);
             }
-            else if (aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.RT_MC_RE2012_ByMonth ||
-                aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.RT_MC_EnergiePositive)
+            else if (aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_Ete ||
+                aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_Hiver)
             {
                 // The monthly reference and positive-energy modes share one processor, which
                 // receives the mode to tell them apart.
@@ -187,8 +187,8 @@ namespace RT2012.PostPro_RT
                                                    aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection,
                                                    aRT_Data_Projet.Simu.Type_Etude_Sensibilite);
             }
-            else if (aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.RT_MC_FlowCitea ||
-                aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.RT_MC_Stationnaire)
+            else if (aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculD ||
+                aRT_Data_Projet.Simu.Mode_Calcul_RT == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculD_CE1)
             {
                 // The output record is passed by reference, so this processor may replace the
                 // caller's record, not just fill it.

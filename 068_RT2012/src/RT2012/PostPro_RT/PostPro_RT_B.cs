@@ -95,7 +95,7 @@ namespace RT2012.PostPro_RT
                         // Residential groups carry SHAB and report SURT as 0; other groups do the
                         // opposite. Zone sums and SHON RT shares later rely on exactly one of the
                         // two being non-zero.
-                        bool lUsageIsLogement = (lRT_Data_Zone.Usage == RT_Usage.Maison_individuelle || lRT_Data_Zone.Usage == RT_Usage.IMMEUBLE);
+                        bool lUsageIsLogement = (lRT_Data_Zone.Usage == RT_Usage.Maison_individuelle || lRT_Data_Zone.Usage == RT_Usage.Residentiel_collectif);
                         lData_Sortie_Groupe_B.O_SHAB = lUsageIsLogement ? lRT_Data_Groupe.SHAB : 0;
                         lData_Sortie_Groupe_B.O_SURT = lUsageIsLogement ? 0 : lRT_Data_Groupe.SURT;
 
@@ -298,8 +298,8 @@ namespace RT2012.PostPro_RT
                 // Residential usages and groups whose permeability is entered as default take the
                 // group's own Q4PaSurf. Only other usages with an entered value take the typology
                 // default.
-                if (lRT_Data_Groupe.Permeabilite.Valeur_Saisie_Defaut_Q4PaSurf == RT_Valeur_Saisie_Defaut.DEFAUT ||
-                     lTypologie_Base.Usage == RT_Usage.Maison_individuelle || lTypologie_Base.Usage == RT_Usage.IMMEUBLE)
+                if (lRT_Data_Groupe.Permeabilite.Valeur_Saisie_Defaut_Q4PaSurf == RT_Valeur_Saisie_Defaut.Valeur_Par_Defaut ||
+                     lTypologie_Base.Usage == RT_Usage.Maison_individuelle || lTypologie_Base.Usage == RT_Usage.Residentiel_collectif)
                 {
                     lCalcul_Q4Pa_par_surf = lRT_Data_Groupe.Permeabilite.Q4PaSurf;
                 }
@@ -352,7 +352,7 @@ namespace RT2012.PostPro_RT
                         lZone_Num++;
                     }
 
-                    if (lRT_Data_Zone.Usage != RT_Usage.Maison_individuelle && lRT_Data_Zone.Usage != RT_Usage.IMMEUBLE)
+                    if (lRT_Data_Zone.Usage != RT_Usage.Maison_individuelle && lRT_Data_Zone.Usage != RT_Usage.Residentiel_collectif)
                     {
                         foreach (RT_Data_Groupe lRT_Data_Groupe in lRT_Data_Zone.Groupe_Collection)
                             m_RT_Data_Sortie_Zone_B_Collection[lZone_Num].O_Shon_RT += lRT_Data_Groupe.SURT;
@@ -610,7 +610,7 @@ namespace RT2012.PostPro_RT
                                 return e.Index == lZPGroup.Index;
                             });
 
-                        if (lZPZone.Typologie.Usage == RT_Usage.Maison_individuelle || lZPZone.Typologie.Usage == RT_Usage.IMMEUBLE)
+                        if (lZPZone.Typologie.Usage == RT_Usage.Maison_individuelle || lZPZone.Typologie.Usage == RT_Usage.Residentiel_collectif)
                             lZPGroup.O_Shon_RT = lZPGroup.O_SHAB * lZPZone.O_Shon_RT / lZPZone.O_SHAB;
                         else
                             lZPGroup.O_Shon_RT = lZPGroup.O_SURT * lZPZone.Typologie.Get_Coefficient_Multiplicatif_De_Surface();
@@ -701,7 +701,7 @@ namespace RT2012.PostPro_RT
                     lZone_B.S_CE2 = 0;
                     lZone_B.S_Clim = 0;
 
-                    if (lZone_B.Usage == RT_Usage.Maison_individuelle || lZone_B.Usage == RT_Usage.IMMEUBLE)
+                    if (lZone_B.Usage == RT_Usage.Maison_individuelle || lZone_B.Usage == RT_Usage.Residentiel_collectif)
                     {
                         foreach (RT_Data_Sortie_Groupe_B lGroupe_B in lZone_B.Data_Sortie_Groupe_B_Collection)
                         {

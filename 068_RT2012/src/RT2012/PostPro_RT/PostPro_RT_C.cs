@@ -26,6 +26,7 @@ using RT2012.Sortie.RT_Data_Sortie_C;
 using RT2012.Sortie.RT_Data_Sortie_Gen;
 using RT2012.Typologie;
 using COMETH;
+using RT2012.Extensions.Interfaces_Extension.Enums;
 
 namespace RT2012.PostPro_RT
 {
@@ -179,7 +180,7 @@ namespace RT2012.PostPro_RT
                         // Only one of SHAB or SURT is filled per group, depending on zone usage;
                         // the other stays 0. The zone sums and the group SHON share below rely on
                         // this.
-                        if (lZone.Usage == RT_Usage.Habitation || lZone.Usage == RT_Usage.Bureaux)
+                        if (lZone.Usage == RT_Usage.Maison_individuelle || lZone.Usage == RT_Usage.Bureaux)
                         {
                             Shab = lGroupe.SHAB;
                             lSortieGroupe_C.O_SHAB = Shab;
@@ -242,7 +243,7 @@ namespace RT2012.PostPro_RT
                     // typology's surface coefficient. For example, SURT 100 + 50 with a
                     // coefficient of 1.1 gives 165. Housing and offices take the zone's SHON_RT as
                     // given.
-                    if (!(lZone.Usage == RT_Usage.Habitation) && !(lZone.Usage == RT_Usage.Bureaux))
+                    if (!(lZone.Usage == RT_Usage.Maison_individuelle) && !(lZone.Usage == RT_Usage.Bureaux))
                     {
                         foreach (RT_Data_Groupe lGroupe in lZone.Groupe_Collection)
                             m_RT_Data_Sortie_Zone_C_Global_Collection[i].O_Shon_RT += lGroupe.SURT;
@@ -409,7 +410,7 @@ namespace RT2012.PostPro_RT
                                                             lRT_Data_Sortie_Zone_C.O_Shon_RT;
                     lRT_Data_Sortie_Zone_C.O_Cef_park_vent = lCOMETH_Data_Sortie_Zone.O_Pvent.Sum() / 1000.0 /
                                                              lRT_Data_Sortie_Zone_C.O_Shon_RT;
-                    if (RT_Usage.Habitation == lRT_Data_Sortie_Zone_C.Usage)
+                    if (RT_Usage.Maison_individuelle == lRT_Data_Sortie_Zone_C.Usage)
                     {
                         PostPro_EclairageCirculation lPostPro_EclairageCirculation =
                             new PostPro_EclairageCirculation(lRT_Data_Sortie_Zone_C.Typologie.Mobilite,
@@ -462,7 +463,7 @@ namespace RT2012.PostPro_RT
                                 e.Index == lRT_Data_Sortie_Groupe_C.Index);
 
                         if (lRT_Data_Sortie_Zone_C.Typologie.Usage == RT_Usage.Bureaux ||
-                            lRT_Data_Sortie_Zone_C.Typologie.Usage == RT_Usage.Habitation)
+                            lRT_Data_Sortie_Zone_C.Typologie.Usage == RT_Usage.Maison_individuelle)
                             lRT_Data_Sortie_Groupe_C.O_Shon_RT = lRT_Data_Sortie_Groupe_C.O_SHAB *
                                                                   lRT_Data_Sortie_Zone_C.O_Shon_RT /
                                                                   lRT_Data_Sortie_Zone_C.O_SHAB;
@@ -500,12 +501,12 @@ namespace RT2012.PostPro_RT
                         {
                             usageElec +=
                                 // PCEF[Itag][3][Pass[2]]+PCEF[Itag][1][Pass[2]]+PCEF[Itag][7][Pass[2]]
-                                item.O_Q_Cef[lTsimul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.P_AUXILIAIRES] +
-                                item.O_Q_Cef[lTsimul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.P_AUXILIAIRES] +
-                                item.O_Q_Cef[lTsimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.P_AUXILIAIRES] +
-                                item.O_B_Ecl_Horaire[lTsimul] +
-                                item.O_Q_Cef_aux_ventilateur[lTsimul] +
-                                item.O_Q_Cef_aux_distribution[lTsimul];
+                                item.O_Q_Cef[lTsimul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Electricite] +
+                                item.O_Q_Cef[lTsimul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Electricite] +
+                                item.O_Q_Cef[lTsimul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Electricite] +
+                                item.O_W_Ecl_Horaire[lTsimul] +
+                                item.O_Welec_Cons[lTsimul][RT_TypesPosteConsommation.AuxVentilation] +
+                                item.O_Welec_Cons[lTsimul][RT_TypesPosteConsommation.AuxDistribution];
                         });
 
                         usageElec += lCOMETH_Data_Sortie_Zone.O_Cef_circ_ecl[lTsimul];
@@ -772,7 +773,7 @@ namespace RT2012.PostPro_RT
             double[] lMc_Bilan = lTypo.GetM_Bilan();
             double lProdEnR_Ref = lTypo.GetProdEnR_Ref3(aRT_Data_Groupe); // en kW
 
-            if (lTypo.Usage == RT_Usage.Habitation)
+            if (lTypo.Usage == RT_Usage.Maison_individuelle)
             {
                 // Pour les habitations chaque élément n'est plus différentié (Chauffage, refroidissement, etc.)
                 // il y a une cep maxi globale.

@@ -60,7 +60,7 @@ namespace RT2012.PostPro_RT
                 // The primary-energy figure is derived from the monthly value after it has been
                 // converted, so it comes out in kWh/m² too; swapping these two lines would scale
                 // raw Wh instead.
-                aRT_Data_Sortie_Batiment_C.O_ep_Pro_PV_mois[lIndex_mois].Valeur = aRT_Data_Sortie_Batiment_C.O_ef_Pro_PV_mois[lIndex_mois].Valeur * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.PV);
+                aRT_Data_Sortie_Batiment_C.O_ep_Pro_PV_mois[lIndex_mois].Valeur = aRT_Data_Sortie_Batiment_C.O_ef_Pro_PV_mois[lIndex_mois].Valeur * COMETH_Constantes.m_Coef_EP(E_Id_En_Gen.Electricite);
 
                 // Each annual figure is the sum of its twelve converted monthly figures.
                 aRT_Data_Sortie_Batiment_C.O_ef_Pro_PV_annuel += aRT_Data_Sortie_Batiment_C.O_ef_Pro_PV_mois[lIndex_mois].Valeur;

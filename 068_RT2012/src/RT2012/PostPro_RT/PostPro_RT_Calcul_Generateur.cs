@@ -697,9 +697,9 @@ namespace RT2012.PostPro_RT
                             EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.Chauffage] += item.O_Q_Cef[t][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Electricite];
                             EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.Refroidissement] += item.O_Q_Cef[t][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Electricite];
                             EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.ECS] += item.O_Q_Cef[t][E_Fonction_Generateur.ECS, E_Id_En_Gen.Electricite];
-                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.Eclairage] += item.O_B_Ecl_Horaire[t];
-                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.AuxVentilation] += item.O_Q_Cef_aux_ventilateur[t];
-                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.AuxDistribution] += item.O_Q_Cef_aux_distribution[t];
+                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.Eclairage] += item.O_W_Ecl_Horaire[t];
+                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.AuxVentilation] += item.O_Welec_Cons[t][RT_TypesPosteConsommation.AuxVentilation];
+                            EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.AuxDistribution] += item.O_Welec_Cons[t][RT_TypesPosteConsommation.AuxDistribution];
                         }
                     }
                 });
@@ -709,16 +709,16 @@ namespace RT2012.PostPro_RT
                 for (int t = 0; t < Cadenceur.Duree_Simul.Valeur; t++)
                 {
 
-                    EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.postespécifique] += z.O_Cef_circ_ecl[t];
-                    EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.postespécifique] += z.O_Pec_app[t];
-                    EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.postespécifique] += z.O_Pvent[t];
-                    EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.postespécifique] += z.O_Pcab[t];
-                    EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.postespécifique] += z.O_C_ef_us_mob[t];                    
+                    EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.AUE] += z.O_Cef_circ_ecl[t];
+                    EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.AUE] += z.O_Pec_app[t];
+                    EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.AUE] += z.O_Pvent[t];
+                    EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.AUE] += z.O_Pcab[t];
+                    EF_Poste_Elec_Zone[t, (int)RT_TypesPosteConsommation.AUE] += z.O_C_ef_us_mob[t];                    
                 }
                 postProPEBN_Zone.I_EF_Poste_Elec = EF_Poste_Elec_Zone;
                 postProPEBNbat.I_PostPro_PEBN_Zone_Collection.Add(postProPEBN_Zone);
             });
-            postProPEBNbat.I_prodElec.Add(new PostPro_ProductionElectricite(E_PostProTypeProductionElectrique.PhotoVoltaique.ToString(), aRT_Data_Sortie_Batiment_C.O_Ef_prod_PV_tot, true, false));
+            postProPEBNbat.I_prodElec.Add(new PostPro_ProductionElectricite(E_PostProTypeProductionElectrique.PV.ToString(), aRT_Data_Sortie_Batiment_C.O_Ef_prod_PV_tot, true, false));
         }
         public void Calcul_Production_Electrique_Batiment(RT_Data_Sortie_Batiment_C aRT_Data_Batiment_C, COMETH_Data_Sortie_Batiment batiment, List<RT_Data_Sortie_Generateur> aRT_aData_Sortie_Generateur_Collection, PostPro_PEBN_Batiment postProPEBNbat)
         {
@@ -763,7 +763,7 @@ namespace RT2012.PostPro_RT
                     {
                         // Passes zero arrays of length tSimul for services the generator does not
                         // serve for this building.
-                        postProPEBNbat.I_prodElec.Add(new PostPro_ProductionElectriciteGenerateur(Cadenceur.Index, E_PostProTypeProductionElectrique.CogeneManuelle.ToString(), generateur.O_Ef_prelec_ch_bat.ContainsKey(aBatId)?generateur.O_Ef_prelec_ch_bat[aBatId]:new double[tSimul], generateur.O_Ef_prelec_ecs_bat.ContainsKey(aBatId) ? generateur.O_Ef_prelec_ecs_bat[aBatId] : new double[tSimul],
+                        postProPEBNbat.I_prodElec.Add(new PostPro_ProductionElectriciteGenerateur(Cadenceur.Index, E_PostProTypeProductionElectrique.Cogeneration.ToString(), generateur.O_Ef_prelec_ch_bat.ContainsKey(aBatId)?generateur.O_Ef_prelec_ch_bat[aBatId]:new double[tSimul], generateur.O_Ef_prelec_ecs_bat.ContainsKey(aBatId) ? generateur.O_Ef_prelec_ecs_bat[aBatId] : new double[tSimul],
                             aRT_Data_Batiment_C.O_Cef_Ch_comb_bat, aRT_Data_Batiment_C.O_Cef_ECS_comb_bat,
                             generateur.TypeCombustibleBois == RT_TypesCombustiblesBois.sansObjet ? false : true, generateur.TypeCombustibleBois));
                     }

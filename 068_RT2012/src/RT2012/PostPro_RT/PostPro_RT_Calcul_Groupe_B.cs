@@ -25,7 +25,7 @@ namespace RT2012.PostPro_RT
 
             aRT_Data_Sortie_Groupe_B.O_B_Ch_mois[liMois].Valeur += aData_Sortie_Groupe.O_B_Ch_Horaire[liTemps];
             aRT_Data_Sortie_Groupe_B.O_B_Fr_mois[liMois].Valeur += aData_Sortie_Groupe.O_B_Fr_Horaire[liTemps];            
-            aRT_Data_Sortie_Groupe_B.O_B_Ecl_mois[liMois].Valeur += aData_Sortie_Groupe.O_B_Ecl_Horaire[liTemps];
+            aRT_Data_Sortie_Groupe_B.O_B_Ecl_mois[liMois].Valeur += aData_Sortie_Groupe.O_W_Ecl_Horaire[liTemps];
 
             // Only exact values 1.0 and 0.0 are counted; any other value is ignored.
             if (aData_Sortie_Groupe.O_Ind_Ecl[liTemps] == 1.0)

@@ -10,6 +10,7 @@ using COMETH.Data.Sortie.Bat.Data_Groupe;
 
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
+using RT2012.Extensions.Interfaces_Extension.Enums;
 
 namespace RT2012.PostPro_RT
 {
@@ -37,19 +38,19 @@ namespace RT2012.PostPro_RT
             // Lighting final energy is summed here as raw hourly values. It is divided by
             // Shon_RT_x1000 only in Post_Traitement_Final. The O_B_ lines below are divided every
             // hour instead, so the two families must not be rescaled the same way at year end.
-            aRT_Data_Sortie_Groupe_C.O_Cef_ecl_mois[Mois].Valeur += aData_Sortie_Groupe.O_B_Ecl_Horaire[i_T_Simul];
+            aRT_Data_Sortie_Groupe_C.O_Cef_ecl_mois[Mois].Valeur += aData_Sortie_Groupe.O_W_Ecl_Horaire[i_T_Simul];
             // Needs are scaled per square metre each hour. Post_Traitement_Final only adds the
             // months for these and never divides them again. For example, with O_Shon_RT = 200, an
             // hourly 4000 adds 4000 / 200000 = 0.02.
             aRT_Data_Sortie_Groupe_C.O_B_Ecs_mois[Mois].Valeur += aData_Sortie_Groupe.O_B_Qw_bruts_Horaire[i_T_Simul] / (aRT_Data_Sortie_Groupe_C.O_Shon_RT * 1000);
             aRT_Data_Sortie_Groupe_C.O_B_Ch_mois[Mois].Valeur += aData_Sortie_Groupe.O_B_Ch_Horaire[i_T_Simul] / (aRT_Data_Sortie_Groupe_C.O_Shon_RT * 1000);
             aRT_Data_Sortie_Groupe_C.O_B_Fr_mois[Mois].Valeur += aData_Sortie_Groupe.O_B_Fr_Horaire[i_T_Simul] / (aRT_Data_Sortie_Groupe_C.O_Shon_RT * 1000);
-            aRT_Data_Sortie_Groupe_C.O_B_Ecl_mois[Mois].Valeur += aData_Sortie_Groupe.O_B_Ecl_Horaire[i_T_Simul] / (aRT_Data_Sortie_Groupe_C.O_Shon_RT * 1000);
+            aRT_Data_Sortie_Groupe_C.O_B_Ecl_mois[Mois].Valeur += aData_Sortie_Groupe.O_W_Ecl_Horaire[i_T_Simul] / (aRT_Data_Sortie_Groupe_C.O_Shon_RT * 1000);
 
             // Auxiliary energy is kept raw until Post_Traitement_Final. It is scaled there and
             // turned into primary energy with the electricity coefficient.
-            aRT_Data_Sortie_Groupe_C.O_Cef_aux_ventilateur_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cef_aux_ventilateur[i_T_Simul];
-            aRT_Data_Sortie_Groupe_C.O_Cef_aux_distribution_mois[Mois].Valeur += aData_Sortie_Groupe.O_Q_Cef_aux_distribution[i_T_Simul];
+            aRT_Data_Sortie_Groupe_C.O_Cef_aux_ventilateur_mois[Mois].Valeur += aData_Sortie_Groupe.O_Welec_Cons[i_T_Simul][RT_TypesPosteConsommation.AuxVentilation];
+            aRT_Data_Sortie_Groupe_C.O_Cef_aux_distribution_mois[Mois].Valeur += aData_Sortie_Groupe.O_Welec_Cons[i_T_Simul][RT_TypesPosteConsommation.AuxDistribution];
 
             // These are annual primary-energy values per use and per carrier. They stay unscaled
             // here and are each divided once by Shon_RT_x1000 at year end.

@@ -87,9 +87,9 @@ namespace RT2012.PostPro_RT
             // whatever that flag says.
             if ((itemGroupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1))
               if (itemGroupe.Is_Climatise == RT2012.Extensions.RT_Oui_Non.Non)
-                aGroupe_D.O_Type_Groupe = E_Type_Groupe.NonClimatise;
+                aGroupe_D.O_Type_Groupe = E_Type_Groupe.CE1_Non_Climatise;
               else
-                aGroupe_D.O_Type_Groupe = E_Type_Groupe.Climatise;
+                aGroupe_D.O_Type_Groupe = E_Type_Groupe.CE1_Climatise;
             else
               aGroupe_D.O_Type_Groupe = E_Type_Groupe.CE2;
             aZone_D.Data_Sortie_Groupe_D_Collection.Add(aGroupe_D);
@@ -267,15 +267,15 @@ namespace RT2012.PostPro_RT
       int lNb_Zone = m_RT_Data_Sortie_Zone_D_Global_Collection.Count;
       for (int lGroupe_Num = 0; lGroupe_Num < lNb_Groupe; lGroupe_Num++)
       {
-        if (m_Mode_Calcul == E_Mode_de_calcul.Standard || m_Mode_Calcul == E_Mode_de_calcul.ThBiot || m_Mode_Calcul == E_Mode_de_calcul.ThBaS)
+        if (m_Mode_Calcul == E_Mode_de_calcul.CalculE_CE1 || m_Mode_Calcul == E_Mode_de_calcul.CalculD_CE1 || m_Mode_Calcul == E_Mode_de_calcul.CalculD)
           m_PostPro_RT_Calcul_Groupe_D.Post_Traitement_Final(m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num], m_Data_Groupe_Sortie_Collection[lGroupe_Num]);
-        if (m_Mode_Calcul == E_Mode_de_calcul.ThBaS)
+        if (m_Mode_Calcul == E_Mode_de_calcul.CalculD)
         {
           m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Dies_ThDB = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Dies;
           m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_NbDegresHeures_ThDB = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_NbDegresHeures;
           m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_PPDMoyen_ThDB = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_PPDMoyen;
         }
-        if (m_Mode_Calcul == E_Mode_de_calcul.ThBiot && m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Type_Groupe == E_Type_Groupe.Climatise)
+        if (m_Mode_Calcul == E_Mode_de_calcul.CalculD_CE1 && m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Type_Groupe == E_Type_Groupe.CE1_Climatise)
         {
           m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Dies_ThDC = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Dies;
           m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_NbDegresHeures_ThDC = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_NbDegresHeures;
@@ -283,12 +283,12 @@ namespace RT2012.PostPro_RT
         }
         switch (m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Type_Groupe)
         {
-          case E_Type_Groupe.Climatise:
+          case E_Type_Groupe.CE1_Climatise:
             m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Dies = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Dies_ThDC;
             m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_NbDegresHeures = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_NbDegresHeures_ThDC;
             m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_PPDMoyen = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_PPDMoyen_ThDC;
             break;
-          case E_Type_Groupe.NonClimatise:
+          case E_Type_Groupe.CE1_Non_Climatise:
             m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Dies = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_Dies_ThDB;
             m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_NbDegresHeures = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_NbDegresHeures_ThDB;
             m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_PPDMoyen = m_RT_Data_Sortie_Groupe_D_Global_Collection[lGroupe_Num].O_PPDMoyen_ThDB;
@@ -306,9 +306,9 @@ namespace RT2012.PostPro_RT
         {
           // The per-group zone result is computed only for the same groups whose ThDC/ThDB copies
           // were just refreshed in this mode.
-          if (m_Mode_Calcul == E_Mode_de_calcul.Standard ||
-              m_Mode_Calcul == E_Mode_de_calcul.ThBaS ||
-              ((m_Mode_Calcul == E_Mode_de_calcul.ThBiot) && (Data_Sortie_Groupe_D.O_Type_Groupe == E_Type_Groupe.Climatise))
+          if (m_Mode_Calcul == E_Mode_de_calcul.CalculE_CE1 ||
+              m_Mode_Calcul == E_Mode_de_calcul.CalculD ||
+              ((m_Mode_Calcul == E_Mode_de_calcul.CalculD_CE1) && (Data_Sortie_Groupe_D.O_Type_Groupe == E_Type_Groupe.CE1_Climatise))
             )
             m_PostPro_RT_Calcul_Zone_D.Post_Traitement_Final(m_RT_Data_Sortie_Zone_D_Global_Collection[lZone_Num], m_Data_Zone_Sortie_Collection[lZone_Num], Data_Sortie_Groupe_D);
         }
@@ -318,7 +318,7 @@ namespace RT2012.PostPro_RT
       }
 
       // NP: Code réservé á la fonction BBio
-      if (m_PostPro_RT.m_PostPro_RT_C != null && m_Mode_Calcul == E_Mode_de_calcul.ThBiot)
+      if (m_PostPro_RT.m_PostPro_RT_C != null && m_Mode_Calcul == E_Mode_de_calcul.CalculD_CE1)
       {
         // Only in ThBiot mode with a C post-processor present: each zone's annual primary energy,
         // O_Cep_PH_annuel plus O_Cep_BA_annuel, is added to the matching C zone and its building.

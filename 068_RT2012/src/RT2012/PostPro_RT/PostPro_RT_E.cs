@@ -82,9 +82,9 @@ namespace RT2012.PostPro_RT
                         if (lGroupe.Categorie_Ce1_Ce2 == RT2012.Entree.Bat.E_Categorie_Ce1_Ce2.CE1)
                         {
                             if (lGroupe.Is_Climatise == RT_Oui_Non.Oui)
-                                lSortie_Groupe_E.O_Type_Groupe = E_Type_Groupe.OuiCE1;
+                                lSortie_Groupe_E.O_Type_Groupe = E_Type_Groupe.CE1_Climatise;
                             else
-                                lSortie_Groupe_E.O_Type_Groupe = E_Type_Groupe.NonCE1;
+                                lSortie_Groupe_E.O_Type_Groupe = E_Type_Groupe.CE1_Non_Climatise;
                         }
                         else
                         {
@@ -224,10 +224,10 @@ namespace RT2012.PostPro_RT
 
             for (int lGroupe_Num = 0; lGroupe_Num < lNb_Groupe; lGroupe_Num++)
             {
-                if (m_Mode_Calcul == E_Mode_de_calcul.Tout ||
-                    (m_Mode_Calcul == E_Mode_de_calcul.Tic_Avec_ZC_Sans_Free_Cooling && m_RT_Data_Sortie_Groupe_E_Collection[lGroupe_Num].O_Type_Groupe == E_Type_Groupe.OuiCE1) ||
-                    (m_Mode_Calcul == E_Mode_de_calcul.Tic_Sans_ZC_Avec_Free_Cooling && m_RT_Data_Sortie_Groupe_E_Collection[lGroupe_Num].O_Type_Groupe == E_Type_Groupe.NonCE1) ||
-                    (m_Mode_Calcul == E_Mode_de_calcul.Tic_Avec_ZC_Sans_Free_Cooling && m_RT_Data_Sortie_Groupe_E_Collection[lGroupe_Num].O_Type_Groupe == E_Type_Groupe.CE2))
+                if (m_Mode_Calcul == E_Mode_de_calcul.CalculE_CE1 ||
+                    (m_Mode_Calcul == E_Mode_de_calcul.CalculE_Ete && m_RT_Data_Sortie_Groupe_E_Collection[lGroupe_Num].O_Type_Groupe == E_Type_Groupe.CE1_Climatise) ||
+                    (m_Mode_Calcul == E_Mode_de_calcul.CalculE_Hiver && m_RT_Data_Sortie_Groupe_E_Collection[lGroupe_Num].O_Type_Groupe == E_Type_Groupe.CE1_Non_Climatise) ||
+                    (m_Mode_Calcul == E_Mode_de_calcul.CalculE_Ete && m_RT_Data_Sortie_Groupe_E_Collection[lGroupe_Num].O_Type_Groupe == E_Type_Groupe.CE2))
                     m_PostPro_RT_Calcul_Groupe_E.Post_Traitement_Final(m_RT_Data_Sortie_Groupe_E_Collection[lGroupe_Num], m_Data_Groupe_Sortie_Collection[lGroupe_Num]);
             }
         }

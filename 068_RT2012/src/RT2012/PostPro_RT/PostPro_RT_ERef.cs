@@ -24,7 +24,7 @@ namespace RT2012.PostPro_RT
         public void Run(RT_Data_Projet aRT_Data_Projet, COMETH_Data_Sortie_Projet aSortie_Projet, RT2012.Sortie.RT_Data_Sortie_Projet aRT_Data_Sortie_Projet)
         {
             PostPro_RT_E lPostPro_RT_E = new PostPro_RT_E();
-            lPostPro_RT_E.Run(aRT_Data_Projet, aSortie_Projet, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection, E_Mode_de_calcul.Tout);
+            lPostPro_RT_E.Run(aRT_Data_Projet, aSortie_Projet, aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection, E_Mode_de_calcul.CalculE_CE1);
 
             foreach (RT_Data_Sortie_Batiment_E lSortie_Batiment_E in aRT_Data_Sortie_Projet.Data_Sortie_Batiment_E_Collection)
             {

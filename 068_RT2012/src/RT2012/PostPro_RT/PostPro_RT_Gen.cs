@@ -93,7 +93,7 @@ namespace RT2012.PostPro_RT
 
             // Group indexes must be unique across all buildings and zones. Dictionary.Add throws
             // ArgumentException on a duplicate group index.
-            if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.Ref_RT)
+            if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculC)
             {
                 foreach (var batiment in m_RT_Data_Sortie_Batiment_C_Collection)
                 {
@@ -185,8 +185,8 @@ namespace RT2012.PostPro_RT
                     // unchanged.
                     switch (lRT_Data_Sortie_Generateur.Id_app_inte)
                     {
-                        case E_Cogeneration_Appoint_Separe_Integre.Separe: lRT_Data_Sortie_Generateur.Pn_th_coge = lData_Generateur.Pn_th_coge; break;
-                        case E_Cogeneration_Appoint_Separe_Integre.Integre: lRT_Data_Sortie_Generateur.Pn_th_coge = (lData_Generateur.Pn_Gen / 1000); break;
+                        case E_Cogeneration_Appoint_Separe_Integre.Appoint_separe: lRT_Data_Sortie_Generateur.Pn_th_coge = lData_Generateur.Pn_th_coge; break;
+                        case E_Cogeneration_Appoint_Separe_Integre.Appoint_integre: lRT_Data_Sortie_Generateur.Pn_th_coge = (lData_Generateur.Pn_Gen / 1000); break;
                     }
 
                     lRT_Data_Sortie_Generateur.R_activ_Prelec = lData_Generateur.R_activ_Prelec;
@@ -261,8 +261,8 @@ namespace RT2012.PostPro_RT
 
                         switch (lRT_Data_Sortie_Generateur.Id_app_inte)
                         {
-                            case E_Cogeneration_Appoint_Separe_Integre.Separe: lRT_Data_Sortie_Generateur.Pn_th_coge = lData_Sortie_Generateur_Ballon.Pn_th_coge; break;
-                            case E_Cogeneration_Appoint_Separe_Integre.Integre: lRT_Data_Sortie_Generateur.Pn_th_coge = (lData_Sortie_Generateur_Ballon.Pn_Gen / 1000); break;
+                            case E_Cogeneration_Appoint_Separe_Integre.Appoint_separe: lRT_Data_Sortie_Generateur.Pn_th_coge = lData_Sortie_Generateur_Ballon.Pn_th_coge; break;
+                            case E_Cogeneration_Appoint_Separe_Integre.Appoint_integre: lRT_Data_Sortie_Generateur.Pn_th_coge = (lData_Sortie_Generateur_Ballon.Pn_Gen / 1000); break;
                         }
 
                         lRT_Data_Sortie_Generateur.R_activ_Prelec = lData_Sortie_Generateur_Ballon.R_activ_Prelec;
@@ -322,8 +322,8 @@ namespace RT2012.PostPro_RT
 
                         switch (lRT_Data_Sortie_Generateur.Id_app_inte)
                         {
-                            case E_Cogeneration_Appoint_Separe_Integre.Separe: lRT_Data_Sortie_Generateur.Pn_th_coge = lData_Sortie_Generateur_Ballon.Pn_th_coge; break;
-                            case E_Cogeneration_Appoint_Separe_Integre.Integre: lRT_Data_Sortie_Generateur.Pn_th_coge = (lData_Sortie_Generateur_Ballon.Pn_Gen / 1000); break;
+                            case E_Cogeneration_Appoint_Separe_Integre.Appoint_separe: lRT_Data_Sortie_Generateur.Pn_th_coge = lData_Sortie_Generateur_Ballon.Pn_th_coge; break;
+                            case E_Cogeneration_Appoint_Separe_Integre.Appoint_integre: lRT_Data_Sortie_Generateur.Pn_th_coge = (lData_Sortie_Generateur_Ballon.Pn_Gen / 1000); break;
                         }
 
                         lRT_Data_Sortie_Generateur.R_activ_Prelec = lData_Sortie_Generateur_Ballon.R_activ_Prelec;

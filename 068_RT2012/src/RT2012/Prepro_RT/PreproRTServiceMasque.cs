@@ -42,7 +42,7 @@ namespace RT2012.Prepro_RT
                 NORBEMEX_Data_Masque wData_Masque;
 
                 //On ne rajoute pas de masque si on est en Cs_Installation (l'air intérieur étant imposé, le calcul n'a pas d'importance)
-                if (aE_Mode_de_calcul != E_Mode_de_calcul.Cs_installation)
+                if (aE_Mode_de_calcul != E_Mode_de_calcul.CalculE_CE1)
                 {
                     //Contrôle 
                     foreach (NORBEMEX_Data_Masque wData_Mas in aData_Masque_Collection)

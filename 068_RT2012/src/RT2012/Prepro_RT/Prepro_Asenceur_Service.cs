@@ -45,7 +45,7 @@ namespace RT2012.Prepro_RT
                     a_RT_Data_Ascenseur, "Q");
             // This check only runs for non-hydraulic technologies. For those, Cp must lie in
             // ]0,1]: 0.5 passes, 0 and 1.2 are rejected.
-            if ((a_RT_Data_Ascenseur.Cp <= 0 || a_RT_Data_Ascenseur.Cp > 1) && a_RT_Data_Ascenseur.TechMac != E_Typologie_Ascenseur.HYDR)
+            if ((a_RT_Data_Ascenseur.Cp <= 0 || a_RT_Data_Ascenseur.Cp > 1) && a_RT_Data_Ascenseur.TechMac != E_Typologie_Ascenseur.Hydraulique)
                 throw new InputDataException("Ascenseur: le coefficient d'équilibrage Cp doit être compris dans l'intervalle ]0,1] dans le cas d'une technologie hydraulique",
                     a_RT_Data_Ascenseur, "Cp");
             // The standby values Pti, dP1, dP2 and T1/T2 are only checked when ScVeille is Oui.
@@ -70,7 +70,7 @@ namespace RT2012.Prepro_RT
 
             // Hydraulic machines always get the fixed value -1.2 and the entered Cp is dropped, so
             // Cp is never range-checked for them.
-            if (a_RT_Data_Ascenseur.TechMac == E_Typologie_Ascenseur.HYDR) l_COMETH_Data_Ascenseur.Cp = -1.2;
+            if (a_RT_Data_Ascenseur.TechMac == E_Typologie_Ascenseur.Hydraulique) l_COMETH_Data_Ascenseur.Cp = -1.2;
             else l_COMETH_Data_Ascenseur.Cp = a_RT_Data_Ascenseur.Cp;
 
             l_COMETH_Data_Ascenseur.H = a_RT_Data_Ascenseur.H;

@@ -35,12 +35,12 @@ namespace RT2012.Prepro_RT
             COMETH_Ballon_Stockage.b_sto_e = a_RT_Data_Ballon.b_sto_e;
             COMETH_Ballon_Stockage.hech_base = a_RT_Data_Ballon.hech_base;
 
-            if (a_RT_Data_Ballon.Type_prod_stockage != Enums.RT_Type_Ballon.Stock_Base)
+            if (a_RT_Data_Ballon.Type_prod_stockage != Enums.RT_Type_Ballon.Base_sans_appoint)
                 COMETH_Ballon_Stockage.hech_appoint = a_RT_Data_Ballon.hech_appoint;
 
             double l_UA_S = 0;
 
-            if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Tabule_Pret_Monter)
+            if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Certifiee_Ballon)
                 l_UA_S = a_RT_Data_Ballon.UA_S;
             else if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Par_Defaut_Ballon)
                 l_UA_S = 1.1 * a_RT_Data_Ballon.UA_S;
@@ -51,25 +51,25 @@ namespace RT2012.Prepro_RT
                 {
                     // Volume formulas. Every branch except the last is scaled by 0.9259259… (that
                     // is, 1/1.08), in line with the Th-BCE correction noted above.
-                    case Enums.RT_Nature_Ballon.Ballon_Electrique_150_200:
+                    case Enums.RT_Nature_Ballon.Ballon_ECS_Effet_Joule_Horizontal:
                         // Linear in volume. For example, V_tot = 200 gives 0.939 + 2.08 = 3.019,
                         // and × 0.9259 ≈ 2.795.
                         l_UA_S = 0.9259259259259259 * (0.939 + 0.0104 * a_RT_Data_Ballon.V_tot);
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Electrique_200_400:
+                    case Enums.RT_Nature_Ballon.Ballon_ECS_Effet_Joule_Vertical_Volume_Superieur_ou_Egal_75L:
                         // Surface-like term in V^(2/3). For example, V_tot = 300 gives 300^(2/3) ≈
                         // 44.81, then 0.224 + 2.971 = 3.195, and × 0.9259 ≈ 2.958.
                         l_UA_S = 0.9259259259259259 * (0.224 + 0.0663 * Math.Pow(a_RT_Data_Ballon.V_tot, (2.0 / 3.0)));
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Gaz_200_400:
+                    case Enums.RT_Nature_Ballon.Ballon_ECS_Effet_Joule_Vertical_Volume_Inferieur_75L:
                         l_UA_S = 0.9259259259259259 * (0.1474 + 0.0719 * Math.Pow(a_RT_Data_Ballon.V_tot, (2.0 / 3.0)));
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Gaz_0_200:
+                    case Enums.RT_Nature_Ballon.Autre_Ballon:
                         // Power 0.55 with no constant term. For example, V_tot = 100 gives
                         // 100^0.55 ≈ 12.59, then × 0.189 ≈ 2.380, and × 0.9259 ≈ 2.204.
                         l_UA_S = 0.9259259259259259 * (0.189 * Math.Pow(a_RT_Data_Ballon.V_tot, 0.55));
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Volume_de_stockage_Maajouye:
+                    case Enums.RT_Nature_Ballon.Ballon_Solaire:
                         // This is the only formula with no 0.9259 factor. For example, V_tot = 100
                         // gives 0.16 × 10 = 1.6.
                         l_UA_S = 0.16 * Math.Pow(a_RT_Data_Ballon.V_tot, 0.5);
@@ -83,7 +83,7 @@ namespace RT2012.Prepro_RT
 
             // The sensitivity study applies after the formula or default step, so it stacks with
             // it. A default value therefore ends at 1.1 × 0.9 = 0.99 of the entry.
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Perte_Ballon_Base_Hors_Volume_Tampon)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_ECS_Perte_UAs)
                 l_UA_S = 0.9 * l_UA_S;
 
             COMETH_Ballon_Stockage.UA_S = l_UA_S;
@@ -108,12 +108,12 @@ namespace RT2012.Prepro_RT
             COMETH_Ballon_Stockage.b_sto_e = a_RT_Data_Ballon.b_sto_e;
             COMETH_Ballon_Stockage.hech_base = a_RT_Data_Ballon.hech_base;
 
-            if (a_RT_Data_Ballon.Type_prod_stockage != Enums.RT_Type_Ballon.Stock_Base)
+            if (a_RT_Data_Ballon.Type_prod_stockage != Enums.RT_Type_Ballon.Base_sans_appoint)
                 COMETH_Ballon_Stockage.hech_appoint = a_RT_Data_Ballon.hech_appoint;
 
             double l_UA_S = 0;
 
-            if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Tabule_Pret_Monter)
+            if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Certifiee_Ballon)
                 l_UA_S = a_RT_Data_Ballon.UA_S;
             else if (a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Par_Defaut_Ballon)
                 l_UA_S = 1.1 * a_RT_Data_Ballon.UA_S;
@@ -122,19 +122,19 @@ namespace RT2012.Prepro_RT
                 // Selon Th-BCE 2012  les lignes suivantes doivent être prises avec une correction de 0,9259 des résultats pour prendre en compte la variation de la température de préparation
                 switch (a_RT_Data_Ballon.Nature_Ballon)
                 {
-                    case Enums.RT_Nature_Ballon.Ballon_Electrique_150_200:
+                    case Enums.RT_Nature_Ballon.Ballon_ECS_Effet_Joule_Horizontal:
                         l_UA_S = 0.9259259259259259 * (0.939 + 0.0104 * a_RT_Data_Ballon.V_tot);
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Electrique_200_400:
+                    case Enums.RT_Nature_Ballon.Ballon_ECS_Effet_Joule_Vertical_Volume_Superieur_ou_Egal_75L:
                         l_UA_S = 0.9259259259259259 * (0.224 + 0.0663 * Math.Pow(a_RT_Data_Ballon.V_tot, (2.0 / 3.0)));
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Gaz_200_400:
+                    case Enums.RT_Nature_Ballon.Ballon_ECS_Effet_Joule_Vertical_Volume_Inferieur_75L:
                         l_UA_S = 0.9259259259259259 * (0.1474 + 0.0719 * Math.Pow(a_RT_Data_Ballon.V_tot, (2.0 / 3.0)));
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Gaz_0_200:
+                    case Enums.RT_Nature_Ballon.Autre_Ballon:
                         l_UA_S = 0.9259259259259259 * (0.189 * Math.Pow(a_RT_Data_Ballon.V_tot, 0.55));
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Volume_de_stockage_Maajouye:
+                    case Enums.RT_Nature_Ballon.Ballon_Solaire:
                         l_UA_S = 0.16 * Math.Pow(a_RT_Data_Ballon.V_tot, 0.5);
                         break;
                     default:
@@ -143,7 +143,7 @@ namespace RT2012.Prepro_RT
                 }
             }
 
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Perte_Ballon_Base_Hors_Volume_Tampon)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_ECS_Perte_UAs)
                 l_UA_S = 0.9 * l_UA_S;
 
             COMETH_Ballon_Stockage.UA_S = l_UA_S;
@@ -175,12 +175,12 @@ namespace RT2012.Prepro_RT
             // Only for AS_Ballon is the top-up tank described by its own certification status and
             // nature. Every other layout reuses the base tank's status and nature while still
             // taking the top-up UA_S and volume.
-            if (a_RT_Data_Ballon.Type_prod_stockage == Enums.RT_Type_Ballon.AS_Ballon)
+            if (a_RT_Data_Ballon.Type_prod_stockage == Enums.RT_Type_Ballon.Base_plus_appoint_dans_stockage_separe)
             {
                 l_Valeur_Certifiee_Justifiee_Defaut = a_RT_Data_Ballon.Valeur_Certifiee_Justifiee_Defaut_Appoint;
                 l_Nature_Ballon = a_RT_Data_Ballon.Nature_Ballon_Appoint;
             }
-            if (l_Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Tabule_Pret_Monter)
+            if (l_Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Certifiee_Ballon)
                 l_UA_S = a_RT_Data_Ballon.UA_S_appoint;
             else if (l_Valeur_Certifiee_Justifiee_Defaut == Enums.RT_Valeur_Certifiee_Justifiee_Defaut_Ballon.Valeur_Par_Defaut_Ballon)
                 l_UA_S = 1.1 * a_RT_Data_Ballon.UA_S_appoint;
@@ -189,21 +189,21 @@ namespace RT2012.Prepro_RT
                 // Selon Th-BCE 2012, les lignes suivantes doivent être prises avec une correction de 0,9259 des résultats pour prendre en compte la variation de la température de préparation
                 switch (l_Nature_Ballon)
                 {
-                    case Enums.RT_Nature_Ballon.Ballon_Electrique_150_200:
+                    case Enums.RT_Nature_Ballon.Ballon_ECS_Effet_Joule_Horizontal:
                         // Same formulas as the base tank, applied to V_tot_appoint. For example,
                         // V_tot_appoint = 200 gives ≈ 2.795.
                         l_UA_S = 0.9259259259259259 * (0.939 + 0.0104 * a_RT_Data_Ballon.V_tot_appoint);
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Electrique_200_400:
+                    case Enums.RT_Nature_Ballon.Ballon_ECS_Effet_Joule_Vertical_Volume_Superieur_ou_Egal_75L:
                         l_UA_S = 0.9259259259259259 * (0.224 + 0.0663 * Math.Pow(a_RT_Data_Ballon.V_tot_appoint, (2.0 / 3.0)));
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Gaz_200_400:
+                    case Enums.RT_Nature_Ballon.Ballon_ECS_Effet_Joule_Vertical_Volume_Inferieur_75L:
                         l_UA_S = 0.9259259259259259 * (0.1474 + 0.0719 * Math.Pow(a_RT_Data_Ballon.V_tot_appoint, (2.0 / 3.0)));
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Gaz_0_200:
+                    case Enums.RT_Nature_Ballon.Autre_Ballon:
                         l_UA_S = 0.9259259259259259 * (0.189 * Math.Pow(a_RT_Data_Ballon.V_tot_appoint, 0.55));
                         break;
-                    case Enums.RT_Nature_Ballon.Ballon_Volume_de_stockage_Maajouye:
+                    case Enums.RT_Nature_Ballon.Ballon_Solaire:
                         l_UA_S = 0.16 * Math.Pow(a_RT_Data_Ballon.V_tot_appoint, 0.5);
                         break;
                     default:
@@ -213,7 +213,7 @@ namespace RT2012.Prepro_RT
             }
 
             // The same ×0.9 sensitivity reduction is applied to the top-up tank as well.
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Perte_Ballon_Base_Hors_Volume_Tampon)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_ECS_Perte_UAs)
                 l_UA_S = 0.9 * l_UA_S;
 
             COMETH_Ballon_Stockage.UA_S = l_UA_S;
@@ -313,10 +313,10 @@ namespace RT2012.Prepro_RT
             l_Assemblage_Ballon.Rdim = 1;
             l_Assemblage_Ballon.Theta_max_av_IGen = 1000;
             l_Assemblage_Ballon.Nb_Temp_Aval = 2;
-            l_Assemblage_Ballon.Id_type = E_Generateur.BALLON;
+            l_Assemblage_Ballon.Id_type = E_Generateur.Production_Stockage;
 
             // SSC layouts may hold at most one assembly.
-            if ((a_RT_Data_Ballon.Type_prod_stockage == Enums.RT_Type_Ballon.SSC_Ballon || a_RT_Data_Ballon.Type_prod_stockage == Enums.RT_Type_Ballon.SSC_AS_instantane_ballon) && a_RT_Data_Ballon.nb_assembl > 1)
+            if ((a_RT_Data_Ballon.Type_prod_stockage == Enums.RT_Type_Ballon.SSC_avec_appoint_chauffage_raccorde || a_RT_Data_Ballon.Type_prod_stockage == Enums.RT_Type_Ballon.SSC_avec_appoint_chauffage_par_systeme_independant) && a_RT_Data_Ballon.nb_assembl > 1)
                 if (a_RT_Data_Ballon != null)
                     throw new InputDataException("Conformément à la méthode Th-BCE 2012, le nombre d'assemblage SSC ne peut dépasser 1", a_RT_Data_Ballon);
 
@@ -349,9 +349,9 @@ namespace RT2012.Prepro_RT
             l_Assemblage_Ballon.Rdim = 1;
             l_Assemblage_Ballon.Theta_max_av_IGen = 1000;
             l_Assemblage_Ballon.Nb_Temp_Aval = 2;
-            l_Assemblage_Ballon.Id_type = E_Generateur.BALLON;
+            l_Assemblage_Ballon.Id_type = E_Generateur.Production_Stockage;
             l_Assemblage_Ballon.f_aux = a_RT_Data_Ballon.f_aux;
-            if ((a_RT_Data_Ballon.Type_prod_stockage == Enums.RT_Type_Ballon.SSC_Ballon || a_RT_Data_Ballon.Type_prod_stockage == Enums.RT_Type_Ballon.SSC_AS_instantane_ballon) && a_RT_Data_Ballon.nb_assembl > 1)
+            if ((a_RT_Data_Ballon.Type_prod_stockage == Enums.RT_Type_Ballon.SSC_avec_appoint_chauffage_raccorde || a_RT_Data_Ballon.Type_prod_stockage == Enums.RT_Type_Ballon.SSC_avec_appoint_chauffage_par_systeme_independant) && a_RT_Data_Ballon.nb_assembl > 1)
                 if (a_RT_Data_Ballon is Entree.Gen.RT_Data_Ballon_Base)
                     throw new InputDataException("Conformément à la méthode Th-BCE 2012, le nombre d'assemblage SSC ne peut dépasser 1");
 
@@ -386,18 +386,18 @@ namespace RT2012.Prepro_RT
             {
                 Entree.Gen.RT_Data_Source_Ballon_Base_Thermodynamique_Elec l_PAC_electrique = (Entree.Gen.RT_Data_Source_Ballon_Base_Thermodynamique_Elec)a_RT_Data_Production_Stockage_ECS.Source_Ballon_Base_Collection[0];
                 E_Id_FouGen_Mode7 l_IdFouGenMod_PAC = l_PAC_electrique.M_Generateur.Id_FouGen_Mod;
-                if (a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto == RT_Types_Fonctionnements_Stockage.Fonctionnement_chauffage)
+                if (a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage)
                     if (l_IdFouGenMod_PAC == E_Id_FouGen_Mode7.ECS)
                         if (a_RT_Data_Production_Stockage_ECS is Entree.Gen.RT_Data_Production_Stockage)
                             throw new InputDataException("Vous avec connnecté un générateur thermodynamique d'ECS à une production stockage visant à faire du chauffage. Corrigez soit l'Id_Fou_Sto de la production stockage, soit l'Id_FouGen_Mod du générateur thermodynamique", a_RT_Data_Production_Stockage_ECS);
                         else if (a_RT_Data_Production_Stockage_ECS is IData_Production_Stockage_Extension)
                             throw new InputDataException("Erreur dans l'E.D de type production stockage nommé :" + a_RT_Data_Production_Stockage_ECS.Name + ",Vous avec connnecté un générateur thermodynamique d'ECS à une production stockage visant à faire du chauffage. Corrigez soit l'Id_Fou_Sto de la production stockage, soit l'Id_FouGen_Mod du générateur thermodynamique");
 
-                if (a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto == RT_Types_Fonctionnements_Stockage.Fonctionnement_ECS)
+                if (a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto == RT_Id_FouGen_Mode1.ECS)
                     if (l_IdFouGenMod_PAC == E_Id_FouGen_Mode7.Chauffage)
                         throw new InputDataException("Vous avec connnecté un générateur thermodynamique de chauffage à une production stockage visant à faire de l'ECS. Corrigez soit l'Id_Fou_Sto de la production stockage, soit l'Id_FouGen_Mod du générateur thermodynamique", a_RT_Data_Production_Stockage_ECS);
 
-                if (l_IdFouGenMod_PAC == E_Id_FouGen_Mode7.PAC_rever)
+                if (l_IdFouGenMod_PAC == E_Id_FouGen_Mode7.Refroidissement)
                 {
                     throw new InputDataException("Vous avec connnecté un générateur thermodynamique de refroidissement à une production stockage. Les productions avec stockage n'ont pas de mode refroidissement dans la RT2012.", a_RT_Data_Production_Stockage_ECS);
                 }
@@ -407,7 +407,7 @@ namespace RT2012.Prepro_RT
             // strictly inside (0, 1), so that both the base and top-up parts of the tank keep a
             // non-zero volume.
             if (a_RT_Data_Production_Stockage_ECS.Statut_faux == Enums.RT_Valeur_Saisie_Defaut.Valeur_Saisie)
-                if (a_RT_Data_Production_Stockage_ECS.Type_prod_stockage == Enums.RT_Type_Ballon.Stock_Base_Appoint)
+                if (a_RT_Data_Production_Stockage_ECS.Type_prod_stockage == Enums.RT_Type_Ballon.Base_plus_appoint_integre)
                     if (a_RT_Data_Production_Stockage_ECS.f_aux >= 1 || a_RT_Data_Production_Stockage_ECS.f_aux <= 0)
                         throw new InputDataException("f_aux doit être compris strictement entre 0 et 1", a_RT_Data_Production_Stockage_ECS, "f_aux");
 
@@ -418,14 +418,14 @@ namespace RT2012.Prepro_RT
             // A solar loop as base source needs a layout with a top-up; it is not allowed on a
             // base-only tank.
             if (a_RT_Data_Production_Stockage_ECS.Source_Ballon_Base_Collection[0] is Entree.Gen.RT_Data_Source_Ballon_Base_Boucle_Solaire)
-                if (a_RT_Data_Production_Stockage_ECS.Type_prod_stockage == Enums.RT_Type_Ballon.Stock_Base)
+                if (a_RT_Data_Production_Stockage_ECS.Type_prod_stockage == Enums.RT_Type_Ballon.Base_sans_appoint)
                     throw new InputDataException("Vous avez rentré une boucle solaire en source de base du ballon. Il vous faut alors spécifier dans le ballon que vous êtes en base plus appoint", a_RT_Data_Production_Stockage_ECS, "Type_Stockage");
 
 
 
             // For the instantaneous separate top-up layout, the top-up belongs to the generation
             // side, so the tank itself must list no top-up source.
-            if (a_RT_Data_Production_Stockage_ECS.Type_prod_stockage == Enums.RT_Type_Ballon.AS_instantane)
+            if (a_RT_Data_Production_Stockage_ECS.Type_prod_stockage == Enums.RT_Type_Ballon.Base_plus_appoint_separe_instantanne)
             {
                 if (a_RT_Data_Production_Stockage_ECS.Source_Ballon_Appoint_Collection.Count != 0)
                     throw new InputDataException("Pour l'assemblage base plus appoint séparé instantané, vous devez définir l'appoint au niveau de la génération");
@@ -437,15 +437,15 @@ namespace RT2012.Prepro_RT
             {
                 // A single top-up source on a base-only tank is refused. More than one top-up
                 // source is refused for every layout.
-                if (a_RT_Data_Production_Stockage_ECS.Source_Ballon_Appoint_Collection.Count == 1 && a_RT_Data_Production_Stockage_ECS.Type_prod_stockage == Enums.RT_Type_Ballon.Stock_Base)
+                if (a_RT_Data_Production_Stockage_ECS.Source_Ballon_Appoint_Collection.Count == 1 && a_RT_Data_Production_Stockage_ECS.Type_prod_stockage == Enums.RT_Type_Ballon.Base_sans_appoint)
                     throw new InputDataException("Vous avez rentré une générateur d'appoint dans un ballon. Pour assurer la cohérence des données, veuillez précisier dans le ballon que vous être en base plus appoint", a_RT_Data_Production_Stockage_ECS, "Type_Stockage");
                 if (a_RT_Data_Production_Stockage_ECS.Source_Ballon_Appoint_Collection.Count > 1)
                     throw new InputDataException("Ballon " + a_RT_Data_Production_Stockage_ECS.Index + ": le ballon a plus de deux générateurs d'appoint");
             }
 
             // Only SSC layouts may carry a function other than ECS.
-            if (a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto != RT_Types_Fonctionnements_Stockage.Fonctionnement_ECS)
-                if (a_RT_Data_Production_Stockage_ECS.Type_prod_stockage != Enums.RT_Type_Ballon.SSC_Ballon && a_RT_Data_Production_Stockage_ECS.Type_prod_stockage != Enums.RT_Type_Ballon.SSC_AS_instantane_ballon)
+            if (a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto != RT_Id_FouGen_Mode1.ECS)
+                if (a_RT_Data_Production_Stockage_ECS.Type_prod_stockage != Enums.RT_Type_Ballon.SSC_avec_appoint_chauffage_raccorde && a_RT_Data_Production_Stockage_ECS.Type_prod_stockage != Enums.RT_Type_Ballon.SSC_avec_appoint_chauffage_par_systeme_independant)
                     throw new InputDataException("Ballon de stockage: seuls  les production-stockage de type SSC peuvent assurer une fonction chauffage. Modifier la valeur de la balise Id_Fou_Sto. ", a_RT_Data_Production_Stockage_ECS);
 
         }
@@ -619,7 +619,7 @@ namespace RT2012.Prepro_RT
             l_Assemblage.Id_Fou_Gen = a_RT_Data_Ballon.Id_Fou_Gen;
 
             // Only heating or reversible heating/cooling is accepted as the PCAD tank function.
-            if (a_RT_Data_Ballon.Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.Chauffage && a_RT_Data_Ballon.Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.Chauf_Refroid_reversible)
+            if (a_RT_Data_Ballon.Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.Chauffage && a_RT_Data_Ballon.Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement)
                 throw new InputDataException("Le ballon décentralisé d'une PCAD ne peut pas faire que du chauffage", a_RT_Data_Ballon, "Id_Fou_Gen");
 
             // A top-up source is required: an empty collection fails on [0]. A thermodynamic
@@ -632,26 +632,26 @@ namespace RT2012.Prepro_RT
                 // is compared. An unknown family throws.
                 switch ((l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Combustion).Generateur)
                 {
-                    case E_Mode_Generateur_Combustion.Combustion_standard:
-                    case E_Mode_Generateur_Combustion.Condensation:
-                    case E_Mode_Generateur_Combustion.Combustion_2_echangeurs_associe_ECS:
-                    case E_Mode_Generateur_Combustion.HPE_standard:
-                    case E_Mode_Generateur_Combustion.HPE_basse_temperature:
-                    case E_Mode_Generateur_Combustion.HPE_condensation:
-                    case E_Mode_Generateur_Combustion.Basse_temperature:
+                    case E_Mode_Generateur_Combustion.Chaudiere_gaz_standard:
+                    case E_Mode_Generateur_Combustion.Chaudiere_gaz_condensation:
+                    case E_Mode_Generateur_Combustion.Chaudiere_bois:
+                    case E_Mode_Generateur_Combustion.Chaudiere_fioul_standard:
+                    case E_Mode_Generateur_Combustion.Chaudiere_fioul_basse_temperature:
+                    case E_Mode_Generateur_Combustion.Chaudiere_fioul_condensation:
+                    case E_Mode_Generateur_Combustion.Chaudiere_gaz_basse_temperature:
                         l_IdFouGen_Source_Appoint = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)(l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Combustion).Id_Fou_Gen_1;
                         break;
 
-                    case E_Mode_Generateur_Combustion.VEC_combustion:
-                    case E_Mode_Generateur_Combustion.VEC_Hauteperformance:
-                    case E_Mode_Generateur_Combustion.VEC_HPE_Condensation:
-                    case E_Mode_Generateur_Combustion.BOIS_BUCHE_INSERT:
-                    case E_Mode_Generateur_Combustion.BOIS_CHAUDIERE_Hauteperformance:
+                    case E_Mode_Generateur_Combustion.Radiateur_gaz:
+                    case E_Mode_Generateur_Combustion.Generateur_air_chaud_standard:
+                    case E_Mode_Generateur_Combustion.Generateur_air_chaud_condensation:
+                    case E_Mode_Generateur_Combustion.Tube_radiant:
+                    case E_Mode_Generateur_Combustion.Panneau_radiant:
                         l_IdFouGen_Source_Appoint = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)(l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Combustion).Id_Fou_Gen_4;
                         break;
-                    case E_Mode_Generateur_Combustion.MIXTE_Ballon_A_Accumulation_CHAUDIERE_MIXTE:
-                    case E_Mode_Generateur_Combustion.MIXTE_Ballon_A_Accumulation_GENERATEUR_MIXTE:
-                    case E_Mode_Generateur_Combustion.MIXTE_Ballon_Independant_CHAUDIERE_MIXTE:
+                    case E_Mode_Generateur_Combustion.Accumulateur_gaz_standard:
+                    case E_Mode_Generateur_Combustion.Accumulateur_gaz_condensation:
+                    case E_Mode_Generateur_Combustion.Chauffe_eau_gaz:
                         l_IdFouGen_Source_Appoint = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)(l_Source_Appoint as Entree.Gen.RT_Data_Source_Ballon_Appoint_Combustion).Id_Fou_Gen_5;
                         break;
                     default:
@@ -929,7 +929,7 @@ namespace RT2012.Prepro_RT
             l_Assemblage.Theta_max_av_IGen = 1000;
             l_Assemblage.Nb_Temp_Aval = 2;
 
-            if (a_RT_Data_Production_Stockage_ECS.Type_prod_stockage == Enums.RT_Type_Ballon.Stock_Base_Appoint)
+            if (a_RT_Data_Production_Stockage_ECS.Type_prod_stockage == Enums.RT_Type_Ballon.Base_plus_appoint_integre)
             {
                 l_Assemblage.Assemblage_Ballon.Nb_Source = 2;
 
@@ -985,11 +985,11 @@ namespace RT2012.Prepro_RT
 
             COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Independant l_Assemblage = new COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Independant();
 
-            if (a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto != RT_Types_Fonctionnements_Stockage.Fonctionnement_Chauf_et_ECS)
+            if (a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto != RT_Id_FouGen_Mode1.Chauffage_et_ECS)
                 throw new InputDataException("Le ballon du SSC type 4 doit fonctionner en chauffage et ECS", a_RT_Data_Production_Stockage_ECS, "Id_Fou_Sto");
 
             l_Assemblage.Index = a_RT_Data_Production_Stockage_ECS.Index;
-            l_Assemblage.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauf_ECS_separe_et_stock;
+            l_Assemblage.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS;
 
             l_Assemblage.Assemblage_Ballon = Create_Assemblage_Ballon(a_RT_Data_Production_Stockage_ECS, aType_Etude_Sensibilite);
 
@@ -1062,11 +1062,11 @@ namespace RT2012.Prepro_RT
 
             COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Raccorde l_Assemblage = new COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Raccorde();
 
-            if (a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto != RT_Types_Fonctionnements_Stockage.Fonctionnement_Chauf_et_ECS)
+            if (a_RT_Data_Production_Stockage_ECS.Id_Fou_Sto != RT_Id_FouGen_Mode1.Chauffage_et_ECS)
                 throw new InputDataException("Le ballon du SSC type 5 doit fonctionner en chauffage et ECS", a_RT_Data_Production_Stockage_ECS, "Id_Fou_Sto");
 
             l_Assemblage.Index = a_RT_Data_Production_Stockage_ECS.Index;
-            l_Assemblage.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauf_ECS_separe_et_stock;
+            l_Assemblage.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS;
 
             l_Assemblage.Theta_max_av_IGen = 1000;
             l_Assemblage.Nb_Temp_Aval = 2;

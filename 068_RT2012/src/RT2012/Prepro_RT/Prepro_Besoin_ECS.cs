@@ -198,9 +198,9 @@ namespace RT2012.Prepro_RT
 
                 // Sensitivity variants: +30 % for the "plus" study and -30 % for the "minus"
                 // study. All other study types leave the volume unchanged.
-                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.E_7_RT_NRCU_Janv_1C_plus)
+                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Scenario_Pessimiste)
                     m_v_uw_hebdo *= 1.3;
-                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.E_7_RT_NRCU_Janv_1C_minus)
+                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Scenario_Optimiste)
                     m_v_uw_hebdo *= .7;
 
 

@@ -65,7 +65,7 @@ namespace RT2012.Prepro_RT
             Prepro_Besoin_ECS besoin_ECS = new Prepro_Besoin_ECS(this.DureeSimu); //initialisation du besoin à 40 °
 
             //conditions d'entrée dans la méthode de calcul
-            if (a_RT_Data_Emetteur_ECS.id_corr_em_e == E_Type_Calcul.SimpliTH)
+            if (a_RT_Data_Emetteur_ECS.id_corr_em_e == E_Type_Calcul.Calcul_Simplifie)
             {
                 if (a_RT_Data_Emetteur_ECS.part_em_e_melangeurs < 0 || a_RT_Data_Emetteur_ECS.part_em_e_melangeurs > 1)
                     throw new InputDataException("La part des besoins d'ECS passant par des mélangeurs, pour l'émetteur ECS équivalent, doit être comprise entre 0 et 1.",
@@ -89,7 +89,7 @@ namespace RT2012.Prepro_RT
             this.Init(aTypologie, (int)a_RT_Data_Emetteur_ECS.app_ecs);
 
             //CORRECTION DE L'EMISSION DE L'EMETTEUR ECS
-            if (a_RT_Data_Emetteur_ECS.id_corr_em_e == E_Type_Calcul.SimpliTH)
+            if (a_RT_Data_Emetteur_ECS.id_corr_em_e == E_Type_Calcul.Calcul_Simplifie)
             {
                 // Each share is weighted by its gain. For example, shares of 0.5, 0.3 and 0.2 give
                 // 1 - (0 + 0.015 + 0.014) = 0.971.
@@ -112,7 +112,7 @@ namespace RT2012.Prepro_RT
             // For these non-residential and school usages, hot water is drawn only in hours marked
             // as occupied. Any nonzero value in aInd_Vac counts as a draw. aInd_Vac must hold at
             // least DureeSimu entries.
-            if (aUsage == RT_Usage.Ecole_Primaire | aUsage == RT_Usage.Secondaire_partie_jour | aUsage == RT_Usage.CONV_NRES_RDC | aUsage == RT_Usage.CONV_NRES_AUT)
+            if (aUsage == RT_Usage.Ecole_Primaire | aUsage == RT_Usage.Secondaire_partie_jour | aUsage == RT_Usage.Secondaire_partie_nuit | aUsage == RT_Usage.Universite)
             {
                 for (int h = 0; h < this.DureeSimu; h++)
                 {

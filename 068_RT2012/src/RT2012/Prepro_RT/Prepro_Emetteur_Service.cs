@@ -62,10 +62,10 @@ namespace RT2012.Prepro_RT
             // The base modes ignore the emitter description and use neutral values: no deviations,
             // half convective, no back losses and a ratio of 1. The Index is not copied in these
             // modes.
-            if (aMode_de_calcul == E_Mode_de_calcul.SimpliThBase ||
-            aMode_de_calcul == E_Mode_de_calcul.TunnelBase ||
-            aMode_de_calcul == E_Mode_de_calcul.AutreMarseilleBase ||
-            aMode_de_calcul == E_Mode_de_calcul.DefaultCoupled )
+            if (aMode_de_calcul == E_Mode_de_calcul.CalculB ||
+            aMode_de_calcul == E_Mode_de_calcul.CalculE_Ete ||
+            aMode_de_calcul == E_Mode_de_calcul.CalculE_CE1 ||
+            aMode_de_calcul == E_Mode_de_calcul.CalculD )
             {
                 a_Data_Emetteur_Chaud.Delta_Temp_vs = 0;
                 a_Data_Emetteur_Chaud.Delta_Temp_vt = 0;
@@ -75,24 +75,24 @@ namespace RT2012.Prepro_RT
                 a_Data_Emetteur_Chaud.Rat_em = 1;
             }
             else if 
-                (aMode_de_calcul == E_Mode_de_calcul.SimpliThMarseille ||
-                aMode_de_calcul == E_Mode_de_calcul.Reference ||
-                aMode_de_calcul == E_Mode_de_calcul.AutreMarseille 
+                (aMode_de_calcul == E_Mode_de_calcul.CalculC ||
+                aMode_de_calcul == E_Mode_de_calcul.CalculE_Hiver ||
+                aMode_de_calcul == E_Mode_de_calcul.CalculD_CE1 
                 )
             {
                 a_Data_Emetteur_Chaud.Index = aRT_Data_Emetteur.Index;
 
                 //classe spatial émetteur
-                if (aRT_Data_Emetteur.Classe_Variation_Spatiale_Chaud == E_Classe_Spatiale_Ch.NewHydroFloor)
+                if (aRT_Data_Emetteur.Classe_Variation_Spatiale_Chaud == E_Classe_Spatiale_Ch.Valeur_a_Saisir)
                     a_Data_Emetteur_Chaud.Delta_Temp_vs = aRT_Data_Emetteur.Delta_Temp_vs_ch;
-                else if (aRT_Data_Emetteur.Classe_Variation_Spatiale_Chaud != E_Classe_Spatiale_Ch.OnVolume)
+                else if (aRT_Data_Emetteur.Classe_Variation_Spatiale_Chaud != E_Classe_Spatiale_Ch.Valeur_Par_defaut_Poele_Ou_Insert)
                     a_Data_Emetteur_Chaud.Delta_Temp_vs = m_Delta_Theta_vs_ch[(int)aRT_Data_Emetteur.Classe_Variation_Spatiale_Chaud - 1][(int)aRT_Data_Emetteur.Carac_Haut_Plafond];
-                else if (aRT_Data_Emetteur.Classe_Variation_Spatiale_Chaud == E_Classe_Spatiale_Ch.OnVolume)
+                else if (aRT_Data_Emetteur.Classe_Variation_Spatiale_Chaud == E_Classe_Spatiale_Ch.Valeur_Par_defaut_Poele_Ou_Insert)
                 {
                     // On-volume emitters use a fixed deviation that depends only on how many
                     // levels they serve.
-                    if (aRT_Data_Emetteur.Nombre_niveaux_desservis == E_Nombre_Niveaux_Desservis.MonoLevel) a_Data_Emetteur_Chaud.Delta_Temp_vs = 0.9;
-                    else if (aRT_Data_Emetteur.Nombre_niveaux_desservis == E_Nombre_Niveaux_Desservis.MultiLevel) a_Data_Emetteur_Chaud.Delta_Temp_vs = 1.4;
+                    if (aRT_Data_Emetteur.Nombre_niveaux_desservis == E_Nombre_Niveaux_Desservis.Un_Niveau_Desservi) a_Data_Emetteur_Chaud.Delta_Temp_vs = 0.9;
+                    else if (aRT_Data_Emetteur.Nombre_niveaux_desservis == E_Nombre_Niveaux_Desservis.Deux_Niveau_Desservi) a_Data_Emetteur_Chaud.Delta_Temp_vs = 1.4;
                     else throw new InputDataException("La valeur du champ Nombre_niveaux_desservis est incorrecte.", aRT_Data_Emetteur, "Nombre_niveaux_desservis");
                 }
                 else throw new InputDataException("La valeur du champ Classe_Variation_Spatiale_Chaud est incorrecte.", aRT_Data_Emetteur, "Classe_Variation_Spatiale_Chaud");
@@ -100,31 +100,31 @@ namespace RT2012.Prepro_RT
                 //classe temporelle
                 switch (aRT_Data_Emetteur.Statut_Variation_Temporelle_Chaud)
                 {
-                    case E_Statut_Variation_Temporelle_Chaud.Regulation:
+                    case E_Statut_Variation_Temporelle_Chaud.Valeur_Certifiee:
                         a_Data_Emetteur_Chaud.Delta_Temp_vt = aRT_Data_Emetteur.Delta_Temp_vt_ch;
                         break;
-                    case E_Statut_Variation_Temporelle_Chaud.Regulation_Room:
+                    case E_Statut_Variation_Temporelle_Chaud.Valeur_Justifiee:
                         // Room-level regulation adds 0.5 K to the declared temporal deviation.
                         a_Data_Emetteur_Chaud.Delta_Temp_vt = aRT_Data_Emetteur.Delta_Temp_vt_ch + 0.5;
                         break;
-                    case E_Statut_Variation_Temporelle_Chaud.Couple_Regulateur_Emetteur:
+                    case E_Statut_Variation_Temporelle_Chaud.Valeur_Par_Defaut:
                         switch (aRT_Data_Emetteur.Couple_Regulateur_Emetteur_Chaud)
                         {
                             // The fixed pairs match m_Delta_Theta_vt_ch.
-                            case E_Couple_Regulateur_Emetteur.Serie_Climatique_Eau:
+                            case E_Couple_Regulateur_Emetteur.Ne_Permet_pas_arret_total_emission:
                                 a_Data_Emetteur_Chaud.Delta_Temp_vt = 2; break;
-                            case E_Couple_Regulateur_Emetteur.Regul_Universelle_Eau:
+                            case E_Couple_Regulateur_Emetteur.Permet_arret_total_emission:
                                 a_Data_Emetteur_Chaud.Delta_Temp_vt = 1.8; break;
                             default:
                                 throw new InputDataException("La valeur du champ Couple_Regulateur_Emetteur_Chaud est incorrecte.", aRT_Data_Emetteur, "Couple_Regulateur_Emetteur_Chaud");
                         }
                         break;
 
-                    case E_Statut_Variation_Temporelle_Chaud.Poele_Bois_Insert:
+                    case E_Statut_Variation_Temporelle_Chaud.Valeur_Conventionnelle_Pour_Poele_Et_Insert:
                         switch (aRT_Data_Emetteur.Regulation_Poele_Ou_Insert)
                         {
-                            case E_Regulation_Poele_Insert.Poele_Bois: a_Data_Emetteur_Chaud.Delta_Temp_vt = 2; break;
-                            case E_Regulation_Poele_Insert.Insert_Bois: a_Data_Emetteur_Chaud.Delta_Temp_vt = 2.5; break;
+                            case E_Regulation_Poele_Insert.Avec_Thermostat_Ambiance: a_Data_Emetteur_Chaud.Delta_Temp_vt = 2; break;
+                            case E_Regulation_Poele_Insert.Regulation_Manuelle: a_Data_Emetteur_Chaud.Delta_Temp_vt = 2.5; break;
                             default:
                                 throw new InputDataException("La valeur du champ Regulation_Poele_Ou_Insert est incorrecte.", aRT_Data_Emetteur, "Regulation_Poele_Ou_Insert");
                         }
@@ -134,19 +134,19 @@ namespace RT2012.Prepro_RT
                 }
 
                 // modif a etude de sensibilite
-                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.E_6_RT_NRCU_ech_5_U_plus)
+                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Classe_Varia_Spa_Chaud)
                 {
                     a_Data_Emetteur_Chaud.Delta_Temp_vs += 0.2;
                     a_Data_Emetteur_Chaud.Delta_Temp_vt += .2;
                 }
                 //classe fonctionnement émetteur
-                if (aRT_Data_Emetteur.Typologie_Emetteur_Chaud == E_Typologie_Emetteur_Ch.Emit_Speciaux)
+                if (aRT_Data_Emetteur.Typologie_Emetteur_Chaud == E_Typologie_Emetteur_Ch.Pem_personnalise)
                     a_Data_Emetteur_Chaud.Pem_conv = aRT_Data_Emetteur.Pem_conv_ch;
                 else
                 {
                     // Undefined is rejected before indexing, because its value minus 1 would not
                     // be a valid table index.
-                    if (aRT_Data_Emetteur.Typologie_Emetteur_Chaud == E_Typologie_Emetteur_Ch.Undefined)
+                    if (aRT_Data_Emetteur.Typologie_Emetteur_Chaud == E_Typologie_Emetteur_Ch.Sans_objet)
                         throw new InputDataException("La typologie d'un émetteur en chauffage n'a pas été définie",
                         aRT_Data_Emetteur, "Typologie_Emetteur_Chaud");
                     a_Data_Emetteur_Chaud.Pem_conv = m_Pem_conv_ch[(int)aRT_Data_Emetteur.Typologie_Emetteur_Chaud - 1];
@@ -177,10 +177,10 @@ namespace RT2012.Prepro_RT
             COMETH_Data_Emetteur_Froid a_Data_Emetteur_Froid = new COMETH_Data_Emetteur_Froid();
             // The base-mode branch below sets Cem again to the same value.
             a_Data_Emetteur_Froid.Cem = 1.0;
-            if (aMode_de_calcul == E_Mode_de_calcul.SimpliThBase ||
-             aMode_de_calcul == E_Mode_de_calcul.TunnelBase ||
-             aMode_de_calcul == E_Mode_de_calcul.AutreMarseilleBase ||
-             aMode_de_calcul == E_Mode_de_calcul.DefaultCoupled)
+            if (aMode_de_calcul == E_Mode_de_calcul.CalculB ||
+             aMode_de_calcul == E_Mode_de_calcul.CalculE_Ete ||
+             aMode_de_calcul == E_Mode_de_calcul.CalculE_CE1 ||
+             aMode_de_calcul == E_Mode_de_calcul.CalculD)
             {
                 a_Data_Emetteur_Froid.Cem = 1.0;
                 a_Data_Emetteur_Froid.Delta_Temp_vs = 0;
@@ -191,23 +191,23 @@ namespace RT2012.Prepro_RT
                 a_Data_Emetteur_Froid.Psd = .5;
             }
             else if
-                (aMode_de_calcul == E_Mode_de_calcul.SimpliThMarseille ||
-                aMode_de_calcul == E_Mode_de_calcul.Reference ||
-                aMode_de_calcul == E_Mode_de_calcul.AutreMarseille
+                (aMode_de_calcul == E_Mode_de_calcul.CalculC ||
+                aMode_de_calcul == E_Mode_de_calcul.CalculE_Hiver ||
+                aMode_de_calcul == E_Mode_de_calcul.CalculD_CE1
                 )
             {
                 a_Data_Emetteur_Froid.Index = aRT_Data_Emetteur.Index;
                 //classe spatiale emetteur
-                if (aRT_Data_Emetteur.Classe_Variation_Spatiale_Froid == E_Classe_Spatiale_Fr.CeilingFloor)
+                if (aRT_Data_Emetteur.Classe_Variation_Spatiale_Froid == E_Classe_Spatiale_Fr.Valeur_a_Saisir)
                     a_Data_Emetteur_Froid.Delta_Temp_vs = aRT_Data_Emetteur.Delta_Temp_vs_fr;
                 else a_Data_Emetteur_Froid.Delta_Temp_vs = m_Delta_Theta_vs_fr[(int)aRT_Data_Emetteur.Classe_Variation_Spatiale_Froid - 1][(int)aRT_Data_Emetteur.Carac_Haut_Plafond];
 
                 //classe fonctionnement emetteur Rat_em
-                if (aRT_Data_Emetteur.Typologie_Emetteur_Froid == E_Typologie_Emetteur_Fr.Emit_Speciaux)
+                if (aRT_Data_Emetteur.Typologie_Emetteur_Froid == E_Typologie_Emetteur_Fr.Pem_personnalise)
                     a_Data_Emetteur_Froid.Pem_conv = aRT_Data_Emetteur.Pem_conv_fr;
                 else
                 {
-                    if (aRT_Data_Emetteur.Typologie_Emetteur_Froid == E_Typologie_Emetteur_Fr.Undefined)
+                    if (aRT_Data_Emetteur.Typologie_Emetteur_Froid == E_Typologie_Emetteur_Fr.Sans_objet)
                         throw new InputDataException("La typologie d'un émetteur en refroidissement n'a pas été définie",
                         aRT_Data_Emetteur, "Typologie_Emetteur_Froid");
 
@@ -217,21 +217,21 @@ namespace RT2012.Prepro_RT
                 //classe temporelle émetteur
                 switch (aRT_Data_Emetteur.Statut_Variation_Temporelle_Froid)
                 {
-                    case E_Statut_Variation_Temporelle_Froid.Regulation:
+                    case E_Statut_Variation_Temporelle_Froid.Valeur_Certifiee:
                         a_Data_Emetteur_Froid.Delta_Temp_vt = aRT_Data_Emetteur.Delta_Temp_vt_fr;
                         break;
-                    case E_Statut_Variation_Temporelle_Froid.Regulation_Room:
+                    case E_Statut_Variation_Temporelle_Froid.Valeur_Justifiee:
                         // For cooling, room regulation subtracts 0.5 K, the mirror of the heating
                         // +0.5.
                         a_Data_Emetteur_Froid.Delta_Temp_vt = aRT_Data_Emetteur.Delta_Temp_vt_fr - 0.5; //inversion signe car inversion classe;
                         break;
-                    case E_Statut_Variation_Temporelle_Froid.Couple_Regulateur_Emetteur:
+                    case E_Statut_Variation_Temporelle_Froid.Valeur_Par_Defaut:
                         switch (aRT_Data_Emetteur.Couple_Regulateur_Emetteur_Froid)
                         {
                             // These match m_Delta_Theta_vt_fr, which is negative for cooling.
-                            case E_Couple_Regulateur_Emetteur.Serie_Climatique_Eau:
+                            case E_Couple_Regulateur_Emetteur.Ne_Permet_pas_arret_total_emission:
                                 a_Data_Emetteur_Froid.Delta_Temp_vt = -2; break;
-                            case E_Couple_Regulateur_Emetteur.Regul_Universelle_Eau:
+                            case E_Couple_Regulateur_Emetteur.Permet_arret_total_emission:
                                 a_Data_Emetteur_Froid.Delta_Temp_vt = -1.8; break;
                             default:
                                 throw new InputDataException("La valeur du champ Couple_Regulateur_Emetteur_Froid est incorrecte.", aRT_Data_Emetteur, "Couple_Regulateur_Emetteur_Froid");
@@ -243,7 +243,7 @@ namespace RT2012.Prepro_RT
                 }
                 // The cooling sensitivity case lowers both deviations by 0.2 K, the opposite
                 // direction to the heating case.
-                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.E_8_RT_NRCU_ech_9_U_plus)
+                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Classe_Varia_Spa_Froid)
                 {
                     a_Data_Emetteur_Froid.Delta_Temp_vs -= 0.2;
                     a_Data_Emetteur_Froid.Delta_Temp_vt -= .2;

@@ -45,11 +45,11 @@ namespace RT2012.Prepro_RT
                 l_Theta_Fonc_Min = 70.0;
             }
             else if (
-                (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Air_Chaud)
+                (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_radiant)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_radiant)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_gaz)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant_condensation)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_condensation)
                 )
             {
                 l_Theta_Fonc_Max = 100.0;
@@ -61,14 +61,14 @@ namespace RT2012.Prepro_RT
 
                 // For boilers, a measured minimum operating temperature overrides the per-type
                 // default. Wood, warm-air and radiant types ignore the entered value.
-                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Theta_Min == E_Valeur_Mesuree_Defaut.VALEUR_MESURE)
+                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Theta_Min == E_Valeur_Mesuree_Defaut.Valeur_Mesuree)
                 {
                     l_Theta_Fonc_Min = a_RT_Data_Generateur_combustion.Theta_Fonc_Min;
                 }
                 else
                 {
-                    if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Condensation_Standard)
-                        || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Condensation_Standard))
+                    if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_condensation)
+                        || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_condensation))
                     {
                         l_Theta_Fonc_Min = 30.0;
                     }
@@ -91,10 +91,10 @@ namespace RT2012.Prepro_RT
 
             if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_basse_temperature)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Condensation_Standard)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_condensation)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_basse_temperature)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Condensation_Standard))
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_condensation))
             {
                 // Puissance auxiliaires charge nominale reseignée
                 if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
@@ -108,7 +108,7 @@ namespace RT2012.Prepro_RT
 
             // Création générateur
             if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_standard)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Condensation_Standard)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_condensation)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_basse_temperature)
                 )
             {
@@ -121,7 +121,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau;
                 l_COMETH_Data_Generateur.Id_En_Gen = RT_Types_Energies.Gaz;
 
-                if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation_Generateur_Combustion.Naturelle)
+                if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation_Generateur_Combustion.Absence_de_ventilateur)
                 {
                     l_Q_po_30_a = 2.5;
                     l_Q_po_30_b = -0.8;
@@ -154,7 +154,7 @@ namespace RT2012.Prepro_RT
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_ChaudiereGaz).a_int = 0.05;
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_ChaudiereGaz).Theta_mes_int = 40.0;
                 }
-                else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Gaz_Condensation_Standard)
+                else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_gaz_condensation)
                 {
                     l_R_pn_str = 91.0;
                     l_R_pn_cte = 1.0;
@@ -179,7 +179,7 @@ namespace RT2012.Prepro_RT
                 }
             }
             else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_standard)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Condensation_Standard)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_condensation)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_basse_temperature)
                 )
             {
@@ -191,7 +191,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Generateur.Id_Fl_Aval = E_Id_Fluide.Eau;
                 l_COMETH_Data_Generateur.Id_En_Gen = RT_Types_Energies.Fioul;
 
-                if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation_Generateur_Combustion.Naturelle)
+                if (a_RT_Data_Generateur_combustion.Ventilation == E_Ventilation_Generateur_Combustion.Absence_de_ventilateur)
                 {
                     l_Q_po_30_a = 2.5;
                     l_Q_po_30_b = -0.8;
@@ -224,7 +224,7 @@ namespace RT2012.Prepro_RT
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_ChaudiereFioul).a_int = 0.05;
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_ChaudiereFioul).Theta_mes_int = 40.0;
                 }
-                else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_Fioul_Condensation_Standard)
+                else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_fioul_condensation)
                 {
                     l_R_pn_str = 91.0;
                     l_R_pn_cte = 1.0;
@@ -251,38 +251,38 @@ namespace RT2012.Prepro_RT
                 // Default class coefficients are only looked up when one of the two efficiencies
                 // is at its default. An unknown class then throws, even if the other efficiency is
                 // certified.
-                if ((a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_Pint == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.VALEUR_DEFAUT)
-                    || (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.VALEUR_DEFAUT))
+                if ((a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_Pint == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Par_Defaut)
+                    || (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Par_Defaut))
                 {
-                    if (a_RT_Data_Generateur_combustion.Class_Chaud_Bois == E_Classe_Chaudiere_Bois.Class_5)
+                    if (a_RT_Data_Generateur_combustion.Class_Chaud_Bois == E_Classe_Chaudiere_Bois.Classe_5)
                     {
                         l_R_pn_str = 87;
                         l_R_pn_cte = 1;
                         l_R_Pint_str = 81.5;
                         l_R_Pint_cte = 3;
                     }
-                    else if (a_RT_Data_Generateur_combustion.Class_Chaud_Bois == E_Classe_Chaudiere_Bois.Class_4)
+                    else if (a_RT_Data_Generateur_combustion.Class_Chaud_Bois == E_Classe_Chaudiere_Bois.Classe_4)
                     {
                         l_R_pn_str = 80;
                         l_R_pn_cte = 2;
                         l_R_Pint_str = 77;
                         l_R_Pint_cte = 3;
                     }
-                    else if (a_RT_Data_Generateur_combustion.Class_Chaud_Bois == E_Classe_Chaudiere_Bois.Class_3)
+                    else if (a_RT_Data_Generateur_combustion.Class_Chaud_Bois == E_Classe_Chaudiere_Bois.Classe_3)
                     {
                         l_R_pn_str = 67;
                         l_R_pn_cte = 6;
                         l_R_Pint_str = 68;
                         l_R_Pint_cte = 6;
                     }
-                    else if (a_RT_Data_Generateur_combustion.Class_Chaud_Bois == E_Classe_Chaudiere_Bois.Class_2)
+                    else if (a_RT_Data_Generateur_combustion.Class_Chaud_Bois == E_Classe_Chaudiere_Bois.Classe_2)
                     {
                         l_R_pn_str = 57;
                         l_R_pn_cte = 6;
                         l_R_Pint_str = 58;
                         l_R_Pint_cte = 6;
                     }
-                    else if (a_RT_Data_Generateur_combustion.Class_Chaud_Bois == E_Classe_Chaudiere_Bois.Class_1)
+                    else if (a_RT_Data_Generateur_combustion.Class_Chaud_Bois == E_Classe_Chaudiere_Bois.Classe_1)
                     {
                         l_R_pn_str = 47;
                         l_R_pn_cte = 6;
@@ -299,13 +299,13 @@ namespace RT2012.Prepro_RT
                 // throws when the default is actually needed.
                 if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                 {
-                    if ((a_RT_Data_Generateur_combustion.Chargement_Chaudiere_Bois == E_Chargement_Chaudiere_Bois.Silo_manuel)
-                        || (a_RT_Data_Generateur_combustion.Chargement_Chaudiere_Bois == E_Chargement_Chaudiere_Bois.Silo_automatique))
+                    if ((a_RT_Data_Generateur_combustion.Chargement_Chaudiere_Bois == E_Chargement_Chaudiere_Bois.Chaudiere_atmospherique_a_biomasse_a_chargement_manuel)
+                        || (a_RT_Data_Generateur_combustion.Chargement_Chaudiere_Bois == E_Chargement_Chaudiere_Bois.Chaudiere_a_biomasse_assistee_par_ventilateur_a_chargement_manuel))
                     {
                         l_Q_po_30_a = 8.5;
                         l_Q_po_30_b = -0.4;
                     }
-                    else if (a_RT_Data_Generateur_combustion.Chargement_Chaudiere_Bois == E_Chargement_Chaudiere_Bois.Chargement_automatique)
+                    else if (a_RT_Data_Generateur_combustion.Chargement_Chaudiere_Bois == E_Chargement_Chaudiere_Bois.Chaudiere_a_biomasse_a_chargement_automatique)
                     {
                         l_Q_po_30_a = 8.0;
                         l_Q_po_30_b = -0.28;
@@ -318,22 +318,22 @@ namespace RT2012.Prepro_RT
 
                 if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                 {
-                    if (a_RT_Data_Generateur_combustion.Alim_Chaudiere_Bois == E_Chaudiere_Bois.Silo_manuel)
+                    if (a_RT_Data_Generateur_combustion.Alim_Chaudiere_Bois == E_Chaudiere_Bois.Tirage_naturel_alimentation_manuelle)
                     {
                         l_W_aux_charge_nom_a = 0.0;
                         l_W_aux_charge_nom_b = 0.0;
                     }
-                    else if (a_RT_Data_Generateur_combustion.Alim_Chaudiere_Bois == E_Chaudiere_Bois.Silo_automatique)
+                    else if (a_RT_Data_Generateur_combustion.Alim_Chaudiere_Bois == E_Chaudiere_Bois.Air_pulse_alimentation_manuelle)
                     {
                         l_W_aux_charge_nom_a = 73.3;
                         l_W_aux_charge_nom_b = 0.520;
                     }
-                    else if (a_RT_Data_Generateur_combustion.Alim_Chaudiere_Bois == E_Chaudiere_Bois.Chargement_automatique)
+                    else if (a_RT_Data_Generateur_combustion.Alim_Chaudiere_Bois == E_Chaudiere_Bois.Tirage_naturel_alimentation_automatique)
                     {
                         l_W_aux_charge_nom_a = 0.0;
                         l_W_aux_charge_nom_b = 10.0;
                     }
-                    else if (a_RT_Data_Generateur_combustion.Alim_Chaudiere_Bois == E_Chaudiere_Bois.Chargement_automatique_et_silo_auto)
+                    else if (a_RT_Data_Generateur_combustion.Alim_Chaudiere_Bois == E_Chaudiere_Bois.Air_pulse_alimentation_automatique)
                     {
                         l_W_aux_charge_nom_a = 73.3;
                         l_W_aux_charge_nom_b = 10.52;
@@ -375,7 +375,7 @@ namespace RT2012.Prepro_RT
 
 
                 // The wood fuel type must be defined, because the calculation needs it downstream.
-                if (a_RT_Data_Generateur_combustion.TypeCombustibleBois == RT_TypesCombustiblesBois.Non_Defini)
+                if (a_RT_Data_Generateur_combustion.TypeCombustibleBois == RT2012.Entree.Gen.RT_TypesCombustiblesBois.sansObjet)
                 {
                     throw new InputDataException($"Chaudière bois ({a_RT_Data_Generateur_combustion.Name}): le type de combustible bois n'est pas défini.", a_RT_Data_Generateur_combustion);
                 }
@@ -396,7 +396,7 @@ namespace RT2012.Prepro_RT
                 }
                 else
                 {
-                    if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Individuel)
+                    if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Micro_ventouse)
                     {
                         l_R_pn_str = 84;
                         l_R_pn_cte = 0;
@@ -414,12 +414,12 @@ namespace RT2012.Prepro_RT
 
                 // An individual flue adds 40 W of auxiliary power and the TertaiFr emission fan
                 // adds another 40 W. The total is fixed, not scaled by power.
-                if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Individuel)
+                if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Micro_ventouse)
                 {
                     l_W_aux_charge_nom_a = 40;
                 }
 
-                if (a_RT_Data_Generateur_combustion.Ventil_Emission == E_Ventil_Emission.TertaiFr)
+                if (a_RT_Data_Generateur_combustion.Ventil_Emission == E_Ventil_Emission.Avec_ventilateur_cote_emission)
                 {
                     l_W_aux_charge_nom_a += 40;
                 }
@@ -435,15 +435,15 @@ namespace RT2012.Prepro_RT
 
                 // Fmaj is only set for the three flue types. Any other value leaves the object's
                 // initial value.
-                if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Individuel)
+                if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Micro_ventouse)
                 {
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_RadiateurGaz).Fmaj = 1.02;
                 }
-                else if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Collectif_tirage_naturel)
+                else if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Cheminee)
                 {
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_RadiateurGaz).Fmaj = 1.04;
                 }
-                else if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Collectif_tirage_auxiliare)
+                else if (a_RT_Data_Generateur_combustion.Evac_Fumee == E_Evac_Fumee.Tout_type)
                 {
                     (l_COMETH_Data_Generateur as COMETH_Data_Generateur_RadiateurGaz).Fmaj = 1.06;
                 }
@@ -480,18 +480,18 @@ namespace RT2012.Prepro_RT
 
                 l_Puissance_nominale = a_RT_Data_Generateur_combustion.Pn_gen;
             }
-            else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse))
+            else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_standard)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_condensation))
             {
                 // Pertes à l'arrêt
                 if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.Valeur_Par_Defaut)
                 {
-                    if (a_RT_Data_Generateur_combustion.Accumulateur_Gaz == E_Accumulateur_Gaz.Type_1)
+                    if (a_RT_Data_Generateur_combustion.Accumulateur_Gaz == E_Accumulateur_Gaz.Accumulateurs_gaz_appareils_de_plus_de_200litre_avec_temps_demontee_en_temperature_inferieure_45_mn)
                     {
                         l_Q_po_30_a = 1.7;
                         l_Q_po_30_b = 0;
                     }
-                    else if (a_RT_Data_Generateur_combustion.Accumulateur_Gaz == E_Accumulateur_Gaz.Type_2)
+                    else if (a_RT_Data_Generateur_combustion.Accumulateur_Gaz == E_Accumulateur_Gaz.Autres_accumulateurs_gaz)
                     {
                         l_Q_po_30_a = 1.5;
                         l_Q_po_30_b = 0;
@@ -503,7 +503,7 @@ namespace RT2012.Prepro_RT
                 }
 
                 // Calcul de la puissance du générateur pour forfaits
-                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
+                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_standard)
                 {
                     l_R_pn_str = 84;
                     l_R_pn_cte = 0;
@@ -530,14 +530,14 @@ namespace RT2012.Prepro_RT
 
                 l_Puissance_nominale = a_RT_Data_Generateur_combustion.Pn_gen;
             }
-            else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant_condensation)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Air_Chaud))
+            else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_condensation)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_standard))
             {
                 // Pertes à l'arrêt
                 l_Q_po_30_a = 2.5;
                 l_Q_po_30_b = -0.8;
 
-                if (a_RT_Data_Generateur_combustion.Ventil_Emission == E_Ventil_Emission.Naturelle)
+                if (a_RT_Data_Generateur_combustion.Ventil_Emission == E_Ventil_Emission.Sans_ventilateur_cote_emission)
                 {
                     l_W_aux_charge_nom_a = 0;
                     l_W_aux_charge_nom_b = 4;
@@ -548,7 +548,7 @@ namespace RT2012.Prepro_RT
                     l_W_aux_charge_nom_b = 54;
                 }
 
-                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Air_Chaud)
+                if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_standard)
                 {
                     l_R_pn_str = 84;
                     l_R_pn_cte = 0;
@@ -591,7 +591,7 @@ namespace RT2012.Prepro_RT
 
                 // Radiant tubes get 54 W per kW of auxiliary power only with the TertaiFr emission
                 // fan, otherwise zero.
-                if (a_RT_Data_Generateur_combustion.Ventil_Emission == E_Ventil_Emission.TertaiFr)
+                if (a_RT_Data_Generateur_combustion.Ventil_Emission == E_Ventil_Emission.Avec_ventilateur_cote_emission)
                 {
                     l_W_aux_charge_nom_a = 0;
                     l_W_aux_charge_nom_b = 54;
@@ -616,7 +616,7 @@ namespace RT2012.Prepro_RT
                 l_W_aux_charge_nom_a = 0;
                 l_W_aux_charge_nom_b = 0;
 
-                if (a_RT_Data_Generateur_combustion.Ventil_Emission == E_Ventil_Emission.TertaiFr)
+                if (a_RT_Data_Generateur_combustion.Ventil_Emission == E_Ventil_Emission.Avec_ventilateur_cote_emission)
                 {
                     l_W_aux_charge_nom_a = 0;
                     l_W_aux_charge_nom_b = 54;
@@ -664,14 +664,14 @@ namespace RT2012.Prepro_RT
             if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_radiant)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Radiateur_gaz)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_radiant)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Air_Chaud)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant_condensation))
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_standard)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_condensation))
             {
                 l_COMETH_Data_Generateur.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Generateur_combustion.Id_Fou_Gen_4;
             }
             else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse))
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_standard)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_condensation))
             {
                 l_COMETH_Data_Generateur.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)a_RT_Data_Generateur_combustion.Id_Fou_Gen_5;
             }
@@ -698,8 +698,8 @@ namespace RT2012.Prepro_RT
             else if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Justifiee)
             {
                 if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
-                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
-                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse))
+                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_standard)
+                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_condensation))
                 {
                     throw new InputDataException("Accumuluteur ou chauffe-eau gaz : le statut de valeur justifiée pour le Rendement à charge nominale n'est pas autorisé.", a_RT_Data_Generateur_combustion, "Valeur_Certifiee_Defaut_R_pn");
                 }
@@ -712,8 +712,8 @@ namespace RT2012.Prepro_RT
             else if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_pn == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Declaree)
             {
                 if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
-                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
-                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse))
+                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_standard)
+                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_condensation))
                 {
                     throw new InputDataException("Accumuluteur ou chauffe-eau gaz : le statut de valeur déclarée pour le Rendement à charge nominale n'est pas autorisé.", a_RT_Data_Generateur_combustion, "Valeur_Certifiee_Defaut_R_pn");
                 }
@@ -723,8 +723,8 @@ namespace RT2012.Prepro_RT
                 {
                     l_R_pn_max = 70;
                 }
-                else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant_condensation)
-                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Air_Chaud))
+                else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_condensation)
+                    || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_standard))
                 {
                     l_R_pn_max = 86;
                 }
@@ -762,8 +762,8 @@ namespace RT2012.Prepro_RT
                 && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Tube_radiant)
                 && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Panneau_radiant)
                 && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
-                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
-                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse)
+                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Accumulateur_gaz_standard)
+                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Accumulateur_gaz_condensation)
                 )
             {
                 if (a_RT_Data_Generateur_combustion.Valeur_Certifiee_Defaut_R_Pint == E_Valeur_Declaree_Justifiee_Certifiee_Defaut.Valeur_Certifiee)
@@ -783,8 +783,8 @@ namespace RT2012.Prepro_RT
                     {
                         l_R_Pint_max = 60;
                     }
-                    else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant_condensation)
-                        || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Air_Chaud))
+                    else if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_condensation)
+                        || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_standard))
                     {
                         l_R_Pint_max = 81;
                     }
@@ -810,7 +810,7 @@ namespace RT2012.Prepro_RT
             }
 
             // Calcul de Q_po_30
-            if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.VALEUR_MESURE)
+            if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_po_30 == E_Valeur_Mesuree_Defaut.Valeur_Mesuree)
             {
                 l_COMETH_Data_Generateur.Q_po_30 = a_RT_Data_Generateur_combustion.Q_po_30;
             }
@@ -837,10 +837,10 @@ namespace RT2012.Prepro_RT
 
             // Calcul de W_aux_nom
             if ((a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Atmospherique)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_Gaz_Ventouse)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_Radiant_condensation)
-                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Air_Chaud)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_standard)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Accumulateur_gaz_condensation)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_condensation)
+                || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Generateur_air_chaud_standard)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Panneau_radiant)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chaudiere_bois)
                 || (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Tube_radiant)
@@ -851,7 +851,7 @@ namespace RT2012.Prepro_RT
                 // Example: a wood boiler with automatic silo feed at 50 kW gives 73.3 + 0.52 × 50
                 // = 99.3 W. Gas and oil boilers always take Q_aux_nom as entered, because the
                 // check near the top already rejects a default status for them.
-                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.VALEUR_MESURE)
+                if (a_RT_Data_Generateur_combustion.Valeur_Mesuree_Defaut_Q_aux_nom == E_Valeur_Mesuree_Defaut.Valeur_Mesuree)
                 {
                     l_COMETH_Data_Generateur.W_aux_nom = a_RT_Data_Generateur_combustion.Q_aux_nom;
                 }
@@ -886,7 +886,7 @@ namespace RT2012.Prepro_RT
                     l_COMETH_Data_Module_Cogeneration.Pn_Prelec = a_RT_Data_Generateur_combustion.Pn_Prelec * 1000.0;       // Conversion de kW en W
 
                     // Puissance nominale séparé ou intégré
-                    if (a_RT_Data_Generateur_combustion.Id_app_inte == E_Cogeneration_Appoint_Separe_Integre.Séparé)
+                    if (a_RT_Data_Generateur_combustion.Id_app_inte == E_Cogeneration_Appoint_Separe_Integre.Appoint_separe)
                     {
                         // A separate backup unit requires the cogeneration thermal power to be no
                         // greater than the whole unit's power. An integrated unit takes Pn_gen as

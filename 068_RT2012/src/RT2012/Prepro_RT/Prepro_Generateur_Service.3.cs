@@ -104,9 +104,9 @@ namespace RT2012.Prepro_RT
              aCollect_Ori_Beta);
 
             // Sensibilité boucle solaire 
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Hausse_Surface_Solaire)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Surf_Capteur_Sol_Aug)
                 lData_Boucle_Solaire.a = aRT_Data_Base_Generateur_Boucle_Solaire.A * 1.1;
-            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Baisse_Surface_Solaire)
+            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Surf_Capteur_Sol_Dim)
                 lData_Boucle_Solaire.a = aRT_Data_Base_Generateur_Boucle_Solaire.A * 0.9;
             else
                 lData_Boucle_Solaire.a = aRT_Data_Base_Generateur_Boucle_Solaire.A;
@@ -126,17 +126,17 @@ namespace RT2012.Prepro_RT
                 // listed cases is treated as not filled in and rejected.
                 switch (aRT_Data_Base_Generateur_Boucle_Solaire.Type_Capteur_Boucle_Solaire)
                 {
-                    case E_Type_Capteur_Boucle_Solaire.Capteur_Plan:
+                    case E_Type_Capteur_Boucle_Solaire.Capteur_Vitre:
                         lData_Boucle_Solaire.Eta = 0.6;
                         lData_Boucle_Solaire.a_1 = 20.0;
                         lData_Boucle_Solaire.a_2 = 0.0;
                         break;
-                    case E_Type_Capteur_Boucle_Solaire.Capteur_sous_vide:
+                    case E_Type_Capteur_Boucle_Solaire.Capteur_Tubulaire:
                         lData_Boucle_Solaire.Eta = 0.6;
                         lData_Boucle_Solaire.a_1 = 6.0;
                         lData_Boucle_Solaire.a_2 = 0.0;
                         break;
-                    case E_Type_Capteur_Boucle_Solaire.Autre:
+                    case E_Type_Capteur_Boucle_Solaire.Capteur_Non_Vitre:
                         lData_Boucle_Solaire.Eta = 0.6;
                         lData_Boucle_Solaire.a_1 = 3.0;
                         lData_Boucle_Solaire.a_2 = 0.0;                        
@@ -148,15 +148,15 @@ namespace RT2012.Prepro_RT
                 }
             }
             lData_Boucle_Solaire.Is_avec_echangeur =
-                aRT_Data_Base_Generateur_Boucle_Solaire.Is_avec_echangeur == E_Presence_Echangeur.PresenceEchangeur;
+                aRT_Data_Base_Generateur_Boucle_Solaire.Is_avec_echangeur == E_Presence_Echangeur.Avec_Echangeur;
             lData_Boucle_Solaire.Is_regulateur_temperature =
-                aRT_Data_Base_Generateur_Boucle_Solaire.Mode_Regul_BS == E_Mode_Regulation_Boucle_Solaire.Temperature;
+                aRT_Data_Base_Generateur_Boucle_Solaire.Mode_Regul_BS == E_Mode_Regulation_Boucle_Solaire.Regulation_Temperature;
             lData_Boucle_Solaire.k_theta = aRT_Data_Base_Generateur_Boucle_Solaire.K_theta;
             lData_Boucle_Solaire.p_np = aRT_Data_Base_Generateur_Boucle_Solaire.P_np;
             lData_Boucle_Solaire.ua_te = aRT_Data_Base_Generateur_Boucle_Solaire.UA_te;
             lData_Boucle_Solaire.ua_ti = aRT_Data_Base_Generateur_Boucle_Solaire.UA_ti;
             //Valeurs par défaut
-            lData_Boucle_Solaire.Id_type = E_Generateur.Gen_Boucle_Solaire;
+            lData_Boucle_Solaire.Id_type = E_Generateur.Generateur_ECS_Effet_Joule_Direct;
             // The flow heat capacity and the exchanger UA scale with the collector area after the
             // sensitivity adjustment, so they must be computed after a is set. For example, A = 10
             // under Hausse_Surface_Solaire gives a = 11, mCp = 638 and ua_hx = 1100. This variant
@@ -167,9 +167,9 @@ namespace RT2012.Prepro_RT
             lData_Boucle_Solaire.Isr_min = 200.0;
             lData_Boucle_Solaire.delta_theta_reg =
             aRT_Data_Base_Generateur_Boucle_Solaire.delta_theta_reg;
-            lData_Boucle_Solaire.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Permanent;
-            lData_Boucle_Solaire.Id_Fl_Aval = E_Id_Fluide.Fluide_3;
-            lData_Boucle_Solaire.Id_En_Gen = RT_Types_Energies.Thermique;
+            lData_Boucle_Solaire.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
+            lData_Boucle_Solaire.Id_Fl_Aval = E_Id_Fluide.Fluide;
+            lData_Boucle_Solaire.Id_En_Gen = RT_Types_Energies.Electricite;
             return lData_Boucle_Solaire;
         }
 
@@ -209,9 +209,9 @@ namespace RT2012.Prepro_RT
              aCollect_Ori_Beta);
 
             // Sensibilité boucle solaire 
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Hausse_Surface_Solaire)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Surf_Capteur_Sol_Aug)
                 lData_Boucle_Solaire.a = aRT_Data_Base_Generateur_Boucle_Solaire.A * 1.1;
-            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Baisse_Surface_Solaire)
+            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Surf_Capteur_Sol_Dim)
                 lData_Boucle_Solaire.a = aRT_Data_Base_Generateur_Boucle_Solaire.A * 0.9;
             else
                 lData_Boucle_Solaire.a = aRT_Data_Base_Generateur_Boucle_Solaire.A;
@@ -228,17 +228,17 @@ namespace RT2012.Prepro_RT
             {
                 switch (aRT_Data_Base_Generateur_Boucle_Solaire.Type_Capteur_Boucle_Solaire)
                 {
-                    case E_Type_Capteur_Boucle_Solaire.Capteur_Plan:
+                    case E_Type_Capteur_Boucle_Solaire.Capteur_Vitre:
                         lData_Boucle_Solaire.Eta = 0.6;
                         lData_Boucle_Solaire.a_1 = 20.0;
                         lData_Boucle_Solaire.a_2 = 0.0;
                         break;
-                    case E_Type_Capteur_Boucle_Solaire.Capteur_sous_vide:
+                    case E_Type_Capteur_Boucle_Solaire.Capteur_Tubulaire:
                         lData_Boucle_Solaire.Eta = 0.6;
                         lData_Boucle_Solaire.a_1 = 6.0;
                         lData_Boucle_Solaire.a_2 = 0.0;
                         break;
-                    case E_Type_Capteur_Boucle_Solaire.Autre:
+                    case E_Type_Capteur_Boucle_Solaire.Capteur_Non_Vitre:
                         lData_Boucle_Solaire.Eta = 0.6;
                         lData_Boucle_Solaire.a_1 = 3.0;
                         lData_Boucle_Solaire.a_2 = 0.0;
@@ -250,15 +250,15 @@ namespace RT2012.Prepro_RT
                 }
             }
             lData_Boucle_Solaire.Is_avec_echangeur =
-                aRT_Data_Base_Generateur_Boucle_Solaire.Is_avec_echangeur == E_Presence_Echangeur.PresenceEchangeur;
+                aRT_Data_Base_Generateur_Boucle_Solaire.Is_avec_echangeur == E_Presence_Echangeur.Avec_Echangeur;
             lData_Boucle_Solaire.Is_regulateur_temperature =
-                aRT_Data_Base_Generateur_Boucle_Solaire.Mode_Regul_BS == E_Mode_Regulation_Boucle_Solaire.Temperature;
+                aRT_Data_Base_Generateur_Boucle_Solaire.Mode_Regul_BS == E_Mode_Regulation_Boucle_Solaire.Regulation_Temperature;
             lData_Boucle_Solaire.k_theta = aRT_Data_Base_Generateur_Boucle_Solaire.K_theta;
             lData_Boucle_Solaire.p_np = aRT_Data_Base_Generateur_Boucle_Solaire.P_np;
             lData_Boucle_Solaire.ua_te = aRT_Data_Base_Generateur_Boucle_Solaire.UA_te;
             lData_Boucle_Solaire.ua_ti = aRT_Data_Base_Generateur_Boucle_Solaire.UA_ti;
             //Valeurs par défaut
-            lData_Boucle_Solaire.Id_type = E_Generateur.Gen_Boucle_Solaire;
+            lData_Boucle_Solaire.Id_type = E_Generateur.Generateur_ECS_Effet_Joule_Direct;
             // Same scaling as the other solar loop variant, but with a factor of 84. For example,
             // a = 10 gives mCp = 840.
             lData_Boucle_Solaire.mCp = 84.0 * lData_Boucle_Solaire.a;
@@ -267,9 +267,9 @@ namespace RT2012.Prepro_RT
             lData_Boucle_Solaire.Isr_min = 200.0;
             lData_Boucle_Solaire.delta_theta_reg =
             aRT_Data_Base_Generateur_Boucle_Solaire.delta_theta_reg;
-            lData_Boucle_Solaire.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Permanent;
-            lData_Boucle_Solaire.Id_Fl_Aval = E_Id_Fluide.Fluide_3;
-            lData_Boucle_Solaire.Id_En_Gen = RT_Types_Energies.Thermique;
+            lData_Boucle_Solaire.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
+            lData_Boucle_Solaire.Id_Fl_Aval = E_Id_Fluide.Fluide;
+            lData_Boucle_Solaire.Id_En_Gen = RT_Types_Energies.Electricite;
             return lData_Boucle_Solaire;
         }
 
@@ -293,8 +293,8 @@ namespace RT2012.Prepro_RT
             // Pmax is entered in kW, while the engine expects W. For example, 3.5 kW becomes 3500.
             lData_Generateur_Electrique.Pn_Gen = aRT_Data_Generateur_Electrique.Pmax * 1000; // Pmax en KW
             lData_Generateur_Electrique.Rdim = aRT_Data_Generateur_Electrique.Rdim;
-            lData_Generateur_Electrique.Id_type = E_Generateur.Gen_Generique_EJ;
-            lData_Generateur_Electrique.Id_En_Gen = RT_Types_Energies.Thermique;
+            lData_Generateur_Electrique.Id_type = E_Generateur.Generateur_Effet_Joule_Direct;
+            lData_Generateur_Electrique.Id_En_Gen = RT_Types_Energies.Electricite;
             lData_Generateur_Electrique.Id_Fou_Gen = (RT2012.Extensions.RT_Types_Fonctionnements_Generateur)aRT_Data_Generateur_Electrique.Id_Fou_Gen;
             lData_Generateur_Electrique.Nb_Temp_Aval = 2;
             // Extreme bounds of 1000 and -273 mean the downstream temperature never limits this
@@ -303,7 +303,7 @@ namespace RT2012.Prepro_RT
             lData_Generateur_Electrique.Theta_min_av_IGen = -273;
             // Continuously operating generators feed fluid 1, and all other operating modes feed
             // fluid 2.
-            lData_Generateur_Electrique.Id_Fl_Aval = lData_Generateur_Electrique.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Permanent ? E_Id_Fluide.Fluide_1 : E_Id_Fluide.Fluide_2;
+            lData_Generateur_Electrique.Id_Fl_Aval = lData_Generateur_Electrique.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS ? E_Id_Fluide.Eau : E_Id_Fluide.Air;
             lData_Generateur_Electrique.Idpriorite_Ch = aRT_Data_Generateur_Electrique.Idpriorite_Ch;
             lData_Generateur_Electrique.Idpriorite_Ecs = aRT_Data_Generateur_Electrique.Idpriorite_Ecs;
             return lData_Generateur_Electrique;
@@ -322,7 +322,7 @@ namespace RT2012.Prepro_RT
         {
             aData_Generateur_Thermodynamique.Index = aRT_Generateur_Thermodynamique.Index;
             aData_Generateur_Thermodynamique.Id_type = aRT_Generateur_Thermodynamique.Cat_Gen;
-            aData_Generateur_Thermodynamique.Id_En_Gen = RT_Types_Energies.Thermique;
+            aData_Generateur_Thermodynamique.Id_En_Gen = RT_Types_Energies.Electricite;
             aData_Generateur_Thermodynamique.Id_Fl_Amont = aRT_Generateur_Thermodynamique.Id_Fl_Amont;
             aData_Generateur_Thermodynamique.Id_Source_Amont = aRT_Generateur_Thermodynamique.Id_Source_Amont;
             // Deq always takes the conventional value, never a value from the input.
@@ -340,9 +340,9 @@ namespace RT2012.Prepro_RT
                 // offset on LRcontmin and a factor on CCP_LRcontmin, while certified values pass
                 // through unchanged.
                 if (aRT_Generateur_Thermodynamique.Fonctionnement_Compresseur
-                    == E_Fonctionnement_Compresseur.Marche_continue)
+                    == E_Fonctionnement_Compresseur.Fonctionnement_mode_continu_compresseur)
                 {
-                    if (aRT_Generateur_Thermodynamique.Statut_Fonctionnement_Continu == E_Valeur_Certifie_Justifiee_Defaut.Defaut)
+                    if (aRT_Generateur_Thermodynamique.Statut_Fonctionnement_Continu == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Par_Defaut)
                     {
                         aData_Generateur_Thermodynamique.LRcontmin = m_LRContMin_Elec_Default;
                         aData_Generateur_Thermodynamique.CCP_LRcontmin = m_CCP_LRContMin_Elec_Default;
@@ -356,7 +356,7 @@ namespace RT2012.Prepro_RT
                             aRT_Generateur_Thermodynamique.CCP_LRcontmin * m_CcpLRContMin_Correction;
                     }
                     else if (aRT_Generateur_Thermodynamique.Statut_Fonctionnement_Continu ==
-                             E_Valeur_Certifie_Justifiee_Defaut.Certifiee)
+                             E_Valeur_Certifie_Justifiee_Defaut.Valeur_Certifiee)
                     {
                         aData_Generateur_Thermodynamique.LRcontmin = aRT_Generateur_Thermodynamique.LRcontmin;
                         aData_Generateur_Thermodynamique.CCP_LRcontmin = aRT_Generateur_Thermodynamique.CCP_LRcontmin;
@@ -372,17 +372,17 @@ namespace RT2012.Prepro_RT
             // its status is default and the mode is none of the three listed boiler modes, Taux is
             // left unchanged. Murale and Autre take the ECS default, and only Collective takes the
             // cooling default.
-            if (aRT_Generateur_Thermodynamique.Statut_Taux == E_Valeur_Certifie_Justifiee_Defaut.Defaut)
+            if (aRT_Generateur_Thermodynamique.Statut_Taux == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Par_Defaut)
             {
-                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ChaudiereMurale ||
-                    aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ChaudiereAutre)
+                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage ||
+                    aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
                     aData_Generateur_Thermodynamique.Taux = m_Taux_ChEcs_Default;
-                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ChaudiereCollective)
+                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Refroidissement)
                     aData_Generateur_Thermodynamique.Taux = m_Taux_Fr_Default;
             }
             else if (aRT_Generateur_Thermodynamique.Statut_Taux == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
                 aData_Generateur_Thermodynamique.Taux = aRT_Generateur_Thermodynamique.Taux * m_Taux_Correction;
-            else if (aRT_Generateur_Thermodynamique.Statut_Taux == E_Valeur_Certifie_Justifiee_Defaut.Certifiee)
+            else if (aRT_Generateur_Thermodynamique.Statut_Taux == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Certifiee)
                 aData_Generateur_Thermodynamique.Taux = aRT_Generateur_Thermodynamique.Taux;
             else
                 throw new InputDataException(
@@ -411,7 +411,7 @@ namespace RT2012.Prepro_RT
                         aRT_Generateur_Thermodynamique, "LRcontmin, CCP_LRcontmin, Pabs, Taux");
                 }
             }
-            else if (aRT_Generateur_Thermodynamique.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Calcul)
+            else if (aRT_Generateur_Thermodynamique.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
             {
                 // In calculated mode the auxiliary share Taux is capped at 0.1, so 0.12 is
                 // rejected while 0.1 is accepted.
@@ -426,7 +426,7 @@ namespace RT2012.Prepro_RT
             // Si on fait un calcul défaut alors la machine est forcément en marche continue
             if (aRT_Generateur_Thermodynamique.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
                 aData_Generateur_Thermodynamique.Fonctionnement_Compresseur =
-                    E_Fonctionnement_Compresseur.Marche_continue;
+                    E_Fonctionnement_Compresseur.Fonctionnement_mode_continu_compresseur;
             else
                 aData_Generateur_Thermodynamique.Fonctionnement_Compresseur =
                     aRT_Generateur_Thermodynamique.Fonctionnement_Compresseur;
@@ -437,19 +437,19 @@ namespace RT2012.Prepro_RT
             // Dfou0 is only set for the wall and collective boiler modes with one of the four
             // listed emitter types, and for the other boiler mode. Any other combination leaves
             // Dfou0 at its prior value.
-            if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ChaudiereMurale ||
-                aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ChaudiereCollective)
+            if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage ||
+                aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Refroidissement)
             {
-                if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Radiateur_non_TBT)
+                if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Radiateurs_et_plafonds_chauffants_ou_rafraichissant_d_inertie_moyenne)
                     aData_Generateur_Thermodynamique.Dfou0 = 32.0;
-                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.PlanchChaufRafEf)
+                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Plancher_et_plafond_chauffant_ou_rafraichissant_integres_au_bati_inertie_forte)
                     aData_Generateur_Thermodynamique.Dfou0 = 19.0;
-                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Plancher)
+                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Plancher_et_plafond_chauffant_ou_rafraichissant_integres_au_bati_inertie_forte)
                     aData_Generateur_Thermodynamique.Dfou0 = 6.0;
-                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Radiant)
+                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Radiateurs_et_plafonds_chauffants_ou_rafraichissant_d_inertie_moyenne)
                     aData_Generateur_Thermodynamique.Dfou0 = 2.0;
             }
-            else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ChaudiereAutre)
+            else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
                 aData_Generateur_Thermodynamique.Dfou0 = 26.0;
         }
     }

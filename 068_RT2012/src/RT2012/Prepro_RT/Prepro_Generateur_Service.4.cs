@@ -43,7 +43,7 @@ namespace RT2012.Prepro_RT
             // matrix dimensions are taken from their lengths (5 × 5 here).
             InitializeMatriceCOMETHData(aRT_Generateur_Thermodynamique, lCOMETH_Data_Generateur_Thermodynamique);
 
-            if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Oui_Mesure)
+            if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Val_Perf_Certifiee_ou_Mesuree)
             {
 
                 // The pivot [1,3] must be non-zero because every default-filled cell is a multiple
@@ -88,7 +88,7 @@ namespace RT2012.Prepro_RT
                 // from a penalised pivot therefore inherit the reduction.
                 AppliqueCorrectionSiNonCertifie(lCOMETH_Data_Generateur_Thermodynamique.Matrice_Performances, aRT_Generateur_Thermodynamique);
             }
-            else if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Non_Defaut)
+            else if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Aucune_Val_Per_Certifiee_ou_Mesuree)
             {
                 if (aRT_Generateur_Thermodynamique.Val_Pabs != 0)
                 {
@@ -102,7 +102,7 @@ namespace RT2012.Prepro_RT
                     throw new InputDataException("La valeur 'pivot' de la matrice  des puissances absorbées à pleine charge est nulle", aRT_Generateur_Thermodynamique);
                 }
 
-                if (aRT_Generateur_Thermodynamique.Statut_Val_Pivot == RT_Valeur_Declaree_Defaut.Oui_Arrete)
+                if (aRT_Generateur_Thermodynamique.Statut_Val_Pivot == RT_Valeur_Declaree_Defaut.Valeur_Declaree)
                 {
                     if (aRT_Generateur_Thermodynamique.Val_Cop == 0)
                     {
@@ -199,7 +199,7 @@ namespace RT2012.Prepro_RT
             lCOMETH_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Chauffage = (COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_Chauffage)Create_Generateur_Thermodynamique(aT_Data_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Chauffage);
             lCOMETH_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Refroidissement = (COMETH.COMETH_Data_Generateur_Thermodynamique_Elec_Refroidissement)Create_Generateur_Thermodynamique(aT_Data_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Refroidissement);
 
-            lCOMETH_Generateur_Thermodynamique_Reversible.Id_type = aT_Data_Generateur_Thermodynamique_Reversible.Cat_Gen;
+            lCOMETH_Generateur_Thermodynamique_Reversible.Id_type = (RT2012.Extensions.E_Generateur)aT_Data_Generateur_Thermodynamique_Reversible.Cat_Gen;
             // The downstream fluid is taken from the heating sub-generator, so
             // Create_Generateur_Thermodynamique must already have produced it.
             lCOMETH_Generateur_Thermodynamique_Reversible.Id_Fl_Aval = lCOMETH_Generateur_Thermodynamique_Reversible.Generateur_Thermo_Chauffage.Id_Fl_Aval;
@@ -230,18 +230,18 @@ namespace RT2012.Prepro_RT
 
             // Machine_Thermo_Eau is required for a water-loop category and forbidden for every
             // other category. The check runs both ways.
-            if (aT_Data_Generateur_Thermodynamique_Reversible.Cat_Gen == E_Generateur.Gen_Th_Reversible_Eau_Boucle_Eau)
+            if (aT_Data_Generateur_Thermodynamique_Reversible.Cat_Gen == E_Cat_Gen_Thermo_Elec_Rev.Pac_Sour_Boucle_Eau)
             {
-                if (aT_Data_Generateur_Thermodynamique_Reversible.Sys_Thermo != E_Systeme_Thermodynamique_Electrique_Reversible.Machine_Thermo_Eau)
+                if (aT_Data_Generateur_Thermodynamique_Reversible.Sys_Thermo != E_Systeme_Thermodynamique_Electrique_Reversible.Machine_eau_de_boucle_air)
                 {
-                    throw new InputDataException("Dans le cas d'un générateur thermodynamique sur boucle d'eau, le type de système thermodynamique doit être " + ((int)E_Systeme_Thermodynamique_Electrique_Reversible.Machine_Thermo_Eau) + " > Machine réversible eau de boucle/air.", aT_Data_Generateur_Thermodynamique_Reversible);
+                    throw new InputDataException("Dans le cas d'un générateur thermodynamique sur boucle d'eau, le type de système thermodynamique doit être " + ((int)E_Systeme_Thermodynamique_Electrique_Reversible.Machine_eau_de_boucle_air) + " > Machine réversible eau de boucle/air.", aT_Data_Generateur_Thermodynamique_Reversible);
                 }
             }
             else
             {
-                if (aT_Data_Generateur_Thermodynamique_Reversible.Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Machine_Thermo_Eau)
+                if (aT_Data_Generateur_Thermodynamique_Reversible.Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Machine_eau_de_boucle_air)
                 {
-                    throw new InputDataException("Le générateur n'est pas sur boucle d'eau, le type de système thermodynamique ne peut donc pas être " + ((int)E_Systeme_Thermodynamique_Electrique_Reversible.Machine_Thermo_Eau) + " > Machine réversible eau de boucle/air.", aT_Data_Generateur_Thermodynamique_Reversible);
+                    throw new InputDataException("Le générateur n'est pas sur boucle d'eau, le type de système thermodynamique ne peut donc pas être " + ((int)E_Systeme_Thermodynamique_Electrique_Reversible.Machine_eau_de_boucle_air) + " > Machine réversible eau de boucle/air.", aT_Data_Generateur_Thermodynamique_Reversible);
                 }
             }
 
@@ -261,7 +261,7 @@ namespace RT2012.Prepro_RT
             aCOMETH_Data_Generateur_Thermodynamique.Matrice_Performances = new double[lNbTempAval, lNbTempAmont];
             aCOMETH_Data_Generateur_Thermodynamique.Matrice_Puissance_Absorbee_Pleine_Charge = new double[lNbTempAval, lNbTempAmont];
 
-            if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Oui_Mesure)
+            if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Val_Perf_Certifiee_ou_Mesuree)
             {
                 // Dimensions are checked only for measured data. In default mode the declared
                 // matrices are never read.
@@ -295,7 +295,7 @@ namespace RT2012.Prepro_RT
         {
             aData_Generateur_Thermodynamique.Index = aRT_Generateur_Thermodynamique.Index;
             aData_Generateur_Thermodynamique.Name = aRT_Generateur_Thermodynamique.Name;
-            aData_Generateur_Thermodynamique.Id_type = E_Generateur.Chauffage_Absorption_Gaz;
+            aData_Generateur_Thermodynamique.Id_type = E_Generateur.PAC_A_Absorption;
             aData_Generateur_Thermodynamique.Id_En_Gen = RT_Types_Energies.Gaz;
             aData_Generateur_Thermodynamique.Id_Fl_Amont = aRT_Generateur_Thermodynamique.Id_Fl_Amont;
             aData_Generateur_Thermodynamique.Id_Source_Amont = aRT_Generateur_Thermodynamique.Id_Source_Amont;
@@ -317,32 +317,32 @@ namespace RT2012.Prepro_RT
 
             // A non-declared burner defaults to A_barrette_a_condensation. That choice later
             // forces LRcontmin and CCP_LRcontmin to 1.
-            if (aRT_Generateur_Thermodynamique.Statut_Bruleur == RT_Valeur_Declaree_Defaut.Non_Default)
-                aData_Generateur_Thermodynamique.Fonctionnement_Bruleur = E_Fonctionnement_Bruleur.A_barrette_a_condensation;
+            if (aRT_Generateur_Thermodynamique.Statut_Bruleur == RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
+                aData_Generateur_Thermodynamique.Fonctionnement_Bruleur = E_Fonctionnement_Bruleur.Fonctionnement_cycles_marche_arret_bruleur;
             else
                 aData_Generateur_Thermodynamique.Fonctionnement_Bruleur = aRT_Generateur_Thermodynamique.Fonctionnement_Bruleur;
 
             // The flue-gas exchanger flag is set only for water heating and ECS. In air mode it
             // keeps its prior value.
-            if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage_Mode_eau || aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
+            if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage || aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
             {
-                if (aRT_Generateur_Thermodynamique.Statut_Echangeur == RT_Valeur_Declaree_Defaut.Non_Default)
+                if (aRT_Generateur_Thermodynamique.Statut_Echangeur == RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
                     aData_Generateur_Thermodynamique.EchangeurEauFumees = false;
                 else
                     aData_Generateur_Thermodynamique.EchangeurEauFumees = (aRT_Generateur_Thermodynamique.Echangeur_Eau_Ch_Fumee == RT_Oui_Non.Oui) ? true : false;
             }
 
-            if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage_Mode_eau
-                || aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage_Mode_air)
+            if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage
+                || aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Refroidissement)
             {
                 // Emitter types not listed here leave Dfou0 unchanged.
-                if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Ventilo_Convecteur_Eau_Chaude)
+                if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.VCV_plafonds_chauffants_ou_rafraichissant_d_inertie_faible)
                     aData_Generateur_Thermodynamique.Dfou0 = 32;
-                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Ventilo_Convecteur_Electrique)
+                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.VCV_plafonds_chauffants_ou_rafraichissant_d_inertie_faible)
                     aData_Generateur_Thermodynamique.Dfou0 = 19;
-                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Plancher_ou_combles_Electrique)
+                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Plancher_et_plafond_chauffant_ou_rafraichissant_integres_au_bati_inertie_forte)
                     aData_Generateur_Thermodynamique.Dfou0 = 6;
-                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Plancher_ou_combles_Eau_Chaude)
+                else if (aRT_Generateur_Thermodynamique.Typo_Emetteur == E_Emetteur.Plancher_et_plafond_chauffant_ou_rafraichissant_integres_au_bati_inertie_forte)
                     aData_Generateur_Thermodynamique.Dfou0 = 2;
             }
             else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
@@ -350,23 +350,23 @@ namespace RT2012.Prepro_RT
                 aData_Generateur_Thermodynamique.Dfou0 = 26;
             }
 
-            if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage_Mode_eau)
+            if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage)
             {
-                if (aRT_Generateur_Thermodynamique.Sys_Thermo_Abso_Ch == E_Systeme_Thermodynamique_Absorption_Chauffage.Simple_Effet_ou_Adsorption || aRT_Generateur_Thermodynamique.Sys_Thermo_Abso_Ch == E_Systeme_Thermodynamique_Absorption_Chauffage.Double_Effet)
+                if (aRT_Generateur_Thermodynamique.Sys_Thermo_Abso_Ch == E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_classique || aRT_Generateur_Thermodynamique.Sys_Thermo_Abso_Ch == E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_haute_temperature)
                     aData_Generateur_Thermodynamique.Deq = 0.5;
                 else
                     aData_Generateur_Thermodynamique.Deq = 1.3;
             }
-            else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage_Mode_air)
+            else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Refroidissement)
             {
-                if (aRT_Generateur_Thermodynamique.Sys_Thermo_Abso_Fr == E_Systeme_Thermodynamique_Absorption_Refroidissement.Simple_Effet_ou_Adsorption)
+                if (aRT_Generateur_Thermodynamique.Sys_Thermo_Abso_Fr == E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_air_eau)
                     aData_Generateur_Thermodynamique.Deq = 0.5;
                 else
                     aData_Generateur_Thermodynamique.Deq = 1.5;
             }
             else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
             {
-                if (aRT_Generateur_Thermodynamique.Sys_Thermo_Abso_Ecs == E_Systeme_Thermodynamique_Absorption_Ecs.Simple_Effet_ou_Adsorption)
+                if (aRT_Generateur_Thermodynamique.Sys_Thermo_Abso_Ecs == E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_air_eau_haute_temperature)
                     aData_Generateur_Thermodynamique.Deq = 2.1;
                 else
                     aData_Generateur_Thermodynamique.Deq = 2.9;
@@ -375,29 +375,29 @@ namespace RT2012.Prepro_RT
             // Default data is penalised by adding 0.1 to LRcontmin, removing 10% from
             // CCP_LRcontmin, and adding 10% to Paux0 and Pertes_40deg. For example, an LRcontmin
             // of 0.3 becomes 0.4 and a Paux0 of 50 becomes 55.
-            if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Default)
+            if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Par_Defaut)
             {
                 aData_Generateur_Thermodynamique.LRcontmin = aRT_Generateur_Thermodynamique.LRcontmin + 0.1;
                 aData_Generateur_Thermodynamique.CCP_LRcontmin = aRT_Generateur_Thermodynamique.CCP_LRcontmin * 0.9;
                 aData_Generateur_Thermodynamique.Paux0 = aRT_Generateur_Thermodynamique.Paux0 * 1.1;
                 aData_Generateur_Thermodynamique.Pertes_40deg = aRT_Generateur_Thermodynamique.Pertes_40deg * 1.1;
             }
-            else if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.non_justifie)
+            else if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Par_Defaut)
             {
                 // This test reads the burner from the input, not the defaulted value stored in the
                 // target.
-                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage_Mode_eau)
+                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage)
                 {
-                    if (aRT_Generateur_Thermodynamique.Fonctionnement_Bruleur == E_Fonctionnement_Bruleur.A_barrette_a_condensation)
+                    if (aRT_Generateur_Thermodynamique.Fonctionnement_Bruleur == E_Fonctionnement_Bruleur.Fonctionnement_cycles_marche_arret_bruleur)
                         aData_Generateur_Thermodynamique.LRcontmin = 1;
                     else
                         aData_Generateur_Thermodynamique.LRcontmin = 0.7;
 
                     aData_Generateur_Thermodynamique.CCP_LRcontmin = 0.9;
                 }
-                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage_Mode_air)
+                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Refroidissement)
                 {
-                    if (aRT_Generateur_Thermodynamique.Fonctionnement_Bruleur == E_Fonctionnement_Bruleur.A_barrette_a_condensation)
+                    if (aRT_Generateur_Thermodynamique.Fonctionnement_Bruleur == E_Fonctionnement_Bruleur.Fonctionnement_cycles_marche_arret_bruleur)
                         aData_Generateur_Thermodynamique.LRcontmin = 1;
                     else
                         aData_Generateur_Thermodynamique.LRcontmin = 0.7;
@@ -405,7 +405,7 @@ namespace RT2012.Prepro_RT
                 }
                 else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
                 {
-                    if (aRT_Generateur_Thermodynamique.Fonctionnement_Bruleur == E_Fonctionnement_Bruleur.A_barrette_a_condensation)
+                    if (aRT_Generateur_Thermodynamique.Fonctionnement_Bruleur == E_Fonctionnement_Bruleur.Fonctionnement_cycles_marche_arret_bruleur)
                         aData_Generateur_Thermodynamique.LRcontmin = 1;
                     else
                         aData_Generateur_Thermodynamique.LRcontmin = 0.65;
@@ -416,7 +416,7 @@ namespace RT2012.Prepro_RT
             // This runs last and overrides every value set above whenever the effective burner is
             // A_barrette_a_condensation. Any penalty applied to LRcontmin or CCP_LRcontmin is
             // replaced by 1.
-            if (aData_Generateur_Thermodynamique.Fonctionnement_Bruleur == E_Fonctionnement_Bruleur.A_barrette_a_condensation)
+            if (aData_Generateur_Thermodynamique.Fonctionnement_Bruleur == E_Fonctionnement_Bruleur.Fonctionnement_cycles_marche_arret_bruleur)
             {
                 aData_Generateur_Thermodynamique.LRcontmin = 1;
                 aData_Generateur_Thermodynamique.CCP_LRcontmin = 1;

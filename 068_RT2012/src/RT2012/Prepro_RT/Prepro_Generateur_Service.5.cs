@@ -35,7 +35,7 @@ namespace RT2012.Prepro_RT
                 // and the generator is returned without them.
                 switch (aRT_Generateur_Thermodynamique.Sys_Thermo_Abso_Ch)
                 {
-                    case E_Systeme_Thermodynamique_Absorption_Chauffage.Systeme1:
+                    case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_classique:
                         lGene.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage;
                         lGene.Id_Fl_Aval = E_Id_Fluide.Eau;
                         lGene.Theta_Max_Av = aRT_Generateur_Thermodynamique.Theta_Max_Av;
@@ -85,7 +85,7 @@ namespace RT2012.Prepro_RT
                         // builder returned, because no scaling is applied here.
                         lGene.Pn_Gen = lGene.Matrice_Puissance_Absorbee_Pleine_Charge[2, 3] * lGene.Matrice_Performances[2, 3];
                         break;
-                    case E_Systeme_Thermodynamique_Absorption_Chauffage.Systeme2:
+                    case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_haute_temperature:
                         lGene.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage;
                         lGene.Id_Fl_Aval = E_Id_Fluide.Eau;
                         lGene.Theta_Max_Av = aRT_Generateur_Thermodynamique.Theta_Max_Av;
@@ -121,7 +121,7 @@ namespace RT2012.Prepro_RT
                         lGene.Pabs_Nom = lGene.Matrice_Puissance_Absorbee_Pleine_Charge[2, 3];
                         lGene.Pn_Gen = lGene.Matrice_Puissance_Absorbee_Pleine_Charge[2, 3] * lGene.Matrice_Performances[2, 3];
                         break;
-                    case E_Systeme_Thermodynamique_Absorption_Chauffage.Systeme3:
+                    case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_glycolee_eau_classique:
                         lGene.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage;
                         lGene.Id_Fl_Aval = E_Id_Fluide.Eau;
                         lGene.Theta_Max_Av = aRT_Generateur_Thermodynamique.Theta_Max_Av;
@@ -157,7 +157,7 @@ namespace RT2012.Prepro_RT
                         lGene.Pabs_Nom = lGene.Matrice_Puissance_Absorbee_Pleine_Charge[2, 0];
                         lGene.Pn_Gen = lGene.Matrice_Puissance_Absorbee_Pleine_Charge[2, 0] * lGene.Matrice_Performances[2, 0];
                         break;
-                    case E_Systeme_Thermodynamique_Absorption_Chauffage.Systeme4:
+                    case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_glycolee_eau_haute_temperature:
                         lGene.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage;
                         lGene.Id_Fl_Aval = E_Id_Fluide.Eau;
                         lGene.Theta_Max_Av = aRT_Generateur_Thermodynamique.Theta_Max_Av;
@@ -193,7 +193,7 @@ namespace RT2012.Prepro_RT
                         lGene.Pabs_Nom = lGene.Matrice_Puissance_Absorbee_Pleine_Charge[2, 0];
                         lGene.Pn_Gen = lGene.Matrice_Puissance_Absorbee_Pleine_Charge[2, 0] * lGene.Matrice_Performances[2, 0];
                         break;
-                    case E_Systeme_Thermodynamique_Absorption_Chauffage.Systeme5:
+                    case E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_eau:
                         // This is set before the builder call below so that water/water uses 1.65
                         // instead of the default 1.51. Because lCoef_Cor_30 is local to this
                         // branch, other generators are not affected.
@@ -255,7 +255,7 @@ namespace RT2012.Prepro_RT
                 // matrices.
                 switch (aRT_Generateur_Thermodynamique.Sys_Thermo_Abso_Ecs)
                 {
-                    case E_Systeme_Thermodynamique_Absorption_Ecs.Systeme1:
+                    case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_air_eau_haute_temperature:
                         lGene.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
                         lGene.Id_Fl_Aval = E_Id_Fluide.Eau;
                         lGene.Theta_Max_Av = aRT_Generateur_Thermodynamique.Theta_Max_Av;
@@ -294,7 +294,7 @@ namespace RT2012.Prepro_RT
                         lGene.Pabs_Nom = lGene.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3];
                         lGene.Pn_Gen = lGene.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * lGene.Matrice_Performances[4, 3];
                         break;
-                    case E_Systeme_Thermodynamique_Absorption_Ecs.Systeme2:
+                    case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_eau_glycolee_eau_haute_temperature:
                         lGene.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
                         lGene.Id_Fl_Aval = E_Id_Fluide.Eau;
                         lGene.Theta_Max_Av = aRT_Generateur_Thermodynamique.Theta_Max_Av;
@@ -330,7 +330,7 @@ namespace RT2012.Prepro_RT
                         lGene.Pabs_Nom = lGene.Matrice_Puissance_Absorbee_Pleine_Charge[4, 0];
                         lGene.Pn_Gen = lGene.Matrice_Puissance_Absorbee_Pleine_Charge[4, 0] * lGene.Matrice_Performances[4, 0];
                         break;
-                    case E_Systeme_Thermodynamique_Absorption_Ecs.Systeme3:
+                    case E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_eau_eau:
                         lGene.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
                         lGene.Id_Fl_Aval = E_Id_Fluide.Eau;
                         lGene.Theta_Max_Av = aRT_Generateur_Thermodynamique.Theta_Max_Av;
@@ -400,7 +400,7 @@ namespace RT2012.Prepro_RT
                     // Cooling Systeme1 uses a 5x5 grid. Rows are downstream temperatures (4 to 26
                     // °C) and columns are upstream temperatures (5 to 45 °C). The pivot is cell
                     // [1, 3].
-                    case E_Systeme_Thermodynamique_Absorption_Refroidissement.Systeme1:
+                    case E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_air_eau:
                         {
                             // These coefficients exist only in this block. Systeme2 declares its
                             // own values under some of the same names.
@@ -414,7 +414,7 @@ namespace RT2012.Prepro_RT
                             double lCoef_Paux_Man_LRe_20 = 1.0;
                             double lCoef_Paux_Man_LRe_30 = 1.0;
                             double lCoef_Paux_Man_LRe_32 = 1.0;
-                            lGene.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Rafraichissement;
+                            lGene.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Refroidissement;
                             lGene.Id_Fl_Aval = E_Id_Fluide.Eau;
                             lGene.Val_Temp_Amont = new[] { 5, 15, 25, 35, 45.0 }; //°C
                             lGene.Val_Temp_Aval = new[] { 4, 9.5, 15, 20.5, 26.0 }; //°C
@@ -426,7 +426,7 @@ namespace RT2012.Prepro_RT
                             // A Statut_Donnee that is neither certified nor non-certified skips
                             // both branches. The pivot then stays at whatever the matrices held,
                             // and the fill below works from it.
-                            if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Valeur_Certifiee)
+                            if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Val_Perf_Certifiee_ou_Mesuree)
                             {
                                 // The pivot must be non-zero. The whole fill cascade multiplies
                                 // outward from it, so a zero pivot would turn every derived cell
@@ -459,11 +459,11 @@ namespace RT2012.Prepro_RT
                                 Applique_Correction_SiNon_Certifie_Gene_Thermo_Abso(lGene.Matrice_Performances, aRT_Generateur_Thermodynamique, 0.9);
                                 Applique_Correction_SiNon_Certifie_Gene_Thermo_Abso(lGene.Matrice_Puissance_Auxi_Pleine_Charge, aRT_Generateur_Thermodynamique, 1.1);
                             }
-                            else if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Valeur_non_certifiee)
+                            else if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Aucune_Val_Per_Certifiee_ou_Mesuree)
                             {
                                 // The upper bound on performance depends on the cycle.
                                 // Eff_une_seule caps it at 0.7; any other cycle caps it at 1.
-                                if (aRT_Generateur_Thermodynamique.Cycle_Fr == E_Cycle_Fr.Eff_une_seule)
+                                if (aRT_Generateur_Thermodynamique.Cycle_Fr == E_Cycle_Fr.machine_a_cycle_simple_effet_ou_GAX)
                                     lCoef_EER_20 = 0.7;
                                 else
                                     lCoef_EER_20 = 1;
@@ -596,7 +596,7 @@ namespace RT2012.Prepro_RT
                         break;
                     // Cooling Systeme2 shares the downstream axis with Systeme1, but its upstream
                     // axis runs from 2.5 to 42.5 °C. The pivot is still [1, 3].
-                    case E_Systeme_Thermodynamique_Absorption_Refroidissement.Systeme2:
+                    case E_Systeme_Thermodynamique_Absorption_Refroidissement.Refroidisseurs_eau_eau:
                         {
                             // These values override the outer block for this system only. For
                             // example, lCoef_EER_15 is 0.95 here and 0.9 in Systeme1.
@@ -620,7 +620,7 @@ namespace RT2012.Prepro_RT
                             double lCoef_Paux_Man_LRe_20 = 1;
                             double lCoef_Paux_Man_LRe_30 = 1;
                             double lCoef_Paux_Man_LRe_35 = 1;
-                            lGene.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Rafraichissement;
+                            lGene.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Refroidissement;
                             lGene.Id_Fl_Aval = E_Id_Fluide.Eau;
                             lGene.Val_Temp_Amont = new[] { 2.5, 12.5, 22.5, 32.5, 42.5 }; //°C
                             lGene.Val_Temp_Aval = new[] { 4, 9.5, 15, 20.5, 26.0 }; //°C
@@ -630,7 +630,7 @@ namespace RT2012.Prepro_RT
                             // The certified and non-certified branches match Systeme1 line for
                             // line. The two systems differ only in their axes and in how the
                             // performance matrix is filled.
-                            if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Valeur_Certifiee)
+                            if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Val_Perf_Certifiee_ou_Mesuree)
                             {
                                 if (aRT_Generateur_Thermodynamique.Pabs[1, 3] != 0)
                                     lGene.Pabs_Nom = aRT_Generateur_Thermodynamique.Pabs[1, 3] * 1000; //Converti en W
@@ -652,9 +652,9 @@ namespace RT2012.Prepro_RT
                                 Applique_Correction_SiNon_Certifie_Gene_Thermo_Abso(lGene.Matrice_Performances, aRT_Generateur_Thermodynamique, 0.9);
                                 Applique_Correction_SiNon_Certifie_Gene_Thermo_Abso(lGene.Matrice_Puissance_Auxi_Pleine_Charge, aRT_Generateur_Thermodynamique, 1.1);
                             }
-                            else if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Valeur_non_certifiee)
+                            else if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Aucune_Val_Per_Certifiee_ou_Mesuree)
                             {
-                                if (aRT_Generateur_Thermodynamique.Cycle_Fr == E_Cycle_Fr.Eff_une_seule)
+                                if (aRT_Generateur_Thermodynamique.Cycle_Fr == E_Cycle_Fr.machine_a_cycle_simple_effet_ou_GAX)
                                     lCoef_EER_20 = 0.7;
                                 else
                                     lCoef_EER_20 = 1;

@@ -24,11 +24,11 @@ namespace RT2012.Prepro_RT
         {
             // The declared Rdt_Comp is a percentage, so it is divided by 100 before the factor is
             // applied. Example for a standard boiler: 92 becomes 0.92 * 0.95 = 0.874.
-            if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Certifiee)
+            if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Certifiee)
             {
-                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chaudiere_Standard)
+                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage)
                     aData_Generateur_Thermodynamique.Rdt_Comp = aRT_Generateur_Thermodynamique.Rdt_Comp / 100.0 * 0.95;
-                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chaudiere_Condensation)
+                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Refroidissement)
                 {
                     // A condensing boiler with a flue-gas water exchanger gets an affine
                     // correction: 0.90 becomes 0.90 * 1.1 - 0.12 = 0.87.
@@ -37,7 +37,7 @@ namespace RT2012.Prepro_RT
                     else
                         aData_Generateur_Thermodynamique.Rdt_Comp = aRT_Generateur_Thermodynamique.Rdt_Comp / 100.0 * 1.1 - 0.12;
                 }
-                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chaudiere_Basse_Temperature)
+                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
                 {
                     if (!aData_Generateur_Thermodynamique.EchangeurEauFumees)
                         aData_Generateur_Thermodynamique.Rdt_Comp = aRT_Generateur_Thermodynamique.Rdt_Comp / 100.0 * 0.9;
@@ -50,7 +50,7 @@ namespace RT2012.Prepro_RT
             // Rdt_Comp unchanged.
             if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
             {
-                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chaudiere_Condensation)
+                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Refroidissement)
                 {
                     // Val_Temp_Aval must be non-empty here, because Max() throws on an empty
                     // array. Example: a highest downstream temperature of 45 gives 1.1 - 0.003 *
@@ -60,11 +60,11 @@ namespace RT2012.Prepro_RT
                     else
                         aData_Generateur_Thermodynamique.Rdt_Comp = 1.1 - 0.003 * (aData_Generateur_Thermodynamique.Val_Temp_Aval.Max() + 5);
                 }
-                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chaudiere_Standard)
+                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage)
                 {
                     aData_Generateur_Thermodynamique.Rdt_Comp = 0.8;
                 }
-                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chaudiere_Basse_Temperature)
+                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
                 {
                     if (!aData_Generateur_Thermodynamique.EchangeurEauFumees)
                         aData_Generateur_Thermodynamique.Rdt_Comp = 0.8;
@@ -78,7 +78,7 @@ namespace RT2012.Prepro_RT
             // above the upper bound.
             if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
             {
-                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chaudiere_Condensation)
+                if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Refroidissement)
                 {
                     // Example: a Pn_Gen of 210000 lies halfway between 20000 and 400000. That
                     // gives Paux0 = 30 + 0.5 * 270 = 165 and Pertes_40deg = 900 + 0.5 * 4600 =
@@ -97,7 +97,7 @@ namespace RT2012.Prepro_RT
                     else
                         aData_Generateur_Thermodynamique.Pertes_40deg = 5500.0;
                 }
-                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chaudiere_Basse_Temperature)
+                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
                 {
                     if (aData_Generateur_Thermodynamique.Pn_Gen < 20000.0)
                         aData_Generateur_Thermodynamique.Paux0 = 30.0;
@@ -117,7 +117,7 @@ namespace RT2012.Prepro_RT
                     // the losses raised by 10%. This multiply must stay after the interpolation.
                     aData_Generateur_Thermodynamique.Pertes_40deg *= 1.1;
                 }
-                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chaudiere_Standard)
+                else if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage)
                 {
                     // A standard boiler uses a steeper curve capped at 200000. Its losses start
                     // rising from 10000, while its auxiliary power starts rising from 20000.
@@ -161,7 +161,7 @@ namespace RT2012.Prepro_RT
             aCOMETH_Data_Generateur_Thermodynamique.Matrice_Puissance_Absorbee_Pleine_Charge = new double[aNbTempAval, aNbTempAmont];
             aCOMETH_Data_Generateur_Thermodynamique.Matrice_Puissance_Auxi_Pleine_Charge = new double[aNbTempAval, aNbTempAmont];
 
-            if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Oui)
+            if (aRT_Generateur_Thermodynamique.Statut_Donnee == E_Existe_Valeur_Certifiee.Val_Perf_Certifiee_ou_Mesuree)
             {
                 if (aRT_Generateur_Thermodynamique.GUE.GetLength(0) != aNbTempAval)
                     throw new InputDataException("La matrice des performances doit avoir " + aNbTempAval.ToString() + " lignes pour cette machine. Cf. Méthode Section 6.22",
@@ -247,9 +247,9 @@ namespace RT2012.Prepro_RT
             aData_Generateur_Thermo_Abso_Gaz.Idpriorite_Ch = aRT_Data_Generateur_Thermodynamique_Reversible.Idpriorite_Ch;
             aData_Generateur_Thermo_Abso_Gaz.Idpriorite_Fr = aRT_Data_Generateur_Thermodynamique_Reversible.Idpriorite_Fr;
             aData_Generateur_Thermo_Abso_Gaz.Id_Groupe = aRT_Data_Generateur_Thermodynamique_Reversible.Id_Groupe;
-            aData_Generateur_Thermo_Abso_Gaz.Id_En_Gen = RT_Types_Energies.AUCUN;
+            aData_Generateur_Thermo_Abso_Gaz.Id_En_Gen = RT_Types_Energies.Gaz;
             aData_Generateur_Thermo_Abso_Gaz.Pn_Gen = 0.0;
-            aData_Generateur_Thermo_Abso_Gaz.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Autre;
+            aData_Generateur_Thermo_Abso_Gaz.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement;
 
             // The wrapper keeps two downstream temperatures: the first cooling value and the last
             // heating value. This relies on the Nb_Temp_Aval of the heating sub-generator matching
@@ -279,9 +279,9 @@ namespace RT2012.Prepro_RT
             RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible lData_Gene_Abso = aRt_Data_Generateur as RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible;
             if (lData_Gene_Abso != null)
             {
-                if (lData_Gene_Abso.Statut_Bruleur == RT_Valeur_Declaree_Defaut.Declaree)
+                if (lData_Gene_Abso.Statut_Bruleur == RT_Valeur_Declaree_Defaut.Valeur_Declaree)
                 {
-                    if (lData_Gene_Abso.Fonctionnement_Bruleur == E_Fonctionnement_Bruleur.Modulante)
+                    if (lData_Gene_Abso.Fonctionnement_Bruleur == E_Fonctionnement_Bruleur.Fonctionnement_mode_continu_bruleur_ou_cycles_marche_arret)
                     {
                         if (lData_Gene_Abso.Statut_Autres_Donnees != E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
                         {
@@ -301,10 +301,10 @@ namespace RT2012.Prepro_RT
                 RT_Data_Generateur_Thermodynamique_Elec_NonReversible lData_Gene_Elec = aRt_Data_Generateur as RT_Data_Generateur_Thermodynamique_Elec_NonReversible;
                 if (lData_Gene_Elec != null)
                 {
-                    if (lData_Gene_Elec.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Declaree)
+                    if (lData_Gene_Elec.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Valeur_Declaree)
                     {
 
-                        if (lData_Gene_Elec.Fonctionnement_Compresseur == E_Fonctionnement_Compresseur.Modulante)
+                        if (lData_Gene_Elec.Fonctionnement_Compresseur == E_Fonctionnement_Compresseur.Fonctionnement_mode_continu_compresseur)
                         {
                             if (lData_Gene_Elec.Statut_Fonctionnement_Continu != E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
                             {

@@ -50,7 +50,7 @@ namespace RT2012.Prepro_RT
                 // An extension type must be registered with the extensions manager; an object that
                 // implements the interface but whose exact runtime type is not in the dictionary
                 // is rejected rather than silently passed through.
-                if (ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypesDataBoucleSolaireProdCAD().ContainsKey(aRT_Data_Generateur.GetType()))
+                if (Extensions.ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypesDataBoucleSolaireProdCAD().ContainsKey(aRT_Data_Generateur.GetType()))
                 {
                     return Create_Generateur_Boucle_Solaire_Extension(
                     aRT_Data_Generateur as IRT_Data_Boucle_Solaire,
@@ -67,7 +67,7 @@ namespace RT2012.Prepro_RT
                 // Registered source-tank extensions that also carry a solar loop are built with
                 // the loop; the others are already engine data and are returned as they are, with
                 // no copy or conversion.
-                if (ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypesDataSourceBallon().ContainsKey(aRT_Data_Generateur.GetType()))
+                if (Extensions.ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypesDataSourceBallon().ContainsKey(aRT_Data_Generateur.GetType()))
                 {
                     if (aRT_Data_Generateur is IRT_Data_Boucle_Solaire)
                     {
@@ -161,7 +161,7 @@ namespace RT2012.Prepro_RT
             {
                 // Registered instantaneous-generator extensions are handed to the engine
                 // unchanged.
-                if (ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypesDataGenerateurInstantane().ContainsKey(aRT_Data_Generateur.GetType()))
+                if (Extensions.ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypesDataGenerateurInstantane().ContainsKey(aRT_Data_Generateur.GetType()))
                     return aRT_Data_Generateur as NORBEMEX_Data_Generateur;
                 else
                     throw new NotAKnownExtension(aRT_Data_Generateur.GetType());
@@ -172,7 +172,7 @@ namespace RT2012.Prepro_RT
             {
                 // Registered backup source-tank extensions are likewise returned unchanged, while
                 // unregistered ones raise an error.
-                if (ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypesDataSourceBallonAppoint().ContainsKey(aRT_Data_Generateur.GetType()))
+                if (Extensions.ExtensionsManager.Pool_ExtensionsManager.ExtensionsManager.ObtientTypesDataSourceBallonAppoint().ContainsKey(aRT_Data_Generateur.GetType()))
                     return aRT_Data_Generateur as NORBEMEX_Data_Generateur;
                 else
                     throw new NotAKnownExtension(aRT_Data_Generateur.GetType());
@@ -210,7 +210,7 @@ namespace RT2012.Prepro_RT
             // 8000 W.
             data_gen_instant.Pn_Gen = aRT_Data_Generateur_Poele_Insert.Pngen * 1000;
             data_gen_instant.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage;
-            data_gen_instant.Id_type = E_Generateur.Radiateur_gaz_bois;
+            data_gen_instant.Id_type = E_Generateur.Poele_a_bois;
             data_gen_instant.Id_Fl_Aval = E_Id_Fluide.Eau; 
             data_gen_instant.Nb_Temp_Aval = 2;
             // These wide bounds, from 1000 down to absolute zero, put no limit on the downstream
@@ -230,7 +230,7 @@ namespace RT2012.Prepro_RT
 
             // A stove with no wood fuel type is rejected and named in the message, because no
             // default fuel is assumed.
-            if (aRT_Data_Generateur_Poele_Insert.TypeCombustibleBois == RT2012.Extensions.Enums.RT_TypesCombustiblesBois.sansObjet)
+            if (aRT_Data_Generateur_Poele_Insert.TypeCombustibleBois == RT2012.Entree.Gen.RT_TypesCombustiblesBois.sansObjet)
             {
                 throw new InputDataException(
                     "Poêle à bois (" + aRT_Data_Generateur_Poele_Insert.Name + "): le type de combustible bois n'est pas défini.", aRT_Data_Generateur_Poele_Insert);
@@ -314,13 +314,13 @@ namespace RT2012.Prepro_RT
         private double Get_PCSI_Gaz(RT2012.Entree.Gen.E_Combustible_Gaz aGaz)
         {
             // PCSI donné par l'arrêté tarifaire 2012
-            if(aGaz == E_Combustible_Gaz.Gaz_Naturel)
+            if(aGaz == RT2012.Entree.Gen.E_Combustible_Gaz.Gaz_naturel)
             {
                 // This is the gross-to-net calorific value ratio for natural gas, so 1 kWh on a
                 // net basis equals 1.11 kWh on a gross basis.
                 return 1.11;
             }
-            else if(aGaz == E_Combustible_Gaz.GPL)
+            else if(aGaz == RT2012.Entree.Gen.E_Combustible_Gaz.GPL)
             {
                 return 1.09;
             }
@@ -342,15 +342,15 @@ namespace RT2012.Prepro_RT
         {
             // This loss multiplier depends only on how the combustion generator is ventilated: 0.5
             // for mechanical, 0.75 for natural local, and 1 for sealed units.
-            if(aVentilation == E_Ventilation_Generateur_Combustion.Ventilation_Mecanique)
+            if(aVentilation == E_Ventilation_Generateur_Combustion.Presence_de_ventilation)
             {
                 return 0.500;
             }
-            else if (aVentilation == E_Ventilation_Generateur_Combustion.Naturelle_Locale)
+            else if (aVentilation == E_Ventilation_Generateur_Combustion.Absence_de_ventilateur)
             {
                 return 0.750;
             }
-            else if(aVentilation == E_Ventilation_Generateur_Combustion.Etanche)
+            else if(aVentilation == E_Ventilation_Generateur_Combustion.Clapet)
             {
                 return 1;
             }

@@ -49,7 +49,7 @@ namespace RT2012.Prepro_RT
             // %. Column 1 holds the efficiency at each point, and the first point is always 0.
             switch (aRT_Data_Onduleur.Type_CourbeRend)
             {
-                case E_choix_Courbe_Rend.Levy:
+                case E_choix_Courbe_Rend.AucuneInfo:
                     aOnduleur.Rend_Onduleur[0, 0] = 0;
                     aOnduleur.Rend_Onduleur[1, 0] = 0.05;
                     aOnduleur.Rend_Onduleur[2, 0] = 0.1;
@@ -66,7 +66,7 @@ namespace RT2012.Prepro_RT
                     aOnduleur.Rend_Onduleur[5, 1] = 0.9;
                     aOnduleur.Rend_Onduleur[6, 1] = 0.9;
                     break;
-                case E_choix_Courbe_Rend.Germain:
+                case E_choix_Courbe_Rend.RendementEuro:
                     aOnduleur.Rend_Onduleur[0, 0] = 0;
                     aOnduleur.Rend_Onduleur[1, 0] = 0.05;
                     aOnduleur.Rend_Onduleur[2, 0] = 0.1;
@@ -85,7 +85,7 @@ namespace RT2012.Prepro_RT
                     aOnduleur.Rend_Onduleur[5, 1] = aRT_Data_Onduleur.n_EU;
                     aOnduleur.Rend_Onduleur[6, 1] = aRT_Data_Onduleur.n_EU;
                     break;
-                case E_choix_Courbe_Rend.CalculInterne:
+                case E_choix_Courbe_Rend.CourbeRendement:
                     aOnduleur.Rend_Onduleur[0, 0] = 0;
                     aOnduleur.Rend_Onduleur[1, 0] = 0.05;
                     aOnduleur.Rend_Onduleur[2, 0] = 0.1;
@@ -151,7 +151,7 @@ namespace RT2012.Prepro_RT
         {
             // Aeration is converted only in the two consumption modes. In every other mode the
             // method adds nothing to the group.
-            if (a_Mode == E_Mode_de_calcul.BBIO_Conso || a_Mode == E_Mode_de_calcul.RT_REF_Conso)
+            if (a_Mode == E_Mode_de_calcul.CalculC || a_Mode == E_Mode_de_calcul.CalculE_Hiver)
             {
                 double heureEnSecondes = 3600.0;
                 foreach (RT_Data_Aeration aAeration in a_RT_Data_Groupe.Aeration_Collection)
@@ -218,10 +218,10 @@ namespace RT2012.Prepro_RT
             double heureEnSecondes = 3600.0;
             switch (a_Mode)
             {
-                case E_Mode_de_calcul.BBIO_Dim:
-                case E_Mode_de_calcul.RT_REF_Dim:
-                case E_Mode_de_calcul.BBIOBASE_Dim:
-                case E_Mode_de_calcul.BBIOBASE_Conso:
+                case E_Mode_de_calcul.CalculB:
+                case E_Mode_de_calcul.CalculE_Ete:
+                case E_Mode_de_calcul.CalculE_CE1:
+                case E_Mode_de_calcul.CalculD:
                     // Calcul des débits de pointes hygieniques
                     double[] aVal = new double[2];
 
@@ -249,9 +249,9 @@ namespace RT2012.Prepro_RT
                     ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduit_Rep);
                     ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduit_Souf);
                     break;
-                case E_Mode_de_calcul.BBIO_Conso:
-                case E_Mode_de_calcul.RT_REF_Conso:
-                case E_Mode_de_calcul.Dimensionement_CR:
+                case E_Mode_de_calcul.CalculC:
+                case E_Mode_de_calcul.CalculE_Hiver:
+                case E_Mode_de_calcul.CalculD_CE1:
                     // Calcul des débits de pointes hygieniques
                     double[] aValeur = new double[2];
                     // Leakage coefficients per tightness class, converted from per-thousand values
@@ -287,11 +287,11 @@ namespace RT2012.Prepro_RT
 
                             bool isCTA_CDA = false;
                             bool isCTA = false;
-                            isCTA_CDA = (aVentilMeca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_CDA);
-                            isCTA = (aVentilMeca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA);
+                            isCTA_CDA = (aVentilMeca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAC);
+                            isCTA = (aVentilMeca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAV);
 
                             double aFacteurRegulationVentMeca;
-                            if (aBoucheConduit.Type_Regul_Non_Res == E_Type_Regulation_Ventilation_Non_Residentiel.Autre)
+                            if (aBoucheConduit.Type_Regul_Non_Res == E_Type_Regulation_Ventilation_Non_Residentiel.Dispositif_ATec_ou_equivalent)
                                 aFacteurRegulationVentMeca = aBoucheConduit.Cndbnr_Value;
                             else
                                 aFacteurRegulationVentMeca = aTypeRegulationVentilation[(int)aBoucheConduit.Type_Regul_Non_Res];
@@ -299,13 +299,13 @@ namespace RT2012.Prepro_RT
                             // A constant-flow unit accepts only the GT_Automatisme regulation.
                             // Then, on the next lines, any CTA or CTA_CDA overrides the regulation
                             // factor to 1, even one that was just entered as Autre.
-                            if (isCTA_CDA && aBoucheConduit.Type_Regul_Non_Res != E_Type_Regulation_Ventilation_Non_Residentiel.GT_Automatisme)
+                            if (isCTA_CDA && aBoucheConduit.Type_Regul_Non_Res != E_Type_Regulation_Ventilation_Non_Residentiel.Aucune_regulation_des_debits)
                                 throw new InputDataException("Une centrale de traitement d'air à débit d'air constant ne peut avoir une régulation de débit", aBoucheConduit, "Type_Regul_Non_Res");
                             if (isCTA_CDA || isCTA)
                                 aFacteurRegulationVentMeca = 1;
 
                             double aFacteurEtancheiteReseau;
-                            if (aBoucheConduit.Cdep == E_Ventil_Deperdition.Autre)
+                            if (aBoucheConduit.Cdep == E_Ventil_Deperdition.Composant_ATec_ou_equivalent)
                                 aFacteurEtancheiteReseau = aBoucheConduit.Cdep_Value;
                             else
                                 aFacteurEtancheiteReseau = aFactEtancheitéEnvelope[(int)aBoucheConduit.Cdep];
@@ -313,8 +313,8 @@ namespace RT2012.Prepro_RT
                             E_Classe_Etancheite aClasseEtancheite;
                             // In the sensitivity study "Cep_RT2012_debut_profil", every class
                             // other than C is forced to B before the leakage lookup.
-                            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Cep_RT2012_debut_profil && aBoucheConduit.Classe_Etancheite != E_Classe_Etancheite.C)
-                                aClasseEtancheite = E_Classe_Etancheite.B;
+                            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ventilation_Classe_B && aBoucheConduit.Classe_Etancheite != E_Classe_Etancheite.Classe_C)
+                                aClasseEtancheite = E_Classe_Etancheite.Classe_B;
                             else
                                 aClasseEtancheite = aBoucheConduit.Classe_Etancheite;
 
@@ -323,7 +323,7 @@ namespace RT2012.Prepro_RT
                             double aFuitesDeterministes = aFuitesDet[(int)aClasseEtancheite];
                             double aExposantFuites = 0.667;
 
-                            if (aBoucheConduit.Type_Bouche_Conduit == E_Type_Bouche.Reprise)
+                            if (aBoucheConduit.Type_Bouche_Conduit == E_Type_Bouche.Repris)
                             {
                                 // Extract outlets cannot carry emitters. Any emitter on an extract
                                 // outlet is rejected before anything is added to the group.
@@ -397,24 +397,24 @@ namespace RT2012.Prepro_RT
                                     {
                                         // One emitter can produce a hot entry, a cold entry and a
                                         // local fan, each independently.
-                                        if (aEmetteur.Is_emetteur_chaud == RT_Oui_Non.Tous_Oui)
+                                        if (aEmetteur.Is_emetteur_chaud == RT_Oui_Non.Oui)
                                         {
                                             // A new converter is built for each emitter. The
                                             // sensitivity type is always passed as Undefined,
                                             // whatever the current study type.
-                                            COMETH.COMETH_Data_Emetteur_Chaud aEmetChaud_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
+                                            COMETH.COMETH_Data_Emetteur_Chaud aEmetChaud_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                                             aEmetChaud_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetChaud_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
                                             ((List<COMETH.COMETH_Data_Emetteur_Chaud>)aData_Groupe.Emetteur_Chaud_Collection).Add(aEmetChaud_ComethEntry);
                                         }
-                                        if (aEmetteur.Is_emetteur_froid == RT_Oui_Non.Tous_Oui)
+                                        if (aEmetteur.Is_emetteur_froid == RT_Oui_Non.Oui)
                                         {
-                                            COMETH.COMETH_Data_Emetteur_Froid aEmetFroid_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Froid(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
+                                            COMETH.COMETH_Data_Emetteur_Froid aEmetFroid_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Froid(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                                             aEmetFroid_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetFroid_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
                                             ((List<COMETH.COMETH_Data_Emetteur_Froid>)aData_Groupe.Emetteur_Froid_Collection).Add(aEmetFroid_ComethEntry);
                                         }
-                                        if (aEmetteur.Gest_vcv != E_Type_Gestion_Temperature_Ventilation.Inactif)
+                                        if (aEmetteur.Gest_vcv != E_Gestion_Ventilation.Pas_De_Ventilateur)
                                         {
                                             ((List<COMETH.COMETH_Data_Ventilateur_Local>)aData_Groupe.Ventilateur_Local_Collection).Add(Convert_Data_Ventilateur_Local(aEmetteur));
                                         }
@@ -440,7 +440,7 @@ namespace RT2012.Prepro_RT
                         // calcule de la somme des debits des bouche de reprise et de soufflage
                         foreach (RT_Data_Bouche_Conduit aBoucheConduit in aRT_Groupe.Bouche_Conduit_Collection)
                         {
-                            if (aBoucheConduit.Type_Bouche_Conduit == E_Type_Bouche.Reprise)
+                            if (aBoucheConduit.Type_Bouche_Conduit == E_Type_Bouche.Repris)
                                 aQvRepPointeTotal += aBoucheConduit.Qv_rep_pointe;
                             if (aBoucheConduit.Type_Bouche_Conduit == E_Type_Bouche.Soufflage)
                                 aQvSoufPointeTotal += aBoucheConduit.Qv_souf_pointe;
@@ -454,21 +454,21 @@ namespace RT2012.Prepro_RT
                             // IndexOutOfRangeException.
                             double aDureeUtilisationGrandDebit = aCa_qv_DGD[(int)aBoucheConduit.Type_Regul_Res];
                             double aFacteur_Valeur_Deperdition;
-                            if (aBoucheConduit.Cdep == E_Ventil_Deperdition.Autre)
+                            if (aBoucheConduit.Cdep == E_Ventil_Deperdition.Composant_ATec_ou_equivalent)
                                 aFacteur_Valeur_Deperdition = aBoucheConduit.Cdep_Value;
                             else
                                 aFacteur_Valeur_Deperdition = aFactEtancheitéEnvelope[(int)aBoucheConduit.Cdep];
 
                             E_Classe_Etancheite aClasseEtancheite;
-                            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Cep_RT2012_debut_profil && aBoucheConduit.Classe_Etancheite != E_Classe_Etancheite.C)
-                                aClasseEtancheite = E_Classe_Etancheite.B;
+                            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ventilation_Classe_B && aBoucheConduit.Classe_Etancheite != E_Classe_Etancheite.Classe_C)
+                                aClasseEtancheite = E_Classe_Etancheite.Classe_B;
                             else
                                 aClasseEtancheite = aBoucheConduit.Classe_Etancheite;
 
                             double aFuitesDet_class = aFuitesDet[(int)aClasseEtancheite];
                             double aExponentFuites = 0.667;
 
-                            if (aBoucheConduit.Type_Bouche_Conduit == E_Type_Bouche.Reprise)
+                            if (aBoucheConduit.Type_Bouche_Conduit == E_Type_Bouche.Repris)
                             {
                                 if (aBoucheConduit.Emetteur_Collection.Count != 0)
                                     throw new InputDataException("Une batterie de chaud ou de froid ne peut être connectée à une bouche de reprise", aBoucheConduit);
@@ -545,21 +545,21 @@ namespace RT2012.Prepro_RT
                                 {
                                     foreach (RT_Data_Emetteur aEmetteur in aBoucheConduit.Emetteur_Collection)
                                     {
-                                        if (aEmetteur.Is_emetteur_chaud == RT_Oui_Non.Tous_Oui)
+                                        if (aEmetteur.Is_emetteur_chaud == RT_Oui_Non.Oui)
                                         {
-                                            COMETH.COMETH_Data_Emetteur_Chaud aEmetChaud_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
+                                            COMETH.COMETH_Data_Emetteur_Chaud aEmetChaud_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                                             aEmetChaud_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetChaud_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
                                             ((List<COMETH.COMETH_Data_Emetteur_Chaud>)aData_Groupe.Emetteur_Chaud_Collection).Add(aEmetChaud_ComethEntry);
                                         }
-                                        if (aEmetteur.Is_emetteur_froid == RT_Oui_Non.Tous_Oui)
+                                        if (aEmetteur.Is_emetteur_froid == RT_Oui_Non.Oui)
                                         {
-                                            COMETH.COMETH_Data_Emetteur_Froid aEmetFroid_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Froid(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Undefined);
+                                            COMETH.COMETH_Data_Emetteur_Froid aEmetFroid_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Froid(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                                             aEmetFroid_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetFroid_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
                                             ((List<COMETH.COMETH_Data_Emetteur_Froid>)aData_Groupe.Emetteur_Froid_Collection).Add(aEmetFroid_ComethEntry);
                                         }
-                                        if (aEmetteur.Gest_vcv != E_Type_Gestion_Temperature_Ventilation.Inactif)
+                                        if (aEmetteur.Gest_vcv != E_Gestion_Ventilation.Pas_De_Ventilateur)
                                         {
                                             ((List<COMETH.COMETH_Data_Ventilateur_Local>)aData_Groupe.Ventilateur_Local_Collection).Add(Convert_Data_Ventilateur_Local(aEmetteur));
                                         }
@@ -582,7 +582,7 @@ namespace RT2012.Prepro_RT
             // All outlets of the group are marked as not linked to cooling only for a CE1 group
             // that is not air-conditioned. This loop also covers outlets added to the collection
             // before this call.
-            if (aRT_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1 && aRT_Groupe.Is_Climatise == RT_Oui_Non.False)
+            if (aRT_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1 && aRT_Groupe.Is_Climatise == RT_Oui_Non.Non)
             {
                 IsRelie_Clim = false;
             }

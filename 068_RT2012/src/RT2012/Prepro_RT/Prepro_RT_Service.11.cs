@@ -45,7 +45,7 @@ namespace RT2012.Prepro_RT
             result.Qv_air_int = (a_RT_Data_Brasseur_Air.Qv_air_max + a_RT_Data_Brasseur_Air.Qv_air_min) / 2.0;
             // A fan can only be activated in a Ce1 group that is not air-conditioned.
             result.Is_activable = a_RT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1 && a_RT_Data_Groupe.Is_Climatise == RT_Oui_Non.Non;
-            if (a_RT_Data_Brasseur_Air.Mode_gestion_brasseur == E_Mode_gestion_brasseur.Forfaitaire)
+            if (a_RT_Data_Brasseur_Air.Mode_gestion_brasseur == E_Mode_gestion_brasseur.Gestion_manuelle)
             {
                 // Both branches set the same values, so Us currently has no effect in the
                 // Forfaitaire mode.
@@ -61,7 +61,7 @@ namespace RT2012.Prepro_RT
                 }
                 result.DTheta_op3 = 1.0;
             }
-            else if (a_RT_Data_Brasseur_Air.Mode_gestion_brasseur == E_Mode_gestion_brasseur.Par_Thermostat)
+            else if (a_RT_Data_Brasseur_Air.Mode_gestion_brasseur == E_Mode_gestion_brasseur.Gestion_automatique_thermostats)
             {
                 // Par_Thermostat and Auto read the first three entries of their arrays, so each
                 // array needs at least three values.
@@ -69,7 +69,7 @@ namespace RT2012.Prepro_RT
                 result.DTheta_op2 = a_RT_Data_Brasseur_Air.Delta_theta_op_auto_thermostat[1];
                 result.DTheta_op3 = a_RT_Data_Brasseur_Air.Delta_theta_op_auto_thermostat[2];
             }
-            else if (a_RT_Data_Brasseur_Air.Mode_gestion_brasseur == E_Mode_gestion_brasseur.Auto)
+            else if (a_RT_Data_Brasseur_Air.Mode_gestion_brasseur == E_Mode_gestion_brasseur.Gestion_toute_automatique)
             {
                 result.DTheta_op1 = a_RT_Data_Brasseur_Air.Delta_theta_op_auto[0];
                 result.DTheta_op2 = a_RT_Data_Brasseur_Air.Delta_theta_op_auto[1];
@@ -89,7 +89,7 @@ namespace RT2012.Prepro_RT
         internal COMETH_Data_Zone Convert_Data_EA(RT_Data_Zone aRT_Data_Zone, COMETH_Data_Zone aZone, Typologie_Base aTypologie)
         {
             double ld_Hauteur_Moyenne = aZone.Hauteur_Moyenne;
-            var la_Ecrantegraphique = E_Ecrantage.Sans_Masque;
+            var la_Ecrantegraphique = E_Ecrantage.Ouvert;
 
             // A zone taller than 3 m gets inlets at two heights, unless GetIHeberg returns 1 for
             // the typology. Otherwise it falls back to a single height.
@@ -121,9 +121,9 @@ namespace RT2012.Prepro_RT
 
                         foreach (RT_Data_Entree_Air lEntree_Air in lRT_DataGroupe.Entree_Air_Collection)
                         {
-                            if (lEntree_Air.Type_entree_air == E_Type_entree_air.Fixe)
+                            if (lEntree_Air.Type_entree_air == E_Type_entree_air.Entree_air_fixe)
                                 lEntree_Air_Fixe.Add(lEntree_Air);
-                            else if (lEntree_Air.Type_entree_air == E_Type_entree_air.Autoreglable)
+                            else if (lEntree_Air.Type_entree_air == E_Type_entree_air.Entree_air_Autoreglable)
                                 lEntree_Air_AutoReg.Add(lEntree_Air);
                         }
                         //Les entrées d'air fixe
@@ -175,7 +175,7 @@ namespace RT2012.Prepro_RT
                             ld_Rf_Module_f += lEntree_Air.R_f * lEntree_Air.Module_1;
                             // This test is never true here, because this list only holds
                             // self-adjusting inlets. A zero Module_1 is not rejected on this path.
-                            if (lEntree_Air.Type_entree_air == E_Type_entree_air.Fixe)
+                            if (lEntree_Air.Type_entree_air == E_Type_entree_air.Entree_air_fixe)
                                 if (lEntree_Air.Module == 0)
                                     throw (new InputDataException("Le module de l'entrée d'air ne peut pas être nul.", lEntree_Air, "Module"));
                         }
@@ -221,9 +221,9 @@ namespace RT2012.Prepro_RT
 
                         foreach (RT_Data_Entree_Air lEntree_Air in lRT_DataGroupe.Entree_Air_Collection)
                         {
-                            if (lEntree_Air.Type_entree_air == E_Type_entree_air.Fixe)
+                            if (lEntree_Air.Type_entree_air == E_Type_entree_air.Entree_air_fixe)
                                 lEntree_Air_Fixe.Add(lEntree_Air);
-                            if (lEntree_Air.Type_entree_air == E_Type_entree_air.Autoreglable)
+                            if (lEntree_Air.Type_entree_air == E_Type_entree_air.Entree_air_Autoreglable)
                                 lEntree_Air_AutoReg.Add(lEntree_Air);
                         }
                         //Les entrées d'air fixe
@@ -297,7 +297,7 @@ namespace RT2012.Prepro_RT
             E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
             double ld_Hauteur_Moyenne = aZone.Hauteur_Moyenne;
-            var la_Ecrantegraphique = E_Ecrantage.Sans_Masque;
+            var la_Ecrantegraphique = E_Ecrantage.Ouvert;
 
             // Cas 1 ou 3 niveaux. Le calcul du Cp se fait à la mi HSP
             double[] ld_Hauteur = new double[2];
@@ -323,8 +323,8 @@ namespace RT2012.Prepro_RT
                 //Tous les sujets ont une perméabilité saisie soit pour les groupes,
                 //soit par défaut au niveau de la zone
 
-                if (lRT_DataGroupe.Permeabilite.Valeur_Saisie_Defaut_Q4PaSurf != RT_Valeur_Saisie_Defaut.par_defaut ||
-                    aTypologie.Usage == RT_Usage.Logement || aTypologie.Usage == RT_Usage.Bureaux)
+                if (lRT_DataGroupe.Permeabilite.Valeur_Saisie_Defaut_Q4PaSurf != RT_Valeur_Saisie_Defaut.Valeur_Par_Defaut ||
+                    aTypologie.Usage == RT_Usage.Maison_individuelle || aTypologie.Usage == RT_Usage.Bureaux)
                     ld_Permeabilite = lRT_DataGroupe.Permeabilite.Q4PaSurf;
                 else
                     ld_Permeabilite = aTypologie.Q4PaSurf_Defaut();
@@ -332,18 +332,18 @@ namespace RT2012.Prepro_RT
                 double ldTemp_permeabilite;
                 // Sensitivity studies replace the leakage: fixed 0.2 or 0.6 for the matching
                 // usage, or half the value for other usages under the proportion rule.
-                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Loi_Thermique_Taux_Inoccupation &&
-                    aRT_Data_Zone.Usage == RT_Usage.Logement)
+                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_MI &&
+                    aRT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
                 {
                     ldTemp_permeabilite = 0.2;
                 }
-                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Loi_Thermique_Chauffagiste_Ventilation &&
+                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_LC &&
                     aRT_Data_Zone.Usage == RT_Usage.Bureaux)
                 {
                     ldTemp_permeabilite = 0.6;
                 }
-                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Loi_Thermique_Regle_De_Proportion &&
-                    aRT_Data_Zone.Usage != RT_Usage.Bureaux && aRT_Data_Zone.Usage != RT_Usage.Logement)
+                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Permea_Tertiaire &&
+                    aRT_Data_Zone.Usage != RT_Usage.Bureaux && aRT_Data_Zone.Usage != RT_Usage.Maison_individuelle)
                 {
                     ldTemp_permeabilite = 0.5 * ld_Permeabilite;
                 }
@@ -449,19 +449,19 @@ namespace RT2012.Prepro_RT
             {
                 // The regulation calculation modes ignore the input ventilation and use a fixed
                 // BBIO exchanger with efficiency 0.5.
-                case E_Mode_de_calcul.Calcul_massif_RT:
-                case E_Mode_de_calcul.Calcul_horaire_massif_RT:
-                case E_Mode_de_calcul.Calcul_parametrique_RT:
-                case E_Mode_de_calcul.Calcul_horaire_parametrique_RT:
+                case E_Mode_de_calcul.CalculB:
+                case E_Mode_de_calcul.CalculE_Ete:
+                case E_Mode_de_calcul.CalculE_CE1:
+                case E_Mode_de_calcul.CalculD:
                     {
                         result = new COMETH_Data_Echangeur_BBIO();
                         ((COMETH_Data_Echangeur_BBIO)result).Index = 1;
                         ((COMETH_Data_Echangeur_BBIO)result).Epsilon = 0.5;
                         break;
                     }
-                case E_Mode_de_calcul.Eco_Design:
-                case E_Mode_de_calcul.Eco_Design_horaire:
-                case E_Mode_de_calcul.Eco_Design_parametrique:
+                case E_Mode_de_calcul.CalculC:
+                case E_Mode_de_calcul.CalculE_Hiver:
+                case E_Mode_de_calcul.CalculD_CE1:
                 {
 
                     result = Convert_Data_Ventilation_Mecanique_reel(a_RT_Data_Ven_Meca, aTypologie_Base, a_Mode,

@@ -34,7 +34,7 @@ namespace RT2012.Prepro_RT
             // Stays null when the ventilation type matches none of the four branches, so callers
             // can receive null.
             COMETH_Data_Ventilation_Mecanique VMeca = null;
-            if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VmcSF_autoreglable_adapte)
+            if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VMC_Simple_Flux)
             {
                 VMeca = new COMETH_Data_VMC_Simple_Flux();
                 #region Indexes
@@ -178,7 +178,7 @@ namespace RT2012.Prepro_RT
                 VMeca.Pvent_rafnoc_souf = a_RT_Data_Ven_Meca.Pvent_rafnoc_souf;
 
             }
-            else if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VmcDF_echangeur_Hr)
+            else if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VMC_Double_Flux)
             {
                 VMeca = new COMETH_Data_VMC_Double_Flux();
                 #region Indexes
@@ -192,16 +192,16 @@ namespace RT2012.Prepro_RT
                 double[] CorrScop = { 0.8, 0.9, 1 };
                 ((COMETH_Data_VMC_Double_Flux)VMeca).Epsilon = a_RT_Data_Ven_Meca.Epsilon * CorrScop[(int)a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur];
                 // Without a certificate, the already corrected efficiency is also capped at 0.5.
-                if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Sans_certificat)
+                if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Declaree)
                 {
                     double vRendement_Econo = 0.5; // Valeur à utiliser selon la méthode de calcul Th-BCE 2012 Annexe 7 §4 point (2)
                     ((COMETH_Data_VMC_Double_Flux)VMeca).Epsilon = STD.Min(((COMETH_Data_VMC_Double_Flux)VMeca).Epsilon, vRendement_Econo);
                 }
                 // The sensitivity study scales the efficiency after the cap, so an uncertified
                 // exchanger can reach 0.575.
-                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Ventilation_double_flux_avec_rendement_echangeur_plus_15_pc)
+                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ventilation_Amelio)
                     ((COMETH_Data_VMC_Double_Flux)VMeca).Epsilon *= 1.15;
-                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Ventilation_doublur_flux_avec_rendement_echangeur_moins_15_pc)
+                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ventilation_Penal)
                     ((COMETH_Data_VMC_Double_Flux)VMeca).Epsilon *= 0.85;
                 // Final clamp to 1. Example: 0.9 × 1 × 1.15 = 1.035, which becomes 1.
                 if (((COMETH_Data_VMC_Double_Flux)VMeca).Epsilon > 1)
@@ -237,7 +237,7 @@ namespace RT2012.Prepro_RT
                 #region Humidification estivale
                 // Summer humidification data is copied only in Moteur_reel_Sensibilite mode. In
                 // every other mode, humidification is forced off.
-                if (a_Mode == E_Mode_de_calcul.Moteur_reel_Sensibilite)
+                if (a_Mode == E_Mode_de_calcul.CalculD)
                 {
 
                     ((COMETH_Data_VMC_Double_Flux)VMeca).Type_Humidification_Ete = a_RT_Data_Ven_Meca.Type_Humidification_Ete;
@@ -251,7 +251,7 @@ namespace RT2012.Prepro_RT
                 }
                 else
                 {
-                    ((COMETH_Data_VMC_Double_Flux)VMeca).Type_Humidification_Ete = E_Type_Humidification_Ete.Sans_Humidification;
+                    ((COMETH_Data_VMC_Double_Flux)VMeca).Type_Humidification_Ete = E_Type_Humidification_Ete.Aucun_Humidificateur_Ete;
                 }
                 #endregion
                 #region Debit de ventilation en occupation en inoccupation
@@ -295,7 +295,7 @@ namespace RT2012.Prepro_RT
                 VMeca.Pvent_rafnoc_souf = a_RT_Data_Ven_Meca.Pvent_rafnoc_souf;
 
             }
-            else if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.DAC)
+            else if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAC)
             {
                 // Vérification dans le sens du préchaud.
                 if (a_RT_Data_Ven_Meca.Is_Prechaud == RT_Oui_Non.Oui
@@ -314,14 +314,14 @@ namespace RT2012.Prepro_RT
                 // 0.5 without a certificate, ±15 % for sensitivity, then clamp to 1.
                 double[] CorrScop = { 0.8, 0.9, 1 };
                 ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).Epsilon = a_RT_Data_Ven_Meca.Epsilon * CorrScop[(int)a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur];
-                if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Sans_certificat)
+                if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Declaree)
                 {
                     double vRendement_Econo = 0.5; // Valeur à utiliser selon la méthode de calcul Th-BCE 2012 Annexe 7 §4 point (2)
                     ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).Epsilon = STD.Min(((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).Epsilon, vRendement_Econo);
                 }
-                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Ventilation_double_flux_avec_rendement_echangeur_plus_15_pc)
+                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ventilation_Amelio)
                     ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).Epsilon *= 1.15;
-                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Ventilation_doublur_flux_avec_rendement_echangeur_moins_15_pc)
+                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ventilation_Penal)
                     ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).Epsilon *= 0.85;
                 if (((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).Epsilon > 1)
                     ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).Epsilon = 1;
@@ -353,7 +353,7 @@ namespace RT2012.Prepro_RT
 
                 // The fresh-air-rate setpoints are ordered only when the rate varies. The values
                 // are copied unchecked in the other modes.
-                if (a_RT_Data_Ven_Meca.Type_CTA_DAC == E_Type_CTA_DAC.Variation_Taux_Neuf)
+                if (a_RT_Data_Ven_Meca.Type_CTA_DAC == E_Type_CTA_DAC.CTA_DAC_Avec_Recyclage)
                 {
                     if (a_RT_Data_Ven_Meca.T_ENC >= a_RT_Data_Ven_Meca.T_ENF)
                         throw new InputDataException("CTA DAC: les températures de consigne de la régulation du taux d'air neuf, T_ENC et T_ENF, doivent être définies telles que T_ENC < T_ENF.",
@@ -379,16 +379,16 @@ namespace RT2012.Prepro_RT
                     // value the new object starts with.
                     switch (a_RT_Data_Ven_Meca.Statut_Regulation_Antigel)
                     {
-                        case Extensions.Interfaces_Extension.Enums.RT_Statut_Regulation_Antigel.Temperature_Limite_haute:
+                        case Extensions.Interfaces_Extension.Enums.RT_Statut_Regulation_Antigel.DefautHabitation:
                             ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).T_sec_h_rep_LIM = 5;
                             break;
-                        case Extensions.Interfaces_Extension.Enums.RT_Statut_Regulation_Antigel.Temperature_Limite_basse:
+                        case Extensions.Interfaces_Extension.Enums.RT_Statut_Regulation_Antigel.DefautRotatif:
                             ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).T_sec_h_rep_LIM = -5;
                             break;
-                        case Extensions.Interfaces_Extension.Enums.RT_Statut_Regulation_Antigel.Temperature_Limite_nulle:
+                        case Extensions.Interfaces_Extension.Enums.RT_Statut_Regulation_Antigel.DefautNonRotatif:
                             ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).T_sec_h_rep_LIM = 0;
                             break;
-                        case Extensions.Interfaces_Extension.Enums.RT_Statut_Regulation_Antigel.Temperature_Definie_utilisateur:
+                        case Extensions.Interfaces_Extension.Enums.RT_Statut_Regulation_Antigel.ValeurConnue:
                             ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).T_sec_h_rep_LIM = a_RT_Data_Ven_Meca.T_sec_h_rep_LIM;
                             break;
                     }
@@ -441,7 +441,7 @@ namespace RT2012.Prepro_RT
                 #region Humidification estivale
                 // In this branch, summer humidification is kept only in Moteur_reel mode, unlike
                 // the double-flux branch which checks Moteur_reel_Sensibilite.
-                if (a_Mode == E_Mode_de_calcul.Moteur_reel)
+                if (a_Mode == E_Mode_de_calcul.CalculD_CE1)
                 {
                     ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).Type_Humidification_Ete = a_RT_Data_Ven_Meca.Type_Humidification_Ete;
                     ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).Theta_i_base = a_RT_Data_Ven_Meca.Theta_i_base;
@@ -454,7 +454,7 @@ namespace RT2012.Prepro_RT
                 }
                 else
                 {
-                    ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).Type_Humidification_Ete = E_Type_Humidification_Ete.Sans_Humidification;
+                    ((COMETH_Data_Centrale_Double_Flux_DAC)VMeca).Type_Humidification_Ete = E_Type_Humidification_Ete.Aucun_Humidificateur_Ete;
                 }
                 #endregion
                 #region Debit de ventilation en occupation en inoccupation
@@ -518,7 +518,7 @@ namespace RT2012.Prepro_RT
                 VMeca.Pvent_rafnoc_souf = a_RT_Data_Ven_Meca.Pvent_rafnoc_souf;
 
             }
-            else if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.DAV)
+            else if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAV)
             {
 
                 // Variable-volume units have no frost protection, so the input must have
@@ -620,7 +620,7 @@ namespace RT2012.Prepro_RT
                 #endregion
 
                 // Any value other than Non enables the night-cooling checks.
-                if (a_RT_Data_Ven_Meca.Is_Rafnoc != RT_Oui_Non.Non)
+                if (a_RT_Data_Ven_Meca.Is_Rafnoc != RT_Type_Rafnoc.Pas_de_Fonction_Rafnoc)
                 {
                     double vQrep = 0;
                     double vQsouf = 0;
@@ -662,8 +662,8 @@ namespace RT2012.Prepro_RT
             }
             // This runs after the branch-specific setup. A supply fan with non-zero power needs a
             // non-zero total supply flow for the same occupancy state.
-            if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VmcDF_echangeur_Hr ||
-            a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.DAC)
+            if (a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VMC_Double_Flux ||
+            a_RT_Data_Ven_Meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAC)
             {
                 // Vérification que la somme des débits de soufflage est non nulle s'il y a une consommation de ventilateur.
                 double vQv_souf_dep_occ = 0;

@@ -111,7 +111,7 @@ namespace RT2012.Prepro_RT
         {
             // The user-defined type needs a positive nominal flow. The check is made before any
             // copying, so nothing is built for invalid input.
-            if (aData_Gestion_Regulation_Distribution.Type_2nd == E_Type_2nd.Defini_par_l_utilisateur && aData_Gestion_Regulation_Distribution.Qnom_Ch <= 0.0) //@@@ comparaison de nombres réels
+            if (aData_Gestion_Regulation_Distribution.Type_2nd == E_Type_2nd.Reseau_Distribution_Hydraulique && aData_Gestion_Regulation_Distribution.Qnom_Ch <= 0.0) //@@@ comparaison de nombres réels
             {
                 throw new InputDataException("Réseau de distribution d'eau de chauffage du groupe: le débit nominal d'eau chaude Qnom_ch (m3/h) a été saisi nul ou négatif.");
             }
@@ -125,7 +125,7 @@ namespace RT2012.Prepro_RT
             lData_Gestion_Regulation_Distribution.Pcirculateur = aData_Gestion_Regulation_Distribution.Pcirculateur_Ch;
 
             //jurry
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.SENSIBILITE_JURY_PERFORMANTIEL_BAT)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Reseau_Distrib_Chauff)
             {
                 lData_Gestion_Regulation_Distribution.Umoyen_Vc = 0;
                 lData_Gestion_Regulation_Distribution.Umoyen_Hvc = 0;
@@ -185,11 +185,11 @@ namespace RT2012.Prepro_RT
             // When the length is left at its default, it is derived from agr_em_e. For
             // Enseignement or Bureau it is 6/80 of it, so 160 gives 12. For any other usage it is
             // 5%, so 160 gives 8.
-            if (a_RT_Data_Dist_Second_ECS.delta_lvc == Entree.Dis.E_Valeur_Defaut_Distribution_Secondaire.Valeur_defaut)
+            if (a_RT_Data_Dist_Second_ECS.delta_lvc == Entree.Dis.E_Valeur_Defaut_Distribution_Secondaire.Valeur_Par_Defaut)
             {
                 switch (aUsage)
                 {
-                    case RT_Usage.Enseignement:
+                    case RT_Usage.Ecole_Primaire:
                     case RT_Usage.Bureaux:
                         {
                             lData_Dist_Second_Chaud.l_vc_2nd_e = 6d * agr_em_e / 80d;
@@ -216,7 +216,7 @@ namespace RT2012.Prepro_RT
             lData_Dist_Second_Chaud.Id_Ballon = a_RT_Data_Dist_Second_ECS.Id_Ballon;
             lData_Dist_Second_Chaud.theta_2nd_e = a_RT_Data_Dist_Second_ECS.theta_2nd_e;
             //jurry
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.SENSIBILITE_JURY_PERFORMANTIEL_GENERATEURS)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Reseau_ECS)
             {
                 lData_Dist_Second_Chaud.l_vc_2nd_e = 0;
                 lData_Dist_Second_Chaud.l_hvc_2nd_e = 0;
@@ -236,7 +236,7 @@ namespace RT2012.Prepro_RT
 
         internal COMETH_Data_Distribution_Groupe_Froid Convert_Data_Distribution_Groupe_Froid(RT_Data_Distribution_Groupe_Froid aData_Gestion_Regulation_Distribution, E_Type_Etude_Sensibilite aType_Etude_Sensibilite)
         {
-            if (aData_Gestion_Regulation_Distribution.Type_2nd == E_Type_2nd.Defini_par_l_utilisateur && aData_Gestion_Regulation_Distribution.Qnom_Fr <= 0d) //@@@ comparaison de nombres réels
+            if (aData_Gestion_Regulation_Distribution.Type_2nd == E_Type_2nd.Reseau_Distribution_Hydraulique && aData_Gestion_Regulation_Distribution.Qnom_Fr <= 0d) //@@@ comparaison de nombres réels
             {
                 throw new InputDataException("Réseau de distribution d'eau de refroidissement du groupe: le débit nominal d'eau froide Qnom_fr (m3/h) a été saisi nul ou négatif.");
             }
@@ -249,7 +249,7 @@ namespace RT2012.Prepro_RT
             lData_Gestion_Regulation_Distribution.Type_2nd = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution.Type_2nd;
             lData_Gestion_Regulation_Distribution.Pcirculateur = aData_Gestion_Regulation_Distribution.Pcirculateur_Fr;
             //jurry
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.SENSIBILITE_JURY_BAT_FRAIS)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Reseau_Distrib_Froid)
             {
                 lData_Gestion_Regulation_Distribution.Umoyen_Vc = 0;
                 lData_Gestion_Regulation_Distribution.Umoyen_Hvc = 0;
@@ -298,9 +298,9 @@ namespace RT2012.Prepro_RT
             lData_Gestion_Regulation_Distribution.Index = aData_Gestion_Regulation_Distribution.Index;
             // A non-transparent primary is sent as user-defined and zeroes its lengths, pump power
             // and U values. The jury study setting is not used in this branch.
-            if (aData_Gestion_Regulation_Distribution.Type_Prim == Extensions.Enums.RT_Type_Prim.Non_Transparent)
+            if (aData_Gestion_Regulation_Distribution.Type_Prim == Extensions.Enums.RT_Type_Prim.Reseau_Distribution_Hydraulique_Sans_Perte)
             {
-                lData_Gestion_Regulation_Distribution.Type_Prim = Extensions.Enums.RT_Type_2nd.Defini_par_l_utilisateur;
+                lData_Gestion_Regulation_Distribution.Type_Prim = Extensions.Enums.RT_Type_2nd.Reseau_Distribution_Hydraulique;
                 lData_Gestion_Regulation_Distribution.Lvc_Prim = 0;
                 lData_Gestion_Regulation_Distribution.Lhvc_Prim = 0;
                 lData_Gestion_Regulation_Distribution.Pcirc_Prim = 0;
@@ -309,12 +309,12 @@ namespace RT2012.Prepro_RT
             }
             else
             {
-                lData_Gestion_Regulation_Distribution.Type_Prim = aData_Gestion_Regulation_Distribution.Type_Prim;
+                lData_Gestion_Regulation_Distribution.Type_Prim = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution.Type_Prim;
                 lData_Gestion_Regulation_Distribution.Lvc_Prim = aData_Gestion_Regulation_Distribution.Lvc_Prim;
                 lData_Gestion_Regulation_Distribution.Lhvc_Prim = aData_Gestion_Regulation_Distribution.Lhvc_Prim;
                 lData_Gestion_Regulation_Distribution.Pcirc_Prim = aData_Gestion_Regulation_Distribution.Pcirc_Prim_Ch;
                 //jurry
-                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.SENSIBILITE_JURY_PERFORMANTIEL_BAT)
+                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Reseau_Distrib_Chauff)
                 {
                     lData_Gestion_Regulation_Distribution.Umoyen_Vc_Prim = 0;
                     lData_Gestion_Regulation_Distribution.Umoyen_Hvc_Prim = 0;
@@ -328,7 +328,7 @@ namespace RT2012.Prepro_RT
 
             // Fonction_Prim is always Primaire_Et_Second and Pcirc_Vc is always 0 for intergroup
             // heating, unlike the 0.5 used for group networks.
-            lData_Gestion_Regulation_Distribution.Fonction_Prim = E_Fonction_Prim.Primaire_Et_Second;
+            lData_Gestion_Regulation_Distribution.Fonction_Prim = E_Fonction_Prim.Reseau_Intergroupe_Chaud;
             lData_Gestion_Regulation_Distribution.Pcirc_Vc = 0.0;
             lData_Gestion_Regulation_Distribution.Id_Et = aData_Gestion_Regulation_Distribution.Id_Et;
             // Modification 13/11/2012 

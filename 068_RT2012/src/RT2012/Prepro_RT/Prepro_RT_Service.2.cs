@@ -40,8 +40,8 @@ namespace RT2012.Prepro_RT
             // Computed once because modes 5 and 6 override specific cells in every usage table
             // below. Each override must run after the base values of its table are written, or the
             // base values would overwrite it.
-            bool aIsMode5Ou6 = aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_5_FORFAITS
-                || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_6_DONNEES_PROPRES_FORFAITS;
+            bool aIsMode5Ou6 = aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD
+                || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD_CE1;
 
             #region VOLET, AUVENT,...
 
@@ -49,7 +49,7 @@ namespace RT2012.Prepro_RT
             // but the second-protection block further down can still run for it.
             switch (a_RT_Data_Baie.Type_PM)
             {
-                case E_Type_PM.SANS:
+                case E_Type_PM.Pas_PM:
                     break;
 
                 // All three kinds share one object type. Only VOLET and AUVENT get their
@@ -57,8 +57,8 @@ namespace RT2012.Prepro_RT
                 // M_Rprot1_Man_Occ and M_Rprot1_Man_Inocc keep whatever the constructor put in
                 // them.
                 case E_Type_PM.Volet:
-                case E_Type_PM.AUVENT:
-                case E_Type_PM.MIXTE_VOLET_AUVENT_MOBILE:
+                case E_Type_PM.Resille_Venitienne:
+                case E_Type_PM.Resille_Store_Volet:
                     COMETH_Data_Protection_Mobile_Autre aVolet = new COMETH_Data_Protection_Mobile_Autre();
                     aVolet.Type_PM = a_RT_Data_Baie.Type_PM;
 
@@ -66,7 +66,7 @@ namespace RT2012.Prepro_RT
                     // in reference values that depend on orientation, location, department and
                     // altitude. The sensitivity factors below apply to either source in the same
                     // way.
-                    if (aSimu.Mode_Calcul_RT != E_Mode_de_calcul.REGL_4_VALEURS_SAISIES)
+                    if (aSimu.Mode_Calcul_RT != E_Mode_de_calcul.CalculE_CE1)
                     {
                         aVolet.Sw1 = a_RT_Data_Baie.Sw1_ap;
                         aVolet.Sw2 = a_RT_Data_Baie.Sw2_ap;
@@ -101,8 +101,8 @@ namespace RT2012.Prepro_RT
                     // Cases that cancel solar gains set all three Sw to 0. ENVELOPPE5_CAS_3 also
                     // zeroes Tli/Tlid next. Because ENVELOPPE5_CAS_3 is the first test in the
                     // chain below, the 1.2/0.8 factors never apply to it.
-                    if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE4_CAS_1_CAS_2
-                        || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE5_CAS_3)
+                    if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ss_Apports_Sol
+                        || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ss_Apports_Sol_Lum)
                     {
                         aVolet.Sw1 = 0;
                         aVolet.Sw2 = 0;
@@ -112,13 +112,13 @@ namespace RT2012.Prepro_RT
                     // These branches are exclusive: a study case gets at most one of zeroing Tl,
                     // raising Sw, lowering Sw, or raising Tl. ENVELOPPE4_CAS_1_CAS_2 is not in
                     // this chain, so its only effect is the Sw zeroing above.
-                    if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE5_CAS_3)
+                    if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ss_Apports_Sol_Lum)
                     {
                         aVolet.Tli = 0;
                         aVolet.Tlid = 0;
                     }
-                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE3_CAS_3
-                        || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE4_CAS_1_CAS_4)
+                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Apport_Sw_Ap_Aug
+                        || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Sw_Baies_Aug)
                     {
                         // Worked example: Sw1 of 0.50 becomes 0.60. Nothing clamps the result, so
                         // a value above about 0.83 passes 1 after scaling.
@@ -126,16 +126,16 @@ namespace RT2012.Prepro_RT
                         aVolet.Sw2 *= 1.2;
                         aVolet.Sw3 *= 1.2;
                     }
-                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE3_CAS_4
-                      || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE4_CAS_2_CAS_3)
+                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Apport_Sw_Ap_Dim
+                      || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Sw_Baies_Dim)
                     {
                         // Worked example: Sw1 of 0.50 becomes 0.40.
                         aVolet.Sw1 *= 0.8;
                         aVolet.Sw2 *= 0.8;
                         aVolet.Sw3 *= 0.8;
                     }
-                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE3_CAS_5
-                      || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE5_CAS_1)
+                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Facteur_Tt_Lum
+                      || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Transm_Lum_Global)
                     {
                         // Only light transmission is scaled here. Worked example: Tli 0.70 becomes
                         // 0.84, with no clamp to 1.
@@ -155,8 +155,8 @@ namespace RT2012.Prepro_RT
 
                     // Mode 4 always uses the exterior horizontal spacer type and ignores the
                     // window's Type_GPM. Other modes map Type_GPM through GetTypeGPM_SE_V.
-                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_4_VALEURS_SAISIES)
-                        aVolet.Type_GPM_SE_V = E_Type_GPM_SE_V.ENTRETOISE_EXTERIEURE_HORIZONTALE;
+                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_CE1)
+                        aVolet.Type_GPM_SE_V = E_Type_GPM_SE_V.Manuel_Non_Motorisee;
                     else
                     {
                         aVolet.Type_GPM_SE_V = GetTypeGPM_SE_V(a_RT_Data_Baie.Type_GPM);
@@ -191,13 +191,13 @@ namespace RT2012.Prepro_RT
                             // Residential, office, education and short-stay health usages share
                             // one table set.
                             case RT_Usage.Bureaux:
-                            case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
-                            case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
-                            case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
+                            case RT_Usage.Ecole_Primaire:
+                            case RT_Usage.Hopital_partie_jour:
+                            case RT_Usage.Hotel_1_2_etoile_partie_jour:
                             case RT_Usage.Residence_Etudiante:
-                            case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
-                            case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
-                            case RT_Usage.LOGEMENT_AUTRES:
+                            case RT_Usage.Occupation_Continue:
+                            case RT_Usage.Residence_medicalisee:
+                            case RT_Usage.Maison_individuelle:
                             case RT_Usage.Residentiel_collectif:
                                 aVolet.M_Rprot1_Man_Occ[0, 0] = 0.15;
                                 aVolet.M_Rprot1_Man_Occ[1, 0] = 0.15;
@@ -328,9 +328,9 @@ namespace RT2012.Prepro_RT
                             // Intensive-use usages. Their shutter table matches the default case
                             // below except for column 2 of the unoccupied table, which is
                             // 0.30/0.70 here and 0.60/0.90 in default.
-                            case RT_Usage.ETABLISSEMENT_RESTAURATION_COLLECTIVE_OU_COMMERCIALE_PLONGEEUR:
-                            case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SOINS_ACTIFS:
-                            case RT_Usage.LABORATOIRE_SANS_STABULATION:
+                            case RT_Usage.Restauration_continue:
+                            case RT_Usage.Hopital_partie_nuit:
+                            case RT_Usage.Industrie_8_18:
                                 aVolet.M_Rprot1_Man_Occ[0, 0] = 0.10;
                                 aVolet.M_Rprot1_Man_Occ[1, 0] = 0.10;
                                 aVolet.M_Rprot1_Man_Occ[2, 0] = 0.10;
@@ -586,7 +586,7 @@ namespace RT2012.Prepro_RT
                             // Nursery schools use a flat 150000 in column 1 and 0.10 in column 3.
                             // The mode 5/6 override of column 3 rewrites the same 0.10, so it
                             // changes nothing there.
-                            case RT_Usage.ETABLISSEMENT_D_ENSEIGNEMENT_MATERNELLE:
+                            case RT_Usage.Creche_garderie_pouponniere:
                                 aVolet.M_Rprot1_Man_Occ[0, 0] = 0.10;
                                 aVolet.M_Rprot1_Man_Occ[1, 0] = 0.10;
                                 aVolet.M_Rprot1_Man_Occ[2, 0] = 0.10;
@@ -711,7 +711,7 @@ namespace RT2012.Prepro_RT
                             // Sports facilities split column 3 by row block: 0.2 for rows 0–7 and
                             // 0.9 for rows 8–15. The mode 5/6 override keeps rows 3 and 7 at 0.2
                             // and lowers rows 11 and 15 to 0.5.
-                            case RT_Usage.ETABLISSEMENT_SPORTIF:
+                            case RT_Usage.Gymnase_Municipal_Privee:
                                 aVolet.M_Rprot1_Man_Occ[0, 0] = 0.10;
                                 aVolet.M_Rprot1_Man_Occ[1, 0] = 0.10;
                                 aVolet.M_Rprot1_Man_Occ[2, 0] = 0.10;
@@ -841,18 +841,18 @@ namespace RT2012.Prepro_RT
                     // Awnings have their own tables. The residential group matches the shutter
                     // tables, but the other usages differ, especially column 1 of the occupied
                     // table, which is 20000–80000 here against 50000–100000 for shutters.
-                    if (a_RT_Data_Baie.Type_PM == E_Type_PM.AUVENT)
+                    if (a_RT_Data_Baie.Type_PM == E_Type_PM.Resille_Venitienne)
                     {
                         switch (aUsage)
                         {
                             case RT_Usage.Bureaux:
-                            case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
-                            case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
-                            case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
+                            case RT_Usage.Ecole_Primaire:
+                            case RT_Usage.Hopital_partie_jour:
+                            case RT_Usage.Hotel_1_2_etoile_partie_jour:
                             case RT_Usage.Residence_Etudiante:
-                            case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
-                            case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
-                            case RT_Usage.LOGEMENT_AUTRES:
+                            case RT_Usage.Occupation_Continue:
+                            case RT_Usage.Residence_medicalisee:
+                            case RT_Usage.Maison_individuelle:
                             case RT_Usage.Residentiel_collectif:
                                 aVolet.M_Rprot1_Man_Occ[0, 0] = 0.15;
                                 aVolet.M_Rprot1_Man_Occ[1, 0] = 0.15;
@@ -975,9 +975,9 @@ namespace RT2012.Prepro_RT
                                 break;
                             // Column 0 in modes 5/6 is set to 0.70 on all four override rows,
                             // including row 7, where the shutter table uses 0.80.
-                            case RT_Usage.ETABLISSEMENT_RESTAURATION_COLLECTIVE_OU_COMMERCIALE_PLONGEEUR:
-                            case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SOINS_ACTIFS:
-                            case RT_Usage.LABORATOIRE_SANS_STABULATION:
+                            case RT_Usage.Restauration_continue:
+                            case RT_Usage.Hopital_partie_nuit:
+                            case RT_Usage.Industrie_8_18:
                                 aVolet.M_Rprot1_Man_Occ[0, 0] = 0.15;
                                 aVolet.M_Rprot1_Man_Occ[1, 0] = 0.15;
                                 aVolet.M_Rprot1_Man_Occ[2, 0] = 0.20;
@@ -1225,7 +1225,7 @@ namespace RT2012.Prepro_RT
                                     aVolet.M_Rprot1_Man_Inocc[7, 2] = 0.50;
                                 }
                                 break;
-                            case RT_Usage.ETABLISSEMENT_D_ENSEIGNEMENT_MATERNELLE:
+                            case RT_Usage.Creche_garderie_pouponniere:
                                 aVolet.M_Rprot1_Man_Occ[0, 0] = 0.10;
                                 aVolet.M_Rprot1_Man_Occ[1, 0] = 0.10;
                                 aVolet.M_Rprot1_Man_Occ[2, 0] = 0.10;
@@ -1349,7 +1349,7 @@ namespace RT2012.Prepro_RT
                                     aVolet.M_Rprot1_Man_Inocc[7, 2] = 0.60;
                                 }
                                 break;
-                            case RT_Usage.ETABLISSEMENT_SPORTIF:
+                            case RT_Usage.Gymnase_Municipal_Privee:
                                 aVolet.M_Rprot1_Man_Occ[0, 0] = 0.10;
                                 aVolet.M_Rprot1_Man_Occ[1, 0] = 0.10;
                                 aVolet.M_Rprot1_Man_Occ[2, 0] = 0.10;
@@ -1484,15 +1484,15 @@ namespace RT2012.Prepro_RT
                     break;
                 // Venetian blinds and horary-only BSO shutters use the venetian object. Their
                 // solar and light values come from directional tables, not from Sw1..3/Tli.
-                case E_Type_PM.TENTV:
-                case E_Type_PM.VOLET_BSO_SEUL_HORAIRE:
+                case E_Type_PM.Store_Enroulable:
+                case E_Type_PM.Store_Venitien:
                     COMETH_Data_Protection_Mobile_Venitien aStore = new COMETH_Data_Protection_Mobile_Venitien();
 
                     // As for shutters, mode 4 forces the exterior horizontal spacer. The angle
                     // block below therefore always sets Alpha_sv to 90 in mode 4, and the table
                     // copy takes the fixed-position "E" tables.
-                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_4_VALEURS_SAISIES)
-                        aStore.Type_GPM_SV = E_Type_GPM_SV.ENTRETOISE_EXTERIEURE_HORIZONTALE;
+                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_CE1)
+                        aStore.Type_GPM_SV = E_Type_GPM_SV.Manuel_Lame_Fixe;
                     else
                     {
                         aStore.Type_GPM_SV = GetTypeGPM_SV(a_RT_Data_Baie.Type_GPM);
@@ -1519,13 +1519,13 @@ namespace RT2012.Prepro_RT
                     switch (aUsage)
                     {
                         case RT_Usage.Bureaux:
-                        case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
-                        case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
-                        case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
+                        case RT_Usage.Ecole_Primaire:
+                        case RT_Usage.Hopital_partie_jour:
+                        case RT_Usage.Hotel_1_2_etoile_partie_jour:
                         case RT_Usage.Residence_Etudiante:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
-                        case RT_Usage.LOGEMENT_AUTRES:
+                        case RT_Usage.Occupation_Continue:
+                        case RT_Usage.Residence_medicalisee:
+                        case RT_Usage.Maison_individuelle:
                         case RT_Usage.Residentiel_collectif:
                             //[TYPE TEMP][TYPE ECL]
                             aStore.M_Rprot1_Manu[0, 0] = 0.2;   //Fixe basse T<19
@@ -1567,9 +1567,9 @@ namespace RT2012.Prepro_RT
 
 
                             break;
-                        case RT_Usage.ETABLISSEMENT_RESTAURATION_COLLECTIVE_OU_COMMERCIALE_PLONGEEUR:
-                        case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SOINS_ACTIFS:
-                        case RT_Usage.LABORATOIRE_SANS_STABULATION:
+                        case RT_Usage.Restauration_continue:
+                        case RT_Usage.Hopital_partie_nuit:
+                        case RT_Usage.Industrie_8_18:
                             //[TYPE TEMP][TYPE ECL]
                             aStore.M_Rprot1_Manu[0, 0] = 0.2;   //Fixe basse T<19
                             aStore.M_Rprot1_Manu[1, 0] = 0.1;   //Fixe haute T>26
@@ -1652,7 +1652,7 @@ namespace RT2012.Prepro_RT
                             }
 
                             break;
-                        case RT_Usage.ETABLISSEMENT_D_ENSEIGNEMENT_MATERNELLE:
+                        case RT_Usage.Creche_garderie_pouponniere:
                             //[TYPE TEMP][TYPE ECL]
                             aStore.M_Rprot1_Manu[0, 0] = 0.2;   //Fixe basse T<19
                             aStore.M_Rprot1_Manu[1, 0] = 0.1;   //Fixe haute T>26
@@ -1690,7 +1690,7 @@ namespace RT2012.Prepro_RT
                                 aStore.M_Rprot1_Manu[5, 2] = aStore.M_Rprot1_Manu[2, 2];
                             }
                             break;
-                        case RT_Usage.ETABLISSEMENT_SPORTIF:
+                        case RT_Usage.Gymnase_Municipal_Privee:
                             //[TYPE TEMP][TYPE ECL]
                             aStore.M_Rprot1_Manu[0, 0] = 0.2;   //Fixe basse T<19
                             aStore.M_Rprot1_Manu[1, 0] = 0.1;   //Fixe haute T>26
@@ -1732,16 +1732,16 @@ namespace RT2012.Prepro_RT
                     #endregion
 
                     //Verification des angles demandés
-                    if (aStore.Type_GPM_SV == E_Type_GPM_SV.LAME_INTERIEURE_VERTICALE)
+                    if (aStore.Type_GPM_SV == E_Type_GPM_SV.Sun_Tracking)
                     {
                         // Interior vertical slats only accept modes 0 to 4. Modes 5 and 6 throw
                         // NotSupportedException here even though the tables above handle them.
                         // Modes 0/1 set the angle correction flag and leave Alpha_sv unchanged.
-                        if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_0_DONNEES_PROPRES || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_1_DONNEES_GARTARA)
+                        if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculB || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculC)
                             aStore.Is_Alpha_sv_Cor = true;
-                        else if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_2_FORFAITS
-                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_3_FORFAITS
-                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_4_VALEURS_SAISIES)
+                        else if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Ete
+                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Hiver
+                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_CE1)
                             aStore.Alpha_sv = 90.0;
                         else
                             throw new NotSupportedException("Mode de calcul non supporté");
@@ -1750,17 +1750,17 @@ namespace RT2012.Prepro_RT
                     // Exterior spacers accept every mode from 0 to 6. Worked example: mode 5 gives
                     // 45°, mode 3 gives 90°. Any other spacer type leaves Alpha_sv and the
                     // correction flag untouched.
-                    if (aStore.Type_GPM_SV == E_Type_GPM_SV.ENTRETOISE_EXTERIEURE_HORIZONTALE
-                        || aStore.Type_GPM_SV == E_Type_GPM_SV.ENTRETOISE_EXTERIEURE_VERTICALE)
+                    if (aStore.Type_GPM_SV == E_Type_GPM_SV.Manuel_Lame_Fixe
+                        || aStore.Type_GPM_SV == E_Type_GPM_SV.Automatique_45)
                     {
-                        if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_0_DONNEES_PROPRES
-                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_1_DONNEES_GARTARA
-                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_5_FORFAITS
-                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_6_DONNEES_PROPRES_FORFAITS)
+                        if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculB
+                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculC
+                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD
+                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD_CE1)
                             aStore.Alpha_sv = 45.0;
-                        else if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_2_FORFAITS
-                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_3_FORFAITS
-                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_4_VALEURS_SAISIES)
+                        else if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Ete
+                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Hiver
+                            || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_CE1)
                             aStore.Alpha_sv = 90.0;
                         else
                             throw new NotSupportedException("Mode de calcul non supporté");
@@ -1769,10 +1769,10 @@ namespace RT2012.Prepro_RT
                     // Modes 0 and 1 read the measured BC tables. In modes 5 and 6 no table is
                     // copied, so the Sw/Tl arrays keep their constructed contents. Any spacer type
                     // other than the three tested here also copies nothing.
-                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_0_DONNEES_PROPRES
-                        || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_1_DONNEES_GARTARA)
+                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculB
+                        || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculC)
                     {
-                        if (aStore.Type_GPM_SV == E_Type_GPM_SV.LAME_INTERIEURE_VERTICALE)
+                        if (aStore.Type_GPM_SV == E_Type_GPM_SV.Sun_Tracking)
                         {
                             // Block-diagonal copy: output row i takes source columns 3i to 3i+2.
                             // Worked example: row 2 takes columns 6, 7 and 8. Cells outside those
@@ -1874,8 +1874,8 @@ namespace RT2012.Prepro_RT
                             aStore.Tl_Ref[5, 0] = aTlBCi[5, 13];
                             aStore.Tl_Ref[5, 1] = aTlBCi[5, 14];
                         }
-                        else if (aStore.Type_GPM_SV == E_Type_GPM_SV.ENTRETOISE_EXTERIEURE_HORIZONTALE
-                            || aStore.Type_GPM_SV == E_Type_GPM_SV.ENTRETOISE_EXTERIEURE_VERTICALE)
+                        else if (aStore.Type_GPM_SV == E_Type_GPM_SV.Manuel_Lame_Fixe
+                            || aStore.Type_GPM_SV == E_Type_GPM_SV.Automatique_45)
                         {
                             // For exterior spacers in modes 0/1, only row 3 of each output table
                             // is filled, from row 3 of the fixed BC tables. The other rows keep
@@ -1928,11 +1928,11 @@ namespace RT2012.Prepro_RT
                     // Only the first three direct Sw columns and the first two direct Tl columns
                     // are copied, with diffuse and reflected values taken from columns 18–23 and
                     // 12–14.
-                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_2_FORFAITS
-                        || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_3_FORFAITS
-                        || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.REGL_4_VALEURS_SAISIES)
+                    if (aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Ete
+                        || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Hiver
+                        || aSimu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_CE1)
                     {
-                        if (aStore.Type_GPM_SV == E_Type_GPM_SV.LAME_INTERIEURE_VERTICALE)
+                        if (aStore.Type_GPM_SV == E_Type_GPM_SV.Sun_Tracking)
                         {
                             aStore.Sw_Dir[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_E[0, 0];
                             aStore.Sw_Dir[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_E[0, 1];
@@ -1949,8 +1949,8 @@ namespace RT2012.Prepro_RT
                             aStore.Tl_Ref[0, 0] = a_RT_Data_Baie.M_suntracking_Tl_BCE[0, 13];
                             aStore.Tl_Ref[0, 1] = a_RT_Data_Baie.M_suntracking_Tl_BCE[0, 14];
                         }
-                        else if (aStore.Type_GPM_SV == E_Type_GPM_SV.ENTRETOISE_EXTERIEURE_HORIZONTALE
-                            || aStore.Type_GPM_SV == E_Type_GPM_SV.ENTRETOISE_EXTERIEURE_VERTICALE)
+                        else if (aStore.Type_GPM_SV == E_Type_GPM_SV.Manuel_Lame_Fixe
+                            || aStore.Type_GPM_SV == E_Type_GPM_SV.Automatique_45)
                         {
                             aStore.Sw_Dir[0, 0] = a_RT_Data_Baie.M_fixe_Sw_E[0, 0];
                             aStore.Sw_Dir[0, 1] = a_RT_Data_Baie.M_fixe_Sw_E[0, 1];
@@ -1973,8 +1973,8 @@ namespace RT2012.Prepro_RT
                     // This zeroes every cell of all three Sw tables, whichever rows the copy above
                     // filled. The loops take their bounds from the arrays themselves, so they
                     // follow any change in table size.
-                    if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE4_CAS_1_CAS_2
-                        || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE5_CAS_3)
+                    if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ss_Apports_Sol
+                        || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ss_Apports_Sol_Lum)
                     {
                         int aSwDir0 = aStore.Sw_Dir.GetLength(0);
                         int aSwDir1 = aStore.Sw_Dir.GetLength(1);
@@ -2002,7 +2002,7 @@ namespace RT2012.Prepro_RT
                     // As in the shutter branch, these branches are exclusive, and ENVELOPPE5_CAS_3
                     // zeroes the Tl tables instead of being scaled. Tl_Dif is one-dimensional, so
                     // it gets a single loop.
-                    if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE5_CAS_3)
+                    if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ss_Apports_Sol_Lum)
                     {
                         int aTlDir0 = aStore.Tl_Dir.GetLength(0);
                         int aTlDir1 = aStore.Tl_Dir.GetLength(1);
@@ -2024,8 +2024,8 @@ namespace RT2012.Prepro_RT
                                 aStore.Tl_Ref[k, l] = 0;
                         }
                     }
-                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE3_CAS_3
-                      || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE4_CAS_1_CAS_4)
+                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Apport_Sw_Ap_Aug
+                      || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Sw_Baies_Aug)
                     {
                         // Scales every cell, including ones never filled from the input. A cell
                         // holding 0 stays 0, and a cell at 0.5 becomes 0.6.
@@ -2051,8 +2051,8 @@ namespace RT2012.Prepro_RT
                                 aStore.Sw_Ref[k, l] = aStore.Sw_Ref[k, l] * 1.2;
                         }
                     }
-                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE3_CAS_4
-                      || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE4_CAS_2_CAS_3)
+                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Apport_Sw_Ap_Dim
+                      || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Sw_Baies_Dim)
                     {
                         // Worked example: 0.5 becomes 0.4 in every Sw table.
                         int aSwDir0 = aStore.Sw_Dir.GetLength(0);
@@ -2077,8 +2077,8 @@ namespace RT2012.Prepro_RT
                                 aStore.Sw_Ref[k, l] = aStore.Sw_Ref[k, l] * 0.8;
                         }
                     }
-                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE3_CAS_5
-                      || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.ENVELOPPE5_CAS_1)
+                    else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Facteur_Tt_Lum
+                      || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Transm_Lum_Global)
                     {
                         // Only the light tables are scaled in this case. Worked example: 0.7
                         // becomes 0.84, with no upper bound.
@@ -2113,7 +2113,7 @@ namespace RT2012.Prepro_RT
             // A second protection is added only when a main protection type is declared; PM2 is
             // ignored when Type_PM is SANS. It is added even when Type_PM is a value the main
             // switch skipped.
-            if (a_RT_Data_Baie.PM2 == RT_Oui_Non.Oui && a_RT_Data_Baie.Type_PM != E_Type_PM.SANS)
+            if (a_RT_Data_Baie.PM2 == RT_Oui_Non.Oui && a_RT_Data_Baie.Type_PM != E_Type_PM.Pas_PM)
             {
 
                 COMETH_Data_Second_Protection_Mobile aPM2 = new COMETH_Data_Second_Protection_Mobile();
@@ -2130,13 +2130,13 @@ namespace RT2012.Prepro_RT
                     switch (aUsage)
                     {
                         case RT_Usage.Bureaux:
-                        case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
-                        case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
-                        case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
+                        case RT_Usage.Ecole_Primaire:
+                        case RT_Usage.Hopital_partie_jour:
+                        case RT_Usage.Hotel_1_2_etoile_partie_jour:
                         case RT_Usage.Residence_Etudiante:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
-                        case RT_Usage.LOGEMENT_AUTRES:
+                        case RT_Usage.Occupation_Continue:
+                        case RT_Usage.Residence_medicalisee:
+                        case RT_Usage.Maison_individuelle:
                         case RT_Usage.Residentiel_collectif:
                             aPM2.M_Ecl2_Occ[0] = 100000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
@@ -2148,9 +2148,9 @@ namespace RT2012.Prepro_RT
                             aPM2.M_Ecl2_Occ[7] = 60000;
                             aPM2.M_Ecl2_Occ[8] = 30000;
                             break;
-                        case RT_Usage.ETABLISSEMENT_RESTAURATION_COLLECTIVE_OU_COMMERCIALE_PLONGEEUR:
-                        case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SOINS_ACTIFS:
-                        case RT_Usage.LABORATOIRE_SANS_STABULATION:
+                        case RT_Usage.Restauration_continue:
+                        case RT_Usage.Hopital_partie_nuit:
+                        case RT_Usage.Industrie_8_18:
                             aPM2.M_Ecl2_Occ[0] = 60000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 40000;
@@ -2175,7 +2175,7 @@ namespace RT2012.Prepro_RT
                             aPM2.M_Ecl2_Occ[7] = 80000;
                             aPM2.M_Ecl2_Occ[8] = 20000;
                             break;
-                        case RT_Usage.ETABLISSEMENT_D_ENSEIGNEMENT_MATERNELLE:
+                        case RT_Usage.Creche_garderie_pouponniere:
                             aPM2.M_Ecl2_Occ[0] = 60000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 40000;
@@ -2186,7 +2186,7 @@ namespace RT2012.Prepro_RT
                             aPM2.M_Ecl2_Occ[7] = 80000;
                             aPM2.M_Ecl2_Occ[8] = 20000;
                             break;
-                        case RT_Usage.ETABLISSEMENT_SPORTIF:
+                        case RT_Usage.Gymnase_Municipal_Privee:
                             aPM2.M_Ecl2_Occ[0] = 60000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 40000;
@@ -2202,18 +2202,18 @@ namespace RT2012.Prepro_RT
 
                 // The values are identical to the VOLET branch. The branches are kept separate per
                 // protection type, so each one can be changed on its own.
-                if (a_RT_Data_Baie.Type_PM == E_Type_PM.AUVENT)
+                if (a_RT_Data_Baie.Type_PM == E_Type_PM.Resille_Venitienne)
                 {
                     switch (aUsage)
                     {
                         case RT_Usage.Bureaux:
-                        case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
-                        case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
-                        case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
+                        case RT_Usage.Ecole_Primaire:
+                        case RT_Usage.Hopital_partie_jour:
+                        case RT_Usage.Hotel_1_2_etoile_partie_jour:
                         case RT_Usage.Residence_Etudiante:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
-                        case RT_Usage.LOGEMENT_AUTRES:
+                        case RT_Usage.Occupation_Continue:
+                        case RT_Usage.Residence_medicalisee:
+                        case RT_Usage.Maison_individuelle:
                         case RT_Usage.Residentiel_collectif:
                             aPM2.M_Ecl2_Occ[0] = 100000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
@@ -2225,9 +2225,9 @@ namespace RT2012.Prepro_RT
                             aPM2.M_Ecl2_Occ[7] = 60000;
                             aPM2.M_Ecl2_Occ[8] = 30000;
                             break;
-                        case RT_Usage.ETABLISSEMENT_RESTAURATION_COLLECTIVE_OU_COMMERCIALE_PLONGEEUR:
-                        case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SOINS_ACTIFS:
-                        case RT_Usage.LABORATOIRE_SANS_STABULATION:
+                        case RT_Usage.Restauration_continue:
+                        case RT_Usage.Hopital_partie_nuit:
+                        case RT_Usage.Industrie_8_18:
                             aPM2.M_Ecl2_Occ[0] = 60000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 40000;
@@ -2249,7 +2249,7 @@ namespace RT2012.Prepro_RT
                             aPM2.M_Ecl2_Occ[7] = 80000;
                             aPM2.M_Ecl2_Occ[8] = 20000;
                             break;
-                        case RT_Usage.ETABLISSEMENT_D_ENSEIGNEMENT_MATERNELLE:
+                        case RT_Usage.Creche_garderie_pouponniere:
                             aPM2.M_Ecl2_Occ[0] = 60000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 40000;
@@ -2260,7 +2260,7 @@ namespace RT2012.Prepro_RT
                             aPM2.M_Ecl2_Occ[7] = 80000;
                             aPM2.M_Ecl2_Occ[8] = 20000;
                             break;
-                        case RT_Usage.ETABLISSEMENT_SPORTIF:
+                        case RT_Usage.Gymnase_Municipal_Privee:
                             aPM2.M_Ecl2_Occ[0] = 60000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 40000;
@@ -2275,18 +2275,18 @@ namespace RT2012.Prepro_RT
                 }
 
                 // Venetian types use the same nine values as shutters and awnings.
-                if (a_RT_Data_Baie.Type_PM == E_Type_PM.TENTV || a_RT_Data_Baie.Type_PM == E_Type_PM.VOLET_BSO_SEUL_HORAIRE)
+                if (a_RT_Data_Baie.Type_PM == E_Type_PM.Store_Enroulable || a_RT_Data_Baie.Type_PM == E_Type_PM.Store_Venitien)
                 {
                     switch (aUsage)
                     {
                         case RT_Usage.Bureaux:
-                        case RT_Usage.ENSEIGNEMENT_PREMIER_SECOND_DEGRE:
-                        case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SEJOUR_COURT_OU_CONSULTATIONS_EXTERNES:
-                        case RT_Usage.HOTEL__RESTAURANT___LOGEMENT_COLLECTIF_RESIDENTIEL:
+                        case RT_Usage.Ecole_Primaire:
+                        case RT_Usage.Hopital_partie_jour:
+                        case RT_Usage.Hotel_1_2_etoile_partie_jour:
                         case RT_Usage.Residence_Etudiante:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__FOYER_DES_JEUNES_TRAVAILLEURS__RESIDLENCE_SOCIALE:
-                        case RT_Usage.LOGEMENT__RESIDENCE_SOCIO_EDUCATIVE__RESIDENCE_POUR_PERSONNES_AGEES:
-                        case RT_Usage.LOGEMENT_AUTRES:
+                        case RT_Usage.Occupation_Continue:
+                        case RT_Usage.Residence_medicalisee:
+                        case RT_Usage.Maison_individuelle:
                         case RT_Usage.Residentiel_collectif:
                             aPM2.M_Ecl2_Occ[0] = 100000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
@@ -2298,9 +2298,9 @@ namespace RT2012.Prepro_RT
                             aPM2.M_Ecl2_Occ[7] = 60000;
                             aPM2.M_Ecl2_Occ[8] = 30000;
                             break;
-                        case RT_Usage.ETABLISSEMENT_RESTAURATION_COLLECTIVE_OU_COMMERCIALE_PLONGEEUR:
-                        case RT_Usage.HOPITAL_OU_CLINIQUE_EN_SOINS_ACTIFS:
-                        case RT_Usage.LABORATOIRE_SANS_STABULATION:
+                        case RT_Usage.Restauration_continue:
+                        case RT_Usage.Hopital_partie_nuit:
+                        case RT_Usage.Industrie_8_18:
                             aPM2.M_Ecl2_Occ[0] = 60000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 40000;
@@ -2322,7 +2322,7 @@ namespace RT2012.Prepro_RT
                             aPM2.M_Ecl2_Occ[7] = 80000;
                             aPM2.M_Ecl2_Occ[8] = 20000;
                             break;
-                        case RT_Usage.ETABLISSEMENT_D_ENSEIGNEMENT_MATERNELLE:
+                        case RT_Usage.Creche_garderie_pouponniere:
                             aPM2.M_Ecl2_Occ[0] = 60000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 40000;
@@ -2333,7 +2333,7 @@ namespace RT2012.Prepro_RT
                             aPM2.M_Ecl2_Occ[7] = 80000;
                             aPM2.M_Ecl2_Occ[8] = 20000;
                             break;
-                        case RT_Usage.ETABLISSEMENT_SPORTIF:
+                        case RT_Usage.Gymnase_Municipal_Privee:
                             aPM2.M_Ecl2_Occ[0] = 60000;
                             aPM2.M_Ecl2_Occ[1] = 80000;
                             aPM2.M_Ecl2_Occ[2] = 40000;

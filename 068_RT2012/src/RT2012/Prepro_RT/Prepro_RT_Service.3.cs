@@ -27,13 +27,13 @@ namespace RT2012.Prepro_RT
         /// </summary>
         private E_Type_GPM_SV GetTypeGPM_SV(E_Type_GPM type_GPM)
         {
-            E_Type_GPM_SV result = E_Type_GPM_SV.GFR;
+            E_Type_GPM_SV result = E_Type_GPM_SV.Toujours_Ferme;
             switch (type_GPM)
             {
-                case E_Type_GPM.GS_GN_GSC_SV: result = E_Type_GPM_SV.GS_GN_GSC; break;
-                case E_Type_GPM.GIC_SV: result = E_Type_GPM_SV.GIC; break;
-                case E_Type_GPM.GIR_SV: result = E_Type_GPM_SV.GIR; break;
-                case E_Type_GPM.GFR: result = E_Type_GPM_SV.GFR; break;
+                case E_Type_GPM.Sun_Tracking: result = E_Type_GPM_SV.Sun_Tracking; break;
+                case E_Type_GPM.Manuel_Lame_Fixe: result = E_Type_GPM_SV.Manuel_Lame_Fixe; break;
+                case E_Type_GPM.Automatique_45: result = E_Type_GPM_SV.Automatique_45; break;
+                case E_Type_GPM.Toujours_Ferme: result = E_Type_GPM_SV.Toujours_Ferme; break;
                 default: throw new InputDataException("Type de GPM ne correspond pas au type d'un store venitien ");
             }
             return result;
@@ -44,13 +44,13 @@ namespace RT2012.Prepro_RT
         /// </summary>
         private E_Type_GPM_SE_V GetTypeGPM_SE_V(E_Type_GPM type_GPM)
         {
-            E_Type_GPM_SE_V result = E_Type_GPM_SE_V.GFR;
+            E_Type_GPM_SE_V result = E_Type_GPM_SE_V.Toujours_Ferme;
             switch (type_GPM)
             {
-                case E_Type_GPM.GS_GN_GSC: result = E_Type_GPM_SE_V.GS_GN_GSC; break;
-                case E_Type_GPM.GIC: result = E_Type_GPM_SE_V.GIC; break;
-                case E_Type_GPM.GIR: result = E_Type_GPM_SE_V.GIR; break;
-                case E_Type_GPM.GFR: result = E_Type_GPM_SE_V.GFR; break;
+                case E_Type_GPM.Automatique: result = E_Type_GPM_SE_V.Automatique; break;
+                case E_Type_GPM.Manuel_Non_Motorisee: result = E_Type_GPM_SE_V.Manuel_Non_Motorisee; break;
+                case E_Type_GPM.Manuel_Motorisee: result = E_Type_GPM_SE_V.Manuel_Motorisee; break;
+                case E_Type_GPM.Toujours_Ferme: result = E_Type_GPM_SE_V.Toujours_Ferme; break;
                 default: throw new InputDataException("Type de GPM incohérent");
             }
             return result;
@@ -122,7 +122,7 @@ namespace RT2012.Prepro_RT
                 }//end if
                 else if (rt_Espace_Tampon is IData_Espace_Tampon_Extension)
                 {
-                    if (rt_Espace_Tampon is IData_Espace_Tampon_Solarise)
+                    if (rt_Espace_Tampon is IRT_Data_Espace_Tampon_Solarise)
                     {
                         if ((rt_Espace_Tampon as IRT_Data_Espace_Tampon_Solarise).Paroi_Ext_ET_Collection.Count == 0)
                             throw new InputDataException("Un espace tampon solarisé doit posséder au moins un composant paroi extérieure d'espace tampon");
@@ -222,7 +222,7 @@ namespace RT2012.Prepro_RT
                             }
                         }
                         // Only houses and apartments count as residential lift users.
-                        zone.IsResidentiel = (rt_zone.Usage == RT_Usage.Maison_individuelle || rt_zone.Usage == RT_Usage.Appartement);
+                        zone.IsResidentiel = (rt_zone.Usage == RT_Usage.Maison_individuelle || rt_zone.Usage == RT_Usage.Residentiel_collectif);
                         zone_connect.Add(zone);
                     }
                 }
@@ -248,94 +248,94 @@ namespace RT2012.Prepro_RT
                 case RT_Usage.Maison_individuelle:
                     d = 1582.4;
                     break;
-                case RT_Usage.Ecole:
+                case RT_Usage.Creche_garderie_pouponniere:
                     d = 1731.9;
                     break;
-                case RT_Usage.Sante_ange:
+                case RT_Usage.Centre_commercial_Magasin_ZI:
                     d = 4158.0;
                     break;
                 case RT_Usage.Bureaux:
                     d = 924.0;
                     break;
-                case RT_Usage.Restauration:
+                case RT_Usage.Ecole_Primaire:
                     d = 804.0;
                     break;
-                case RT_Usage.Commerce_Service:
+                case RT_Usage.Secondaire_partie_jour:
                     d = 1206.0;
                     break;
-                case RT_Usage.Lieu_Cultuel:
+                case RT_Usage.Tribunal:
                     d = 804.0;
                     break;
-                case RT_Usage.Salle_de_spectacle:
+                case RT_Usage.Universite:
                     d = 1608.0;
                     break;
-                case RT_Usage.Salle_de_sport:
+                case RT_Usage.Gymnase_Municipal_Privee:
                     d = 980.0;
                     break;
-                case RT_Usage.Lieu_d_exposition:
+                case RT_Usage.Secondaire_partie_nuit:
                     d = 804.0;
                     break;
-                case RT_Usage.Industrie_Portuaire:
+                case RT_Usage.Residence_medicalisee:
                     d = 2190.0;
                     break;
-                case RT_Usage.Etablissement_demonstratif_ou_d_essai:
+                case RT_Usage.Occupation_Continue:
                     d = 402.0;
                     break;
-                case RT_Usage.Hopitaux:
+                case RT_Usage.Gymnase_Sportif_Scolaire:
                     d = 2680.0;
                     break;
-                case RT_Usage.Hebergement_Transitoire:
+                case RT_Usage.Hopital_partie_jour:
                     d = 4380.0;
                     break;
-                case RT_Usage.Maison_de_Retraite:
+                case RT_Usage.Hopital_partie_nuit:
                     d = 2920.0;
                     break;
-                case RT_Usage.Internat_1_groupe:
+                case RT_Usage.Hotel_1_etoile_partie_nuit:
                     d = 2920.0;
                     break;
-                case RT_Usage.Internat_2_groupes:
+                case RT_Usage.Hotel_1_2_etoile_partie_jour:
                     d = 2920.0;
                     break;
-                case RT_Usage.Internat_3_groupes:
+                case RT_Usage.Hotel_3_4_etoile_partie_jour:
                     d = 2920.0;
                     break;
-                case RT_Usage.Internat_4_groupes:
+                case RT_Usage.Hotel_3_etoile_partie_nuit:
                     d = 2920.0;
                     break;
-                case RT_Usage.Internat_Autre_groupes:
+                case RT_Usage.Hotel_2_etoile_partie_nuit:
                     d = 2920.0;
                     break;
-                case RT_Usage.Autre_cas_hebergement:
+                case RT_Usage.Hotel_4_etoile_partie_nuit:
                     d = 2920.0;
                     break;
-                case RT_Usage.Gymnase:
+                case RT_Usage.Industrie_3_87j_7j:
                     d = 2190.0;
                     break;
-                case RT_Usage.Service_public:
+                case RT_Usage.Industrie_8_18:
                     d = 1040.0;
                     break;
-                case RT_Usage.Piscine:
+                case RT_Usage.Restauration_1_Repas_Jour_5_7:
                     d = 510.0;
                     break;
-                case RT_Usage.Etablissement_conservatoire_ou_de_musee:
+                case RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7:
                     d = 402.0;
                     break;
-                case RT_Usage.Etablissement_d_enseignement_temporaire:
+                case RT_Usage.Restauration_2_Repas_Jour_6_7:
                     d = 1248.0;
                     break;
-                case RT_Usage.Etablissement_pour_jeune_enfants:
+                case RT_Usage.Restauration_2_repas_Jour_7_7:
                     d = 1460.0;
                     break;
-                case RT_Usage.Etablissement_sportif:
+                case RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7:
                     d = 1206.0;
                     break;
-                case RT_Usage.Centre_des_loisirs:
+                case RT_Usage.Restauration_continue:
                     d = 2190.0;
                     break;
-                case RT_Usage.Grand_Cac:
+                case RT_Usage.Aerogare:
                     d = 7665.0;
                     break;
-                case RT_Usage.Salle_de_danse:
+                case RT_Usage.Residence_Etudiante:
                     d = 520.0;
                     break;
                 default:
@@ -465,7 +465,7 @@ namespace RT2012.Prepro_RT
             result.Ges_Reg_Espace_Tampon_Solarise.Theta_ext_seuil_ouv = a_theta_seuil_ouv;
 
             // Protet_ext is true only when the protection position is Ouvert.
-            result.Ges_Reg_Espace_Tampon_Solarise.Protet_ext = aEspace_Tampon_Solarise.Protet_ext == RT_Position_Protection.Ouvert;
+            result.Ges_Reg_Espace_Tampon_Solarise.Protet_ext = aEspace_Tampon_Solarise.Protet_ext == RT_Position_Protection.Exterieure;
             result.Ges_Reg_Espace_Tampon_Solarise.Is_Protected = aEspace_Tampon_Solarise.Is_Protected == RT_Oui_Non.Oui;
             // Over-ventilation is always on, with a fixed limit of 15.0, and the surface thermal
             // mass is fixed at 200.0, whatever the input says.
@@ -479,7 +479,7 @@ namespace RT2012.Prepro_RT
             result.Volet = aEspace_Tampon_Solarise.Volet;
             // When the base airflow is not entered directly, it takes the buffer space area A_et
             // as its value.
-            if (aEspace_Tampon_Solarise.Def_Qv_et_base == E_Definition_Qv_et_base.Saisie) result.Qv_et_base = aEspace_Tampon_Solarise.Qv_et_base;
+            if (aEspace_Tampon_Solarise.Def_Qv_et_base == E_Definition_Qv_et_base.Valeur_Saisie) result.Qv_et_base = aEspace_Tampon_Solarise.Qv_et_base;
             else result.Qv_et_base = aEspace_Tampon_Solarise.A_et;
             // An exception here stops the whole building conversion.
             if (aEspace_Tampon_Solarise.Paroi_Ext_ET_Collection.Count == 0)

@@ -38,7 +38,7 @@ namespace RT2012.Prepro_RT
             #region Définition du type d'inertie en fonction du mode de calcul
 
             //Mode standard conventionnel
-            if (aMode == E_Mode_de_calcul.RT_Conventionnel)
+            if (aMode == E_Mode_de_calcul.CalculE_CE1)
             {
                 l_Type_Inertie_Quotidienne = E_Inertie_Quotidienne.Moyenne;
                 l_Type_Inertie_Sequentielle = E_Inertie_Sequentielle.Tres_Lourde;
@@ -46,7 +46,7 @@ namespace RT2012.Prepro_RT
             }
 
             //Mode dynamique en consommation ou en inconfort
-            else if (aMode == E_Mode_de_calcul.RT_Dynamique_Consommation || aMode == E_Mode_de_calcul.RT_Dynamique_Inconfort)
+            else if (aMode == E_Mode_de_calcul.CalculE_Ete || aMode == E_Mode_de_calcul.CalculE_Hiver)
             {
                 l_Type_Inertie_Quotidienne = a_RT_Data_Inertie.Type_Inertie_Quotidienne;
                 l_Type_Inertie_Sequentielle = a_RT_Data_Inertie.Type_Inertie_Sequentielle;
@@ -56,7 +56,7 @@ namespace RT2012.Prepro_RT
             }
 
             //Mode dynamique avec chauffage ou avec chauffage et clim
-            else if (aMode == E_Mode_de_calcul.RT_Dynamique_Clim || aMode == E_Mode_de_calcul.RT_Dynamique_Sans_Clim)
+            else if (aMode == E_Mode_de_calcul.CalculB || aMode == E_Mode_de_calcul.CalculC)
             {
                 l_Type_Inertie_Quotidienne = a_RT_Data_Inertie.Type_Inertie_Quotidienne;
                 l_Type_Inertie_Sequentielle = E_Inertie_Sequentielle.Tres_Lourde;
@@ -68,13 +68,13 @@ namespace RT2012.Prepro_RT
             {
                 // Very heavy and light inertia studies override all three classes regardless of
                 // the input.
-                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Inertie_Tres_Lourde || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Inertie_Impact_Brasseurs)
+                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Inertie_Tres_Lourde || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Inertie_Tres_Lourde)
                 {
                     l_Type_Inertie_Quotidienne = E_Inertie_Quotidienne.Tres_Lourde;
                     l_Type_Inertie_Sequentielle = E_Inertie_Sequentielle.Tres_Lourde;
                     l_Type_Inertie_Annuelle = E_Inertie_Annuelle.Tres_Lourde;
                 }
-                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Inertie_Legere || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Inertie_Confort)
+                else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Inertie_Tres_Legere || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Inertie_Tres_Legere)
                 {
                     l_Type_Inertie_Quotidienne = E_Inertie_Quotidienne.Tres_Legere;
                     l_Type_Inertie_Sequentielle = E_Inertie_Sequentielle.Legere;
@@ -121,7 +121,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Inertie.Cmq = 370.0f * a_Agr;
                 l_COMETH_Data_Inertie.Amq = 3.5f * a_Agr;
             }
-            else if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Surface)
+            else if (l_Type_Inertie_Quotidienne == E_Inertie_Quotidienne.Custom)
             {
                 l_COMETH_Data_Inertie.Cmq = a_RT_Data_Inertie.Cmq_surf * a_Agr;
                 l_COMETH_Data_Inertie.Amq = a_RT_Data_Inertie.Amq_surf * a_Agr;
@@ -173,7 +173,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Inertie.Cms = 850.0f * a_Agr;
                 l_COMETH_Data_Inertie.Ams = 3.5f * a_Agr;
             }
-            else if (l_Type_Inertie_Sequentielle == E_Inertie_Sequentielle.Surface)
+            else if (l_Type_Inertie_Sequentielle == E_Inertie_Sequentielle.Custom)
             {
                 l_COMETH_Data_Inertie.Cms = a_RT_Data_Inertie.Cms_surf * a_Agr;
                 l_COMETH_Data_Inertie.Ams = a_RT_Data_Inertie.Ams_surf * a_Agr;
@@ -181,8 +181,8 @@ namespace RT2012.Prepro_RT
 
             //Si mode dynamique en consommation, mode dynamique inconfort ou mode conventionnel
             //La surface au sens de l'inertie séquentielle est égale à la surface au sens de l'inertie quotidienne,
-            if (aMode == E_Mode_de_calcul.RT_Dynamique_Consommation || aMode == E_Mode_de_calcul.RT_Dynamique_Inconfort
-                || aMode == E_Mode_de_calcul.RT_Conventionnel)
+            if (aMode == E_Mode_de_calcul.CalculE_Ete || aMode == E_Mode_de_calcul.CalculE_Hiver
+                || aMode == E_Mode_de_calcul.CalculE_CE1)
             {
                 // This override runs after the sequential switch and replaces whatever Ams it
                 // chose. In these modes Cms still comes from the sequential class while Ams
@@ -225,7 +225,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Inertie.Ama = 1.0f * a_Agr;
             }
 
-            else if (l_Type_Inertie_Annuelle == E_Inertie_Annuelle.Surface)
+            else if (l_Type_Inertie_Annuelle == E_Inertie_Annuelle.Custom)
             {
                 l_COMETH_Data_Inertie.Cma = a_RT_Data_Inertie.Cma_surf * a_Agr;
                 l_COMETH_Data_Inertie.Ama = a_RT_Data_Inertie.Ama_surf * a_Agr;
@@ -319,7 +319,7 @@ namespace RT2012.Prepro_RT
 
             // In the linear thermal bridge sensitivity study Psil is reduced by 20 percent. For
             // example, 0.5 becomes 0.4.
-            if (a_RT_Data_Simu.Type_Etude_Sensibilite == E_Type_Etude_Sensibilite.Pont_Thermique_Lineaire) l_Lineaire.Psil = 0.8 * a_RT_Data_Lineaire.Psil;
+            if (a_RT_Data_Simu.Type_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Valeurs_Ponts_Th) l_Lineaire.Psil = 0.8 * a_RT_Data_Lineaire.Psil;
             else l_Lineaire.Psil = a_RT_Data_Lineaire.Psil;
 
             if (a_RT_Data_Lineaire.Is_Detail_Calcul == E_Simplifiee_Detaillee.Simplifiee) { l_Lineaire.Is_Detail_Calcul = false; }
@@ -329,17 +329,17 @@ namespace RT2012.Prepro_RT
             l_Lineaire.T_Simul_Deb_V = 0;
             l_Lineaire.T_Simul_Fin_V = 0;
 
-            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Dynamique_Clim || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Dynamique_Sans_Clim)
+            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculC)
             {
                 l_Lineaire.Sfl_NonVegetalise_annee = a_RT_Data_Lineaire.Sf_cl;
             }
-            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Dynamique_Consommation || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Dynamique_Inconfort)
+            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Ete || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Hiver)
             {
                 l_Lineaire.Sfl_NonVegetalise_annee = a_RT_Data_Lineaire.Sf_el;
                 l_Lineaire.Sfl_NonVegetalise_ete = a_RT_Data_Lineaire.Sf_el;
             }
 
-            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Conventionnel)
+            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_CE1)
             {
                 // The conventional mode uses a fixed solar factor of 0.02 for both season values,
                 // ignoring the input factors.
@@ -347,17 +347,17 @@ namespace RT2012.Prepro_RT
                 l_Lineaire.Sfl_NonVegetalise_ete = 0.02;
             }
 
-            else if ((a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Dynamique_Clim)
-                   || (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Dynamique_Sans_Clim)
-                   || (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Sensibilite_Simplifiee)
-                   || (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Sensibilite_Detaillee))
+            else if ((a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculB)
+                   || (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculC)
+                   || (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD)
+                   || (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD_CE1))
             {
                 l_Lineaire.Sfl_NonVegetalise_annee = a_RT_Data_Lineaire.Sf_cl;
 
                 // In the sensitivity modes the summer factor uses the winter-condition factor only
                 // for an air-conditioned zone. Otherwise it uses the summer-condition factor.
-                if (((a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Sensibilite_Simplifiee)
-                    || (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Sensibilite_Detaillee))
+                if (((a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD)
+                    || (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD_CE1))
                     & aIs_Climatise)
                 {
                     l_Lineaire.Sfl_NonVegetalise_ete = a_RT_Data_Lineaire.Sf_cl;
@@ -424,7 +424,7 @@ namespace RT2012.Prepro_RT
             double Ukb = 0.0;
 
             #region Calcul des Uk
-            if (a_RT_Data_Simu.Type_Etude_Sensibilite == E_Type_Etude_Sensibilite.Pont_Thermique_Surfacique || a_RT_Data_Simu.Type_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_PAROI_FORT)
+            if (a_RT_Data_Simu.Type_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Valeurs_U || a_RT_Data_Simu.Type_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Valeurs_U)
             {
                 // In these sensitivity studies the wall's U value is reduced by 10 percent before
                 // any other derivation, so every Uk below inherits the reduction.
@@ -436,18 +436,18 @@ namespace RT2012.Prepro_RT
             }
             switch (a_RT_Data_Paroi.Type_Paroi_Inclk)
             {
-                case E_Type_Paroi_Inclk.INCLK_Plus_Haut:
+                case E_Type_Paroi_Inclk.Paroi_Horizontale_Flux_Des:
                     // Each case removes the surface resistance for the wall's own inclination from
                     // 1/Ukb, which leaves the wall's intrinsic resistance. That resistance is then
                     // reused for every inclination below.
                     Rf_hor = (1 / Ukb) - 0.21;
                     break;
 
-                case E_Type_Paroi_Inclk.INCLK_Plus_Bas:
+                case E_Type_Paroi_Inclk.Paroi_Horizontale_Flux_Asc:
                     Rf_hor = (1 / Ukb) - 0.14;
                     break;
 
-                case E_Type_Paroi_Inclk.HORIZONTAL:
+                case E_Type_Paroi_Inclk.Parois_Verticale:
                     Rf_hor = (1 / Ukb) - 0.17;
                     break;
             }
@@ -478,11 +478,11 @@ namespace RT2012.Prepro_RT
                 l_Paroi.Uk_Beta = Uk_inc_pplus;
 
             #endregion
-            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Dynamique_Clim || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Dynamique_Sans_Clim || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Sensibilite_Simplifiee || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Sensibilite_Detaillee)
+            if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculB || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculC || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD_CE1)
             {
                 // An air-conditioned zone in sensitivity mode keeps separate year and summer
                 // factors. Otherwise the year factors are used for both seasons.
-                if (((a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Sensibilite_Simplifiee) || (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Sensibilite_Detaillee)) & aIs_Climatise)
+                if (((a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD) || (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD_CE1)) & aIs_Climatise)
                 {
                     l_Paroi.Sfk_annee = a_RT_Data_Paroi.Sf_ck;
                     l_Paroi.Sfk_ete = a_RT_Data_Paroi.Sf_ek;
@@ -497,7 +497,7 @@ namespace RT2012.Prepro_RT
                     l_Paroi.Sf_Vk_ete = a_RT_Data_Paroi.Sfc_Vk;
                 }
             }
-            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Dynamique_Consommation || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Dynamique_Inconfort)
+            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Ete || a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Hiver)
             {
                 // The consumption and discomfort modes use the summer-condition factors for both
                 // the year and the summer.
@@ -507,9 +507,9 @@ namespace RT2012.Prepro_RT
                 l_Paroi.Sf_Vk_ete = a_RT_Data_Paroi.Sfe_Vk;
             }
 
-            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.RT_Conventionnel)
+            else if (a_RT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_CE1)
             {
-                if (l_Paroi.Type_Paroi_Inclk != E_Type_Paroi_Inclk.INCLK_Plus_Haut)
+                if (l_Paroi.Type_Paroi_Inclk != E_Type_Paroi_Inclk.Paroi_Horizontale_Flux_Des)
                 {
                     // The conventional mode uses fixed factors, 0.02 or 0.00 depending on the
                     // inclination type.

@@ -35,13 +35,13 @@ namespace RT2012.Prepro_RT
             // variable-air-volume air handling unit (CTA_DAV). The check runs before any
             // conversion, so an invalid project fails before any COMETH object is built. DF units
             // are flagged but not rejected here.
-            if (a_RT_Data_Zone.Usage == RT_Usage.HG || a_RT_Data_Zone.Usage == RT_Usage.HG_Res_Coll)
+            if (a_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle || a_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif)
             {
                 foreach (IRT_Data_Ventilation_Mecanique data_vmecha in a_RT_Data_Zone.Ventilation_Mecanique_Collection)
                 {
                     bool is_ventMechaDAV = false;
                     bool is_ventMechaDF = false;
-                    is_ventMechaDF = (data_vmecha.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.DF);
+                    is_ventMechaDF = (data_vmecha.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VMC_Double_Flux);
                     is_ventMechaDAV = (data_vmecha.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAV);
                     if (is_ventMechaDAV)
                     {
@@ -52,15 +52,15 @@ namespace RT2012.Prepro_RT
             // Is_Traversant is overwritten on the input zone for every usage except collective
             // housing. The listed tertiary usages get NON and all others get OUI, so any value
             // typed by the user for these usages is lost.
-            if (a_RT_Data_Zone.Usage != RT_Usage.HG_Res_Coll)
+            if (a_RT_Data_Zone.Usage != RT_Usage.Residentiel_collectif)
             {
-                if (a_RT_Data_Zone.Usage != RT_Usage.Cir_Cial
-                    && a_RT_Data_Zone.Usage != RT_Usage.Ecriture_Lecture
-                    && a_RT_Data_Zone.Usage != RT_Usage.SCAPEM
-                    && a_RT_Data_Zone.Usage != RT_Usage.Musee
-                    && a_RT_Data_Zone.Usage != RT_Usage.Reunion
-                    && a_RT_Data_Zone.Usage != RT_Usage.Exposition
-                    && a_RT_Data_Zone.Usage != RT_Usage.Sante
+                if (a_RT_Data_Zone.Usage != RT_Usage.Hotel_1_etoile_partie_nuit
+                    && a_RT_Data_Zone.Usage != RT_Usage.Hotel_2_etoile_partie_nuit
+                    && a_RT_Data_Zone.Usage != RT_Usage.Hotel_3_etoile_partie_nuit
+                    && a_RT_Data_Zone.Usage != RT_Usage.Hotel_4_etoile_partie_nuit
+                    && a_RT_Data_Zone.Usage != RT_Usage.Residence_medicalisee
+                    && a_RT_Data_Zone.Usage != RT_Usage.Residence_medicalisee
+                    && a_RT_Data_Zone.Usage != RT_Usage.Residence_medicalisee
                     )
                     a_RT_Data_Zone.Is_Traversant = RT_Oui_Non.Oui;
                 else
@@ -82,7 +82,7 @@ namespace RT2012.Prepro_RT
             // down.
             foreach (RT_Data_Groupe l_data_groupe in a_RT_Data_Zone.Groupe_Collection)
             {
-                if (a_RT_Data_Zone.Usage == RT_Usage.HG_Res_Coll || a_RT_Data_Zone.Usage == RT_Usage.HG)
+                if (a_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif || a_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
                 //si HG, la surface de la zone est la somme des SHAbs des groupes
                 {
                     l_Azone += l_data_groupe.SHAB;
@@ -102,7 +102,7 @@ namespace RT2012.Prepro_RT
                 foreach (RT_Data_Groupe l_data_groupe in a_RT_Data_Zone.Groupe_Collection)
                 {
                     //si HG, la pondération d'un groupe est la somme de sa SHAB / la SHAB des groupes de la zone
-                    if (a_RT_Data_Zone.Usage == RT_Usage.HG_Res_Coll || a_RT_Data_Zone.Usage == RT_Usage.HG)
+                    if (a_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif || a_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
                         l_Pond_Azone[l_index_groupe] = (float)(l_data_groupe.SHAB / l_Azone);
                     else //si pas HG, la pondération d'un groupe est la somme de sa SURT / la SURT des groupes de la zone
                         l_Pond_Azone[l_index_groupe] = (float)(l_data_groupe.SURT / l_Azone);
@@ -112,7 +112,7 @@ namespace RT2012.Prepro_RT
 
             #region Ratios de surface Rat_l
             //somme des Pourcents_SurfaceLocaux pour les zones virtuelles >1 avec l'explorer
-            if (a_RT_Data_Zone.is_Rat_l == E_Is_Rat_l.OUI)
+            if (a_RT_Data_Zone.is_Rat_l == E_Is_Rat_l.Personnalisees)
             {
                 // The ratios are summed in float and rounded to 3 decimals, so
                 // 0.3333+0.3333+0.3334 is accepted. Only a sum above 1 is rejected; a sum below 1
@@ -139,7 +139,7 @@ namespace RT2012.Prepro_RT
             COMETH_Pool_Prepro_Scenario.Add_Prepro_Scenario(prepro_RT);
             // Normalement cette méthode devrait être appelée dans le Convert_RT_Data_Bat_To_COMETH_Data_Bat, mais à ce niveau , 
             // les données de masques n'ont pas été chargées 
-            a_RT_Data_Zone.Typologie = prepro_RT.Convert_Data_Typologie(a_RT_Data_Zone.is_Rat_l == E_Is_Rat_l.OUI,
+            a_RT_Data_Zone.Typologie = prepro_RT.Convert_Data_Typologie(a_RT_Data_Zone.is_Rat_l == E_Is_Rat_l.Personnalisees,
                 a_RT_Data_Zone.Rat_l, has_Exigence_RT_DH_Tics, a_RT_Data_Zone.NB_logement, a_RT_Data_Zone.Usage, l_Azone, l_Pond_Azone, "",
                                                                             l_Mode_de_calcul, aRT_Data_Simu.Type_Etude_Sensibilite);
             // For dwellings the SHON_RT given in input is kept and must be positive. For other
@@ -147,7 +147,7 @@ namespace RT2012.Prepro_RT
             // the input value is ignored.
             l_zone.SHON_RT = a_RT_Data_Zone.SHON_RT;
 
-            if (a_RT_Data_Zone.Usage == RT_Usage.HG_Res_Coll || a_RT_Data_Zone.Usage == RT_Usage.HG)
+            if (a_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif || a_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle)
             {
                 if (a_RT_Data_Zone.SHON_RT <= 0)
                     throw new InputDataException("La SHON_RT de la zone doit être strictement supérieure à 0 en logement individuel ou collectif.",
@@ -192,43 +192,43 @@ namespace RT2012.Prepro_RT
                 double l_Tjusth = 0, l_Tt = 0;
                 // Tjusth and Tt are per-usage occupancy rates, stored on each group as Pocc and
                 // Pderog. Usages not listed keep 0 for both.
-                if (a_RT_Data_Zone.Usage == RT_Usage.HG || a_RT_Data_Zone.Usage == RT_Usage.Hot_RT || a_RT_Data_Zone.Usage == RT_Usage.Autre_Restaurant)
+                if (a_RT_Data_Zone.Usage == RT_Usage.Maison_individuelle || a_RT_Data_Zone.Usage == RT_Usage.Bureaux || a_RT_Data_Zone.Usage == RT_Usage.Hopital_partie_jour)
                 {
                     l_Tjusth = 0.5; l_Tt = 0.25;
                 }
-                else if (a_RT_Data_Zone.Usage == RT_Usage.HG_Res_Coll)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Residentiel_collectif)
                 {
                     l_Tjusth = 0.7; l_Tt = 0.25;
                 }
-                else if (a_RT_Data_Zone.Usage == RT_Usage.Eco_Mat || a_RT_Data_Zone.Usage == RT_Usage.Ecole_Primaire || a_RT_Data_Zone.Usage == RT_Usage.Secondaire_partie_jour
-                    || a_RT_Data_Zone.Usage == RT_Usage.Hosto)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Creche_garderie_pouponniere || a_RT_Data_Zone.Usage == RT_Usage.Ecole_Primaire || a_RT_Data_Zone.Usage == RT_Usage.Secondaire_partie_jour
+                    || a_RT_Data_Zone.Usage == RT_Usage.Universite)
                 {
                     l_Tjusth = 0.7; l_Tt = 0.4;
                 }
-                else if (a_RT_Data_Zone.Usage == RT_Usage.Bureaux || a_RT_Data_Zone.Usage == RT_Usage.Cir_Cial
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Bureaux || a_RT_Data_Zone.Usage == RT_Usage.Hotel_1_etoile_partie_nuit
                ||
-               a_RT_Data_Zone.Usage == RT_Usage.Etab_Tertiaire_Autre || a_RT_Data_Zone.Usage == RT_Usage.preschool
-               || a_RT_Data_Zone.Usage == RT_Usage.Ecriture_Lecture || a_RT_Data_Zone.Usage == RT_Usage.SCAPEM
-               || a_RT_Data_Zone.Usage == RT_Usage.Musee || a_RT_Data_Zone.Usage == RT_Usage.Reunion
-               || a_RT_Data_Zone.Usage == RT_Usage.Exposition || a_RT_Data_Zone.Usage == RT_Usage.Enseignement_Admin
-               || a_RT_Data_Zone.Usage == RT_Usage.Sante)
+               a_RT_Data_Zone.Usage == RT_Usage.Hotel_1_2_etoile_partie_jour || a_RT_Data_Zone.Usage == RT_Usage.Hotel_3_4_etoile_partie_jour
+               || a_RT_Data_Zone.Usage == RT_Usage.Hotel_2_etoile_partie_nuit || a_RT_Data_Zone.Usage == RT_Usage.Hotel_3_etoile_partie_nuit
+               || a_RT_Data_Zone.Usage == RT_Usage.Hotel_4_etoile_partie_nuit || a_RT_Data_Zone.Usage == RT_Usage.Residence_medicalisee
+               || a_RT_Data_Zone.Usage == RT_Usage.Residence_medicalisee || a_RT_Data_Zone.Usage == RT_Usage.Hopital_partie_nuit
+               || a_RT_Data_Zone.Usage == RT_Usage.Residence_medicalisee)
                 {
                     l_Tjusth = 0.8; l_Tt = 0.25;
                 }
-                else if (a_RT_Data_Zone.Usage == RT_Usage.Gymnase || a_RT_Data_Zone.Usage == RT_Usage.Spectacle || a_RT_Data_Zone.Usage == RT_Usage.Bars
-                    || a_RT_Data_Zone.Usage == RT_Usage.SportIntercos || a_RT_Data_Zone.Usage == RT_Usage.Rest_Scol || a_RT_Data_Zone.Usage == RT_Usage.Cui)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Restauration_continue || a_RT_Data_Zone.Usage == RT_Usage.Restauration_1_Repas_Jour_5_7 || a_RT_Data_Zone.Usage == RT_Usage.Restauration_2_Repas_Jour_6_7
+                    || a_RT_Data_Zone.Usage == RT_Usage.Restauration_2_repas_Jour_7_7 || a_RT_Data_Zone.Usage == RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7 || a_RT_Data_Zone.Usage == RT_Usage.Restauration_Scolaire_3_Repas_Jour_5_7)
                 {
                     l_Tjusth = 0.9; l_Tt = 0.1;
                 }
-                else if (a_RT_Data_Zone.Usage == RT_Usage.Usin || a_RT_Data_Zone.Usage == RT_Usage.BAT_Agroalimentaire || a_RT_Data_Zone.Usage == RT_Usage.BAT_Industriel)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Centre_commercial_Magasin_ZI || a_RT_Data_Zone.Usage == RT_Usage.Industrie_3_87j_7j || a_RT_Data_Zone.Usage == RT_Usage.Industrie_8_18)
                 {
                     l_Tjusth = 0.7; l_Tt = 0.1;
                 }
-                else if (a_RT_Data_Zone.Usage == RT_Usage.BAT_Automobile_Cellule || a_RT_Data_Zone.Usage == RT_Usage.BAT_Automobile_Ligne || a_RT_Data_Zone.Usage == RT_Usage.BAT_Automobile_Autre)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Aerogare || a_RT_Data_Zone.Usage == RT_Usage.Gymnase_Sportif_Scolaire || a_RT_Data_Zone.Usage == RT_Usage.Gymnase_Municipal_Privee)
                 {
                     l_Tjusth = 0.9; l_Tt = 0;
                 }
-                else if (a_RT_Data_Zone.Usage == RT_Usage.Etab_Hospit)
+                else if (a_RT_Data_Zone.Usage == RT_Usage.Occupation_Continue)
                 {
                     l_Tjusth = 0.5; l_Tt = 0.1;
                 }
@@ -298,9 +298,9 @@ namespace RT2012.Prepro_RT
 
             #region EA
             // EA data is converted only in the RT2012-type modes; other modes skip it.
-            if (l_Mode_de_calcul == E_Mode_de_calcul.RT2012
-                || l_Mode_de_calcul == E_Mode_de_calcul.CRAQ
-                || l_Mode_de_calcul == E_Mode_de_calcul.MAFT)
+            if (l_Mode_de_calcul == E_Mode_de_calcul.CalculC
+                || l_Mode_de_calcul == E_Mode_de_calcul.CalculE_Hiver
+                || l_Mode_de_calcul == E_Mode_de_calcul.CalculD_CE1)
             {
                 Convert_Data_EA(a_RT_Data_Zone, l_zone, a_RT_Data_Zone.Typologie);
             }
@@ -325,25 +325,25 @@ namespace RT2012.Prepro_RT
             // RT2012-type modes convert each declared system, and any other mode is rejected.
             switch (l_Mode_de_calcul)
             {
-                case E_Mode_de_calcul.RT2000:
-                case E_Mode_de_calcul.RT2005:
-                case E_Mode_de_calcul.EXP:
-                case E_Mode_de_calcul.RT2012_sans_RSH:
+                case E_Mode_de_calcul.CalculB:
+                case E_Mode_de_calcul.CalculE_Ete:
+                case E_Mode_de_calcul.CalculE_CE1:
+                case E_Mode_de_calcul.CalculD:
                     COMETH_Data_Ventilation_Mecanique l_vmecha = new COMETH_Data_Ventilation_Mecanique();
                     l_vmecha = Convert_Data_Ventilation_Mecanique(a_RT_Data_Zone, new RT2012.Entree.Ven.RT_Data_Ventilation_Mecanique(), a_RT_Data_Zone.Typologie,
                         l_Mode_de_calcul, aRT_Data_Simu.Type_Etude_Sensibilite, null, l_COMETH_Data_Bou_Cond_Coll);
                     l_zone.Ventilation_Mecanique_Collection.Add(l_vmecha);
                     break;
-                case E_Mode_de_calcul.RT2012:
-                case E_Mode_de_calcul.CRAQ:
-                case E_Mode_de_calcul.MAFT:
+                case E_Mode_de_calcul.CalculC:
+                case E_Mode_de_calcul.CalculE_Hiver:
+                case E_Mode_de_calcul.CalculD_CE1:
                     foreach (IRT_Data_Ventilation_Mecanique l_data_ven_meca in a_RT_Data_Zone.Ventilation_Mecanique_Collection)
                     {
                         // SF, DF, CTA_DAV and extension systems must reach both an exhaust
                         // terminal and a supply terminal among the zone's groups. Any terminal
                         // type other than REPRI counts as supply.
-                        if (l_data_ven_meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.SF
-                            || l_data_ven_meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.DF
+                        if (l_data_ven_meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VMC_Simple_Flux
+                            || l_data_ven_meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VMC_Double_Flux
                             || l_data_ven_meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.CTA_DAV
                             || l_data_ven_meca is IData_Ventilation_Mecanique_Extension) // ou une ventilation mécanique étendue
                         {
@@ -356,7 +356,7 @@ namespace RT2012.Prepro_RT
                                     if (l_rt_data_bou_cond.Id_Systeme_Mecanique == l_data_ven_meca.Index)
                                     {
                                         l_rt_data_bou_cond_coll.Add(l_rt_data_bou_cond);
-                                        if (l_rt_data_bou_cond.Type_Bouche_Conduit == E_Type_Bouche.REPRI)  //on vérifie que la ventilation est connectée à de la repris
+                                        if (l_rt_data_bou_cond.Type_Bouche_Conduit == E_Type_Bouche.Repris)  //on vérifie que la ventilation est connectée à de la repris
                                             has_R = true;
                                         else                                                                //on vérifie que la ventilation est connectée à du souffrage
                                             has_S = true;
@@ -427,7 +427,7 @@ namespace RT2012.Prepro_RT
                                     l_data_ven_meca as RT_Data_Ventilation_Mecanique);
                             }
                         }
-                        else if (l_data_ven_meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.SSF)
+                        else if (l_data_ven_meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.Assistance_Mecanique_Ventilation_Hybride)
                         {
                             RT_Data_Bouche_Conduit_Collection l_rt_data_bou_cond_coll = new RT_Data_Bouche_Conduit_Collection();
                             foreach (RT_Data_Groupe l_rt_data_Groupe in a_RT_Data_Zone.Groupe_Collection)
@@ -486,7 +486,7 @@ namespace RT2012.Prepro_RT
                                 throw new InputDataException("Une ventilation simple flux n'a pas été raccordée à une bouche + conduit", l_data_ven_meca as RT_Data_Ventilation_Mecanique);
                             }
                         }
-                        else if (l_data_ven_meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.VNH)
+                        else if (l_data_ven_meca.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.Assistance_Mecanique_Ventilation_Hybride)
                         { // on double check que la Ventilation Mecanique est une ventilation mecanique classique
                             // A VNH entry that is an extension type is skipped without error.
                             if(l_data_ven_meca is RT_Data_Ventilation_Mecanique)
@@ -565,9 +565,9 @@ namespace RT2012.Prepro_RT
             // at least one mechanical system.
             switch (l_Mode_de_calcul)
             {
-                case E_Mode_de_calcul.RT2012:
-                case E_Mode_de_calcul.CRAQ:
-                case E_Mode_de_calcul.MAFT:
+                case E_Mode_de_calcul.CalculC:
+                case E_Mode_de_calcul.CalculE_Hiver:
+                case E_Mode_de_calcul.CalculD_CE1:
                     foreach (RT_Data_Puits_Climatique l_rt_puits in a_RT_Data_Zone.Puits_Climatique_Collection)
                     {
                         bool is_puit_haves = false;
@@ -577,13 +577,13 @@ namespace RT2012.Prepro_RT
                             {
                                 is_puit_haves = true;
                             // on double check que la Ventilation Mecanique est une ventilation mecanique classique
-                            if (l_rt_vm.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.SSF)
+                            if (l_rt_vm.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.Assistance_Mecanique_Ventilation_Hybride)
                             {
                                 foreach (RT_Data_Groupe l_rt_data_Groupe in a_RT_Data_Zone.Groupe_Collection)
                                 {
                                     foreach (RT_Data_Bouche_Conduit l_rt_data_bou_cond in l_rt_data_Groupe.Bouche_Conduit_Collection)
                                     {
-                                        if (l_rt_data_bou_cond.Id_Systeme_Mecanique == l_rt_vm.Index && l_rt_data_bou_cond.Type_Bouche_Conduit == E_Type_Bouche.REPRI)
+                                        if (l_rt_data_bou_cond.Id_Systeme_Mecanique == l_rt_vm.Index && l_rt_data_bou_cond.Type_Bouche_Conduit == E_Type_Bouche.Repris)
                                         {
                                                 if (l_rt_vm is IData_Ventilation_Mecanique_Extension)
                                                     throw new InputDataException("Erreur dans l'extension dynamique nommée : " + l_rt_vm.Name + "\n Une ventilation simple flux de repris ne peut pas être connectée à un puit climatique");
@@ -616,9 +616,9 @@ namespace RT2012.Prepro_RT
             // Water-loop wells follow the same rules as the earth-air wells above.
             switch (l_Mode_de_calcul)
             {
-                case E_Mode_de_calcul.MAFT:
-                case E_Mode_de_calcul.RT2012:
-                case E_Mode_de_calcul.CRAQ:
+                case E_Mode_de_calcul.CalculD_CE1:
+                case E_Mode_de_calcul.CalculC:
+                case E_Mode_de_calcul.CalculE_Hiver:
                     foreach (RT_Data_Puits_Hydraulique l_rt_puits in a_RT_Data_Zone.Puits_Hydraulique_Collection)
                     {
                         bool is_puit_haves = false;
@@ -628,13 +628,13 @@ namespace RT2012.Prepro_RT
                             {
                                 is_puit_haves = true;
                                 // on double check que la Ventilation Mecanique est une ventilation mecanique classique
-                                if (l_rt_vm.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.SSF)
+                                if (l_rt_vm.Type_Ventilation_Mecanique == RT_Type_Ven_Meca.Assistance_Mecanique_Ventilation_Hybride)
                                 {
                                     foreach (RT_Data_Groupe l_rt_data_Groupe in a_RT_Data_Zone.Groupe_Collection)
                                     {
                                         foreach (RT_Data_Bouche_Conduit l_rt_data_bou_cond in l_rt_data_Groupe.Bouche_Conduit_Collection)
                                         {
-                                            if (l_rt_data_bou_cond.Id_Systeme_Mecanique == l_rt_vm.Index && l_rt_data_bou_cond.Type_Bouche_Conduit == E_Type_Bouche.REPRI)
+                                            if (l_rt_data_bou_cond.Id_Systeme_Mecanique == l_rt_vm.Index && l_rt_data_bou_cond.Type_Bouche_Conduit == E_Type_Bouche.Repris)
                                             {
                                                 if (l_rt_vm is IData_Ventilation_Mecanique_Extension)
                                                     throw new InputDataException("Erreur dans l'extension dynamique nommée : " + l_rt_vm.Name + "\n Une ventilation simple flux de repris ne peut pas être connectée à un puit hydraulique");

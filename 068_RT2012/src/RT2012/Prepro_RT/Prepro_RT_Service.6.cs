@@ -246,7 +246,7 @@ namespace RT2012.Prepro_RT
             if (_bcl_solaireProdCAD.delta_theta_reg != 3)
             {
                 // Enseignement and Bureau get an offset of 1. Every other usage gets 3.
-                if (lRT_Data_Zone.Usage == RT_Usage.Enseignement || lRT_Data_Zone.Usage == RT_Usage.Bureaux)
+                if (lRT_Data_Zone.Usage == RT_Usage.Ecole_Primaire || lRT_Data_Zone.Usage == RT_Usage.Bureaux)
                 {
                     _bcl_solaireProdCAD.delta_theta_reg = 1;
                 }
@@ -267,7 +267,7 @@ namespace RT2012.Prepro_RT
             // Same sticky-3 rule as the PCAD overload, applied to a tank source solar loop.
             if (_bcl_Solaire.delta_theta_reg != 3)
             {
-                if (lRT_Data_Zone.Usage == RT_Usage.Enseignement || lRT_Data_Zone.Usage == RT_Usage.Bureaux)
+                if (lRT_Data_Zone.Usage == RT_Usage.Ecole_Primaire || lRT_Data_Zone.Usage == RT_Usage.Bureaux)
                 {
                     _bcl_Solaire.delta_theta_reg = 1;
                 }

@@ -22,45 +22,45 @@ namespace RT2012.Prepro_RT
             aRes.Index = aRT_Ecl.Index;
 
             //valeurs par défaut
-            if (aMode == E_Mode_de_calcul.MoyenScenario || aMode == E_Mode_de_calcul.MoyenNationale || aMode == E_Mode_de_calcul.MoyenRT2012 || aMode == E_Mode_de_calcul.MoyenScenarioSensi)
+            if (aMode == E_Mode_de_calcul.CalculB || aMode == E_Mode_de_calcul.CalculE_Ete || aMode == E_Mode_de_calcul.CalculE_CE1 || aMode == E_Mode_de_calcul.CalculD)
             {
                 // Residential zones get fixed lighting values in both reference and project modes,
                 // so any declared project lighting is ignored for them.
                 if (aTypologie is Typologie_Residentiel)
                 {
-                    aECL.Fr_Grad_Ecl = E_Fr_Grad_ecl.Nb_Gradins_1;
+                    aECL.Fr_Grad_Ecl = E_Fr_Grad_ecl.Gestion_non_fractionnee;
                     aECL.Pecl_aux = 0;
                     aECL.Pecl_tot = 1.4;
                     aECL.Ratio_ecl_nat = 1;
-                    aECL.Gest_Ecl = E_Gest_Ecl.Temporisation;
-                    aECL.Grad_Ecl = E_Grad_Ecl.PdC_Zonale;
+                    aECL.Gest_Ecl = E_Gest_Ecl.Marche_manuelle_arret_automatique;
+                    aECL.Grad_Ecl = E_Grad_Ecl.Allumage_extinction_par_detection_seuil;
                     aECL.Rat_local = 1;
                 }
-                else if ((aTypologie is Typologie_Secondaire_Nuit && aRT_Ecl.Locaux_Secondaire_Nuit == E_Locaux_Secondaire_Nuit.Veilleuse) ||
-                    (aTypologie is Typologie_CiteU && aRT_Ecl.Locaux_Hebergement_Residence_Etudiante == E_Locaux_Hebergement_Residence_Etudiante.Chambres_39W) ||
-                    (aTypologie is Typologie_Foyer_JT && aRT_Ecl.Locaux_Hebergement_Occ_Continue == E_Locaux_Hebergement_Occ_Continue.Chambres_36W) ||
-                    (aTypologie is Typologie_Etablissement_Sanitaire_Avec_Hebergement && aRT_Ecl.Locaux_Etablissement_Sanitaire_Avec_Hebergement == E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Chambres_36W))
+                else if ((aTypologie is Typologie_Secondaire_Nuit && aRT_Ecl.Locaux_Secondaire_Nuit == E_Locaux_Secondaire_Nuit.Circulation) ||
+                    (aTypologie is Typologie_CiteU && aRT_Ecl.Locaux_Hebergement_Residence_Etudiante == E_Locaux_Hebergement_Residence_Etudiante.Chambre) ||
+                    (aTypologie is Typologie_Foyer_JT && aRT_Ecl.Locaux_Hebergement_Occ_Continue == E_Locaux_Hebergement_Occ_Continue.Chambre) ||
+                    (aTypologie is Typologie_Etablissement_Sanitaire_Avec_Hebergement && aRT_Ecl.Locaux_Etablissement_Sanitaire_Avec_Hebergement == E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Chambre))
                 {
                     aECL.Pecl_tot = 4.0;
                     aECL.Pecl_aux = 0;
-                    aECL.Gest_Ecl = E_Gest_Ecl.Temporisation;
-                    aECL.Grad_Ecl = E_Grad_Ecl.Tout_ou_Rien;
+                    aECL.Gest_Ecl = E_Gest_Ecl.Marche_manuelle_arret_automatique;
+                    aECL.Grad_Ecl = E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel;
                 }
-                else if ((aTypologie is Typologie_Hotel_1s_Nuit && aRT_Ecl.Locaux_Hotel_1etoile_Nuit == E_Locaux_Hotel_1etoile_Nuit.Chambres_36W) ||
-                    (aTypologie is Typologie_Hotel_2s_Nuit && aRT_Ecl.Locaux_Hotel_2etoile_Nuit == E_Locaux_Hotel_2etoile_Nuit.Chambres_36W) ||
-                    (aTypologie is Typologie_Hotel_3s_Nuit && aRT_Ecl.Locaux_Hotel_3etoile_Nuit == E_Locaux_Hotel_3etoile_Nuit.Chambres_36W) ||
-                    (aTypologie is Typologie_Hotel_4s_Nuit && aRT_Ecl.Locaux_Hotel_4etoile_Nuit == E_Locaux_Hotel_4etoile_Nuit.Chambres_47_5W))
+                else if ((aTypologie is Typologie_Hotel_1s_Nuit && aRT_Ecl.Locaux_Hotel_1etoile_Nuit == E_Locaux_Hotel_1etoile_Nuit.Chambre) ||
+                    (aTypologie is Typologie_Hotel_2s_Nuit && aRT_Ecl.Locaux_Hotel_2etoile_Nuit == E_Locaux_Hotel_2etoile_Nuit.Chambre) ||
+                    (aTypologie is Typologie_Hotel_3s_Nuit && aRT_Ecl.Locaux_Hotel_3etoile_Nuit == E_Locaux_Hotel_3etoile_Nuit.Chambre) ||
+                    (aTypologie is Typologie_Hotel_4s_Nuit && aRT_Ecl.Locaux_Hotel_4etoile_Nuit == E_Locaux_Hotel_4etoile_Nuit.Chambre))
                 {
                     aECL.Pecl_tot = 4.65;
                     aECL.Pecl_aux = 0.0;
-                    aECL.Gest_Ecl = E_Gest_Ecl.Temporisation;
-                    aECL.Grad_Ecl = E_Grad_Ecl.Tout_ou_Rien;
+                    aECL.Gest_Ecl = E_Gest_Ecl.Marche_manuelle_arret_automatique;
+                    aECL.Grad_Ecl = E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel;
                 }
                 else
                 {
                     double aKg = 2;
-                    aECL.Gest_Ecl = E_Gest_Ecl.Temporisation;
-                    aECL.Grad_Ecl = E_Grad_Ecl.Tout_ou_Rien;
+                    aECL.Gest_Ecl = E_Gest_Ecl.Marche_manuelle_arret_automatique;
+                    aECL.Grad_Ecl = E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel;
                     // In the reference case the power is twice the type's reference value divided
                     // by 100. Example: a reference value of 300 gives 6.
                     aECL.Pecl_tot = aKg * aTypologie.getEiref(aECL) / 100;
@@ -68,45 +68,45 @@ namespace RT2012.Prepro_RT
 
                 // This test applies the same rule to the default values just set in aECL, so a
                 // reference building never carries auxiliary power with on/off dimming.
-                if ((aECL.Gest_Ecl == E_Gest_Ecl.Manuel || aECL.Gest_Ecl == E_Gest_Ecl.Temporisation || aECL.Gest_Ecl == E_Gest_Ecl.GTB)
-                    && (aECL.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel || aECL.Grad_Ecl == E_Grad_Ecl.Tout_ou_Rien))
+                if ((aECL.Gest_Ecl == E_Gest_Ecl.Interrupteur_manuel_marche_arret || aECL.Gest_Ecl == E_Gest_Ecl.Marche_manuelle_arret_automatique || aECL.Gest_Ecl == E_Gest_Ecl.Marche_et_arret_automatiques)
+                    && (aECL.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel || aECL.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel))
                     aECL.Pecl_aux = 0;
             }
-            else if (aMode == E_Mode_de_calcul.ProjetScenario || aMode == E_Mode_de_calcul.ProjetRT2012 || aMode == E_Mode_de_calcul.ProjetScenarioSensi)
+            else if (aMode == E_Mode_de_calcul.CalculC || aMode == E_Mode_de_calcul.CalculE_Hiver || aMode == E_Mode_de_calcul.CalculD_CE1)
             {
                 double[] aSurfs = { 20.0, 70.0, 80.0, 90.0, 110.0 };
 
                 if (aTypologie is Typologie_Residentiel)
                 {
-                    aECL.Fr_Grad_Ecl = E_Fr_Grad_ecl.Nb_Gradins_1;
+                    aECL.Fr_Grad_Ecl = E_Fr_Grad_ecl.Gestion_non_fractionnee;
                     aECL.Pecl_aux = 0;
                     aECL.Pecl_tot = 1.4;
                     aECL.Ratio_ecl_nat = 1;
-                    aECL.Gest_Ecl = E_Gest_Ecl.Temporisation;
-                    aECL.Grad_Ecl = E_Grad_Ecl.PdC_Zonale;
+                    aECL.Gest_Ecl = E_Gest_Ecl.Marche_manuelle_arret_automatique;
+                    aECL.Grad_Ecl = E_Grad_Ecl.Allumage_extinction_par_detection_seuil;
                     aECL.Rat_local = 1;
                 }
-                else if ((aTypologie is Typologie_Secondaire_Nuit && aRT_Ecl.Locaux_Secondaire_Nuit == E_Locaux_Secondaire_Nuit.Veilleuse) ||
-                    (aTypologie is Typologie_CiteU && aRT_Ecl.Locaux_Hebergement_Residence_Etudiante == E_Locaux_Hebergement_Residence_Etudiante.Chambres_39W) ||
-                    (aTypologie is Typologie_Foyer_JT && aRT_Ecl.Locaux_Hebergement_Occ_Continue == E_Locaux_Hebergement_Occ_Continue.Chambres_36W) ||
-                    (aTypologie is Typologie_Etablissement_Sanitaire_Avec_Hebergement && aRT_Ecl.Locaux_Etablissement_Sanitaire_Avec_Hebergement == E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Chambres_36W))
+                else if ((aTypologie is Typologie_Secondaire_Nuit && aRT_Ecl.Locaux_Secondaire_Nuit == E_Locaux_Secondaire_Nuit.Circulation) ||
+                    (aTypologie is Typologie_CiteU && aRT_Ecl.Locaux_Hebergement_Residence_Etudiante == E_Locaux_Hebergement_Residence_Etudiante.Chambre) ||
+                    (aTypologie is Typologie_Foyer_JT && aRT_Ecl.Locaux_Hebergement_Occ_Continue == E_Locaux_Hebergement_Occ_Continue.Chambre) ||
+                    (aTypologie is Typologie_Etablissement_Sanitaire_Avec_Hebergement && aRT_Ecl.Locaux_Etablissement_Sanitaire_Avec_Hebergement == E_Locaux_Etablissement_Sanitaire_Avec_Hebergement.Chambre))
                 {
                     aECL.Pecl_tot = 4.0;
                     aECL.Pecl_aux = 0;
-                    aECL.Gest_Ecl = E_Gest_Ecl.Temporisation;
-                    aECL.Grad_Ecl = E_Grad_Ecl.Tout_ou_Rien;
+                    aECL.Gest_Ecl = E_Gest_Ecl.Marche_manuelle_arret_automatique;
+                    aECL.Grad_Ecl = E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel;
                 }
-                else if ((aTypologie is Typologie_Hotel_1s_Nuit && aRT_Ecl.Locaux_Hotel_1etoile_Nuit == E_Locaux_Hotel_1etoile_Nuit.Chambres_36W) ||
-                    (aTypologie is Typologie_Hotel_2s_Nuit && aRT_Ecl.Locaux_Hotel_2etoile_Nuit == E_Locaux_Hotel_2etoile_Nuit.Chambres_36W) ||
-                    (aTypologie is Typologie_Hotel_3s_Nuit && aRT_Ecl.Locaux_Hotel_3etoile_Nuit == E_Locaux_Hotel_3etoile_Nuit.Chambres_36W) ||
-                    (aTypologie is Typologie_Hotel_4s_Nuit && aRT_Ecl.Locaux_Hotel_4etoile_Nuit == E_Locaux_Hotel_4etoile_Nuit.Chambres_47_5W))
+                else if ((aTypologie is Typologie_Hotel_1s_Nuit && aRT_Ecl.Locaux_Hotel_1etoile_Nuit == E_Locaux_Hotel_1etoile_Nuit.Chambre) ||
+                    (aTypologie is Typologie_Hotel_2s_Nuit && aRT_Ecl.Locaux_Hotel_2etoile_Nuit == E_Locaux_Hotel_2etoile_Nuit.Chambre) ||
+                    (aTypologie is Typologie_Hotel_3s_Nuit && aRT_Ecl.Locaux_Hotel_3etoile_Nuit == E_Locaux_Hotel_3etoile_Nuit.Chambre) ||
+                    (aTypologie is Typologie_Hotel_4s_Nuit && aRT_Ecl.Locaux_Hotel_4etoile_Nuit == E_Locaux_Hotel_4etoile_Nuit.Chambre))
                 {
                     aECL.Pecl_tot = 4.65;
                     aECL.Pecl_aux = 0.0;
-                    aECL.Gest_Ecl = E_Gest_Ecl.Temporisation;
-                    aECL.Grad_Ecl = E_Grad_Ecl.Tout_ou_Rien;
+                    aECL.Gest_Ecl = E_Gest_Ecl.Marche_manuelle_arret_automatique;
+                    aECL.Grad_Ecl = E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel;
                 }
-                else if (aTypologie is Typologie_Immeuble_bureaux && aRT_Ecl.Locaux_Bureau == E_Locaux_Bureau.Vide_Cellule)
+                else if (aTypologie is Typologie_Immeuble_bureaux && aRT_Ecl.Locaux_Bureau == E_Locaux_Bureau.Bureau)
                 {
                     //pour les bureaux c'est calculé en ch3.7.4.2 sinon pas de correction à prévoir (ch3.7.2b)
                     double aPeclback = aRT_Ecl.Pecl_tot;
@@ -140,9 +140,9 @@ namespace RT2012.Prepro_RT
                 else if (aTypologie is Typologie_Centre_Commerciel_Magasin_ZI)
                 {
                     //les commerces
-                    if (aRT_Ecl.Locaux_Commerce_Magazin_ZI == E_Locaux_Commerce_Magazin_ZI.Zone_Independante)
+                    if (aRT_Ecl.Locaux_Commerce_Magazin_ZI == E_Locaux_Commerce_Magazin_ZI.Petit_Magasin)
                         aECL.Pecl_tot = 50;
-                    else if (aRT_Ecl.Locaux_Commerce_Magazin_ZI == E_Locaux_Commerce_Magazin_ZI.Magasin)
+                    else if (aRT_Ecl.Locaux_Commerce_Magazin_ZI == E_Locaux_Commerce_Magazin_ZI.Aire_De_Vente)
                     {
                         double aSref = 20;
                         double aIref = 80;
@@ -171,8 +171,8 @@ namespace RT2012.Prepro_RT
             // This test reads the caller's aRT_Ecl management and dimming values, not the defaults
             // written into aECL above. Manual, timed or building-management control with on/off or
             // no dimming always forces zero auxiliary power, in every mode.
-            if ((aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Manuel || aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Temporisation || aRT_Ecl.Gest_Ecl == E_Gest_Ecl.GTB)
-                    && (aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Tout_ou_Rien || aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel))
+            if ((aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Interrupteur_manuel_marche_arret || aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Marche_manuelle_arret_automatique || aRT_Ecl.Gest_Ecl == E_Gest_Ecl.Marche_et_arret_automatiques)
+                    && (aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel || aRT_Ecl.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel))
                     aECL.Pecl_aux = 0;
 
             aECL.Ratio_ecl_nat = aECL.Ratio_ecl_nat;
@@ -192,7 +192,7 @@ namespace RT2012.Prepro_RT
             aRes.Nb_Gest_Ecl = aECL.Fr_Grad_Ecl;
             aRes.Ind_Eclairage = Convert_Double(aTypologie.IndEclairageZone);
 
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.RenfoEclLed || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.RenfoRdt)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Eclairage_Locaux || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Puiss_Eclair_Locaux)
                 aECL.Pecl_tot *= 0.80;
             else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Puiss_Ecl_plus_04)
                 aECL.Pecl_tot += 0.4;
@@ -224,7 +224,7 @@ namespace RT2012.Prepro_RT
             aRes.jour_debut_vrai_fr = 182;
 
             // These uses get comfort category 3 and all other uses get 1.
-            if (aTypologie.Usage == RT_Usage.Residentiel_AvecOccupation || aTypologie.Usage == RT_Usage.Residentiel_SansOccupation || aTypologie.Usage == RT_Usage.Enseignement || aTypologie.Usage == RT_Usage.Centre_commercial_Magasin_ZI || aTypologie.Usage == RT_Usage.Restauration_Collective)
+            if (aTypologie.Usage == RT_Usage.Maison_individuelle || aTypologie.Usage == RT_Usage.Residentiel_collectif || aTypologie.Usage == RT_Usage.Ecole_Primaire || aTypologie.Usage == RT_Usage.Centre_commercial_Magasin_ZI || aTypologie.Usage == RT_Usage.Restauration_Scolaire_1_Repas_Jour_5_7)
                 aRes.cat_amb = 3;
             else
                 aRes.cat_amb = 1;
@@ -250,7 +250,7 @@ namespace RT2012.Prepro_RT
 
             // This combination is rejected before any field is copied, so no partial result is
             // returned for an invalid fan-coil setup.
-            if (aRT_Data_Emetteur.Gest_vcv == E_Gestion_Ventilation.Automatique_Sonde_Locale && aRT_Data_Emetteur.I_spv == RT_Oui_Non.Oui)
+            if (aRT_Data_Emetteur.Gest_vcv == E_Gestion_Ventilation.Regulation_Automatique_Permettant_Un_Arret_Total_Des_Ventilateurs_Lorsque_La_Temperature_De_Consigne_Est_Atteinte && aRT_Data_Emetteur.I_spv == RT_Oui_Non.Oui)
                 throw new InputDataException("En mode automatique avec sonde déportée, la super petite vitesse est interdite.", aRT_Data_Emetteur, "I_spv");
 
             aRes.I_spv = aRT_Data_Emetteur.I_spv == RT_Oui_Non.Oui;
@@ -266,16 +266,16 @@ namespace RT2012.Prepro_RT
                 // When there is no cold distribution group, or the secondary circuit is the
                 // primary one, a fixed water temperature of 9 is used. The null check must come
                 // first so that Type_2nd is never read on a null object.
-                if (aRT_Data_Emetteur.Distribution_Groupe_Froid == null || aRT_Data_Emetteur.Distribution_Groupe_Froid.Type_2nd == E_Type_2nd.Primaire)
+                if (aRT_Data_Emetteur.Distribution_Groupe_Froid == null || aRT_Data_Emetteur.Distribution_Groupe_Froid.Type_2nd == E_Type_2nd.Reseau_Distribution_Hydraulique)
                     aTheta_eau_fr = 9;
                 else
                 {
                     // The half of the sizing temperature difference is subtracted or added
                     // depending on the secondary management mode. Any other mode leaves the value
                     // at 0.
-                    if (aRT_Data_Emetteur.Distribution_Groupe_Froid.Gest_2nd_Fr == E_Gest_2nd_Fr.Comp_Act_1er)
+                    if (aRT_Data_Emetteur.Distribution_Groupe_Froid.Gest_2nd_Fr == E_Gest_2nd_Fr.Temperature_Depart_Constante)
                         aTheta_eau_fr = aRT_Data_Emetteur.Distribution_Groupe_Froid.Theta_Dep_Dim_Fr - aRT_Data_Emetteur.Distribution_Groupe_Froid.Delta_Theta_Em_Dim_Fr / 2.0;
-                    else if (aRT_Data_Emetteur.Distribution_Groupe_Froid.Gest_2nd_Fr == E_Gest_2nd_Fr.Comp_Act_2nd)
+                    else if (aRT_Data_Emetteur.Distribution_Groupe_Froid.Gest_2nd_Fr == E_Gest_2nd_Fr.Temperature_Retour_Constante)
                         aTheta_eau_fr = aRT_Data_Emetteur.Distribution_Groupe_Froid.Theta_Dep_Dim_Fr + aRT_Data_Emetteur.Distribution_Groupe_Froid.Delta_Theta_Em_Dim_Fr / 2.0;
                 }
             }

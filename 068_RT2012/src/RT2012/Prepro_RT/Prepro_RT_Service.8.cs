@@ -74,7 +74,7 @@ namespace RT2012.Prepro_RT
                         {
                             if (((RT_Data_Generateur_Thermodynamique_Elec_Autre)lIRT_Data_Gen).Id_Source_Amont_Ch == lIRT_Data_Source.Index && ((RT_Data_Generateur_Thermodynamique_Elec_Autre)lIRT_Data_Gen).Id_Source_Amont_Fr == lIRT_Data_Source.Index)
                             {
-                                if (((RT_Data_Generateur_Thermodynamique_Elec_Autre)lIRT_Data_Gen).Cat_Gen == RT_Types_Categories_Generateur.thermodynamique_reversible)
+                                if (((RT_Data_Generateur_Thermodynamique_Elec_Autre)lIRT_Data_Gen).Cat_Gen == E_Cat_Gen_Thermo_Elec_Rev.Pac_Ou_Climatisteur_Reversible)
                                     lwNbThermoReversible++;
                                 else
                                     lwNbBacs++;
@@ -103,7 +103,7 @@ namespace RT2012.Prepro_RT
                 {
                     // An electric non-reversible thermodynamic generator in instantaneous mode is
                     // refused before any conversion is attempted.
-                    if (((RT_Data_Generateur_Thermodynamique_Elec_NonReversible)lRTGen).Id_FouGen_Mod == E_Id_FouGen_Mode7.instantane)
+                    if (((RT_Data_Generateur_Thermodynamique_Elec_NonReversible)lRTGen).Id_FouGen_Mod == E_Id_FouGen_Mode7.ECS)
                     {
                         throw new InputDataException(
                             "Un générateur thermodynamique ne peut pas être utilisé en ECS instantannée, mais uniquement en association avec un ballon",
@@ -159,10 +159,10 @@ namespace RT2012.Prepro_RT
                     // to the collection.
                     switch (((RT_Data_Production_Stockage)lIRT_Data_Ballon).Type_prod_stockage)
                     {
-                        case RT_Type_Ballon.@base:
+                        case RT_Type_Ballon.Base_sans_appoint:
                             vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Add(new Prepro_Ballon_Service().Create_Assemblage_Ballon_BaseSeule(lIRT_Data_Ballon as RT_Data_Production_Stockage, aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite));
                             break;
-                        case RT_Type_Ballon.base_et_appoint_separe_instan:
+                        case RT_Type_Ballon.Base_plus_appoint_separe_instantanne:
                             bool lwGenAppoint = false;
                             bool lwGenBase = false;
                             bool Presence_Ballon_Base_Instantane = false;
@@ -171,21 +171,21 @@ namespace RT2012.Prepro_RT
 
                             // base_et_appoint sets both presence flags. A tank can therefore
                             // require both a back-up and a base generator.
-                            if (((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.appoint || ((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.base_et_appoint)
+                            if (((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.ECS || ((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage_et_ECS)
                                 Presence_Ballon_Appoint_Instantane = true;
 
-                            if (((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.@base || ((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.base_et_appoint)
+                            if (((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage || ((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage_et_ECS)
                                 Presence_Ballon_Base_Instantane = true;
 
                             // This scans only the generators converted in the loop above. The tank
                             // check depends on that loop having run first.
                             foreach (NORBEMEX_Data_Generateur lData_Generateur in vGeneration.Gestion_Regulation_Generation.Generateur_Collection)
                             {
-                                if (lData_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.appoint || lData_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.base_et_appoint)
+                                if (lData_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS || lData_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                                 {
                                     lwGenAppoint = true;
                                 }
-                                if (lData_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.@base || lData_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.base_et_appoint)
+                                if (lData_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage || lData_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                                 {
                                     lwGenBase = true;
                                 }
@@ -203,16 +203,16 @@ namespace RT2012.Prepro_RT
                             }
                             vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Add(new Prepro_Ballon_Service().Create_Assemblage_Ballon_Base_AS_Instantane(lIRT_Data_Ballon as RT_Data_Production_Stockage, aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite));
                             break;
-                        case RT_Type_Ballon.appoint_separe:
+                        case RT_Type_Ballon.Base_plus_appoint_dans_stockage_separe:
                             vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Add(new Prepro_Ballon_Service().Create_Assemblage_Ballon_Base_et_Appoint(lIRT_Data_Ballon as RT_Data_Production_Stockage, aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite));
                             break;
-                        case RT_Type_Ballon.appoint_separe_sur_base:
+                        case RT_Type_Ballon.Base_plus_appoint_integre:
                             vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Add(new Prepro_Ballon_Service().Create_Assemblage_Ballon_AS_Ballon(lIRT_Data_Ballon as RT_Data_Production_Stockage, aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite));
                             break;
-                        case RT_Type_Ballon.semi_instantanne_indep_chauf:
+                        case RT_Type_Ballon.SSC_avec_appoint_chauffage_par_systeme_independant:
                             vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Add(new Prepro_Ballon_Service().Create_Assemblage_SSC_ap_ch_Independant(lIRT_Data_Ballon as RT_Data_Production_Stockage, aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite));
                             break;
-                        case RT_Type_Ballon.semi_instantanne_racc_chauf:
+                        case RT_Type_Ballon.SSC_avec_appoint_chauffage_raccorde:
                             vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Add(new Prepro_Ballon_Service().Create_Assemblage_SSC_ap_ch_Raccorde(lIRT_Data_Ballon as RT_Data_Production_Stockage, aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite));
                             break;
                     }
@@ -373,7 +373,7 @@ namespace RT2012.Prepro_RT
                 // An extracted-air source, when no bifluid generator is present, must have exactly
                 // one connection. For example, two heat pumps on the same extracted-air source
                 // give a count of 2 and are rejected.
-                if (!lwSourceAmontBifluideUtilisee && lIRT_Data_Source.Id_Fl_Amont == RT_Type_Fluide.Air && lIRT_Data_Source.Source_Amont_Air == RT_Types_Source_Amont_Air.extrait && lFluide_Amont_List.Count != 1)
+                if (!lwSourceAmontBifluideUtilisee && lIRT_Data_Source.Id_Fl_Amont == RT_Type_Fluide.Air && lIRT_Data_Source.Source_Amont_Air == RT_Types_Source_Amont_Air.Air_Extrait && lFluide_Amont_List.Count != 1)
                 {
                     throw new InputDataException("Il faut brancher un et un seul générateur thermodynamique sur une source amont air extrait", a_RTData_Generation);
 
@@ -457,7 +457,7 @@ namespace RT2012.Prepro_RT
                     { 
                     // An ECS-capable base source whose role is back-up is exempt from the source
                     // requirement. The thermodynamic base-tank source type is always checked.
-                    if (((NORBEMEX_Data_Generateur)(IData_Service_ECS)ln_Data_Source_Ballon_Base).Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.appoint)
+                    if (((NORBEMEX_Data_Generateur)(IData_Service_ECS)ln_Data_Source_Ballon_Base).Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.ECS)
                             if (!lData_Gen_with_Source_Amont.Contains((IData_Generateur_Thermodynamique)ln_Data_Source_Ballon_Base))
                                 throw new InputDataException(
                                     "Assemblage production-stockage: le générateur thermodynamique de base " + ((IRT_Data_Generateur)ln_Data_Source_Ballon_Base).Name + " (index:" + ((IRT_Data_Generateur)ln_Data_Source_Ballon_Base).Index + ") n'est relié à aucune source amont.");
@@ -513,7 +513,7 @@ namespace RT2012.Prepro_RT
             if (vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Count == 0 && vGeneration.Dist_Raf_Direct == null)
                 throw new InputDataException("Génération: aucun générateur présent. Au moins un générateur doit être ajouté.", a_RTData_Generation);
 
-            if (a_RTData_Generation.Type_Priorite == E_Type_Priorite.Alternee)
+            if (a_RTData_Generation.Type_Priorite == E_Type_Priorite.Generateurs_Alternes)
             {
                 // In alternating priority, the role of the last collection entry is the reference.
                 // The check runs only when that entry is a COMETH_Data_Generateur. All entries
@@ -526,7 +526,7 @@ namespace RT2012.Prepro_RT
                         if (lType != lData_gen.Id_Fou_Gen)
                             throw new InputDataException("Un mode de gestion alterné n'admet que des générateurs avec la même fonction (chauffage, refroidissement, ECS ou chauffage/ECS).", a_RTData_Generation);
 
-                        if (lData_gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.cooling_chauff_froid)
+                        if (lData_gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement)
                             throw new InputDataException("Un mode de gestion alterné n'admet que pas de générateurs bi-postes chauffage/refroidissement.", a_RTData_Generation);
 
                     }
@@ -557,13 +557,13 @@ namespace RT2012.Prepro_RT
 
                                 if (lwGenECS is IData_Generateur_Thermodynamique && lwGenECS is IData_Service_ECS && lwGenECS is IData_Service_Chauffage)
                                 {
-                                    if (Id_Fou_Sto == RT_Id_FouGen_Mode1.@base || Id_Fou_Sto == RT_Id_FouGen_Mode1.base_et_appoint)
+                                    if (Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage || Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage_et_ECS)
                                     {
                                         throw new InputDataException("La PAC double service ne peut pas être reliée à un ballon de stockage ayant une fonction de chauffage. Seul un ballon de stockage ECS est autorisé.");
                                     }
                                 }
 
-                                if (((COMETH_Data_Assemblage_Ballon_Generateur)lData_gen).Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.appoint || ((COMETH_Data_Assemblage_Ballon_Generateur)lData_gen).Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.base_et_appoint)
+                                if (((COMETH_Data_Assemblage_Ballon_Generateur)lData_gen).Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS || ((COMETH_Data_Assemblage_Ballon_Generateur)lData_gen).Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                                 {
                                     // The second thermostat is used when there is more than one,
                                     // otherwise the first. For example, set points of 60 and 55 on
@@ -596,11 +596,11 @@ namespace RT2012.Prepro_RT
                     {
                         // cooling_chauff_froid is counted both as heating and as cooling. A single
                         // reversible unit therefore sets both counters to 1.
-                        if (lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.@base || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.base_et_appoint || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.cooling_chauff_froid)
+                        if (lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement)
                         {
                             lNb_Gestion_Regulation_Generateur_Chauffage++;
                         }
-                        if (lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.cooling || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.cooling_chauff_froid || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.chaudière_et_pac)
+                        if (lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Refroidissement || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                         {
                             lNb_Gestion_Regulation_Generateur_Refroidissement++;
                         }

@@ -39,7 +39,7 @@ namespace RT2012.Prepro_RT
             Boolean b_Existe_BE = false;
             foreach (IRT_Data_Source_Amont iRT_Data_Source_Amont in a_RTData_Generation.Source_Amont_Collection)
             {
-                if (iRT_Data_Source_Amont.Source_Amont_Eau == RT_Source_Amont_Eau.Boucle_Eau && iRT_Data_Source_Amont.Id_Fl_Amont == RT_Type_Fluide.RT_Eau_Glycolee)
+                if (iRT_Data_Source_Amont.Source_Amont_Eau == RT_Source_Amont_Eau.Boucle_Eau && iRT_Data_Source_Amont.Id_Fl_Amont == RT_Type_Fluide.Eau)
                 {
                     // Only a glycol-water loop source counts as a water loop here. A second one
                     // throws, so at most one water-loop management object is ever built per
@@ -66,12 +66,12 @@ namespace RT2012.Prepro_RT
             _COMETH_Data_Gestion.Idraccord_Gnr = (Int32)a_RTData_Generation.Idraccord_Gnr;
             // Any hot-water storage tank in the generation requires cascade priority. This check
             // runs before the connection number is chosen below.
-            if (a_RTData_Generation.Production_Stockage_ECS_Collection.Count != 0 && a_RTData_Generation.Type_Priorite != E_Type_Priorite.CASCADE)
+            if (a_RTData_Generation.Production_Stockage_ECS_Collection.Count != 0 && a_RTData_Generation.Type_Priorite != E_Type_Priorite.Generateurs_En_Cascade)
                 throw new InputDataException("Vous avez un ballon dans une génération. Le mode de priorité doit donc être en cascade", a_RTData_Generation, "Type_Priorite");
 
             // Only module and cascade priorities keep the user's connection number. Every other
             // priority mode is forced to connection 1.
-            if (a_RTData_Generation.Type_Priorite == E_Type_Priorite.MODULE || a_RTData_Generation.Type_Priorite == E_Type_Priorite.CASCADE)
+            if (a_RTData_Generation.Type_Priorite == E_Type_Priorite.Generateurs_Alternes || a_RTData_Generation.Type_Priorite == E_Type_Priorite.Generateurs_En_Cascade)
             {
                 _COMETH_Data_Gestion.Idraccord_Gnr = (Int32)a_RTData_Generation.Idraccord_Gnr;
             }
@@ -79,9 +79,9 @@ namespace RT2012.Prepro_RT
             {
                 _COMETH_Data_Gestion.Idraccord_Gnr = 1;
             }
-            if (a_RTData_Generation.Type_Gestion_Chaud_Gen == E_Type_Gestion_Chaud.CONTINUE)
+            if (a_RTData_Generation.Type_Gestion_Chaud_Gen == E_Type_Gestion_Chaud.Fonctionnement_Temperature_Moyenne_Constante)
                 _COMETH_Data_Gestion.Theta_Wm_Ch = 0.0d;
-            if (a_RTData_Generation.Type_Gestion_Froid_Gen == E_Type_Gestion_Froid.CONTINUE)
+            if (a_RTData_Generation.Type_Gestion_Froid_Gen == E_Type_Gestion_Froid.Fonctionnement_Temperature_Moyenne_Constante)
                 _COMETH_Data_Gestion.Theta_Wm_Fr = 100.0d;
             _COMETH_Data_Gestion.Theta_Wm_Fr = a_RTData_Generation.Theta_Wm_Fr;
             _COMETH_Data_Gestion.Theta_Wm_Ch = a_RTData_Generation.Theta_Wm_Ch;
@@ -150,7 +150,7 @@ namespace RT2012.Prepro_RT
                 _COMETH_Data_Echangeur_Generateur_Ballon.Generateur_ECS = new COMETH_Data_Generateur_Electrique();
                 (_COMETH_Data_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Rdim = 0;
                 (_COMETH_Data_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Pn_Gen = 0;
-                (_COMETH_Data_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.MEMOIRE;
+                (_COMETH_Data_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
                 _COMETH_Data_Echangeur_Generateur_Ballon.Echangeur_Ballon = new COMETH_Data_Echangeur_Ballon();
                 _COMETH_Data_Echangeur_Generateur_Ballon.Echangeur_Ballon.Eech_sto = 0;
                 _COMETH_Data_Echangeur_Generateur_Ballon.Echangeur_Ballon.UA_hx_Vtot = 0;
@@ -181,7 +181,7 @@ namespace RT2012.Prepro_RT
                 _COMETH_Data_Echangeur_Generateur_Ballon.Generateur_ECS = new COMETH_Data_Generateur_Electrique();
                 (_COMETH_Data_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Rdim = 0;
                 (_COMETH_Data_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Pn_Gen = 0;
-                (_COMETH_Data_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.MEMOIRE;
+                (_COMETH_Data_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
                 _COMETH_Data_Echangeur_Generateur_Ballon.Echangeur_Ballon = new COMETH_Data_Echangeur_Ballon();
                 _COMETH_Data_Echangeur_Generateur_Ballon.Echangeur_Ballon.Eech_sto = 0;
                 _COMETH_Data_Echangeur_Generateur_Ballon.Echangeur_Ballon.UA_hx_Vtot = 0;
@@ -279,12 +279,12 @@ namespace RT2012.Prepro_RT
                 _COMETH_Data_Source_Amont.Ppompes_Cap = a_RTData_Source_Amont.Ppompes_Cap;
             else if (a_RTData_Source_Amont.Source_Amont_Eau == RT_Source_Amont_Eau.Boucle_Eau)
                 _COMETH_Data_Source_Amont.Ppompes_Cap = a_RTData_Source_Amont.Ppompes_Boucle_Eau;
-            else if (a_RTData_Source_Amont.Source_Amont_Eau == RT_Source_Amont_Eau.Intermediaire)
+            else if (a_RTData_Source_Amont.Source_Amont_Eau == RT_Source_Amont_Eau.Eau_Nappe_Avec_Echangeur_Separation)
             {
                 _COMETH_Data_Source_Amont.Ppompes_Cap = a_RTData_Source_Amont.Ppompes_Nappe;
                 _COMETH_Data_Source_Amont.Ppompes_Inter = a_RTData_Source_Amont.Ppompes_Inter;
             }
-            else if (a_RTData_Source_Amont.Source_Amont_Eau == RT_Source_Amont_Eau.Nappe)
+            else if (a_RTData_Source_Amont.Source_Amont_Eau == RT_Source_Amont_Eau.Eau_Nappe_Sans_Echangeur)
                 _COMETH_Data_Source_Amont.Ppompes_Cap = a_RTData_Source_Amont.Ppompes_Nappe;
 
             _COMETH_Data_Source_Amont.Idmois_Mini = a_RTData_Source_Amont.Idmois_Mini;
@@ -356,10 +356,10 @@ namespace RT2012.Prepro_RT
             // but the later switch on the same value throws before the result is returned.
             switch (a_RT_Data_Capteur.Type_Techno_Capteur)
             {
-                case E_Type_Techno_Capteur.A_films_minces_Asi:
+                case E_Type_Techno_Capteur.Amorphe:
                     valeur_defaut_Mu = 0.00175;
                     break;
-                case E_Type_Techno_Capteur.A_films_minces_Cdte:
+                case E_Type_Techno_Capteur.CdTe:
                     valeur_defaut_Mu = 0.00208;
                     break;
                 case E_Type_Techno_Capteur.Mono_Cristallin:
@@ -368,10 +368,10 @@ namespace RT2012.Prepro_RT
                 case E_Type_Techno_Capteur.Multi_Cristallin:
                     valeur_defaut_Mu = 0.00425;
                     break;
-                case E_Type_Techno_Capteur.Polycristallin:
+                case E_Type_Techno_Capteur.CIS:
                     valeur_defaut_Mu = 0.00433;
                     break;
-                case E_Type_Techno_Capteur.Univers:
+                case E_Type_Techno_Capteur.Autre:
                     valeur_defaut_Mu = 0.00433;
                     break;
             }
@@ -379,13 +379,13 @@ namespace RT2012.Prepro_RT
             // Declared values are used as given. The branches below apply safety margins that make
             // panel output worse: a higher temperature coefficient, a higher NOCT and a lower peak
             // power.
-            if (a_RT_Data_Capteur.Valeur_Declaree_Defaut == E_Valeur_Declaree_Justifiee_Certifiee_Defaut_Pv.DECLAREE)
+            if (a_RT_Data_Capteur.Valeur_Declaree_Defaut == E_Valeur_Declaree_Justifiee_Certifiee_Defaut_Pv.Valeur_Declaree_Pv)
             {
                 result.Mu = a_RT_Data_Capteur.Mu;
                 result.NOCT = a_RT_Data_Capteur.NOCT;
                 result.Pc = a_RT_Data_Capteur.Pc;
             }
-            else if (a_RT_Data_Capteur.Valeur_Declaree_Defaut == E_Valeur_Declaree_Justifiee_Certifiee_Defaut_Pv.JUSTIFIEE)
+            else if (a_RT_Data_Capteur.Valeur_Declaree_Defaut == E_Valeur_Declaree_Justifiee_Certifiee_Defaut_Pv.Valeur_Justifiee_Pv)
             {
                 // Justified values get a 10% penalty. For example, Pc 300 W becomes 270 W, and
                 // NOCT 45 becomes 49.5.
@@ -393,7 +393,7 @@ namespace RT2012.Prepro_RT
                 result.NOCT = 1.1 * a_RT_Data_Capteur.NOCT;
                 result.Pc = 0.9 * a_RT_Data_Capteur.Pc;
             }
-            else if (a_RT_Data_Capteur.Valeur_Declaree_Defaut == E_Valeur_Declaree_Justifiee_Certifiee_Defaut_Pv.CERTIFIEE)
+            else if (a_RT_Data_Capteur.Valeur_Declaree_Defaut == E_Valeur_Declaree_Justifiee_Certifiee_Defaut_Pv.Valeur_Certifiee_Pv)
             {
                 // Certified values take 120% of the input, but never less than the technology
                 // default. For example, a monocrystalline Mu of 0.002 gives 1.2 × 0.002 = 0.0024,
@@ -426,10 +426,10 @@ namespace RT2012.Prepro_RT
             // 0.07. An unrecognised technology throws here.
             switch (a_RT_Data_Capteur.Type_Techno_Capteur)
             {
-                case E_Type_Techno_Capteur.A_films_minces_Asi:
+                case E_Type_Techno_Capteur.Amorphe:
                     result.CorBasseLumiere = 0.00;
                     break;
-                case E_Type_Techno_Capteur.A_films_minces_Cdte:
+                case E_Type_Techno_Capteur.CdTe:
                     result.CorBasseLumiere = 0.00;
                     break;
                 case E_Type_Techno_Capteur.Mono_Cristallin:
@@ -438,10 +438,10 @@ namespace RT2012.Prepro_RT
                 case E_Type_Techno_Capteur.Multi_Cristallin:
                     result.CorBasseLumiere = 0.07;
                     break;
-                case E_Type_Techno_Capteur.Polycristallin:
+                case E_Type_Techno_Capteur.CIS:
                     result.CorBasseLumiere = 0.07;
                     break;
-                case E_Type_Techno_Capteur.Univers:
+                case E_Type_Techno_Capteur.Autre:
                     result.CorBasseLumiere = 0.07;
                     break;
                 default:
@@ -455,13 +455,13 @@ namespace RT2012.Prepro_RT
             // ventilated space.
             switch (a_RT_Data_Capteur.Type_Confinement)
             {
-                case E_Coef_Confinement.Cas_Avec_Espace_Ventile:
+                case E_Coef_Confinement.Face_Arriere_Libre:
                     result.Ct = 1;
                     break;
-                case E_Coef_Confinement.Cas_Sans_Espace_Ventile:
+                case E_Coef_Confinement.Face_Arriere_Confine:
                     result.Ct = 2;
                     break;
-                case E_Coef_Confinement.Cas_Peu_Ventile:
+                case E_Coef_Confinement.Autre:
                     result.Ct = 1.5;
                     break;
                 default:

@@ -56,7 +56,7 @@ namespace RT2012.Prepro_RT
                 l_hvc_prim_bcl_e = a_RT_Data_Dist_Primaire_ECS.l_hvc_prim_bcl_e,
                 l_vc_prim_trac_e = a_RT_Data_Dist_Primaire_ECS.l_vc_prim_trac_e,
                 l_hvc_prim_trac_e = a_RT_Data_Dist_Primaire_ECS.l_hvc_prim_trac_e,
-                u_prim_e = (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Non_Renseigne_Fonction_Prim) ? 0 : a_RT_Data_Dist_Primaire_ECS.u_prim_e,
+                u_prim_e = (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Reseau_ECS) ? 0 : a_RT_Data_Dist_Primaire_ECS.u_prim_e,
                 Id_Et = a_RT_Data_Dist_Primaire_ECS.Id_Et,
                 is_rechauf_prim_e = (int)a_RT_Data_Dist_Primaire_ECS.Is_Rechauf_Bcl_e,
                 type_reseau_primaire_e = (int)a_RT_Data_Dist_Primaire_ECS.Type_Reseau_Intergroupe_ECS,
@@ -79,9 +79,9 @@ namespace RT2012.Prepro_RT
             lData_Gestion_Regulation_Distribution_Froid.Index                 = aData_Gestion_Regulation_Distribution.Index;
             // With no primary network, lengths, circulator power and mean loss coefficients are
             // zeroed, so no stale input reaches the engine.
-            if (aData_Gestion_Regulation_Distribution.Type_Prim == RT_Type_Prim.Aucun)
+            if (aData_Gestion_Regulation_Distribution.Type_Prim == RT_Type_Prim.Reseau_Distribution_Fictif)
             {
-                lData_Gestion_Regulation_Distribution_Froid.Type_Prim          = RT_Type_2nd.Aucun;
+                lData_Gestion_Regulation_Distribution_Froid.Type_Prim          = RT_Type_2nd.Reseau_Distribution_Fictif;
                 lData_Gestion_Regulation_Distribution_Froid.Lvc_Prim           = 0;
                 lData_Gestion_Regulation_Distribution_Froid.Lhvc_Prim          = 0;
                 lData_Gestion_Regulation_Distribution_Froid.Pcirc_Prim         = 0;
@@ -90,13 +90,13 @@ namespace RT2012.Prepro_RT
             }
             else
             {
-                lData_Gestion_Regulation_Distribution_Froid.Type_Prim          = aData_Gestion_Regulation_Distribution.Type_Prim;
+                lData_Gestion_Regulation_Distribution_Froid.Type_Prim          = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution.Type_Prim;
                 lData_Gestion_Regulation_Distribution_Froid.Lvc_Prim           = aData_Gestion_Regulation_Distribution.Lvc_Prim;
                 lData_Gestion_Regulation_Distribution_Froid.Lhvc_Prim          = aData_Gestion_Regulation_Distribution.Lhvc_Prim;
                 lData_Gestion_Regulation_Distribution_Froid.Pcirc_Prim         = aData_Gestion_Regulation_Distribution.Pcirc_Prim_Fr;
                 // Under the Type_Regul_Distri_Prim sensitivity study, both mean loss coefficients
                 // are zeroed even though a primary network exists.
-                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Type_Regul_Distri_Prim)
+                if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Reseau_Distrib_Froid)
                 {
                     lData_Gestion_Regulation_Distribution_Froid.Umoyen_Vc_Prim     = 0.0;
                     lData_Gestion_Regulation_Distribution_Froid.Umoyen_Hvc_Prim    = 0.0;
@@ -108,7 +108,7 @@ namespace RT2012.Prepro_RT
                 }
             }
             // These are set on every path, whichever primary type was entered.
-            lData_Gestion_Regulation_Distribution_Froid.Fonction_Prim              = E_Fonction_Prim.Secondaire;
+            lData_Gestion_Regulation_Distribution_Froid.Fonction_Prim              = E_Fonction_Prim.Reseau_Intergroupe_Froid;
             lData_Gestion_Regulation_Distribution_Froid.Pcirc_Vc                   = 0.0;
             lData_Gestion_Regulation_Distribution_Froid.Ges_Reg_Primaire_Froid     = Convert_Data_Gestion_Regulation_Froid(aData_Gestion_Regulation_Distribution);
             lData_Gestion_Regulation_Distribution_Froid.Id_Et                      = aData_Gestion_Regulation_Distribution.Id_Et;
@@ -155,7 +155,7 @@ namespace RT2012.Prepro_RT
             // A circulating network with a zero nominal supply/return difference is rejected.
             // Networks of any other secondary type may carry zero.
             if (   (aData_Gestion_Regulation_Distribution_CTA.Delta_Theta_Em_Dim_Ch == 0)
-                && (aData_Gestion_Regulation_Distribution_CTA.Type_2nd            == E_Type_2nd.Circulation))
+                && (aData_Gestion_Regulation_Distribution_CTA.Type_2nd            == E_Type_2nd.Reseau_Distribution_Hydraulique))
             {
                 throw new InputDataException("La différence nominale de température dans le réseau de distribution CTA entre départ et retour ne peut pas être nulle", aData_Gestion_Regulation_Distribution_CTA, "Delta_Theta_Em_Dim");
             }
@@ -163,12 +163,12 @@ namespace RT2012.Prepro_RT
             COMETH_Data_Gestion_Regulation_CTA_Chaud lData_Gestion_Regulation_Distribution_CTA_Chaud = new COMETH_Data_Gestion_Regulation_CTA_Chaud();
 
             lData_Gestion_Regulation_Distribution_CTA_Chaud.Type_2nd              = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution_CTA.Type_2nd;
-            lData_Gestion_Regulation_Distribution_CTA_Chaud.Gest_2nd_Ch           = aData_Gestion_Regulation_Distribution_CTA.Gest_2nd_Ch;
+            lData_Gestion_Regulation_Distribution_CTA_Chaud.Gest_2nd_Ch           = (RT2012.Extensions.Enums.RT_Gest_2nd_Ch)aData_Gestion_Regulation_Distribution_CTA.Gest_2nd_Ch;
             lData_Gestion_Regulation_Distribution_CTA_Chaud.Gest_Circ_2nd         = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution_CTA.Gest_Circ_2nd_Ch;
             lData_Gestion_Regulation_Distribution_CTA_Chaud.Mode_Reg_Debit        = (RT2012.Extensions.Enums.RT_Mode_Reg_Debit_CTA)aData_Gestion_Regulation_Distribution_CTA.Mode_Reg_Debit_Ch;
             // Only the temperature that matches the regulation mode is kept. The other is set to
             // 0: return temperature for return regulation, supply temperature otherwise.
-            if (lData_Gestion_Regulation_Distribution_CTA_Chaud.Gest_2nd_Ch == RT_Gest_2nd_Ch.Regulation_Retour)
+            if (lData_Gestion_Regulation_Distribution_CTA_Chaud.Gest_2nd_Ch == RT_Gest_2nd_Ch.Temperature_Retour_Constante)
             {
                 lData_Gestion_Regulation_Distribution_CTA_Chaud.Theta_Ret_Dim     = aData_Gestion_Regulation_Distribution_CTA.Theta_Ret_Dim_Ch;
                 lData_Gestion_Regulation_Distribution_CTA_Chaud.Theta_Dep_Dim     = 0;
@@ -199,7 +199,7 @@ namespace RT2012.Prepro_RT
         internal COMETH_Data_Gestion_Regulation_CTA_Froid Convert_Data_Gestion_Regulation_CTA_Froid(RT_Data_Distribution_CTA_Froid aData_Gestion_Regulation_Distribution_CTA)
         {
             if (   (aData_Gestion_Regulation_Distribution_CTA.Delta_Theta_Em_Dim_Fr == 0)
-                && (aData_Gestion_Regulation_Distribution_CTA.Type_2nd  == E_Type_2nd.Circulation))
+                && (aData_Gestion_Regulation_Distribution_CTA.Type_2nd  == E_Type_2nd.Reseau_Distribution_Hydraulique))
             {
                 throw new InputDataException("La différence nominale de température dans le réseau de distribution CTA entre départ et retour ne peut pas être nulle", aData_Gestion_Regulation_Distribution_CTA, "Delta_Theta_Em_Dim");
             }
@@ -207,11 +207,11 @@ namespace RT2012.Prepro_RT
             COMETH_Data_Gestion_Regulation_CTA_Froid lData_Gestion_Regulation_Distribution_CTA_Froid = new COMETH_Data_Gestion_Regulation_CTA_Froid();
 
             lData_Gestion_Regulation_Distribution_CTA_Froid.Type_2nd              = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution_CTA.Type_2nd;
-            lData_Gestion_Regulation_Distribution_CTA_Froid.Gest_2nd_Fr           = aData_Gestion_Regulation_Distribution_CTA.Gest_2nd_Fr;
+            lData_Gestion_Regulation_Distribution_CTA_Froid.Gest_2nd_Fr           = (RT2012.Extensions.Enums.RT_Gest_2nd_Fr)aData_Gestion_Regulation_Distribution_CTA.Gest_2nd_Fr;
             lData_Gestion_Regulation_Distribution_CTA_Froid.Gest_Circ_2nd         = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution_CTA.Gest_Circ_2nd_Fr;
             lData_Gestion_Regulation_Distribution_CTA_Froid.Mode_Reg_Debit        = (RT2012.Extensions.Enums.RT_Mode_Reg_Debit_CTA)aData_Gestion_Regulation_Distribution_CTA.Mode_Reg_Debit_Fr;
             // For cooling, the unused temperature is set to 100 instead of 0.
-            if (lData_Gestion_Regulation_Distribution_CTA_Froid.Gest_2nd_Fr == RT_Gest_2nd_Fr.Regulation_Retour)
+            if (lData_Gestion_Regulation_Distribution_CTA_Froid.Gest_2nd_Fr == RT_Gest_2nd_Fr.Temperature_Retour_Constante)
             {
                 lData_Gestion_Regulation_Distribution_CTA_Froid.Theta_Ret_Dim     = aData_Gestion_Regulation_Distribution_CTA.Theta_Ret_Dim_Fr;
                 lData_Gestion_Regulation_Distribution_CTA_Froid.Theta_Dep_Dim     = 100;
@@ -240,7 +240,7 @@ namespace RT2012.Prepro_RT
         internal COMETH_Data_Gestion_Regulation_Groupe_Chaud Convert_Data_Gestion_Regulation_Chaud(RT_Data_Distribution_Groupe_Chaud aData_Gestion_Regulation_Distribution)
         {
             if (   (aData_Gestion_Regulation_Distribution.Delta_Theta_Em_Dim_Ch == 0)
-                && (aData_Gestion_Regulation_Distribution.Type_2nd              == E_Type_2nd.Circulation))
+                && (aData_Gestion_Regulation_Distribution.Type_2nd              == E_Type_2nd.Reseau_Distribution_Hydraulique))
             {
                 throw new InputDataException("La différence nominale de température dans le réseau de distribution secondaire entre départ et retour ne peut pas être nulle", aData_Gestion_Regulation_Distribution, "Delta_Theta_Em_Dim_Ch");
             }
@@ -248,12 +248,12 @@ namespace RT2012.Prepro_RT
             COMETH_Data_Gestion_Regulation_Groupe_Chaud lData_Gestion_Regulation_Distribution_Chaud = new COMETH_Data_Gestion_Regulation_Groupe_Chaud();
 
             lData_Gestion_Regulation_Distribution_Chaud.Type_2nd              = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution.Type_2nd;
-            lData_Gestion_Regulation_Distribution_Chaud.Gest_2nd_Ch           = aData_Gestion_Regulation_Distribution.Gest_2nd_Ch;
+            lData_Gestion_Regulation_Distribution_Chaud.Gest_2nd_Ch           = (RT2012.Extensions.Enums.RT_Gest_2nd_Ch)aData_Gestion_Regulation_Distribution.Gest_2nd_Ch;
             lData_Gestion_Regulation_Distribution_Chaud.Gest_Circ_2nd         = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution.Gest_Circ_2nd_Ch;
             lData_Gestion_Regulation_Distribution_Chaud.Mode_Reg_Debit        = aData_Gestion_Regulation_Distribution.Mode_Reg_Debit_Ch;
             // This follows the same rule as the unit version: only the temperature matching the
             // regulation mode is kept, and the other is 0.
-            if (lData_Gestion_Regulation_Distribution_Chaud.Gest_2nd_Ch == RT_Gest_2nd_Ch.Regulation_Retour)
+            if (lData_Gestion_Regulation_Distribution_Chaud.Gest_2nd_Ch == RT_Gest_2nd_Ch.Temperature_Retour_Constante)
             {
                 lData_Gestion_Regulation_Distribution_Chaud.Theta_Ret_Dim     = aData_Gestion_Regulation_Distribution.Theta_Ret_Dim_Ch;
                 lData_Gestion_Regulation_Distribution_Chaud.Theta_Dep_Dim     = 0;
@@ -281,7 +281,7 @@ namespace RT2012.Prepro_RT
         internal COMETH_Data_Gestion_Regulation_Groupe_Froid Convert_Data_Gestion_Regulation_Froid(RT_Data_Distribution_Groupe_Froid aData_Gestion_Regulation_Distribution)
         {
             // Other secondary types skip both checks, so any difference is accepted there.
-            if (aData_Gestion_Regulation_Distribution.Type_2nd == E_Type_2nd.Circulation)
+            if (aData_Gestion_Regulation_Distribution.Type_2nd == E_Type_2nd.Reseau_Distribution_Hydraulique)
             {
                 if (aData_Gestion_Regulation_Distribution.Delta_Theta_Em_Dim_Fr == 0)
                 {
@@ -296,11 +296,11 @@ namespace RT2012.Prepro_RT
             COMETH_Data_Gestion_Regulation_Groupe_Froid lData_Gestion_Regulation_Distribution_Froid = new COMETH_Data_Gestion_Regulation_Groupe_Froid();
 
             lData_Gestion_Regulation_Distribution_Froid.Type_2nd              = (RT2012.Extensions.Enums.RT_Type_2nd)aData_Gestion_Regulation_Distribution.Type_2nd;
-            lData_Gestion_Regulation_Distribution_Froid.Gest_2nd_Fr           = aData_Gestion_Regulation_Distribution.Gest_2nd_Fr;
+            lData_Gestion_Regulation_Distribution_Froid.Gest_2nd_Fr           = (RT2012.Extensions.Enums.RT_Gest_2nd_Fr)aData_Gestion_Regulation_Distribution.Gest_2nd_Fr;
             lData_Gestion_Regulation_Distribution_Froid.Gest_Circ_2nd         = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution.Gest_Circ_2nd_Fr;
             lData_Gestion_Regulation_Distribution_Froid.Mode_Reg_Debit        = aData_Gestion_Regulation_Distribution.Mode_Reg_Debit_Fr;
             // The unused temperature is set to 100, as for cooling units.
-            if (lData_Gestion_Regulation_Distribution_Froid.Gest_2nd_Fr == RT_Gest_2nd_Fr.Regulation_Retour)
+            if (lData_Gestion_Regulation_Distribution_Froid.Gest_2nd_Fr == RT_Gest_2nd_Fr.Temperature_Retour_Constante)
             {
                 lData_Gestion_Regulation_Distribution_Froid.Theta_Ret_Dim     = aData_Gestion_Regulation_Distribution.Theta_Ret_Dim_Fr;
                 lData_Gestion_Regulation_Distribution_Froid.Theta_Dep_Dim     = 100;
@@ -333,17 +333,16 @@ namespace RT2012.Prepro_RT
             // object.
             switch (aData_Gestion_Regulation_Distribution.Type_Prim)
             {
-                case RT_Type_Prim.Aucun:
-                    lData_Gestion_Regulation_Distribution_Chaud.Type_Prim         = RT_Type_2nd.Aucun;
+                case RT_Type_Prim.Reseau_Distribution_Fictif:
+                    lData_Gestion_Regulation_Distribution_Chaud.Type_Prim         = RT_Type_2nd.Reseau_Distribution_Fictif;
                     break;
-                case RT_Type_Prim.Circulation_annulaire_Boucle:
-                case RT_Type_Prim.Circulation_Retour_Par_Tuyauteur:
-                case RT_Type_Prim.Circulation:
-                    lData_Gestion_Regulation_Distribution_Chaud.Type_Prim         = RT_Type_2nd.Circulation;
+                case RT_Type_Prim.Reseau_Distribution_Hydraulique:
+                case RT_Type_Prim.Reseau_Distribution_Hydraulique_Sans_Perte:
+                    lData_Gestion_Regulation_Distribution_Chaud.Type_Prim         = RT_Type_2nd.Reseau_Distribution_Hydraulique;
                     break;
             }
             // Heating intergroup regulation is always marked as primary.
-            lData_Gestion_Regulation_Distribution_Chaud.Fonction_Prim             = E_Fonction_Prim.Primaire;
+            lData_Gestion_Regulation_Distribution_Chaud.Fonction_Prim             = E_Fonction_Prim.Reseau_Intergroupe_Chaud;
             lData_Gestion_Regulation_Distribution_Chaud.Gest_Circ_Prim            = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution.Gest_Circ_Prim_Ch;
             lData_Gestion_Regulation_Distribution_Chaud.Index                     = aData_Gestion_Regulation_Distribution.Index;
 
@@ -360,17 +359,16 @@ namespace RT2012.Prepro_RT
             // Unlisted primary types leave Type_Prim at its default value.
             switch (aData_Gestion_Regulation_Distribution.Type_Prim)
             {
-                case RT_Type_Prim.Aucun:
-                    lData_Gestion_Regulation_Distribution_Froid.Type_Prim         = RT_Type_2nd.Aucun;
+                case RT_Type_Prim.Reseau_Distribution_Fictif:
+                    lData_Gestion_Regulation_Distribution_Froid.Type_Prim         = RT_Type_2nd.Reseau_Distribution_Fictif;
                     break;
-                case RT_Type_Prim.Circulation_annulaire_Boucle:
-                case RT_Type_Prim.Circulation_Retour_Par_Tuyauteur:
-                case RT_Type_Prim.Circulation:
-                    lData_Gestion_Regulation_Distribution_Froid.Type_Prim         = RT_Type_2nd.Circulation;
+                case RT_Type_Prim.Reseau_Distribution_Hydraulique:
+                case RT_Type_Prim.Reseau_Distribution_Hydraulique_Sans_Perte:
+                    lData_Gestion_Regulation_Distribution_Froid.Type_Prim         = RT_Type_2nd.Reseau_Distribution_Hydraulique;
                     break;
             }
             // This record is marked as secondary, and no Index is copied onto it.
-            lData_Gestion_Regulation_Distribution_Froid.Fonction_Prim             = E_Fonction_Prim.Secondaire;
+            lData_Gestion_Regulation_Distribution_Froid.Fonction_Prim             = E_Fonction_Prim.Reseau_Intergroupe_Froid;
             lData_Gestion_Regulation_Distribution_Froid.Gest_Circ_Prim            = (RT2012.Extensions.Enums.RT_Gest_Circ_2nd)aData_Gestion_Regulation_Distribution.Gest_Circ_Prim_Fr;
 
             return lData_Gestion_Regulation_Distribution_Froid;

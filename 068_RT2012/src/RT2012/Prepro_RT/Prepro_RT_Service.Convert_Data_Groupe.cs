@@ -46,7 +46,7 @@ namespace RT2012.Prepro_RT
             E_Type_Etude_Sensibilite lType_Etude_Sensibilite = aRT_Data_Simu.Type_Etude_Sensibilite;
             // For residential or tertiary use the reference surface is SHAB, otherwise SURT. Both
             // must be positive because the surface is used as a ratio numerator and as Agr.
-            if (aUsage == RT_Usage.Residentiel || aUsage == RT_Usage.Tertiaire)
+            if (aUsage == RT_Usage.Residentiel_collectif || aUsage == RT_Usage.Bureaux)
             {
                 if (a_RT_Data_Groupe.SHAB <= 0)
                     throw new InputDataException("La SHAB doit être strictement supérieure à 0", a_RT_Data_Groupe, "SHAB");
@@ -81,7 +81,7 @@ namespace RT2012.Prepro_RT
             aCOMETH_Data_Groupe.Ind_Ecl = Convert_Double(aTypologie.IndEclairageZone);
             aCOMETH_Data_Groupe.Ind_occ = Convert_Double(aTypologie.IndOccZone);
             aCOMETH_Data_Groupe.Ind_occ_gpm = Convert_Double(aTypologie.IndOccGpm);
-            aCOMETH_Data_Groupe.Delta_trav_surv = aTypologie.getDelta_trav_surv((a_RT_Data_Groupe.Delta_trav_surv == E_Caractere_Traversant.Oui));
+            aCOMETH_Data_Groupe.Delta_trav_surv = aTypologie.getDelta_trav_surv((a_RT_Data_Groupe.Delta_trav_surv == E_Caractere_Traversant.Traversant));
             // Clockless heating programming is rejected at group level.
             if (a_RT_Data_Groupe.Type_Pgrm_Ch == RT_Type_Pgrm_Ch.Sans_Horloge)
                 throw new InputDataException("Le paramètre Type_Pgrm_Ch au niveau du groupe d'index " + a_RT_Data_Groupe.Index.ToString() + " ne peut pas prendre la valeur 0 (Sans_Horloge)");
@@ -99,16 +99,16 @@ namespace RT2012.Prepro_RT
             // Sans_PDJ_Sans_PC is always treated as conditioned regardless of its declaration. The
             // value is passed to walls and thermal bridges, so it must be set before they are
             // converted.
-            if ((lMode_Calcul == E_Mode_de_calcul.NonRT) || (lMode_Calcul == E_Mode_de_calcul.COVCTADAV) || (lMode_Calcul == E_Mode_de_calcul.Sensi) || lMode_Calcul == E_Mode_de_calcul.FoncCentTD)
+            if ((lMode_Calcul == E_Mode_de_calcul.CalculB) || (lMode_Calcul == E_Mode_de_calcul.CalculC) || (lMode_Calcul == E_Mode_de_calcul.CalculD) || lMode_Calcul == E_Mode_de_calcul.CalculD_CE1)
             {
                 bool lIsChauffe;
-                if (a_RT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Sans_PDJ_Sans_PC)
+                if (a_RT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                     lIsChauffe = true;
                 else
                     lIsChauffe = (a_RT_Data_Groupe.Is_Climatise == RT_Oui_Non.Oui);
                 aCOMETH_Data_Groupe.Is_Climatise = lIsChauffe;
             }
-            else if ((lMode_Calcul == E_Mode_de_calcul.Enumeration) || (lMode_Calcul == E_Mode_de_calcul.CE1CE2) || (lMode_Calcul == E_Mode_de_calcul.Initial))
+            else if ((lMode_Calcul == E_Mode_de_calcul.CalculE_Ete) || (lMode_Calcul == E_Mode_de_calcul.CalculE_CE1) || (lMode_Calcul == E_Mode_de_calcul.CalculE_Hiver))
             {
                 aCOMETH_Data_Groupe.Is_Climatise = false;
             }
@@ -116,8 +116,8 @@ namespace RT2012.Prepro_RT
 
             // Tertiary groups take Httf as given. Otherwise, automatic definition gives 1.5, and a
             // manual value must be at least 4.
-            if (aUsage == RT_Usage.Tertiaire) aCOMETH_Data_Groupe.Httf = a_RT_Data_Groupe.Httf;
-            else if (a_RT_Data_Groupe.Def_Httf == E_Def_Httf.Automatique) aCOMETH_Data_Groupe.Httf = 1.5;
+            if (aUsage == RT_Usage.Bureaux) aCOMETH_Data_Groupe.Httf = a_RT_Data_Groupe.Httf;
+            else if (a_RT_Data_Groupe.Def_Httf == E_Def_Httf.Autre_cas) aCOMETH_Data_Groupe.Httf = 1.5;
             else if (a_RT_Data_Groupe.Httf < 4.0) throw new InputDataException("La différence entre les points bas et haut des ouvertures de ce local doit être supérieure ou égale à 4 m", a_RT_Data_Groupe, "Httf");
             else aCOMETH_Data_Groupe.Httf = a_RT_Data_Groupe.Httf;
 
@@ -132,8 +132,8 @@ namespace RT2012.Prepro_RT
 
             // Operator precedence makes this CE1CE2, or (Enumeration and Sans_PDJ_Sans_PC), or any
             // sensitivity option other than _0.
-            bool lIs1001 = (aRT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CE1CE2) ||
-                (aRT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.Enumeration) && (a_RT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.Sans_PDJ_Sans_PC) ||
+            bool lIs1001 = (aRT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_CE1) ||
+                (aRT_Data_Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Ete) && (a_RT_Data_Groupe.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2) ||
                 aRT_Data_Simu.Option_Sensibilite != E_Option_Sensibilite.Sans_Etude_Sensibilite;
 
             // In these cases the air temperature bounds are widened to plus or minus 10000 so they
@@ -217,14 +217,14 @@ namespace RT2012.Prepro_RT
                         aCOMETH_Data_Groupe.Af += lRT_Data_Baie.Ab;
                     }
 
-                    if (lRT_Data_Baie.Exp_BR == RT_Niveau_Exposition_Bruit.Plus_45_dBA) IsVBinHauteExposition = true;
+                    if (lRT_Data_Baie.Exp_BR == RT_Niveau_Exposition_Bruit.BR3) IsVBinHauteExposition = true;
                 }
 
                 // The inner test repeats the outer condition; when a window exposed to more than
                 // 45 dBA is found in CE1CE2 mode for residential or tertiary use, Delta_trav_surv
                 // is forced to true and overrides the typology value set earlier.
-                if ((lMode_Calcul == E_Mode_de_calcul.CE1CE2) && (IsVBinHauteExposition)
-                    && ((aUsage == RT_Usage.Residentiel) || (aUsage == RT_Usage.Tertiaire)))
+                if ((lMode_Calcul == E_Mode_de_calcul.CalculE_CE1) && (IsVBinHauteExposition)
+                    && ((aUsage == RT_Usage.Residentiel_collectif) || (aUsage == RT_Usage.Bureaux)))
                     if (IsVBinHauteExposition)
                         aCOMETH_Data_Groupe.Delta_trav_surv = true;
             }
@@ -289,7 +289,7 @@ namespace RT2012.Prepro_RT
                 // In these modes the declared emitters are converted; in the other listed modes a
                 // single default hot and cold emitter is built from null instead, whatever the
                 // group declares. Either way nothing is added when the collection is null.
-                if ((lMode_Calcul == E_Mode_de_calcul.COVCTADAV) || (lMode_Calcul == E_Mode_de_calcul.FoncCentTD) || (lMode_Calcul == E_Mode_de_calcul.Sensi))
+                if ((lMode_Calcul == E_Mode_de_calcul.CalculC) || (lMode_Calcul == E_Mode_de_calcul.CalculD_CE1) || (lMode_Calcul == E_Mode_de_calcul.CalculD))
                 {
                     foreach (RT_Data_Emetteur lRT_Data_Emetteur in a_RT_Data_Groupe.Emetteur_Collection)
                     {
@@ -310,21 +310,21 @@ namespace RT2012.Prepro_RT
                             aCOMETH_Data_Groupe.Emetteur_Froid_Collection.Add(lCOMETH_Data_Emetteur_Froid);
                         }
 
-                        if (lRT_Data_Emetteur.Gest_vcv != RT_Marche_Arret.Non_Installe)
+                        if (lRT_Data_Emetteur.Gest_vcv != E_Gestion_Ventilation.Pas_De_Ventilateur)
                         {
                             aCOMETH_Data_Groupe.Ventilateur_Local_Collection.Add(Convert_Data_Ventilateur_Local(lRT_Data_Emetteur));
                         }
                     }
                 }
-                else if ((lMode_Calcul == E_Mode_de_calcul.NonRT) || (lMode_Calcul == E_Mode_de_calcul.Initial)
-                    || (lMode_Calcul == E_Mode_de_calcul.Enumeration) || (lMode_Calcul == E_Mode_de_calcul.CE1CE2))
+                else if ((lMode_Calcul == E_Mode_de_calcul.CalculB) || (lMode_Calcul == E_Mode_de_calcul.CalculE_Hiver)
+                    || (lMode_Calcul == E_Mode_de_calcul.CalculE_Ete) || (lMode_Calcul == E_Mode_de_calcul.CalculE_CE1))
                 {
                     COMETH_Data_Emetteur_Chaud lCOMETH_Data_Emetteur_Chaud = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(
-                                null, lMode_Calcul, E_Type_Etude_Sensibilite.Null);
+                                null, lMode_Calcul, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                     aCOMETH_Data_Groupe.Emetteur_Chaud_Collection.Add(lCOMETH_Data_Emetteur_Chaud);
 
                     COMETH_Data_Emetteur_Froid lCOMETH_Data_Emetteur_Froid = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Froid(
-                                null, lMode_Calcul, E_Type_Etude_Sensibilite.Null);
+                                null, lMode_Calcul, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                     aCOMETH_Data_Groupe.Emetteur_Froid_Collection.Add(lCOMETH_Data_Emetteur_Froid);
                 }
                 else
@@ -337,7 +337,7 @@ namespace RT2012.Prepro_RT
             // Each emitter's hot and cold flags must match whether a group distribution is
             // attached, in both directions. Unlike the conversion above, this loop does not check
             // for a null collection.
-            if ((lMode_Calcul == E_Mode_de_calcul.COVCTADAV) || (lMode_Calcul == E_Mode_de_calcul.FoncCentTD) || (lMode_Calcul == E_Mode_de_calcul.Sensi))
+            if ((lMode_Calcul == E_Mode_de_calcul.CalculC) || (lMode_Calcul == E_Mode_de_calcul.CalculD_CE1) || (lMode_Calcul == E_Mode_de_calcul.CalculD))
             {
                 foreach (RT_Data_Emetteur lRT_Data_Emetteur in a_RT_Data_Groupe.Emetteur_Collection)
                 {
@@ -402,9 +402,9 @@ namespace RT2012.Prepro_RT
             // surface as its area, for example 0.25 times 80 m² gives 20 m². The sum check runs
             // after all outlets are converted, so a sum over 1 throws only once the loop has
             // finished.
-            if ((lMode_Calcul == E_Mode_de_calcul.COVCTADAV) ||
-                (lMode_Calcul == E_Mode_de_calcul.FoncCentTD) || 
-                (lMode_Calcul == E_Mode_de_calcul.Sensi))
+            if ((lMode_Calcul == E_Mode_de_calcul.CalculC) ||
+                (lMode_Calcul == E_Mode_de_calcul.CalculD_CE1) || 
+                (lMode_Calcul == E_Mode_de_calcul.CalculD))
             {
                 if (a_RT_Data_Groupe.Emetteur_ECS_Collection.Count > 0)
                 {
@@ -460,7 +460,7 @@ namespace RT2012.Prepro_RT
 
             #region Brasseur d'air
             // Air stirrers are converted only in sensitivity mode.
-            if (lMode_Calcul == E_Mode_de_calcul.Sensi)
+            if (lMode_Calcul == E_Mode_de_calcul.CalculD)
             {
                 foreach (RT_Data_Brasseur_Air lRT_Data_Brasseur_Air in a_RT_Data_Groupe.Brasseur_Air_Collection)
                 {

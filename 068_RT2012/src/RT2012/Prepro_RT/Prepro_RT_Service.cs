@@ -54,7 +54,7 @@ namespace RT2012.Prepro_RT
             l_COMETH_Data_Baie.PM2 = aData_Baie.PM2 == RT_Oui_Non.Oui;
 
             //règle Gartara par défaut
-            if (aData_Baie.Valeur_Saisie_Defaut_Rouvmax == ENUMS.RT_Valeur_Saisie_Defaut.valeur_perso)
+            if (aData_Baie.Valeur_Saisie_Defaut_Rouvmax == ENUMS.RT_Valeur_Saisie_Defaut.Valeur_Saisie)
             {
                 l_COMETH_Data_Baie.Rouv_Max = aData_Baie.Rouv_Max;
             }
@@ -62,16 +62,16 @@ namespace RT2012.Prepro_RT
             {
                 switch (aData_Baie.Type_Ouvrant)
                 {
-                    case (ENUMS.E_Type_Ouvrant.Fenetre_Fixe):
+                    case (ENUMS.E_Type_Ouvrant.Francaise_Anglaise):
                         l_COMETH_Data_Baie.Rouv_Max = 0.8;
                         break;
-                    case (ENUMS.E_Type_Ouvrant.Porte_Fenetre):
+                    case (ENUMS.E_Type_Ouvrant.Italienne_Soufflet):
                         l_COMETH_Data_Baie.Rouv_Max = 0.4;
                         break;
-                    case (ENUMS.E_Type_Ouvrant.Velux_150):
+                    case (ENUMS.E_Type_Ouvrant.Soufflet_Auto_Oscillant):
                         l_COMETH_Data_Baie.Rouv_Max = 0.2;
                         break;
-                    case (ENUMS.E_Type_Ouvrant.Vitrage_Accumulateur):
+                    case (ENUMS.E_Type_Ouvrant.Coulissant):
                         l_COMETH_Data_Baie.Rouv_Max = 0.4;
                         break;
                     default:
@@ -93,7 +93,7 @@ namespace RT2012.Prepro_RT
             // Yearly solar factors take the _e inputs in the heating E modes and the _c inputs
             // otherwise. The defaults set just above are always overwritten by one of these two
             // branches.
-            if (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Chauffage_E || aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Chauffage_Refroidissement_E)
+            if (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculE_Ete || aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculE_Hiver)
             {
                 l_COMETH_Data_Baie.Sw1_sp_annee = aData_Baie.Sw1_sp_e;
                 l_COMETH_Data_Baie.Sw2_sp_annee = aData_Baie.Sw2_sp_e;
@@ -108,7 +108,7 @@ namespace RT2012.Prepro_RT
             // Summer solar factors take the _c inputs only in the cooling E modes for a cooled
             // group; every other case uses the _e inputs. The non-short-circuit & evaluates both
             // sides, which has no effect here because neither side has side effects.
-            if (((aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Refroidissement_E) || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Refroidissement_Fret_E)) & (aIs_Climatise))
+            if (((aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculD) || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculD_CE1)) & (aIs_Climatise))
             {
                 l_COMETH_Data_Baie.Sw1_sp_ete = aData_Baie.Sw1_sp_c;
                 l_COMETH_Data_Baie.Sw2_sp_ete = aData_Baie.Sw2_sp_c;
@@ -127,7 +127,7 @@ namespace RT2012.Prepro_RT
             // In Somme_Conso mode, a window without a mobile protection gets reference solar
             // factors and light transmissions that replace every value chosen above, for both the
             // yearly and summer sets.
-            if (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Somme_Conso && aData_Baie.Type_PM == COMETH.Extensions.Enums.Bat.E_Type_PM.Pas_De_PM)
+            if (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculE_CE1 && aData_Baie.Type_PM == COMETH.Extensions.Enums.Bat.E_Type_PM.Pas_PM)
             {
                 double l_Fs1 = 0;
                 double l_Fs2 = 0;
@@ -162,7 +162,7 @@ namespace RT2012.Prepro_RT
             l_COMETH_Data_Baie.Usp_Vert = aData_Baie.Usp_Vert;
 
             //Sensibilité 35 ou 36
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Type_Etude_35 || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Type_Etude_36)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ss_Apports_Sol || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ss_Apports_Sol_Lum)
             {
                 l_COMETH_Data_Baie.Sw1_sp_annee = 0;
                 l_COMETH_Data_Baie.Sw2_sp_annee = 0;
@@ -172,13 +172,13 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Baie.Sw3_sp_ete = 0;
             }
 
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Type_Etude_36)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ss_Apports_Sol_Lum)
             {
                 l_COMETH_Data_Baie.Tli_sp = 0;
                 l_COMETH_Data_Baie.Tlid_sp = 0;
             }
 
-            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Type_Etude_3)
+            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Apport_Sw_Sp_Aug)
             {
                 l_COMETH_Data_Baie.Sw1_sp_annee *= 1.2;
                 l_COMETH_Data_Baie.Sw2_sp_annee *= 1.2;
@@ -188,7 +188,7 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Baie.Sw3_sp_ete *= 1.2;
             }
 
-            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Type_Etude_4)
+            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Apport_Sw_Sp_Dim)
             {
                 l_COMETH_Data_Baie.Sw1_sp_annee *= 0.8;
                 l_COMETH_Data_Baie.Sw2_sp_annee *= 0.8;
@@ -197,19 +197,19 @@ namespace RT2012.Prepro_RT
                 l_COMETH_Data_Baie.Sw2_sp_ete *= 0.8;
                 l_COMETH_Data_Baie.Sw3_sp_ete *= 0.8;
             }
-            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Type_Etude_7 || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Type_Etude_27)
+            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Facteur_Tt_Lum || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Transm_Lum_Global)
             {
                 l_COMETH_Data_Baie.Tli_sp *= 1.2;
                 l_COMETH_Data_Baie.Tlid_sp *= 1.2;
             }
-            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Type_Etude_9)
+            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Valeur_Usp_Uap)
             {
                 l_COMETH_Data_Baie.Uap_Horiz *= 0.8;
                 l_COMETH_Data_Baie.Uap_Vert *= 0.8;
                 l_COMETH_Data_Baie.Usp_Horiz *= 0.8;
                 l_COMETH_Data_Baie.Usp_Vert *= 0.8;
             }
-             else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Type_Etude_29)
+             else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Valeurs_Usp_Uap)
             {
                 l_COMETH_Data_Baie.Uap_Horiz *= 0.7;
                 l_COMETH_Data_Baie.Uap_Vert *= 0.7;
@@ -232,7 +232,7 @@ namespace RT2012.Prepro_RT
             //methode décentralisée Ti. mise à jour temp diff
             COMETH_Data_Gestion_Ouverture l_COMETH_Data_Gestion_Ouverture = new COMETH_Data_Gestion_Ouverture();
 
-            if (aData_Baie.Baie_ouvrable == RT_Ouvrable.Oui)//IFSOAR0002
+            if (aData_Baie.Baie_ouvrable == RT_Ouvrable.Ouvrable)//IFSOAR0002
             {
                 //par défaut
                 l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = aData_Baie.Mode_Gestion_Hiver;
@@ -240,14 +240,14 @@ namespace RT2012.Prepro_RT
                 // Checked against the raw summer mode before any override, so a cooled group with
                 // manual summer opening is rejected in these two modes even though later steps
                 // might pick another summer source.
-                if ((aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Chauffage || aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Chauffage_Refroidissement) && (aIs_Climatise && aData_Baie.Mode_Gestion_Ete == RT_Type_Gestion_Ouverture_Baie.Manuelle))
+                if ((aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculB || aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculC) && (aIs_Climatise && aData_Baie.Mode_Gestion_Ete == RT_Type_Gestion_Ouverture_Baie.Gestion_Manuelle))
                     throw new InputDataException("L'ouverture manuelle des baies en été est interdite lorsque le groupe est climatisé.", aData_Baie, "Mode_Gestion_Ete");
                 // In Somme_Conso mode summer opening is always manual, whatever was entered. In
                 // the E modes the dedicated Mode_Gestion_E input is used, otherwise
                 // Mode_Gestion_Ete.
-                if (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Somme_Conso)
-                    l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Refroidissement] = RT_Type_Gestion_Ouverture_Baie.Manuelle;
-                else if ((aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Chauffage_E) || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Refroidissement_E))
+                if (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculE_CE1)
+                    l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Refroidissement] = RT_Type_Gestion_Ouverture_Baie.Gestion_Manuelle;
+                else if ((aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculE_Ete) || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculD))
                     l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Mode_Gestion_E;
                 else
                     l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Refroidissement] = aData_Baie.Mode_Gestion_Ete;
@@ -256,12 +256,12 @@ namespace RT2012.Prepro_RT
             {
                 // A window that cannot be opened is closed in all three seasons, and none of the
                 // opening parameters or non-override shares are computed for it.
-                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = RT_Type_Gestion_Ouverture_Baie.Fermee;
-                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.MiSaison] = RT_Type_Gestion_Ouverture_Baie.Fermee;
-                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Refroidissement] = RT_Type_Gestion_Ouverture_Baie.Fermee;
+                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Chauffage_Sans_Refroidissement] = RT_Type_Gestion_Ouverture_Baie.Pas_Ouverture;
+                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.MiSaison] = RT_Type_Gestion_Ouverture_Baie.Pas_Ouverture;
+                l_COMETH_Data_Gestion_Ouverture.Mode_Gestion[(int)RT2012.Extensions.E_Saison.Refroidissement] = RT_Type_Gestion_Ouverture_Baie.Pas_Ouverture;
             }
 
-            if (aData_Baie.Baie_ouvrable == RT_Ouvrable.Oui)//IFSOAR0002
+            if (aData_Baie.Baie_ouvrable == RT_Ouvrable.Ouvrable)//IFSOAR0002
             {
                 // Pderog_Ouv is fixed here and used just below in P_auto_nonderog, so it has to be
                 // set before that loop runs.
@@ -276,7 +276,7 @@ namespace RT2012.Prepro_RT
                 // Row 0 of each parameter array holds the conventional manual-opening values for
                 // every season. Row 1 holds the automatic-opening values and is filled below only
                 // for seasons set to Ouverture_Auto.
-                for (int i = 0; i < (int)RT2012.Extensions.E_Saison.Nombre_Valeurs; i++)
+                for (int i = 0; i < 3; i++)
                 {
                     l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[0, i] = l_Prepro_Baie.Delta_Theta_op_1();
                     l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[0, i] = l_Prepro_Baie.Delta_Theta_op_2();
@@ -292,7 +292,7 @@ namespace RT2012.Prepro_RT
                 // triggers the automatic branch.
                 if (l_Mode_Gestion_Hiver == RT_Type_Gestion_Ouverture_Baie.Gestion_Auto)
                 {
-                    if (aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_GARTARA)
+                    if (aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
                     {
                         // Default regulatory values for automatic opening in winter. Summer uses a
                         // lower base (22 instead of 24) and thresholds 8/16 instead of 10/18.
@@ -323,7 +323,7 @@ namespace RT2012.Prepro_RT
                 if (l_Mode_Gestion_MiSaison == RT_Type_Gestion_Ouverture_Baie.Gestion_Auto)
                 {
                     if (
-                        aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_GARTARA
+                        aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut
                         )
                     {
                         l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)RT2012.Extensions.E_Saison.MiSaison] = 3.0;
@@ -353,16 +353,16 @@ namespace RT2012.Prepro_RT
                 // other mode row 1 of the summer column keeps whatever the arrays were built with,
                 // unless the block below fills it.
                 if (
-                    (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Chauffage)
-                    || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Chauffage_Refroidissement)
-                    || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Chauffage_Refroidissement_E)
-                    || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Refroidissement_Fret_E)
+                    (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculB)
+                    || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculC)
+                    || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculE_Hiver)
+                    || (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculD_CE1)
                     )
                 {
                     if (l_Mode_Gestion_Ete == RT_Type_Gestion_Ouverture_Baie.Gestion_Auto)
                     {
                         if (
-                            (aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_GARTARA)
+                            (aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
                             )
                         {
                             l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 3.0;
@@ -390,10 +390,10 @@ namespace RT2012.Prepro_RT
                 // This block runs after the summer block above and overwrites the summer column,
                 // so in Chauffage_E or Refroidissement_E with a cooled group the Mode_Gestion_E
                 // parameters are the ones that reach the engine.
-                if (((aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Chauffage_E) ||
-                    (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.RT_Refroidissement_E)) && (aData_Baie.Mode_Gestion_E == RT_Type_Gestion_Ouverture_Baie.Gestion_Auto) && aIs_Climatise)
+                if (((aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculE_Ete) ||
+                    (aSimu.Mode_Calcul_RT == ENUMS.E_Mode_de_calcul.CalculD)) && (aData_Baie.Mode_Gestion_E == RT_Type_Gestion_Ouverture_Baie.Gestion_Auto) && aIs_Climatise)
                 {
-                    if (aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_GARTARA)
+                    if (aData_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == ENUMS.RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
                     {
                         l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_1[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 3.0;
                         l_COMETH_Data_Gestion_Ouverture.Delta_Theta_op_2[1, (int)RT2012.Extensions.E_Saison.Refroidissement] = 1.0;
@@ -439,7 +439,7 @@ namespace RT2012.Prepro_RT
             l_COMETH_Data_Baie.Gestion_Ouverture = l_COMETH_Data_Gestion_Ouverture;
 
             //2010.10.12 nouveau traitement passage d'air
-            if (aSimu.Mode_Calcul_RT != ENUMS.E_Mode_de_calcul.RT_Refroidissement_E && aSimu.Mode_Calcul_RT != ENUMS.E_Mode_de_calcul.RT_Refroidissement_Fret_E)
+            if (aSimu.Mode_Calcul_RT != ENUMS.E_Mode_de_calcul.CalculD && aSimu.Mode_Calcul_RT != ENUMS.E_Mode_de_calcul.CalculD_CE1)
             {
                 l_COMETH_Data_Baie.Taux_Pass_Air_P = 1d;
             }
@@ -447,19 +447,19 @@ namespace RT2012.Prepro_RT
             {
                 switch (aData_Baie.Typo_Permea_PM)
                 {
-                    case (ENUMS.E_Typologie_PM.PM_Typo_0):
+                    case (ENUMS.E_Typologie_PM.Volets_Ajoures):
                         l_COMETH_Data_Baie.Taux_Pass_Air_P = 0d;
                         break;
-                    case (ENUMS.E_Typologie_PM.PM_Typo_25):
+                    case (ENUMS.E_Typologie_PM.Lames_Verticales):
                         l_COMETH_Data_Baie.Taux_Pass_Air_P = 0.25d;
                         break;
-                    case (ENUMS.E_Typologie_PM.PM_Typo_50):
+                    case (ENUMS.E_Typologie_PM.Volets_Persiennes):
                         l_COMETH_Data_Baie.Taux_Pass_Air_P = 0.5d;
                         break;
-                    case (ENUMS.E_Typologie_PM.PM_Typo_75):
+                    case (ENUMS.E_Typologie_PM.Lames_Horizontales):
                         l_COMETH_Data_Baie.Taux_Pass_Air_P = 0.75d;
                         break;
-                    case (ENUMS.E_Typologie_PM.PM_Typo_100):
+                    case (ENUMS.E_Typologie_PM.PM_Permeable):
                         l_COMETH_Data_Baie.Taux_Pass_Air_P = 1d;
                         break;
                     default:

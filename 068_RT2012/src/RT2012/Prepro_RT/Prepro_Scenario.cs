@@ -39,7 +39,7 @@ namespace RT2012.Prepro_RT
         /// </summary>
         protected int[] m_Semaine_Par_Mois = new int[] { 4, 4, 5, 4, 5, 4, 4, 5, 4, 4, 5, 4 };
 
-        protected Extensions.RT_Mois m_Numero_Mois_Legal = Extensions.RT_Mois.Janv;
+        protected Extensions.RT_Mois m_Numero_Mois_Legal = Extensions.RT_Mois.Janvier;
         protected int m_Numero_Semaine_Mois = 1;
 
         protected float m_Pa_OccGpm = 0f;
@@ -414,9 +414,9 @@ namespace RT2012.Prepro_RT
 
             // The setpoint strategy is fixed once per conversion. Pessimistic and optimistic
             // studies shift the conventional setpoints by 2 degrees.
-            if (aType_Etude_Sensibilite == Extensions.E_Type_Etude_Sensibilite.Etude_Sensibilite_Pessimiste_Profils_usages)
+            if (aType_Etude_Sensibilite == Extensions.E_Type_Etude_Sensibilite.Impact_Scenario_Pessimiste)
             { Calcul_Temperatures_Consigne = Calcul_Temperatures_Consigne_Etude_Sensibilite_Pessimiste; }
-            else if (aType_Etude_Sensibilite == Extensions.E_Type_Etude_Sensibilite.Etude_Sensibilite_Optimiste_Profils_usages)
+            else if (aType_Etude_Sensibilite == Extensions.E_Type_Etude_Sensibilite.Impact_Scenario_Optimiste)
             { Calcul_Temperatures_Consigne = Calcul_Temperatures_Consigne_Etude_Sensibilite_Optimiste; }
             else
             { Calcul_Temperatures_Consigne = Calcul_Temperatures_Consigne_Conventionnelle; }
@@ -450,9 +450,9 @@ namespace RT2012.Prepro_RT
             IndOccGpm = new float[lDim_Vector];
             // Any calculation mode not listed here throws. The per-hour arrays above are already
             // allocated when it does.
-            if (aMode == Extensions.Enums.E_Mode_de_calcul.ThBCE2012 || aMode == Extensions.Enums.E_Mode_de_calcul.ThBCEE2012 || aMode == Extensions.Enums.E_Mode_de_calcul.ThCE2012_Tech_Etude || aMode == Extensions.Enums.E_Mode_de_calcul.ThCEE2012_Tech_Etude)
+            if (aMode == Extensions.Enums.E_Mode_de_calcul.CalculB || aMode == Extensions.Enums.E_Mode_de_calcul.CalculC || aMode == Extensions.Enums.E_Mode_de_calcul.CalculD || aMode == Extensions.Enums.E_Mode_de_calcul.CalculD_CE1)
             { Get_Mois = Get_Mois_ThB_ThC; }
-            else if (aMode == Extensions.Enums.E_Mode_de_calcul.ThEBCE2012 || aMode == Extensions.Enums.E_Mode_de_calcul.ThEBCEE2012 || aMode == Extensions.Enums.E_Mode_de_calcul.ThEBCE2012_Tech_Etude)
+            else if (aMode == Extensions.Enums.E_Mode_de_calcul.CalculE_Ete || aMode == Extensions.Enums.E_Mode_de_calcul.CalculE_Hiver || aMode == Extensions.Enums.E_Mode_de_calcul.CalculE_CE1)
             { Get_Mois = Get_Mois_ThEB_ThEC; }
             else
             { throw new System.NotSupportedException("Mode de calcul non supporté"); }
@@ -524,7 +524,7 @@ namespace RT2012.Prepro_RT
             // read from the XML are overwritten. Every indicator is forced to 1. Hot-water demand
             // is 0.95 for month indices 3 to 8 (April to September) and 1.05 for the other months.
             // This must run after From_Xml, or the file values would replace the override.
-            if ((aUsage == Extensions.RT_Usage.Enseignement || aUsage == Extensions.RT_Usage.Bureaux) && (mMode == Extensions.Enums.E_Mode_de_calcul.ThCE2012_Tech_Etude || mMode == Extensions.Enums.E_Mode_de_calcul.ThCEE2012_Tech_Etude))
+            if ((aUsage == Extensions.RT_Usage.Ecole_Primaire || aUsage == Extensions.RT_Usage.Bureaux) && (mMode == Extensions.Enums.E_Mode_de_calcul.CalculD || mMode == Extensions.Enums.E_Mode_de_calcul.CalculD_CE1))
             {
                 // All 12 months and all 5 week slots are set, including a fifth week that some
                 // months never reach.
@@ -547,7 +547,7 @@ namespace RT2012.Prepro_RT
                             this.m_RT_Data_Scenario_Zone.IndECSMoisSemaine[iMois, iSemaine] = 1.05f;
                         }
 
-                        foreach (var item in this.m_RT_Data_Scenario_Zone.Scenario_Local_Collection)
+                        foreach (RT_Data_Scenario_Local item in this.m_RT_Data_Scenario_Zone.Scenario_Local_Collection)
                         {
                             item.Ind_Qmax_proc_MoisSemaine[iMois, iSemaine] = 1.0f;
                             item.Ind_Wmax_proc_MoisSemaine[iMois, iSemaine] = 1.0f;
@@ -609,7 +609,7 @@ namespace RT2012.Prepro_RT
                     m_Numero_Semaine_Mois = m_Numero_Semaine_Mois - m_Semaine_Par_Mois[(int)m_Numero_Mois_Legal - 1];
                     m_Numero_Mois_Legal = m_Numero_Mois_Legal + 1;
                     if ((int)m_Numero_Mois_Legal > 12)
-                        m_Numero_Mois_Legal = Extensions.RT_Mois.Janv;
+                        m_Numero_Mois_Legal = Extensions.RT_Mois.Janvier;
                 }
             }
 

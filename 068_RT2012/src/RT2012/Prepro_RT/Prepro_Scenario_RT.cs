@@ -31,10 +31,10 @@ namespace RT2012.Prepro_RT
         {
             // Any change of mode between the air-conditioned or heat-pump group and the group
             // without them forces a reconversion; switching within a group does not.
-            if (!(((mMode == Enums.E_Mode_de_calcul.Avec_Climatiseur || mMode == Enums.E_Mode_de_calcul.Avec_PAC)
-                && (aMode == Enums.E_Mode_de_calcul.Avec_Climatiseur || aMode == Enums.E_Mode_de_calcul.Avec_PAC))
-             || ((mMode == Enums.E_Mode_de_calcul.Sans_Climatiseur_Sans_PAC || mMode == Enums.E_Mode_de_calcul.Sans_Climatiseur_Avec_PAC || mMode == Enums.E_Mode_de_calcul.Sans_PAC_Sans_Climatiseur)
-             && (aMode == Enums.E_Mode_de_calcul.Sans_Climatiseur_Sans_PAC || aMode == Enums.E_Mode_de_calcul.Sans_Climatiseur_Avec_PAC || aMode == Enums.E_Mode_de_calcul.Sans_PAC_Sans_Climatiseur))))
+            if (!(((mMode == Enums.E_Mode_de_calcul.CalculB || mMode == Enums.E_Mode_de_calcul.CalculC)
+                && (aMode == Enums.E_Mode_de_calcul.CalculB || aMode == Enums.E_Mode_de_calcul.CalculC))
+             || ((mMode == Enums.E_Mode_de_calcul.CalculE_Ete || mMode == Enums.E_Mode_de_calcul.CalculE_Hiver || mMode == Enums.E_Mode_de_calcul.CalculE_CE1)
+             && (aMode == Enums.E_Mode_de_calcul.CalculE_Ete || aMode == Enums.E_Mode_de_calcul.CalculE_Hiver || aMode == Enums.E_Mode_de_calcul.CalculE_CE1))))
             {
                 return true;
             }
@@ -47,7 +47,7 @@ namespace RT2012.Prepro_RT
             // When either the cached or the new sensitivity study type is NON or
             // PARAMETRE_INVENTAIRE_CUSTOM, reconversion is always forced and the cache is never
             // reused.
-            if ((mType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Etude_Conventionnelle) || (mType_Etude_Sensibilite == E_Type_Etude_Sensibilite.PARAMETRE_INVENTAIRE_CUSTOM) || (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Etude_Conventionnelle) || (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.PARAMETRE_INVENTAIRE_CUSTOM)) 
+            if ((mType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Etude_Conventionnelle) || (mType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Scenario_Pessimiste) || (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Etude_Conventionnelle) || (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Scenario_Pessimiste)) 
             {
                  return true;
             }

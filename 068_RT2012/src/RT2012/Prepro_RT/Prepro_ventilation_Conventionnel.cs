@@ -33,18 +33,18 @@ namespace RT2012.Prepro_RT
                 {
                     switch (aEcrantage)
                     {
-                        case Enums.E_Ecrantage.aucun_ecran: return q4F[(int)afacade];
-                        case Enums.E_Ecrantage.ecran_moyen: return q2F[(int)afacade];
-                        case Enums.E_Ecrantage.ecran_fort: return q1F[(int)afacade];   
+                        case Enums.E_Ecrantage.Ouvert: return q4F[(int)afacade];
+                        case Enums.E_Ecrantage.Normal: return q2F[(int)afacade];
+                        case Enums.E_Ecrantage.Ecrante: return q1F[(int)afacade];   
                     }
                 }
                 if (Hmoy > 15 && Hmoy < 50)
                 {
                     switch (aEcrantage)
                     {
-                        case Enums.E_Ecrantage.aucun_ecran: return q4M[(int)afacade];
-                        case Enums.E_Ecrantage.ecran_moyen: return q2M[(int)afacade];
-                        case Enums.E_Ecrantage.ecran_fort: return q1M[(int)afacade];
+                        case Enums.E_Ecrantage.Ouvert: return q4M[(int)afacade];
+                        case Enums.E_Ecrantage.Normal: return q2M[(int)afacade];
+                        case Enums.E_Ecrantage.Ecrante: return q1M[(int)afacade];
                     }
                 }
                 // Above 50, screening is ignored and the unscreened table is always used.

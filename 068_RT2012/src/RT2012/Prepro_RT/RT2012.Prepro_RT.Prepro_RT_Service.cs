@@ -31,15 +31,15 @@ namespace RT2012.Prepro_RT
             lData.Epsilon = a_RT_Data_Ven_Meca.Epsilon * lTabEpsilon[(int)a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur];
             // An uncertified exchanger is capped at 0.5 after the factor is applied. So 0.85 × 0.8
             // = 0.68 becomes 0.5, whatever efficiency was declared.
-            if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Non_Certifie)
+            if (a_RT_Data_Ven_Meca.Certificat_Efficacite_Echangeur == RT_Certificat_Efficacite_Echangeur.Efficacite_Echangeur_Declaree)
             {
                 double lEpsilon_Max = 0.5;
                 lData.Epsilon = Min(lData.Epsilon, lEpsilon_Max);
             }
             //Etude de sensibilité supplémentaire
-            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Epsilon_majore_15_pour_cent)
+            if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ventilation_Amelio)
                 lData.Epsilon *= 1.15;
-            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Epsilon_minore_15_pour_cent)
+            else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Ventilation_Penal)
                 lData.Epsilon *= 0.85;
             //En fait, on a pas le droit à une efficacité supérieure à 100%
             if (lData.Epsilon > 1.0)
@@ -153,11 +153,11 @@ namespace RT2012.Prepro_RT
             lData_Ventilation_Naturelle_Hybride.V_vent_hyb = a_RT_Data_Ventilation_Mecanique.V_vent_reg[0];
 
             // Only Calcule and Predefini are accepted. Any other origin throws below.
-            if (a_RT_Data_Ventilation_Mecanique.Origine_Horaire == E_Origine_Horaires_Ven_Hyb.Calcule)
+            if (a_RT_Data_Ventilation_Mecanique.Origine_Horaire == E_Origine_Horaires_Ven_Hyb.Avis_Technique)
             {
                 a_RT_Data_Ventilation_Mecanique.H_gd.CopyTo(lData_Ventilation_Naturelle_Hybride.H_gd, 0);
             }
-            else if (a_RT_Data_Ventilation_Mecanique.Origine_Horaire == E_Origine_Horaires_Ven_Hyb.Predefini)
+            else if (a_RT_Data_Ventilation_Mecanique.Origine_Horaire == E_Origine_Horaires_Ven_Hyb.Donnees_Par_Defaut)
             {
                 #region Heures de mise en route et arrêt de l'assistance mécanique
                 // The predefined assistance hours differ by housing type. Single-family houses use
@@ -248,7 +248,7 @@ namespace RT2012.Prepro_RT
             double lCdep;
             // When the loss coefficient is not Designe, the enum value indexes lTabCdep, so only
             // its first two values are valid. When it is Designe, the user value is taken as is.
-            if (a_RT_Data_Ventilation_Naturelle_Hybride.Cdep != E_Ventil_Deperdition.Designe)
+            if (a_RT_Data_Ventilation_Naturelle_Hybride.Cdep != E_Ventil_Deperdition.Composant_ATec_ou_equivalent)
                 lCdep = lTabCdep[(int)a_RT_Data_Ventilation_Naturelle_Hybride.Cdep];
             else
                 lCdep = a_RT_Data_Ventilation_Naturelle_Hybride.Cdep_Value;
@@ -285,7 +285,7 @@ namespace RT2012.Prepro_RT
                 lData_Ventilation_Naturelle_Hybride.h_mot = a_RT_Data_Ventilation_Naturelle_Hybride.h_cond + 2.0;
 
             #region Paramètres de gestion de la ventilation hybride
-            if (a_RT_Data_Ventilation_Naturelle_Hybride.id_type_vent == E_Type_Ventilation_NatHyb.Ventilation_hybride_assistee)
+            if (a_RT_Data_Ventilation_Naturelle_Hybride.id_type_vent == E_Type_Ventilation_NatHyb.Ventilation_Hybride)
             {
                 // Only the assisted type requires a mechanical system. This check runs after the
                 // conduit's other fields are already filled.
@@ -293,7 +293,7 @@ namespace RT2012.Prepro_RT
                     throw new InputDataException("Vous avez oublié de spécifier la assistance mécanique associée à votre ventilation hybride", a_RT_Data_Ventilation_Naturelle_Hybride, nameof(a_RT_Data_Ventilation_Naturelle_Hybride.Id_Systeme_Mecanique));
 
                 //Durée d'utilisation de l'assistance mécanique pour la saison de chauffe
-                if (a_RT_Data_Ventilation_Mecanique.Origine_Horaire == E_Origine_Horaires_Ven_Hyb.Calcule)
+                if (a_RT_Data_Ventilation_Mecanique.Origine_Horaire == E_Origine_Horaires_Ven_Hyb.Avis_Technique)
                 {
                     // From here on, lTypeHeberg holds Dugd, which feeds both the flow formula and
                     // the mouth-area average below.

@@ -49,7 +49,7 @@ namespace RT2012.Factory_Climat.RT2012
 
             // The mode is copied before any override runs, so the Th-BC factory can choose the H3
             // weather file from it.
-            Climat.Mode.Valeur = m_RT_Data_Simu.Mode_Calcul_RT;
+            ((COMETH.SortieMoteur<global::RT2012.Extensions.Enums.E_Mode_de_calcul>)Climat.Mode).Valeur = m_RT_Data_Simu.Mode_Calcul_RT;
             Climat.Cven = 0.9;
             Climat.Zone_Ete_Int_Lit = m_RT_Data_Simu.Zone_Ete_Int_Lit;
         }

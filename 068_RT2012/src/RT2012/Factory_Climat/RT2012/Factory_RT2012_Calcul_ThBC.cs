@@ -32,43 +32,43 @@ namespace RT2012.Factory_Climat.RT2012
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_78621001_Trappes().Matrice_Meteo;
                 // Base temperature is -9 for the H1 zones, -6 for H2 and -3 for H3.
-                Climat.Temp_Base.Valeur = -9;
+                ((COMETH.SortieMoteur<double>)Climat.Temp_Base).Valeur = -9;
             }
             else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1B)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_54526001_Nancy().Matrice_Meteo;
-                Climat.Temp_Base.Valeur = -9;
+                ((COMETH.SortieMoteur<double>)Climat.Temp_Base).Valeur = -9;
             }
             else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H1C)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_71105001_Macon().Matrice_Meteo;
-                Climat.Temp_Base.Valeur = -9;
+                ((COMETH.SortieMoteur<double>)Climat.Temp_Base).Valeur = -9;
             }
             else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2A)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_35202001_Rennes().Matrice_Meteo;
-                Climat.Temp_Base.Valeur = -6;
+                ((COMETH.SortieMoteur<double>)Climat.Temp_Base).Valeur = -6;
             }
             else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2B)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_17306004_La_Rochelle().Matrice_Meteo;
-                Climat.Temp_Base.Valeur = -6;
+                ((COMETH.SortieMoteur<double>)Climat.Temp_Base).Valeur = -6;
             }
             else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2C)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_47091001_Agen().Matrice_Meteo;
-                Climat.Temp_Base.Valeur = -6;
+                ((COMETH.SortieMoteur<double>)Climat.Temp_Base).Valeur = -6;
             }
             else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H2D)
             {
                 lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_84031001_Carpentras().Matrice_Meteo;
-                Climat.Temp_Base.Valeur = -6;
+                ((COMETH.SortieMoteur<double>)Climat.Temp_Base).Valeur = -6;
             }
             else if (Zone_Climatique_Th_BC == E_Zone_Climatique.H3)
             {
                 // In H3, the modes Rpt_H1 and P_NV use a different weather file from all other
                 // modes. The base temperature is the same either way.
-                if (Climat.Mode.Valeur == E_Mode_de_calcul.Rpt_H1 || Climat.Mode.Valeur == E_Mode_de_calcul.P_NV)
+                if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculD || Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
                 {
                     // Marseille
                     lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_13054001_Bouches_du_Rhone().Matrice_Meteo;
@@ -78,7 +78,7 @@ namespace RT2012.Factory_Climat.RT2012
                     // H3 (Nice)
                     lMatrice_Meteo.Data_Meteo = new COMETH_Matrice_Meteo_THC2012_6088001_Nice().Matrice_Meteo;
                 }
-                Climat.Temp_Base.Valeur = -3;
+                ((COMETH.SortieMoteur<double>)Climat.Temp_Base).Valeur = -3;
             }
             else throw new InputDataException("Vous n'avez pas choisi une zone météorologique de France métropolitaine.\nVeuillez au préalable charger votre fichier météo *.Ray");
 

@@ -54,11 +54,11 @@ namespace RT2012.Prepro_RT.Convert_Data.Bat.Parkings
             // PlagOse and PlagOwe are left unassigned.
             if (a_RT_Data_Parking.IsParamEclHoDefaut == RT_Oui_Non.Non)
             {
-                if (mtypePlageOse == E_Type_Plage_Horaire.Plage_Horaire_Day_Ma)
+                if (mtypePlageOse == E_Type_Plage_Horaire.Personnalise)
                 {
                     lCOMETH_Data_Parking.PlagOse = null;
                 }
-                else if (mtypePlageOse == E_Type_Plage_Horaire.Plage_Horaire_Day_Perm)
+                else if (mtypePlageOse == E_Type_Plage_Horaire.Continu)
                 {
                     // A permanent range is written as { 0, 25 }. Ma leaves the range null.
                     lCOMETH_Data_Parking.PlagOse = new int[] { 0, 25 };
@@ -72,11 +72,11 @@ namespace RT2012.Prepro_RT.Convert_Data.Bat.Parkings
                         lCOMETH_Data_Parking.PlagOse = a_RT_Data_Parking.PlagOse;
                 }
 
-                if (mtypePlageOwe == E_Type_Plage_Horaire.Plage_Horaire_Day_Ma)
+                if (mtypePlageOwe == E_Type_Plage_Horaire.Personnalise)
                 {
                     lCOMETH_Data_Parking.PlagOwe = null;
                 }
-                else if (mtypePlageOwe == E_Type_Plage_Horaire.Plage_Horaire_Day_Perm)
+                else if (mtypePlageOwe == E_Type_Plage_Horaire.Continu)
                 {
                     lCOMETH_Data_Parking.PlagOwe = new int[] { 0, 25 };
                 }
@@ -91,11 +91,11 @@ namespace RT2012.Prepro_RT.Convert_Data.Bat.Parkings
             // Detection ranges are converted only when their default parameters are not used.
             if (a_RT_Data_Parking.IsParamEclHdDefaut == RT_Oui_Non.Non)
             {
-                if (mtypePlageDse == E_Type_Plage_Horaire.Plage_Horaire_Day_Ma)
+                if (mtypePlageDse == E_Type_Plage_Horaire.Personnalise)
                 {
                     lCOMETH_Data_Parking.PlagDse = null;
                 }
-                else if (mtypePlageDse == E_Type_Plage_Horaire.Plage_Horaire_Day_Perm)
+                else if (mtypePlageDse == E_Type_Plage_Horaire.Continu)
                 {
                     lCOMETH_Data_Parking.PlagDse = new int[] { 0, 25 };
                 }
@@ -115,11 +115,11 @@ namespace RT2012.Prepro_RT.Convert_Data.Bat.Parkings
                             lCOMETH_Data_Parking.PlagDse = a_RT_Data_Parking.PlagDse;
                     }
                 }
-                if (mtypePlageDwe == E_Type_Plage_Horaire.Plage_Horaire_Day_Ma)
+                if (mtypePlageDwe == E_Type_Plage_Horaire.Personnalise)
                 {
                     lCOMETH_Data_Parking.PlagDwe = null;
                 }
-                else if (mtypePlageDwe == E_Type_Plage_Horaire.Plage_Horaire_Day_Perm)
+                else if (mtypePlageDwe == E_Type_Plage_Horaire.Continu)
                 {
                     lCOMETH_Data_Parking.PlagDwe = new int[] { 0, 25 };
                  }
