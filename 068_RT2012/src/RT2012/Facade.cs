@@ -138,7 +138,7 @@ namespace RT2012
             COMETH.COMETH_PoolDeClimat.RemoveClimat();
             COMETH_Pool_PostPro_COMETH.Remove_PostPro_COMETH();
             COMETH_Pool_PostPro_RT.Remove_PostPro_RT();
-            COMETH_Pool_ExtensionsManager.RemoveExtensionsManager();
+            COMETH.ExtensionsManager.COMETH_Pool_ExtensionsManager.RemoveExtensionsManager();
             RT2012.Extensions.ExtensionsManager.Pool_ExtensionsManager.RemoveExtensionsManager();
         }
 

@@ -104,17 +104,17 @@ namespace RT2012
                 lAllMethodsOfCalcul_ForOneProject = Set_Calcul_Iteration(aData_Projet, lHasGroupe_CE1Climatise, lHasGroupe_CE1NonClimatise, lHasGroupe_CE2);
 
                 // Définition du mode d'itération
-                E_Mode_Calcul_E lModeIter_Conventionnel_BC = E_Mode_Calcul_E.Iterations_depuis_Ete;
+                E_Mode_Calcul_E lModeIter_Conventionnel_BC = E_Mode_Calcul_E.Calcul_ThRef_ThEC;
 
                 // Définition du mode d'itération
-                E_Mode_Calcul_D lModeIter_Conventionnel_D = E_Mode_Calcul_D.Iterations_depuis_Ete;
+                E_Mode_Calcul_D lModeIter_Conventionnel_D = E_Mode_Calcul_D.Calcul_ThDC;
 
                 // Détermination itérations sables flottant
                 if ((aData_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite &&
                      (aData_Projet.Simu.Mode == RT_Mode_de_calcul.Th_E ||
                       aData_Projet.Simu.Mode == RT_Mode_de_calcul.Th_BCE ||
                       aData_Projet.Simu.Mode == RT_Mode_de_calcul.Th_BCDE)) ||
-                    (aData_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Par_Groupe_CE2_ECS))
+                    (aData_Projet.Simu.Option_Sensibilite == E_Option_Sensibilite.Etude_Sensibilite_Complete))
                 {
 
                     // Iteration mode for B/C/E, worked from which group kinds are present.
@@ -123,15 +123,15 @@ namespace RT2012
                     // non-air-conditioned CE1 gives winter. With no groups at all the summer
                     // default set above is kept.
                     if ((lHasGroupe_CE1NonClimatise && lHasGroupe_CE1Climatise) || (lHasGroupe_CE1NonClimatise && lHasGroupe_CE2))
-                        lModeIter_Conventionnel_BC = E_Mode_Calcul_E.Iterations_depuis_Hiver_et_Ete;
+                        lModeIter_Conventionnel_BC = E_Mode_Calcul_E.Calcul_ThRef_ThEB_ThEC;
                     else
                     {
                         if (lHasGroupe_CE1Climatise || lHasGroupe_CE2)
-                            lModeIter_Conventionnel_BC = E_Mode_Calcul_E.Iterations_depuis_Ete;
+                            lModeIter_Conventionnel_BC = E_Mode_Calcul_E.Calcul_ThRef_ThEC;
                         else
                         {
                             if (lHasGroupe_CE1NonClimatise)
-                                lModeIter_Conventionnel_BC = E_Mode_Calcul_E.Iterations_depuis_Hiver;
+                                lModeIter_Conventionnel_BC = E_Mode_Calcul_E.Calcul_ThRef_ThEB;
                         }
                     }
 
@@ -140,15 +140,15 @@ namespace RT2012
                     if (aData_Projet.Simu.Mode == RT_Mode_de_calcul.Th_BCDE)
                     {
                         if ((lHasGroupe_CE1NonClimatise && lHasGroupe_CE1Climatise) || (lHasGroupe_CE1NonClimatise && lHasGroupe_CE2))
-                            lModeIter_Conventionnel_D = E_Mode_Calcul_D.Iterations_depuis_Hiver_et_Ete;
+                            lModeIter_Conventionnel_D = E_Mode_Calcul_D.Calcul_ThDB_ThDC;
                         else
                         {
                             if (lHasGroupe_CE1Climatise || lHasGroupe_CE2)
-                                lModeIter_Conventionnel_D = E_Mode_Calcul_D.Iterations_depuis_Ete;
+                                lModeIter_Conventionnel_D = E_Mode_Calcul_D.Calcul_ThDC;
                             else
                             {
                                 if (lHasGroupe_CE1NonClimatise)
-                                    lModeIter_Conventionnel_D = E_Mode_Calcul_D.Iterations_depuis_Hiver;
+                                    lModeIter_Conventionnel_D = E_Mode_Calcul_D.Calcul_ThDB;
                             }
                         }
                     }
@@ -207,8 +207,8 @@ namespace RT2012
                     COMETH_Environnement_Proche.AddEnvironnementProche(lEnvProx);
 
                     // Instance des extensions
-                    RT2012.Extensions.ExtensionsManager.ExtensionsManager.ExtensionsManager lExtensionsManager = new RT2012.Extensions.ExtensionsManager.ExtensionsManager.ExtensionsManager(Thread.CurrentThread.ManagedThreadId);
-                    RT2012.Extensions.ExtensionsManager.ExtensionsManager.COMETH_Pool_ExtensionsManager.AddExtensionsManager(lExtensionsManager);
+                    COMETH.ExtensionsManager.ExtensionsManager lExtensionsManager = new COMETH.ExtensionsManager.ExtensionsManager(Thread.CurrentThread.ManagedThreadId);
+                    COMETH.ExtensionsManager.COMETH_Pool_ExtensionsManager.AddExtensionsManager(lExtensionsManager);
 
                     // Associations dans le cadenceur
                     m_Cadenceur.Attach(mClimat);
@@ -337,7 +337,7 @@ namespace RT2012
                     //RAZ des collections physiquement stockées dans la data de sortie
                     //sauf pour les generateurs avec les iterations
                     if (aData_Projet.Simu.Type_Etude_Sensibilite != E_Type_Etude_Sensibilite.Etude_Conventionnelle &&
-                        (!(lModeIter_Conventionnel_BC == E_Mode_Calcul_E.Iterations_depuis_Hiver_et_Ete && (aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Ete ||
+                        (!(lModeIter_Conventionnel_BC == E_Mode_Calcul_E.Calcul_ThRef_ThEB_ThEC && (aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Ete ||
                                     aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculE_Hiver))))
                     {
                         _SortieProjet.Init_Collections();
@@ -347,7 +347,7 @@ namespace RT2012
                     // iterates from both winter and summer. When both conditions fail,
                     // Init_Collections runs twice in one pass.
                     if (aData_Projet.Simu.Type_Etude_Sensibilite != E_Type_Etude_Sensibilite.Etude_Conventionnelle &&
-                        (!(lModeIter_Conventionnel_D == E_Mode_Calcul_D.Iterations_depuis_Hiver_et_Ete && (aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD ||
+                        (!(lModeIter_Conventionnel_D == E_Mode_Calcul_D.Calcul_ThDB_ThDC && (aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD ||
                                     aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.CalculD_CE1))))
                     {
                         _SortieProjet.Init_Collections();
@@ -613,7 +613,7 @@ namespace RT2012
                         lSimu.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                     }
-                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Par_Poste)
+                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Etude_Sensibilite_Bbio_Sans_Apport_Solaire_Lumineux)
                     {
                         // One B pass per value of the no-solar/light enum, each tagged with that
                         // value as its study type, followed by one conventional B pass with option
@@ -632,7 +632,7 @@ namespace RT2012
                         lSimuBC.Type_Etude_Sensibilite = E_Type_Etude_Sensibilite.Etude_Conventionnelle;
                         lAllMethodsOfCalcul_ForOneProject.Add(lSimuBC);
                     }
-                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Par_Groupe_CE2)
+                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Etude_Sensibilite_Bbio)
                     {
                         foreach (E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum itemam in Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)))
                         {
@@ -742,7 +742,7 @@ namespace RT2012
                     // variants are tagged Par_Poste even when the caller asked for no sensitivity,
                     // so a plain BCE run still includes sensitivity passes with a dynamic
                     // scheduler.
-                    if (lOptionDeSensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite || lOptionDeSensibilite == E_Option_Sensibilite.Par_Poste)
+                    if (lOptionDeSensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite || lOptionDeSensibilite == E_Option_Sensibilite.Etude_Sensibilite_Bbio_Sans_Apport_Solaire_Lumineux)
                     {
                         foreach (E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum itemam in Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)))
                         {
@@ -750,7 +750,7 @@ namespace RT2012
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
                             // The option is forced to Par_Poste rather than copied, so these
                             // passes are recognised as sensitivity passes in the run loop.
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Par_Poste;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Etude_Sensibilite_Bbio_Sans_Apport_Solaire_Lumineux;
                             lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)itemam;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -790,7 +790,7 @@ namespace RT2012
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                     }
-                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Par_Groupe_CE2)
+                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Etude_Sensibilite_Bbio)
                     {
 
                         foreach (E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum itemam in Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)))
@@ -847,7 +847,7 @@ namespace RT2012
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                     }
-                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Par_Groupe_CE2_ECS)
+                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Etude_Sensibilite_Complete)
                     {
 
                         foreach (E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum itemam in Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)))
@@ -945,13 +945,13 @@ namespace RT2012
                 case RT_Mode_de_calcul.Th_BCDE:
                     // BCED follows the BCE lists but adds D after C. When CE1 groups exist, D_CE1
                     // is added before E_CE1.
-                    if (lOptionDeSensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite || lOptionDeSensibilite == E_Option_Sensibilite.Par_Poste)
+                    if (lOptionDeSensibilite == E_Option_Sensibilite.Sans_Etude_Sensibilite || lOptionDeSensibilite == E_Option_Sensibilite.Etude_Sensibilite_Bbio_Sans_Apport_Solaire_Lumineux)
                     {
                         foreach (E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum itemam in Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)))
                         {
                             RT_Data_Simu lSimu = new RT_Data_Simu();
                             lSimu.Mode_Calcul_RT = E_Mode_de_calcul.CalculB;
-                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Par_Poste;
+                            lSimu.Option_Sensibilite = E_Option_Sensibilite.Etude_Sensibilite_Bbio_Sans_Apport_Solaire_Lumineux;
                             lSimu.Type_Etude_Sensibilite = (RT2012.Extensions.E_Type_Etude_Sensibilite)itemam;
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
@@ -1003,7 +1003,7 @@ namespace RT2012
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                     }
-                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Par_Groupe_CE2)
+                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Etude_Sensibilite_Bbio)
                     {
 
                         foreach (E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum itemam in Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)))
@@ -1072,7 +1072,7 @@ namespace RT2012
                             lAllMethodsOfCalcul_ForOneProject.Add(lSimu);
                         }
                     }
-                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Par_Groupe_CE2_ECS)
+                    else if (lOptionDeSensibilite == E_Option_Sensibilite.Etude_Sensibilite_Complete)
                     {
 
                         foreach (E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum itemam in Enum.GetValues(typeof(E_Type_Etude_Sensibilite_B_Ss_Apport_Sol_Lum)))

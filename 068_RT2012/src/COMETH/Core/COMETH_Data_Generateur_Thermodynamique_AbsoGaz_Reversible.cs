@@ -28,7 +28,7 @@ namespace COMETH
             m_Generateur_Thermo_Chauffage= new COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Chauffage();
             m_Generateur_Thermo_Refroidissement= new COMETH_Data_Generateur_Thermodynamique_AbsoGaz_Froid();
             Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement;
-            Id_En_Gen= E_Id_En_Gen.Gaz;
+            Id_En_Gen= RT_Types_Energies.Gaz;
         }
 
 

@@ -131,41 +131,8 @@ namespace COMETH
 
         public void Aggregate_Parking(COMETH_Data_Sortie_Projet aProjet)
         {
-            for (int lT_Simul = 0; lT_Simul < this.Cadenceur.Duree_Simul.Valeur; lT_Simul++)
-            {
-                // The denominator is the total Abat over all buildings. A zero total makes every
-                // share NaN or infinite.
-                double lTotalA = aProjet.Data_Sortie_Batiment_Collection.Sum(i => i.Abat);
-
-                foreach (COMETH_Data_Sortie_Parking lParking in aProjet.Data_Sortie_Parking_Collection)
-                {
-                    foreach (COMETH_Data_Sortie_Batiment lBatiment in aProjet.Data_Sortie_Batiment_Collection)
-                    {
-
-                        // A building's weight is the summed Az of its zones, compared against the
-                        // total Abat.
-                        double lAireParking = lBatiment.Data_Sortie_Zone_Collection.Sum(i => i.Az);
-
-                        // Example: parking lighting 100, building zone area 300 and total Abat 600
-                        // give 50 to this building.
-                        double lPartEcl = lParking.O_Wecl_parking[lT_Simul] * lAireParking / lTotalA;
-                        double lPartVent = lParking.O_Wvent_parking[lT_Simul] * lAireParking / lTotalA;
-
-                        lBatiment.O_Wecl_parkings[lT_Simul] += lPartEcl;
-                        lBatiment.O_Wvent_parkings[lT_Simul] += lPartVent;
-
-                        
-                        foreach (COMETH_Data_Sortie_Zone lZone in lBatiment.Data_Sortie_Zone_Collection)
-                        {
-                            // Zones share the building part in proportion to Az, so they add up to
-                            // it exactly. Example: a zone of 100 out of 300 gets a third of 50.
-                            lZone.O_Wecl_parkings[lT_Simul] += lPartEcl * lZone.Az / lAireParking;
-                            lZone.O_Wvent_parkings[lT_Simul] += lPartVent * lZone.Az / lAireParking;
-                        }
-                    }
-                }
-            }
-
+            // RE2020-only part left out: sharing the parkings' lighting and ventilation among buildings and zones
+            // (Abat, O_Wecl_parkings, O_Wvent_parkings), outputs RT2012's building and zone outputs do not hold.
         }
 
 
@@ -184,51 +151,8 @@ namespace COMETH
         /// </summary>
         public void Aggregate(COMETH_Data_Sortie_Projet aProjet)
         {
-            for (int lT_Simul = 0; lT_Simul < this.Cadenceur.Duree_Simul.Valeur; lT_Simul++)
-            {
-
-                foreach (COMETH_Data_Sortie_Batiment lBatiment in aProjet.Data_Sortie_Batiment_Collection)
-                {
-                    foreach(COMETH_Data_Sortie_Zone lZone in lBatiment.Data_Sortie_Zone_Collection)
-                    {
-                        // Each group contributes 3 functions × 6 fuels. Building arrays are only
-                        // added to, never reset, here.
-                        foreach (COMETH_Data_Sortie_Groupe g in lZone.Data_Sortie_Groupe_Collection)
-                        {
-                            //Aggr  energie
-                            lBatiment.O_Cef_ch_gaz[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Gaz];
-                            lBatiment.O_Cef_fr_gaz[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Gaz];
-                            lBatiment.O_Cef_ecs_gaz[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Gaz];
-
-                            lBatiment.O_Cef_ch_fioul[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Fioul];
-                            lBatiment.O_Cef_fr_fioul[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Fioul];
-                            lBatiment.O_Cef_ecs_fioul[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Fioul];
-
-                            lBatiment.O_Cef_ch_charbon[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Charbon];
-                            lBatiment.O_Cef_fr_charbon[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Charbon];
-                            lBatiment.O_Cef_ecs_charbon[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Charbon];
-
-
-                            lBatiment.O_Cef_ch_bois[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Bois];
-                            lBatiment.O_Cef_fr_bois[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Bois];
-                            lBatiment.O_Cef_ecs_bois[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Bois];
-
-
-                            lBatiment.O_Cef_ch_electricite[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Electricite];
-                            lBatiment.O_Cef_fr_electricite[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Electricite];
-                            lBatiment.O_Cef_ecs_electricite[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Electricite];
-
-                            lBatiment.O_Cef_ch_reseau[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Reseau_de_fourniture];
-                            lBatiment.O_Cef_fr_reseau[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Reseau_de_fourniture];
-                            lBatiment.O_Cef_ecs_reseau[lT_Simul] += g.O_Q_Cef[lT_Simul][E_Fonction_Generateur.ECS, E_Id_En_Gen.Reseau_de_fourniture];
-
-                            lBatiment.O_Phiint_rad[lT_Simul] += g.O_Phiint_rad[lT_Simul];
-                            lBatiment.O_Phiint_conv[lT_Simul] += g.O_Phiint_conv[lT_Simul]; 
-                        }
-                    }
-                       
-                }
-            }
+            // RE2020-only part left out: the building sums of the groups' final energy by function and fuel
+            // (O_Cef_*_gaz ... O_Cef_*_reseau) and internal gains (O_Phiint_*), outputs RT2012's building outputs do not hold.
         }
     }
 }

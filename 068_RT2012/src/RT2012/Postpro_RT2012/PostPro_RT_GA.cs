@@ -25,9 +25,9 @@ namespace RT2012.Postpro_RT2012
             , RT2012.Extensions.Enums.E_Mode_de_calcul aMode, RT2012.Extensions.E_Type_Etude_Sensibilite aType_Etude_Sensibilite
             , string anOutput_Directory)
         {
-            // Tic_ref produces no results file at all, neither the detailed one nor the summary
+            // The Tic reference pass (CalculE_Ete) produces no results file at all, neither the detailed one nor the summary
             // copy.
-            if (aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.Tic_ref) return;
+            if (aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_Ete) return;
 
             StringBuilder filename = new StringBuilder();
             Encoding enc8 = Encoding.UTF8;
@@ -69,12 +69,12 @@ namespace RT2012.Postpro_RT2012
             Title.Append(aSortie_Projet.Altitude.ToString()+"\n;");
             Title.Append("\n");
 
-            if (aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.Bbio)
+            if (aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculB)
             {
                 foreach (RT_Data_Sortie_Batiment_B Calc_BB in aSortie_Projet.Data_Sortie_Batiment_B_Collection)
                     Send_To_Output_BBIO(Calc_BB, Title);
             }
-            else if (aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_C)
+            else if (aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculC)
             {
                 foreach (RT_Data_Sortie_Batiment_C bat in aSortie_Projet.Data_Sortie_Batiment_C_Collection)
                     Send_To_Output_C(bat, Title);
@@ -82,7 +82,7 @@ namespace RT2012.Postpro_RT2012
                 // building, not per building.
                 Affichage_Indicateurs_Sous_Dimensionnement(aSortie_Projet.Data_Sortie_Generation_Collection, Title); 
 		    }
-            else if (aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EB || aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.Th_EC)
+            else if (aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_CE1 || aMode == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_Hiver)
             {
                 foreach (RT_Data_Sortie_Batiment_E aSortie_Batiment in
                     aSortie_Projet.Data_Sortie_Batiment_E_Collection)
@@ -791,7 +791,7 @@ namespace RT2012.Postpro_RT2012
             return aTable_Type_Energie;
         }
 
-        private static StringBuilder Affichage_Indicateurs_Sous_Dimensionnement(RT_Data_Sortie_Generation_Collection aSortie_Generation_Collection, StringBuilder aTitle)
+        private static StringBuilder Affichage_Indicateurs_Sous_Dimensionnement(List<RT_Data_Sortie_Generation> aSortie_Generation_Collection, StringBuilder aTitle)
         {
             aTitle.Append(";;;Indicateurs de sous-dimensionnement de la génération\n;");
             aTitle.Append(";;;");

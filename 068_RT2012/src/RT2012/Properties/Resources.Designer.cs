@@ -65,5 +65,14 @@ namespace RT2012.Properties {
                 return ResourceManager.GetString("EncryptedLicenceKey", resourceCulture);
             }
         }
+        
+        /// <summary>
+        ///   Sel du hachage des fichiers de résultats (CryptoTool.HashRT).
+        /// </summary>
+        internal static string salt {
+            get {
+                return ResourceManager.GetString("salt", resourceCulture);
+            }
+        }
     }
 }

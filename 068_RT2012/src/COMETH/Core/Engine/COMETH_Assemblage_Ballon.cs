@@ -35,13 +35,12 @@ namespace COMETH
         }
 
         /// <summary>
-        /// Clears per-hour state. Each exchanger is optional and reset only when present.
+        /// Clears per-hour state.
         /// </summary>
         public virtual void COMETH_Assemblage_Ballon_OnNewHour(object sender, EventArgs e)
         {
             Init_Variables();
-            if (m_Assemblage_Ballon_Generique.Echangeur_Interne_ECS != null) { m_Assemblage_Ballon_Generique.Echangeur_Interne_ECS.Init_OnNewHour(); }
-            if (m_Assemblage_Ballon_Generique.Echangeur_Externe_ECS != null) { m_Assemblage_Ballon_Generique.Echangeur_Externe_ECS.Init_OnNewHour(); }
+            // RE2020-only part left out: hourly reset of RE2020's internal/external DHW exchangers, which 068's generic tank assembly does not hold.
         }
 
        

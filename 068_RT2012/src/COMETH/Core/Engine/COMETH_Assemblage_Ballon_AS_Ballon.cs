@@ -75,7 +75,7 @@ namespace COMETH
 			m_Assemblage_Ballon_Generique.Attribution_Consommations_Base = m_Assemblage_Ballon_Generique.Attribution_Consommations_Base_Monoposte;
 			m_Assemblage_Ballon_Generique.Attribution_Consommations_Appoint = m_Assemblage_Ballon_Generique.Attribution_Consommations_Appoint_Monoposte;
 			// Run_Ecs draws through this delegate, so each draw uses the two-tank computation.
-			m_Assemblage_Ballon_Generique.Calcul_Volume_Puise = m_Assemblage_Ballon_Generique.Calcul_Volume_Puise_Deux_Ballons;
+			m_Assemblage_Ballon_Generique.Calcul_Volume_Puise = m_Assemblage_Ballon_Generique.Calcul_Volume_Puise_Avec_Ballon_AS_Ballon;
 		}
 
 		#endregion Constructeur
@@ -147,13 +147,13 @@ namespace COMETH
 				m_Assemblage_Ballon_Generique.Calcul_Pertes(E_Ballon.Principal, m_Theta_amb);
 				m_Assemblage_Ballon_Generique.Calcul_Pertes(E_Ballon.Appoint, m_Theta_amb);
 
-				m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_Generateur_2018(E_Ballon.Principal, m_Q_req_ECS, 0, RT_Gen_Ballon.Base);
-				m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_2018(E_Ballon.Principal, RT_Gen_Ballon.Base);
+				m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_la_base(E_Ballon.Principal, m_Q_req_ECS, 0);
+				m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_la_base(E_Ballon.Principal);
 
 				// The backup works on its own tank, after base heat has been injected into the
 				// main tank.
-				m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_Generateur_2018(E_Ballon.Appoint, m_Q_req_ECS, 0, RT_Gen_Ballon.Appoint);
-				m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_2018(E_Ballon.Appoint, RT_Gen_Ballon.Appoint);
+				m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_lappoint(E_Ballon.Appoint, m_Q_req_ECS, 0);
+				m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_lappoint(E_Ballon.Appoint);
 
 				// m_Q_req_CH is never set in this class, so the heating demand passed here is
 				// always zero.

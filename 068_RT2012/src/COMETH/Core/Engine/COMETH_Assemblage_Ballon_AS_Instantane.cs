@@ -58,7 +58,7 @@ namespace COMETH
 			// from a single tank.
 			m_Assemblage_Ballon_Generique = new(aAssemblage_Ballon.IAssemblage_Ballon, m_Data_Sortie_Assemblage_Ballon_AS_Instantane.Data_Sortie_Assemblage_Ballon_Generique, aPos_Gen, aId_raccord_gnr, true);
 			m_Assemblage_Ballon_Generique.Attribution_Consommations_Base = m_Assemblage_Ballon_Generique.Attribution_Consommations_Base_Monoposte;
-			m_Assemblage_Ballon_Generique.Calcul_Volume_Puise = m_Assemblage_Ballon_Generique.Calcul_Volume_Puise_Un_Seul_Ballon;
+			m_Assemblage_Ballon_Generique.Calcul_Volume_Puise = m_Assemblage_Ballon_Generique.Calcul_Volume_Puise_Sans_Appoint;
 
 			// Hooks the end of each hour so O_Q_rest is recorded for every simulated hour.
 			Cadenceur.OnEndHour += Injecte_Data_Sortie;
@@ -127,8 +127,8 @@ namespace COMETH
 			{
 				m_Assemblage_Ballon_Generique.Calcul_Pertes(E_Ballon.Principal, m_Theta_amb);
 
-				m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_Generateur_2018(E_Ballon.Principal, m_Q_req_ECS, 0, RT_Gen_Ballon.Base);
-				m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_2018(E_Ballon.Principal, RT_Gen_Ballon.Base);
+				m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_la_base(E_Ballon.Principal, m_Q_req_ECS, 0);
+				m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_la_base(E_Ballon.Principal);
 				// Heating demand is passed as zero, since this assembly serves DHW only.
 				m_Assemblage_Ballon_Generique.Attribution_Consommations_Base_Multiposte(0, m_Q_req_ECS, Q_Cef_Ch, Q_Cef_Ecs, ref m_Q_fou_base, ref m_Phi_vc, ref m_Qprelec);
 			}

@@ -105,7 +105,7 @@ namespace COMETH
         {
             m_Assemblage_Ballon_Generique = new COMETH_Assemblage_Ballon_Generique(aAssemblage_Ballon.IAssemblage_Ballon, m_Data_Sortie_Assemblage_Ballon_Centralise_PCAD.Data_Sortie_Assemblage_Ballon_Generique, aPos_Gen, aId_raccord_gnr, false);
             m_Assemblage_Ballon_Generique.Attribution_Consommations_Base = m_Assemblage_Ballon_Generique.Attribution_Consommations_Base_Monoposte;
-            m_Assemblage_Ballon_Generique.Calcul_Volume_Puise = m_Assemblage_Ballon_Generique.Calcul_Volume_Puise_Un_Seul_Ballon;
+            m_Assemblage_Ballon_Generique.Calcul_Volume_Puise = m_Assemblage_Ballon_Generique.Calcul_Volume_Puise_Sans_Appoint;
             IEnumerator<NORBEMEX_Data_Distribution_Intergroupe_ECS> lIEnumPartageanteECS = aAssemblage_Ballon.IDist_Primaire_ECS_iterator;
             while (lIEnumPartageanteECS.MoveNext())
             {
@@ -262,7 +262,7 @@ namespace COMETH
 
         public void Injecte_Pertes_Data_Sortie()
         {
-            m_Assemblage_Ballon_Generique.Injecte_Pertes_Data_Sortie();
+            // RE2020-only part left out: the tank's per-zone loss outputs (O_Pez...), absent from 068's generic tank assembly.
         }
     }
 }

@@ -156,7 +156,7 @@ namespace COMETH
             Assemblage_Ballon_Generique = new COMETH_Assemblage_Ballon_Generique(aAssemblage_Ballon.Assemblage_Ballon, aData_Sortie_Assemblage_Ballon_Decentralise_PCAD.Data_Sortie_Assemblage_Ballon_Generique, aPos_Gen, aId_raccord_gnr, false);
 
             Assemblage_Ballon_Generique.Attribution_Consommations_Base = new COMETH_Assemblage_Ballon_Generique.DCalcul_Consommation(Assemblage_Ballon_Generique.Attribution_Consommations_Base_Monoposte);
-            Assemblage_Ballon_Generique.Calcul_Volume_Puise = new COMETH_Assemblage_Ballon_Generique.DCalcul_Volume_Puise(Assemblage_Ballon_Generique.Calcul_Volume_Puise_Un_Seul_Ballon);
+            Assemblage_Ballon_Generique.Calcul_Volume_Puise = new COMETH_Assemblage_Ballon_Generique.DCalcul_Volume_Puise(Assemblage_Ballon_Generique.Calcul_Volume_Puise_Sans_Appoint);
 
             // Each generator must implement IMoteur_Service_ECS here. Otherwise the as-cast gives
             // null and the assignment throws.
@@ -465,7 +465,7 @@ namespace COMETH
 
         public void Injecte_Pertes_Data_Sortie()
         {
-            Assemblage_Ballon_Generique.Injecte_Pertes_Data_Sortie();
+            // RE2020-only part left out: the tank's per-zone loss outputs (O_Pez...), absent from 068's generic tank assembly.
         }
 
         public delegate void Calcul_Demande_energie_par_groupe();

@@ -19,6 +19,10 @@ using COMETH.Moteur.Bat.Zone;
 using COMETH.Moteur.Eex.Masque;
 using RT2012.Extensions.PlugOut;
 using COMETH.Data.Sortie.Bat.Data_Zone;
+using COMETH.Moteur.Bat.Ascenseur;
+using COMETH.Moteur.Bat.Groupe;
+using COMETH.Data.Sortie.Bat.Data_Ascenseur;
+using COMETH.Moteur.Bat.Baie;
 
 #endregion
 namespace COMETH;
@@ -192,7 +196,7 @@ public class COMETH_Batiment : COMETH_Objet
     public void Copy(NORBEMEX_Batiment aBatiment)
     {
         gh = aBatiment.Index;
-        if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_C)
+        if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculC)
         {
             Injecte_Data = Injecte_Data_C;
         }
@@ -210,7 +214,7 @@ public class COMETH_Batiment : COMETH_Objet
         Int32 index_Espace_Tampon = 0;
         System.Collections.Generic.IEnumerator<NORBEMEX_Data_Masque> NORBEMEX_Data_Masque = aBatiment.IMasque_iterator;
         System.Collections.Generic.IEnumerator<NORBEMEX_Ascenseur> NORBEMEX_Ascenseur = aBatiment.IAscenseur_iterator;
-        System.Collections.Generic.IEnumerator<NORBEMEX_Escalator> NORBEMEX_Escalator = aBatiment.IEscalator_iterator;
+        // RE2020 escalators left out: RT2012's building input (NORBEMEX_Batiment) has none.
         System.Collections.Generic.IEnumerator<NORBEMEX_Zone> NORBEMEX_Zone = aBatiment.IZone_iterator;
         System.Collections.Generic.IEnumerator<NORBEMEX_PV_install> NORBEMEX_PV_install = aBatiment.IPV_install_iterator;
         System.Collections.Generic.IEnumerator<NORBEMEX_Data_Espace_Tampon> NORBEMEX_Espace_tampon = aBatiment.IEspace_Tampon_iterator;
@@ -236,8 +240,8 @@ public class COMETH_Batiment : COMETH_Objet
             {
                 // The output record is sized to the simulation length and created before the zone,
                 // because the zone is constructed with it.
-                COMETH_Data_Sortie_Zone COMETH_Data_Sortie_Zone = new COMETH_Data_Sortie_Zone(Cadenceur.Duree_Simul.Valeur, Cadenceur.Index);
-                COMETH_Zone COMETH_Zone = new COMETH_Zone(NORBEMEX_Zone.Current, COMETH_Data_Sortie_Zone, this, Cadenceur.Index);
+                COMETH_Data_Sortie_Zone COMETH_Data_Sortie_Zone = new COMETH_Data_Sortie_Zone(NORBEMEX_Zone.Current.Azone, Cadenceur.Duree_Simul.Valeur, Cadenceur.Index);
+                COMETH_Zone COMETH_Zone = new COMETH_Zone(NORBEMEX_Zone.Current, COMETH_Data_Sortie_Zone, Cadenceur.Index);
                 COMETH_Data_Sortie_Zone.Typologie = NORBEMEX_Zone.Current.Typologie;
                 // The output carries the engine zone's index, which later matching by Index relies
                 // on.
@@ -245,15 +249,14 @@ public class COMETH_Batiment : COMETH_Objet
                 Zone_Collection.Add(COMETH_Zone);
                 Data_Sortie_Batiment.Data_Sortie_Zone_Collection.Add(COMETH_Data_Sortie_Zone);
                 COMETH_Zone.Transfert_Data(NORBEMEX_Zone.Current, Masque_Collection, aCalcul, Gestion_Auto_PM_Collection);
-                COMETH_Data_Sortie_Zone.InitVnatHybride(COMETH_Zone.Ventilation_Naturelle_Hybride_Collection.Count, Cadenceur.Duree_Simul.Valeur);
+                // RE2020-only part left out: the zone's hybrid-ventilation coefficient outputs (C_Vent), absent from RT2012's zone outputs.
                 // Groups from every zone are pooled, so the second pass can link ventilation
                 // across zones.
                 foreach (COMETH_Groupe COMETH_Data_Groupe in COMETH_Zone.Groupe_Collection)
                 {
                     COMETH_Groupe_Collection.Add(COMETH_Data_Groupe);
                 }
-                // After the last zone this equals the summed area of all zones.
-                Data_Sortie_Batiment.Abat = Zone_Collection.Sum(i => i.Azone);
+                // RE2020-only part left out: the building area output Abat (RT2012's building outputs sum the zones' ShonRT).
             }
             // Second pass: mechanical ventilation needs the groups of all zones, so it can only
             // run once every zone exists. The input enumerator must support Reset.
@@ -292,30 +295,6 @@ public class COMETH_Batiment : COMETH_Objet
             }
         }
         Escalator_Collection = new COMETH_Escalator_Collection();
-        if (NORBEMEX_Escalator != null)
-        {
-            while (NORBEMEX_Escalator.MoveNext())
-            {
-                COMETH_Data_Sortie_Escalator COMETH_Data_Sortie_Escalator = new COMETH_Data_Sortie_Escalator();
-                COMETH_Escalator COMETH_Escalator = new COMETH_Escalator(NORBEMEX_Escalator.Current, COMETH_Data_Sortie_Escalator);
-                COMETH_Data_Sortie_Escalator.Index = COMETH_Escalator.Index;
-                Escalator_Collection.Add(COMETH_Escalator);
-                Data_Sortie_Batiment.Data_Sortie_Escalator_Collection.Add(COMETH_Data_Sortie_Escalator);
-            }
-        }
-        // Same linking as for lifts, matched on zone Index.
-        foreach (COMETH_Escalator COMETH_Data_Escalator in Escalator_Collection)
-        {
-            foreach (COMETH_Zone COMETH_Zone in Zone_Collection)
-            {
-                if (
-                    COMETH_Data_Escalator.Data.ZonesConnect.Exists(
-                        delegate (Zone_Connect n) { return n.Index == COMETH_Zone.Index; }))
-                {
-                    COMETH_Data_Escalator.Data_Sortie_Zone.Add(COMETH_Zone.Data_Sortie_Zone);
-                }
-            }
-        }
         // Mask types are tested in this order. An input of none of these types gets no engine
         // mask, but its Index is still recorded in Mat_Mask_Data.
         Masque_Collection = new COMETH_Masque_Collection();
@@ -668,23 +647,20 @@ public class COMETH_Batiment : COMETH_Objet
         {
             COMETH_Ascenseur.Run();
         }
-        foreach (COMETH_Escalator COMETH_Escalator in Escalator_Collection)
-        {
-            COMETH_Escalator.Run();
-        }
+        // Each group copies its hourly consumption into its own outputs (what the zone balance does
+        // first for every group that has outputs).
         foreach (COMETH_Zone COMETH_Zone in Zone_Collection)
         {
-            COMETH_Zone.Bilan_Energies_Consommees(Parking_Collection);
-            // Zone results are accumulated into the building values for this step, so those values
-            // are sums over zones.
-            COMETH_Zone.Data_Sortie_Zone.O_Q_Cef[i_T_Simul].AddTo(Data_Sortie_Batiment.O_Q_Cef[i_T_Simul]);
-            COMETH_Zone.Data_Sortie_Zone.O_Welec_Cons[i_T_Simul].AddTo(Data_Sortie_Batiment.O_Welec_Cons[i_T_Simul]);
-            Data_Sortie_Batiment.O_Welec_tous_usages[i_T_Simul] += COMETH_Zone.Data_Sortie_Zone.O_Welec_tous_usages[i_T_Simul];
-            foreach (COMETH_Data_Sortie_Escalator COMETH_Data_Sortie_Escalator in Data_Sortie_Batiment.Data_Sortie_Escalator_Collection)
+            foreach (COMETH_Groupe COMETH_Groupe in COMETH_Zone.Groupe_Collection)
             {
-                Data_Sortie_Batiment.O_Pesc_h[i_T_Simul] = COMETH_Data_Sortie_Escalator.O_Pesc_h[i_T_Simul];
+                if (COMETH_Groupe.Data_Sortie_Groupe != null)
+                {
+                    COMETH_Groupe.Bilan_Energies_Consommees();
+                }
             }
         }
+        // RE2020-only part left out: zone and escalator sums into the building's
+        // electricity-balance outputs (O_Q_Cef, O_Welec_*, O_Pesc_h), which RT2012's outputs do not hold.
     }
 
     /// <summary>
@@ -693,75 +669,8 @@ public class COMETH_Batiment : COMETH_Objet
     /// </summary>
     public void Bilan_Energies_Importees()
     {
-        var i_T_Simul = Cadenceur.T_Simul.Valeur;
-        // Production from PV integrated in the building. Total PV adds the parcel production
-        // stored for this step.
-        Data_Sortie_Batiment.O_Eelec_Prod_PV_integre[i_T_Simul] = Calcul_Photovoltaique();
-        Data_Sortie_Batiment.O_Eelec_Prod_PV[i_T_Simul] = Data_Sortie_Batiment.O_Eelec_Prod_PV_integre[i_T_Simul] + Data_Sortie_Batiment.O_Eelec_Prod_PV_parcelle[i_T_Simul];
-        foreach (COMETH_Data_Sortie_Zone COMETH_Data_Sortie_Zone_init in Data_Sortie_Batiment.Data_Sortie_Zone_Collection)
-        {
-            // Indexes must be unique among zone outputs for this lookup to return the loop's own
-            // record.
-            COMETH_Data_Sortie_Zone COMETH_Data_Statistiques_Zone = Data_Sortie_Batiment.Data_Sortie_Zone_Collection.Find(delegate (COMETH_Data_Sortie_Zone i) { return i.Index == COMETH_Data_Sortie_Zone_init.Index; });
-            // Ventilation propotionnelle à la consommation electrique
-            if (Data_Sortie_Batiment.O_Welec_tous_usages[i_T_Simul] > 0)
-            {
-                // Example: building PV 10, zone consumption 3 out of a building total of 12 gives
-                // the zone 10 × 3 / 12 = 2.5. The zone shares sum to the building PV. With zero or
-                // negative total consumption every zone gets 0 instead of dividing.
-                COMETH_Data_Statistiques_Zone.O_Eelec_Prod_PV[i_T_Simul] = Data_Sortie_Batiment.O_Eelec_Prod_PV[i_T_Simul] * COMETH_Data_Sortie_Zone_init.O_Welec_tous_usages[i_T_Simul] / Data_Sortie_Batiment.O_Welec_tous_usages[i_T_Simul];
-            }
-            else
-            {
-                COMETH_Data_Statistiques_Zone.O_Eelec_Prod_PV[i_T_Simul] = 0.0;
-            }
-            // Cogeneration is accumulated with +=, so the building value for this step must start
-            // from zero.
-            Data_Sortie_Batiment.O_Eelec_Prod_Coge[i_T_Simul] += COMETH_Data_Sortie_Zone_init.O_Eelec_Prod_Coge[i_T_Simul];
-        }
-        Data_Sortie_Batiment.O_Eelec_prod_Tot[i_T_Simul] = Data_Sortie_Batiment.O_Eelec_Prod_Coge[i_T_Simul] + Data_Sortie_Batiment.O_Eelec_Prod_PV[i_T_Simul];
-        // Self-consumed production cannot exceed consumption. Example: production 10 and
-        // consumption 6 give 6; production 4 and consumption 6 give 4.
-        Data_Sortie_Batiment.O_Eelec_prod_AC[i_T_Simul] = Math.Min(Data_Sortie_Batiment.O_Eelec_prod_Tot[i_T_Simul], Data_Sortie_Batiment.O_Welec_tous_usages[i_T_Simul]);
-        if (Data_Sortie_Batiment.O_Welec_tous_usages[i_T_Simul] > 0)
-        {
-            // Self-production rate: the share of consumption covered locally. Example: 4 / 6 ≈
-            // 0.667. It is 0 when there is no consumption.
-            Data_Sortie_Batiment.O_TAP[i_T_Simul] = Data_Sortie_Batiment.O_Eelec_prod_AC[i_T_Simul] / Data_Sortie_Batiment.O_Welec_tous_usages[i_T_Simul];
-        }
-        else
-        {
-            Data_Sortie_Batiment.O_TAP[i_T_Simul] = 0;
-        }
-        if (Data_Sortie_Batiment.O_Eelec_prod_Tot[i_T_Simul] > 0)
-        {
-            // Self-consumption rate: the share of production used on site. Example: 6 / 10 = 0.6.
-            // It is 0 when nothing is produced.
-            Data_Sortie_Batiment.O_TAC[i_T_Simul] = Data_Sortie_Batiment.O_Eelec_prod_AC[i_T_Simul] / Data_Sortie_Batiment.O_Eelec_prod_Tot[i_T_Simul];
-        }
-        else
-        {
-            Data_Sortie_Batiment.O_TAC[i_T_Simul] = 0;
-        }
-        // PV and cogeneration are self-consumed at the same rate. Example: PV 8, cogeneration 2,
-        // TAC 0.6 gives 4.8 and 1.2, which sum to the 6 self-consumed.
-        Data_Sortie_Batiment.O_Eelec_Prod_PV_AC[i_T_Simul] = Data_Sortie_Batiment.O_TAC[i_T_Simul] * Data_Sortie_Batiment.O_Eelec_Prod_PV[i_T_Simul];
-        Data_Sortie_Batiment.O_Eelec_Prod_Coge_AC[i_T_Simul] = Data_Sortie_Batiment.O_TAC[i_T_Simul] * Data_Sortie_Batiment.O_Eelec_Prod_Coge[i_T_Simul];
-        // Never negative, since O_Eelec_prod_AC is capped at consumption.
-        Data_Sortie_Batiment.O_Welec_tous_usages_IMP[i_T_Simul] = Data_Sortie_Batiment.O_Welec_tous_usages[i_T_Simul] - Data_Sortie_Batiment.O_Eelec_prod_AC[i_T_Simul];
-        // Each consumption post is split with the same TAP. Example: post 3 at TAP 0.5 gives 1.5
-        // self-produced and 1.5 imported; the two parts always add back to the post.
-        for (int i_postes = 0; i_postes < Data_Sortie_Batiment.O_Welec_Cons[i_T_Simul].Taille; i_postes++)
-        {
-            Data_Sortie_Batiment.O_EF_Poste_Elec_AP[i_T_Simul][i_postes] = Data_Sortie_Batiment.O_Welec_Cons[i_T_Simul][i_postes] * Data_Sortie_Batiment.O_TAP[i_T_Simul];
-            Data_Sortie_Batiment.O_EF_Poste_Elec_IMP[i_T_Simul][i_postes] = Data_Sortie_Batiment.O_Welec_Cons[i_T_Simul][i_postes] - Data_Sortie_Batiment.O_EF_Poste_Elec_AP[i_T_Simul][i_postes];
-        }
-        foreach (COMETH_Zone COMETH_Zone in Zone_Collection)
-        {
-            // Every zone receives the building-wide rates, not rates computed from its own
-            // production.
-            COMETH_Zone.Bilan_Energies_Importees(Data_Sortie_Batiment.O_TAP[i_T_Simul], Data_Sortie_Batiment.O_TAC[i_T_Simul]);
-        }
+        // RE2020-only part left out: the self-consumption electricity balance (PV/cogeneration production,
+        // O_TAC/O_TAP, imported electricity per post), which RT2012's outputs do not hold.
     }
 
     #endregion

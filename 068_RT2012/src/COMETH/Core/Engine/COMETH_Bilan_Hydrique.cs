@@ -82,11 +82,11 @@ namespace COMETH
         {
             // Must run first, because everything below reads m_Groupe.
             Copy(aGroupe);
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_C ||
-                Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC ||
-                Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculC ||
+                Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver ||
+                Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
             {
-                // This collection is built only in the Th_C, Th_EC and Th_DC modes and stays null
+                // This collection is built only in the CalculC, CalculE_Hiver and CalculD_CE1 modes and stays null
                 // in every other mode.
                 m_Emetteur_Froid_Sans_Ventilateur_Collection = new COMETH_Emetteur_Froid_Collection();
                 foreach (COMETH_Emetteur_Froid lEF in m_Groupe.Emetteur_froid_Collection)
@@ -104,10 +104,10 @@ namespace COMETH
                     m_Ventilateur_local_Collection.Add(lVL);
             }
             // In these modes the no-emitter routine is used even when the group has cold emitters.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC ||
-                Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB ||
-                Climat.Mode.Valeur == E_Mode_de_calcul.Th_ERef ||
-                Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver ||
+                Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1 ||
+                Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Ete ||
+                Climat.Mode.Valeur == E_Mode_de_calcul.CalculD)
             {
                 Calcul_Humidites = Calcul_Humidite_Sans_Emetteurs_Froid;
             }

@@ -395,7 +395,7 @@ namespace COMETH
                         aData_Sortie_Generateur,
                         aPos_Gen, aId_raccord_gnr)
         {
-            m_theta = this.theta_max;
+            m_theta = aNORBEMEXBoucleSolaire.m_theta_max;
             // The calculation variants are chosen once here and kept for the whole simulation.
             if (aNORBEMEXBoucleSolaire.Is_avec_echangeur)
                 Calcul_Puissance_Solaire_Intermediaire = Calcul_Puissance_Solaire_Intermediaire_Avec_Echangeur;

@@ -235,7 +235,8 @@ namespace COMETH
         {
             // Negative deltas cannot pull the setpoint below base = max(schedule, relance). With
             // base 19, deltas of -1 give 19 and deltas of +0.5 give 19.5.
-            return Math.Max(Math.Max(m_Temp_Cons_Gr_Ch[Cadenceur.T_Simul.Valeur], m_Theta_iich_relance), Math.Max(m_Temp_Cons_Gr_Ch[Cadenceur.T_Simul.Valeur], m_Theta_iich_relance) + m_Emetteur_Chaud_Collection.Delta_Temp_vs + m_Emetteur_Chaud_Collection.Delta_Temp_vt + m_Emetteur_Chaud_Collection.Delta_presence_eq_ch);
+            // RE2020-only part left out: the emitters' presence-detection delta (Delta_presence_eq_ch), absent from 068's heating emitters.
+            return Math.Max(Math.Max(m_Temp_Cons_Gr_Ch[Cadenceur.T_Simul.Valeur], m_Theta_iich_relance), Math.Max(m_Temp_Cons_Gr_Ch[Cadenceur.T_Simul.Valeur], m_Theta_iich_relance) + m_Emetteur_Chaud_Collection.Delta_Temp_vs + m_Emetteur_Chaud_Collection.Delta_Temp_vt);
         }
         private double Calcul_Temp_Cons_Fr_B()
         {
@@ -460,19 +461,19 @@ namespace COMETH
             // EB and ERef take the B setpoint rules even though the constructor allows them no
             // heating.
             if (
-                (Climat.Mode.Valeur == E_Mode_de_calcul.Th_B)
-                || (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB)
-                || (Climat.Mode.Valeur == E_Mode_de_calcul.Th_ERef)
-                || (Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB)
+                (Climat.Mode.Valeur == E_Mode_de_calcul.CalculB)
+                || (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1)
+                || (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Ete)
+                || (Climat.Mode.Valeur == E_Mode_de_calcul.CalculD)
                 )
             {
                 Calcul_Temp_Cons_Chaud = new D_Calcul_Temp_consigne(Calcul_Temp_Cons_Ch_B);
                 Calcul_Temp_Cons_Froid = new D_Calcul_Temp_consigne(Calcul_Temp_Cons_Fr_B);
             }
             else if (
-                (Climat.Mode.Valeur == E_Mode_de_calcul.Th_C)
-                || (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC)
-                || (Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC))
+                (Climat.Mode.Valeur == E_Mode_de_calcul.CalculC)
+                || (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver)
+                || (Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1))
             {
                 Calcul_Temp_Cons_Chaud = new D_Calcul_Temp_consigne(Calcul_Temp_Cons_Ch_C);
                 Calcul_Temp_Cons_Froid = new D_Calcul_Temp_consigne(Calcul_Temp_Cons_Fr_C);

@@ -273,9 +273,7 @@ namespace COMETH
 		{
 			// Outputs are indexed by the simulation time step.
 			int pas_de_temps = this.Cadenceur.T_Simul.Valeur;
-			this.m_Data_Sortie_Distribution.O_Phi_Pertes_Vc_2nd[pas_de_temps] = this.m_Phi_Pertes_Vc_2nd;
-			this.m_Data_Sortie_Distribution.O_Phi_Pertes_Hvc_2nd[pas_de_temps] = this.m_Phi_Pertes_Hvc_2nd;
-			this.m_Data_Sortie_Distribution.O_Waux[pas_de_temps] = this.m_Waux;
+			// RE2020-only part left out: the outputs O_Phi_Pertes_Hvc_2nd, O_Phi_Pertes_Vc_2nd, O_Waux, absent from 068's COMETH_Data_Sortie_Distribution_Groupe.
 		}
 
 		private COMETH_Data_Sortie_Distribution_Groupe m_Data_Sortie_Distribution;

@@ -82,8 +82,8 @@ namespace COMETH
 		public double nb_dist_2nd_e { get; set; }
 
         public double[] i_ecs { 
-			get { return Emetteur_ECS.Index_generation_ecs; }
-			set { Emetteur_ECS.Index_generation_ecs = value; }
+			get { return Emetteur_ECS.i_ecs; }
+			set { Emetteur_ECS.i_ecs = value; }
 
 		}
 
@@ -217,7 +217,7 @@ namespace COMETH
 		public void Run()
 		{
 			// Refixer ds_PhiW puis recalcul Besoin et Reguls pr offset one step back des pertes
-			Emetteur_ECS.Calcul_EauxGrises();
+			// RE2020-only part left out: the grey-water recovery step of the ECS emitter (Calcul_EauxGrises).
 			Emetteur_ECS.Calcul_Besoins_ECS(); // recalcul besoin avec ds_PhiW_gros tampon et retenue bouclag existant
 
 			//************************************************************************************
@@ -257,8 +257,7 @@ namespace COMETH
 		{
 			int i = Cadenceur.T_Simul.Valeur;
 			// The output arrays must have an entry for every simulation hour.
-			Data_Sortie_Distribution_Groupe_Ecs.O_Phi_Pertes_Vc_2nd[i] = m_phi_pertes_vc_2nd_e;
-			Data_Sortie_Distribution_Groupe_Ecs.O_Phi_Pertes_Hvc_2nd[i] = m_phi_pertes_hvc_2nd_e;
+			// RE2020-only part left out: the outputs O_Phi_Pertes_Hvc_2nd, O_Phi_Pertes_Vc_2nd, absent from 068's COMETH_Data_Sortie_Distribution_Groupe.
 		}
 
 	}

@@ -75,7 +75,7 @@ namespace COMETH
 
 				// Adds to existing values: every group index must already be a key, or the lookup
 				// throws. m_Adess_e must be non-zero.
-				a_Rat_Surf_Gr_Ecs[mat.Groupe.Index] += mat.Emetteur_ECS.Agr_em_e / m_Adess_e;
+				a_Rat_Surf_Gr_Ecs[mat.Groupe.Index] += mat.Emetteur_ECS.agr_em_e / m_Adess_e;
 			}
 		}
 

@@ -208,9 +208,7 @@ namespace COMETH
         protected virtual void Injecte_Data_Sortie(object sender, EventArgs e)
         {
             var lHeureActuelle = this.Cadenceur.T_Simul.Valeur;
-            this.m_Data_Sortie_Distribution_Intergroupe.O_Phi_Pertes_Vc[lHeureActuelle] = this.m_Phi_Pertes_Vc;
-            this.m_Data_Sortie_Distribution_Intergroupe.O_Phi_Pertes_Hvc[lHeureActuelle] = this.m_Phi_Pertes_Hvc;
-            this.m_Data_Sortie_Distribution_Intergroupe.O_Waux[lHeureActuelle] = this.m_Waux;
+            // RE2020-only part left out: the outputs O_Phi_Pertes_Hvc, O_Phi_Pertes_Vc, O_Waux, absent from 068's COMETH_Data_Sortie_Distribution_Intergroupe.
         }
     }
 }

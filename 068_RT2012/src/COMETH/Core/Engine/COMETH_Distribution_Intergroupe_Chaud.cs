@@ -19,7 +19,7 @@ namespace COMETH
         public COMETH_Distribution_Intergroupe_Chaud(
             NORBEMEX_Distribution_Intergroupe_Chaud aDist_Primaire_Chaud
             , COMETH_Data_Sortie_Distribution_Intergroupe aData_Sortie_Distribution_Intergroupe
-            ) : base(aDist_Primaire_Chaud, aData_Sortie_Distribution_Intergroupe)
+            ) : base((RT2012.Extensions.Distribution_Intergroupe_Chaud.NORBEMEX_Distribution_Intergroupe)aDist_Primaire_Chaud, aData_Sortie_Distribution_Intergroupe)
         { }
 
         public COMETH_Distribution_Intergroupe_Chaud(
@@ -96,8 +96,7 @@ namespace COMETH
         {
             base.Injecte_Data_Sortie(sender, e);
             var lHeureActuelle = this.Cadenceur.T_Simul.Valeur;
-            this.m_Data_Sortie_Distribution_Intergroupe.O_Theta_Depart[lHeureActuelle] = this.m_Ges_Reg_Primaire_Chaud.Theta_Depart;
-            this.m_Data_Sortie_Distribution_Intergroupe.O_Theta_Retour[lHeureActuelle] = this.m_Ges_Reg_Primaire_Chaud.Theta_Retour;
+            // RE2020-only part left out: the outputs O_Theta_Depart, O_Theta_Retour, absent from 068's COMETH_Data_Sortie_Distribution_Intergroupe.
         }
     }
 }

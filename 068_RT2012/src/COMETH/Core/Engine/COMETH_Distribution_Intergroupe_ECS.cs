@@ -486,11 +486,7 @@ namespace COMETH
         {
             int lT = Cadenceur.T_Simul.Valeur;
 
-            m_Data_Sortie_Distribution_Intergroupe.O_Phi_Pertes_Vc[lT] = m_phi_pertes_vc_prim_e;
-            m_Data_Sortie_Distribution_Intergroupe.O_Phi_Pertes_Hvc[lT] = m_phi_pertes_hvc_prim_e;
-            m_Data_Sortie_Distribution_Intergroupe.O_Waux[lT] = m_phi_aux_vc;
-            m_Data_Sortie_Distribution_Intergroupe.O_Theta_Depart[lT] = m_theta_depart_prim_e;
-            m_Data_Sortie_Distribution_Intergroupe.O_Theta_Retour[lT] = m_theta_retour_prim_e;
+            // RE2020-only part left out: the outputs O_Phi_Pertes_Hvc, O_Phi_Pertes_Vc, O_Theta_Depart, O_Theta_Retour, O_Waux, absent from 068's COMETH_Data_Sortie_Distribution_Intergroupe.
 
 
         }

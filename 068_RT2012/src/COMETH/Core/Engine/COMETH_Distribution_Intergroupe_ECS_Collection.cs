@@ -252,7 +252,7 @@ namespace COMETH
             {
                 foreach (IMoteur_Distribution_Groupe_ECS lGr in lDist_Intergroupe_ecs.Dist_Second_ECS_Collection)
                 {
-                    lDist_Intergroupe_ecs.Adess_e += lGr.Emetteur_ECS.Agr_em_e;
+                    lDist_Intergroupe_ecs.Adess_e += lGr.Emetteur_ECS.agr_em_e;
 
                 }
                 lDist_Intergroupe_ecs.Dist_Second_ECS_Collection.Init(lDist_Intergroupe_ecs.Rat_Surf_Gr_Ecs, lDist_Intergroupe_ecs.Adess_e);

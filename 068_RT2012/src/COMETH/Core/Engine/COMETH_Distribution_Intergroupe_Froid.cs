@@ -99,8 +99,7 @@ namespace COMETH
         {
             base.Injecte_Data_Sortie(sender, e);
             var lHeureActuelle = this.Cadenceur.T_Simul.Valeur;
-            this.m_Data_Sortie_Distribution_Intergroupe.O_Theta_Depart[lHeureActuelle] = this.m_Ges_Reg_Primaire_Froid.Theta_Depart;
-            this.m_Data_Sortie_Distribution_Intergroupe.O_Theta_Retour[lHeureActuelle] = this.m_Ges_Reg_Primaire_Froid.Theta_Retour;
+            // RE2020-only part left out: the outputs O_Theta_Depart, O_Theta_Retour, absent from 068's COMETH_Data_Sortie_Distribution_Intergroupe.
         }
     }
 }

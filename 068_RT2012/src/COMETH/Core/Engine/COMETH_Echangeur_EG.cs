@@ -108,13 +108,7 @@ namespace COMETH
 			// The output arrays are indexed by the simulation step. m_Data_Sortie_Echangeur is not
 			// set by the constructor, so it must be assigned before the first Run.
 			int iCadencer_T_Simul_Valeur_tmp_cache = this.Cadenceur.T_Simul.Valeur;
-			this.m_Data_Sortie_Echangeur.O_Temp_CW[iCadencer_T_Simul_Valeur_tmp_cache] = iClimat_Teau_Valeur_tmp_cache;
-			this.m_Data_Sortie_Echangeur.O_Temp_CW_prechauff[iCadencer_T_Simul_Valeur_tmp_cache] = this.Theta_CW_prechauff;
-			this.m_Data_Sortie_Echangeur.O_Temp_EG[iCadencer_T_Simul_Valeur_tmp_cache] = aTemp_EG;
-			this.m_Data_Sortie_Echangeur.O_Q_CW[iCadencer_T_Simul_Valeur_tmp_cache] = aQ_CW;
-			this.m_Data_Sortie_Echangeur.O_Q_EG[iCadencer_T_Simul_Valeur_tmp_cache] = aQ_EG;
-			this.m_Data_Sortie_Echangeur.O_EE[iCadencer_T_Simul_Valeur_tmp_cache] = this.Efficacite_Echangeur;
-			this.m_Data_Sortie_Echangeur.O_NUT[iCadencer_T_Simul_Valeur_tmp_cache] = this.Nut;
+			// RE2020-only part left out: the outputs O_EE, O_NUT, O_Q_CW, O_Q_EG, O_Temp_CW, O_Temp_CW_prechauff, O_Temp_EG, absent from 068's COMETH_Data_Sortie_Echangeur_EG.
 			m_COMETH_Distribution_Evacuation_EG.Theta_prechauffee = this.Theta_CW_prechauff;
 		}
 

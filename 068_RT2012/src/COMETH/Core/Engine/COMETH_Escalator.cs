@@ -294,8 +294,7 @@ namespace COMETH
                     Ratio_Bv_U_t_z = 0;
                 }
 
-                zone_sortie.O_Pesc_z[lTsimul] = Pesc_h[lTsimul] * Ratio_Bv_U_t_z;
-                zone_sortie.O_Wescalators[lTsimul] = Pesc_h[lTsimul];
+                // RE2020-only part left out: the zone escalator outputs (O_Pesc_z, O_Wescalators), absent from RT2012's zone outputs.
             }
 
         }

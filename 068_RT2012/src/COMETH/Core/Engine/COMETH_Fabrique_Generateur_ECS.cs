@@ -19,12 +19,11 @@ namespace COMETH
 
         /// <summary>
         /// The argument must be a COMETH_Data_Assemblage_Echangeur_Generateur_Ballon. Otherwise the
-        /// cast gives null and setting theta_max throws. theta_max is stored on the data before
-        /// construction so the assembly sees it.
+        /// cast gives null.
         /// </summary>
-        public IMoteur_Assemblage_Generateur_Echangeur_Pour_Ballon Create_Generateur_Production_Stockage_ECS(NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon aCOMETH_Generateur, COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr, bool aIs_Extension, bool aHas_Injection_Zone_Haute, double theta_max)
+        public IMoteur_Assemblage_Generateur_Echangeur_Pour_Ballon Create_Generateur_Production_Stockage_ECS(NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon aCOMETH_Generateur, COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr, bool aIs_Extension, bool aHas_Injection_Zone_Haute)
         {
-            (aCOMETH_Generateur as COMETH_Data_Assemblage_Echangeur_Generateur_Ballon).m_theta = theta_max;
+            // RE2020-only part left out: the tank's maximum temperature handed to the assembly (theta_max); 068's callers give none.
             return new COMETH_Assemblage_Generateur_Echangeur_Pour_Ballon(aCOMETH_Generateur as COMETH_Data_Assemblage_Echangeur_Generateur_Ballon, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr, aIs_Extension, aHas_Injection_Zone_Haute);
 
         }

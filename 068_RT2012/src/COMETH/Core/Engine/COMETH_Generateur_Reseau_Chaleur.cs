@@ -117,7 +117,7 @@ namespace COMETH
             int a_Pos_Gen, int aId_raccord_gnr) :
             base(aGenerateur_Reseau_Chaleur, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr)
         {
-            Id_En_Gen = E_Id_En_Gen.Reseau_de_fourniture;
+            Id_En_Gen = RT_Types_Energies.Reseau_de_fourniture;
             Copy(aGenerateur_Reseau_Chaleur);
         }
         /// <summary>

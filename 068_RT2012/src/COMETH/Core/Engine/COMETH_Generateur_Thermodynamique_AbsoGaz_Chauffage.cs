@@ -26,7 +26,7 @@ namespace COMETH
              int aId_raccord_gnr) : base(aGenerateur_Thermodynamique_Gaz_Chauffage, aData_Sortie_Generateur, aPos_Gen, aId_raccord_gnr)
         {
             Copy(aGenerateur_Thermodynamique_Gaz_Chauffage);
-            Id_Parent_Production_Stockage = aGenerateur_Thermodynamique_Gaz_Chauffage.Id_Parent_Production_Stockage;
+            // RE2020-only part left out: the parent production-storage id (Id_Parent_Production_Stockage), absent from RT2012's generator data.
             Q_Cef_Ch = new RT_Consommations_Energies();
         }
         public double Theta_Max_Av

@@ -96,7 +96,7 @@ namespace COMETH
         bool m_Is_Tour_Fr = false;
 
         public COMETH_Gestion_Regulation_Boucle_Eau(NORBEMEX_Gestion_Regulation_Generation aCOMETH_Gestion_Regulation_Generation, COMETH_Data_Sortie_Gestion_Regulation_Generation aData_Sortie_Gestion_Regulation_Generation, int aId_Gen)
-            : base(aCOMETH_Gestion_Regulation_Generation, aData_Sortie_Gestion_Regulation_Generation, aId_Gen, null)
+            : base(aCOMETH_Gestion_Regulation_Generation, aData_Sortie_Gestion_Regulation_Generation, aId_Gen)
         {
             // The source must implement NORBEMEX_Gestion_Regulation_Boucle_Eau, otherwise the cast
             // throws.
@@ -150,7 +150,7 @@ namespace COMETH
         /// </summary> 
         /// <param name="aGeneration">Systéme de gestion de la génération</param>
         /// <param name="aVentilation_Mecanique_Projet_Collection">Collection des systémes de ventilations mécanique</param>
-        public void Transfert_Data(NORBEMEX_Gestion_Regulation_Generation aGeneration, COMETH_Ventilation_Mecanique_Collection aVentilation_Mecanique_Projet_Collection)
+        public override void Transfert_Data(NORBEMEX_Gestion_Regulation_Generation aGeneration, COMETH_Ventilation_Mecanique_Collection aVentilation_Mecanique_Projet_Collection)
         {
             base.Transfert_Data(aGeneration, aVentilation_Mecanique_Projet_Collection);
 
@@ -266,7 +266,7 @@ namespace COMETH
             m_R_eff_trBE = aCOMETH_Gestion_Regulation_Generation.R_eff_trBE;
         }
 
-        public void Init(COMETH_Batiment_Collection bat_collection)
+        public override void Init(COMETH_Batiment_Collection bat_collection)
         {
             // The totals are zeroed because the nominal power sums accumulate with +=. This keeps
             // a repeated Init from doubling them.

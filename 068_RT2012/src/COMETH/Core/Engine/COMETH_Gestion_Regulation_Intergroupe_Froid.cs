@@ -23,18 +23,14 @@ namespace COMETH
    {
       #region Field
 
-      COMETH_Projet projet;
       IMoteur_Distribution_Groupe_Froid_Collection m_Dist_Second_Froid_Collection;
       double m_Theta_Min_Fr;
       #endregion
 
       #region Constructor
-      public COMETH_Gestion_Regulation_Intergroupe_Froid(COMETH_Data_Gestion_Regulation_Intergroupe_Froid aGes_Reg_Primaire_Froid, COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe aData_Sortie_Gestion_Regulation_Distribution_Intergroupe, COMETH_Projet projet)
+      public COMETH_Gestion_Regulation_Intergroupe_Froid(COMETH_Data_Gestion_Regulation_Intergroupe_Froid aGes_Reg_Primaire_Froid, COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe aData_Sortie_Gestion_Regulation_Distribution_Intergroupe)
           : base(aGes_Reg_Primaire_Froid, aData_Sortie_Gestion_Regulation_Distribution_Intergroupe)
       {
-         // projet is passed to every secondary built by Transfert_Data. The data-free constructor
-         // does not set it.
-         this.projet = projet;
          m_Dist_Second_Froid_Collection = new COMETH_Distribution_Groupe_Froid_Collection();
       }
 
@@ -104,7 +100,7 @@ namespace COMETH
             Data_Sortie_Distribution_Groupe = new COMETH_Data_Sortie_Distribution_Groupe();
             m_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe.Data_Sortie_Distribution_Collection.Add(Data_Sortie_Distribution_Groupe);
 
-            COMETH_Distribution_Groupe_Froid Dist_Second_Froid = new COMETH_Distribution_Groupe_Froid((enumerator.Current as COMETH_Data_Distribution_Groupe_Froid), Data_Sortie_Distribution_Groupe, projet);
+            COMETH_Distribution_Groupe_Froid Dist_Second_Froid = new COMETH_Distribution_Groupe_Froid((enumerator.Current as COMETH_Data_Distribution_Groupe_Froid), Data_Sortie_Distribution_Groupe);
             // The regulation is built from the enumerator's own IGestion_Regulation_Froid rather
             // than from the cast data object.
             Dist_Second_Froid.Gestion_Regulation_Froid = new COMETH_Gestion_Regulation_Groupe_Froid(enumerator.Current.IGestion_Regulation_Froid);

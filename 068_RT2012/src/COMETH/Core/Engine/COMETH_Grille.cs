@@ -126,7 +126,6 @@ public class COMETH_Grille : COMETH_Objet, I_COMETH_Transparence_Enveloppe
     private void Injecte_Data_Sortie_Horaire(object sender, EventArgs e)
     {
         var _Heure = Cadenceur.T_Simul.Valeur;
-        // O_Qv must have an entry for every simulated hour index.
-        m_Data_Sortie_Grille.O_Qv[_Heure] = m_Qv;
+        // RE2020-only part left out: the output O_Qv, absent from 068's COMETH_Data_Sortie_Grille.
     }
 }

@@ -34,6 +34,7 @@ using COMETH.Data.Sortie.Bat.Data_Paroi_Opaque;
 using COMETH.Data.Sortie.Ven.Grille;
 using COMETH.Data.Sortie.Emi.Data_Ventilateur_Local;
 using COMETH.Data.Sortie.Bat.Data_Brasseur_Air;
+using RT2012;
 
 namespace COMETH
 {
@@ -419,7 +420,7 @@ namespace COMETH
             // Starting authorisations per mode: Th_E, Th_DB, Th_C and Th_DC start with heating
             // effective and cooling not. Th_EB, Th_ERef and Th_EC start with neither effective and
             // cooling allowed in prospect. Any other mode throws.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1 || Climat.Mode.Valeur == E_Mode_de_calcul.CalculD)
             {
                 m_Aut_Ch_Eff = 1;
                 m_Aut_Fr_Eff = 0;
@@ -432,7 +433,7 @@ namespace COMETH
                 m_Saison_Groupe.OnCalculSaison_Froid += Get_Resultat_CalculSaison_Froid;
                 Injecte_Data = Injecte_Data_Sortie_B;
             }
-            else if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_C || Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
+            else if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculC || Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
             {
                 m_Aut_Ch_Eff = 1;
                 m_Aut_Fr_Eff = 0;
@@ -452,7 +453,7 @@ namespace COMETH
                 }
                 Injecte_Data = Injecte_Data_Sortie_C;
             }
-            else if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB || Climat.Mode.Valeur == E_Mode_de_calcul.Th_ERef)
+            else if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1 || Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Ete)
             {
                 m_Aut_Ch_Eff = 0;
                 m_Aut_Fr_Eff = 0;
@@ -465,7 +466,7 @@ namespace COMETH
                 m_Saison_Groupe.OnCalculSaison_Froid += Get_Resultat_CalculSaison_Froid;
                 Injecte_Data = Injecte_Data_Sortie_E;
             }
-            else if (Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC)
+            else if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver)
             {
                 m_Aut_Ch_Eff = 0;
                 m_Aut_Fr_Eff = 0;
@@ -550,7 +551,7 @@ namespace COMETH
         /// <param name="aInd_Vent">Index pour les vitesses de l'ecoulement d'air.</param>
         /// <param name="aCOMETH_Gestion_Auto_PM_Collection"></param>
         /// <exception cref="SimulationException"></exception>
-        public void Transfert_Data(NORBEMEX_Groupe aGroupe, COMETH_Masque_Collection aMasque_Collection, COMETH_Event_Raiser aCalcul, COMETH.Typologie.Typologie_Base lTypo, float[] aInd_Vent, COMETH_Gestion_Auto_PM_Collection aCOMETH_Gestion_Auto_PM_Collection)
+        public void Transfert_Data(NORBEMEX_Groupe aGroupe, COMETH_Masque_Collection aMasque_Collection, COMETH_Event_Raiser aCalcul, COMETH.Typologie.Typologie_Base lTypo, int[] aInd_Vent, COMETH_Gestion_Auto_PM_Collection aCOMETH_Gestion_Auto_PM_Collection)
         {       
             int ibaie = 0;
             int i_baie_cpt = 0;
@@ -782,11 +783,11 @@ namespace COMETH
             while (IEclairage_iterator.MoveNext())
             {
                 var lCurrentSortieEcl = new COMETH_Data_Sortie_Eclairage();
-                var lCurrentEcl = new COMETH_Eclairage(IEclairage_iterator.Current, lCurrentSortieEcl, m_Baie_Collection);
+                var lCurrentEcl = new COMETH_Eclairage(IEclairage_iterator.Current, lCurrentSortieEcl);
                 lCurrentSortieEcl.Index = lCurrentEcl.Index;
                 m_Data_Sortie_Groupe.Data_Sortie_Eclairage_Collection.Add(lCurrentSortieEcl);
 
-                m_Eclairage_Collection.Add(new COMETH_Eclairage(IEclairage_iterator.Current, lCurrentSortieEcl, m_Baie_Collection));
+                m_Eclairage_Collection.Add(new COMETH_Eclairage(IEclairage_iterator.Current, lCurrentSortieEcl));
             }
             while (IApport_interne_iterator.MoveNext())
             {
@@ -981,7 +982,7 @@ namespace COMETH
             {
                 COMETH_Data_Sortie_Brasseur_Air l_data_sortie_brasseur = null;
                 l_data_sortie_brasseur = new COMETH_Data_Sortie_Brasseur_Air();
-                COMETH_Brasseur_Air lBaMetier = new COMETH_Brasseur_Air(IBrasseur_Air_iterator.Current, m_V, l_data_sortie_brasseur, this);
+                COMETH_Brasseur_Air lBaMetier = new COMETH_Brasseur_Air(IBrasseur_Air_iterator.Current, m_V, l_data_sortie_brasseur);
                 m_Brasseur_Air_Collection.Add(lBaMetier);
                 m_Data_Sortie_Groupe.Data_Sortie_Brasseur_Air_Collection.Add(l_data_sortie_brasseur);
             }
@@ -1028,7 +1029,7 @@ namespace COMETH
 
             while (IEmetteur_ECS_iterator.MoveNext())
             {
-                m_Emetteur_ECS_Collection.Add(new COMETH_Emetteur_ECS(IEmetteur_ECS_iterator.Current, this));
+                m_Emetteur_ECS_Collection.Add(new COMETH_Emetteur_ECS(IEmetteur_ECS_iterator.Current));
             }
             aCalcul.Calcul_EclEvent += Calcul_EclEvent;
 
@@ -1050,49 +1051,8 @@ namespace COMETH
         /// <param name="sender"></param>
         private void Calcul_EclEvent(object sender)
         {
-            if (m_Baie_Collection != null)
-            {
-                aAeclNat2 = 0;
-                aAeclNat01 = 0;
-
-                m_Baie_Collection.Calcul_flux_lumineux_RE2020();
-
-                foreach (var lEcl in m_Eclairage_Collection)
-                {
-                    // Classic volumes feed aAeclNat2; every other volume type feeds aAeclNat01.
-                    if (lEcl.Type_volume == E_Type_volume.VolumeClassic) /* Zones traditionnelles */
-                        aAeclNat2 += lEcl.Ratio_ecl_nat * lEcl.Rat_local;
-                    else
-                        aAeclNat01 += lEcl.Ratio_ecl_nat * lEcl.Rat_local;
-                }
-
-                var features = new COMETH_Eclairage(m_Baie_Collection.m_Total_Flt);
-                aAeclNat2_gr = aAeclNat2 * m_Agr;
-                aAeclNat01_gr = aAeclNat01 * m_Agr;
-                // Ratios become group areas through Agr. A ratio of 0.2 with Agr = 100 gives 20
-                // m², and F_vn = 400 then gives Einat 400 / 20 = 20; 1 / a * F parses as (1 / a) *
-                // F. A zero area leaves the previous Einat in place, which is 0 before the first
-                // call, since these fields are not reset here.
-                if (aAeclNat2_gr != 0)
-                    aEinatVN_grp = 1 / aAeclNat2_gr * features.F_vn;
-                if (aAeclNat01_gr != 0)
-                {
-                    aEinatGV_grp = 1 / aAeclNat01_gr * features.F_gv;
-                    aEinatGVU_grp = 1 / aAeclNat01_gr * features.F_gvu;
-                }
-                aEinat_GV_GVU = aEinatGV_grp + aEinatGVU_grp;
-
-                //Envoi des einat à chaque usage d'éclairage pour posttraitement
-                if (m_Eclairage_Collection != null)
-                {
-                    foreach (var lEcl in m_Eclairage_Collection)
-                    {
-                        // Each lighting receives the group ratios, not the areas multiplied by
-                        // Agr.
-                        lEcl.CalculEinat(aAeclNat2, aAeclNat01, aEinatVN_grp, aEinat_GV_GVU);
-                    }
-                }
-            }
+            // RE2020-only part left out: RE2020's natural-lighting model (luminous flux through the group's windows,
+            // Einat per volume type); 068's lighting (COMETH_Eclairage) has none of its members.
         }
 
         public void Init_Echange_Air_Capacity(int aCapacitySouffle, int aCapacityRepris)
@@ -1396,186 +1356,8 @@ namespace COMETH
                 lBaMetier.Run(m_Temp_air, m_Croisement_Emetteur_Rc.Rc.Temp_rm, m_Temp_Cons_Fr[this.Cadenceur.T_Simul.Valeur], m_Indicateurs_Confort_dete.Delta_Theta_Conf_Adap);
             }
 
-            double heure = this.Cadenceur.Heure_Legal.Valeur;
-            double dtheta_tot_BA = 0;
-            double rat_us_nuit = 0;
-            double rat_us_jour = 0;
-            double rat_us_jouretnuit = 0;
-            double rat_surf_nuit = 0;
-            double rat_surf_jour = 0;
-            double rat_surf_jouretnuit = 0;
-            double rat_us = 0;
-            double nb_nuit = 0;
-            double nb_jour = 0;
-            double nb_jouretnuit = 0;
-
-            foreach (var point_cons in m_Brasseur_Air_Collection)
-            {
-                // Within a usage, every fan must share one nonzero Rat_Us, and the first nonzero
-                // value seen becomes the reference. These checks run every hour and throw plain
-                // Exception, which Calcul_Horaire_Groupe does not catch.
-                if (point_cons.Us == E_Jour_Nuit.Nuit)
-                {
-                    nb_nuit += 1;
-                    rat_surf_nuit += point_cons.Rat_surf;
-                    if (point_cons.Rat_Us != 0)
-                    {
-                        if (point_cons.Rat_Us != rat_us_nuit && rat_us_nuit != 0)
-                        {
-                            throw new Exception(string.Format("Deux brasseurs usage nuit ne peuvent avoir des valeurs différentes de Rat_Us : {0} et {1}", point_cons.Rat_Us, rat_us_nuit));
-                        }
-                        else
-                        {
-                            rat_us_nuit = point_cons.Rat_Us;
-                        }
-                    }
-                    else
-                    {
-                        throw new Exception("Pas de surface de type nuit pour cette typologie de bâtiment.");
-                    }
-                }
-                if (point_cons.Us == E_Jour_Nuit.Jour)
-                {
-                    nb_jour += 1;
-                    rat_surf_jour += point_cons.Rat_surf;
-                    if (point_cons.Rat_Us != 0)
-                    {
-                        if (point_cons.Rat_Us != rat_us_jour && rat_us_jour != 0)
-                        {
-                            throw new Exception(string.Format("Deux brasseurs usage jour ne peuvent avoir des valeurs différentes de Rat_Us : {0} et {1}", point_cons.Rat_Us, rat_us_jour));
-                        }
-                        else
-                        {
-                            rat_us_jour = point_cons.Rat_Us;
-                        }
-                    }
-                    else
-                    {
-                        throw new Exception("Un brasseur ne peut avoir un Rat_Us nul !");
-                    }
-                }
-                if (point_cons.Us == E_Jour_Nuit.Jouretnuit)
-                {
-                    nb_jouretnuit += 1;
-                    rat_surf_jouretnuit += point_cons.Rat_surf;
-                    if (point_cons.Rat_Us != 0)
-                    {
-                        if (point_cons.Rat_Us != rat_us_jouretnuit && rat_us_jouretnuit != 0)
-                        {
-                            throw new Exception(string.Format("Deux brasseurs d'usage jour et nuit ne peuvent avoir des valeurs différentes de Rat_Us : {0} et {1}", point_cons.Rat_Us, rat_us_jouretnuit));
-                        }
-                        else
-                        {
-                            rat_us_jouretnuit = point_cons.Rat_Us;
-                        }
-                    }
-                    else
-                    {
-                        throw new Exception("Un brasseur ne peut avoir un Rat_Us nul !");
-                    }
-                }
-            }
-
-            // With no fan of a usage, both sums are 0 and the check passes.
-            if (rat_surf_nuit > rat_us_nuit)
-            {
-                throw new Exception(string.Format("La somme des Rat_Surf nuit {0} ne peut être supérieure au Rat_Us nuit {1} !", rat_surf_nuit, rat_us_nuit));
-            }
-
-            if (rat_surf_jour > rat_us_jour)
-            {
-                throw new Exception(string.Format("La somme des Rat_Surf jour {0} ne peut être supérieure au Rat_Us jour {1} !", rat_surf_jour, rat_us_jour));
-            }
-
-            if (rat_surf_jouretnuit > rat_us_jouretnuit)
-            {
-                throw new Exception(string.Format("La somme des Rat_Surf jour et nuit {0} ne peut être supérieure au Rat_Us jour et nuit {1} !", rat_surf_jouretnuit, rat_us_jouretnuit));
-            }
-
-            // Day-and-night fans exclude every other usage, so the day and night branches below
-            // never mix with them.
-            if (nb_jouretnuit > 0)
-            {
-                if (nb_jour > 0 || nb_nuit > 0)
-                {
-                    throw new Exception(string.Format("En présence de brasseur d'usage jour et nuit aucun autre brasseur d'un usage différent ne peut être toléré !"));
-                }
-            }
-
-            // Limite la surface définie à 15m² par logements
-            foreach (var item in m_Brasseur_Air_Collection)
-            {
-                // Example: Nb = 2 and Agr = 100 cap Rat_surf at 30 / 100 = 0.3. The capped value
-                // is written back to the fan after the checks above, so later hours check the
-                // capped value. With Agr = 0 the bound is infinite and Rat_surf is kept.
-                item.Rat_surf = Math.Min((15 * item.Nb) / Agr, item.Rat_surf);
-            }
-
-            // Journée Top Départ conf réduit et Top Départ conf climatisé jour 
-            if ((heure > 6) && (heure <= 22))
-            {
-                foreach (var point_cons in m_Brasseur_Air_Collection)
-                {
-                    if (point_cons.Us == E_Jour_Nuit.Jour)
-                    {
-                        dtheta_tot_BA += point_cons.Rat_surf * point_cons.Dtheta_op;
-                        rat_us = rat_us_jour;
-                    }
-
-                    if (point_cons.Us == E_Jour_Nuit.Jouretnuit)
-                    {
-                        dtheta_tot_BA += point_cons.Rat_surf * point_cons.Dtheta_op;
-                        rat_us = rat_us_jouretnuit;
-                    }
-                }
-                // rat_us holds the Rat_Us of the last matching fan, which the checks above make
-                // common to its usage. Example: Rat_surf 0.2 and 0.3 with Dtheta_op -1 and -2, and
-                // rat_us 0.5, give (-0.2 - 0.6) / 0.5 = -1.6. With no matching fan the result is
-                // 0.
-                if (rat_us != 0)
-                {
-                    dtheta_tot_BA /= rat_us;
-                }
-                else
-                {
-                    dtheta_tot_BA = 0;
-                }
-
-            }
-            // journée Top Départ conf climatisé nuit et matin Top départ conf réduit pour la nuit
-            else if ((heure <= 6) || (heure > 22))
-            {
-                foreach (var point_cons in m_Brasseur_Air_Collection)
-                {
-
-                    if (point_cons.Us == E_Jour_Nuit.Nuit)
-                    {
-                        dtheta_tot_BA += point_cons.Rat_surf * point_cons.Dtheta_op;
-                        rat_us = rat_us_nuit;
-                    }
-
-                    if (point_cons.Us == E_Jour_Nuit.Jouretnuit)
-                    {
-                        dtheta_tot_BA += point_cons.Rat_surf * point_cons.Dtheta_op;
-                        rat_us = rat_us_jouretnuit;
-                    }
-                }
-                if (rat_us != 0)
-                {
-                    dtheta_tot_BA /= rat_us;
-                }
-                else
-                {
-                    dtheta_tot_BA = 0;
-                }
-
-            }
-
-            // The output keeps the magnitude, while the signed value is added to the comfort
-            // correction.
-            m_Dtheta_tot_BA = Math.Abs(dtheta_tot_BA);
-            m_Indicateurs_Confort_dete.DTheta_Op_Corr_Sys += dtheta_tot_BA;
-            m_Pertes_Recuperable.Phi_th_BA_vc = m_Brasseur_Air_Collection.Phi_th_BA_vc;
+            // RE2020-only part left out: the day/night usage split of the ceiling fans (Rat_Us, Nb, day-and-night
+            // usage, comfort correction DTheta_Op_Corr_Sys, Phi_th_BA_vc), none of which 068's fans or loss receivers hold.
         }
 
         /// <summary>
@@ -1778,7 +1560,7 @@ namespace COMETH
                 // The Rc temperatures read here are still those of the previous hour.
                 lBaie.Update_Temperature(m_Croisement_Emetteur_Rc.Rc.Temp_op);
                 lBaie.Gestion_Ouverture.Recoit_Nouvelle_Info(m_Croisement_Emetteur_Rc.Rc.Temp_op);
-                lBaie.Gestion_Ouverture.Auth_fr = Auth_fr;
+                // RE2020-only part left out: the openings' cooling authorisation (Auth_fr), absent from 068's opening management.
 
             }
             m_Ouverture_Baies.Recoit_Nouvelle_Temperature(m_Croisement_Emetteur_Rc.Rc.Temp_air);
@@ -1899,10 +1681,7 @@ namespace COMETH
                 { lBaie.Gestion_Protection_Mobile.SaisonGroupe = m_Saison_Groupe.saison_propre_au_groupe; }
                 lBaie.Gestion_Ouverture.Saison = m_Saison_Groupe.saison_propre_au_groupe;
             }
-            foreach (var lBA in m_Brasseur_Air_Collection)
-            {
-                lBA.Aut_fr_pro = m_Aut_Fr_Pro;
-            }
+            // RE2020-only part left out: the ceiling fans' cooling authorisation (Aut_fr_pro), absent from 068's fans.
             m_Relance.Aut_Ch_Eff = m_Aut_Ch_Eff;
             m_Relance.Aut_Fr_Eff = m_Aut_Fr_Eff;
         }
@@ -1951,7 +1730,7 @@ namespace COMETH
             }
             // Auxiliary ventilation adds bouche fans, local fans and ceiling fans, plus direct
             // cooling fans when present.
-            sum += m_Ventilateur_local_Collection.W_vent_loc;
+            sum += ((COMETH_Ventilateur_Local_Collection)m_Ventilateur_local_Collection).W_vent_loc;
             sum += m_Brasseur_Air_Collection.W_abs_BA;
             if (m_Em_Raf_Direct != null)
             {
@@ -2176,25 +1955,8 @@ namespace COMETH
 
         private void Injecte_Data_Sortie_Final(object sender, EventArgs e)
         {
-            if (m_Eclairage_Collection != null)
-            {
-                foreach (var lEcl in m_Eclairage_Collection)
-                {
-                    if (lEcl.Ratio_ecl_nat > 0)
-                    {
-                        // Assigned rather than added: any lighting with natural light sets the
-                        // group total aAeclNat01 + aAeclNat2. The fond-local rate adds one term
-                        // per such lighting, and lightings with no natural light add their
-                        // Rat_local.
-                        m_Data_Sortie_Groupe.O_Taux_eclnat = aAeclNat01 + aAeclNat2;
-                        m_Data_Sortie_Groupe.O_Taux_fond_local += lEcl.Calcul_Taux_Fond_local();
-                    }
-                    else if (lEcl.Ratio_ecl_nat == 0)
-                    {
-                        m_Data_Sortie_Groupe.O_Taux_pas_eclnat += lEcl.Rat_local;
-                    }
-                }
-            }
+            // RE2020-only part left out: the natural-lighting rates of RE2020's lighting model (O_Taux_eclnat,
+            // O_Taux_fond_local, O_Taux_pas_eclnat), fed by Calcul_EclEvent.
 
             m_Data_Sortie_Groupe.O_Surf_baies_verti_nord = Calcul_Total_Surface_Baies_Verticales_Nord();
             m_Data_Sortie_Groupe.O_Surf_baies_verti_sud = Calcul_Total_Surface_Baies_Verticales_Sud();
@@ -2265,7 +2027,7 @@ namespace COMETH
             {
                 m_Data_Sortie_Groupe.O_B_Qw_bruts_Horaire[jeTic] += emetteur_ecs.qw_brut;
                 m_Data_Sortie_Groupe.O_B_Qw_Horaire[jeTic] += emetteur_ecs.qw;
-                m_Data_Sortie_Groupe.O_V_uw[jeTic] = emetteur_ecs.V_uw_h;
+                // RE2020-only part left out: the drawn-off volume output O_V_uw (068's ECS emitters have no V_uw_h).
             }
 
             m_Data_Sortie_Groupe.O_Q_Cef_BA[jeTic] = m_Brasseur_Air_Collection.W_abs_BA;

@@ -34,7 +34,7 @@ namespace COMETH {
         /// </summary>
         internal COMETH_ClimatDuProjetCourant Climat { get { return COMETH_PoolDeClimat.get_Climat(managedThreadId); } }
         internal COMETH_Environnement_ProcheDuProjetCourant EnvironnementProcheDuProjet { get { return COMETH_Environnement_Proche.get_Environnement_Proche(managedThreadId); } }
-        internal ObjectFactory ExtensionsManager { get { return COMETH_Pool_ObjectFactory.get_ExtensionsManager(managedThreadId); } }
+        internal COMETH.ExtensionsManager.ExtensionsManager ExtensionsManager { get { return COMETH.ExtensionsManager.COMETH_Pool_ExtensionsManager.get_ExtensionsManager(managedThreadId); } }
 
         /// <summary>
         /// Index is backed by the protected gh, which subclasses assign directly.

@@ -288,9 +288,9 @@ public abstract class COMETH_PCAD : COMETH_Objet
 				ballon = new COMETH_Ballon_Decentralise_PCAD_Extension(dataAssemblage, sortieBallon, 0, aId_raccord_gnr);
 				(ballon as COMETH_Ballon_Decentralise_PCAD_Extension).Extension = ExtensionsManager.AjouteBallonDecentralisePCADAuMoteur(assemblages.Current);
 			}
-			// CEFICHAUD tanks take this generator's position and CESCAI tanks a fixed position of
+			// CESCI tanks take this generator's position and CESCAI tanks a fixed position of
 			// 1. For any other type the tank is added without its data transfer.
-			if (this.m_Type_PCAD == E_Type_PCAD.CEFICHAUD)
+			if (this.m_Type_PCAD == E_Type_PCAD.CESCI)
 			{
 				ballon.Transfert_Data(dataAssemblage, sortieBallon, this.m_Pos_Gen, aId_raccord_gnr);
 			}
@@ -379,7 +379,7 @@ public abstract class COMETH_PCAD : COMETH_Objet
 			{
 				foreach (IMoteur_Distribution_Groupe_ECS distributionGroupe in distribution.Dist_Second_ECS_Collection)
 				{
-					this.m_Rat_Surf_Gr_PCAD[distributionGroupe.Groupe.Index] += distributionGroupe.Emetteur_ECS.Agr_em_e / surfaceTotale;
+					this.m_Rat_Surf_Gr_PCAD[distributionGroupe.Groupe.Index] += distributionGroupe.Emetteur_ECS.agr_em_e / surfaceTotale;
 				}
 			}
 		}

@@ -216,7 +216,7 @@ namespace COMETH
 				cometh_Data_Sortie_Generation.Index = iGeneration_Iterator.Current.Index;
 				cometh_Data_Sortie_Generation.Name = iGeneration_Iterator.Current.Name;
 				this.Data_Sortie_Projet.Data_Sortie_Generation_Collection.Add(cometh_Data_Sortie_Generation);
-				COMETH_Generation cometh_Generation = new COMETH_Generation(iGeneration_Iterator.Current, cometh_Data_Sortie_Generation, this);
+				COMETH_Generation cometh_Generation = new COMETH_Generation(iGeneration_Iterator.Current, cometh_Data_Sortie_Generation);
 				this.Generation_Collection.Add(cometh_Generation);
 				cometh_Generation.Transfert_Data(iGeneration_Iterator.Current, this.Ventilation_Mecanique_Projet_Collection, this.Batiment_Collection);
 				// Every generation reports the end of its season authorisation calculation to the
@@ -329,7 +329,7 @@ namespace COMETH
 												if (!groupesConsoConnectes.ContainsKey(cometh_Groupe.Index))
 												{
 													cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Cef += new COMETH_Gestion_Regulation_Generation.Broadcast_Matrice_Conso(cometh_Groupe.Receive_Cef);
-													cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Qprelec_Groupes += new COMETH_Gestion_Regulation_Generation.Broadcast_Qprelec(cometh_Groupe.Receive_Qprelec);
+													// RE2020-only part left out: the per-group electricity-production broadcast (Qprelec), which 068's generation regulation does not share out.
 													groupesConsoConnectes[cometh_Groupe.Index] = true;
 												}
 												foreach (COMETH_Emetteur_ECS cometh_Emetteur_ECS in cometh_Groupe.Emetteur_ECS_Collection)
@@ -342,7 +342,7 @@ namespace COMETH
 												if (!groupesConsoConnectes.ContainsKey(cometh_Groupe.Index))
 												{
 													cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Cef += new COMETH_Gestion_Regulation_Generation.Broadcast_Matrice_Conso(cometh_Groupe.Receive_Cef);
-													cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Qprelec_Groupes += new COMETH_Gestion_Regulation_Generation.Broadcast_Qprelec(cometh_Groupe.Receive_Qprelec);
+													// RE2020-only part left out: the per-group electricity-production broadcast (Qprelec), which 068's generation regulation does not share out.
 													groupesConsoConnectes[cometh_Groupe.Index] = true;
 												}
 											}
@@ -398,7 +398,7 @@ namespace COMETH
 													if (!groupesConsoConnectes.ContainsKey(cometh_Groupe.Index))
 													{
 														cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Cef += new COMETH_Gestion_Regulation_Generation.Broadcast_Matrice_Conso(cometh_Groupe.Receive_Cef);
-														cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Qprelec_Groupes += new COMETH_Gestion_Regulation_Generation.Broadcast_Qprelec(cometh_Groupe.Receive_Qprelec);
+														// RE2020-only part left out: the per-group electricity-production broadcast (Qprelec), which 068's generation regulation does not share out.
 														groupesConsoConnectes[cometh_Groupe.Index] = true;
 													}
 													// The emitter is looked up by Id_Em among the
@@ -464,7 +464,7 @@ namespace COMETH
 																		if (!groupesConsoConnectes.ContainsKey(cometh_Groupe.Index))
 																		{
 																			cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Cef += new COMETH_Gestion_Regulation_Generation.Broadcast_Matrice_Conso(cometh_Groupe.Receive_Cef);
-																			cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Qprelec_Groupes += new COMETH_Gestion_Regulation_Generation.Broadcast_Qprelec(cometh_Groupe.Receive_Qprelec);
+																			// RE2020-only part left out: the per-group electricity-production broadcast (Qprelec), which 068's generation regulation does not share out.
 																			groupesConsoConnectes[cometh_Groupe.Index] = true;
 																		}
 																		if (!((COMETH_Gestion_Regulation_CTA_Chaud)((COMETH_Distribution_CTA_Chaud)moteur_Distribution_Groupe_Chaud).Gestion_Regulation_Chaud).Groupe_Collection.Contains(cometh_Groupe))
@@ -545,7 +545,7 @@ namespace COMETH
 													if (!groupesConsoConnectes.ContainsKey(cometh_Groupe.Index))
 													{
 														cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Cef += new COMETH_Gestion_Regulation_Generation.Broadcast_Matrice_Conso(cometh_Groupe.Receive_Cef);
-														cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Qprelec_Groupes += new COMETH_Gestion_Regulation_Generation.Broadcast_Qprelec(cometh_Groupe.Receive_Qprelec);
+														// RE2020-only part left out: the per-group electricity-production broadcast (Qprelec), which 068's generation regulation does not share out.
 														groupesConsoConnectes[cometh_Groupe.Index] = true;
 													}
 													COMETH_Emetteur_Froid cometh_Emetteur_Froid = cometh_Groupe.Emetteur_froid_Collection.Find(COMETH_Search<COMETH_Emetteur_Froid>.AtIndex(((COMETH_Distribution_Groupe_Froid)moteur_Distribution_Groupe_Froid).Id_Em));
@@ -601,7 +601,7 @@ namespace COMETH
 																		if (!groupesConsoConnectes.ContainsKey(cometh_Groupe.Index))
 																		{
 																			cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Cef += new COMETH_Gestion_Regulation_Generation.Broadcast_Matrice_Conso(cometh_Groupe.Receive_Cef);
-																			cometh_Generation2.Gestion_Regulation_Generation.Broadcast_Qprelec_Groupes += new COMETH_Gestion_Regulation_Generation.Broadcast_Qprelec(cometh_Groupe.Receive_Qprelec);
+																			// RE2020-only part left out: the per-group electricity-production broadcast (Qprelec), which 068's generation regulation does not share out.
 																			groupesConsoConnectes[cometh_Groupe.Index] = true;
 																		}
 																		if (!((COMETH_Gestion_Regulation_CTA_Froid)((COMETH_Distribution_CTA_Froid)moteur_Distribution_Groupe_Froid).Gestion_Regulation_Froid).Groupe_Collection.Contains(cometh_Groupe))
@@ -790,252 +790,9 @@ namespace COMETH
 					}
 				}
 			}
-			this.Distribution_Intergroupe_Evacuation_EG_Collection = new COMETH_Distribution_Evacuation_EG_Intergroupe_Collection();
-			foreach (COMETH_Data_Distribution_Evacuation_EG_Intergroupe cometh_Data_Distribution_Evacuation_EG_Intergroupe in aProjet.Distribution_Intergroupe_Evacuation_EG_Collection)
-			{
-				COMETH_Distribution_Evacuation_EG_Intergroupe cometh_Distribution_Evacuation_EG_Intergroupe = new COMETH_Distribution_Evacuation_EG_Intergroupe();
-				cometh_Distribution_Evacuation_EG_Intergroupe.Transfert_Data(cometh_Data_Distribution_Evacuation_EG_Intergroupe);
-				this.Distribution_Intergroupe_Evacuation_EG_Collection.Add(cometh_Distribution_Evacuation_EG_Intergroupe);
-				// Every intergroup grey-water distribution must carry an exchanger. The check runs
-				// after Transfert_Data has filled it in.
-				if (cometh_Distribution_Evacuation_EG_Intergroupe.Echangeur == null)
-				{
-					throw new COMETH.SimulationException("Une distribution intergroupe d'évacuation des eaux grises n'est pas reliée à un échangeur");
-				}
-			}
-			foreach (COMETH_Batiment cometh_Batiment4 in this.Batiment_Collection)
-			{
-				foreach (COMETH_Zone cometh_Zone3 in cometh_Batiment4.Zone_Collection)
-				{
-					foreach (COMETH_Groupe cometh_Groupe2 in cometh_Zone3.Groupe_Collection)
-					{
-						foreach (COMETH_Emetteur_ECS cometh_Emetteur_ECS4 in cometh_Groupe2.Emetteur_ECS_Collection)
-						{
-							if (cometh_Emetteur_ECS4.Evacuation_eg != null)
-							{
-								// A recovery without its own exchanger must point to an intergroup
-								// distribution through Id_distribution_inter. Any failure while
-								// resolving it is reported as a missing connection.
-								if (cometh_Emetteur_ECS4.Evacuation_eg.Echangeur == null)
-								{
-									int id_distribution_inter = cometh_Emetteur_ECS4.Evacuation_eg.Id_distribution_inter;
-									try
-									{
-										COMETH_Distribution_Evacuation_EG_Intergroupe elementAtIndex = this.Distribution_Intergroupe_Evacuation_EG_Collection.GetElementAtIndex(id_distribution_inter);
-										elementAtIndex.Echangeur.Data_Sortie_Echangeur = new COMETH_Data_Sortie_Echangeur_EG();
-										elementAtIndex.Echangeur.Data_Sortie_Echangeur.Liste_Index_Groupes_Connectes.Add(cometh_Groupe2.Index);
-										elementAtIndex.Echangeur.Data_Sortie_Echangeur.Temps_moyen_puisage_par_heure_relies = cometh_Emetteur_ECS4.Evacuation_eg.Temps_moyen_puisage_par_heure_relies;
-										cometh_Groupe2.Data_Sortie_Groupe.Liste_Index_Echangeur_EG_connectes.Add(elementAtIndex.Echangeur.Index);
-										elementAtIndex.Recuperateur_Collection.Add(cometh_Emetteur_ECS4.Evacuation_eg);
-									}
-									catch
-									{
-										throw new COMETH.SimulationException("Un récupérateur d'eau grise n'est relié ni à un échangeur ni à une distribution intergroupe");
-									}
-								}
-								// A recovery with its own exchanger must leave
-								// Id_distribution_inter at 0. Both links at once are rejected.
-								if (cometh_Emetteur_ECS4.Evacuation_eg.Echangeur != null && cometh_Emetteur_ECS4.Evacuation_eg.Id_distribution_inter != 0)
-								{
-									throw new COMETH.SimulationException("Un récupérateur d'eau grise ne peut pas être relié à la fois à un échangeur et à une distribution intergroupe d'évacuation");
-								}
-							}
-						}
-					}
-				}
-			}
-			foreach (COMETH_Batiment cometh_Batiment5 in this.Batiment_Collection)
-			{
-				foreach (COMETH_Zone cometh_Zone4 in cometh_Batiment5.Zone_Collection)
-				{
-					foreach (COMETH_Groupe cometh_Groupe3 in cometh_Zone4.Groupe_Collection)
-					{
-						foreach (COMETH_Emetteur_ECS cometh_Emetteur_ECS5 in cometh_Groupe3.Emetteur_ECS_Collection)
-						{
-							if (cometh_Emetteur_ECS5.Evacuation_eg != null)
-							{
-								if (cometh_Emetteur_ECS5.Evacuation_eg.Echangeur != null)
-								{
-									// The exchanger names its generation through Id_Gen. Tank
-									// assemblies in that generation are switched to grey-water
-									// mode and take the emitter's V40_h and Corr_em_e, while any
-									// other generator gives the emitter the generation's
-									// Theta_Wm_Ecs.
-									int id_Gen = cometh_Emetteur_ECS5.Evacuation_eg.Echangeur.Id_Gen;
-									using (COMETH_Generation_Collection.Enumerator generationEnumerator = this.Generation_Collection.GetEnumerator())
-									{
-										while (generationEnumerator.MoveNext())
-										{
-											COMETH_Generation cometh_Generation3 = generationEnumerator.Current;
-											int index = cometh_Generation3.Index;
-											if (index.Equals(id_Gen))
-											{
-												foreach (COMETH_Generateur cometh_Generateur in cometh_Generation3.Gestion_Regulation_Generation.Generateur_Collection)
-												{
-													if (cometh_Generateur is COMETH_Assemblage_Ballon)
-													{
-														COMETH_Assemblage_Ballon_Generique assemblage_Ballon_Generique = ((COMETH_Assemblage_Ballon)(cometh_Generateur as COMETH_Assemblage_Ballon)).Assemblage_Ballon_Generique;
-														assemblage_Ballon_Generique.Evacuation_Eaux_Grise = true;
-														assemblage_Ballon_Generique.V40_h = cometh_Emetteur_ECS5.V40_h;
-														assemblage_Ballon_Generique.Corr_em_e = cometh_Emetteur_ECS5.corr_em_e;
-														cometh_Emetteur_ECS5.Assemblage_Ballon_Generique = assemblage_Ballon_Generique;
-													}
-													else
-													{
-														cometh_Emetteur_ECS5.Theta_Wm_Ecs = cometh_Generation3.Gestion_Regulation_Generation.Theta_Wm_Ecs;
-													}
-												}
-											}
-										}
-										// An emitter whose recovery has its own exchanger goes
-										// straight to the next emitter from here. It is never
-										// matched to an intergroup distribution.
-										continue;
-									}
-								}
-								// Emitters whose recovery goes through an intergroup distribution
-								// are linked to the distribution and its generation in the same
-								// way as above.
-								foreach (COMETH_Distribution_Evacuation_EG_Intergroupe cometh_Distribution_Evacuation_EG_Intergroupe2 in this.Distribution_Intergroupe_Evacuation_EG_Collection)
-								{
-									if (cometh_Distribution_Evacuation_EG_Intergroupe2.Echangeur != null)
-									{
-										int id_Gen2 = cometh_Distribution_Evacuation_EG_Intergroupe2.Echangeur.Id_Gen;
-										foreach (COMETH_Generation cometh_Generation4 in this.Generation_Collection)
-										{
-											int index2 = cometh_Generation4.Index;
-											if (index2.Equals(id_Gen2))
-											{
-												foreach (COMETH_Generateur cometh_Generateur2 in cometh_Generation4.Gestion_Regulation_Generation.Generateur_Collection)
-												{
-													if (cometh_Generateur2 is COMETH_Assemblage_Ballon)
-													{
-														COMETH_Assemblage_Ballon_Generique assemblage_Ballon_Generique2 = ((COMETH_Assemblage_Ballon)(cometh_Generateur2 as COMETH_Assemblage_Ballon)).Assemblage_Ballon_Generique;
-														assemblage_Ballon_Generique2.Evacuation_Eaux_Grise = true;
-														assemblage_Ballon_Generique2.V40_h = cometh_Emetteur_ECS5.V40_h;
-														assemblage_Ballon_Generique2.Corr_em_e = cometh_Emetteur_ECS5.corr_em_e;
-														cometh_Emetteur_ECS5.Assemblage_Ballon_Generique = assemblage_Ballon_Generique2;
-														cometh_Emetteur_ECS5.Distribution_Evacuation_EG_Intergroupe = cometh_Distribution_Evacuation_EG_Intergroupe2;
-													}
-													else
-													{
-														cometh_Emetteur_ECS5.Distribution_Evacuation_EG_Intergroupe = cometh_Distribution_Evacuation_EG_Intergroupe2;
-														cometh_Emetteur_ECS5.Theta_Wm_Ecs = cometh_Generation4.Gestion_Regulation_Generation.Theta_Wm_Ecs;
-													}
-												}
-											}
-										}
-									}
-								}
-								// Emitters with grey-water recovery skip the fallback below.
-								continue;
-							}
-							// An emitter without grey-water recovery takes Theta_Wm_Ecs from every
-							// generation that has a generator other than a tank assembly. When
-							// several do, the last one in collection order wins.
-							using (COMETH_Generation_Collection.Enumerator generationEnumerator = this.Generation_Collection.GetEnumerator())
-							{
-								while (generationEnumerator.MoveNext())
-								{
-									COMETH_Generation cometh_Generation5 = generationEnumerator.Current;
-									foreach (IMoteur_Generateur moteur_Generateur in cometh_Generation5.Gestion_Regulation_Generation.Generateur_Collection)
-									{
-										if (!(moteur_Generateur is COMETH_Assemblage_Ballon))
-										{
-											cometh_Emetteur_ECS5.Theta_Wm_Ecs = cometh_Generation5.Gestion_Regulation_Generation.Theta_Wm_Ecs;
-										}
-									}
-								}
-							}
-						}
-					}
-				}
-			}
-			// Exchangers attached directly to emitters are gathered first, then those of
-			// intergroup distributions. The output collection at the end follows this order.
-			List<COMETH_Echangeur_EG> echangeursEG = new List<COMETH_Echangeur_EG>();
-			using (COMETH_Batiment_Collection.Enumerator batimentEnumerator = this.Batiment_Collection.GetEnumerator())
-			{
-				while (batimentEnumerator.MoveNext())
-				{
-					COMETH_Batiment cometh_Batiment6 = batimentEnumerator.Current;
-					using (COMETH_Zone_Collection.Enumerator zoneEnumerator = cometh_Batiment6.Zone_Collection.GetEnumerator())
-					{
-						while (zoneEnumerator.MoveNext())
-						{
-							COMETH_Zone cometh_Zone5 = zoneEnumerator.Current;
-							using (COMETH_Groupe_Collection.Enumerator groupeEnumerator = cometh_Zone5.Groupe_Collection.GetEnumerator())
-							{
-								while (groupeEnumerator.MoveNext())
-								{
-									COMETH_Groupe cometh_Groupe4 = groupeEnumerator.Current;
-									foreach (COMETH_Emetteur_ECS cometh_Emetteur_ECS6 in cometh_Groupe4.Emetteur_ECS_Collection)
-									{
-										cometh_Groupe4.Data_Sortie_Groupe.Liste_Index_Emetteur_ECS_connectes.Add(cometh_Emetteur_ECS6.Index);
-										if (cometh_Emetteur_ECS6.Evacuation_eg != null && cometh_Emetteur_ECS6.Evacuation_eg.Echangeur != null)
-										{
-											// The exchanger's output record is created anew for
-											// each emitter that uses it.
-											cometh_Emetteur_ECS6.Evacuation_eg.Echangeur.Data_Sortie_Echangeur = new COMETH_Data_Sortie_Echangeur_EG();
-											cometh_Emetteur_ECS6.Evacuation_eg.Echangeur.Data_Sortie_Echangeur.Liste_Index_Groupes_Connectes.Add(cometh_Groupe4.Index);
-											cometh_Emetteur_ECS6.Evacuation_eg.Echangeur.Data_Sortie_Echangeur.Temps_moyen_puisage_par_heure_relies = cometh_Emetteur_ECS6.Evacuation_eg.Temps_moyen_puisage_par_heure_relies;
-											cometh_Groupe4.Data_Sortie_Groupe.Liste_Index_Echangeur_EG_connectes.Add(cometh_Emetteur_ECS6.Evacuation_eg.Echangeur.Index);
-											echangeursEG.Add(cometh_Emetteur_ECS6.Evacuation_eg.Echangeur);
-										}
-									}
-								}
-							}
-						}
-					}
-				}
-			}
-			foreach (COMETH_Distribution_Evacuation_EG_Intergroupe cometh_Distribution_Evacuation_EG_Intergroupe3 in this.Distribution_Intergroupe_Evacuation_EG_Collection)
-			{
-				echangeursEG.Add(cometh_Distribution_Evacuation_EG_Intergroupe3.Echangeur);
-			}
-			foreach (COMETH_Echangeur_EG cometh_Echangeur_EG in echangeursEG)
-			{
-				foreach (COMETH_Generation cometh_Generation6 in this.Generation_Collection)
-				{
-					if (cometh_Generation6.Index == cometh_Echangeur_EG.Id_Gen)
-					{
-						// Each exchanger sends its cold water temperature to the generation whose
-						// index equals its Id_Gen. An exchanger naming no generation sends to
-						// nobody.
-						cometh_Echangeur_EG.Broadcast_ThetaCW += new COMETH_Echangeur_EG.Broadcast_ThetaCW_Handler(cometh_Generation6.SetThetaCW);
-					}
-				}
-			}
-			foreach (COMETH_Generation cometh_Generation7 in this.Generation_Collection)
-			{
-				foreach (IMoteur_Generateur moteur_Generateur2 in cometh_Generation7.Gestion_Regulation_Generation.Generateur_Collection)
-				{
-					// Each tank assembly sends ThetaEC to the emitter of every secondary ECS
-					// distribution of its generation. The foreach casts each element to
-					// COMETH_Distribution_Groupe_ECS, so any other distribution type throws an
-					// InvalidCastException.
-					if (moteur_Generateur2 is COMETH_Assemblage_Ballon)
-					{
-						using (COMETH_Distribution_Intergroupe_ECS_Collection.Enumerator distributionEnumerator = cometh_Generation7.Gestion_Regulation_Generation.Dist_Primaire_ECS_Collection.GetEnumerator())
-						{
-							while (distributionEnumerator.MoveNext())
-							{
-								IMoteur_Distribution_Intergroupe_ECS moteur_Distribution_Intergroupe_ECS5 = distributionEnumerator.Current;
-								foreach (COMETH_Distribution_Groupe_ECS cometh_Distribution_Groupe_ECS2 in moteur_Distribution_Intergroupe_ECS5.Dist_Second_ECS_Collection)
-								{
-									COMETH_Emetteur_ECS cometh_Emetteur_ECS7 = (COMETH_Emetteur_ECS)cometh_Distribution_Groupe_ECS2.Emetteur_ECS;
-									((COMETH_Assemblage_Ballon)(moteur_Generateur2 as COMETH_Assemblage_Ballon)).Broadcast_ThetaEC += new COMETH_Assemblage_Ballon.Broadcast_ThetaEC_Handler(cometh_Emetteur_ECS7.SetThetaEC);
-								}
-							}
-							continue;
-						}
-					}
-				}
-			}
-			foreach (COMETH_Echangeur_EG item3 in echangeursEG)
-			{
-				aData_Sortie_Projet.Data_Sortie_Echangeur_EG_Collection.Add(item3.Data_Sortie_Echangeur);
-			}
+			// RE2020-only part left out: grey-water recovery (intergroup grey-water distributions, exchangers and their
+			// outputs) and the hot-water temperature links of RE2020's ECS emitter model (Theta_Wm_Ecs, ThetaEC, ThetaCW);
+			// RT2012's input has no grey-water recovery and 068's ECS emitters take V40_h and corr_em_e only.
 			foreach (COMETH_Batiment cometh_Batiment7 in this.Batiment_Collection)
 			{
 				if (cometh_Batiment7.Espace_Tampon_Collection.Count != 0)
@@ -1137,7 +894,7 @@ namespace COMETH
 									while (paroiEnumerator.MoveNext())
 									{
 										IMoteur_Paroi_Opaque cometh_Paroi_Opaque = paroiEnumerator.Current;
-										if (cometh_Paroi_Opaque.Id_Et == iMoteur_Espace_Tampon.Index)
+										if (cometh_Paroi_Opaque is COMETH_Paroi_Opaque lParoi_Opaque && lParoi_Opaque.Id_Et == iMoteur_Espace_Tampon.Index)
 										{
 											iMoteur_Espace_Tampon.Elements_Enveloppe_Connectes_Collection.Add(cometh_Paroi_Opaque);
 											groupeConnecte = true;
@@ -1247,12 +1004,12 @@ namespace COMETH
 			}
 			// The calculation mode picks the hourly consumption routine once, here. An unknown
 			// mode throws, so DoStep always has a routine to call after Initialize.
-			if (this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_EB || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_ERef || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DB)
+			if (this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1 || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Ete || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD)
 			{
 				this.D_Calcul_Consommations = new COMETH_Projet.Delegate_Calcul_Consommations(this.Calcul_Consommations_B);
 				return;
 			}
-			if (this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_C || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_EC || this.Climat.Mode.Valeur == E_Mode_de_calcul.Th_DC)
+			if (this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculC || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
 			{
 				this.D_Calcul_Consommations = new COMETH_Projet.Delegate_Calcul_Consommations(this.Calcul_Consommations_C);
 				return;
@@ -1282,46 +1039,8 @@ namespace COMETH
 
 		private void Attribution_PVprojet_Batiments()
 		{
-			double productionPV = 0.0;
-			double consoBatiment = 0.0;
-			int lTsimul = this.Cadenceur.T_Simul.Valeur;
-			using (COMETH_PV_install_Collection.Enumerator pvEnumerator = this.PV_Install_Collection.GetEnumerator())
-			{
-				while (pvEnumerator.MoveNext())
-				{
-					COMETH_PV_install cometh_PV_install = pvEnumerator.Current;
-					// Pond is summed over all installations, so production is pooled at project
-					// level before being shared. Inverters and sensors are not looked at here.
-					productionPV += cometh_PV_install.Pond;
-				}
-			}
-			// Shares the project's photovoltaic output among buildings in proportion to each
-			// building's electricity use for the current hour. For example, 30 produced with
-			// buildings using 10 and 20 gives 10 and 20. The total is summed once before the loop
-			// so that every share uses the same denominator.
-			double consoTotale = this.Batiment_Collection.Sum((COMETH_Batiment b) => b.Data_Sortie_Batiment.O_Welec_tous_usages[lTsimul]);
-			// A zero total would make every share a division by zero. In that case no building
-			// receives any of the production for this hour.
-			if (consoTotale != 0.0)
-			{
-				using (COMETH_Batiment_Collection.Enumerator batimentEnumerator = this.Batiment_Collection.GetEnumerator())
-				{
-					while (batimentEnumerator.MoveNext())
-					{
-						COMETH_Batiment cometh_Batiment = batimentEnumerator.Current;
-						consoBatiment = cometh_Batiment.Data_Sortie_Batiment.O_Welec_tous_usages[lTsimul];
-						// The share is added to whatever the building already holds for this hour,
-						// so other contributions to the same hour are kept.
-						cometh_Batiment.Data_Sortie_Batiment.O_Eelec_Prod_PV_parcelle[lTsimul] += productionPV * consoBatiment / consoTotale;
-					}
-					return;
-				}
-			}
-			foreach (COMETH_Batiment cometh_Batiment2 in this.Batiment_Collection)
-			{
-				consoBatiment = cometh_Batiment2.Data_Sortie_Batiment.O_Welec_tous_usages[lTsimul];
-				cometh_Batiment2.Data_Sortie_Batiment.O_Eelec_Prod_PV_parcelle[lTsimul] += 0.0;
-			}
+			// RE2020-only part left out: sharing the project's PV production among buildings by electricity use
+			// (O_Welec_tous_usages, O_Eelec_Prod_PV_parcelle); RT2012 keeps it unshared (O_Ef_prod_PV_projetNonRepartiBat).
 		}
 
 		internal void Calcul_Consommations_C()
@@ -1331,7 +1050,7 @@ namespace COMETH
 			// balance uses parkings, PV sharing reads the building electricity just balanced, and
 			// imports come last.
 			this.Batiment_Collection.Init_Conso_Gr();
-			this.Parking_Collection.Run_Parkings();
+			// 068's parkings run themselves on the timer's end-of-hour event (COMETH_Parking).
 			this.Generation_Collection.Run();
 			this.PCAD_Collection.Run();
 			// Raised after generations and PCAD have run, so recoverable loss receivers already

@@ -163,9 +163,11 @@ public class COMETH_Puits_Climatique : COMETH_Puits
         m_Lamda_tube = aPuits_Climatique.Lamda_tube;
         m_Z = aPuits_Climatique.Z;
         m_gm = aPuits_Climatique.gm;
-        m_Type_gest_PC = aPuits_Climatique.Type_gest_PC;
-        m_T_ext_bp_ete = aPuits_Climatique.Theta_ext_arret_PC_ete;
-        m_T_ext_bp_hiver = aPuits_Climatique.Theta_ext_arret_PC_hiver;
+        // RT2012 input: without by-pass the air always goes through the well (no thresholds); with the by-pass it is
+        // managed on the outdoor and indoor temperatures between the by-pass setpoints.
+        m_Type_gest_PC = aPuits_Climatique.Is_ByPassed == 1 ? E_Type_gest_PC.ByPass_via_Text_et_Tint : E_Type_gest_PC.ByPass_via_Text;
+        m_T_ext_bp_ete = aPuits_Climatique.Is_ByPassed == 1 ? aPuits_Climatique.T_ext_bp_ete : double.NegativeInfinity;
+        m_T_ext_bp_hiver = aPuits_Climatique.Is_ByPassed == 1 ? aPuits_Climatique.T_ext_bp_hiver : double.PositiveInfinity;
     }
 
     private double Efficacité_Puits()
@@ -235,9 +237,9 @@ public class COMETH_Puits_Climatique : COMETH_Puits
         {
             // Heating season: the exchanger is used below the winter threshold when the tube warms
             // the air, or always in Controle mode.
-            if (Climat.Theta_ext.Valeur < mPuits_Climatique.Theta_ext_arret_PC_hiver)
+            if (Climat.Theta_ext.Valeur < m_T_ext_bp_hiver)
             {
-                if (mPuits_Climatique.Type_gest_PC == E_Type_gest_PC.ByPass_via_Text || Climat.Theta_ext.Valeur < m_T_air_out)
+                if (m_Type_gest_PC == E_Type_gest_PC.ByPass_via_Text || Climat.Theta_ext.Valeur < m_T_air_out)
                 {
                     Iactivation_PC = E_activation_PC.Active;
                 }
@@ -256,9 +258,9 @@ public class COMETH_Puits_Climatique : COMETH_Puits
             // Cooling season: the exchanger is used above the summer threshold when the tube cools
             // the air, or always in Controle mode. This is the only place is_survent_Puits_active
             // is set to 1.
-            if (Climat.Theta_ext.Valeur > mPuits_Climatique.Theta_ext_arret_PC_ete)
+            if (Climat.Theta_ext.Valeur > m_T_ext_bp_ete)
             {
-                if (mPuits_Climatique.Type_gest_PC == E_Type_gest_PC.ByPass_via_Text || Climat.Theta_ext.Valeur > m_T_air_out)
+                if (m_Type_gest_PC == E_Type_gest_PC.ByPass_via_Text || Climat.Theta_ext.Valeur > m_T_air_out)
                 {
                     Iactivation_PC = E_activation_PC.Active;
                     is_survent_Puits_active = 1;
@@ -288,9 +290,6 @@ public class COMETH_Puits_Climatique : COMETH_Puits
         // Records the state left by the last Run of the hour. Each array needs an entry for every
         // simulated hour.
         var _Heure = Cadenceur.T_Simul.Valeur;
-        m_Data_Sortie_Puits_Climatique.O_T_sol[_Heure] = m_Tsol;
-        m_Data_Sortie_Puits_Climatique.O_T_air_out[_Heure] = m_T_air_out;
-        m_Data_Sortie_Puits_Climatique.O_Qm_air_in[_Heure] = m_m_air;
-        m_Data_Sortie_Puits_Climatique.O_Active_Puits[_Heure] = (int)Iactivation_PC;
+        // RE2020-only part left out: the outputs O_Active_Puits, O_Qm_air_in, O_T_air_out, O_T_sol, absent from 068's COMETH_Data_Sortie_Puits_Climatique.
     }
 }

@@ -196,15 +196,15 @@ namespace COMETH
         //*********************************************************************************************//  
 		internal void Init()
 		{
-			// Only Th_C and Th_EC reset the permissions; other modes keep their current values.
+			// Only CalculC and CalculE_Hiver reset the permissions; other modes keep their current values.
 			switch (Climat.Mode.Valeur)
 			{
-				case E_Mode_de_calcul.Th_C:
+				case E_Mode_de_calcul.CalculC:
 					m_autorisation_gen_ch = 1;
 					m_autorisation_gen_fr = 0;
 					break;
 
-				case E_Mode_de_calcul.Th_EC:
+				case E_Mode_de_calcul.CalculE_Hiver:
 					m_autorisation_gen_ch = 1;
 					m_autorisation_gen_fr = 0;
 					break;

@@ -234,12 +234,12 @@ namespace COMETH
         {
             switch (Climat.Mode.Valeur)
             {
-                case E_Mode_de_calcul.Th_B:
-                case E_Mode_de_calcul.Th_DB:
+                case E_Mode_de_calcul.CalculB:
+                case E_Mode_de_calcul.CalculD:
                     Calcul_Moyenne_Glissante = new D_Calcul_Moyenne_Glissante(Calcul_Moyenne_Glissante_Th_B);
                     break;
-                case E_Mode_de_calcul.Th_C:
-                case E_Mode_de_calcul.Th_DC:
+                case E_Mode_de_calcul.CalculC:
+                case E_Mode_de_calcul.CalculD_CE1:
                     Calcul_Moyenne_Glissante = new D_Calcul_Moyenne_Glissante(Calcul_Moyenne_Glissante_Th_C);
                     break;
                 case E_Mode_de_calcul.CalculE_CE1:

@@ -285,7 +285,7 @@ namespace COMETH
 		private void Injecte_Data_Sortie(object sender, EventArgs e)
 		{
 			int iCadencer_T_Simul_Valeur_tmp_cache = this.Cadenceur.T_Simul.Valeur;
-			m_Data_Sortie_Ventilateur_Local.O_Phi_Vent_loc[iCadencer_T_Simul_Valeur_tmp_cache] = m_W_vent_loc;
+			// RE2020-only part left out: the output O_Phi_Vent_loc, absent from 068's COMETH_Data_Sortie_Ventilateur_Local.
 		}
 		#region Variables
 		private D_Calcul_Conso_Vent_Locaux Calcul_Conso_Vent_Locaux;

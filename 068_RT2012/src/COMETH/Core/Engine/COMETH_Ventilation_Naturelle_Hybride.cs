@@ -268,40 +268,8 @@ namespace COMETH
         /// </summary>
         public void Set_Data_OnEndHour(object sender, EventArgs e)
         {
-            int lT_Simul = Cadenceur.T_Simul.Valeur;
-
-            if (m_Data_Sortie_Ventilation_Naturelle_Hybride != null)
-            {
-                if (m_Conduit_Ventilation_Naturelle_Hybride_Collection.Count > 0)
-                {
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.q_spec_repris[lT_Simul] = 0;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.q_spec_souffle[lT_Simul] = 0;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.Omega_air_souffle[lT_Simul] = 0;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.Qv_cond[lT_Simul] = 0;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_bouche[lT_Simul] = 0;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_cond[lT_Simul] = 0;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_coud[lT_Simul] = 0;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_extr_lim1[lT_Simul] = 0;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_extr_lim2[lT_Simul] = 0;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_mot[lT_Simul] = 0;
-                }
-
-                foreach (COMETH_Conduit_Ventilation_Naturelle_Hybride item in m_Conduit_Ventilation_Naturelle_Hybride_Collection)
-                {
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.q_spec_repris[lT_Simul] += item.Ventil_Specifique_Repris_Ven_Nat.Qv_rep;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.q_spec_souffle[lT_Simul] += item.Ventil_Specifique_Souffle_Ven_Nat.Qv_souf;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.q_spec_souffle[lT_Simul] += item.Ventil_Specifique_Souffle_Ven_Nat.Temp_Souff;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.Qv_cond[lT_Simul] += item.Ventil_Specifique_Repris_Ven_Nat.Qv_rep_cond;
-
-                    //--- Suite à évolution des données C2C
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_bouche[lT_Simul] += item.dP_bouche;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_cond[lT_Simul] += item.dP_cond;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_coud[lT_Simul] += item.dP_coud;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_extr_lim1[lT_Simul] += item.dP_extr_lim1;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_extr_lim2[lT_Simul] += item.dP_extr_lim2;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.dP_mot[lT_Simul] += item.dP_mot;
-                }
-            }
+            // RE2020-only part left out: the hourly duct outputs (q_spec_*, Omega_air_souffle, Qv_cond, dP_*), absent from
+            // 068's hybrid-ventilation outputs (Taux_AN, C_Vent).
         }
 
         #endregion Public Methods

@@ -135,6 +135,10 @@ namespace COMETH
         double UA { get; set; }
         double T_sec_h_rep_LIM { get; set; }
         bool Is_ByPass { get; set; }
+        double Pventinocc_rep { get; set; }
+        double Pventocc_rep { get; set; }
+        double Pventinocc_souf { get; set; }
+        double Pventocc_souf { get; set; }
         double T_ext_bp_hiver { get; set; }
         double T_int_bp_hiver { get; set; }
         double T_ext_bp_ete { get; set; }
@@ -180,6 +184,10 @@ namespace COMETH
         double T_cons_prefroid { get; set; }
         double W_cons { get; set; }
         double Theta_dim_fr { get; set; }
+        double Pvent_souf_occ { get; set; }
+        double Pvent_souf_inocc { get; set; }
+        double Pvent_rep_occ { get; set; }
+        double Pvent_rep_inocc { get; set; }
         double Q_souf_cond_max_occ { get; set; }
         double Q_souf_cond_max_inocc { get; set; }
         E_Type_Ventilateur_DAV Type_Ventilateur { get; set; }

@@ -28,5 +28,8 @@ namespace COMETH
         double e_p { get; set; }			// épaisseur du tube
         double Lamda_tube { get; set; }		// conductivité thermique du tube
         double gm { get; set; }				// isolation des gaines
+        int Is_ByPassed { get; set; }			// 0 pas de by-pass, 1 by-pass selon les températures extérieure et intérieure
+        double T_ext_bp_hiver { get; set; }
+        double T_ext_bp_ete { get; set; }
     }
 }

@@ -270,7 +270,7 @@ namespace COMETH.Moteur.Bat {
     {
       int T_Simul = Cadenceur.T_Simul.Valeur;
       // Hourly outputs are recorded only in RT calculation mode.
-      if (Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.e_mode_RT)
+      if (Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculC)
       {
         m_Data_Sortie_Brasseur_Air.O_D_Theta_op[T_Simul] = m_Dtheta_op;
         m_Data_Sortie_Brasseur_Air.O_P_elec[T_Simul] = m_Pelec;
@@ -287,6 +287,21 @@ namespace COMETH.Moteur.Bat {
   #endregion
 
   #region Classe COMETH_Brasseur_Air_Collection
-  public class COMETH_Brasseur_Air_Collection : COMETH_Collection_Base<COMETH_Brasseur_Air> { }
+  public class COMETH_Brasseur_Air_Collection : COMETH_Collection_Base<COMETH_Brasseur_Air>
+  {
+    /// <summary>
+    /// Electric power absorbed by all the fans of the collection this hour.
+    /// </summary>
+    public double W_abs_BA
+    {
+      get
+      {
+        double lTmp = 0;
+        foreach (COMETH_Brasseur_Air lBrasseur_Air in this)
+          lTmp += lBrasseur_Air.P_elec;
+        return lTmp;
+      }
+    }
+  }
   #endregion
 }

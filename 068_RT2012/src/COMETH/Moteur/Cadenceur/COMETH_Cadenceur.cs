@@ -232,13 +232,13 @@ namespace COMETH.Moteur.Cadenceur
             //pour les calculs solaire A3.3.19.a ... Annexe A5.1.14
             COMETH_Climat.get_Climat().Fill_Data_Climat();
 
-            COMETH_Environnement_Proche.get_Environnement_Proche().Processeur_solaire();
+            COMETH_Environnement_Proche.get_Environnement_Proche(System.Threading.Thread.CurrentThread.ManagedThreadId).Processeur_solaire();
 
-            COMETH_Environnement_Proche.get_Environnement_Proche().Fill_data_Environnement_Proche();
-            COMETH_Environnement_Proche.get_Environnement_Proche().Fill_data_Ori();
+            COMETH_Environnement_Proche.get_Environnement_Proche(System.Threading.Thread.CurrentThread.ManagedThreadId).Fill_data_Environnement_Proche();
+            COMETH_Environnement_Proche.get_Environnement_Proche(System.Threading.Thread.CurrentThread.ManagedThreadId).Fill_data_Ori();
 
             // réinitialisation avant début du nouveau pas de temps
-            COMETH_Environnement_Proche.get_Environnement_Proche().Rayonnement_Solaire_init_pas_en_cours();
+            COMETH_Environnement_Proche.get_Environnement_Proche(System.Threading.Thread.CurrentThread.ManagedThreadId).Rayonnement_Solaire_init_pas_en_cours();
 
             if (OnNewHour != null)
                 this.OnNewHour.Invoke(this, e);
@@ -285,7 +285,7 @@ namespace COMETH.Moteur.Cadenceur
             //Initialisation de la météo
             COMETH_Climat.get_Climat().Init();
             //Initialisation de l'Environnement Proche
-            COMETH_Environnement_Proche.get_Environnement_Proche().Init();
+            COMETH_Environnement_Proche.get_Environnement_Proche(System.Threading.Thread.CurrentThread.ManagedThreadId).Init();
             //Initialisation du timer pour les messages
             COMETH_Status.Status.Init_Timer(get_Cadenceur().Duree_Simul.Valeur);
 
@@ -374,12 +374,12 @@ namespace COMETH.Moteur.Cadenceur
         /// </summary>
         public void Load_Data_Cadenceur(E_Mode_de_calcul aMode)
         {
-            // Only the begin modes and the ThE/RT modes have a calendar. Any other mode throws.
-            if (aMode == E_Mode_de_calcul.existant_begin || aMode == E_Mode_de_calcul.projet_begin)
+            // Only the B/C/D passes and the E (ThE) passes have a calendar. Any other mode throws.
+            if (aMode == E_Mode_de_calcul.CalculB || aMode == E_Mode_de_calcul.CalculC || aMode == E_Mode_de_calcul.CalculD || aMode == E_Mode_de_calcul.CalculD_CE1)
             {
                 m_Data_Cadenceur = new COMETH_Matrice_Cadenceur_Fr_Metro().Matrice_Cadenceur;
             }
-            else if (aMode == E_Mode_de_calcul.existant_ThE || aMode == E_Mode_de_calcul.projet_ThE || aMode == E_Mode_de_calcul.projet_RT)
+            else if (aMode == E_Mode_de_calcul.CalculE_CE1 || aMode == E_Mode_de_calcul.CalculE_Hiver || aMode == E_Mode_de_calcul.CalculE_Ete)
             {
                 m_Data_Cadenceur = new COMETH_Matrice_Cadenceur_Fr_Metro_ThE().Matrice_Cadenceur;
             }
@@ -532,15 +532,15 @@ namespace COMETH.Moteur.Cadenceur
             }
             else if (Heure_Legal.Valeur < 9)
             {
-                ((SortieMoteur<RT_Periode_Journee>)Periode_Journee).Valeur = RT_Periode_Journee.demi_cible;
+                ((SortieMoteur<RT_Periode_Journee>)Periode_Journee).Valeur = RT_Periode_Journee.Matinee;
             }
             else if (Heure_Legal.Valeur < 18)
             {
-                ((SortieMoteur<RT_Periode_Journee>)Periode_Journee).Valeur = RT_Periode_Journee.cible;
+                ((SortieMoteur<RT_Periode_Journee>)Periode_Journee).Valeur = RT_Periode_Journee.Journee;
             }
             else if (Heure_Legal.Valeur < 22)
             {
-                ((SortieMoteur<RT_Periode_Journee>)Periode_Journee).Valeur = RT_Periode_Journee.demi_nuit;
+                ((SortieMoteur<RT_Periode_Journee>)Periode_Journee).Valeur = RT_Periode_Journee.Soiree;
             }
             else
             {

@@ -109,8 +109,8 @@ namespace COMETH.Moteur.Bat.Baie
             Copy(aIbaie);
             // Only these two calculation modes size the opening from the shade-corrected area;
             // every other mode uses the plain Rouv * A_ouv_max.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Gaz_H3A ||
-                Climat.Mode.Valeur == E_Mode_de_calcul.Electricite_PAC_Geotherm_Hor_Eau_Glacee)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculD ||
+                Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
             {
                 Calcul_Aouv = new Calcul_Surface_Libre_Passage_Air(this.Calcul_Surface_Passage_Libre_Air_D);
             }
@@ -678,7 +678,7 @@ namespace COMETH.Moteur.Bat.Baie
                     COMETH.I_COMETH_Protection_Mobile lPMob = m_Protection_Mobile_Collection[i];
                     // Only shades with inclinable slats depend on the slat angle; every other type
                     // is computed at angle 0.
-                    if (m_Gestion_Protection_Mobile.Type_PM == E_Type_PM.A_LAMES_INCLINEES_MOBILES)
+                    if (m_Gestion_Protection_Mobile.Type_PM == E_Type_PM.Store_Venitien)
                         lPMob.Calcul_Facteur_Solaire_Transmission_Lumineuse(
                             m_Gestion_Protection_Mobile.Alplha_SV);
                     else lPMob.Calcul_Facteur_Solaire_Transmission_Lumineuse(0);
@@ -729,7 +729,7 @@ namespace COMETH.Moteur.Bat.Baie
             m_Rprot1_b = 0;
             m_Rprot2_b = 0;
             if (m_Gestion_Protection_Mobile != null &&
-                m_Gestion_Protection_Mobile.Type_PM != E_Type_PM.SANS_PROTECTION_MOBILE &&
+                m_Gestion_Protection_Mobile.Type_PM != E_Type_PM.Pas_PM &&
                 m_Protection_Mobile_Collection.Count != 0)
             {
                 m_Part_PM1_100_Pourcent = 1;
@@ -748,7 +748,7 @@ namespace COMETH.Moteur.Bat.Baie
         private void Injecte_Data_Sortie_Final(object sender, EventArgs e)
         {
             // Uap is reported as 0 when the window is marked as having no movable shade.
-            if (m_Gestion_Protection_Mobile != null && m_Gestion_Protection_Mobile.Type_PM == E_Type_PM.SANS_PROTECTION_MOBILE)
+            if (m_Gestion_Protection_Mobile != null && m_Gestion_Protection_Mobile.Type_PM == E_Type_PM.Pas_PM)
             {
                 Data_Sortie_Baie.O_Uap = 0;
             }

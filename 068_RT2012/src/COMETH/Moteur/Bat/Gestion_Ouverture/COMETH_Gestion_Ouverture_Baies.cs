@@ -60,8 +60,8 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
         /// </summary>
         private double[] m_Rouv_Theta_op = new double[2];
 
-        private RT_Periode_Journee m_Periode_Journee_h_m_1 = RT_Periode_Journee.PJ_Jour;
-        private RT_Periode_Journee m_Periode_Journee = RT_Periode_Journee.PJ_Jour;
+        private RT_Periode_Journee m_Periode_Journee_h_m_1 = RT_Periode_Journee.Journee;
+        private RT_Periode_Journee m_Periode_Journee = RT_Periode_Journee.Journee;
         private E_Saison m_Saison_Réelle;
 
         private COMETH_Calcul_Confort_Dete m_Indicateurs_Confort_dete;
@@ -101,17 +101,17 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
             for (int i = 0; i < 3; i++)
             {
                 lOuvMG = (int)m_Mode_Gestion[i];
-                if (lOuvMG == (int)RT_Type_Gestion_Ouverture_Baie.V_Pas_Ouverture)
+                if (lOuvMG == (int)RT_Type_Gestion_Ouverture_Baie.Pas_Ouverture)
                     D_Calcul_Rouv_Saison[i] = Calcul_Rouv_Final_Pas_Ouverture;
-                else if (lOuvMG == (int)RT_Type_Gestion_Ouverture_Baie.V_Ouverture_avec_Gestion_Automatique)
+                else if (lOuvMG == (int)RT_Type_Gestion_Ouverture_Baie.Gestion_Auto)
                     D_Calcul_Rouv_Saison[i] = Calcul_Rouv_Final_Gestion_Auto;
-                else if (lOuvMG == (int)RT_Type_Gestion_Ouverture_Baie.V_Ouverture_avec_Gestion_Manuelle)
+                else if (lOuvMG == (int)RT_Type_Gestion_Ouverture_Baie.Gestion_Manuelle)
                     D_Calcul_Rouv_Saison[i] = Calcul_Rouv_Final_Gestion_Manuelle;
             }
 
             Cadenceur.OnNewHour += new EventHandler(COMETH_Gestion_Ouverture_Baies_OnNewHour);
 
-            m_Periode_Journee_h_m_1 = RT_Periode_Journee.PJ_Jour;
+            m_Periode_Journee_h_m_1 = RT_Periode_Journee.Journee;
 
         }
 

@@ -181,7 +181,7 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
                     lTempCalc_Baie_Collect_sa_Prio.Clear();
 
                 }
-                if (Climat.Mode.Valeur == E_Mode_de_calcul.JulesLissage || Climat.Mode.Valeur == E_Mode_de_calcul.JulesTotal)
+                if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculD || Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
                 {
                     double lScalcul = 0;
                     if (m_A_ouv > 0)
@@ -212,7 +212,7 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
             // The smaller of the two grids is kept, so the result does not depend on grid
             // orientation favouring the windows.
             m_Sors = Math.Min(lV_csi[0], lV_csi[1]);
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.JulesLissage || Climat.Mode.Valeur == E_Mode_de_calcul.JulesTotal)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculD || Climat.Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
             {
                 double lQ_surv_trav = m_Cd_go * m_Sors * Climat.Vent.Valeur * Math.Sqrt(m_dCp);
                 double lQ_surv_non_trav = Calcul_Debit_If_Non_Traversant();

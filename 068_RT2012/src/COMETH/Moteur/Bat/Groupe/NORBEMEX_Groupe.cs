@@ -150,6 +150,15 @@ namespace COMETH.Moteur.Bat.Groupe
         }
 
         /// <summary>
+        /// Indique si le groupe est climatisé de façon fictive
+        /// </summary>
+        bool Is_ClimFictive
+        {
+            get;
+            set;
+        }
+
+        /// <summary>
         /// Puissance dérogatoire de réduction des consommations pour les dispositifs d'éclairage spécifiques
         /// </summary>
         double Pderog

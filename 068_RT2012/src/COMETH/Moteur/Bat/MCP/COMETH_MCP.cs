@@ -246,7 +246,7 @@ namespace COMETH.Moteur.Bat.MCP
             // The hourly subscription must exist before any Calcul_MCP call, because the
             // previous-step temperature only moves forward through this handler. The subscription
             // is never removed, so the timer's event keeps this instance alive.
-            COMETH_Cadenceur.get_Cadenceur().OnNewHour += COMETH_MCP_init_pas_en_cours;
+            Cadenceur.OnNewHour += COMETH_MCP_init_pas_en_cours;
             copy(aCOMETH_MCP);
             InitMCP();
         }
@@ -421,7 +421,7 @@ namespace COMETH.Moteur.Bat.MCP
             // m_Fsa is never assigned here, so it keeps its default unless set elsewhere, which
             // makes the solar factor (1 − m_Fsa).
             m_phi_mcp = (l_A_part1 * (1 - m_Fsa) * m_COMETH_Flux_sd.Calcul_Flux_sd()) 
-                + ( l_A_part2 * ( m_COMETH_Apport_Interne_Collection.Flux_interne_radiatif + Pertes_Reccuperable.Phi_int_rad));
+                + ( l_A_part2 * ( m_COMETH_Apport_Interne_Collection.Flux_interne_radiatif_Occ + m_COMETH_Apport_Interne_Collection.Flux_interne_radiatif_Proc + Pertes_Reccuperable.Phi_int_rad));
         }
 
         /// <summary>

@@ -117,6 +117,8 @@ namespace COMETH.Moteur.Bat.Zone
 
         public double Hauteur_Plafond { get { return m_Hauteur_Plafond; } set { m_Hauteur_Plafond = value; } }
 	    public double Azone { get; set; }
+	    /// <summary>Usage of the zone (its groups' summer-comfort settings depend on it).</summary>
+	    public RT_Usage Usage { get; private set; }
 
 
         public double Af_zone
@@ -141,9 +143,10 @@ namespace COMETH.Moteur.Bat.Zone
         #region Méthodes
         public void Copy(NORBEMEX_Zone aNORBEMEX_Zone)
         {
-            m_Index = aNORBEMEX_Zone.Index;
+            Index = aNORBEMEX_Zone.Index;
             m_Hauteur_Plafond = aNORBEMEX_Zone.Hauteur_Zone;
             m_Typologie = aNORBEMEX_Zone.Typologie;
+            Usage = aNORBEMEX_Zone.Usage;
         }
 
         /// <summary>
@@ -172,7 +175,7 @@ namespace COMETH.Moteur.Bat.Zone
                 while (iterGroupe.MoveNext())
                 {
                     var data_sortie = new COMETH_Data_Sortie_Groupe();
-                    var groupe = new COMETH_Groupe(iterGroupe.Current, data_sortie, aCalcul);
+                    var groupe = new COMETH_Groupe(iterGroupe.Current, data_sortie, aCalcul, this);
                     data_sortie.Index = groupe.Index;
                     m_Data_Sortie_Zone.Data_Sortie_Groupe_Collection.Add(data_sortie);
                     m_Groupe_Collection.Add(groupe);
@@ -243,7 +246,7 @@ namespace COMETH.Moteur.Bat.Zone
                 // Is_Hall_Virtuel groups, depends on it being last.
                 if (!existeHall)
                 {
-                    var hallVirtuel = new COMETH_Groupe(aCalcul);
+                    var hallVirtuel = new COMETH_Groupe(aCalcul, this);
                     hallVirtuel.Transfert_Data_Hall_Virtuel(aCalcul);
                     m_Groupe_Collection.Add(hallVirtuel);
 
@@ -921,10 +924,10 @@ namespace COMETH.Moteur.Bat.Zone
 
             double som = 0.0D;
             
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.Regle_24h )
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculB )
             {
 
-                if (Cadenceur.IMOIS.Valeur <= 2)
+                if (Cadenceur.IMOIS.Valeur <= RT_Mois.Fevrier)
                 {
 
                     foreach (var item in m_Ventilation_Mecanique_Collection)

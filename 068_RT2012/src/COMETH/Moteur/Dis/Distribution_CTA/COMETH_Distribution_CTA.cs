@@ -52,7 +52,7 @@ namespace COMETH.Moteur.Dis.Distribution_CTA
             // Copy must run first, because the mode choice reads m_Type_2nd.
             Copy(aDist_CTA);
 
-            if (m_Type_2nd == RT_Type_2nd.Reseau_Fictif)
+            if (m_Type_2nd == RT_Type_2nd.Reseau_Distribution_Fictif)
                 m_Mode_Calcul = Mode_Calcul_Reseau_Fictif;
             else
                 m_Mode_Calcul = Mode_Calcul_Reseau_Hydraulique;
@@ -118,7 +118,7 @@ namespace COMETH.Moteur.Dis.Distribution_CTA
             m_Umoyen_Hvc = aDist_CTA.Umoyen_Hvc;
             m_Id_Et = aDist_CTA.Id_Et;
             m_Pcirc_Vc = aDist_CTA.Pcirc_Vc;
-            m_NumObjet = aDist_CTA.Index;
+            Index = aDist_CTA.Index;
             m_Type_2nd = aDist_CTA.Type_2nd;
             List_Id_Gr_Ven = aDist_CTA.List_Id_Gr_Ven;
         }

@@ -25,9 +25,9 @@ namespace COMETH.Moteur.Emi.Emetteur_ECS
         {
             Index = aEmetteur_ECS.Index;
             m_V40_h = aEmetteur_ECS.V40_h;
-            m_corr_em_e = aEmetteur_ECS.corr_em_e;
-            m_i_ecs = aEmetteur_ECS.i_ecs;
-            m_agr_em_e = aEmetteur_ECS.agr_em_e;
+            m_corr_em_e = aEmetteur_ECS.Corr_em_e;
+            m_i_ecs = aEmetteur_ECS.Index_generation_ecs;
+            m_agr_em_e = aEmetteur_ECS.Agr_em_e;
         }
 
         private double[] m_i_ecs;

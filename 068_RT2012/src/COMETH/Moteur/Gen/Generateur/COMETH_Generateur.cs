@@ -366,7 +366,7 @@ namespace COMETH.Moteur.Gen.Generateur
 				m_Data_Sortie_Generateur.O_Taux_Charge_Ch[valeur] = 0.0;
 			}
 
-			if (Id_Fou_Gen == RT2012.Extensions.RT_Types_Fonctionnements_Generateur.Refroidissement_ou_Geocooling || (Id_Fou_Gen == RT2012.Extensions.RT_Types_Fonctionnements_Generateur.Geocooling_seul && (this as IMoteur_Service_Refroidissement).Id_Refroidi == 1))
+			if (Id_Fou_Gen == RT2012.Extensions.RT_Types_Fonctionnements_Generateur.Refroidissement || (Id_Fou_Gen == RT2012.Extensions.RT_Types_Fonctionnements_Generateur.Geocooling_seul && (this as IMoteur_Service_Refroidissement).Id_Refroidi == 1))
 			{
 				m_Data_Sortie_Generateur.O_Taux_Charge_Fr[valeur] = Taux_Charge;
 			}

@@ -107,14 +107,18 @@ namespace COMETH.Moteur.Gen.Generateur
             m_Name = aGeneration.Name;
         }
 
+        // The project's buildings, kept from Transfert_Data for the regulation's initialisation (cooling networks).
+        private COMETH_Batiment_Collection m_Batiment_Collection;
+
         void COMETH_Generation_OnInitialization(object sender, System.EventArgs e)
         {
-            m_Gestion_Regulation_Generation.Init();
+            m_Gestion_Regulation_Generation.Init(m_Batiment_Collection);
         }
 
         //copie des donnée de manière derivées en objet moteur pour écriture du fichier sortie xml
         public void Transfert_Data(NORBEMEX_Generation aCOMETH_Generation, COMETH_Ventilation_Mecanique_Collection aVentilation_Mecanique_Projet_Collection, COMETH_Batiment_Collection aCOMETH_BatimentCollection)
         {
+            m_Batiment_Collection = aCOMETH_BatimentCollection;
             COMETH_Data_Sortie_Gestion_Regulation_Generation lData_Sortie_Gestion_Regulation_Generation = new COMETH_Data_Sortie_Gestion_Regulation_Generation();
             lData_Sortie_Gestion_Regulation_Generation.Index = aCOMETH_Generation.IGestion_Regulation_Generation.Index;
             m_Data_Sortie_Generation.Data_Sortie_Gestion_Regulation_Generation = lData_Sortie_Gestion_Regulation_Generation;

@@ -155,10 +155,10 @@ namespace COMETH.Moteur.Gen.Generateur
             // it. Calling this twice counts the consumption twice.
             this[e_Fonction_Generateur, E_Id_En_Gen.Electricite] = this[e_Fonction_Generateur, E_Id_En_Gen.Electricite] + Q_Cef[RT_Types_Energies.Electricite];
             this[e_Fonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture] = this[e_Fonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture] + Q_Cef[RT_Types_Energies.Reseau_de_fourniture];
-            this[e_Fonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture] = this[e_Fonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture] + Q_Cef[RT_Types_Energies.FROID];
-            this[e_Fonction_Generateur, E_Id_En_Gen.MAZOUT_BOIS_BUCHES] = this[e_Fonction_Generateur, E_Id_En_Gen.MAZOUT_BOIS_BUCHES] + Q_Cef[RT_Types_Energies.COMBUSTIBLE_CHAUDIERE];
+            this[e_Fonction_Generateur, E_Id_En_Gen.Charbon] = this[e_Fonction_Generateur, E_Id_En_Gen.Charbon] + Q_Cef[RT_Types_Energies.Charbon];
+            this[e_Fonction_Generateur, E_Id_En_Gen.Fioul] = this[e_Fonction_Generateur, E_Id_En_Gen.Fioul] + Q_Cef[RT_Types_Energies.Fioul];
             this[e_Fonction_Generateur, E_Id_En_Gen.Gaz] = this[e_Fonction_Generateur, E_Id_En_Gen.Gaz] + Q_Cef[RT_Types_Energies.Gaz];
-            this[e_Fonction_Generateur, E_Id_En_Gen.Bois] = this[e_Fonction_Generateur, E_Id_En_Gen.Bois] + Q_Cef[RT_Types_Energies.COMBUSTIBLE_POELE];
+            this[e_Fonction_Generateur, E_Id_En_Gen.Bois] = this[e_Fonction_Generateur, E_Id_En_Gen.Bois] + Q_Cef[RT_Types_Energies.Bois];
         }
 
         public void AddToCep(E_Fonction_Generateur e_Fonction_Generateur, RT_Consommations_Energies Q_Cef)
@@ -167,17 +167,17 @@ namespace COMETH.Moteur.Gen.Generateur
             // position paired with each energy must match the column layout produced by i % 6.
             this[e_Fonction_Generateur, E_Id_En_Gen.Electricite] = this[e_Fonction_Generateur, E_Id_En_Gen.Electricite] + Q_Cef[RT_Types_Energies.Electricite] * m_Ratio_Cep[3];
             this[e_Fonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture] = this[e_Fonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture] + Q_Cef[RT_Types_Energies.Reseau_de_fourniture] * m_Ratio_Cep[2];
-            this[e_Fonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture] = this[e_Fonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture] + Q_Cef[RT_Types_Energies.FROID] * m_Ratio_Cep[4];
-            this[e_Fonction_Generateur, E_Id_En_Gen.MAZOUT_BOIS_BUCHES] = this[e_Fonction_Generateur, E_Id_En_Gen.MAZOUT_BOIS_BUCHES] + Q_Cef[RT_Types_Energies.COMBUSTIBLE_CHAUDIERE] * m_Ratio_Cep[1];
+            this[e_Fonction_Generateur, E_Id_En_Gen.Charbon] = this[e_Fonction_Generateur, E_Id_En_Gen.Charbon] + Q_Cef[RT_Types_Energies.Charbon] * m_Ratio_Cep[4];
+            this[e_Fonction_Generateur, E_Id_En_Gen.Fioul] = this[e_Fonction_Generateur, E_Id_En_Gen.Fioul] + Q_Cef[RT_Types_Energies.Fioul] * m_Ratio_Cep[1];
             this[e_Fonction_Generateur, E_Id_En_Gen.Gaz] = this[e_Fonction_Generateur, E_Id_En_Gen.Gaz] + Q_Cef[RT_Types_Energies.Gaz] * m_Ratio_Cep[0];
-            this[e_Fonction_Generateur, E_Id_En_Gen.Bois] = this[e_Fonction_Generateur, E_Id_En_Gen.Bois] + Q_Cef[RT_Types_Energies.COMBUSTIBLE_POELE] * m_Ratio_Cep[5];
+            this[e_Fonction_Generateur, E_Id_En_Gen.Bois] = this[e_Fonction_Generateur, E_Id_En_Gen.Bois] + Q_Cef[RT_Types_Energies.Bois] * m_Ratio_Cep[5];
         }
 
         public double GetTotalCef(E_Fonction_Generateur aFonction_Generateur)
         {
             // Sum of the six energy columns of one function, in final energy. It has no
             // primary-energy weighting.
-            return this[aFonction_Generateur, E_Id_En_Gen.Electricite] + this[aFonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture] + this[aFonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture] + this[aFonction_Generateur, E_Id_En_Gen.MAZOUT_BOIS_BUCHES] + this[aFonction_Generateur, E_Id_En_Gen.Gaz] + this[aFonction_Generateur, E_Id_En_Gen.Bois];
+            return this[aFonction_Generateur, E_Id_En_Gen.Electricite] + this[aFonction_Generateur, E_Id_En_Gen.Reseau_de_fourniture] + this[aFonction_Generateur, E_Id_En_Gen.Charbon] + this[aFonction_Generateur, E_Id_En_Gen.Fioul] + this[aFonction_Generateur, E_Id_En_Gen.Gaz] + this[aFonction_Generateur, E_Id_En_Gen.Bois];
         }
     }
 }

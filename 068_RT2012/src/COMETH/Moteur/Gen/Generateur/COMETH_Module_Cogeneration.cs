@@ -127,18 +127,18 @@ namespace COMETH.Moteur.Gen.Generateur
         {
             // Calcul de fonctionnement de la cogé pour définir ou non le fonctionnement des chaudières
             m_P_activ_coge = ((IMoteur_Service_Chauffage)m_Generateur_Combustion).Pn_Gen_Ch * m_Taux_Ch_Activ_Coge;
-            if ((m_Id_app_inte == E_Type_Appoint.Appoint  // chaudière appoint
+            if ((m_Id_app_inte == E_Type_Appoint.Appoint_integre  // chaudière appoint
                 && aQreq > (aRat_puiDispo * m_P_activ_coge))
-                || (m_Id_app_inte == E_Type_Appoint.Non_Appoint
+                || (m_Id_app_inte == E_Type_Appoint.Appoint_separe
                 && aQreq > 0))
             {
-                // The next-hour flag is only ever set to ON here. Switching OFF leaves it
+                // The next-hour flag is only ever set to Chauffage here. Switching to Arret leaves it
                 // unchanged, so clearing it is left to other code.
-                m_Generateur_Combustion.Id_a_fonctionne = E_Mode_Fonctionnement_Combustion.ON;
-                m_Generateur_Combustion.Id_a_fonctionne_h_plus_1 = E_Mode_Fonctionnement_Combustion.ON;
+                m_Generateur_Combustion.Id_a_fonctionne = E_Mode_Fonctionnement_Combustion.Chauffage;
+                m_Generateur_Combustion.Id_a_fonctionne_h_plus_1 = E_Mode_Fonctionnement_Combustion.Chauffage;
             }
             else
-                m_Generateur_Combustion.Id_a_fonctionne = E_Mode_Fonctionnement_Combustion.OFF;
+                m_Generateur_Combustion.Id_a_fonctionne = E_Mode_Fonctionnement_Combustion.Arret;
         }
 
         #region Méthodes privées

@@ -1,6 +1,10 @@
 using System;
 using COMETH.Moteur.Gen.Generateur;
 using COMETH.Data.Entree.Gen.Data_Generateur;
+using RT2012.Extensions;
+using RT2012.Extensions.Boucle_Solaire;
+using RT2012.Extensions.PlugOut;
+using COMETH.Data.Sortie.Gen.Data_Generateur;
 
 namespace COMETH.Moteur.Gen.Generation
 {
@@ -12,6 +16,50 @@ namespace COMETH.Moteur.Gen.Generation
     {
         public COMETH_Fabrique_Generateur_Service()
         {
+        }
+
+        /// <summary>
+        /// Builds the engine generator matching the runtime type of its input: the built-in models first, then the
+        /// plug-in ones through the extensions manager; null when the input matches no known type.
+        /// </summary>
+        public IMoteur_Generateur Create_Generateur(NORBEMEX_Data_Generateur aCOMETH_Generateur, NORBEMEX_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
+        {
+            if (aCOMETH_Generateur is COMETH.COMETH_Data_Generateur_Electrique)
+                return Create_Generateur_Electrique((COMETH.COMETH_Data_Generateur_Electrique)aCOMETH_Generateur, (COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur)aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            if (aCOMETH_Generateur is COMETH.COMETH_Data_Generateur_Generique_Matrice)
+                return Create_Generateur_Matrice((COMETH.COMETH_Data_Generateur_Generique_Matrice)aCOMETH_Generateur, (COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur)aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            if (aCOMETH_Generateur is COMETH_Data_Generateur_Reseau_Chaleur)
+                return Create_Reseau_Chaleur((COMETH_Data_Generateur_Reseau_Chaleur)aCOMETH_Generateur, (COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur)aData_Sortie_Generateur, aId_raccord_gnr);
+            if (aCOMETH_Generateur is COMETH.COMETH_Data_Assemblage_Ballon_BaseSeule)
+                return Create_Assemblage_Ballon_BaseSeule((COMETH.COMETH_Data_Assemblage_Ballon_BaseSeule)aCOMETH_Generateur, (COMETH.COMETH_Data_Sortie_Assemblage_Ballon_Autre)aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            if (aCOMETH_Generateur is COMETH.COMETH_Data_Assemblage_Ballon_Base_et_Appoint)
+                return Create_Assemblage_Ballon_Base_et_Appoint((COMETH.COMETH_Data_Assemblage_Ballon_Base_et_Appoint)aCOMETH_Generateur, (COMETH.COMETH_Data_Sortie_Assemblage_Ballon_Autre)aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            if (aCOMETH_Generateur is COMETH_Data_Generateur_Combustion)
+                return Create_Generateur_Combustion((COMETH_Data_Generateur_Combustion)aCOMETH_Generateur, (COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur)aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            if (aCOMETH_Generateur is COMETH.COMETH_Data_Generateur_Thermodynamique_MonoPoste)
+                return Create_Generateur_Thermodynamique((COMETH.COMETH_Data_Generateur_Thermodynamique_MonoPoste)aCOMETH_Generateur, (COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur)aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            if (aCOMETH_Generateur is COMETH_Data_Generateur_Thermodynamique_Reversible)
+                return Create_Generateur_Thermodynamique_Reversible((COMETH_Data_Generateur_Thermodynamique_Reversible)aCOMETH_Generateur, (COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur)aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            if (aCOMETH_Generateur is COMETH_Data_Boucle_Solaire)
+                return Create_Generateur_Boucle_solaire((COMETH_Data_Boucle_Solaire)aCOMETH_Generateur, (COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur)aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            if (aCOMETH_Generateur is COMETH_Data_Generateur_Poele_Insert)
+                return Create_Generateur_Poele_Insert((COMETH_Data_Generateur_Poele_Insert)aCOMETH_Generateur, (COMETH.Data.Sortie.Gen.Data_Generateur.COMETH_Data_Sortie_Generateur)aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr);
+            // Plug-in generators are tested after every built-in model.
+            if (aCOMETH_Generateur is IData_Generateur_Instantane_Extension)
+                return ExtensionsManager.AjouteGenerateurInstantaneAuMoteur(aCOMETH_Generateur as IData_Generateur_Instantane_Extension, aData_Sortie_Generateur);
+            if (aCOMETH_Generateur is IData_Source_Ballon_Base_Extension)
+            {
+                if (aCOMETH_Generateur is IData_Boucle_Solaire)
+                {
+                    var anInstance = ExtensionsManager.AjouteSourceBallonAuMoteur(aCOMETH_Generateur as IData_Source_Ballon_Base_Extension, aData_Sortie_Generateur);
+                    ExtensionsManager.AjoutMasquesBoucleSolaire(anInstance as IMoteur_Boucle_Solaire, aCOMETH_Generateur as IData_Boucle_Solaire);
+                    return anInstance;
+                }
+                return ExtensionsManager.AjouteSourceBallonAuMoteur(aCOMETH_Generateur as IData_Source_Ballon_Base_Extension, aData_Sortie_Generateur);
+            }
+            if (aCOMETH_Generateur is IData_Source_Ballon_Appoint_Extension)
+                return ExtensionsManager.AjouteSourceBallonAuMoteur(aCOMETH_Generateur as IData_Source_Ballon_Appoint_Extension, aData_Sortie_Generateur);
+            return null;
         }
 
         #region Création Générateurs de chaleur classiques
@@ -159,7 +207,7 @@ namespace COMETH.Moteur.Gen.Generation
         {
             // Any operating mode other than a cold network, including unexpected ones, yields the
             // hot network model.
-            if (aCOMETH_Generateur_Reseau_Chaleur.Id_Fou_Gen == RT2012.Extensions.RT_Types_Fonctionnements_Generateur.Reseau_Froid)
+            if (aCOMETH_Generateur_Reseau_Chaleur.Id_Fou_Gen == RT2012.Extensions.RT_Types_Fonctionnements_Generateur.Refroidissement)
                 return new COMETH_Reseau_Froid(aCOMETH_Generateur_Reseau_Chaleur, aData_Sortie_Generateur, aId_raccord_gnr);
             else
                 return new COMETH_Reseau_Chaud(aCOMETH_Generateur_Reseau_Chaleur, aData_Sortie_Generateur, aId_raccord_gnr);

@@ -79,11 +79,11 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     m_Nb_Assemblage_Generateurs_Base_Appoint.Add(lMoteurGenerateur, (lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_BaseSeule).Assemblage_Ballon.nb_assembl);
 
                     // A base generator is registered as a separate engine generator, and sorted
-                    // into the heating or hot-water lists, only when it runs as MIXTE or
-                    // PAC_ECS_REV. The list depends on the assembly's own mode: ECS gives the
+                    // into the heating or hot-water lists, only when it runs as Chauffage_et_ECS or
+                    // Chauffage_et_Refroidissement_et_ECS. The list depends on the assembly's own mode: ECS gives the
                     // hot-water list, CHAUFFAGE gives the heating list, and any other mode gives
                     // both.
-                    if (lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MIXTE || lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.PAC_ECS_REV)
+                    if (lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                     {
                         if (lAssemblageBallonBaseSeule.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurGenerateur);
@@ -140,11 +140,11 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     lMoteurGenerateur = lAssemblageBaseInstantane.Assemblage_Ballon_Generique.Generateur_Ballon[0].Generateur_Pour_Stockage;
                     m_Nb_Assemblage_Generateurs_Base_Appoint.Add(lMoteurGenerateur, (lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_AS_Instantane).Assemblage_Ballon.nb_assembl);
 
-                    // For this assembly type only a MIXTE base generator is registered;
-                    // PAC_ECS_REV is not considered. The generator can reach only the hot-water
+                    // For this assembly type only a Chauffage_et_ECS base generator is registered;
+                    // Chauffage_et_Refroidissement_et_ECS is not considered. The generator can reach only the hot-water
                     // list and never enters the heating list, even when the assembly is not ECS.
                     // It is still added to the generator collection whatever the assembly mode.
-                    if (lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MIXTE)
+                    if (lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                     {
                         if (lAssemblageBaseInstantane.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurGenerateur);
@@ -191,9 +191,9 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     lMoteurGenerateur = lAssemblageBaseBallon.Assemblage_Ballon_Generique.Generateur_Ballon[0].Generateur_Pour_Stockage;
                     m_Nb_Assemblage_Generateurs_Base_Appoint.Add(lMoteurGenerateur, (lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_AS_Ballon).Assemblage_Ballon.nb_assembl);
 
-                    // Same rule as the instantaneous case: MIXTE only, and the hot-water list only
+                    // Same rule as the instantaneous case: Chauffage_et_ECS only, and the hot-water list only
                     // when the assembly is ECS.
-                    if (lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MIXTE)
+                    if (lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                     {
                         if (lAssemblageBaseBallon.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurGenerateur);
@@ -207,8 +207,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     // type; index 1 is the backup.
                     m_Nb_Assemblage_Generateurs_Base_Appoint.Add(lMoteurAppoint, (lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_AS_Ballon).Assemblage_Ballon.nb_assembl);
 
-                    // The backup follows the same MIXTE-only rule as the base generator above.
-                    if (lMoteurAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MIXTE)
+                    // The backup follows the same Chauffage_et_ECS-only rule as the base generator above.
+                    if (lMoteurAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                     {
                         if (lAssemblageBaseBallon.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurAppoint);
@@ -248,7 +248,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     lMoteurGenerateur = lAssemblageBaseEtAppoint.Assemblage_Ballon_Generique.Generateur_Ballon[0].Generateur_Pour_Stockage;
                     m_Nb_Assemblage_Generateurs_Base_Appoint.Add(lMoteurGenerateur, (lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_Base_et_Appoint).Assemblage_Ballon.nb_assembl);
 
-                    if (lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MIXTE || lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.PAC_ECS_REV)
+                    if (lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                     {
                         if (lAssemblageBaseEtAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurGenerateur);
@@ -268,9 +268,9 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     lMoteurAppoint = lAssemblageBaseEtAppoint.Assemblage_Ballon_Generique.Generateur_Ballon[1].Generateur_Pour_Stockage;
                     m_Nb_Assemblage_Generateurs_Base_Appoint.Add(lMoteurAppoint, (lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_Base_et_Appoint).Assemblage_Ballon.nb_assembl);
 
-                    // The backup is registered and sorted with the same MIXTE or PAC_ECS_REV rule
+                    // The backup is registered and sorted with the same Chauffage_et_ECS or Chauffage_et_Refroidissement_et_ECS rule
                     // and the same mode-to-list mapping as the base generator.
-                    if (lMoteurAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MIXTE || lMoteurAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.PAC_ECS_REV)
+                    if (lMoteurAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || lMoteurAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                     {
                         if (lAssemblageBaseEtAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurAppoint);
@@ -326,7 +326,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     // no count and no list entry in this branch.
                     m_Nb_Assemblage_Generateurs_Base_Appoint.Add(lMoteurAppoint, (lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Independant).Assemblage_Ballon.nb_assembl);
 
-                    if (lMoteurAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MIXTE)
+                    if (lMoteurAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                     {
                         if (lAssemblageSSCAppIndependant.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurAppoint);
@@ -378,7 +378,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     // data collection the list stays empty, and reading entry 0 throws
                     // ArgumentOutOfRangeException.
                     lMoteurProductionStockage.Generateur_Ballon = new List<IMoteur_Assemblage_Generateur_Echangeur_Pour_Ballon>();
-                    foreach (NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon lDataAssemblageGenerateurEchangeurBallon in (lEnum_Generateur.Current as IData_Production_Stockage_Extension).Assemblage_Echangeur_Generateur_Ballon_Collection)
+                    foreach (NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon lDataAssemblageGenerateurEchangeurBallon in (lEnum_Generateur.Current as RT2012.Extensions.Production_Stockage.NORBEMEX_Data_Assemblage_Ballon).Assemblage_Echangeur_Generateur_Ballon_Collection)
                     {
                         // One output record per exchanger assembly, named and indexed after its
                         // generator, goes to the shared generator output collection.
@@ -425,16 +425,16 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     m_Nb_Assemblage_Generateurs_Base_Appoint.Add(lMoteurGenerateur, 1);
 
                     // Sorting here depends on the extension's mode and differs from the
-                    // assemblies. ECS gives the hot-water list and MIXTE gives both. Any other
+                    // assemblies. ECS gives the hot-water list and Chauffage_et_ECS gives both. Any other
                     // mode, CHAUFFAGE included, gives neither list, although the generator is
                     // still added to the generator collection.
-                    if (lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MIXTE)
+                    if (lMoteurGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                     {
                         m_Generateur_Collection.Add(lMoteurGenerateur);
 
                         if (lMoteurProductionStockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurGenerateur);
-                        else if (lMoteurProductionStockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MIXTE)
+                        else if (lMoteurProductionStockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                         {
                             m_Generateurs_Base_Appoint_ECS.Add(lMoteurGenerateur);
                             m_Generateurs_Base_Appoint_CH.Add(lMoteurGenerateur);
@@ -447,12 +447,12 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         lMoteurAppoint = lMoteurProductionStockage.Generateur_Ballon[1].Generateur_Pour_Stockage;
                         m_Nb_Assemblage_Generateurs_Base_Appoint.Add(lMoteurAppoint, 1);
 
-                        if (lMoteurAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MIXTE)
+                        if (lMoteurAppoint.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                         {
                             m_Generateur_Collection.Add(lMoteurAppoint);
                             if (lMoteurProductionStockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                                 m_Generateurs_Base_Appoint_ECS.Add(lMoteurAppoint);
-                            else if (lMoteurProductionStockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MIXTE)
+                            else if (lMoteurProductionStockage.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                             {
                                 m_Generateurs_Base_Appoint_ECS.Add(lMoteurAppoint);
                                 m_Generateurs_Base_Appoint_CH.Add(lMoteurAppoint);

@@ -119,20 +119,20 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             int Cpt = 0;
             foreach (IMoteur_Generateur Gen in m_Generateur_Collection)
             {
-                if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICES_CHAUFFAGE_OU_REFROIDISSEMENT || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICE_CH_ET_REV_OU_REFROIDISSEMENT || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.TRIPLE_SERVICE_CHAUFFAGE_ECS_ET_REFROIDISSEMENT || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MULTI_POSTES_ECS_CHAUFFAGE_REFROIDISSEMENT)
+                if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                 {
                     m_Pngen_Tot_Ch += ((IMoteur_Service_Chauffage)Gen).Pn_Gen_Ch * Gen.Data.Rdim;
                     m_Rat_Pngen_Ch.Add(Cpt, 0);
                     m_List_Pos_Gen_Ch.Add(Cpt);
                 }
-                if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICES_CHAUFFAGE_ET_REFROIDISSEMENT || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICE_CH_ET_REV_OU_REFROIDISSEMENT || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MULTI_POSTES_ECS_CHAUFFAGE_REFROIDISSEMENT)
+                if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Refroidissement || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                 {
                     m_Pngen_Tot_Fr += ((IMoteur_Service_Refroidissement)Gen).Pn_Gen_Fr;
                     m_Rat_Pngen_Fr.Add(Cpt, 0);
                     m_List_Pos_Gen_Fr.Add(Cpt);
 
                 }
-                if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICES_ECS_OU_CHAUFFAGE || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.TRIPLE_SERVICE_CHAUFFAGE_ECS_ET_REFROIDISSEMENT || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MULTI_POSTES_ECS_CHAUFFAGE_REFROIDISSEMENT)
+                if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                 {
                     m_Pngen_Tot_Ecs += ((IMoteur_Service_ECS)Gen).Pn_Gen_Ecs;
                     m_Rat_Pngen_Ecs.Add(Cpt, 0);
@@ -154,14 +154,14 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         }
         private bool Is_Chauffage(RT_Types_Fonctionnements_Generateur aId_Fou_Gen)
         {
-            if (aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICES_CHAUFFAGE_OU_REFROIDISSEMENT || aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICE_CH_ET_REV_OU_REFROIDISSEMENT || aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.TRIPLE_SERVICE_CHAUFFAGE_ECS_ET_REFROIDISSEMENT || aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.MULTI_POSTES_ECS_CHAUFFAGE_REFROIDISSEMENT)
+            if (aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage || aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement || aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                 return true;
             else return false;
         }
 
         private bool Is_ECS(RT_Types_Fonctionnements_Generateur aId_Fou_Gen)
         {
-            if (aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICES_ECS_OU_CHAUFFAGE || aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.TRIPLE_SERVICE_CHAUFFAGE_ECS_ET_REFROIDISSEMENT || aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.MULTI_POSTES_ECS_CHAUFFAGE_REFROIDISSEMENT)
+            if (aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS || aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || aId_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                 return true;
             else return false;
         }
@@ -171,23 +171,23 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             int Pos = 0;
             foreach (IMoteur_Generateur Generateur in m_Generateur_Collection)
             {
-                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICES_CHAUFFAGE_OU_REFROIDISSEMENT
-                      || Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICE_CH_ET_REV_OU_REFROIDISSEMENT
-                      || (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.TRIPLE_SERVICE_CHAUFFAGE_ECS_ET_REFROIDISSEMENT && !m_Generateurs_Base_Appoint_CH.Contains(Generateur))
-                      || (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MULTI_POSTES_ECS_CHAUFFAGE_REFROIDISSEMENT && !m_Generateurs_Base_Appoint_CH.Contains(Generateur))
+                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage
+                      || Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement
+                      || (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS && !m_Generateurs_Base_Appoint_CH.Contains(Generateur))
+                      || (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS && !m_Generateurs_Base_Appoint_CH.Contains(Generateur))
 
                     )
                     m_List_Pos_Gen_Ch.Add(Pos);
 
-                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICES_CHAUFFAGE_ET_REFROIDISSEMENT
-                    || Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICE_CH_ET_REV_OU_REFROIDISSEMENT
-                    || Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MULTI_POSTES_ECS_CHAUFFAGE_REFROIDISSEMENT
+                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Refroidissement
+                    || Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement
+                    || Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS
                     )
                     m_List_Pos_Gen_Fr.Add(Pos);
 
-                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.DOUBLE_SERVICES_ECS_OU_CHAUFFAGE
-                    || (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MULTI_POSTES_ECS_CHAUFFAGE_REFROIDISSEMENT && !m_Generateurs_Base_Appoint_ECS.Contains(Generateur))
-                    || (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.TRIPLE_SERVICE_CHAUFFAGE_ECS_ET_REFROIDISSEMENT && !m_Generateurs_Base_Appoint_ECS.Contains(Generateur))
+                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS
+                    || (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS && !m_Generateurs_Base_Appoint_ECS.Contains(Generateur))
+                    || (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS && !m_Generateurs_Base_Appoint_ECS.Contains(Generateur))
                     )
                     m_List_Pos_Gen_Ecs.Add(Pos);
 
@@ -200,7 +200,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             int Pos = 0;
             foreach (IMoteur_Generateur Generateur in m_Generateur_Collection)
             {
-                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.TRIPLE_SERVICE_CHAUFFAGE_ECS_ET_REFROIDISSEMENT)
+                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                     m_List_Pos_Gen_Ch_Ecs.Add(Pos);
 
                 Pos++;
@@ -212,8 +212,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             int Pos = 0;
             foreach (IMoteur_Generateur Generateur in m_Generateur_Collection)
             {
-                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.TRIPLE_SERVICE_CHAUFFAGE_ECS_ET_REFROIDISSEMENT ||
-                    Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MULTI_POSTES_ECS_CHAUFFAGE_REFROIDISSEMENT)
+                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS ||
+                    Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                     m_List_Pos_Gen_Ch_Ecs.Add(Pos);
 
                 Pos++;
@@ -221,7 +221,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             Pos = 0;
             foreach (IMoteur_Generateur Generateur in m_Generateur_Collection)
             {
-                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.MULTI_POSTES_ECS_CHAUFFAGE_REFROIDISSEMENT)
+                if (Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                     m_List_Pos_Gen_Fr_Ecs.Add(Pos);
                 Pos++;
             }

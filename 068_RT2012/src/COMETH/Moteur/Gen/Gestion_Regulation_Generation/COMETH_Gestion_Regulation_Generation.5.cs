@@ -13,7 +13,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 {
     public partial class COMETH_Gestion_Regulation_Generation : COMETH_Objet, IMoteur_Element_Systeme_Connecte_Espace_Tampon
     {
-        public virtual void Init()
+        public virtual void Init(COMETH_Batiment_Collection cometh_batiment_collection)
         {
             #region Delegation
 
@@ -45,7 +45,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 // Only the last primary heating distribution's Type_Prim decides between the
                 // fictive and the hydraulic temperature calculation. The others are not checked.
                 // The Count test above guarantees that this last element exists.
-                if (m_Dist_Primaire_Chaud_Collection[m_Dist_Primaire_Chaud_Collection.Count - 1].Ges_Reg_Primaire_Chaud.Type_Prim == RT_Type_2nd.Fictif)
+                if (m_Dist_Primaire_Chaud_Collection[m_Dist_Primaire_Chaud_Collection.Count - 1].Ges_Reg_Primaire_Chaud.Type_Prim == RT_Type_2nd.Reseau_Distribution_Fictif)
                     m_Calcul_Temperatures_Fonctionnement_Generation_Chaud = Calcul_Temperatures_Fonctionnement_Generation_Fictif_Chaud;
                 else
                     m_Calcul_Temperatures_Fonctionnement_Generation_Chaud = Calcul_Temperatures_Fonctionnement_Generation_Hydraulique_Chaud;
@@ -60,12 +60,22 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             // Refroidissement
             if (m_Dist_Primaire_Froid_Collection.Count != 0)
             {
-                m_Dist_Primaire_Froid_Collection.Init();
+                // The cooling networks are initialised with the generation's building (Id_Bat); a default building when none matches.
+                COMETH_Batiment m_Bat = new COMETH_Batiment();
+                foreach (COMETH_Batiment b_cometh in cometh_batiment_collection)
+                {
+                    if (b_cometh.Index == this.Id_Bat)
+                    {
+                        m_Bat = b_cometh;
+                        break;
+                    }
+                }
+                m_Dist_Primaire_Froid_Collection.Init(m_Bat);
                 m_Calcul_Dist_Primaire_Froid = Run_Avec_Dist_Primaire_Froid;
                 Calcul_Demande_energie_par_groupe_Froid = Calcul_Demande_energie_par_groupe_Froid_Active;
                 m_Calcul_Ratio_Besoins_Froid = Calcul_Ratio_Besoins_Avec_Froid;
                 m_Theta_Min_Fr_dp = m_Dist_Primaire_Froid_Collection.Theta_Min_Fr;
-                if (m_Dist_Primaire_Froid_Collection[m_Dist_Primaire_Froid_Collection.Count - 1].Ges_Reg_Primaire_Froid.Type_Prim == RT_Type_2nd.Fictif)
+                if (m_Dist_Primaire_Froid_Collection[m_Dist_Primaire_Froid_Collection.Count - 1].Ges_Reg_Primaire_Froid.Type_Prim == RT_Type_2nd.Reseau_Distribution_Fictif)
                     m_Calcul_Temperatures_Fonctionnement_Generation_Froid = Calcul_Temperatures_Fonctionnement_Generation_Fictif_Froid;
                 else
                     m_Calcul_Temperatures_Fonctionnement_Generation_Froid = Calcul_Temperatures_Fonctionnement_Generation_Hydraulique_Froid;
@@ -83,7 +93,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
             #region Tri priorités des intergroupes
 
-            if (m_Type_Priorite == E_Type_Priorite.Priorite)
+            if (m_Type_Priorite == E_Type_Priorite.Sans_priorite)
             {
                 // Priority mode does not sort generators. It relies on nominal power ratios and
                 // the Gestion_Sans_Priorite handlers.
@@ -102,7 +112,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 if (m_Dist_Primaire_ECS_Collection.Count != 0) m_Gestion_Sans_Priorite_Avec_Sans_Ecs = Gestion_Sans_Priorite_Ecs;
                 else m_Gestion_Sans_Priorite_Avec_Sans_Ecs = Gestion_Sans_Priorite_Sans_Generateur;
             }
-            else if (m_Type_Priorite == E_Type_Priorite.Cascade)
+            else if (m_Type_Priorite == E_Type_Priorite.Generateurs_En_Cascade)
             {
                 // Generators are grouped by function before the priority sort runs inside each
                 // grouping.
@@ -120,12 +130,12 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 if (m_Dist_Primaire_ECS_Collection.Count != 0) m_Gestion_Cascade_Avec_Sans_Ecs = Gestion_Cascade_Ecs;
                 else m_Gestion_Cascade_Avec_Sans_Ecs = Gestion_Sans_Priorite_Sans_Generateur;
             }
-            else if (m_Type_Priorite == E_Type_Priorite.Alternee)
+            else if (m_Type_Priorite == E_Type_Priorite.Generateurs_Alternes)
             {
                 // The alternating mode looks only at the last generator's Id_Fou_Gen, so at least
                 // one generator is required. Every generator is routed as if it shared that
                 // operating type.
-                if (m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ou_Refroidissement_mono_post || m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ou_Refroidissement_mono_post_deux_volumes || m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage)
+                if (m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement || m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Refroidissement || m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage)
                 {
                     Tri_Generateur_Ch_Fr_Ecs();
                     Tri_Generateurs_Selon_Puissances_Nominales();
@@ -148,7 +158,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
                     m_Gestion_Priorite_Fonctionnement_Generateur = Gestion_Alterne_Fonctionnement_Generateur_Chauffage_Et_ECS;
                 }
-                else if (m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Multipost_chauffage_refroidissement_ECS)
+                else if (m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                 {
                     Tri_Generateur_MultiPoste_Ch_Fr_Ecs();
                     Tri_Generateurs_Ch_Ecs_Selon_Puissances_Nominales();
@@ -499,22 +509,22 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     // first. A generator implementing both cooling and heating services lands in
                     // the cooling branch, and one matching no branch adds nothing. Totals
                     // accumulate across all upstream sources.
-                    if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ou_Refroidissement_mono_post)
+                    if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement)
                     {
-                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Auxiliaire_PAC_Elec] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Auxiliaire_PAC_Elec] + Gen.Waux_Am;
+                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.ECS_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.ECS_Electricite] + Gen.Waux_Am;
                         // Assumes a mono-post generator also implements IMoteur_Service_ECS,
                         // otherwise this cast throws. Only its electricity consumption is added.
-                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Consommation_PAC_Elec] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Consommation_PAC_Elec] + ((IMoteur_Service_ECS)Gen).Q_Cef_Ecs[RT_Types_Energies.Electricite];
+                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.ECS_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.ECS_Electricite] + ((IMoteur_Service_ECS)Gen).Q_Cef_Ecs[RT_Types_Energies.Electricite];
                     }
                     else if (Gen is IMoteur_Service_Refroidissement && !(Gen is COMETH_Interaction_Source_Amont))
                     {
-                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Auxiliaire_Refroi] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Auxiliaire_Refroi] + Gen.Waux_Am;
-                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Consommation_Refroi] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Consommation_Refroi] + ((IMoteur_Service_Refroidissement)Gen).Q_Cef_Fr[RT_Types_Energies.Electricite];
+                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Refroidissement_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Refroidissement_Electricite] + Gen.Waux_Am;
+                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Refroidissement_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Refroidissement_Electricite] + ((IMoteur_Service_Refroidissement)Gen).Q_Cef_Fr[RT_Types_Energies.Electricite];
                     }
                     else if (Gen is IMoteur_Service_Chauffage)
                     {
-                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Auxiliaire_PAC] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Auxiliaire_PAC] + Gen.Waux_Am;
-                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Consommation_PAC] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Consommation_PAC] + ((IMoteur_Service_Chauffage)Gen).Q_Cef_Ch[RT_Types_Energies.Electricite];
+                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Chauffage_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Chauffage_Electricite] + Gen.Waux_Am;
+                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Chauffage_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Chauffage_Electricite] + ((IMoteur_Service_Chauffage)Gen).Q_Cef_Ch[RT_Types_Energies.Electricite];
                     }
                 }
                 #endregion

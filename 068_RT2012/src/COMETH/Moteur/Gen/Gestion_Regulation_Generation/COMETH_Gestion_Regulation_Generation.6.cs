@@ -26,7 +26,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         {
             // In centralised management, the downstream temperature is the managed set point.
             // Otherwise it follows the distribution networks.
-            if (this.m_Type_Gest_Ch == E_Type_Gestion_Chaud.Gestion_centralise)
+            if (this.m_Type_Gest_Ch == E_Type_Gestion_Chaud.Fonctionnement_Temperature_Moyenne_Constante)
                 this.m_Theta_Aval_Ch = this.m_Theta_Wm_Ch;
             else
             {
@@ -53,7 +53,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         }
         public void Calcul_Temperatures_Fonctionnement_Generation_Hydraulique_Froid()
         {
-            if (this.m_Type_Gest_Fr == E_Type_Gestion_Froid.Gestion_centralise)
+            if (this.m_Type_Gest_Fr == E_Type_Gestion_Froid.Fonctionnement_Temperature_Moyenne_Constante)
                 this.m_Theta_Aval_Fr = this.m_Theta_Wm_Fr;
             else
             {

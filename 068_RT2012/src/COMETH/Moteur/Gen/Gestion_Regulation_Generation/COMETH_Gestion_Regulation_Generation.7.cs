@@ -192,7 +192,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
 		private void Calcul_Conso_Rechauf_Boucle_Dist1re_ECS()
 		{
-			m_Q_Cef_Gen[E_Fonction_Generateur.ECS, E_Id_En_Gen.ClimEloecs_VDist_1] += m_Dist_Primaire_ECS_Collection.W_rechauf_e;
+			m_Q_Cef_Gen[E_Fonction_Generateur.ECS, E_Id_En_Gen.Electricite] += m_Dist_Primaire_ECS_Collection.W_rechauf_e;
 		}
 
 		/// <summary>

@@ -275,15 +275,15 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 if (vgenerateurs is IMoteur_Service_ECS)
                 {
                     (vgenerateurs as IMoteur_Service_ECS).IdEcs_Seul = 0;
-                    // IdEcs_Seul is set back to 0 each hour and only raised to 1 here. T24 is
-                    // always DHW-only. T44 is DHW-only only while heating is not authorised. T84
+                    // IdEcs_Seul is set back to 0 each hour and only raised to 1 here. ECS is
+                    // always DHW-only. Chauffage_et_ECS is DHW-only only while heating is not authorised. Chauffage_et_Refroidissement_et_ECS
                     // is DHW-only only while both heating and cooling are not authorised. Every
                     // other operating type stays at 0.
-                    if (vgenerateurs.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.T24)
+                    if (vgenerateurs.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                         (vgenerateurs as IMoteur_Service_ECS).IdEcs_Seul = 1;
-                    else if (vgenerateurs.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.T44 && m_Saison_Generation.Aut_eff_gen_ch == 0)
+                    else if (vgenerateurs.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS && m_Saison_Generation.Aut_eff_gen_ch == 0)
                         (vgenerateurs as IMoteur_Service_ECS).IdEcs_Seul = 1;
-                    else if (vgenerateurs.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.T84 && m_Saison_Generation.Aut_eff_gen_ch == 0 && m_Saison_Generation.Aut_eff_gen_fr == 0)
+                    else if (vgenerateurs.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS && m_Saison_Generation.Aut_eff_gen_ch == 0 && m_Saison_Generation.Aut_eff_gen_fr == 0)
                         (vgenerateurs as IMoteur_Service_ECS).IdEcs_Seul = 1;
 
                 }
@@ -633,10 +633,56 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         #endregion
 
         #endregion
+        /// <summary>
+        /// Raised before the generators of the hour are dispatched (empty EventArgs).
+        /// </summary>
+        public event EventHandler OnStartCalculGenerateur;
+        protected virtual void StartCalculGenerateur()
+        {
+            if (OnStartCalculGenerateur != null)
+            {
+                OnStartCalculGenerateur(this, new EventArgs());
+            }
+        }
+
+        /// <summary>
+        /// Raised after the generators of the hour are dispatched (empty EventArgs).
+        /// </summary>
+        public event EventHandler OnFinishCalculGenerateur;
+        protected virtual void FinishCalculGenerateur()
+        {
+            if (OnFinishCalculGenerateur != null)
+            {
+                OnFinishCalculGenerateur(this, new EventArgs());
+            }
+        }
+
+        /// <summary>
+        /// Copies the generation's settings from its input (called first by the constructor).
+        /// </summary>
+        private void Copy(NORBEMEX_Gestion_Regulation_Generation aCOMETH_Gestion_Regulation_Generation)
+        {
+            m_Pos_Gen = aCOMETH_Gestion_Regulation_Generation.Pos_Gen;
+            m_Id_Bat = aCOMETH_Gestion_Regulation_Generation.Id_Bat;
+            m_Type_Gest_Ch = aCOMETH_Gestion_Regulation_Generation.Type_Gest_Ch;
+            m_Type_Gest_Fr = aCOMETH_Gestion_Regulation_Generation.Type_Gest_Fr;
+            m_Theta_Wm_Ch = aCOMETH_Gestion_Regulation_Generation.Theta_Wm_Ch;
+            m_Theta_Wm_Fr = aCOMETH_Gestion_Regulation_Generation.Theta_Wm_Fr;
+            m_Theta_Wm_Ecs = aCOMETH_Gestion_Regulation_Generation.Theta_Wm_Ecs;
+            m_Idraccord_Gnr = aCOMETH_Gestion_Regulation_Generation.Idraccord_Gnr;
+            m_Type_Priorite = aCOMETH_Gestion_Regulation_Generation.Type_Priorite;
+            m_Id_Et = aCOMETH_Gestion_Regulation_Generation.Id_Et;
+            m_Nbasculement = aCOMETH_Gestion_Regulation_Generation.Nbasculement;
+        }
+
             #region Accès aux données de la gestion / régulation de la génération
 
+        public List<int> List_Gr { get => m_List_Gr; set => m_List_Gr = value; }
         public List<int> List_Gr_Ch { get => m_List_Gr_Ch; set => m_List_Gr_Ch = value; }
         public List<int> List_Gr_Fr { get => m_List_Gr_Fr; set => m_List_Gr_Fr = value; }
+        public List<int> List_Gr_ECS { get => m_List_Gr_ECS; set => m_List_Gr_ECS = value; }
+        public Int32 Id_Et { get => m_Id_Et; set => m_Id_Et = value; }
+        public Dictionary<Int32, COMETH_Matrice_Consommation> Q_Cep_gr { get => m_Q_Cep_gr; }
 
         public Dictionary<int, double> Rat_Surf_Dess_Ch => m_Rat_Surf_Dess_Ch;
         public Dictionary<int, double> Rat_Surf_Dess_Fr => m_Rat_Surf_Dess_Fr;

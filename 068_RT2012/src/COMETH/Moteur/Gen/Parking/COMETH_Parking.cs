@@ -88,7 +88,7 @@ namespace COMETH.Moteur.Gen.Parking
             }
             else
             {
-                if (m_Type_Parking == E_Type_Parking.Interieur && (m_Type_Usage == E_Typologie_Parking.BureauHorsHabitation || m_Type_Usage == E_Typologie_Parking.Autre))
+                if (m_Type_Parking == E_Type_Parking.Interieur && (m_Type_Usage == E_Typologie_Parking.Bureau || m_Type_Usage == E_Typologie_Parking.Commerce))
                     m_Calcul_Pvent = new Calcul_Consommation_Horaire_Ventilateur(Calcul_Pvent_Parking_Ferme_Hors_Habitat);
                 else if (m_Type_Parking == E_Type_Parking.Interieur && m_Type_Usage == E_Typologie_Parking.Habitat && m_Reg == 1)
                     m_Calcul_Pvent = new Calcul_Consommation_Horaire_Ventilateur(Calcul_Pvent_Parking_Ferme_Habitat_Regule);
@@ -130,8 +130,8 @@ namespace COMETH.Moteur.Gen.Parking
             m_PlagOse = aParking.PlagOse;
             m_PlagOwe = aParking.PlagOwe;
             m_Type_Usage = aParking.Type_Usage;
-            m_Net = aParking.Net;
-            m_Npl = aParking.Npl;
+            m_Net = (int)aParking.Net;
+            m_Npl = (int)aParking.Npl;
             m_Dvent1 = aParking.Dvent1;
             m_Dvent2 = aParking.Dvent2;
             m_Pvent1 = aParking.Pvent1;
@@ -254,7 +254,7 @@ namespace COMETH.Moteur.Gen.Parking
 
         private void Calcul_Rmvtpl(E_Typologie_Parking type_usage)
         {
-            if (type_usage == E_Typologie_Parking.BureauHorsHabitation)
+            if (type_usage == E_Typologie_Parking.Bureau)
             {
                 for (int i = 0; i < 24; ++i)
                 {
@@ -265,7 +265,7 @@ namespace COMETH.Moteur.Gen.Parking
                     else m_Rmvtpl[i] = 0.1538;
                 }
             }
-            else if (type_usage == E_Typologie_Parking.Autre)
+            else if (type_usage == E_Typologie_Parking.Commerce)
             {
                 for (int i = 0; i < 24; ++i)
                 {
@@ -318,7 +318,7 @@ namespace COMETH.Moteur.Gen.Parking
                 // Monday to Friday use the weekday range. On weekends, and also on weekdays with
                 // no weekday range, the weekend range applies. Ranges are [start, end) in legal
                 // hours.
-                if (Cadenceur.Jsem.Valeur < E_Jours_Semaine.Samedi && m_PlagOse != null)
+                if (Cadenceur.Jsem.Valeur < RT_Jour.Samedi && m_PlagOse != null)
                 {
                     int heureLegale = Cadenceur.Heure_Legal.Valeur;
                     if (m_PlagOse[0] <= heureLegale && heureLegale < m_PlagOse[1])
@@ -355,7 +355,7 @@ namespace COMETH.Moteur.Gen.Parking
             m_Det = 0;
             if (m_NbjO[Cadenceur.Jour_annee.Valeur - 1] == 1)
             {
-                if (Cadenceur.Jsem.Valeur < E_Jours_Semaine.Samedi && m_PlagDse != null)
+                if (Cadenceur.Jsem.Valeur < RT_Jour.Samedi && m_PlagDse != null)
                 {
                     int heureLegale = Cadenceur.Heure_Legal.Valeur;
 

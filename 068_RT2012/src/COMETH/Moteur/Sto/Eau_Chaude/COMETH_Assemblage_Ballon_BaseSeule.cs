@@ -119,11 +119,11 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             {
                 // Order matters: losses first, then the heat the base must supply, then its
                 // injection, then the mixed temperatures after the draws.
-                m_Assemblage_Ballon_Generique.Calcul_Pertes(E_Ballon.Stockage, m_Theta_amb);
-                m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_la_base(E_Ballon.Stockage, m_Q_req_ECS, 0.0);
-                m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_la_base(E_Ballon.Stockage);
+                m_Assemblage_Ballon_Generique.Calcul_Pertes(E_Ballon.Principal, m_Theta_amb);
+                m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_la_base(E_Ballon.Principal, m_Q_req_ECS, 0.0);
+                m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_la_base(E_Ballon.Principal);
                 //Modifier les températures car c'est le besoin en ECS qui modifie la température de l'eau du ballon.
-                m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Stockage);
+                m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Principal);
                 // The heating demand is passed as zero because this assembly never serves heating
                 // and hot water together.
                 m_Assemblage_Ballon_Generique.Attribution_Consommations_Base_Multiposte(0.0, m_Q_req_ECS, Q_Cef_Ch, Q_Cef_Ecs,
@@ -133,7 +133,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             //CEF
             m_Waux_Pro += m_Assemblage_Ballon_Generique.Waux;
             // All auxiliary energy is charged to hot water, never to heating.
-            Q_Cef_Ecs[RT_Types_Energies.Auxiliaire] += m_Waux_Pro;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] += m_Waux_Pro;
 
             m_Q_rest = m_Assemblage_Ballon_Generique.Qw_report;
             // Delivered energy is the demand minus what stays unmet. For example, with 1200 Wh

@@ -114,18 +114,18 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             {
                 // The base heats first, temperatures are updated, and only then does the backup
                 // act on what the base left short, followed by another temperature update.
-                m_Assemblage_Ballon_Generique.Calcul_Pertes(E_Ballon.Stockage, m_Theta_amb);
-                m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_la_base(E_Ballon.Stockage, m_Q_req_ECS, 0.0);
-                m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_la_base(E_Ballon.Stockage);
+                m_Assemblage_Ballon_Generique.Calcul_Pertes(E_Ballon.Principal, m_Theta_amb);
+                m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_la_base(E_Ballon.Principal, m_Q_req_ECS, 0.0);
+                m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_la_base(E_Ballon.Principal);
                 //Modifier les températures car c'est le besoin en ECS qui modifie la température de l'eau du ballon.
-                m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Stockage);
+                m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Principal);
                 // The backup losses are cleared so that standing losses are not counted twice,
                 // once in the base pass and once in the backup pass.
                 m_Assemblage_Ballon_Generique.Annule_Pertes_Appoint();
-                m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_lappoint(E_Ballon.Stockage, m_Q_req_ECS, 0.0);
-                m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_lappoint(E_Ballon.Stockage);
+                m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_lappoint(E_Ballon.Principal, m_Q_req_ECS, 0.0);
+                m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_lappoint(E_Ballon.Principal);
                 //Modifier les températures car c'est le besoin en ECS qui modifie la température de l'eau du ballon.
-                m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Stockage);
+                m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Principal);
                 // Base and backup are attributed separately into m_Q_fou_base and m_Q_fou_app, and
                 // both write into the same m_Phi_vc and m_Qprelec.
                 m_Assemblage_Ballon_Generique.Attribution_Consommations_Base(m_Q_req_CH, m_Q_req_ECS, Q_Cef_Ch, Q_Cef_Ecs, ref m_Q_fou_base, ref m_Phi_vc, ref m_Qprelec);
@@ -136,7 +136,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             //CEF
             m_Waux_Pro += m_Assemblage_Ballon_Generique.Waux;
             // As in the base-only tank, all auxiliary energy is charged to hot water.
-            Q_Cef_Ecs[RT_Types_Energies.Auxiliaire] += m_Waux_Pro;
+            Q_Cef_Ecs[RT_Types_Energies.Electricite] += m_Waux_Pro;
 
             // Uses the deficit taken before the backup pass, so anything the backup covers is not
             // reflected in the delivered figure.

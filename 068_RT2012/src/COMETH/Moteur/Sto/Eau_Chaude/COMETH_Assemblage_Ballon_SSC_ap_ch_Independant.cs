@@ -102,7 +102,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
 			// to heating.
 			m_Q_req_ch = 0;
 
-			m_Assemblage_Ballon_Generique.Calcul_Volume_Puise(m_Q_req_ecs, RT_Types_Fonctionnements_Generateur.Generateur_puisage_ECS);
+			m_Assemblage_Ballon_Generique.Calcul_Volume_Puise(m_Q_req_ecs, RT_Types_Fonctionnements_Generateur.ECS);
 
 			// Initialisation de la puissance échangée pour l'ECS
 			m_Assemblage_Ballon_Generique.Ballon_Stockage[0].Init_Pez();
@@ -159,7 +159,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
 
 			// Température d'eau à la sortie du ballon après puisage d'ECS
 
-			m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Semi_Accumule_01);
+			m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Principal);
 
 			// The thermostat regulation must see the temperatures after the heating draw, before
 			// base and backup production are computed.
@@ -194,29 +194,29 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
 		private void Post_Calculs_Production_Stockage(double aRat_puiDispo)
 		{
 			// Calcul des pertes dans le volume chauffé
-			m_Assemblage_Ballon_Generique.Calcul_Pertes(E_Ballon.Semi_Accumule_01, m_Theta_amb);
+			m_Assemblage_Ballon_Generique.Calcul_Pertes(E_Ballon.Principal, m_Theta_amb);
 
 			// Initialisation des puissances requises et fournies sur la base
-			m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_la_base_Ecs(E_Ballon.Semi_Accumule_01, m_Assemblage_Ballon_Generique.Recoit_Temperature_Echangeur_Base(), aRat_puiDispo);
+			m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_la_base_Ecs(E_Ballon.Principal, m_Assemblage_Ballon_Generique.Recoit_Temperature_Echangeur_Base(), aRat_puiDispo);
 
 			// Injection de la puissance placée dans la base dans le euler implicite
-			m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_la_base(E_Ballon.Semi_Accumule_01);
+			m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_la_base(E_Ballon.Principal);
 
 			// Température d'eau à la sortie du ballon après puisage d'ECS
-			m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Semi_Accumule_01);
+			m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Principal);
 
 			// Initialisation des puissances requises et fournies sur la base
 			// Sauvegarde des pertes injectés dans l'appoint pour recalculer le Cef de l'appoint
-			m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_lappoint_Ecs(E_Ballon.Semi_Accumule_01, m_Assemblage_Ballon_Generique.Recoit_Temperature_Echangeur_Appoint(), aRat_puiDispo);
+			m_Assemblage_Ballon_Generique.Calcul_Puissance_Requise_et_Fournie_par_lappoint_Ecs(E_Ballon.Principal, m_Assemblage_Ballon_Generique.Recoit_Temperature_Echangeur_Appoint(), aRat_puiDispo);
 
 			// Annulation des pertes de l'appoint
 			m_Assemblage_Ballon_Generique.Annule_Pertes_Appoint();
 
 			// Injection de la puissance placée dans la base dans le euler implicite
-			m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_lappoint(E_Ballon.Semi_Accumule_01);
+			m_Assemblage_Ballon_Generique.Injection_Puissance_Fournie_dans_lappoint(E_Ballon.Principal);
 
 			// Température d'eau à la sortie du ballon après puisage d'ECS
-			m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Semi_Accumule_01);
+			m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Principal);
 
 
 			// Attribution des consommations

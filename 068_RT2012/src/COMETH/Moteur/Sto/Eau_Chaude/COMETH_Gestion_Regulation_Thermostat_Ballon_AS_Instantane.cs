@@ -12,6 +12,11 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
     /// </summary>
     class COMETH_Gestion_Regulation_Thermostat_Ballon_AS_Instantane : COMETH_Gestion_Regulation_Thermostat_Ballon
     {
+        /// <summary>
+        /// Set when the drawing must stop at once (tank top zone hotter than the met-up), reset at each drawing calculation.
+        /// </summary>
+        public bool ForceArretPuisage { get; set; }
+
         public COMETH_Gestion_Regulation_Thermostat_Ballon_AS_Instantane(NORBEMEX_Gestion_Regulation_Thermostat_Ballon_AS_Instantane aGestion_Regulation_Thermostat_Ballon_AS_Instantane,IMoteur_Gestion_Regulation_Thermostat_Ballon  aMoteur_Gestion_Regulation_Thermostat_Ballon= null)
             : base(aGestion_Regulation_Thermostat_Ballon_AS_Instantane,aMoteur_Gestion_Regulation_Thermostat_Ballon)
         {
@@ -22,7 +27,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
         {
             ForceArretPuisage = false;
             // La température de l'eau froide si Régul_ECS = 1
-            double Teau = COMETH.Moteur.Eex.Meteo.COMETH_Climat.get_Climat().Teau.Valeur;
+            double Teau = Climat.Teau.Valeur;
 
              // On ajoute le report en énergie calculé à l'itération précédente
             m_qw_sto_unit_e += m_qw_sto_unit_report_e;
@@ -33,7 +38,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
 
             // The threshold depends on the operating mode: the hot-water maximum for this mode,
             // the heating maximum otherwise.
-            double seuil = (Id_Fou_sto == RT_Types_Fonctionnements_Generateur.Pas_Vapeur_Chaud__Particulier__Collectif) ? m_theta_ecs_max : m_theta_ch_max;
+            double seuil = (Id_Fou_sto == RT_Types_Fonctionnements_Generateur.ECS) ? m_theta_ecs_max : m_theta_ch_max;
 
             // The top zone (index m_n_zone - 1) was above the threshold on the previous iteration,
             // so water is drawn at that zone's temperature.

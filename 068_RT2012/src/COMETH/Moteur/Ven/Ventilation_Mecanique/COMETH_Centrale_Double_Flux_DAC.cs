@@ -94,14 +94,14 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
             // A balanced-ventilation exchanger is modelled as a simple exchanger with zero
             // efficiency, so the exchanger passes no heat and only its frost-protection wrapper
             // and flows remain.
-            if ( aCentrale_Double_Flux_DAC.Type_Echangeur == RT_Type_Echangeur_Ventilation.Ventilation_Equilibree)
+            if ( aCentrale_Double_Flux_DAC.Type_Echangeur == RT_Type_Echangeur_Ventilation.Aucun)
             {
                 Set_Data_Echangeur = Set_Data_Echangeur_Ven_Equilibree;
                 m_Echangeur_Securite_Antigel = new COMETH_Echangeur_Securite_Antigel_Epsilon_Nul();
                 m_Echangeur_Securite_Antigel.Echangeur = new COMETH_Echangeur_Simple();
                 m_Echangeur_Securite_Antigel.Echangeur.Epsilon = 0;
             }
-            else if (aCentrale_Double_Flux_DAC.Type_Echangeur == RT_Type_Echangeur_Ventilation.Epsilon)
+            else if (aCentrale_Double_Flux_DAC.Type_Echangeur == RT_Type_Echangeur_Ventilation.Echangeur_Ventilation_Simplifie)
             {
                 Set_Data_Echangeur = Set_Data_Echangeur_Ven_Equilibree;
 
@@ -142,11 +142,11 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
                     // The detailed exchanger gets its efficiency formula from the flow
                     // arrangement. Any other arrangement stops the simulation with a
                     // SimulationException.
-                    if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille ==RT_Type_Echangeur_Detaille.Contre_Courant)
+                    if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille ==RT_Type_Echangeur_Detaille.Ecoulements_A_Contre_Courant)
                         ((COMETH_Echangeur_Detaille_ByPass)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur_Contre_Courant;
-                    else if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Courant_Parallele)
+                    else if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Courants_Paralleles)
                         ((COMETH_Echangeur_Detaille_ByPass)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur_Courant_Parallele;
-                    else if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Courant_Croise)
+                    else if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Courants_Croises_Avec_Les_Deux_Fluides_Brasses)
                         ((COMETH_Echangeur_Detaille_ByPass)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur_Courant_Croise;
                     else
                         throw new SimulationException("Le type d'échangeur détaillé n'est pas reconnu");
@@ -154,11 +154,11 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
                 else
                 {
                     m_Echangeur_Securite_Antigel.Echangeur = new COMETH_Echangeur_Detaille();
-                    if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Contre_Courant)
+                    if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Contre_Courant)
                         ((COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur_Contre_Courant;
-                    else if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Courant_Parallele)
+                    else if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Courants_Paralleles)
                         ((COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur_Courant_Parallele;
-                    else if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Courant_Croise)
+                    else if (aCentrale_Double_Flux_DAC.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Courants_Croises_Avec_Les_Deux_Fluides_Brasses)
                         ((COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).Calcul_Epsilon_Echangeur_Courant_Croise;
                     else
                         throw new SimulationException("Le type d'échangeur détaillé n'est pas reconnu");
@@ -174,7 +174,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
             m_Batterie_Prechaud = new COMETH_Batterie_Prechaud();
 
-            if (aCentrale_Double_Flux_DAC.Type_Humidification == E_Type_Humidification.Vapeur)
+            if (aCentrale_Double_Flux_DAC.Type_Humidification == E_Type_Humidification.Humidification_Vapeur)
             {
                 m_Humidificateur = new COMETH_Humidificateur_Vapeur();
             }
@@ -192,7 +192,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
             // Placed after the exchanger, the summer humidifier sits between the exchanger and the
             // extraction fan in the chain.
-            if (aCentrale_Double_Flux_DAC.Type_Humidification_Ete == E_Type_Humidification_Ete.Apres_Echangeur)
+            if (aCentrale_Double_Flux_DAC.Type_Humidification_Ete == E_Type_Humidification_Ete.Humidificateur_Ete_Indirect)
             {
                 m_Humidificateur_Ete.Set_System(m_Ventilateur_Extraction);
                 ((COMETH_System_Ventilation_Mecanique)m_Echangeur_Securite_Antigel).Set_System(m_Humidificateur_Ete);
@@ -213,12 +213,12 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
             // The component assigned to m_Avant_Dernier is the one the supply dispatcher reads in
             // normal operation.
-            if (aCentrale_Double_Flux_DAC.Type_Humidification_Ete == E_Type_Humidification_Ete.Apres_Batterie)
+            if (aCentrale_Double_Flux_DAC.Type_Humidification_Ete == E_Type_Humidification_Ete.Humidificateur_Ete_Direct)
             {
                 m_Humidificateur_Ete.Set_System(m_Batterie_Prechaud);
                 m_Avant_Dernier = m_Humidificateur_Ete;
             }
-            else if (aCentrale_Double_Flux_DAC.Type_Humidification_Ete == E_Type_Humidification_Ete.Apres_Batterie)
+            else if (aCentrale_Double_Flux_DAC.Type_Humidification_Ete == E_Type_Humidification_Ete.Humidificateur_Ete_Direct)
             {
                 m_Avant_Dernier = m_Batterie_Prechaud;
             }
@@ -269,7 +269,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
             // A hygienic unit always runs on full fresh air. A recirculating unit picks its
             // fresh-air rule from the regulation type.
-            if (aCentrale_Double_Flux_DAC.Type_CTA_DAC == E_Type_CTA_DAC.Hygienique)
+            if (aCentrale_Double_Flux_DAC.Type_CTA_DAC == E_Type_CTA_DAC.CTA_DAC_Sans_Recyclage)
             {
                 Calcul_Taux_DAC_Regulation = Calcul_Taux_CTA_DF_Hygienique;
             }
@@ -940,7 +940,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
         private void InitPuitsHydraulique()
         {
-            if (m_Detail_Echangeur_PH == RT_Detail_Echangeur_PH.Detaille)
+            if (m_Detail_Echangeur_PH == RT_Detail_Echangeur_PH.Detaillee)
             {
                 Calcul_T_Puits_Hydraulique = Calcul_T_Puits_Hydraulique_Detaille;
             }

@@ -71,7 +71,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 			m_Batterie_Prechaud = new COMETH_Batterie_Prechaud();
 
 			//mode airrecycle, on créé un humidificateur de type pulvérisation à la place de vapeur
-			if (aCentrale_Double_Flux_DAV.Type_Humidification == E_Type_Humidification.VAPEUR)
+			if (aCentrale_Double_Flux_DAV.Type_Humidification == E_Type_Humidification.Humidification_Vapeur)
 			{
 				m_Humidificateur = new COMETH_Humidificateur_Vapeur();
 			}
@@ -91,8 +91,8 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 			m_Boite_Melange.Set_System(m_Ventilateur_Extraction);
 			m_Ventilateur_Soufflage.Set_System(m_Boite_Melange);
 			m_Batterie_Prechaud.Set_System(m_Ventilateur_Soufflage);
-			m_Humidificateur.Set_System(m_Batterie_Prechaud);
-			m_Batterie_Prefroid.Set_System(m_Humidificateur);
+			((COMETH_System_Ventilation_Mecanique)m_Humidificateur).Set_System(m_Batterie_Prechaud);
+			m_Batterie_Prefroid.Set_System((COMETH_Base_Ventilation_Mecanique)m_Humidificateur);
 			m_Dispatcheur_Soufflage.Set_System(this);
 
 			m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection = new List<IMoteur_Ventil_Specifique_Souffle>();
@@ -110,15 +110,15 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 			#region Recupération et mise à jour du type de courbe utilisé pour la courbe ventilateur	
 			// Calcul_Cvent is only assigned for these three fan types. Any other type leaves it
 			// null, and the fan consumption step would then fail.
-			if (aCentrale_Double_Flux_DAV.Type_Ventilateur == E_Type_Ventilateur_DAV.VariationFrequence)
+			if (aCentrale_Double_Flux_DAV.Type_Ventilateur == E_Type_Ventilateur_DAV.Ven_Variation_Frequence)
 			{
 				Calcul_Cvent = new D_Calcul_Cvent(Calcul_Cvent_DAV_Cas_Variation_Frequence);
 			}
-			else if (aCentrale_Double_Flux_DAV.Type_Ventilateur == E_Type_Ventilateur_DAV.AubesInclineesArriere)
+			else if (aCentrale_Double_Flux_DAV.Type_Ventilateur == E_Type_Ventilateur_DAV.Ven_Aube_Inclinaison_Arriere)
 			{
 				Calcul_Cvent = new D_Calcul_Cvent(Calcul_Cvent_DAV_Cas_Aubes_Inclinees_Arriere);
 			}
-			else if (aCentrale_Double_Flux_DAV.Type_Ventilateur == E_Type_Ventilateur_DAV.AubesInclineesAvant)
+			else if (aCentrale_Double_Flux_DAV.Type_Ventilateur == E_Type_Ventilateur_DAV.Ven_Aube_Inclinaison_Avant)
 			{
 				Calcul_Cvent = new D_Calcul_Cvent(Calcul_Cvent_DAV_Cas_Aubes_Inclinees_Avant);
 			}
@@ -464,10 +464,10 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 			m_Batterie_Prefroid.Theta_dim_fr = aCentrale_Double_Flux_DAV.Theta_dim_fr;
 			m_Batterie_Prefroid.T_ex_prefroid = aCentrale_Double_Flux_DAV.T_ext_T_AN;
 
-			m_Pvent_souf_tab[(int)E_Mode_Fonctionnement.OCCUPE] = aCentrale_Double_Flux_DAV.Pvent_souf_occ;
-			m_Pvent_souf_tab[(int)E_Mode_Fonctionnement.INOCCUPE] = aCentrale_Double_Flux_DAV.Pvent_souf_inocc;
-			m_Pvent_rep_tab[(int)E_Mode_Fonctionnement.OCCUPE] = aCentrale_Double_Flux_DAV.Pvent_rep_occ;
-			m_Pvent_rep_tab[(int)E_Mode_Fonctionnement.INOCCUPE] = aCentrale_Double_Flux_DAV.Pvent_rep_inocc;
+			m_Pvent_souf_tab[(int)E_Mode_Fonctionnement.Occupation] = aCentrale_Double_Flux_DAV.Pvent_souf_occ;
+			m_Pvent_souf_tab[(int)E_Mode_Fonctionnement.Innocupation] = aCentrale_Double_Flux_DAV.Pvent_souf_inocc;
+			m_Pvent_rep_tab[(int)E_Mode_Fonctionnement.Occupation] = aCentrale_Double_Flux_DAV.Pvent_rep_occ;
+			m_Pvent_rep_tab[(int)E_Mode_Fonctionnement.Innocupation] = aCentrale_Double_Flux_DAV.Pvent_rep_inocc;
 
 			m_Q_souf_cond_max_inocc = aCentrale_Double_Flux_DAV.Q_souf_cond_max_inocc;
 			m_Q_souf_cond_max_occ = aCentrale_Double_Flux_DAV.Q_souf_cond_max_occ;

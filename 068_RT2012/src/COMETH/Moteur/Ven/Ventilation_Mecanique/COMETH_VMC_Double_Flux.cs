@@ -64,7 +64,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
                 this.m_Echangeur = new COMETH_Echangeur_Simple();
                 this.m_Echangeur.Epsilon = 0.0;
             }
-            else if (aVMC_Double_Flux.Type_Echangeur == RT_Type_Echangeur_Ventilation.Simple)
+            else if (aVMC_Double_Flux.Type_Echangeur == RT_Type_Echangeur_Ventilation.Echangeur_Ventilation_Simplifie)
             {
                 this.Set_Echangeur_Data = this.Set_Data_Echangeur_Ven_Equilibree;
                 if (aVMC_Double_Flux.Is_ByPass)
@@ -84,15 +84,15 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
                 {
                     this.m_Echangeur = new COMETH_Echangeur_Detaille_ByPass();
 
-                    if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.A_Contre_Courant)
+                    if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Contre_Courant)
                     {
                         ((COMETH_Echangeur_Detaille_ByPass)this.m_Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)this.m_Echangeur).Calcul_Epsilon_Echangeur_Contre_Courant;
                     }
-                    else if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.A_Courants_Paralleles)
+                    else if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Courants_Paralleles)
                     {
                         ((COMETH_Echangeur_Detaille_ByPass)this.m_Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)this.m_Echangeur).Calcul_Epsilon_Echangeur_Courant_Parallele;
                     }
-                    else if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.A_Courants_Croisees)
+                    else if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Courants_Croises_Avec_Les_Deux_Fluides_Brasses)
                     {
                         ((COMETH_Echangeur_Detaille_ByPass)this.m_Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)this.m_Echangeur).Calcul_Epsilon_Echangeur_Courant_Croise;
                     }
@@ -107,15 +107,15 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
                 {
                     this.m_Echangeur = new COMETH_Echangeur_Detaille();
 
-                    if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.A_Contre_Courant)
+                    if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Contre_Courant)
                     {
                         ((COMETH_Echangeur_Detaille)this.m_Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)this.m_Echangeur).Calcul_Epsilon_Echangeur_Contre_Courant;
                     }
-                    else if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.A_Courants_Paralleles)
+                    else if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Courants_Paralleles)
                     {
                         ((COMETH_Echangeur_Detaille)this.m_Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)this.m_Echangeur).Calcul_Epsilon_Echangeur_Courant_Parallele;
                     }
-                    else if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.A_Courants_Croisees)
+                    else if (aVMC_Double_Flux.Type_Echangeur_Detaille == RT_Type_Echangeur_Detaille.Ecoulements_A_Courants_Croises_Avec_Les_Deux_Fluides_Brasses)
                     {
                         ((COMETH_Echangeur_Detaille)this.m_Echangeur).Calcul_Epsilon_Echangeur = ((I_COMETH_Echangeur_Detaille)this.m_Echangeur).Calcul_Epsilon_Echangeur_Courant_Croise;
                     }
@@ -140,12 +140,12 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
             // Downstream placement puts it between the extraction fan and the exchanger instead.
             // With no humidification the humidifier object still exists but is not linked into the
             // chain.
-            if (aVMC_Double_Flux.Type_Humidification_Ete == E_Type_Humidification_Ete.Amont_Echangeur)
+            if (aVMC_Double_Flux.Type_Humidification_Ete == E_Type_Humidification_Ete.Humidificateur_Ete_Direct)
             {
                 this.m_Humidificateur_Ete.Set_System((COMETH_Base_Ventilation_Mecanique)this.m_Echangeur);
                 this.m_Ventilateur_Soufflage.Set_System(m_Humidificateur_Ete);
             }
-            else if (aVMC_Double_Flux.Type_Humidification_Ete == E_Type_Humidification_Ete.Aval_Echangeur)
+            else if (aVMC_Double_Flux.Type_Humidification_Ete == E_Type_Humidification_Ete.Humidificateur_Ete_Indirect)
             {
                 ((COMETH_System_Ventilation_Mecanique)this.m_Echangeur).Set_System(this.m_Humidificateur_Ete);
                 this.m_Humidificateur_Ete.Set_System(m_Ventilateur_Extraction);
@@ -620,7 +620,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
         private void InitPuitsHydraulique()
         {
-            if (this.m_Detail_Echangeur_PH == RT_Detail_Echangeur_PH.Detaille)
+            if (this.m_Detail_Echangeur_PH == RT_Detail_Echangeur_PH.Detaillee)
             {
                 this.Calcul_T_Puits_Hydraulique = this.Calcul_T_Puits_Hydraulique_Detaille;
             }

@@ -32,23 +32,23 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
             if (Climat.Is_Conf_Adapt)
                 m_Alpha_manu = 90;
             #endregion INITIALISATION DES VALEURS POUR EVITER NAN
-            if (!(Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CALCUL_TH_R
-                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CALCUL_SIMPLIFIE_TH_BCE_R
-                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CALCUL_SIMPLIFIE_VOLETS_R)
-                || Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.CALCUL_SIMPLIFIE_VOLETS_NR)
+            if (!(Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CalculB
+                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CalculC
+                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CalculD)
+                || Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculD_CE1)
             {
                 m_Is_PM2_active = m_PM2;
                 Calcul_Position_Protection_Mobile_Mode = Calcul_Position_Protection_Mobile_ThBC;
             }
-            else if (!(Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.ANNEXE8
-                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.ANNEXE9)
-                || Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.ANNEXE10)
+            else if (!(Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_CE1
+                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_Hiver)
+                || Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_Ete)
             {
                 Calcul_Position_Protection_Mobile_Mode = Calcul_Position_Protection_Mobile_ThE;
                 m_Is_PM2_active = false;
                 // ThE forces 90, which getRow maps to row 0 of the transmission tables.
                 m_Alpha_manu = 90;
-                if (m_Type_GPM_SV == E_Type_GPM_SV.ECLAIRAGE_ARTIFICIEL)
+                if (m_Type_GPM_SV == E_Type_GPM_SV.Toujours_Ferme)
                 {
                     Part_GPM_manu = 1;
                 }
@@ -149,7 +149,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         protected override double Calcul_Part_GPM()
         {
             #region Version 1.6.2
-            if (m_Type_GPM_SV == E_Type_GPM_SV.SE_SP_DP)
+            if (m_Type_GPM_SV == E_Type_GPM_SV.Manuel_Lame_Fixe)
             {
                 if (m_Ind_occ_gpm[Cadenceur.T_Simul.Valeur] == 1) //Occupation
                     m_Part_GPM_manu_occ = m_Pocc;
@@ -159,9 +159,9 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                 }
                 Part_GPM_manu = 1;
             }
-            // Not chained to the SE_SP_DP test above, but the conditions exclude each other, so
+            // Not chained to the Manuel_Lame_Fixe test above, but the conditions exclude each other, so
             // only one branch applies. Other types keep the previous share.
-            if (m_Type_GPM_SV == E_Type_GPM_SV.SV_SP_DP || m_Type_GPM_SV == E_Type_GPM_SV.PROTECTION_MOBILES_FERMEES)
+            if (m_Type_GPM_SV == E_Type_GPM_SV.Sun_Tracking || m_Type_GPM_SV == E_Type_GPM_SV.Automatique_45)
             {
                 if (m_Ind_occ_gpm[Cadenceur.T_Simul.Valeur] == 1) //Occupation
                     m_Part_GPM_manu_occ = m_Pocc * m_Pderog;
@@ -171,7 +171,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                 }
                 Part_GPM_manu = m_Part_GPM_manu_occ;
             }
-            else if (m_Type_GPM_SV == E_Type_GPM_SV.ECLAIRAGE_ARTIFICIEL)
+            else if (m_Type_GPM_SV == E_Type_GPM_SV.Toujours_Ferme)
             {
                 m_Part_GPM_manu_occ = 1;
                 Part_GPM_manu = 1;
@@ -226,13 +226,13 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
             // Reset first so types other than the two below keep an unoccupied rate of 0.
             m_Rprot1_manu_inocc_b = 0;
             //Changement4
-            if (m_Type_GPM_SV == E_Type_GPM_SV.ECLAIRAGE_ARTIFICIEL)
+            if (m_Type_GPM_SV == E_Type_GPM_SV.Toujours_Ferme)
             {
                 // Applied last, so it overrides the wind and occupancy results above.
                 m_Rprot1_manu_Occ_b = 1;
                 m_Rprot1_manu_inocc_b = 1;
             }
-            else if (m_Type_GPM_SV == E_Type_GPM_SV.SE_SP_DP)
+            else if (m_Type_GPM_SV == E_Type_GPM_SV.Manuel_Lame_Fixe)
             {
                 m_Rprot1_manu_inocc_b = m_M_Rprot1_Manu_SV[aLine_inocc, aColone];
             }
@@ -276,7 +276,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
             else
             {
                 //Version 3.0
-                if (Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.CALCUL_SIMPLIFIE_VOLETS_R || Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.CALCUL_SIMPLIFIE_VOLETS_NR)
+                if (Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculD || Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculD_CE1)
                 {
                     return 5;
                 }
@@ -285,24 +285,24 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         }
         #endregion Version 1.6.2
         /// <summary>
-        /// Three rows per type ordered winter, mid-season, summer; ECLAIRAGE_ARTIFICIEL and other
+        /// Three rows per type ordered winter, mid-season, summer; Toujours_Ferme and other
         /// types throw even when PM2 is inactive.
         /// </summary>
         protected override int getLineEcl2_Occ()
         {
-            if (m_Type_GPM_SV == E_Type_GPM_SV.PROTECTION_MOBILES_FERMEES)
+            if (m_Type_GPM_SV == E_Type_GPM_SV.Automatique_45)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 6; }
                 if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 7; }
                 if (m_Saison == E_Saison.Refroidissement) { return 8; }
             }
-            if (m_Type_GPM_SV == E_Type_GPM_SV.SE_SP_DP)
+            if (m_Type_GPM_SV == E_Type_GPM_SV.Manuel_Lame_Fixe)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 3; }
                 if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 4; }
                 if (m_Saison == E_Saison.Refroidissement) { return 5; }
             }
-            if (m_Type_GPM_SV == E_Type_GPM_SV.SV_SP_DP)
+            if (m_Type_GPM_SV == E_Type_GPM_SV.Sun_Tracking)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 0; }
                 if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 1; }

@@ -29,23 +29,23 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
             #region Mode Thbc
             // ThBC branch covers CALCUL_TH_R, the two simplified R modes and
             // CALCUL_SIMPLIFIE_VOLETS_NR.
-            if (!(Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CALCUL_TH_R
-                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CALCUL_SIMPLIFIE_TH_BCE_R
-                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CALCUL_SIMPLIFIE_VOLETS_R)
-                || Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.CALCUL_SIMPLIFIE_VOLETS_NR)
+            if (!(Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CalculB
+                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CalculC
+                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CalculD)
+                || Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculD_CE1)
             {
                 m_Is_PM2_active = m_PM2;
                 Calcul_Position_Protection_Mobile_Mode = Calcul_Position_Protection_Mobile_ThBC;
             }
             #endregion Mode Thbc
             #region Mode The
-            else if (!(Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.ANNEXE8
-                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.ANNEXE9)
-                || Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.ANNEXE10)
+            else if (!(Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_CE1
+                && Climat.Mode.Valeur != RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_Hiver)
+                || Climat.Mode.Valeur == RT2012.Extensions.Enums.E_Mode_de_calcul.CalculE_Ete)
             {
                 Calcul_Position_Protection_Mobile_Mode = Calcul_Position_Protection_Mobile_ThE;
                 m_Is_PM2_active = false;
-                if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.SV_SO_DEFAUT)
+                if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Toujours_Ferme)
                 {
                     Part_GPM_manu = 1;
                 }
@@ -84,6 +84,24 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                 m_Is_PM2_active = aPM2;
             }
         }
+        /// <summary>
+        /// Hourly update of PM2: under adaptive comfort it is switched off once the previous day's maximum operative
+        /// temperature reaches the manual limit; otherwise it follows the input.
+        /// </summary>
+        public void Set_Is_PM2_active()
+        {
+            if (Climat.Is_Conf_Adapt)
+            {
+                if (m_Topj_1_max >= m_Temp_Op_Lim_Manu)
+                    m_Is_PM2_active = false;
+                else
+                    m_Is_PM2_active = m_PM2;
+            }
+            else
+            {
+                m_Is_PM2_active = m_PM2;
+            }
+        }
         #region Fonctions privées
         private void Copy(Manu.NORBEMEX_CTRL_Gestion_Manu_PM_V aCOMETH_CTRL_Gestion_Manu_V)
         {
@@ -101,7 +119,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         /// </summary>
         protected override double Calcul_Part_GPM()
         {
-            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.SE_SO_SANS_PRESENCE || m_Type_GPM_SE_V == E_Type_GPM_SE_V.SE_SO_AVEC_PRESENCE)
+            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Manuel_Non_Motorisee || m_Type_GPM_SE_V == E_Type_GPM_SE_V.Manuel_Motorisee)
             {
                 if (m_Ind_occ_gpm[Cadenceur.T_Simul.Valeur] == 1) //Occupation
                     m_Part_GPM_manu_occ = m_Pocc;
@@ -111,7 +129,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                 }
                 Part_GPM_manu = 1;
             }
-            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.ECLAIRAGE_ARTIFICIEL)
+            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Automatique)
             {
                 if (m_Ind_occ_gpm[Cadenceur.T_Simul.Valeur] == 1) //Occupation
                     m_Part_GPM_manu_occ = m_Pocc * m_Pderog;
@@ -145,25 +163,25 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         }
         
         /// <summary>
-        /// SE_SO_AVEC_PRESENCE is mapped onto the ECLAIRAGE_ARTIFICIEL manual type; any other type
+        /// Manuel_Motorisee is mapped onto the Manuelle_Motorisee manual type; any other type
         /// leaves m_Type_GPM_Manu at its default.
         /// </summary>
         protected void Calcul_Type_GPM_Manu()
         {
-            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.ECLAIRAGE_ARTIFICIEL)
+            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Automatique)
             {
                 if (m_Detec_Pres)
-                    m_Type_GPM_Manu = E_Type_GPM_Manu_SE_V.SE_AP_SDP;
+                    m_Type_GPM_Manu = E_Type_GPM_Manu_SE_V.Auto_Avec_Derogaion_et_Detecteur_Presence;
                 else
-                    m_Type_GPM_Manu = E_Type_GPM_Manu_SE_V.SE_AP_DP;
+                    m_Type_GPM_Manu = E_Type_GPM_Manu_SE_V.Auto_Avec_Derogation_Sans_Detecteur_Presence;
             }
-            else if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.SE_SO_SANS_PRESENCE)
+            else if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Manuel_Non_Motorisee)
             {
-                m_Type_GPM_Manu = E_Type_GPM_Manu_SE_V.SE_SP_DP;
+                m_Type_GPM_Manu = E_Type_GPM_Manu_SE_V.Manuelle_non_Motorise;
             }
-            else if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.SE_SO_AVEC_PRESENCE)
+            else if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Manuel_Motorisee)
             {
-                m_Type_GPM_Manu = E_Type_GPM_Manu_SE_V.ECLAIRAGE_ARTIFICIEL;
+                m_Type_GPM_Manu = E_Type_GPM_Manu_SE_V.Manuelle_Motorisee;
             }
         }
         
@@ -201,13 +219,13 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
             {
                 m_Rprot1_manu_Occ_b = 0;
             }
-            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.ECLAIRAGE_ARTIFICIEL)
+            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Automatique)
                 m_Rprot1_manu_inocc_b = 0;
-            else if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.SE_SO_SANS_PRESENCE || m_Type_GPM_SE_V == E_Type_GPM_SE_V.SE_SO_AVEC_PRESENCE)
+            else if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Manuel_Non_Motorisee || m_Type_GPM_SE_V == E_Type_GPM_SE_V.Manuel_Motorisee)
             {
                 m_Rprot1_manu_inocc_b = m_M_Rprot1_manu_inocc_v[aLine,aColone_inocc];
             }
-            else if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.SV_SO_DEFAUT)
+            else if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Toujours_Ferme)
                 m_Rprot1_manu_inocc_b = 1;
         }
                 
@@ -220,7 +238,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         {
             switch (m_Type_GPM_Manu)
             {
-                case E_Type_GPM_Manu_SE_V.SE_AP_SDP:
+                case E_Type_GPM_Manu_SE_V.Auto_Avec_Derogaion_et_Detecteur_Presence:
                     if (m_Saison == E_Saison.Refroidissement)
                         return 12;
                     else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
@@ -234,7 +252,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                     }
                     break;
 
-                case E_Type_GPM_Manu_SE_V.SE_AP_DP:
+                case E_Type_GPM_Manu_SE_V.Auto_Avec_Derogation_Sans_Detecteur_Presence:
                     if (m_Saison == E_Saison.Refroidissement)
                         return 8;
                     else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
@@ -248,7 +266,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                     }
                     break;
 
-                case E_Type_GPM_Manu_SE_V.SE_SP_DP:
+                case E_Type_GPM_Manu_SE_V.Manuelle_non_Motorise:
                     if (m_Saison == E_Saison.Refroidissement)
                         return 0;
                     else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
@@ -262,7 +280,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                     }
                     break;
 
-                case E_Type_GPM_Manu_SE_V.ECLAIRAGE_ARTIFICIEL:
+                case E_Type_GPM_Manu_SE_V.Manuelle_Motorisee:
                     if (m_Saison == E_Saison.Refroidissement)
                         return 4;
                     else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
@@ -310,19 +328,19 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         /// </summary>
         protected override int getLineEcl2_Occ()
         {
-            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.SE_SO_SANS_PRESENCE)
+            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Manuel_Non_Motorisee)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 0; }
                 if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 1; }
                 if (m_Saison == E_Saison.Refroidissement) { return 2; }
             }
-            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.SE_SO_AVEC_PRESENCE)
+            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Manuel_Motorisee)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 3; }
                 if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 4; }
                 if (m_Saison == E_Saison.Refroidissement) { return 5; }
             }
-            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.ECLAIRAGE_ARTIFICIEL)
+            if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Automatique)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 6; }
                 if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 7; }

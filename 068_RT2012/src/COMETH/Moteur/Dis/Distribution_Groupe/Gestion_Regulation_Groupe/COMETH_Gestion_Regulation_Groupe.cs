@@ -59,13 +59,13 @@ namespace COMETH.Moteur.Dis.Distribution_Groupe.Gestion_Regulation_Groupe
 
             // With any other flow mode, Calcul_Debit_Requis stays null.
             // Debit_Requis_Diminution_Theta_Fluide then throws when Delta_Fonc is 1.
-            if (m_Mode_Reg_Debit == RT_Mode_Reg_Debit._Debit_variable)
+            if (m_Mode_Reg_Debit == RT_Mode_Reg_Debit.Regulation_Debit_Variable)
                 Calcul_Debit_Requis = Debit_Requis_Regulation_Debit_Variable;
 
-            else if (m_Mode_Reg_Debit == RT_Mode_Reg_Debit._Debit_constant_fonctionnement_avec_arret)
+            else if (m_Mode_Reg_Debit == RT_Mode_Reg_Debit.Regulation_Debit_Constant_et_Fonctionnement_Intermittent)
                 Calcul_Debit_Requis = Debit_Requis_Regulation_Debit_Constant_Fonctionnement_Intermittent;
 
-            else if (m_Mode_Reg_Debit == RT_Mode_Reg_Debit._Debit_constant_fonctionnement_continu)
+            else if (m_Mode_Reg_Debit == RT_Mode_Reg_Debit.Regulation_Debit_Constant_et_Fonctionnement_Continu)
                 Calcul_Debit_Requis = Debit_Requis_Regulation_Debit_Constant_Fonctionnement_Continu;
             // else : pas de régulation de débit
 
@@ -77,10 +77,10 @@ namespace COMETH.Moteur.Dis.Distribution_Groupe.Gestion_Regulation_Groupe
             else if (m_Gest_Circ_2nd == RT_Gest_Circ_2nd.Vitesse_Constante)
                 Gestion_Circulateur = Gestion_Circ_Vitesse_Constante;
 
-            else if (m_Gest_Circ_2nd == RT_Gest_Circ_2nd.Vitesse_Variable__Maintien_Du_Reseau__Pression_Différentielle_Constante)
+            else if (m_Gest_Circ_2nd == RT_Gest_Circ_2nd.Vitesse_Variable_Et_Maintien_Du_Reseau_Pression_Differentielle_constante)
                 Gestion_Circulateur = Gestion_Circ_Vitesse_Variable_Et_Maintien_Du_Reseau_Pression_Differentielle_constante;
 
-            else if (m_Gest_Circ_2nd == RT_Gest_Circ_2nd.Vitesse_Variable__Variation_Du_Pression_Différentielle)
+            else if (m_Gest_Circ_2nd == RT_Gest_Circ_2nd.Vitesse_Variable_Et_Variation_Du_Pression_Differentielle)
                 Gestion_Circulateur = Gestion_Circ_Vitesse_Variable_Et_Variation_Du_Pression_Differentielle;
         }
 

@@ -378,7 +378,7 @@ namespace COMETH.Moteur.Eex.Meteo.Climat
                 (Temp_Base as SortieMoteur<double>).Valeur = Temp_Base.Valeur;
             }
             //si on est en confort adpaté, on calcul la période de confort adpaté
-            if (Mode.Valeur == E_Mode_de_calcul.CLIMATISATION_DYNAMIQUE || Mode.Valeur == E_Mode_de_calcul.CONFORT_d_TETE)
+            if (Mode.Valeur == E_Mode_de_calcul.CalculD || Mode.Valeur == E_Mode_de_calcul.CalculD_CE1)
             {
                 Calcul_Periode_Conf_Adapt();
             }

@@ -86,7 +86,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Chauffage
 
             // Results are stored in the current step's slot. Delivered energy is accumulated with
             // += across calls within the step.
-            int pasSimu = COMETH_Cadenceur.Cadenceur.T_Simul.Valeur;
+            int pasSimu = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[pasSimu].Add(E_Fonction_Generateur.Chauffage, Q_Cef_Ch);
             m_Data_Sortie_Generateur.O_Q_Cep[pasSimu].AddToCep(E_Fonction_Generateur.Chauffage, Q_Cef_Ch);
 

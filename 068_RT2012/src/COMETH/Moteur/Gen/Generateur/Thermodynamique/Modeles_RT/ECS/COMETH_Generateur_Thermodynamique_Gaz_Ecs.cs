@@ -88,7 +88,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Ecs
 
             // Results are stored in the current step's slot. Delivered energy is accumulated with
             // += across calls within the step.
-            int pasSimu = COMETH_Cadenceur.Cadenceur.T_Simul.Valeur;
+            int pasSimu = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[pasSimu].Add(E_Fonction_Generateur.ECS, Q_Cef_Ecs);
             m_Data_Sortie_Generateur.O_Q_Cep[pasSimu].AddToCep(E_Fonction_Generateur.ECS, Q_Cef_Ecs);
 

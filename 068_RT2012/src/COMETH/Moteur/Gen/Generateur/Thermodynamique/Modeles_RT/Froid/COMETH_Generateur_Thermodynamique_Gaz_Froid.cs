@@ -96,7 +96,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Froid
 
             // Results are stored in the current simulation step's slot. Delivered energy is added
             // with +=, so several calls in one step add up.
-            int pasSimu = COMETH_Cadenceur.Cadenceur.T_Simul.Valeur;
+            int pasSimu = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[pasSimu].Add(E_Fonction_Generateur.Refroidissement, Q_Cef_Fr);
             m_Data_Sortie_Generateur.O_Q_Cep[pasSimu].AddToCep(E_Fonction_Generateur.Refroidissement, Q_Cef_Fr);
 
