@@ -51,6 +51,15 @@ namespace COMETH
                 O_Q_Cef[i] = new COMETH_Matrice_Consommation();
             }
 
+            // Primary-energy twin of O_Q_Cef, one matrix per step as well.
+            O_Q_Cep = new COMETH_Matrice_Consommation[capacity];
+            for (int i = 0; i < O_Q_Cep.Length; i++)
+            {
+                O_Q_Cep[i] = new COMETH_Matrice_Consommation();
+            }
+            O_Phiint_elec = new double[capacity];
+            O_Phiint_gaz = new double[capacity];
+
             O_Welec_Cons = new COMETH_Vecteur_TelbeVan[capacity];
             // Same per-step filling as for O_Q_Cef: each step owns a separate electricity vector.
             for (int i = 0; i < O_Welec_Cons.Length; i++) { O_Welec_Cons[i] = new COMETH_Vecteur_TelbeVan(); }
@@ -533,6 +542,15 @@ namespace COMETH
         /// </summary>
         [RentaRo_Property(Title = "Consommation en énegie finale du groupe", Unit = "Wh")]
         public COMETH_Matrice_Consommation[] O_Q_Cef { get; set; }
+
+        [RentaRo_Property(Title = "Consommation en énergie primaire du groupe", Unit = "Wh")]
+        public COMETH_Matrice_Consommation[] O_Q_Cep { get; set; }
+
+        [RentaRo_Property(Title = "Consommation électrique finale du groupe", Unit = "Wh")]
+        public double[] O_Phiint_elec { get; set; }
+
+        [RentaRo_Property(Title = "Consommation de gaz finale du groupe", Unit = "Wh")]
+        public double[] O_Phiint_gaz { get; set; }
 
         [RentaRo_Property(Title = "Matrice des consommations électriques par usage du groupe", Unit = "Wh")]
         public COMETH_Vecteur_TelbeVan[] O_Welec_Cons { get; set; }

@@ -101,6 +101,8 @@ namespace COMETH
 
         public double At_zone { get; set; }
 
+        public double SHON_RT { get; set; }
+
         public double Azone
         {
             get => this.m_Azone;

@@ -108,7 +108,7 @@ namespace RT2012.Prepro_RT
                 // In every other mode, the utilisation correction from the input is used as given.
                 besoin_ECS.corr_em_e = a_RT_Data_Emetteur_ECS.corr_util;
             }
-            data_Em_ECS.i_ecs = new double[this.DureeSimu];
+            data_Em_ECS.Index_generation_ecs = new double[this.DureeSimu];
             // For these non-residential and school usages, hot water is drawn only in hours marked
             // as occupied. Any nonzero value in aInd_Vac counts as a draw. aInd_Vac must hold at
             // least DureeSimu entries.
@@ -118,11 +118,11 @@ namespace RT2012.Prepro_RT
                 {
                     if (aInd_Vac[h] == 0)
                     {
-                        data_Em_ECS.i_ecs[h] = 0;
+                        data_Em_ECS.Index_generation_ecs[h] = 0;
                     }
                     else
                     {
-                        data_Em_ECS.i_ecs[h] = 1;
+                        data_Em_ECS.Index_generation_ecs[h] = 1;
                     }
                 }
             }
@@ -131,7 +131,7 @@ namespace RT2012.Prepro_RT
                 // For all other usages, hot water is drawn every hour of the simulation.
                 for (int h = 0; h < this.DureeSimu; h++)
                 {
-                    data_Em_ECS.i_ecs[h] = 1;
+                    data_Em_ECS.Index_generation_ecs[h] = 1;
                 }
             }
             // besoin d'ECS

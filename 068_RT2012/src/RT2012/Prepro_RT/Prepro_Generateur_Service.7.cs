@@ -43,7 +43,7 @@ namespace RT2012.Prepro_RT
 
                 pTh.Index = aRT_Generateur_Thermodynamique.Index;
                 pTh.Name = aRT_Generateur_Thermodynamique.Name;
-                pTh.Id_Parent_Production_Stockage = aRT_Generateur_Thermodynamique.Id_Parent_Production_Stockage;
+                // RE2020-only part left out: the parent production-storage id (absent from RT2012's generator input).
 
                 // This runs before the switch, so any field the switch assigns afterwards
                 // overrides what the copy set.
@@ -594,7 +594,9 @@ namespace RT2012.Prepro_RT
 
                                 // The declared codes select the temperatures the input must cover;
                                 // the checks below reject non-zero cells outside them.
-                                double[] Temps_Aval_Air_Extrait_Eau = new Outils_Prepro_Generateur().extractTemps_Aval_Air_Extrait_Eau_Ch((int)aRT_Generateur_Thermodynamique.Theta_Aval_Air_Extrait_Eau_Ch);
+                                // RT2012's input gives the downstream (water) temperatures of this machine on the air/water axis, as 024's
+                                // Create_Matrices_Pac_air_extrait_eau_Ch reads them.
+                                double[] Temps_Aval_Air_Extrait_Eau = new Outils_Prepro_Generateur().extractTemps_Aval_Air_Eau_Ch((int)aRT_Generateur_Thermodynamique.Theta_Aval_Air_Eau_Ch);
                                 double[] Temps_Amont_Air_Extrait_Eau = new Outils_Prepro_Generateur().extractTemps_Amont_Air_Extrait_Eau_Ch((int)aRT_Generateur_Thermodynamique.Theta_Amont_Air_Extrait_Eau_Ch);
 
                                 bool isOkaypremierB1 = new Outils_Prepro_Generateur().checkValeursDefauts(aRT_Generateur_Thermodynamique.Performance, pTh.Val_Temp_Aval, pTh.Val_Temp_Amont, Temps_Aval_Air_Extrait_Eau, Temps_Amont_Air_Extrait_Eau);
@@ -1356,7 +1358,7 @@ namespace RT2012.Prepro_RT
                 }
 
 
-                pTh.Id_Parent_Production_Stockage = aRT_Generateur_Thermodynamique.Id_Parent_Production_Stockage;
+                // RE2020-only part left out: the parent production-storage id (absent from RT2012's generator input).
 
                 return pTh;
 
@@ -1368,9 +1370,9 @@ namespace RT2012.Prepro_RT
 
                 pEcs.Index = aRT_Generateur_Thermodynamique.Index;
                 pEcs.Name = aRT_Generateur_Thermodynamique.Name;
-                pEcs.Id_Parent_Production_Stockage = aRT_Generateur_Thermodynamique.Id_Parent_Production_Stockage;
+                // RE2020-only part left out: the parent production-storage id (absent from RT2012's generator input).
                 // Only the hot-water object carries the seasonal setting.
-                pEcs.Id_Saisonnier_ECS = aRT_Generateur_Thermodynamique.Id_Saisonnier_ECS;
+                // RE2020-only part left out: the seasonal DHW setting (absent from RT2012's generator input; the engine's default, Annuel, stays).
 
 
                 // Filled through ref by the builders; Clone() below requires each one to come back
@@ -1965,7 +1967,7 @@ namespace RT2012.Prepro_RT
 
 
 
-                pEcs.Id_Parent_Production_Stockage = aRT_Generateur_Thermodynamique.Id_Parent_Production_Stockage;
+                // RE2020-only part left out: the parent production-storage id (absent from RT2012's generator input).
                 return pEcs;
 
 
@@ -1977,7 +1979,7 @@ namespace RT2012.Prepro_RT
 
                 pFr.Index = aRT_Generateur_Thermodynamique.Index;
                 pFr.Name = aRT_Generateur_Thermodynamique.Name;
-                pFr.Id_Parent_Production_Stockage = aRT_Generateur_Thermodynamique.Id_Parent_Production_Stockage;
+                // RE2020-only part left out: the parent production-storage id (absent from RT2012's generator input).
 
 				Copy_Generateur_Thermodynamique_Algo_RT(aRT_Generateur_Thermodynamique, pFr);
 
@@ -2894,11 +2896,12 @@ namespace RT2012.Prepro_RT
 						if (aRT_Generateur_Thermodynamique.Performance[1, 1] == 0.0)
 							throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle", aRT_Generateur_Thermodynamique);
 
-						int theta_depart = (int)aRT_Generateur_Thermodynamique.Theta_Aval_Eau_De_Nappe_Eau_Fr;
-						int theta_entres = (int)aRT_Generateur_Thermodynamique.Theta_Amont_Eau_De_Nappe_Eau_Fr;
+						// RT2012's input gives the groundwater/water chiller's temperatures on the water/water cooling axes.
+						int theta_depart = (int)aRT_Generateur_Thermodynamique.Theta_Aval_Eau_Eau_Fr;
+						int theta_entres = (int)aRT_Generateur_Thermodynamique.Theta_Amont_Eau_Eau_Fr;
 
-						Double[] extract_temps_aval = new Outils_Prepro_Generateur().extractTemps_Aval_Eau_De_Nappe_Eau_Fr(theta_depart);
-						Double[] extract_temps_entres = new Outils_Prepro_Generateur().extractTemps_Amont_Eau_De_Nappe_Eau_Fr(theta_entres);
+						Double[] extract_temps_aval = new Outils_Prepro_Generateur().extractTemps_Aval_Eau_Eau_Fr(theta_depart);
+						Double[] extract_temps_entres = new Outils_Prepro_Generateur().extractTemps_Amont_Eau_Eau_Fr(theta_entres);
 
 						bool isOkaypremierB1 = new Outils_Prepro_Generateur().checkValeursDefauts(aRT_Generateur_Thermodynamique.Performance, pFr.Val_Temp_Aval, pFr.Val_Temp_Amont, extract_temps_aval, extract_temps_entres);
 						bool isOkaypremierB2 = new Outils_Prepro_Generateur().checkValeursDefauts(aRT_Generateur_Thermodynamique.Pabs, pFr.Val_Temp_Aval, pFr.Val_Temp_Amont, extract_temps_aval, extract_temps_entres);
@@ -3017,7 +3020,7 @@ namespace RT2012.Prepro_RT
 				}
 
 
-				pFr.Id_Parent_Production_Stockage = aRT_Generateur_Thermodynamique.Id_Parent_Production_Stockage;
+				// RE2020-only part left out: the parent production-storage id (absent from RT2012's generator input).
 
                 return pFr;
 

@@ -337,8 +337,9 @@ namespace RT2012.Prepro_RT
                                 // factor alone.
                                 aConduitRep.Qv_rep_dep_occ = -aFacteurEtancheiteReseau * aBoucheConduit.Qv_rep_occ * aFacteurRegulationVentMeca / heureEnSecondes;
                                 aConduitRep.Qv_rep_dep_inocc = -aFacteurEtancheiteReseau * aBoucheConduit.Qv_rep_inocc / heureEnSecondes;
-                                aConduitRep.Qv_rep_CH_dep_inocc = -aFacteurEtancheiteReseau * aBoucheConduit.Qv_rep_CH_inocc / heureEnSecondes;
-                                aConduitRep.Qv_rep_CH_dep_occ = -aFacteurEtancheiteReseau * aBoucheConduit.Qv_rep_CH_occ / heureEnSecondes;
+                                // The engine (COMETH_Ventil_Specifique_*_DAV) holds one heating flow per terminal, taken from the occupied one; unoccupied heating flow kept as a comment:
+                                // aConduitRep.Qv_rep_CH_dep_inocc = -aFacteurEtancheiteReseau * aBoucheConduit.Qv_rep_CH_inocc / heureEnSecondes;
+                                aConduitRep.Qv_rep_CH_dep = -aFacteurEtancheiteReseau * aBoucheConduit.Qv_rep_CH_occ / heureEnSecondes;
                                 aConduitRep.Qv_rep_ZN_dep_inocc = -aFacteurEtancheiteReseau * aBoucheConduit.Qv_rep_ZN_inocc / heureEnSecondes;
                                 aConduitRep.Qv_rep_ZN_dep_occ = -aFacteurEtancheiteReseau * aBoucheConduit.Qv_rep_ZN_occ / heureEnSecondes;
                                 if (isCTA)
@@ -369,8 +370,9 @@ namespace RT2012.Prepro_RT
                                 aConduitSouf_ComethEntry.Index = aBoucheConduit.Index;
                                 aConduitSouf_ComethEntry.Qv_souf_dep_occ = aFacteurEtancheiteReseau * aBoucheConduit.Qv_souf_occ * aFacteurRegulationVentMeca / heureEnSecondes;
                                 aConduitSouf_ComethEntry.Qv_souf_dep_inocc = aFacteurEtancheiteReseau * aBoucheConduit.Qv_souf_inocc / heureEnSecondes;
-                                aConduitSouf_ComethEntry.Qv_souf_CH_dep_inocc = aFacteurEtancheiteReseau * aBoucheConduit.Qv_souf_CH_inocc / heureEnSecondes;
-                                aConduitSouf_ComethEntry.Qv_souf_CH_dep_occ = aFacteurEtancheiteReseau * aBoucheConduit.Qv_souf_CH_occ / heureEnSecondes;
+                                // The engine (COMETH_Ventil_Specifique_*_DAV) holds one heating flow per terminal, taken from the occupied one; unoccupied heating flow kept as a comment:
+                                // aConduitSouf_ComethEntry.Qv_souf_CH_dep_inocc = aFacteurEtancheiteReseau * aBoucheConduit.Qv_souf_CH_inocc / heureEnSecondes;
+                                aConduitSouf_ComethEntry.Qv_souf_CH_dep = aFacteurEtancheiteReseau * aBoucheConduit.Qv_souf_CH_occ / heureEnSecondes;
                                 aConduitSouf_ComethEntry.Qv_souf_ZN_dep_inocc = aFacteurEtancheiteReseau * aBoucheConduit.Qv_souf_ZN_inocc / heureEnSecondes;
                                 aConduitSouf_ComethEntry.Qv_souf_ZN_dep_occ = aFacteurEtancheiteReseau * aBoucheConduit.Qv_souf_ZN_occ / heureEnSecondes;
                                 if (isCTA)

@@ -413,23 +413,7 @@ namespace RT2012.Prepro_RT
                 // next, and the climatised-group check after the loop reads the combined result.
                 foreach (RT_Data_Generation lGenerationProj in a_RT_Data_Projet.Generation_Collection)
                 {
-                    // Back-reference to the parent project, set before the generation is
-                    // converted.
-                    lGenerationProj.projetParentData = a_RT_Data_Projet;
-                    // Each base and backup source is stamped with the Index of its
-                    // production-storage unit before conversion, so the parent link is already set
-                    // when Convert_Data_Generation runs.
-                    foreach (IRT_Data_Production_Stockage lPS in lGenerationProj.Production_Stockage_ECS_Collection)
-                    {
-                        foreach (IRT_Data_Generateur lSBase in lPS.Source_Ballon_Base_Collection)
-                        {
-                            lSBase.Id_Parent_Production_Stockage = lPS.Index;
-                        }
-                        foreach (IRT_Data_Generateur lSAppoint in lPS.Source_Ballon_Appoint_Collection)
-                        {
-                            lSAppoint.Id_Parent_Production_Stockage = lPS.Index;
-                        }
-                    }
+                    // RE2020-only part left out: the generation's back-reference to its project and the sources' parent production-storage id (RT2012's engine reads neither).
 
                     // Applied to the input generation before it is converted, as for the PCADs.
                     this.SetDeltaThetaRegBoucleSolaire(a_RT_Data_Projet, lGenerationProj);
@@ -558,8 +542,7 @@ namespace RT2012.Prepro_RT
                                                 bool lEmetEnergiReseauFourniture = false;
                                                 List<IRT_Data_Generateur> lListeEnergiReseauFourniture = new List<IRT_Data_Generateur>();
 
-                                                bool lEmetEnergiMicroCogen = false;
-                                                List<IRT_Data_Generateur> lListeEnergiMicroCogen = new List<IRT_Data_Generateur>();
+                                                // RE2020-only part left out: micro-cogenerators (RT2012's input has no micro-cogenerator class).
 
 
                                                 // récupération et Stockage des type de générateur impactant sur la température de consigne
@@ -583,11 +566,6 @@ namespace RT2012.Prepro_RT
                                                     {
                                                         lEmetEnergiReseauFourniture = true;
                                                         lListeEnergiReseauFourniture.Add(lGen);
-                                                    }
-                                                    if (lGen is RT_Data_Generateur_Micro_Cogenerateur)
-                                                    {
-                                                        lEmetEnergiMicroCogen = true;
-                                                        lListeEnergiMicroCogen.Add(lGen);
                                                     }
                                                 }
 
@@ -630,17 +608,6 @@ namespace RT2012.Prepro_RT
                                                     }
                                                 }
 
-                                                if (lEmetEnergiMicroCogen)
-                                                {
-                                                    foreach (RT_Data_Generateur_Micro_Cogenerateur lGenMicroCogen in lListeEnergiMicroCogen)
-                                                    {
-                                                        if (lGenMicroCogen.Id_Fou_Gen == E_Id_FouGen_Mod11.ECS ||
-                                                            lGenMicroCogen.Id_Fou_Gen == E_Id_FouGen_Mod11.Chauffage_et_ECS)
-                                                        {
-                                                            fouEnergiChauffRelieReseau = true;
-                                                        }
-                                                    }
-                                                }
 
                                                 // Check de cohérence des températures
                                                 if (lGenerationProj.Theta_Wm_Ecs < 53d && lGenerationProj.Generateur_Collection.Count != 0)

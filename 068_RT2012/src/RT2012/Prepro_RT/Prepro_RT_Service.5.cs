@@ -531,19 +531,21 @@ namespace RT2012.Prepro_RT
                         {
                             l_debit_volumique_somme_souffles_ZN_dep_occ += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Repris).Qv_rep_ZN_dep_occ;
                             l_debit_volumique_somme_souffles_ZN_dep_inocc += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Repris).Qv_rep_ZN_dep_inocc;
-                            l_debit_volumique_somme_souffles_CH_dep_occ += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Repris).Qv_rep_CH_dep_occ;
-                            l_debit_volumique_somme_souffles_CH_dep_inocc += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Repris).Qv_rep_CH_dep_inocc;
+                            l_debit_volumique_somme_souffles_CH_dep_occ += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Repris).Qv_rep_CH_dep;
+                            // The engine holds one heating flow per terminal (the occupied one): no unoccupied heating flow to add.
+                            // l_debit_volumique_somme_souffles_CH_dep_inocc += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Repris).Qv_rep_CH_dep_inocc;
 
                         }
                         else if (l_data_bou_cond is COMETH_Data_Bouche_Conduit_Soufflage)
                         {
                             l_debit_volumique_somme_souffles_ZN_dep_occ += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_ZN_dep_occ;
                             l_debit_volumique_somme_souffles_ZN_dep_inocc += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_ZN_dep_inocc;
-                            l_debit_volumique_somme_souffles_CH_dep_occ += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_CH_dep_occ;
-                            l_debit_volumique_somme_souffles_CH_dep_inocc += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_CH_dep_inocc;
+                            l_debit_volumique_somme_souffles_CH_dep_occ += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_CH_dep;
+                            // The engine holds one heating flow per terminal (the occupied one): no unoccupied heating flow to add.
+                            // l_debit_volumique_somme_souffles_CH_dep_inocc += (l_data_bou_cond as COMETH_Data_Bouche_Conduit_Soufflage).Qv_souf_CH_dep_inocc;
                         }
 
-                        l_data_bou_cond.Is_DAV_Connected = true;
+                        l_data_bou_cond.Is_CTA_Connected = true;
                     }
                 }
             }

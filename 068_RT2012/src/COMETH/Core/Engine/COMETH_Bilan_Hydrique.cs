@@ -104,7 +104,7 @@ namespace COMETH
                     m_Ventilateur_local_Collection.Add(lVL);
             }
             // In these modes the no-emitter routine is used even when the group has cold emitters.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver ||
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculB ||
                 Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1 ||
                 Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Ete ||
                 Climat.Mode.Valeur == E_Mode_de_calcul.CalculD)

@@ -420,7 +420,7 @@ namespace COMETH
             // Starting authorisations per mode: Th_E, Th_DB, Th_C and Th_DC start with heating
             // effective and cooling not. Th_EB, Th_ERef and Th_EC start with neither effective and
             // cooling allowed in prospect. Any other mode throws.
-            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1 || Climat.Mode.Valeur == E_Mode_de_calcul.CalculD)
+            if (Climat.Mode.Valeur == E_Mode_de_calcul.CalculB || Climat.Mode.Valeur == E_Mode_de_calcul.CalculD)
             {
                 m_Aut_Ch_Eff = 1;
                 m_Aut_Fr_Eff = 0;
@@ -2063,6 +2063,10 @@ namespace COMETH
             m_Data_Sortie_Groupe.O_Welec_Cons[jeTic][RT_TypesPosteConsommation.AuxVentilation] = Calcul_Conso_Aux_Ventilation_Groupe();
             m_Data_Sortie_Groupe.O_Welec_Cons[jeTic][RT_TypesPosteConsommation.AuxDistribution] = Calcul_Conso_Aux_Distribution_Groupe();
             m_Data_Sortie_Groupe.O_Eelec_Prod_Coge[jeTic] = m_O_Qprelec;
+            m_Q_Cef_gr.CopyToCep(m_Data_Sortie_Groupe.O_Q_Cep[jeTic]);
+            for (int i = 0; i < m_Data_Sortie_Groupe.O_Welec_Cons[jeTic].Taille; i++)
+                m_Data_Sortie_Groupe.O_Phiint_elec[jeTic] += m_Data_Sortie_Groupe.O_Welec_Cons[jeTic][i];
+            m_Data_Sortie_Groupe.O_Phiint_gaz[jeTic] = m_Data_Sortie_Groupe.O_Q_Cef[jeTic][E_Fonction_Generateur.Chauffage, E_Id_En_Gen.Gaz] + m_Data_Sortie_Groupe.O_Q_Cef[jeTic][E_Fonction_Generateur.Refroidissement, E_Id_En_Gen.Gaz] + m_Data_Sortie_Groupe.O_Q_Cef[jeTic][E_Fonction_Generateur.ECS, E_Id_En_Gen.Gaz];
         }
 
         public double Calcul_Total_Surface_Baies_Verticales_Ouest()

@@ -1004,7 +1004,7 @@ namespace COMETH
 			}
 			// The calculation mode picks the hourly consumption routine once, here. An unknown
 			// mode throws, so DoStep always has a routine to call after Initialize.
-			if (this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Hiver || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1 || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Ete || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD)
+			if (this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculB || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_CE1 || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculE_Ete || this.Climat.Mode.Valeur == E_Mode_de_calcul.CalculD)
 			{
 				this.D_Calcul_Consommations = new COMETH_Projet.Delegate_Calcul_Consommations(this.Calcul_Consommations_B);
 				return;

@@ -277,6 +277,54 @@ namespace RT2012.Entree.Bat
 		[RentaRo_Property(Title = "Détection de présence")]
 		public RT_Oui_Non Detec_Pres { get; set; }
 
+		[XmlIgnore]
+		[RentaRo_Property(Title = "Matrice de gestion automatique de la protection mobile (volets)")]
+		[RentaRo_Matrix]
+		public double[,] M_Rprot1_Auto { get; set; }
+
+		/// <summary>
+		/// Text form of M_Rprot1_Auto for XML (XmlSerializer cannot write two-dimensional arrays).
+		/// </summary>
+		[XmlElement("M_Rprot1_Auto")]
+		[System.ComponentModel.Browsable(false)]
+		public string M_Rprot1_Auto_DTO
+		{
+			get { return new Outils_Data().ConvertDouble2DArrayToString(M_Rprot1_Auto); }
+			set { M_Rprot1_Auto = new Outils_Data().ConvertStringToDouble2DArray(value); }
+		}
+
+		[XmlIgnore]
+		[RentaRo_Property(Title = "Matrice de gestion automatique de la protection mobile (stores vénitiens)")]
+		[RentaRo_Matrix]
+		public double[,] M_Rprot1_Auto_SV { get; set; }
+
+		/// <summary>
+		/// Text form of M_Rprot1_Auto_SV for XML (XmlSerializer cannot write two-dimensional arrays).
+		/// </summary>
+		[XmlElement("M_Rprot1_Auto_SV")]
+		[System.ComponentModel.Browsable(false)]
+		public string M_Rprot1_Auto_SV_DTO
+		{
+			get { return new Outils_Data().ConvertDouble2DArrayToString(M_Rprot1_Auto_SV); }
+			set { M_Rprot1_Auto_SV = new Outils_Data().ConvertStringToDouble2DArray(value); }
+		}
+
+		[DataMember]
+		[RentaRo_Property(Title = "Ensoleillement limite de la gestion automatique", Unit = "W/m²")]
+		public double Eclim_Auto { get; set; }
+
+		[DataMember]
+		[RentaRo_Property(Title = "Vitesse de vent limite de la gestion automatique", Unit = "m/s")]
+		public double Vvent_Lim_Auto { get; set; }
+
+		[DataMember]
+		[RentaRo_Property(Title = "Température opérative limite basse de la gestion automatique", Unit = "°C")]
+		public double Temp_Op_Limb_Auto { get; set; }
+
+		[DataMember]
+		[RentaRo_Property(Title = "Température opérative limite haute de la gestion automatique", Unit = "°C")]
+		public double Temp_Op_Limh_Auto { get; set; }
+
 		[RentaRo_Group("Ouverture")]
 		[DataMember]
 		[RentaRo_Property(Title = "Baie ouvrable")]

@@ -45,6 +45,7 @@ namespace RT2012.Entree.Gen
         private Enums.E_Systeme_Thermodynamique_Ecs m_Sys_Thermo_Ecs;
         private Enums.E_Temperatures_Aval_Air_Eau_Ch m_Theta_Aval_Air_Eau_Ch;
         private Enums.E_Temperatures_Amont_Air_Eau_Ch m_Theta_Amont_Air_Eau_Ch;
+        private Enums.E_Temperatures_Amont_Air_Extrait_Eau_Ch m_Theta_Amont_Air_Extrait_Eau_Ch;
         private Enums.E_Temperatures_Amont_Eau_Glycolee_Eau m_Theta_Amont_Eau_Glycolee_Eau;
         private Enums.E_Temperatures_Aval_Eau_Glycolee_Eau m_Theta_Aval_Eau_Glycolee_Eau;
         private Enums.E_Temperatures_Aval_Eau_De_Nappe_Eau m_Theta_Aval_Eau_De_Nappe_Eau;
@@ -291,6 +292,17 @@ namespace RT2012.Entree.Gen
         {
             get { return m_Theta_Amont_Air_Eau_Ch; }
             set { m_Theta_Amont_Air_Eau_Ch = value; }
+        }
+
+        /// <summary>
+        /// Plage de temperature.
+        /// </summary>
+        [DataMember]
+        [RentaRo_PropertyAttribute(Title = "Valeurs des températures amont pour la machine air extrait/eau en fonctionnement de chauffage", Value = "1")]
+        public Enums.E_Temperatures_Amont_Air_Extrait_Eau_Ch Theta_Amont_Air_Extrait_Eau_Ch
+        {
+            get { return m_Theta_Amont_Air_Extrait_Eau_Ch; }
+            set { m_Theta_Amont_Air_Extrait_Eau_Ch = value; }
         }
 
 

@@ -508,7 +508,7 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
             #endregion "Energie_Importe_Elec_AUX_S"
 
             #region "Energie_Importe_Elec_AUX_V"
-            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_auxv_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.auxiliaire_generation, E_PEBN_EnergieCO2.Electricite);
+            aRT_Data_Sortie_Batiment_C.O_Cef_elec_imp_auxv_annuel = O_Matrice_Croise_Energie_Imp.getMatrice(RT_TypesPosteConsommation.AuxDistribution, E_PEBN_EnergieCO2.Electricite);
             #endregion "Energie_Importe_Elec_AUX_V"
 
             #region "Energie_Importe_Elec_AUE"

@@ -337,7 +337,7 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
         internal override Double CalculExport()
         {
             O_E_ef_exp_annuel = O_Prod_elec_annuel - O_E_ef_elec_AC_annuel;
-            if (I_TypeCombustibleBois == RT2012.Extensions.Enums.RT_TypesCombustiblesBois.Fuel)
+            if (I_TypeCombustibleBois == RT2012.Extensions.Enums.RT_TypesCombustiblesBois.sansObjet)
                 O_E_ef_exp_Energie_Non_Renouvelable_annuel = O_E_ef_exp_annuel;
             else
                 O_E_ef_exp_Energie_Renouvelable_annuel = O_E_ef_exp_annuel;
@@ -347,7 +347,7 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
         {
             // Self-consumption from a fuel generator counts as non-renewable, so its renewable
             // share is 0.
-            if (I_TypeCombustibleBois == RT2012.Extensions.Enums.RT_TypesCombustiblesBois.Fuel)
+            if (I_TypeCombustibleBois == RT2012.Extensions.Enums.RT_TypesCombustiblesBois.sansObjet)
                 return 0;
             else
                 return this.O_E_ef_elec_AC_annuel;
@@ -369,7 +369,7 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
             {
                 switch (I_TypeCombustibleBois)
                 {
-                    case RT2012.Extensions.Enums.RT_TypesCombustiblesBois.Fuel:
+                    case RT2012.Extensions.Enums.RT_TypesCombustiblesBois.sansObjet:
                         {
                             double tot = I_Matrice_Croise_Energie_EF_Bat.Matrice[0, 0];
                             // Skipped when the building total is not positive, which avoids
@@ -379,15 +379,18 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
                             if (tot > 0) z.O_Matrice_Croise_Energie_Imp.Matrice[2, 0] -= lCef_Comb_ecs_Prod_Exp_Coge / z.I_ShonRT * (z.I_Matrice_Croise_Energie_EF.Matrice[2, 0] / tot);
                         }
                         break;
-                    case RT2012.Extensions.Enums.RT_TypesCombustiblesBois.Gaz:
-                        {
-                            double tot = I_Matrice_Croise_Energie_EF_Bat.Matrice[0, 3];
-                            if (tot > 0) z.O_Matrice_Croise_Energie_Imp.Matrice[0, 3] -= lCef_Comb_ch_Prod_Exp_Coge / z.I_ShonRT * (z.I_Matrice_Croise_Energie_EF.Matrice[0, 3] / tot);
-                            tot = I_Matrice_Croise_Energie_EF_Bat.Matrice[2, 3];
-                            if (tot > 0) z.O_Matrice_Croise_Energie_Imp.Matrice[2, 3] -= lCef_Comb_ecs_Prod_Exp_Coge / z.I_ShonRT * (z.I_Matrice_Croise_Energie_EF.Matrice[2, 3] / tot);
-                        }
-                        break;
-                    case RT2012.Extensions.Enums.RT_TypesCombustiblesBois.Bois:
+                    // RT2012's generator fuel type (RT_TypesCombustiblesBois) has no gas or electricity member; case kept as a comment:
+                    // case RT2012.Extensions.Enums.RT_TypesCombustiblesBois.Gaz:
+                    //     {
+                    //         double tot = I_Matrice_Croise_Energie_EF_Bat.Matrice[0, 3];
+                    //         if (tot > 0) z.O_Matrice_Croise_Energie_Imp.Matrice[0, 3] -= lCef_Comb_ch_Prod_Exp_Coge / z.I_ShonRT * (z.I_Matrice_Croise_Energie_EF.Matrice[0, 3] / tot);
+                    //         tot = I_Matrice_Croise_Energie_EF_Bat.Matrice[2, 3];
+                    //         if (tot > 0) z.O_Matrice_Croise_Energie_Imp.Matrice[2, 3] -= lCef_Comb_ecs_Prod_Exp_Coge / z.I_ShonRT * (z.I_Matrice_Croise_Energie_EF.Matrice[2, 3] / tot);
+                    //     }
+                    //     break;
+                    case RT2012.Extensions.Enums.RT_TypesCombustiblesBois.BoisGranules:
+                    case RT2012.Extensions.Enums.RT_TypesCombustiblesBois.BoisBuches:
+                    case RT2012.Extensions.Enums.RT_TypesCombustiblesBois.BoisPlaquettes:
                         {
                             double tot = I_Matrice_Croise_Energie_EF_Bat.Matrice[0, 4];
                             if (tot > 0) z.O_Matrice_Croise_Energie_Imp.Matrice[0, 4] -= lCef_Comb_ch_Prod_Exp_Coge / z.I_ShonRT * (z.I_Matrice_Croise_Energie_EF.Matrice[0, 4] / tot);
@@ -395,14 +398,15 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
                             if (tot > 0) z.O_Matrice_Croise_Energie_Imp.Matrice[2, 4] -= lCef_Comb_ecs_Prod_Exp_Coge / z.I_ShonRT * (z.I_Matrice_Croise_Energie_EF.Matrice[2, 4] / tot);
                         }
                         break;
-                    case RT2012.Extensions.Enums.RT_TypesCombustiblesBois.Electricité:
-                        {
-                            double tot = I_Matrice_Croise_Energie_EF_Bat.Matrice[0, 5];
-                            if (tot > 0) z.O_Matrice_Croise_Energie_Imp.Matrice[0, 5] -= lCef_Comb_ch_Prod_Exp_Coge / z.I_ShonRT * (z.I_Matrice_Croise_Energie_EF.Matrice[0, 5] / tot);
-                            tot = I_Matrice_Croise_Energie_EF_Bat.Matrice[2, 5];
-                            if (tot > 0) z.O_Matrice_Croise_Energie_Imp.Matrice[2, 5] -= lCef_Comb_ecs_Prod_Exp_Coge / z.I_ShonRT * (z.I_Matrice_Croise_Energie_EF.Matrice[2, 5] / tot);
-                        }
-                        break;
+                    // RT2012's generator fuel type (RT_TypesCombustiblesBois) has no gas or electricity member; case kept as a comment:
+                    // case RT2012.Extensions.Enums.RT_TypesCombustiblesBois.Electricité:
+                    //     {
+                    //         double tot = I_Matrice_Croise_Energie_EF_Bat.Matrice[0, 5];
+                    //         if (tot > 0) z.O_Matrice_Croise_Energie_Imp.Matrice[0, 5] -= lCef_Comb_ch_Prod_Exp_Coge / z.I_ShonRT * (z.I_Matrice_Croise_Energie_EF.Matrice[0, 5] / tot);
+                    //         tot = I_Matrice_Croise_Energie_EF_Bat.Matrice[2, 5];
+                    //         if (tot > 0) z.O_Matrice_Croise_Energie_Imp.Matrice[2, 5] -= lCef_Comb_ecs_Prod_Exp_Coge / z.I_ShonRT * (z.I_Matrice_Croise_Energie_EF.Matrice[2, 5] / tot);
+                    //     }
+                    //     break;
                     // Any other fuel type leaves the zones unchanged.
                     default:
                         break;
