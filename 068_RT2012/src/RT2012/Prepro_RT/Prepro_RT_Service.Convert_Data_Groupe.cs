@@ -289,7 +289,7 @@ namespace RT2012.Prepro_RT
                 // In these modes the declared emitters are converted; in the other listed modes a
                 // single default hot and cold emitter is built from null instead, whatever the
                 // group declares. Either way nothing is added when the collection is null.
-                if ((lMode_Calcul == E_Mode_de_calcul.CalculC) || (lMode_Calcul == E_Mode_de_calcul.CalculD_CE1) || (lMode_Calcul == E_Mode_de_calcul.CalculD))
+                if ((lMode_Calcul == E_Mode_de_calcul.CalculC) || (lMode_Calcul == E_Mode_de_calcul.CalculD_CE1) || (lMode_Calcul == E_Mode_de_calcul.CalculE_Hiver))
                 {
                     foreach (RT_Data_Emetteur lRT_Data_Emetteur in a_RT_Data_Groupe.Emetteur_Collection)
                     {
@@ -316,7 +316,7 @@ namespace RT2012.Prepro_RT
                         }
                     }
                 }
-                else if ((lMode_Calcul == E_Mode_de_calcul.CalculB) || (lMode_Calcul == E_Mode_de_calcul.CalculE_Hiver)
+                else if ((lMode_Calcul == E_Mode_de_calcul.CalculB) || (lMode_Calcul == E_Mode_de_calcul.CalculD)
                     || (lMode_Calcul == E_Mode_de_calcul.CalculE_Ete) || (lMode_Calcul == E_Mode_de_calcul.CalculE_CE1))
                 {
                     COMETH_Data_Emetteur_Chaud lCOMETH_Data_Emetteur_Chaud = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(
@@ -337,7 +337,7 @@ namespace RT2012.Prepro_RT
             // Each emitter's hot and cold flags must match whether a group distribution is
             // attached, in both directions. Unlike the conversion above, this loop does not check
             // for a null collection.
-            if ((lMode_Calcul == E_Mode_de_calcul.CalculC) || (lMode_Calcul == E_Mode_de_calcul.CalculD_CE1) || (lMode_Calcul == E_Mode_de_calcul.CalculD))
+            if ((lMode_Calcul == E_Mode_de_calcul.CalculC) || (lMode_Calcul == E_Mode_de_calcul.CalculD_CE1) || (lMode_Calcul == E_Mode_de_calcul.CalculE_Hiver))
             {
                 foreach (RT_Data_Emetteur lRT_Data_Emetteur in a_RT_Data_Groupe.Emetteur_Collection)
                 {
@@ -404,7 +404,7 @@ namespace RT2012.Prepro_RT
             // finished.
             if ((lMode_Calcul == E_Mode_de_calcul.CalculC) ||
                 (lMode_Calcul == E_Mode_de_calcul.CalculD_CE1) || 
-                (lMode_Calcul == E_Mode_de_calcul.CalculD))
+                (lMode_Calcul == E_Mode_de_calcul.CalculE_Hiver))
             {
                 if (a_RT_Data_Groupe.Emetteur_ECS_Collection.Count > 0)
                 {

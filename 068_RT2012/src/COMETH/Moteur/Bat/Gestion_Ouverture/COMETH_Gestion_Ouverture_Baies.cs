@@ -146,11 +146,11 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
             {
                 return m_Saison;
             }
-            // Intersaison is calculated with winter thresholds, but the real season is kept so
-            // automatic control can still apply the cooling exception in mid-season.
+            // Heating with cooling is read from the heating thresholds (the tables hold 3 seasons), but the
+            // real season is kept so automatic control can still apply the cooling exception.
             set
             {
-                if (value == E_Saison.Chauffage_Sans_Refroidissement)
+                if (value == E_Saison.Chauffage_Avec_Refroidissement)
                     m_Saison = E_Saison.Chauffage_Sans_Refroidissement;
                 else
                     m_Saison = value;

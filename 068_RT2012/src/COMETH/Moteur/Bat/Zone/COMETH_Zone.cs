@@ -277,6 +277,10 @@ namespace COMETH.Moteur.Bat.Zone
 
                     Hall.Init_Echange_Air_Capacity(transmittanceCapiSize, capaciteThermiqueCapiSize);
                 }
+                // Hourly air-exchange outputs, one row per exchange slot, for real groups only.
+                if (!m_Groupe_Collection[tmp].Is_Hall_Virtuel)
+                    m_Groupe_Collection[tmp].Data_Sortie_Groupe.SetAirEchangeDim(m_Groupe_Collection[tmp].Echange_Air_Souffle.Capacity,
+                                                                                 m_Groupe_Collection[tmp].Echange_Air_Repris.Capacity, Cadenceur.Duree_Simul.Valeur);
             }
 
             // Load_Data_Ventil receives the whole zone, so it must run after the groups, the hall

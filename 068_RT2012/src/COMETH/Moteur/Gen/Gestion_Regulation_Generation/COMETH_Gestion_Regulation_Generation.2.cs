@@ -30,9 +30,10 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         {
             while (lEnum_Dist_CTA_Chaud.MoveNext())
             {
-                COMETH_Data_Sortie_Distribution_Groupe lData_Sortie_Distribution_Groupe = null;
-                COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe lData_Sortie_Gestion_Regulation_Distribution_Intergroupe = null;
-                COMETH_Data_Sortie_Distribution_Intergroupe lData_Sortie_Distribution_Intergroupe = null;
+                COMETH_Data_Sortie_Distribution_Groupe lData_Sortie_Distribution_Groupe = new COMETH_Data_Sortie_Distribution_Groupe();
+                COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe lData_Sortie_Gestion_Regulation_Distribution_Intergroupe = new COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe();
+                COMETH_Data_Sortie_Distribution_Intergroupe lData_Sortie_Distribution_Intergroupe = new COMETH_Data_Sortie_Distribution_Intergroupe();
+                lData_Sortie_Distribution_Intergroupe.Data_Sortie_Gestion_Regulation_Distribution_Intergroupe = lData_Sortie_Gestion_Regulation_Distribution_Intergroupe;
                 List<int> lGr_list_sommeillants = new List<int>();
                 foreach (IMoteur_Distribution_Intergroupe_Chaud dis_cot in m_Dist_Primaire_Chaud_Collection)
                     lGr_list_sommeillants.Add(dis_cot.Index);
@@ -76,8 +77,9 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         {
             while (lEnum_Dist_Primaire_Froid.MoveNext())
             {
-                COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe lData_Sortie_Gestion_Regulation_Distribution_Intergroupe = null;
-                COMETH_Data_Sortie_Distribution_Intergroupe lData_Sortie_Distribution_Intergroupe = null;
+                COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe lData_Sortie_Gestion_Regulation_Distribution_Intergroupe = new COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe();
+                COMETH_Data_Sortie_Distribution_Intergroupe lData_Sortie_Distribution_Intergroupe = new COMETH_Data_Sortie_Distribution_Intergroupe();
+                lData_Sortie_Distribution_Intergroupe.Data_Sortie_Gestion_Regulation_Distribution_Intergroupe = lData_Sortie_Gestion_Regulation_Distribution_Intergroupe;
                 COMETH_Distribution_Intergroupe_Froid lDist_Primaire_Froid = new COMETH_Distribution_Intergroupe_Froid(lEnum_Dist_Primaire_Froid.Current as COMETH_Data_Distribution_Intergroupe_Froid, lData_Sortie_Distribution_Intergroupe);
                 // The regulation object is attached and Transfert_Data is called with the same
                 // input before the network is added to the collection.
@@ -97,8 +99,9 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         {
             while (lEnum_Dist_Primaire_Chaud.MoveNext())
             {
-                COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe lData_Sortie_Gestion_Regulation_Distribution_Intergroupe = null;
-                COMETH_Data_Sortie_Distribution_Intergroupe lData_Sortie_Distribution_Intergroupe = null;
+                COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe lData_Sortie_Gestion_Regulation_Distribution_Intergroupe = new COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe();
+                COMETH_Data_Sortie_Distribution_Intergroupe lData_Sortie_Distribution_Intergroupe = new COMETH_Data_Sortie_Distribution_Intergroupe();
+                lData_Sortie_Distribution_Intergroupe.Data_Sortie_Gestion_Regulation_Distribution_Intergroupe = lData_Sortie_Gestion_Regulation_Distribution_Intergroupe;
                 if (lEnum_Dist_Primaire_Chaud.Current is COMETH_Data_Distribution_Intergroupe_Chaud)
                 {
                     RT2012.Extensions.Distribution_Intergroupe_Chaud.IMoteur_Distribution_Intergroupe_Chaud lDist_Primaire_Chaud =
@@ -153,7 +156,8 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
         {
             while (lEnum_Dist_Primaire_ECS.MoveNext())
             {
-                COMETH_Data_Sortie_Distribution_Intergroupe lData_Sortie_Distribution_Intergroupe = null;
+                COMETH_Data_Sortie_Distribution_Intergroupe lData_Sortie_Distribution_Intergroupe = new COMETH_Data_Sortie_Distribution_Intergroupe();
+                lData_Sortie_Distribution_Intergroupe.Data_Sortie_Gestion_Regulation_Distribution_Intergroupe = new COMETH_Data_Sortie_Gestion_Regulation_Distribution_Intergroupe();
                 if (lEnum_Dist_Primaire_ECS.Current is COMETH_Data_Distribution_Intergroupe_ECS)
                 {
                     COMETH_Distribution_Intergroupe_ECS lDist_Primaire_ECS = new COMETH_Distribution_Intergroupe_ECS(
