@@ -7,12 +7,14 @@
 using System;
 using System.Collections.Generic;
 using System.ComponentModel.Composition.Hosting;
+using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Runtime.Remoting.Messaging;
 using System.Runtime.Remoting.Proxies;
 using System.Xml;
+using System.Xml.Linq;
 using System.Xml.Serialization;
 using RT2012.Extensions;
 using RT2012.Extensions.Production_Stockage;
@@ -31,6 +33,40 @@ namespace RT2012.Plugins.Tests
             DirectoryInfo root = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory);
             while (!Directory.Exists(Path.Combine(root.FullName, "084_RunRT2012"))) root = root.Parent;
             return Path.Combine(root.FullName, "084_RunRT2012", "src", "bin", configuration, "Extensions");
+        }
+
+        /// <summary>
+        /// Runs RunRT2012.exe as its user does, from its own folder (the Extensions folder of the
+        /// plug-ins beside it), on one of its example projects, <paramref name="exemple"/> relative
+        /// to Exemples, and returns the output it writes; a run that writes none fails with the
+        /// text of the RT2012.err it leaves in its folder.
+        /// </summary>
+        public static XDocument Calcule(string exemple)
+        {
+            string dossier = Path.GetDirectoryName(ExtensionsFolder());
+            string programme = Path.Combine(dossier, "RunRT2012.exe");
+            string sortie = Path.Combine(Path.GetTempPath(), "RunRT2012_" + Guid.NewGuid().ToString("N") + ".xml");
+            try
+            {
+                string entree = Path.Combine(dossier, "Exemples", exemple);
+                bool mono = Type.GetType("Mono.Runtime") != null;
+                ProcessStartInfo start = new ProcessStartInfo(mono ? "mono" : programme,
+                    (mono ? "\"" + programme + "\" " : "") + "\"" + entree + "\" \"" + sortie + "\"")
+                { WorkingDirectory = dossier, UseShellExecute = false };
+                start.EnvironmentVariables["MONO_IOMAP"] = "all";
+                using (Process run = Process.Start(start))
+                {
+                    if (!run.WaitForExit(15 * 60 * 1000)) { run.Kill(); throw new TimeoutException("RunRT2012 " + exemple); }
+                }
+                string erreur = Path.Combine(dossier, "RT2012.err");
+                if (!File.Exists(sortie))
+                    throw new InvalidOperationException(File.Exists(erreur) ? File.ReadAllText(erreur) : "RunRT2012 wrote no output for " + exemple);
+                return XDocument.Load(sortie);
+            }
+            finally
+            {
+                File.Delete(sortie);
+            }
         }
 
         /// <summary>

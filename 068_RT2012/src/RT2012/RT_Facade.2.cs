@@ -486,6 +486,7 @@ namespace RT2012
                 // Entree.xml is written from the same project, so both files reflect the same
                 // state.
                 string hash_json = CryptoTool.HashRT.Run(lEntree_Eltree, lSortie_Eltree);
+                _SortieProjet.HashKey = hash_json;
                 _SortieProjet.Write_XMLFile(mDirectoryOutpuPath, hash_json, "Sortie.xml");
             }
             

@@ -203,10 +203,10 @@ namespace RT2012.Prepro_RT
                             }
                             vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Add(new Prepro_Ballon_Service().Create_Assemblage_Ballon_Base_AS_Instantane(lIRT_Data_Ballon as RT_Data_Production_Stockage, aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite));
                             break;
-                        case RT_Type_Ballon.Base_plus_appoint_dans_stockage_separe:
+                        case RT_Type_Ballon.Base_plus_appoint_integre:
                             vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Add(new Prepro_Ballon_Service().Create_Assemblage_Ballon_Base_et_Appoint(lIRT_Data_Ballon as RT_Data_Production_Stockage, aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite));
                             break;
-                        case RT_Type_Ballon.Base_plus_appoint_integre:
+                        case RT_Type_Ballon.Base_plus_appoint_dans_stockage_separe:
                             vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Add(new Prepro_Ballon_Service().Create_Assemblage_Ballon_AS_Ballon(lIRT_Data_Ballon as RT_Data_Production_Stockage, aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite));
                             break;
                         case RT_Type_Ballon.SSC_avec_appoint_chauffage_par_systeme_independant:
