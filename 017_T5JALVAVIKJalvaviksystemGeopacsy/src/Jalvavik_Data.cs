@@ -18,7 +18,7 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
     [Export(typeof(IData_Production_Stockage_Extension))]
     [XmlRoot("T5_JALVAVIK_Jalvaviksystem_Geopacsystem")]
 
-    public class Jalvavik_Data : IData_Production_Stockage_Extension
+    public class Jalvavik_Data : IData_Production_Stockage_Extension, NORBEMEX_Data_Assemblage_Ballon
     {
         /// <summary>
         /// The XmlEnum values are what get written to XML, not the member names, so reordering or

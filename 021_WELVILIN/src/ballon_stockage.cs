@@ -248,12 +248,12 @@ namespace WELVILIN
             }
             else if (Valeur_Certifiee_Justifiee_Defaut == E_Valeur_Certifiee_Justifiee_Def_Ballon.Valeur_Par_Defaut_Ballon)
             {
-                // Default loss coefficient grows with volume to the power 0.55. Example: V_tot =
-                // 0.2 gives UA40 ≈ 0.189 × 0.413 ≈ 0.078, U ≈ 1000 × 0.078 / 9 ≈ 8.7, UA_s ≈ 24 ×
-                // 8.7 × 0.2 ≈ 41.7. The V_tot factors cancel, so UA_s = 24000 × UA40 / 45.
+                // Default loss coefficient grows with volume to the power 0.55 (the engine's
+                // default, 0.189 × V^0.55 / 1.08 W/K). Example: V_tot = 200 l gives UA40 ≈ 3.48,
+                // U ≈ 1000 × 3.48 / 9000 ≈ 0.387, UA_s ≈ 0.387 × 200 / 24 ≈ 3.2 W/K.
                 double UA40 = 0.189 * Math.Pow(V_tot, 0.55);
                 double U = 1000 * UA40 / (45 * V_tot);
-                UA_s = 24 * U * V_tot;
+                UA_s = U * V_tot / 24;
             }
 
 

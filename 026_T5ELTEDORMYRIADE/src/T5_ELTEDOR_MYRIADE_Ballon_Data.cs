@@ -18,7 +18,7 @@ namespace T5_ELTEDOR_MYRIADE
     /// </summary>
     [Export(typeof(IData_Production_Stockage_Extension))]
     [XmlRoot("T5_ELTEDOR_MYRIADE_Ballon")]
-    public class T5_ELTEDOR_MYRIADE_Ballon_Data : IData_Production_Stockage_Extension
+    public class T5_ELTEDOR_MYRIADE_Ballon_Data : IData_Production_Stockage_Extension, NORBEMEX_Data_Assemblage_Ballon
     {
         /// <summary>
         /// The constructor builds every backing object up front because the pass-through setters

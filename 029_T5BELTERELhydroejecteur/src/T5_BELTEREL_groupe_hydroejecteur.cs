@@ -199,9 +199,9 @@ namespace T5_BELTEREL_hydroejecteur
                 double Min1 = Math.Max(0, r1);
                 double Min2 = Math.Max(0, r2);
 
-                // If r1 is zero or negative, the result is r2 clamped at 0.
+                // If r1 is zero or negative, the result is r2 clamped at 0; if only r2 is, r1.
                 if (Min1 == 0) return Min2; 
-                if (Min1 != 0 && Min2 == 0) return Min2;
+                if (Min1 != 0 && Min2 == 0) return Min1;
                 else
                 return Math.Min(Min1,Min2);
             }

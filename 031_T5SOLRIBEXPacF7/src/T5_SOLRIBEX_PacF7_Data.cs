@@ -15,7 +15,7 @@ namespace T5_SOLRIBEX_PacF7
     [XmlRoot("T5_SOLRIBEX_PacF7")]
 
     [Export(typeof(IData_Generateur_Instantane_Extension))]
-    public class T5_SOLRIBEX_PacF7_Data : IData_Generateur_Instantane_Extension
+    public class T5_SOLRIBEX_PacF7_Data : IData_Generateur_Instantane_Extension, IData_Generateur_Thermodynamique, IData_Service_ECS
     {
         #region Constructeur
 

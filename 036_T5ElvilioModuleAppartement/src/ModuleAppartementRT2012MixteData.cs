@@ -26,7 +26,7 @@ namespace T5_Elvilio_ModuleAppartement
     /// </summary>
     [Export(typeof(IData_Distribution_Intergroupe_Mixte_Extension))]
     [XmlRoot("T5_Elvilio_ModuleAppartement_Mixte")]
-    public class ModuleAppartementRT2012MixteData : IData_Distribution_Intergroupe_Mixte_Extension
+    public class ModuleAppartementRT2012MixteData : IData_Distribution_Intergroupe_Mixte_Extension, NORBEMEX_Data_Distribution_Intergroupe_Chaud, NORBEMEX_Data_Distribution_Intergroupe_ECS
     {
         #region Enumérations
         /// <summary>

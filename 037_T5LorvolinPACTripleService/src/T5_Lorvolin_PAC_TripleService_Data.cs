@@ -19,7 +19,7 @@ namespace T5_Lorvolin_PAC_TripleService
     /// </summary>
     [Export(typeof(RT2012.Extensions.IData_Source_Ballon_Base_Extension))]
     [XmlRoot("T5_Lorvolin_PAC_TripleService")]
-    public class T5_Lorvolin_PAC_TripleService_Data : Data_Object_Base, IData_Source_Ballon_Base_Extension, NORBEMEX_Data_Generateur
+    public class T5_Lorvolin_PAC_TripleService_Data : Data_Object_Base, IData_Source_Ballon_Base_Extension, NORBEMEX_Data_Generateur, IData_Generateur_Thermodynamique, IData_Service_Chauffage, IData_Service_ECS, IData_Service_Refroidissement
     {
 
         public T5_Lorvolin_PAC_TripleService_Data()

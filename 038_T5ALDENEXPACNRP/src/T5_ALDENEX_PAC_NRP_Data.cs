@@ -14,7 +14,7 @@ namespace T5_ALDENEX_PAC_NRP
     /// plug-in or the loading of saved files.
     /// </summary>
     [Export(typeof(IData_Source_Ballon_Base_Extension)), XmlRoot("T5_ALDENEX_PAC_NRP")]
-    public class T5_ALDENEX_PAC_NRP_Data : Data_Object_Base, IData_Generateur_Thermodynamique, IRT_Data_Generateur, IData_Source_Ballon_Base_Extension, NORBEMEX_Data_Generateur
+    public class T5_ALDENEX_PAC_NRP_Data : Data_Object_Base, IData_Generateur_Thermodynamique, IRT_Data_Generateur, IData_Source_Ballon_Base_Extension, NORBEMEX_Data_Generateur, IData_Service_Chauffage, IData_Service_ECS, IData_Service_Refroidissement
     {
         // Générateur ECS
         private Gen_T5_ALDENEX_PAC_NRP_Ecs _GenerateurEcs = new Gen_T5_ALDENEX_PAC_NRP_Ecs();

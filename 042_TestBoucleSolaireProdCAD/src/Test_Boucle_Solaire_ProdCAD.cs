@@ -15,7 +15,7 @@ namespace Test_Boucle_Solaire_ProdCAD
     /// L'attribut Export doit être défini sur le contrat RT2012.Extensions.IData_Boucle_Solaire_ProdCAD_Extension
     /// </remarks>
     [Export(typeof(IData_Boucle_Solaire_ProdCAD_Extension)), XmlRoot("Test_Boucle_Solaire_ProdCAD")]
-    public class Test_Boucle_Solaire_ProdCAD_Data : Data_Object_Base, IData_Boucle_Solaire_ProdCAD_Extension, NORBEMEX_Data_Boucle_Solaire, IRT_Data_Boucle_Solaire
+    public class Test_Boucle_Solaire_ProdCAD_Data : Data_Object_Base, IData_Boucle_Solaire_ProdCAD_Extension, IData_Boucle_Solaire
     {
         /// <summary>
         /// Defaults to 1 until the engine sets Rdim, so a never-set value still gives one unit.
@@ -216,9 +216,10 @@ namespace Test_Boucle_Solaire_ProdCAD
         public double Pn_Gen_Ecs { get { return 0; } }
 
         /// <summary>
-        /// Returns null rather than an empty object, so callers must handle null.
+        /// An empty consumption: the sample uses no energy (the engine adds it to the PCAD's
+        /// consumption each hour).
         /// </summary>
-        public RT_Consommations_Energies Q_Cef_Ecs { get { return null; } }
+        public RT_Consommations_Energies Q_Cef_Ecs { get; } = new RT_Consommations_Energies();
 
         /// <summary>
         /// Parameters are ignored. The call only logs and reports zero delivered energy.

@@ -557,9 +557,21 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv
             Calcul_Conso_Bouches();          
         }
 
+        /// <summary>
+        /// Each hour before Run: the terminals' volume and mass flows, which Run sums.
+        /// </summary>
         public void Init()
         {
-            
+            foreach (IMoteur_Ventil_Specifique_Repris current_Ventil in m_Ventil_Specifique_Repris_Collection)
+            {
+                current_Ventil.Calcul_Debits_Volumiques();
+                current_Ventil.Calcul_Massique_Specifique();
+            }
+            foreach (IMoteur_Ventil_Specifique_Souffle current_Ventil in m_Ventil_Specifique_Soufflage_Collection)
+            {
+                current_Ventil.Calcul_Debits_Volumiques();
+                current_Ventil.Calcul_Massique_Specifique();
+            }
         }
 
 

@@ -78,7 +78,7 @@ namespace T5_BRINETIX_Generateur_Echangeur_Geocooling
     /// </summary>
     [XmlRoot("T5_BRINETIX_Gen_Echangeur_Geocooling")]
     [Export(typeof(IData_Generateur_Instantane_Extension))]
-    public class T5_BRINETIX_Generateur_Echangeur_Geocooling_Data : Data_Object_Base, IData_Generateur_Instantane_Extension, IData_Generateur_Thermodynamique
+    public class T5_BRINETIX_Generateur_Echangeur_Geocooling_Data : Data_Object_Base, IData_Generateur_Instantane_Extension, IData_Generateur_Thermodynamique, IData_Service_Refroidissement
     {
         #region Constructeur
         public T5_BRINETIX_Generateur_Echangeur_Geocooling_Data()

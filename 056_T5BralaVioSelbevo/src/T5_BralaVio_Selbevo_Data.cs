@@ -15,7 +15,7 @@ namespace T5_BralaVio_Selbevo
     /// </summary>
     [XmlRoot("T5_BralaVio_Selbevo")]
     [Export(typeof(IData_Production_Stockage_Extension))]
-    public class T5_BralaVio_Selbevo_Data : IData_Production_Stockage_Extension, NORBEMEX_Data_Generateur
+    public class T5_BralaVio_Selbevo_Data : IData_Production_Stockage_Extension, NORBEMEX_Data_Assemblage_Ballon
     {
         #region class data (déclaration)
         /// <summary>

@@ -16,7 +16,7 @@ namespace T5_Obdelio_Ballon_Tampon
 	/// </summary>
 	[XmlRootAttribute("T5_Obdelio_Ballon_Tampon")]
 	[Export(typeof(IData_Production_Stockage_Extension))]
-	public class T5_Obdelio_Ballon_Tampon_Data : Data_Object_Base, IData_Production_Stockage_Extension
+	public class T5_Obdelio_Ballon_Tampon_Data : Data_Object_Base, IData_Production_Stockage_Extension, NORBEMEX_Data_Assemblage_Ballon, IData_Service_Chauffage, IData_Service_ECS
 	{
 		/// <summary>
 		/// Fixed sizing and zone layout. In a 4-zone tank the base is regulated from and feeds zone

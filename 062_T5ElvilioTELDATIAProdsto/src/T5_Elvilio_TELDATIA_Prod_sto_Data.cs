@@ -16,7 +16,7 @@ namespace T5_Elvilio_TELDATIA_Prod_sto
     /// </summary>
     [XmlRoot("T5_Elvilio_TELDATIA_Prod_sto")]
     [Export(typeof(IData_Production_Stockage_Extension))]
-    public class T5_Elvilio_TELDATIA_Prod_sto_Data : IData_Production_Stockage_Extension
+    public class T5_Elvilio_TELDATIA_Prod_sto_Data : IData_Production_Stockage_Extension, NORBEMEX_Data_Assemblage_Ballon
     {
         /// <summary>
         /// Serialized as "0"/"1" by XmlEnum, so renaming members is safe but changing the XmlEnum

@@ -20,7 +20,7 @@ namespace ValreRex
     /// </summary>
     [Export(typeof(IData_Source_Ballon_Base_Extension))]
     [XmlRoot("ValreRex")]
-    public  class ValreRex_Data : Data_Object_Base, IData_Source_Ballon_Base_Extension
+    public  class ValreRex_Data : Data_Object_Base, IData_Source_Ballon_Base_Extension, IData_Generateur_Thermodynamique, IData_Service_Chauffage, IData_Service_ECS
     {
         #region Constructeurs et destructeurs
 
@@ -584,6 +584,7 @@ namespace ValreRex
         /// <returns></returns>
         protected string ConvertDouble2DArrayToString(double[,] anArray)
         {
+            if (anArray == null) return null;
             StringBuilder anSb = new StringBuilder();
             // GetUpperBound is inclusive, hence the <= in both loops.
             for (int i = 0; i <= anArray.GetUpperBound(0); i++)

@@ -14,7 +14,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
     /// </summary>
     [XmlRoot("T5_BralaVio_Comfort_E_PLUS_XL")]
     [Export(typeof(IData_Production_Stockage_Extension))]
-    public class T5_BralaVio_Comfort_E_PLUS_XL_Data : IData_Production_Stockage_Extension
+    public class T5_BralaVio_Comfort_E_PLUS_XL_Data : IData_Production_Stockage_Extension, NORBEMEX_Data_Assemblage_Ballon
     {
         /// <summary>
         /// Type de gestion de l'appoint

@@ -16,7 +16,7 @@ namespace T5_Eaux_grises
     /// </summary>
     [XmlRoot("T5_BELDAVIO_PACF7_Ballon_stockage")]
     [Export(typeof(RT2012.Extensions.Production_Stockage.IData_Production_Stockage_Extension))]
-    public class T5_BELDAVIO_PACF7_Ballon_stockage_Data : IData_Production_Stockage_Extension
+    public class T5_BELDAVIO_PACF7_Ballon_stockage_Data : IData_Production_Stockage_Extension, NORBEMEX_Data_Assemblage_Ballon
     {
         /// <summary>
         /// Each tank data object owns its own regulation state, so calculation state is not shared

@@ -16,7 +16,7 @@ namespace T5_Eaux_grises
 
     [XmlRoot("T5_Generateur_Thermodynamique_Elec_Eaux_grises")]
     [Export(typeof(RT2012.Extensions.IData_Source_Ballon_Base_Extension))]
-    public class T5_Generateur_Thermodynamique_Elec_Eaux_grises_Data: IData_Source_Ballon_Base_Extension, NORBEMEX_Data_Generateur
+    public class T5_Generateur_Thermodynamique_Elec_Eaux_grises_Data: IData_Source_Ballon_Base_Extension, NORBEMEX_Data_Generateur, IData_Generateur_Thermodynamique
     {
         /// <summary>Getter/setter sur le nom.</summary>
         [RentaRo.RentaRo_Property(Title = "Nom de l'objet", Unit = "-", Min = "0", Max = "+infini")]
@@ -36,10 +36,10 @@ namespace T5_Eaux_grises
         [RentaRo.RentaRo_Property(Title = "Priorité ECS", Unit = "-", Min = "1", Max = "+infini")]
         public int Idpriorite_Ecs { get; set; }
         
-        /// <summary>Identifie le fluide en amont comme étant de l'air.</summary>
+        /// <summary>Identifie le fluide en amont comme étant de l'eau (le ballon de récupération des eaux grises).</summary>
         [XmlIgnore]
         [RentaRo.RentaRo_Property(Title = "Type de fluide amont")]
-        public RT_Id_Fl_Amont Id_Fl_Amont => RT_Id_Fl_Amont.Air;
+        public RT_Id_Fl_Amont Id_Fl_Amont => RT_Id_Fl_Amont.Eau;
         /// <summary>Getter/setter sur l'Identifiant de la ressource EnR externe, pour le type de générateur correspondant</summary>
         [RentaRo.RentaRo_Link(Title = "Identifiant de la source amont", Link = "projet/generation/source_amont")]
         public int Id_Source_Amont { get; set; }

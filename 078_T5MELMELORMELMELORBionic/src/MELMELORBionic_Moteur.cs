@@ -32,6 +32,10 @@ namespace T5_MELMELOR_MELMELORBionic
             Id_En_Gen = RT_Types_Energies.Electricite;
             Initialise_Ballon_Stockage();
             Initialise_PAC();
+            // The generation shares its requests by nominal power (W): both pumps at their pivot.
+            Pn_Gen_Ch = _Data.Rdim_PAC_Eau_Eau * TableauPerformance_PAC_Eau_Eau[Ind_pivot_lign, Ind_pivot_coll] * TableauPabs_PAC_Eau_Eau[Ind_pivot_lign, Ind_pivot_coll]
+                + _Data.Rdim_PAC_CO2 * TableauPerformance_PAC_CO2[2, 2] * TableauPabs_PAC_CO2[2, 2];
+            Pn_Gen_Ecs = Pn_Gen_Ch;
         }
 
 
@@ -253,9 +257,10 @@ namespace T5_MELMELOR_MELMELORBionic
 
             var Q_ch = aQreq;
             // Consumption is split in proportion to the two requests. Example: Qreq_ecs = 3, Q_ch
-            // = 7 and a total of 20 give 6 to DHW and 14 to heating.
-            Q_Cef_Ecs[Id_En_Gen] = Qreq_ecs * (Qcons_tot_ecs + Waux_pro) / (Qreq_ecs + Q_ch); // Partage de l'énergie consommée si en multifonction
-            Q_Cef_Ch[Id_En_Gen] = Q_ch * (Qcons_tot_ecs + Waux_pro) / (Qreq_ecs + Q_ch);
+            // = 7 and a total of 20 give 6 to DHW and 14 to heating. An hour with no request books
+            // the standby consumption to heating.
+            Q_Cef_Ecs[Id_En_Gen] = Qreq_ecs + Q_ch > 0 ? Qreq_ecs * (Qcons_tot_ecs + Waux_pro) / (Qreq_ecs + Q_ch) : 0; // Partage de l'énergie consommée si en multifonction
+            Q_Cef_Ch[Id_En_Gen] = Qreq_ecs + Q_ch > 0 ? Q_ch * (Qcons_tot_ecs + Waux_pro) / (Qreq_ecs + Q_ch) : Qcons_tot_ecs + Waux_pro;
 
             Q_fou = Qfou_PAC_Eau_Eau + Qsout_PAC_Eau_Eau + Qfou_PAC_CO2;
             Tcharge_PAC = Tcharge_PAC_Eau_Eau + Tcharge_PAC_CO2 ;
@@ -571,6 +576,17 @@ namespace T5_MELMELOR_MELMELORBionic
                 // calculation in the hour starts from these values.
                 Tz_h_moins_1[z] = Tz[z];
             }
+
+            // The engine calls Run_Ch without Run_Ecs in a heating hour with no draw: the hour's
+            // columns and DHW shares start here, as Calcul_fourniture_ECS starts them.
+            Tz_i = new double[5, (3 * (int)Nb_iter + 3)];
+            for (int z = 1; z < 5; z++)
+            {
+                Tz_i[z, 0] = Tz_h_moins_1[z];
+            }
+            i = 0;
+            Qreq_ecs = 0;
+            Qcons_tot_ecs = 0;
 
             // This carries the unmet DHW energy into the next hour's first draw.
             Qw_sto_unit_report_h_moins_1 = Qw_sto_unit_report;

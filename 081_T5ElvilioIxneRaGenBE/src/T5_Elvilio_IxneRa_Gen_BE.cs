@@ -236,7 +236,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE
 
     [Export(typeof(IData_Generateur_Instantane_Extension))]
     [XmlRoot("T5_Elvilio_IxneRa_Gen_BE")]
-    public class T5_Elvilio_IxneRa_Gen_BE_Data : RT2012.Extensions.IData_Generateur_Instantane_Extension
+    public class T5_Elvilio_IxneRa_Gen_BE_Data : RT2012.Extensions.IData_Generateur_Instantane_Extension, IData_Service_Chauffage, IData_Service_Refroidissement
     {
 
         #region Constructeur

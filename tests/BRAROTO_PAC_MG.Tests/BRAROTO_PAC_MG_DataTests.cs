@@ -1,5 +1,5 @@
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace BRAROTO_PAC_MG.Tests
@@ -13,7 +13,7 @@ namespace BRAROTO_PAC_MG.Tests
         [Fact]
         public void Heat_pump_element_reads_as_an_instantaneous_generator()
         {
-            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)HoteExtensions.LitDonnee("ObtientTypeDataGenerateurInstantane",
+            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)PluginHost.Read("ObtientTypeDataGenerateurInstantane",
                 "<BRAROTO_PAC_MG><Index>9</Index><Name>PAC MG</Name><Rdim>2</Rdim><Fonct_Moteur_Ch>1</Fonct_Moteur_Ch>" +
                 "<Statut_CP_Ch>2</Statut_CP_Ch><LRcontmin_Ch>0.3</LRcontmin_Ch></BRAROTO_PAC_MG>");
 
@@ -26,7 +26,7 @@ namespace BRAROTO_PAC_MG.Tests
         [Fact]
         public void Heat_pump_with_DHW_element_reads_as_a_tank_source()
         {
-            IRT_Data_Source_Ballon_Base data = (IRT_Data_Source_Ballon_Base)HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon",
+            IRT_Data_Source_Ballon_Base data = (IRT_Data_Source_Ballon_Base)PluginHost.Read("ObtientTypeDataSourceBallon",
                 "<BRAROTO_PAC_MG_Avec_ECS><Index>10</Index><Name>PAC MG ECS</Name><Rdim>1</Rdim><Statut_Prod_ECS_ch>3</Statut_Prod_ECS_ch></BRAROTO_PAC_MG_Avec_ECS>");
 
             Assert.Equal("BRAROTO_PAC_MG.BRAROTO_PAC_MG_Avec_ECS_Data", data.GetType().FullName);

@@ -1,7 +1,9 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace BRAROTO_Source_Amont_Reseau_Tempere.Tests
@@ -41,7 +43,7 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere.Tests
         [Fact]
         public void Project_element_reads_as_the_source_data()
         {
-            IRT_Data_Source_Amont data = (IRT_Data_Source_Amont)HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Projet);
+            IRT_Data_Source_Amont data = (IRT_Data_Source_Amont)PluginHost.Read("ObtientTypeDataSourceAmont", Projet);
 
             Assert.Equal("BRAROTO_Source_Amont_Reseau_Tempere.BRAROTO_Source_Amont_Reseau_Tempere_Data", data.GetType().FullName);
             Assert.Equal(2, data.Index);
@@ -53,8 +55,8 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere.Tests
         [Fact]
         public void Network_sets_the_upstream_temperature_and_shares_its_auxiliaries()
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Projet);
-            IMoteur_Source_Amont_Extension source = HoteExtensions.CreeMoteur<IMoteur_Source_Amont_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataSourceAmont", Projet);
+            IMoteur_Source_Amont_Extension source = PluginHost.Moteur<IMoteur_Source_Amont_Extension>(data);
             source.Data = (NORBEMEX_Data_Source_Amont)data;
             source.Initialise();
             Pac pac1 = new Pac { Pn_Gen_Ch = 10000, Phi_Rejet = 3000, Taux_Charge = 0.5, Waux_Am = 50 };
@@ -80,7 +82,22 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere.Tests
             source.Run_Temp_Amont();
 
             Assert.Equal(19.5, pac2.Theta_amont, 9);
-            Assert.Equal(0.0, source.Calcul_Puissance_Fournie_Maximale(1, 3.0, RT_Types_Fonctionnements_Generateur.Chauffage));
+            // The network puts no bound on the pumps' power.
+            Assert.Equal(double.PositiveInfinity, source.Calcul_Puissance_Fournie_Maximale(1, 3.0, RT_Types_Fonctionnements_Generateur.Chauffage));
+        }
+
+        [Fact]
+        public void Run_of_the_example_heats_the_house_with_the_pump_for_less_electricity_than_its_need()
+        {
+            // The example house's water/water heat pump (COP 4 at the pivot) draws on the network
+            // at 12 °C + |-4| / 2 in the heating season, with a Joule back-up: the pump gives heat
+            // and the heating electricity stays under the heating need.
+            XElement sortie = PluginHost.Calcule("Titre_V/BRAROTO_Source_Amont_Reseau_Tempere.xml").Root;
+            XElement pac = sortie.Descendants("Sortie_Generateur").Single(g => (int)g.Element("Index") == 1);
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+
+            Assert.True((double)pac.Element("Q_fou_3_postes") > 0.0);
+            Assert.InRange((double)batiment.Element("O_Cef_ch_annuel"), 0.1, (double)batiment.Element("O_B_Ch_annuel") - 0.1);
         }
     }
 }

@@ -1,6 +1,10 @@
 using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace BRAROTO_VMC_Double_Flux_Ech_Indiv.Tests
@@ -20,7 +24,7 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv.Tests
         [Fact]
         public void Project_element_reads_as_the_ventilation_data()
         {
-            IRT_Data_Ventilation_Mecanique data = (IRT_Data_Ventilation_Mecanique)HoteExtensions.LitDonnee("ObtientTypeDataVentilationMecanique", Projet);
+            IRT_Data_Ventilation_Mecanique data = (IRT_Data_Ventilation_Mecanique)PluginHost.Read("ObtientTypeDataVentilationMecanique", Projet);
 
             Assert.Equal("BRAROTO_VMC_Double_Flux_Ech_Indiv.BRAROTO_VMC_Double_Flux_Ech_Indiv_Data", data.GetType().FullName);
             Assert.Equal(1, data.Index);
@@ -31,11 +35,18 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv.Tests
         [Fact]
         public void Exchanger_preheats_the_supply_air_unless_bypassed()
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataVentilationMecanique", Projet);
-            IMoteur_Ventilation_Mecanique_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Ventilation_Mecanique_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataVentilationMecanique", Projet);
+            IMoteur_Ventilation_Mecanique_Extension moteur = PluginHost.Moteur<IMoteur_Ventilation_Mecanique_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Ventilation_Mecanique)data;
-            Horloge horloge = new Horloge();
-            HoteExtensions.AjouteEntrees(moteur, horloge);
+            Dictionary<Enum, object> horloge = new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesCalendrier.T_Simul, 0 },
+                { RT_Types_SortiesClimat.Theta_ext, 0.0 },
+                { RT_Types_SortiesClimat.Rho_ext, 0.0 },
+                { RT_Types_SortiesClimat.Wesite, 0.0 },
+                { RT_Types_SortiesClimat.Teau, 0.0 },
+            };
+            PluginHost.Entrees(moteur, horloge);
             // One dwelling: 0.1 m3/s blown and extracted, 20 °C inside, peak flow 42 h of the 168 h week.
             Bouche_Soufflage soufflage = new Bouche_Soufflage { Qv_souf = 0.1, Qv_souf_cond = 0.1, Rho_Souff = 1.2, Temp_Int = 20.0, Rho_Int = 1.2, Dugd = 42 };
             Bouche_Reprise reprise = new Bouche_Reprise { Qv_rep = 0.1, Qv_rep_cond = 0.1, Temp_Int = 20.0, Rho_Int = 1.2, Aut_Ch_Int = 1, Dugd = 42 };
@@ -45,7 +56,7 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv.Tests
 
             // Hour 0, heating, 0 °C outside: fans of (40 × 42 + 20 × 126) / 168 = 25 W each; 80 % of their
             // power heats the air, then the exchanger brings the supply 80 % of the way to 20 °C.
-            horloge.Heure(0);
+            horloge[RT_Types_SortiesCalendrier.T_Simul] = 0;
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             moteur.Run();
             double chauffeVentilateur = 0.8 * 25.0 / (1006.0 * 0.1 * 1.2);
@@ -55,11 +66,24 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv.Tests
 
             // Hour 1, no heating, 18 °C outside: bypass, the supply only takes the fan heat.
             reprise.Aut_Ch_Int = 0;
-            ((Sortie<double>)horloge.Theta_ext).Valeur = 18.0;
-            horloge.Heure(1);
+            horloge[RT_Types_SortiesClimat.Theta_ext] = 18.0;
+            horloge[RT_Types_SortiesCalendrier.T_Simul] = 1;
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             moteur.Run();
             Assert.InRange(soufflage.Temp_Souff, 18.0, 18.5);
+        }
+
+        [Fact]
+        public void Run_of_the_example_uses_the_weekly_mean_fan_power_all_year()
+        {
+            // One supply and one extract terminal of the example house on the unit; manual control
+            // (14 h of peak flow a week): each fan draws (40 × 14 + 20 × 154) / 168 W every hour.
+            XElement batiment = PluginHost.Calcule("Titre_V/BRAROTO_VMC_Double_Flux_Ech_Indiv.xml").Descendants("Sortie_Batiment_C").Single();
+            double shon = (double)batiment.Element("O_Shon_RT");
+            double ventilateurs = 2.0 * (40.0 * 14.0 + 20.0 * 154.0) / 168.0 * 8760.0 / 1000.0 / shon;
+
+            // The output rounds to 0.1 kWh/m2.
+            Assert.InRange((double)batiment.Element("O_Cef_aux_ventilateur_annuel"), ventilateurs - 0.051, ventilateurs + 0.051);
         }
     }
 }

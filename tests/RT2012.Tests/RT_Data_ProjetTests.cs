@@ -16,6 +16,8 @@ namespace RT2012.Tests
         [Fact]
         public void Load_then_write_keeps_the_values()
         {
+            // The example's hot-water tank is heated by a plug-in (022), read from the Extensions folder as RunRT2012 does.
+            ExtensionSetup.Path_Extension = RT2012.Plugins.Tests.PluginHost.ExtensionsFolder();
             var lProjet = new RT_Data_Projet();
             lProjet.Load_From_XMLFile(Exemple);
 

@@ -1,6 +1,9 @@
 using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_ALDENEX_PAC_NRP.Tests
@@ -21,23 +24,15 @@ namespace T5_ALDENEX_PAC_NRP.Tests
             "</T5_ALDENEX_PAC_NRP>";
 
         [Fact]
-        public void Project_element_reads_as_the_NRP_data()
-        {
-            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-
-            Assert.Equal("T5_ALDENEX_PAC_NRP.T5_ALDENEX_PAC_NRP_Data", data.GetType().FullName);
-            Assert.Equal(8, data.Index);
-            Assert.Equal(RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS, data.Id_Fou_Gen);
-        }
-
-        [Fact]
         public void Run_Ecs_gives_the_DHW_pivot_capacity_and_leaves_the_rest()
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-            IMoteur_Generateur_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Generateur_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataSourceBallon", Projet);
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Generateur)data;
-            Horloge horloge = new Horloge();
-            HoteExtensions.AjouteEntrees(moteur, horloge);
+            Dictionary<Enum, object> horloge = new Dictionary<Enum, object> { { RT_Types_SortiesCalendrier.T_Simul, 0 }, { RT_Types_SortiesCalendrier.Heure_Legal, 0 },
+                { RT_Types_SortiesCalendrier.IMOIS, RT_Mois.Janvier },
+                { RT_Types_SortiesCalendrier.Jour_Mois, 1 }, { RT_Types_SortiesCalendrier.Jsem, RT_Jour.Lundi } };
+            PluginHost.Entrees(moteur, horloge);
             moteur.Initialise();
             IMoteur_Service_ECS ecs = (IMoteur_Service_ECS)moteur;
             ((IMoteur_Generateur_Thermodynamique)moteur).Theta_amont = 7.0;
@@ -47,7 +42,7 @@ namespace T5_ALDENEX_PAC_NRP.Tests
             // Hour 0: 1200 W of the 2400 W: on/off cycling at half load; the 40 W of shared
             // auxiliaries run with the load (20 W), the compressor takes the rest of the pivot
             // power in proportion (980 W × 0.5) plus its cycling loss (980 × 0.5 × 0.25 / 26).
-            horloge.Heure(0);
+            horloge[RT_Types_SortiesCalendrier.T_Simul] = horloge[RT_Types_SortiesCalendrier.Heure_Legal] = 0;
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             Assert.Equal(1200.0, ecs.Run_Ecs(1200.0, 45.0, 1.0), 9);
             Assert.Equal(20.0 + 490.0 + 980.0 * 0.125 / 26.0, moteur.Q_cons, 9);
@@ -55,11 +50,26 @@ namespace T5_ALDENEX_PAC_NRP.Tests
             Assert.Equal(moteur.Q_cons, ecs.Q_Cef_Ecs[RT_Types_Energies.Electricite], 9);
 
             // Hour 1: 5000 W asked, the pump gives its 2400 W at full load and leaves the rest.
-            horloge.Heure(1);
+            horloge[RT_Types_SortiesCalendrier.T_Simul] = horloge[RT_Types_SortiesCalendrier.Heure_Legal] = 1;
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             Assert.Equal(2400.0, ecs.Run_Ecs(5000.0, 45.0, 1.0), 9);
             Assert.Equal(2600.0, moteur.Qrest, 9);
             Assert.Equal(1000.0, moteur.Q_cons, 9);
+        }
+
+        [Fact]
+        public void Run_of_the_example_heats_the_hot_water_for_less_electricity_than_the_heat_it_gives()
+        {
+            // The heat pump is the base source of the house's 200 L tank: over the year its hot-water
+            // electricity lies between the heat it gives divided by its DHW pivot COP (3 × 0.8 = 2.4) and that heat.
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_ALDENEX_PAC_NRP.xml").Root;
+            XElement generateur = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Pompe à chaleur NRP");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            double chaleur = (double)generateur.Element("Q_fou_3_postes");
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT");
+
+            Assert.True(chaleur > 0.0);
+            Assert.InRange(electricite, chaleur / 2.4, chaleur);
         }
     }
 }

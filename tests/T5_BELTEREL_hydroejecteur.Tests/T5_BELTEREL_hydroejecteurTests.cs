@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Groupe_Chaud;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
@@ -77,6 +79,21 @@ namespace T5_BELTEREL_hydroejecteur.Tests
             // Half the nominal flow, all of it residual flow at the supply temperature.
             Assert.Equal(60.0, moteur.Theta_moy, 9);
             Assert.Equal(0.5 * Math.Pow(0.5, 2.0 / 3.0) * 100.0, moteur.Waux, 9);
+        }
+
+        [Fact]
+        public void Run_of_the_example_charges_the_networks_losses_and_circulator_to_the_house()
+        {
+            // The example's group network has neither losses nor circulator and its electric
+            // boiler gives exactly the heating need when the hydro-ejector network loses nothing:
+            // the 50 m network's losses make the heating use exceed the need, and the distribution
+            // auxiliaries are its 60 W circulator (at most 60 W all year over 132.5 m², 4 kWh/m²).
+            XElement batiment = PluginHost.Calcule("Titre_V/T5_BELTEREL_hydroejecteur.xml").Descendants("Sortie_Batiment_C").Single();
+            double besoin = (double)batiment.Element("O_B_Ch_annuel"), chauffage = (double)batiment.Element("O_Cef_ch_annuel");
+            double circulateur = (double)batiment.Element("O_Cef_aux_distribution_annuel");
+
+            Assert.True(chauffage > besoin + 1.0, chauffage + " <= " + besoin + " + 1");
+            Assert.InRange(circulateur, 0.05, 4.0);
         }
     }
 }

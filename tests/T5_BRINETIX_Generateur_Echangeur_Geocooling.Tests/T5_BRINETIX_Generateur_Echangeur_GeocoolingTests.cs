@@ -1,6 +1,9 @@
 using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_BRINETIX_Generateur_Echangeur_Geocooling.Tests
@@ -19,18 +22,18 @@ namespace T5_BRINETIX_Generateur_Echangeur_Geocooling.Tests
 
         static IMoteur_Generateur_Extension Moteur(int typeAssociation)
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataGenerateurInstantane", Projet(typeAssociation));
-            IMoteur_Generateur_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Generateur_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataGenerateurInstantane", Projet(typeAssociation));
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Generateur)data;
             moteur.Initialise();
-            HoteExtensions.AjouteEntrees(moteur, new Horloge());
+            PluginHost.Entrees(moteur, new Dictionary<Enum, object>());
             return moteur;
         }
 
         [Fact]
         public void Project_element_reads_as_the_generator_data()
         {
-            IData_Generateur_Thermodynamique data = (IData_Generateur_Thermodynamique)HoteExtensions.LitDonnee("ObtientTypeDataGenerateurInstantane", Projet(0));
+            IData_Generateur_Thermodynamique data = (IData_Generateur_Thermodynamique)PluginHost.Read("ObtientTypeDataGenerateurInstantane", Projet(0));
 
             Assert.Equal("T5_BRINETIX_Generateur_Echangeur_Geocooling.T5_BRINETIX_Generateur_Echangeur_Geocooling_Data", data.GetType().FullName);
             Assert.Equal(4, data.Index);
@@ -81,6 +84,23 @@ namespace T5_BRINETIX_Generateur_Echangeur_Geocooling.Tests
             Assert.Equal(30000.0 - fourni, complement.Qrest, 9);
             Assert.Equal(0.0, ((IMoteur_Service_Refroidissement)alterne).Run_Fr(30000.0, 20.0, 1.0));
             Assert.Equal(30000.0, alterne.Qrest);
+        }
+
+        [Fact]
+        public void Run_of_the_example_cools_the_house_for_its_pumps_only()
+        {
+            // The exchanger (primary pump 50 W) on ground probes (pump 50 W) is the only cooling
+            // generator of the example house: it gives the cooling, and the cooling electricity is
+            // at most both pumps over the hours it runs.
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_BRINETIX_Generateur_Echangeur_Geocooling.xml").Root;
+            XElement echangeur = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Echangeur de geocooling");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            double heures = echangeur.Elements().Where(e => e.Name.LocalName.StartsWith("Nbhcharge_") && e.Name.LocalName.EndsWith("_fr")
+                && e.Name.LocalName != "Nbhcharge_0_fr" && e.Name.LocalName != "Nbhcharge_HF_fr").Sum(e => (double)e);
+            double electricite = (double)batiment.Element("O_Cef_fr_annuel") * (double)batiment.Element("O_Shon_RT");
+
+            Assert.True((double)echangeur.Element("Q_fou_3_postes") > 0.0);
+            Assert.InRange(electricite, 0.1, (50.0 + 50.0) * heures / 1000.0);
         }
     }
 }

@@ -1,6 +1,9 @@
 using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_BRINETIX_Geocooling_NonClimatise.Tests
@@ -26,8 +29,8 @@ namespace T5_BRINETIX_Geocooling_NonClimatise.Tests
         [Fact]
         public void Project_elements_read_as_the_generation_and_emission_data()
         {
-            object generation = HoteExtensions.LitDonnee("ObtientTypeDataDistributionRafraichissementDirect", Generation);
-            object emission = HoteExtensions.LitDonnee("ObtientTypeDataEmissionRafraichissementDirect", Emission);
+            object generation = PluginHost.Read("ObtientTypeDataDistributionRafraichissementDirect", Generation);
+            object emission = PluginHost.Read("ObtientTypeDataEmissionRafraichissementDirect", Emission);
 
             Assert.Equal("T5_BRINETIX_Geocooling_NonClimatise.T5_BRINETIX_Geocooling_NonClimatise_Generation_Data", generation.GetType().FullName);
             Assert.Equal("T5_BRINETIX_Geocooling_NonClimatise.T5_BRINETIX_Geocooling_NonClimatise_Emission_Data", emission.GetType().FullName);
@@ -38,28 +41,28 @@ namespace T5_BRINETIX_Geocooling_NonClimatise.Tests
         [Fact]
         public void Ground_loop_cools_the_ceiling_after_the_first_day_outside_the_heating_season()
         {
-            object dataGeneration = HoteExtensions.LitDonnee("ObtientTypeDataDistributionRafraichissementDirect", Generation);
-            object dataEmission = HoteExtensions.LitDonnee("ObtientTypeDataEmissionRafraichissementDirect", Emission);
-            IMoteur_Distribution_Rafraichissement_Direct_Extension generation = HoteExtensions.CreeMoteur<IMoteur_Distribution_Rafraichissement_Direct_Extension>(dataGeneration);
-            IMoteur_Emission_Rafraichissement_Direct_Extension emission = HoteExtensions.CreeMoteur<IMoteur_Emission_Rafraichissement_Direct_Extension>(dataEmission);
+            object dataGeneration = PluginHost.Read("ObtientTypeDataDistributionRafraichissementDirect", Generation);
+            object dataEmission = PluginHost.Read("ObtientTypeDataEmissionRafraichissementDirect", Emission);
+            IMoteur_Distribution_Rafraichissement_Direct_Extension generation = PluginHost.Moteur<IMoteur_Distribution_Rafraichissement_Direct_Extension>(dataGeneration);
+            IMoteur_Emission_Rafraichissement_Direct_Extension emission = PluginHost.Moteur<IMoteur_Emission_Rafraichissement_Direct_Extension>(dataEmission);
             generation.Data = (NORBEMEX_Data_Distribution_Rafraichissement_Direct)dataGeneration;
             emission.Data = (NORBEMEX_Data_Emission_Rafraichissement_Direct)dataEmission;
             generation.Initialise();
             emission.Initialise();
-            Horloge horloge = new Horloge();
-            HoteExtensions.AjouteEntrees(generation, horloge);
+            Dictionary<Enum, object> horloge = new Dictionary<Enum, object> { { RT_Types_SortiesCalendrier.T_Simul, 0 }, { RT_Types_SortiesClimat.Theta_ext, 0.0 } };
+            PluginHost.Entrees(generation, horloge);
             generation.Emissions.Add(emission);
             generation.Theta_Amont = 12.0;
             emission.Theta_i_moy = 27.0;
             emission.Theta_rm_moy = 27.0;
 
             // The first 24 hours the loop stays off.
-            horloge.Heure(24);
+            horloge[RT_Types_SortiesCalendrier.T_Simul] = 24;
             generation.Run_OnNewHour();
             Assert.False(emission.Is_On);
 
             // Hour 25: source return 10.5 °C, no heating: on, supply at 16 + 2 / 2 °C; the zone asks 500 W of cooling.
-            horloge.Heure(25);
+            horloge[RT_Types_SortiesCalendrier.T_Simul] = 25;
             emission.Init_OnNewHour(this, EventArgs.Empty);
             generation.Run_OnNewHour();
             Assert.True(emission.Is_On);
@@ -75,10 +78,25 @@ namespace T5_BRINETIX_Geocooling_NonClimatise.Tests
             Assert.Equal(0.1 * 1006.0 / 3600.0 * 4190.0 * (500.0 / (0.1 * 1000.0 / 3600.0 * 4190.0)), generation.Phi_Rejet, 6);
 
             // Hour 26: a terminal heats, geocooling stops for all.
-            horloge.Heure(26);
+            horloge[RT_Types_SortiesCalendrier.T_Simul] = 26;
             emission.Aut_ch_eff = 1;
             generation.Run_OnNewHour();
             Assert.False(emission.Is_On);
+        }
+
+        [Fact]
+        public void Run_of_the_example_keeps_the_house_cooler_in_summer_than_without_the_loop()
+        {
+            // The example house has a cooling ceiling on a ground loop (sondes 10-14 °C, 60 W pump):
+            // its summer comfort temperature falls below the same house's, and the pump runs only
+            // some of the hours.
+            Func<string, XElement> calcule = exemple => PluginHost.Calcule(exemple).Root;
+            XElement rafraichie = calcule("Titre_V/T5_BRINETIX_Geocooling_NonClimatise.xml");
+            XElement batiment = rafraichie.Descendants("Sortie_Batiment_C").Single();
+            double pompe = (double)batiment.Element("O_Cef_aux_distribution_annuel") * (double)batiment.Element("O_Shon_RT");
+
+            Assert.InRange(pompe, 1.0, 60.0 * 8.76);
+            Assert.True((double)rafraichie.Descendants("O_Tic").First() < (double)calcule("Projet_Maison.xml").Descendants("O_Tic").First() - 1.0);
         }
     }
 }

@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Plugins.Tests;
@@ -41,6 +42,17 @@ namespace T5_BralaVio_Boucle_Solaire_Selbevo.Tests
 
             Assert.Equal(0.0, ((IMoteur_Service_Chauffage)moteur).Run_Ch(2500.0, 45.0, 1.0));
             Assert.Equal(0.0, moteur.Pmax);
+        }
+
+        [Fact]
+        public void RunRT2012_run_with_the_collectors_facing_north_costs_the_heat_pump_more_than_facing_south()
+        {
+            // The same Selbevo house, its solar loop on the north roof slope here and on the south
+            // one in the storage part's example: the loop hands on the irradiance of its own plane.
+            double nord = (double)PluginHost.Calcule("Titre_V/T5_BralaVio_Boucle_Solaire_Selbevo.xml").Descendants("Sortie_Batiment_C").First().Element("O_Cef_ecs_annuel");
+            double sud = (double)PluginHost.Calcule("Titre_V/T5_BralaVio_Selbevo.xml").Descendants("Sortie_Batiment_C").First().Element("O_Cef_ecs_annuel");
+
+            Assert.True(sud > 0.0 && nord > sud, nord + " > " + sud);
         }
     }
 }

@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Plugins.Tests;
@@ -37,6 +38,18 @@ namespace T5_BralaVio_Boucle_Solaire_Talvevel.Tests
             Assert.Equal(90.0, moteur.Phi_vc);
             Assert.Equal(35.0, moteur.Taux_Charge);
             Assert.Equal(510.0, moteur.Pmax);
+        }
+
+        [Fact]
+        public void RunRT2012_run_with_the_collectors_facing_north_needs_more_back_up_than_facing_south()
+        {
+            // The same Talvevel solar tank house, its solar loop on the north roof slope here and
+            // on the south one in the tank part's example: the loop hands on the irradiance of its
+            // own plane, so the sun heats less of the water and the electric back-up more.
+            double nord = (double)PluginHost.Calcule("Titre_V/T5_BralaVio_Boucle_Solaire_Talvevel.xml").Descendants("Sortie_Batiment_C").First().Element("O_Cef_ecs_annuel");
+            double sud = (double)PluginHost.Calcule("Titre_V/T5_BralaVio_Production_Stockage_Talvevel.xml").Descendants("Sortie_Batiment_C").First().Element("O_Cef_ecs_annuel");
+
+            Assert.True(sud > 0.0 && nord > sud, nord + " > " + sud);
         }
     }
 }

@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Extensions.Production_Stockage;
@@ -57,12 +59,21 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL.Tests
         }
 
         [Fact]
-        public void Project_element_reads_as_the_Comfort_E_PLUS_XL_data()
+        public void RunRT2012_heats_the_hot_water_of_the_example_house_through_the_buffer()
         {
-            object data = PluginHost.Read("ObtientTypeDataProductionStockage", Xml);
+            // Exemples/Titre_V/T5_BralaVio_Comfort_E_PLUS_XL.xml: the CESI above (800 l buffer, fresh-water
+            // and solar modules) with the Fenravia loop as its base and a 3 kW electric back-up, in a
+            // house of 132.5 m² SHON_RT.
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_BralaVio_Comfort_E_PLUS_XL.xml");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
 
-            Assert.Equal("T5_BralaVio_Comfort_E_PLUS_XL.T5_BralaVio_Comfort_E_PLUS_XL_Data", data.GetType().FullName);
-            Assert.Equal(2.0, (double)PluginHost.Lit(data, "Nb_capteurs"));
+            double appoint = (double)sortie.Descendants("Sortie_Generateur")
+                .Single(generateur => (string)generateur.Element("Name") == "Résistance d'appoint").Element("Q_fou_3_postes") / 132.5;
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel");
+            // The buffer's losses come on top of the need, and the hot-water electricity is the
+            // back-up's heat plus the modules' pumps.
+            Assert.True(appoint > (double)batiment.Element("O_B_Ecs_annuel"));
+            Assert.True(electricite > appoint, electricite + " > " + appoint);
         }
 
         [Fact]

@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Extensions.Production_Stockage;
@@ -57,12 +59,16 @@ namespace T5_BralaVio_LiMithra.Tests
         }
 
         [Fact]
-        public void Project_element_reads_as_the_LiMithra_data()
+        public void RunRT2012_serves_the_hot_water_of_the_example_house_with_less_electricity_than_the_need()
         {
-            object data = PluginHost.Read("ObtientTypeDataProductionStockage", Xml);
+            // Exemples/Titre_V/T5_BralaVio_LiMithra.xml: the storage above with the LiMithra loop as its
+            // base and a 3 kW electric back-up.
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_BralaVio_LiMithra.xml");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
 
-            Assert.Equal("T5_BralaVio_LiMithra.T5_BralaVio_LiMithra_Data", data.GetType().FullName);
-            Assert.Equal(200.0, (double)PluginHost.Lit(data, "V_tot_ch"));
+            // Sun and heat pump: the hot-water electricity stays below the need.
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel");
+            Assert.InRange(electricite, 0.1, (double)batiment.Element("O_B_Ecs_annuel") - 0.1);
         }
 
         [Fact]

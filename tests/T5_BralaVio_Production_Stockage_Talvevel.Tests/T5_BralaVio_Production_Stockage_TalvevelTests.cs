@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Extensions.Production_Stockage;
@@ -57,12 +59,19 @@ namespace T5_BralaVio_Production_Stockage_Talvevel.Tests
         }
 
         [Fact]
-        public void Project_element_reads_as_the_Talvevel_data()
+        public void RunRT2012_lets_the_sun_cover_part_of_the_hot_water_of_the_example_house()
         {
-            object data = PluginHost.Read("ObtientTypeDataProductionStockage", Xml);
+            // Exemples/Titre_V/T5_BralaVio_Production_Stockage_Talvevel.xml: the CESI above, for hot water only, with 057's
+            // loop as its base and a 3 kW electric back-up.
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_BralaVio_Production_Stockage_Talvevel.xml");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
 
-            Assert.Equal("T5_BralaVio_Production_Stockage_Talvevel.T5_BralaVio_Production_Stockage_Talvevel_Data", data.GetType().FullName);
-            Assert.Equal(4.0, (double)PluginHost.Lit(data, "S_capteur"));
+            double appoint = (double)sortie.Descendants("Sortie_Generateur")
+                .Single(generateur => (string)generateur.Element("Name") == "Résistance d'appoint").Element("Q_fou_3_postes");
+            // The electric back-up heats, yet the hot-water electricity stays below the need: the
+            // collectors give the rest.
+            Assert.True(appoint > 0.0);
+            Assert.True((double)batiment.Element("O_Cef_ecs_annuel") < (double)batiment.Element("O_B_Ecs_annuel"));
         }
 
         [Fact]

@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Extensions.Production_Stockage;
@@ -94,6 +96,19 @@ namespace T5_BralaVio_Selbevo.Tests
             moteur.Init_OnNewHour(null, EventArgs.Empty);
 
             Assert.Throws<ArgumentException>(() => moteur.Run_Ecs(2000.0, 45.0, 1.0));
+        }
+
+        [Fact]
+        public void RunRT2012_run_of_the_example_house_heats_its_hot_water_with_less_electricity_than_the_heat_drawn()
+        {
+            XElement batiment = PluginHost.Calcule("Titre_V/T5_BralaVio_Selbevo.xml").Descendants("Sortie_Batiment_C").First();
+            double besoin = (double)batiment.Element("O_B_Ecs_annuel");
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel");
+
+            // The heat pump drawing on the solar collectors covers the draw-off and the tank's
+            // losses with less electricity than the hot water it gives.
+            Assert.True(besoin > 0.0);
+            Assert.True(electricite > 0.0 && electricite < besoin, electricite + " < " + besoin);
         }
     }
 }

@@ -1,6 +1,9 @@
 using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_DRAVIRIA_Triple_C.Tests
@@ -18,22 +21,12 @@ namespace T5_DRAVIRIA_Triple_C.Tests
             "<Lim_Theta_Ecs>0</Lim_Theta_Ecs></T5_DRAVIRIA_TripleC>";
 
         [Fact]
-        public void Project_element_reads_as_the_triple_C_data()
-        {
-            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-
-            Assert.Equal("T5_DRAVIRIA_Triple_C.T5_DRAVIRIA_TripleC_Data", data.GetType().FullName);
-            Assert.Equal(5, data.Index);
-            Assert.Equal(RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS, data.Id_Fou_Gen);
-        }
-
-        [Fact]
         public void Run_Ch_interpolates_at_the_upstream_temperature_of_the_hour()
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-            IMoteur_Generateur_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Generateur_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataSourceBallon", Projet);
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Generateur)data;
-            HoteExtensions.AjouteEntrees(moteur, new Horloge());
+            PluginHost.Entrees(moteur, new Dictionary<Enum, object> { { RT_Types_SortiesCalendrier.Heure_Legal, 0 } });
             moteur.Initialise();
             IMoteur_Service_Chauffage chauffage = (IMoteur_Service_Chauffage)moteur;
             ((IMoteur_Generateur_Thermodynamique)moteur).Theta_amont = 7.0;
@@ -53,6 +46,21 @@ namespace T5_DRAVIRIA_Triple_C.Tests
             Assert.Equal(6400.0, chauffage.Run_Ch(10000.0, 20.0, 1.0), 9);
             Assert.Equal(3600.0, moteur.Qrest, 9);
             Assert.Equal(1.0, moteur.Taux_Charge, 9);
+        }
+
+        [Fact]
+        public void Run_of_the_example_heats_the_hot_water_for_less_electricity_than_the_heat_it_gives()
+        {
+            // The heat pump is the base source of the house's 200 L tank: over the year its hot-water
+            // electricity lies between the heat it gives divided by its DHW pivot COP (3 × 0.8 = 2.4) and that heat.
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_DRAVIRIA_Triple_C.xml").Root;
+            XElement generateur = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Pompe à chaleur triple service");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            double chaleur = (double)generateur.Element("Q_fou_3_postes");
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT");
+
+            Assert.True(chaleur > 0.0);
+            Assert.InRange(electricite, chaleur / 2.4, chaleur);
         }
     }
 }

@@ -1,7 +1,9 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 using Faux = RT2012.Plugins.Tests.Faux<RT2012.Extensions.IMoteur_Ventilation_Mecanique>;
 
@@ -39,12 +41,18 @@ namespace T5_ELTEDOR_MYRIADE.Tests
             public double Phi_Rejet { get; set; }
         }
 
-        static IMoteur_Source_Amont_Extension Cree(Pac pac, Horloge horloge)
+        static IMoteur_Source_Amont_Extension Cree(Pac pac)
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Source);
-            IMoteur_Source_Amont_Extension source = HoteExtensions.CreeMoteur<IMoteur_Source_Amont_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataSourceAmont", Source);
+            IMoteur_Source_Amont_Extension source = PluginHost.Moteur<IMoteur_Source_Amont_Extension>(data);
             source.Data = (NORBEMEX_Data_Source_Amont)data;
-            HoteExtensions.AjouteEntrees(source, horloge);
+            PluginHost.Entrees(source, new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesCalendrier.T_Simul, 0 }, { RT_Types_SortiesCalendrier.Heure_Legal, 0 },
+                { RT_Types_SortiesCalendrier.IMOIS, default(RT_Mois) }, { RT_Types_SortiesCalendrier.Jsem, RT_Jour.Lundi },
+                { RT_Types_SortiesCalendrier.Jour_Mois, 0 }, { RT_Types_SortiesCalendrier.Jour_annee, 0 },
+                { RT_Types_SortiesClimat.Teau, 0.0 }, { RT_Types_SortiesClimat.Theta_ext, 0.0 },
+            });
             source.VMC_DF_SF_Extraction = Faux.Cree(new Dictionary<string, object>());
             source.Generateurs_Thermodynamiques_connectes = new List<IMoteur_Generateur_Thermodynamique> { pac };
             source.Initialise();
@@ -55,16 +63,16 @@ namespace T5_ELTEDOR_MYRIADE.Tests
         public void Project_elements_read_as_the_six_data_classes_of_the_suite()
         {
             Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Data",
-                HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Source).GetType().FullName);
+                PluginHost.Read("ObtientTypeDataSourceAmont", Source).GetType().FullName);
             Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Ballon_Data",
-                HoteExtensions.LitDonnee("ObtientTypeDataProductionStockage", "<T5_ELTEDOR_MYRIADE_Ballon><Index>1</Index></T5_ELTEDOR_MYRIADE_Ballon>").GetType().FullName);
+                PluginHost.Read("ObtientTypeDataProductionStockage", "<T5_ELTEDOR_MYRIADE_Ballon><Index>1</Index></T5_ELTEDOR_MYRIADE_Ballon>").GetType().FullName);
             Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_ECS_Data",
-                HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", "<T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_ECS><Index>2</Index></T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_ECS>").GetType().FullName);
+                PluginHost.Read("ObtientTypeDataSourceBallon", "<T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_ECS><Index>2</Index></T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_ECS>").GetType().FullName);
             Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_DS_Data",
-                HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", "<T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_DS><Index>3</Index></T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_DS>").GetType().FullName);
+                PluginHost.Read("ObtientTypeDataSourceBallon", "<T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_DS><Index>3</Index></T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_DS>").GetType().FullName);
             Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_ECS_Data",
-                HoteExtensions.LitDonnee("ObtientTypeDataSourceBallonAppoint", "<T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_ECS><Index>4</Index></T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_ECS>").GetType().FullName);
-            object ds = HoteExtensions.LitDonnee("ObtientTypeDataSourceBallonAppoint", "<T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_DS><Index>5</Index></T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_DS>");
+                PluginHost.Read("ObtientTypeDataSourceBallonAppoint", "<T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_ECS><Index>4</Index></T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_ECS>").GetType().FullName);
+            object ds = PluginHost.Read("ObtientTypeDataSourceBallonAppoint", "<T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_DS><Index>5</Index></T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_DS>");
             Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_DS_Data", ds.GetType().FullName);
             Assert.Equal(RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS, ((NORBEMEX_Data_Generateur)ds).Id_Fou_Gen);
         }
@@ -72,16 +80,13 @@ namespace T5_ELTEDOR_MYRIADE.Tests
         [Fact]
         public void Heat_pump_draw_cools_the_tank_it_takes_its_upstream_temperature_from()
         {
-            Horloge horloge = new Horloge();
             // The pump takes 1000 W from the tank (a negative rejection).
             Pac pac = new Pac { Phi_Rejet = -1000 };
-            IMoteur_Source_Amont_Extension source = Cree(pac, horloge);
+            IMoteur_Source_Amont_Extension source = Cree(pac);
 
             // At the start all five 60 l zones are at 10 °C; the upper three can give down to -5 °C.
             Assert.Equal(1.163 * 3 * 60 * (10 + 5), source.Calcul_Puissance_Fournie_Maximale(1, 1, RT_Types_Fonctionnements_Generateur.ECS), 9);
 
-            horloge.Heure(0);
-            ((Sortie<RT_Jour>)horloge.Jsem).Valeur = RT_Jour.Lundi;
             source.Init_OnNewHour(this, EventArgs.Empty);
             source.Run_Temp_Amont();
 
@@ -90,6 +95,19 @@ namespace T5_ELTEDOR_MYRIADE.Tests
             double attendu = 10 - 1000 / (2 * 300 * 1.163);
             Assert.Equal(attendu, source.Theta_Amont_Gnr, 9);
             Assert.Equal(attendu, pac.Theta_amont, 9);
+        }
+
+        [Fact]
+        public void RunRT2012_heat_pump_of_the_example_heats_the_house_from_the_tank_the_extract_air_warms()
+        {
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_ELTEDOR_MYRIADE.xml").Root;
+            XElement pac = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "1");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+
+            // The source tank, warmed by the extract air of the ventilation, lets the heat pump
+            // meet most of the heating need for less electricity than that need.
+            Assert.True((double)pac.Element("Q_fou_3_postes") > (double)batiment.Element("O_B_Ch_annuel") * (double)batiment.Element("O_Shon_RT") / 2);
+            Assert.True((double)batiment.Element("O_Cef_ch_annuel") < (double)batiment.Element("O_B_Ch_annuel"));
         }
     }
 }

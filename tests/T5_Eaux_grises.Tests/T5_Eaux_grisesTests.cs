@@ -1,7 +1,9 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_Eaux_grises.Tests
@@ -32,13 +34,13 @@ namespace T5_Eaux_grises.Tests
         [Fact]
         public void Project_elements_read_as_the_four_grey_water_data_classes()
         {
-            object generateur = HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon",
+            object generateur = PluginHost.Read("ObtientTypeDataSourceBallon",
                 "<T5_Generateur_Thermodynamique_Elec_Eaux_grises><Index>1</Index></T5_Generateur_Thermodynamique_Elec_Eaux_grises>");
-            object ballon = HoteExtensions.LitDonnee("ObtientTypeDataProductionStockage",
+            object ballon = PluginHost.Read("ObtientTypeDataProductionStockage",
                 "<T5_BELDAVIO_PACF7_Ballon_stockage><Index>2</Index></T5_BELDAVIO_PACF7_Ballon_stockage>");
-            object source = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont",
+            object source = PluginHost.Read("ObtientTypeDataSourceAmont",
                 "<T5_BELDAVIO_PACF7_Source_Amont><Index>3</Index></T5_BELDAVIO_PACF7_Source_Amont>");
-            object ers = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont",
+            object ers = PluginHost.Read("ObtientTypeDataSourceAmont",
                 "<T5_SELRAREL_ERS_Source_Amont><Index>4</Index></T5_SELRAREL_ERS_Source_Amont>");
 
             Assert.Equal("T5_Eaux_grises.T5_Generateur_Thermodynamique_Elec_Eaux_grises_Data", generateur.GetType().FullName);
@@ -47,27 +49,30 @@ namespace T5_Eaux_grises.Tests
             Assert.Equal("T5_Eaux_grises.T5_SELRAREL_ERS_Data", ers.GetType().FullName);
             Assert.Equal(4, ((IRT_Data_Source_Amont)ers).Index);
             // The heat pump engine is found under its generator contract and serves DHW.
-            Assert.IsAssignableFrom<IMoteur_Service_ECS>(HoteExtensions.CreeMoteur<IMoteur_Generateur_Extension>(generateur));
+            Assert.IsAssignableFrom<IMoteur_Service_ECS>(PluginHost.Moteur<IMoteur_Generateur_Extension>(generateur));
         }
 
         [Fact]
         public void Tank_temperature_sets_the_heat_pump_inlet_through_the_exchanger()
         {
             // A 1000 l recovery tank, default losses, fed by no group (no grey water this hour).
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont",
+            object data = PluginHost.Read("ObtientTypeDataSourceAmont",
                 "<T5_BELDAVIO_PACF7_Source_Amont><Index>3</Index><V_tot_GW>1000</V_tot_GW><Statut_donnee_UA_s_GW>1</Statut_donnee_UA_s_GW></T5_BELDAVIO_PACF7_Source_Amont>");
-            IMoteur_Source_Amont_Extension source = HoteExtensions.CreeMoteur<IMoteur_Source_Amont_Extension>(data);
+            IMoteur_Source_Amont_Extension source = PluginHost.Moteur<IMoteur_Source_Amont_Extension>(data);
             source.Data = (NORBEMEX_Data_Source_Amont)data;
-            Horloge horloge = new Horloge();
-            HoteExtensions.AjouteEntrees(source, horloge);
+            PluginHost.Entrees(source, new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesCalendrier.T_Simul, 0 }, { RT_Types_SortiesCalendrier.Heure_Legal, 0 },
+                { RT_Types_SortiesCalendrier.IMOIS, default(RT_Mois) }, { RT_Types_SortiesCalendrier.Jsem, RT_Jour.Lundi },
+                { RT_Types_SortiesCalendrier.Jour_Mois, 0 }, { RT_Types_SortiesCalendrier.Jour_annee, 0 },
+                { RT_Types_SortiesClimat.Teau, 0.0 }, { RT_Types_SortiesClimat.Theta_ext, 0.0 },
+            });
             source.Generateurs_Thermodynamiques_connectes = new List<IMoteur_Generateur_Thermodynamique>();
             Pac pac = new Pac();
             source.Generateurs_Thermodynamiques_connectes.Add(pac);
             source.Initialise();
             try
             {
-                horloge.Heure(0);
-                ((Sortie<RT_Jour>)horloge.Jsem).Valeur = RT_Jour.Lundi;
                 source.Init_OnNewHour(this, EventArgs.Empty);
                 source.Run_Temp_Amont();
 
@@ -80,6 +85,23 @@ namespace T5_Eaux_grises.Tests
             {
                 source.Termine(this, EventArgs.Empty);
             }
+        }
+
+        [Fact]
+        public void RunRT2012_heats_the_example_hot_water_with_the_grey_water_heat_pump_in_its_tank()
+        {
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_Eaux_grises.xml").Root;
+            XElement pac = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "2");
+            XElement appoint = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "7");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+
+            // The heat pump (tank base, on the grey-water recovery tank) delivers most of the DHW;
+            // its electricity is the DHW electricity less the electric back-up's (efficiency 1):
+            // the ratio lies between 1 and the declared pivot COP 3.5 (used at 80 %).
+            double fourni = (double)pac.Element("Q_fou_3_postes");
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT") - (double)appoint.Element("Q_fou_3_postes");
+            Assert.True(fourni > (double)appoint.Element("Q_fou_3_postes"));
+            Assert.InRange(fourni / electricite, 1.0, 3.5);
         }
     }
 }

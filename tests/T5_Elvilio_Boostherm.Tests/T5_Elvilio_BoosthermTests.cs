@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Plugins.Tests;
 using Xunit;
@@ -67,6 +69,22 @@ namespace T5_Elvilio_Boostherm.Tests
                 Assert.Equal(0.0, ecs.Run_Ecs(20000.0, 40.0, 1.0));
                 Assert.Equal(20000.0, moteur.Qrest, 6);
             }
+        }
+
+        [Fact]
+        public void Run_of_the_example_preheats_the_tank_for_its_pump_power_only()
+        {
+            // 5 kW of condensation heat in the example's 200 l tank, an electric back-up above
+            // it: the recovery unit gives more heat than the back-up, and books only its pump
+            // and regulation power (at most 32 W), so all the hot water's electricity over the
+            // 132.5 m² stays under half the heat it recovered.
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_Elvilio_Boostherm.xml").Root;
+            Func<string, double> chaleur = nom => (double)sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == nom).Element("Q_fou_3_postes");
+            double recuperee = chaleur("Récupération de chaleur de condensation");
+            double ecs = (double)sortie.Descendants("Sortie_Batiment_C").Single().Element("O_Cef_ecs_annuel") * 132.5;
+
+            Assert.True(recuperee > chaleur("Résistance d'appoint"), recuperee + " <= " + chaleur("Résistance d'appoint"));
+            Assert.True(ecs < recuperee / 2, ecs + " >= " + recuperee + " / 2");
         }
     }
 }

@@ -1,6 +1,9 @@
 using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_Elvilio_IxneRa_Gen_BE.Tests
@@ -22,7 +25,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE.Tests
         [Fact]
         public void Project_element_reads_as_the_water_loop_generator()
         {
-            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)HoteExtensions.LitDonnee("ObtientTypeDataGenerateurInstantane", Projet);
+            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)PluginHost.Read("ObtientTypeDataGenerateurInstantane", Projet);
 
             Assert.Equal("T5_Elvilio_IxneRa_Gen_BE.T5_Elvilio_IxneRa_Gen_BE_Data", data.GetType().FullName);
             Assert.Equal(7, data.Index);
@@ -32,17 +35,19 @@ namespace T5_Elvilio_IxneRa_Gen_BE.Tests
         [Fact]
         public void Without_recovery_the_loop_gives_its_stored_heat_and_leaves_the_rest_unmet()
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataGenerateurInstantane", Projet);
-            IMoteur_Generateur_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Generateur_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataGenerateurInstantane", Projet);
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Generateur)data;
-            Horloge horloge = new Horloge();
-            HoteExtensions.AjouteEntrees(moteur, horloge);
+            PluginHost.Entrees(moteur, new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesCalendrier.T_Simul, 0 }, { RT_Types_SortiesCalendrier.Heure_Legal, 0 },
+                { RT_Types_SortiesCalendrier.Jour_annee, 0 }, { RT_Types_SortiesCalendrier.Jsem, RT_Jour.Lundi },
+                { RT_Types_SortiesCalendrier.IMOIS, RT_Mois.Janvier },
+                { RT_Types_SortiesClimat.Theta_ext, 0.0 }, { RT_Types_SortiesClimat.Wesite, 0.0 },
+            });
             moteur.Initialise();
             IMoteur_Service_Chauffage chauffage = (IMoteur_Service_Chauffage)moteur;
 
-            horloge.Heure(0);
-            ((Sortie<RT_Jour>)horloge.Jsem).Valeur = RT_Jour.Lundi;
-            ((Sortie<RT_Mois>)horloge.IMOIS).Valeur = RT_Mois.Janvier;
             moteur.Init_OnNewHour(this, EventArgs.Empty);
 
             // The loop's stored heat is 1 m3 × 1.163 × 2 K; the rest of the 5000 asked is unmet.
@@ -53,6 +58,19 @@ namespace T5_Elvilio_IxneRa_Gen_BE.Tests
             Assert.Equal(80.0, chauffage.Q_Cef_Ch[RT_Types_Energies.Electricite], 9);
             chauffage.Run_Ch(1000, 35, 1);
             Assert.Equal(0.0, moteur.Waux_Pro, 9);
+        }
+
+        [Fact]
+        public void RunRT2012_heats_the_example_house_from_the_ground_loop_before_its_electric_back_up()
+        {
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_Elvilio_IxneRa_Gen_BE.xml").Root;
+            XElement boucle = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "1");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+
+            // The loop delivers the heat its ground recoverer brings; its electricity (the loop
+            // pump) stays well below the heating need the electric back-up would otherwise meet.
+            Assert.True((double)boucle.Element("Q_fou_3_postes") > 0);
+            Assert.True((double)batiment.Element("O_Cef_ch_annuel") < (double)batiment.Element("O_B_Ch_annuel") / 2);
         }
     }
 }

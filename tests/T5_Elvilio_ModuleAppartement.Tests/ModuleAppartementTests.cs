@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Groupe_ECS;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
@@ -63,6 +65,20 @@ namespace T5_Elvilio_ModuleAppartement.Tests
             Assert.Equal(60.0, moteur.theta_moy_prim_e, 9);
             Assert.Equal(0.3 * 50.0 * 40.0, moteur.phi_pertes_vc_prim_e, 9);
             Assert.Equal(60.0, moteur.W_aux_e, 9);
+        }
+
+        [Fact]
+        public void Run_of_the_example_charges_the_loop_and_its_circulator_to_the_house()
+        {
+            // The house's hot water comes from an electric heater, which uses no more than the
+            // need: what it uses beyond is the 50 m module loop's losses, and the distribution
+            // auxiliaries are the loop's 60 W constant-speed circulator, running all year
+            // (60 W × 8760 h over 132.5 m², 3.97 kWh/m²).
+            XElement batiment = PluginHost.Calcule("Titre_V/T5_Elvilio_ModuleAppartement.xml").Descendants("Sortie_Batiment_C").Single();
+            double besoin = (double)batiment.Element("O_B_Ecs_annuel"), ecs = (double)batiment.Element("O_Cef_ecs_annuel");
+
+            Assert.True(ecs > besoin + 1.0, ecs + " <= " + besoin + " + 1");
+            Assert.InRange((double)batiment.Element("O_Cef_aux_distribution_annuel"), 3.9, 4.0);
         }
     }
 }

@@ -1,7 +1,9 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 
 using Xunit;
 using Faux = RT2012.Plugins.Tests.Faux<RT2012.Extensions.IMoteur_Ventilation_Mecanique>;
@@ -45,7 +47,7 @@ namespace T5_Elvilio_SThG_Source_am.Tests
         [Fact]
         public void Project_element_reads_as_the_loop_source()
         {
-            IRT_Data_Source_Amont data = (IRT_Data_Source_Amont)HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Projet);
+            IRT_Data_Source_Amont data = (IRT_Data_Source_Amont)PluginHost.Read("ObtientTypeDataSourceAmont", Projet);
 
             Assert.Equal("T5_Elvilio_SThG_Source_am.T5_Elvilio_SThG_Source_am_Data", data.GetType().FullName);
             Assert.Equal(6, data.Index);
@@ -55,11 +57,16 @@ namespace T5_Elvilio_SThG_Source_am.Tests
         [Fact]
         public void Waste_water_tank_warms_the_loop_the_heat_pump_cools()
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Projet);
-            IMoteur_Source_Amont_Extension source = HoteExtensions.CreeMoteur<IMoteur_Source_Amont_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataSourceAmont", Projet);
+            IMoteur_Source_Amont_Extension source = PluginHost.Moteur<IMoteur_Source_Amont_Extension>(data);
             source.Data = (NORBEMEX_Data_Source_Amont)data;
-            Horloge horloge = new Horloge();
-            HoteExtensions.AjouteEntrees(source, horloge);
+            PluginHost.Entrees(source, new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesCalendrier.T_Simul, 0 }, { RT_Types_SortiesCalendrier.Heure_Legal, 0 },
+                { RT_Types_SortiesCalendrier.IMOIS, default(RT_Mois) }, { RT_Types_SortiesCalendrier.Jsem, RT_Jour.Lundi },
+                { RT_Types_SortiesCalendrier.Jour_Mois, 0 }, { RT_Types_SortiesCalendrier.Jour_annee, 0 },
+                { RT_Types_SortiesClimat.Teau, 0.0 }, { RT_Types_SortiesClimat.Theta_ext, 5.0 },
+            });
             IMoteur_Ventil_Specifique_Repris repris = FauxRepris.Cree(new Dictionary<string, object>());
             source.VMC_DF_SF_Extraction = Faux.Cree(new Dictionary<string, object>
             {
@@ -70,9 +77,6 @@ namespace T5_Elvilio_SThG_Source_am.Tests
             source.Generateurs_Thermodynamiques_connectes.Add(pac);
             source.Initialise();
 
-            horloge.Heure(0);
-            ((Sortie<RT_Jour>)horloge.Jsem).Valeur = RT_Jour.Lundi;
-            ((Sortie<double>)horloge.Theta_ext).Valeur = 5;
             source.Init_OnNewHour(this, EventArgs.Empty);
             source.Run_Temp_Amont();
 
@@ -83,6 +87,18 @@ namespace T5_Elvilio_SThG_Source_am.Tests
             Assert.Equal(source.Theta_Amont_Gnr, pac.Theta_amont);
             // The loop pump is booked on the heat pump's upstream auxiliaries.
             Assert.Equal(60.0, pac.Waux_Am);
+        }
+
+        [Fact]
+        public void RunRT2012_heat_pump_of_the_example_heats_the_house_from_the_ground_loop()
+        {
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_Elvilio_SThG_Source_am.xml").Root;
+            XElement pac = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "1");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+
+            // The loop's ground recoverer keeps the heat pump's upstream side warm enough for it to
+            // meet most of the heating need; the electric back-up only tops up.
+            Assert.True((double)pac.Element("Q_fou_3_postes") > (double)batiment.Element("O_B_Ch_annuel") * (double)batiment.Element("O_Shon_RT") / 2);
         }
     }
 }

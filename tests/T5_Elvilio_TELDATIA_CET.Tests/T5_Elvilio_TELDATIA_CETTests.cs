@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Plugins.Tests;
 using Xunit;
@@ -36,12 +38,19 @@ namespace T5_Elvilio_TELDATIA_CET.Tests
         }
 
         [Fact]
-        public void Project_element_reads_as_the_TELDATIA_CET_data()
+        public void RunRT2012_heats_the_hot_water_of_the_example_house_with_the_CET()
         {
-            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)PluginHost.Read("ObtientTypeDataSourceBallon", Xml);
+            // Exemples/Titre_V/T5_Elvilio_TELDATIA_CET.xml: the CET above as the base of a 200 l tank
+            // with an electric back-up, in a house of 132.5 m² SHON_RT.
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_Elvilio_TELDATIA_CET.xml");
 
-            Assert.Equal("T5_Elvilio_TELDATIA_CET.T5_Elvilio_TELDATIA_CET_Data", data.GetType().FullName);
-            Assert.Equal(2.0, (double)PluginHost.Lit(data, "Val_Pabs_Ecs"));
+            double chaleur = (double)sortie.Descendants("Sortie_Generateur")
+                .Single(generateur => (string)generateur.Element("Name") == "Chauffe-eau thermodynamique TELDATIA").Element("Q_fou_3_postes");
+            double electricite = (double)sortie.Descendants("Sortie_Batiment_C").Single().Element("O_Cef_ecs_annuel") * 132.5;
+            // Its heat (kWh) for the hot-water electricity of the house: a yearly COP above 1 and no
+            // better than its pivot COP 2.96.
+            Assert.True(chaleur > 0.0);
+            Assert.InRange(chaleur / electricite, 1.0, 2.96);
         }
 
         [Fact]

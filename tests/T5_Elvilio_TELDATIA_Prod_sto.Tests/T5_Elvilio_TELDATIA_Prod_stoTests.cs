@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Production_Stockage;
 using RT2012.Plugins.Tests;
@@ -57,12 +59,20 @@ namespace T5_Elvilio_TELDATIA_Prod_sto.Tests
         }
 
         [Fact]
-        public void Project_element_reads_as_the_TELDATIA_tank_data()
+        public void RunRT2012_serves_the_hot_water_of_the_example_house_from_the_TELDATIA_tank()
         {
-            object data = PluginHost.Read("ObtientTypeDataProductionStockage", Xml);
+            // Exemples/Titre_V/T5_Elvilio_TELDATIA_Prod_sto.xml: the tank above with 085's CET as its
+            // base, in a house of 132.5 m² SHON_RT.
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_Elvilio_TELDATIA_Prod_sto.xml");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
 
-            Assert.Equal("T5_Elvilio_TELDATIA_Prod_sto.T5_Elvilio_TELDATIA_Prod_sto_Data", data.GetType().FullName);
-            Assert.Equal(200.0, (double)PluginHost.Lit(data, "V_tot"));
+            double chaleur = (double)sortie.Descendants("Sortie_Generateur")
+                .Single(generateur => (string)generateur.Element("Name") == "Chauffe-eau thermodynamique TELDATIA").Element("Q_fou_3_postes");
+            double besoin = (double)batiment.Element("O_B_Ecs_annuel");
+            // The CET heats the need and the tank's own losses; the tank, with no electric back-up,
+            // reports only the CET's electricity, less than the need.
+            Assert.True(chaleur / 132.5 > besoin, chaleur / 132.5 + " > " + besoin);
+            Assert.InRange((double)batiment.Element("O_Cef_ecs_annuel"), 0.1, besoin);
         }
 
         [Fact]

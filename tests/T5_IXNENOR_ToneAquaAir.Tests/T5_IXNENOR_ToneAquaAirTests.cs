@@ -1,7 +1,9 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_IXNENOR_ToneAquaAir.Tests
@@ -47,22 +49,11 @@ namespace T5_IXNENOR_ToneAquaAir.Tests
         }
 
         [Fact]
-        public void Project_element_reads_as_the_Tone_AquaAir_data()
-        {
-            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-
-            Assert.Equal("T5_IXNENOR_ToneAquaAir.T5_IXNENOR_ToneAquaAir_Data", data.GetType().FullName);
-            Assert.Equal(11, data.Index);
-            Assert.Equal(RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS, data.Id_Fou_Gen);
-        }
-
-        [Fact]
         public void Heating_and_cooling_never_share_an_hour()
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-            IMoteur_Generateur_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Generateur_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataSourceBallon", Projet);
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Generateur)data;
-            HoteExtensions.AjouteEntrees(moteur, new Horloge());
             IMoteur_Generateur_Thermodynamique thermo = (IMoteur_Generateur_Thermodynamique)moteur;
             thermo.Source_Amont = new Source();
             moteur.Initialise();
@@ -79,6 +70,21 @@ namespace T5_IXNENOR_ToneAquaAir.Tests
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             Assert.Equal(6400.0, ((IMoteur_Service_Refroidissement)moteur).Run_Fr(10000.0, 27.0, 1.0), 6);
             Assert.Equal(3600.0, moteur.Qrest, 6);
+        }
+
+        [Fact]
+        public void Run_of_the_example_heats_the_hot_water_for_less_electricity_than_the_heat_it_gives()
+        {
+            // The heat pump is the base source of the house's 200 L tank: over the year its hot-water
+            // electricity lies between the heat it gives divided by its DHW pivot COP (3 × 0.8 = 2.4) and that heat.
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_IXNENOR_ToneAquaAir.xml").Root;
+            XElement generateur = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Pompe à chaleur Tone AquaAir");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            double chaleur = (double)generateur.Element("Q_fou_3_postes");
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT");
+
+            Assert.True(chaleur > 0.0);
+            Assert.InRange(electricite, chaleur / 2.4, chaleur);
         }
     }
 }

@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Plugins.Tests;
@@ -38,6 +39,18 @@ namespace T5_JALVAVIK_Boucle_Solaire.Tests
                 Assert.Equal(irradiance, moteur.Pmax);
                 Assert.Equal(0.0, moteur.Qrest);
             }
+        }
+
+        [Fact]
+        public void RunRT2012_run_with_the_collectors_facing_north_costs_the_heat_pump_more_than_facing_south()
+        {
+            // The same Jalvaviksystem house, its solar loop on the north roof slope here and on the
+            // south one in the storage part's example: the loop hands on the irradiance of its own
+            // plane, so less sun reaches the heat pump's source.
+            double nord = (double)PluginHost.Calcule("Titre_V/T5_JALVAVIK_Boucle_Solaire.xml").Descendants("Sortie_Batiment_C").First().Element("O_Cef_ecs_annuel");
+            double sud = (double)PluginHost.Calcule("Titre_V/T5_JALVAVIK_Jalvaviksystem_Geopacsystem.xml").Descendants("Sortie_Batiment_C").First().Element("O_Cef_ecs_annuel");
+
+            Assert.True(sud > 0.0 && nord > sud, nord + " > " + sud);
         }
     }
 }

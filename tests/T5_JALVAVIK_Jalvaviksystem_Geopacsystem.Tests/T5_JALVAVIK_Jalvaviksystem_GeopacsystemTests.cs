@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
 using RT2012.Extensions.PlugOut;
@@ -101,6 +103,20 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem.Tests
             IMoteur_Production_Stockage_Extension moteur = Moteur(new Generateur { Puissance = 500.0 });
 
             Assert.Throws<ArgumentException>(() => moteur.Init_OnNewHour(null, EventArgs.Empty));
+        }
+
+        [Fact]
+        public void RunRT2012_run_of_the_example_house_heats_its_hot_water_with_less_electricity_than_the_heat_drawn()
+        {
+            XElement batiment = PluginHost.Calcule("Titre_V/T5_JALVAVIK_Jalvaviksystem_Geopacsystem.xml").Descendants("Sortie_Batiment_C").First();
+            double besoin = (double)batiment.Element("O_B_Ecs_annuel");
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel");
+
+            // The heat pump on the solar loop covers the draw-off and both tanks' losses: what it
+            // uses is electricity, and less of it than the hot water it gives.
+            Assert.True(besoin > 0.0);
+            Assert.True(electricite > 0.0 && electricite < besoin, electricite + " < " + besoin);
+            Assert.Equal(electricite, (double)batiment.Element("O_Cef_elec_imp_ecs_annuel"));
         }
     }
 }

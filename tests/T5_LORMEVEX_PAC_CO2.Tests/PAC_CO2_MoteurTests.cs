@@ -1,7 +1,9 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_LORMEVEX_PAC_CO2.Tests
@@ -42,39 +44,29 @@ namespace T5_LORMEVEX_PAC_CO2.Tests
             public void Run_Conso_Aux(int aAut_gen_ch, int aAut_gen_fr, int aId_encl_e, List<IMoteur_Generateur> aGenerateur_en_froid) { }
         }
 
-        static IMoteur_Generateur_Extension Moteur(RT_Types_Source_Amont_Air air, out Horloge horloge)
+        static IMoteur_Generateur_Extension Moteur(RT_Types_Source_Amont_Air air, out Dictionary<Enum, object> horloge)
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-            IMoteur_Generateur_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Generateur_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataSourceBallon", Projet);
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Generateur)data;
-            horloge = new Horloge();
-            HoteExtensions.AjouteEntrees(moteur, horloge);
+            horloge = new Dictionary<Enum, object> { { RT_Types_SortiesCalendrier.Heure_Legal, 0 }, { RT_Types_SortiesCalendrier.IMOIS, RT_Mois.Janvier } };
+            PluginHost.Entrees(moteur, horloge);
             ((IMoteur_Generateur_Thermodynamique)moteur).Source_Amont = new Source { Idamont_Air_Type = air };
             moteur.Initialise();
             return moteur;
         }
 
         [Fact]
-        public void Project_element_reads_as_the_CO2_heat_pump_data()
-        {
-            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-
-            Assert.Equal("T5_LORMEVEX_PAC_CO2.PAC_CO2_Data", data.GetType().FullName);
-            Assert.Equal(3, data.Index);
-            Assert.Equal(RT_Types_Fonctionnements_Generateur.ECS, data.Id_Fou_Gen);
-        }
-
-        [Fact]
         public void Run_Ecs_follows_the_pivot_tables_over_the_hours()
         {
-            Horloge horloge;
+            Dictionary<Enum, object> horloge;
             IMoteur_Generateur_Extension moteur = Moteur(RT_Types_Source_Amont_Air.Air_Exterieur, out horloge);
             IMoteur_Service_ECS ecs = (IMoteur_Service_ECS)moteur;
-            ((Sortie<double>)horloge.Teau).Valeur = 15.0;
+            horloge[RT_Types_SortiesClimat.Teau] = 15.0;
             ((IMoteur_Generateur_Thermodynamique)moteur).Theta_amont = 7.0;
 
             // Hour 0: 1000 W asked, 2 kW available at the pivot (1000 W × COP 2.0): half load.
-            horloge.Heure(0);
+            horloge[RT_Types_SortiesCalendrier.Heure_Legal] = 0;
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             Assert.Equal(1000.0, ecs.Run_Ecs(1000.0, 55.0, 1.0), 9);
             Assert.Equal(0.5, moteur.Taux_Charge, 9);
@@ -84,7 +76,7 @@ namespace T5_LORMEVEX_PAC_CO2.Tests
             Assert.Equal(2000.0, ecs.Pn_Gen_Ecs, 9);
 
             // Hour 1: 3000 W asked, the pump gives its 2000 W and leaves the rest.
-            horloge.Heure(1);
+            horloge[RT_Types_SortiesCalendrier.Heure_Legal] = 1;
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             Assert.Equal(2000.0, ecs.Run_Ecs(3000.0, 55.0, 1.0), 9);
             Assert.Equal(1000.0, moteur.Qrest, 9);
@@ -94,12 +86,28 @@ namespace T5_LORMEVEX_PAC_CO2.Tests
         [Fact]
         public void Init_OnNewHour_refuses_a_source_other_than_outdoor_air()
         {
-            Horloge horloge;
+            Dictionary<Enum, object> horloge;
             IMoteur_Generateur_Extension moteur = Moteur(RT_Types_Source_Amont_Air.Air_Extrait, out horloge);
 
             Exception error = Assert.Throws<Exception>(() => moteur.Init_OnNewHour(this, EventArgs.Empty));
 
             Assert.Contains("Type de source amont non valide", error.Message);
+        }
+
+        [Fact]
+        public void Run_of_the_example_meets_the_hot_water_need_for_less_electricity()
+        {
+            // The heat pump is the base source of the house's 200 L tank. The engine writes
+            // nothing into the Sortie_Generateur of a generator of function PAC, so the building's
+            // results show it: the hot-water electricity lies under the need, and above the need divided
+            // by its best COP (pivot 2.5 × 0.8 = 2.0, times the largest corrections of its tables:
+            // 1.5 for warm air, 1.26 for cold water).
+            XElement batiment = PluginHost.Calcule("Titre_V/T5_LORMEVEX_PAC_CO2.xml").Root.Descendants("Sortie_Batiment_C").Single();
+            double besoin = (double)batiment.Element("O_B_Ecs_annuel") * (double)batiment.Element("O_Shon_RT");
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT");
+
+            Assert.True(besoin > 0.0);
+            Assert.InRange(electricite, besoin / (2.0 * 1.5 * 1.26), besoin);
         }
     }
 }

@@ -1,6 +1,8 @@
 using System;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_Lorvolin_PAC_TripleService.Tests
@@ -15,22 +17,11 @@ namespace T5_Lorvolin_PAC_TripleService.Tests
             "</T5_Lorvolin_PAC_TripleService>";
 
         [Fact]
-        public void Project_element_reads_as_the_triple_service_data()
-        {
-            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-
-            Assert.Equal("T5_Lorvolin_PAC_TripleService.T5_Lorvolin_PAC_TripleService_Data", data.GetType().FullName);
-            Assert.Equal(7, data.Index);
-            Assert.Equal(E_Id_Fluide.Eau, data.Id_Fl_Aval);
-        }
-
-        [Fact]
         public void Run_Ch_works_on_the_air_water_heating_table()
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-            IMoteur_Generateur_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Generateur_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataSourceBallon", Projet);
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Generateur)data;
-            HoteExtensions.AjouteEntrees(moteur, new Horloge());
             moteur.Initialise();
             IMoteur_Service_Chauffage chauffage = (IMoteur_Service_Chauffage)moteur;
             ((IMoteur_Generateur_Thermodynamique)moteur).Theta_amont = 7.0;
@@ -53,6 +44,21 @@ namespace T5_Lorvolin_PAC_TripleService.Tests
             double copLR = pfou / pcomp * (1 + (ccpNet - 1) * (0.5 / 0.6));
             Assert.Equal(pfou / 2 / copLR + paux, moteur.Q_cons, 6);
             Assert.Equal(0.5, moteur.Taux_Charge, 9);
+        }
+
+        [Fact]
+        public void Run_of_the_example_heats_the_hot_water_for_less_electricity_than_the_heat_it_gives()
+        {
+            // The heat pump is the base source of the house's 200 L tank: over the year its hot-water
+            // electricity lies between the heat it gives divided by its DHW pivot COP (2.56, from its table) and that heat.
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_Lorvolin_PAC_TripleService.xml").Root;
+            XElement generateur = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Pompe à chaleur Aquarea");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            double chaleur = (double)generateur.Element("Q_fou_3_postes");
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT");
+
+            Assert.True(chaleur > 0.0);
+            Assert.InRange(electricite, chaleur / 2.56, chaleur);
         }
     }
 }

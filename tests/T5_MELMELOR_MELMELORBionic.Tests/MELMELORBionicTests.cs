@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Plugins.Tests;
 using Xunit;
@@ -67,6 +69,20 @@ namespace T5_MELMELOR_MELMELORBionic.Tests
             Exception erreur = Assert.Throws<Exception>(() => moteur.Initialise());
 
             Assert.Contains("Statut_UA", erreur.Message);
+        }
+
+        [Fact]
+        public void Run_of_the_example_heats_and_makes_hot_water_with_less_electricity_than_heat()
+        {
+            // The heat pumps (pivot COP 3 and 4) cover the house's heating and hot water: they
+            // deliver heat and use less electricity than the needs, but not less than a quarter.
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_MELMELOR_MELMELORBionic.xml");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            double besoins = (double)batiment.Element("O_B_Ch_annuel") + (double)batiment.Element("O_B_Ecs_annuel");
+            double consommation = (double)batiment.Element("O_Cef_ch_annuel") + (double)batiment.Element("O_Cef_ecs_annuel");
+
+            Assert.True((double)sortie.Descendants("Sortie_Generateur").Single().Element("Q_fou_3_postes") > 0);
+            Assert.InRange(consommation, besoins / 4, besoins);
         }
     }
 }

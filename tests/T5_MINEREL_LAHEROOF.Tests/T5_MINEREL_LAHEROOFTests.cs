@@ -1,8 +1,10 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.EspaceTampon;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_MINEREL_LAHEROOF.Tests
@@ -41,23 +43,35 @@ namespace T5_MINEREL_LAHEROOF.Tests
             public double Aue_Total { get; set; }
         }
 
-        static IMoteur_Espace_Tampon_Extension Moteur(string projet, Toiture toiture, Horloge horloge)
+        static IMoteur_Espace_Tampon_Extension Moteur(string projet, Toiture toiture, Dictionary<Enum, object> horloge)
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataEspaceTampon", projet);
+            object data = PluginHost.Read("ObtientTypeDataEspaceTampon", projet);
             ((NORBEMEX_Data_Espace_Tampon_Solarise)data).Paroi_Ext_Espace_Tampon_Collection.Add(toiture);
-            IMoteur_Espace_Tampon_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Espace_Tampon_Extension>(data);
+            IMoteur_Espace_Tampon_Extension moteur = PluginHost.Moteur<IMoteur_Espace_Tampon_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Espace_Tampon)data;
-            HoteExtensions.AjouteEntrees(moteur, horloge);
+            PluginHost.Entrees(moteur, horloge);
             ((IMoteur_Espace_Tampon_Solarise)moteur).Paroi_Ext_Espace_Tampon_Collection = new Toitures { toiture };
             moteur.Elements_Systeme_Connectes_Collection = new List<IMoteur_Element_Systeme_Connecte_Espace_Tampon>();
             moteur.Initialise();
             return moteur;
         }
 
+        /// <summary>10 °C outside, a 0 °C sky, 3 m/s wind, hour 0.</summary>
+        static Dictionary<Enum, object> Horloge()
+        {
+            return new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesCalendrier.T_Simul, 0 },
+                { RT_Types_SortiesClimat.Theta_ext, 10.0 },
+                { RT_Types_SortiesClimat.Temp_Ciel, 0.0 },
+                { RT_Types_SortiesClimat.Vent, 3.0 },
+            };
+        }
+
         [Fact]
         public void Project_element_reads_as_the_buffer_space_data()
         {
-            IRT_Data_Espace_Tampon data = (IRT_Data_Espace_Tampon)HoteExtensions.LitDonnee("ObtientTypeDataEspaceTampon", Projet);
+            IRT_Data_Espace_Tampon data = (IRT_Data_Espace_Tampon)PluginHost.Read("ObtientTypeDataEspaceTampon", Projet);
 
             Assert.Equal("T5_MINEREL_LAHEROOF.T5_MINEREL_LAHEROOF_Data", data.GetType().FullName);
             Assert.Equal(1, data.Index);
@@ -67,15 +81,12 @@ namespace T5_MINEREL_LAHEROOF.Tests
         [Fact]
         public void Gap_starts_at_outdoor_temperature_and_warms_under_the_sun()
         {
-            Horloge horloge = new Horloge();
-            ((Sortie<double>)horloge.Theta_ext).Valeur = 10.0;
-            ((Sortie<double>)horloge.Temp_Ciel).Valeur = 0.0;
-            ((Sortie<double>)horloge.Vent).Valeur = 3.0;
+            Dictionary<Enum, object> horloge = Horloge();
             Toiture toiture = new Toiture { Aue = 80.0, Beta = 35.0 };
             IMoteur_Espace_Tampon_Extension moteur = Moteur(Projet, toiture, horloge);
 
             // Hour 0, no sun: every section at the outdoor temperature.
-            horloge.Heure(0);
+            horloge[RT_Types_SortiesCalendrier.T_Simul] = 0;
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             moteur.Run();
             Assert.Equal(10.0, moteur.Theta, 9);
@@ -84,7 +95,7 @@ namespace T5_MINEREL_LAHEROOF.Tests
             toiture.Isr = 400.0;
             for (int t = 1; t <= 3; t++)
             {
-                horloge.Heure(t);
+                horloge[RT_Types_SortiesCalendrier.T_Simul] = t;
                 moteur.Init_OnNewHour(this, EventArgs.Empty);
                 moteur.Run();
             }
@@ -101,9 +112,20 @@ namespace T5_MINEREL_LAHEROOF.Tests
             string projet = Projet.Replace("<id_alpha_tuile>3</id_alpha_tuile><alpha_tuile_mesure>0</alpha_tuile_mesure>",
                 "<id_alpha_tuile>0</id_alpha_tuile><alpha_tuile_mesure>1.2</alpha_tuile_mesure>");
 
-            ArgumentException error = Assert.Throws<ArgumentException>(() => Moteur(projet, new Toiture { Aue = 80.0, Beta = 35.0 }, new Horloge()));
+            ArgumentException error = Assert.Throws<ArgumentException>(() => Moteur(projet, new Toiture { Aue = 80.0, Beta = 35.0 }, Horloge()));
 
             Assert.Equal("alpha_tuile_mesure", error.ParamName);
+        }
+
+        [Fact]
+        public void Run_of_the_example_needs_less_heating_than_the_same_house_under_a_plain_roof()
+        {
+            // The example is the example house whose roof gives onto the ventilated attic (b_therm 0.7).
+            Func<string, double> besoin = exemple => (double)PluginHost.Calcule(exemple).Descendants("Sortie_Batiment_B").Single().Element("O_B_Ch_annuel");
+
+            double sousLame = besoin("Titre_V/T5_MINEREL_LAHEROOF.xml");
+
+            Assert.InRange(sousLame, 0.1, besoin("Projet_Maison.xml") - 0.1);
         }
     }
 }

@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Interfaces_Extension.Enums.RT2012.Extensions.Enums;
 using RT2012.Extensions.Production_Stockage;
@@ -68,6 +69,22 @@ namespace T5_Minerel_Gestion_PAC_Jour.Tests
             Assert.False(moteur.Zone_Recoit_Chaleur(2, true, 55.0, 1163.0, 0.0, 3, 5.0, new double[] { 0, 45, 56, 45, 45 }, froid, v, pertes));
             // Tank at setpoint, no draw-off, stable since two hours: nothing to heat.
             Assert.False(moteur.Zone_Recoit_Chaleur(2, false, 55.0, 1163.0, 0.0, 2, 5.0, new double[] { 0, 55, 55, 55, 55 }, new double[] { 0, 55, 55, 55, 55 }, v, pertes));
+        }
+
+        [Fact]
+        public void Run_of_the_example_lets_the_tanks_base_heat_ten_hours_a_day_at_most()
+        {
+            // The example's 200 l tank has the digital boiler as its base, managed by this
+            // thermostat (10 h to 19 h), and a permanent electric back-up: the base gives heat in
+            // at most 10 × 365 hours of the year (without the thermostat: about 8340), the
+            // back-up covers the rest.
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_Minerel_Gestion_PAC_Jour.xml").Root;
+            XElement chaudiere = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Chaudière numérique");
+            double heures = chaudiere.Elements().Where(e => e.Name.LocalName.StartsWith("Nbhcharge_") && e.Name.LocalName.EndsWith("_ECS")
+                && e.Name.LocalName != "Nbhcharge_0_ECS" && e.Name.LocalName != "Nbhcharge_HF_ECS").Sum(e => (double)e);
+
+            Assert.InRange(heures, 1.0, 3650.0);
+            Assert.True((double)sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Résistance d'appoint").Element("Q_fou_3_postes") > 0.0);
         }
     }
 }

@@ -1,5 +1,5 @@
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_OBRIDEX_PKOM4_CLASSIC.Tests
@@ -13,7 +13,7 @@ namespace T5_OBRIDEX_PKOM4_CLASSIC.Tests
         [Fact]
         public void Project_element_reads_into_the_three_service_generators()
         {
-            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon",
+            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)PluginHost.Read("ObtientTypeDataSourceBallon",
                 "<T5_OBRIDEX_PKOM4_CLASSIC><Index>12</Index><Name>PKOM4</Name><Qv_Air_evap_tot_Ecs>250</Qv_Air_evap_tot_Ecs>" +
                 "<Val_Cop_Ecs>3.1</Val_Cop_Ecs><Val_Cop_Ch>4.2</Val_Cop_Ch><Taux_Ch>0.03</Taux_Ch></T5_OBRIDEX_PKOM4_CLASSIC>");
 

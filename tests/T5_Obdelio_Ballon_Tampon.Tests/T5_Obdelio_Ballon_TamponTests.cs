@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions.Production_Stockage;
@@ -73,6 +75,20 @@ namespace T5_Obdelio_Ballon_Tampon.Tests
             moteur.Init_OnNewHour(null, EventArgs.Empty);
 
             Assert.Throws<ArgumentException>(() => moteur.Run_Ch(1000.0, 45.0, 1.0));
+        }
+
+        [Fact]
+        public void Run_of_the_example_heats_the_house_and_its_water_from_the_fuel_cell_in_the_tank()
+        {
+            // The example's 200 l buffer tank, heated by a 1 kW fuel cell (50 % thermal
+            // efficiency) with an electric back-up, serves both the radiators (from its zone 3)
+            // and the hot water: both burn the cell's gas, the hot water at least its need over
+            // the cell's 50 % (the tank's losses come on top).
+            XElement batiment = PluginHost.Calcule("Titre_V/T5_Obdelio_Ballon_Tampon.xml").Descendants("Sortie_Batiment_C").Single();
+            double besoin = (double)batiment.Element("O_B_Ecs_annuel"), gazEcs = (double)batiment.Element("O_Cef_gaz_imp_ecs_annuel");
+
+            Assert.True((double)batiment.Element("O_Cef_gaz_imp_ch_annuel") > 0.0);
+            Assert.True(gazEcs >= besoin / 0.5, gazEcs + " < " + besoin + " / 0.5");
         }
     }
 }

@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Plugins.Tests;
 using Xunit;
@@ -78,6 +80,19 @@ namespace T5_Obdelio_Pile_Combustible.Tests
 
             // Thermal efficiency 0.8 × 50 % = 40 %.
             Assert.Equal(2500.0, ((IMoteur_Service_Chauffage)moteur).Q_Cef_Ch[RT_Types_Energies.Gaz], 6);
+        }
+
+        [Fact]
+        public void Run_of_the_example_heats_the_tank_on_gas_and_makes_35_percent_electricity()
+        {
+            // The example's 1 kW cell (50 % thermal, 35 % electrical) is the base of the house's
+            // 200 l tank: the hot water burns gas, and the electricity the cell makes is 35 % of
+            // that gas (a little less for its start-ups, which make none).
+            XElement batiment = PluginHost.Calcule("Titre_V/T5_Obdelio_Pile_Combustible.xml").Descendants("Sortie_Batiment_C").Single();
+            double gaz = (double)batiment.Element("O_Cef_gaz_imp_ecs_annuel"), electricite = (double)batiment.Element("O_E_ef_prelec_annuel");
+
+            Assert.True(gaz > 0.0);
+            Assert.InRange(electricite / gaz, 0.30, 0.351);
         }
     }
 }

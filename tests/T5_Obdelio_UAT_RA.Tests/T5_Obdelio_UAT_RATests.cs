@@ -1,6 +1,10 @@
 using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_Obdelio_UAT_RA.Tests
@@ -19,22 +23,42 @@ namespace T5_Obdelio_UAT_RA.Tests
             "<Is_ByPass>0</Is_ByPass><Pelec_ech>0</Pelec_ech><Is_Antigel>0</Is_Antigel><T_s_ech_rep_LIM>0</T_s_ech_rep_LIM>" +
             "<Id_Et>0</Id_Et><Is_Raf_noc>0</Is_Raf_noc></T5_Obdelio_UAT_RA>";
 
-        static IMoteur_Ventilation_Mecanique_Extension Moteur(string projet, Horloge horloge, Bouche_Soufflage soufflage, Bouche_Reprise reprise)
+        static IMoteur_Ventilation_Mecanique_Extension Moteur(string projet, Dictionary<Enum, object> horloge, Bouche_Soufflage soufflage, Bouche_Reprise reprise)
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataVentilationMecanique", projet);
-            IMoteur_Ventilation_Mecanique_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Ventilation_Mecanique_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataVentilationMecanique", projet);
+            IMoteur_Ventilation_Mecanique_Extension moteur = PluginHost.Moteur<IMoteur_Ventilation_Mecanique_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Ventilation_Mecanique)data;
-            HoteExtensions.AjouteEntrees(moteur, horloge);
+            PluginHost.Entrees(moteur, horloge);
             moteur.Ventil_Specifique_Soufflage_Collection.Add(soufflage);
             moteur.Ventil_Specifique_Repris_Collection.Add(reprise);
             moteur.Initialise();
             return moteur;
         }
 
+        /// <summary>5 °C outside, 1.25 kg/m3, 4 g/kg, hour 0.</summary>
+        static Dictionary<Enum, object> Horloge()
+        {
+            return new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesCalendrier.T_Simul, 0 },
+                { RT_Types_SortiesCalendrier.Heure_Legal, 0 },
+                { RT_Types_SortiesClimat.Theta_ext, 5.0 },
+                { RT_Types_SortiesClimat.Rho_ext, 1.25 },
+                { RT_Types_SortiesClimat.Wesite, 0.004 },
+                { RT_Types_SortiesClimat.Teau, 0.0 },
+            };
+        }
+
+        static void Heure(Dictionary<Enum, object> horloge, int t)
+        {
+            horloge[RT_Types_SortiesCalendrier.T_Simul] = t;
+            horloge[RT_Types_SortiesCalendrier.Heure_Legal] = t % 24;
+        }
+
         [Fact]
         public void Project_element_reads_as_the_ventilation_data()
         {
-            IRT_Data_Ventilation_Mecanique data = (IRT_Data_Ventilation_Mecanique)HoteExtensions.LitDonnee("ObtientTypeDataVentilationMecanique", Projet);
+            IRT_Data_Ventilation_Mecanique data = (IRT_Data_Ventilation_Mecanique)PluginHost.Read("ObtientTypeDataVentilationMecanique", Projet);
 
             Assert.Equal("T5_Obdelio_UAT_RA.T5_Obdelio_UAT_RA_Data", data.GetType().FullName);
             Assert.Equal(1, data.Index);
@@ -45,10 +69,7 @@ namespace T5_Obdelio_UAT_RA.Tests
         [Fact]
         public void Supply_fans_follow_the_occupancy_at_constant_flow()
         {
-            Horloge horloge = new Horloge();
-            ((Sortie<double>)horloge.Theta_ext).Valeur = 5.0;
-            ((Sortie<double>)horloge.Rho_ext).Valeur = 1.25;
-            ((Sortie<double>)horloge.Wesite).Valeur = 0.004;
+            Dictionary<Enum, object> horloge = Horloge();
             Bouche_Soufflage soufflage = new Bouche_Soufflage { Index = 1, Index_Groupe = 1, Qv_souf = 0.5, Qv_souf_cond = 0.5, Qv_souf_max = 0.5,
                 Qv_souf_ZN_cond = 0.25, Qv_souf_CH_cond = 0.5, Temp_Int = 20.0, Rho_Int = 1.2, W_Int = 0.007, Aut_Ch_Int = 1, Dugd = 42 };
             Bouche_Reprise reprise = new Bouche_Reprise { Index = 2, Index_Groupe = 1, Qv_rep = -0.5, Qv_rep_cond = -0.5, Qv_rep_max = -0.5,
@@ -57,14 +78,14 @@ namespace T5_Obdelio_UAT_RA.Tests
             moteur.Ivent = new[] { 1, 0 };
 
             // Hour 0, occupied: the supply fans at their nominal-flow power; a two-damper unit has no extract fan.
-            horloge.Heure(0);
+            Heure(horloge, 0);
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             moteur.Init();
             moteur.Run();
             Assert.Equal(300.0, (double)moteur.GetType().GetProperty("C_Vent").GetValue(moteur, null), 9);
 
             // Hour 1, unoccupied: the unoccupied power.
-            horloge.Heure(1);
+            Heure(horloge, 1);
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             moteur.Init();
             moteur.Run();
@@ -75,9 +96,21 @@ namespace T5_Obdelio_UAT_RA.Tests
         public void Initialise_refuses_a_heating_supply_temperature_of_22_degrees_or_less()
         {
             Exception error = Assert.Throws<Exception>(() => Moteur(Projet.Replace("<T_sou_nom_chaud>35</T_sou_nom_chaud>", "<T_sou_nom_chaud>22</T_sou_nom_chaud>"),
-                new Horloge(), new Bouche_Soufflage { Index_Groupe = 1 }, new Bouche_Reprise { Index_Groupe = 1 }));
+                Horloge(), new Bouche_Soufflage { Index_Groupe = 1 }, new Bouche_Reprise { Index_Groupe = 1 }));
 
             Assert.Contains("chauffage", error.Message);
+        }
+
+        [Fact]
+        public void Run_of_the_example_draws_between_the_unoccupied_and_the_heating_supply_fan_power()
+        {
+            // The unit ventilates the offices of the example through one supply and one extract
+            // terminal; a two-damper unit has no extract fan, so each hour its supply fans draw
+            // between their unoccupied 80 W and their heating-mode 300 W.
+            XElement batiment = PluginHost.Calcule("Titre_V/T5_Obdelio_UAT_RA.xml").Descendants("Sortie_Batiment_C").Single();
+            double ventilateurs = (double)batiment.Element("O_Cef_aux_ventilateur_annuel") * (double)batiment.Element("O_Shon_RT");
+
+            Assert.InRange(ventilateurs, 80.0 * 8.76, 300.0 * 8.76);
         }
     }
 }

@@ -1,5 +1,8 @@
 using System;
+using System.Linq;
 using System.Reflection;
+using System.Xml.Linq;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_SELRAREL_ERS.Tests
@@ -44,6 +47,19 @@ namespace T5_SELRAREL_ERS.Tests
             double attendu = 189 * 10 * 0.95 * ah[16, 3, 10] * f_cor_sem[16, 1, 1];
             Assert.True(attendu > 0);
             Assert.Equal(attendu, volume, 9);
+        }
+
+        [Fact]
+        public void RunRT2012_reversible_heat_pump_of_the_example_draws_on_the_ERS_grey_water_tank()
+        {
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_SELRAREL_ERS.xml").Root;
+            XElement pac = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "1");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+
+            // The ERS tank (grey water at 33 °C, its 200 l buffer) feeds the water-loop heat pump:
+            // it meets most of the heating need for less electricity than that need.
+            Assert.True((double)pac.Element("Q_fou_3_postes") > (double)batiment.Element("O_B_Ch_annuel") * (double)batiment.Element("O_Shon_RT") / 2);
+            Assert.True((double)batiment.Element("O_Cef_ch_annuel") < (double)batiment.Element("O_B_Ch_annuel"));
         }
     }
 }

@@ -1,11 +1,13 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Groupe_ECS;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
 using RT2012.Extensions.Emetteur_ECS;
 using RT2012.Extensions.Groupe;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_Valtador_Computing_Chaudiere_Numerique_Distribution.Tests
@@ -53,7 +55,7 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_Distribution.Tests
         [Fact]
         public void Project_element_reads_as_the_distribution_data()
         {
-            IRT_Data_Distribution_Intergroupe_ECS data = (IRT_Data_Distribution_Intergroupe_ECS)HoteExtensions.LitDonnee("ObtientTypeDataDistributionIntergroupeECS", Projet);
+            IRT_Data_Distribution_Intergroupe_ECS data = (IRT_Data_Distribution_Intergroupe_ECS)PluginHost.Read("ObtientTypeDataDistributionIntergroupeECS", Projet);
 
             Assert.Equal("T5_Valtador_Computing_Chaudiere_Numerique_Distribution.T5_Valtador_Computing_Chaudiere_Numerique_Distribution_Data", data.GetType().FullName);
             Assert.Equal(1, data.Index);
@@ -63,12 +65,12 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_Distribution.Tests
         [Fact]
         public void Loop_losses_less_the_boilers_heat_add_to_the_groups_need()
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataDistributionIntergroupeECS", Projet);
-            IMoteur_Distribution_Intergroupe_ECS_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Distribution_Intergroupe_ECS_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataDistributionIntergroupeECS", Projet);
+            IMoteur_Distribution_Intergroupe_ECS_Extension moteur = PluginHost.Moteur<IMoteur_Distribution_Intergroupe_ECS_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Distribution_Intergroupe_ECS)data;
             moteur.Initialise();
-            Horloge horloge = new Horloge();
-            HoteExtensions.AjouteEntrees(moteur, horloge);
+            Dictionary<Enum, object> horloge = new Dictionary<Enum, object> { { RT_Types_SortiesClimat.Theta_ext, 0.0 } };
+            PluginHost.Entrees(moteur, horloge);
             Distributions_Groupes groupes = new Distributions_Groupes { Phi_ds_req_Ecs = 1000.0, Theta_depart_prim_e = 60.0, Id_encl_e = 1 };
             groupes.Add(new Distribution_Groupe { theta_2nd_e = 60.0 });
             moteur.Dist_Second_ECS_Collection = groupes;
@@ -76,7 +78,6 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_Distribution.Tests
             moteur.Init();
 
             // Loop on, 0 °C outside: mean 57.5 °C; 750 W + 575 W lost, 625 W given back by the boilers.
-            horloge.Heure(0);
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             moteur.Run();
             Assert.Equal(57.5, moteur.theta_moy_prim_e, 9);
@@ -88,12 +89,23 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_Distribution.Tests
 
             // Loop off (holidays): no loss and the pump stops; the boilers' heat is not taken off the need.
             groupes.Id_encl_e = 0;
-            horloge.Heure(1);
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             moteur.Run();
             Assert.Equal(0.0, moteur.phi_pertes_vc_prim_e);
             Assert.Equal(0.0, moteur.W_aux_e);
             Assert.Equal(1000.0, (double)moteur.GetType().GetProperty("Phi_Sys_Prim_Ecs").GetValue(moteur, null), 9);
+        }
+
+        [Fact]
+        public void Run_of_the_example_runs_the_loop_pump_all_year()
+        {
+            // The example house's DHW reaches its group through a 40 m loop whose 30 W pump has no
+            // holiday stop: (30 W x 8760 h) of distribution auxiliaries.
+            XElement batiment = PluginHost.Calcule("Titre_V/T5_Valtador_Computing_Chaudiere_Numerique_Distribution.xml").Descendants("Sortie_Batiment_C").Single();
+            double pompe = 30.0 * 8760.0 / 1000.0 / (double)batiment.Element("O_Shon_RT");
+
+            // The output rounds to 0.1 kWh/m2.
+            Assert.InRange((double)batiment.Element("O_Cef_aux_distribution_annuel"), pompe - 0.051, pompe + 0.051);
         }
     }
 }

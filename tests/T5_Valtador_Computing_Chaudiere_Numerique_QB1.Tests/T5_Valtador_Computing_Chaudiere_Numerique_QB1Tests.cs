@@ -1,9 +1,12 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
+using System.Linq;
+using System.Xml.Linq;
 using System.Xml.Serialization;
 using RT2012.Extensions;
 using RT2012.Extensions.PlugOut;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1.Tests
@@ -22,7 +25,7 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1.Tests
         /// <summary>The project's DHW tank sources, read by 024's own collection through the ExtensionsManager.</summary>
         static IRT_Data_Source_Ballon_Base Source()
         {
-            ExtensionSetup.Path_Extension = HoteExtensions.ExtensionsFolder();
+            ExtensionSetup.Path_Extension = PluginHost.ExtensionsFolder();
             using (StringReader reader = new StringReader(Projet))
                 return ((Data_Source_Ballon_Base_Collection)new XmlSerializer(typeof(Data_Source_Ballon_Base_Collection)).Deserialize(reader))[0];
         }
@@ -42,10 +45,10 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1.Tests
         public void Power_falls_with_the_downstream_temperature()
         {
             object data = Source();
-            IMoteur_Generateur_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Generateur_Extension>(data);
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Generateur)data;
             moteur.Initialise();
-            HoteExtensions.AjouteEntrees(moteur, new Horloge());
+            PluginHost.Entrees(moteur, new Dictionary<Enum, object> { { RT_Types_SortiesCalendrier.T_Simul, 0 } });
             IMoteur_Service_ECS ecs = (IMoteur_Service_ECS)moteur;
 
             // 40 °C: both boilers at 3 kW.
@@ -65,6 +68,21 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1.Tests
             Assert.Equal(0.0, ecs.Run_Ecs(1000.0, 65.0, 1.0));
             Assert.Equal(1000.0, moteur.Qrest);
             Assert.Equal(30.0, moteur.Waux_Pro);
+        }
+
+        [Fact]
+        public void Run_of_the_example_heats_the_hot_water_for_its_auxiliaries_only()
+        {
+            // A 3 kW boiler (30 W auxiliaries) is the base source of the example house's 200 L tank:
+            // it gives the hot water heat, and the DHW electricity is little more than its auxiliaries.
+            XElement sortie = PluginHost.Calcule("Titre_V/T5_Valtador_Computing_Chaudiere_Numerique_QB1.xml").Root;
+            XElement chaudiere = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Chaudière numérique QB1");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            double chaleur = (double)chaudiere.Element("Q_fou_3_postes");
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT");
+
+            Assert.True(chaleur > 0.0);
+            Assert.InRange(electricite, 0.0, 30.0 * 8760.0 / 1000.0);
         }
     }
 }

@@ -1,4 +1,6 @@
 using System;
+using System.Linq;
+using System.Xml.Linq;
 using System.IO;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
@@ -50,6 +52,22 @@ namespace Test_Boucle_Solaire.Tests
                 journal.ToString().Split(new[] { Environment.NewLine }, StringSplitOptions.RemoveEmptyEntries));
             Assert.Equal(0.0, moteur.Qrest);
             Assert.Equal(RT_Types_Energies.Bois, moteur.Id_En_Gen);
+        }
+
+        [Fact]
+        public void RunRT2012_run_of_a_tank_on_the_sample_loop_leaves_the_hot_water_to_the_electric_back_up()
+        {
+            // The sample loop is the tank's base source and gives it nothing, every hour: it never
+            // carries any hot-water load, the back-up heats the tank on electricity.
+            XDocument sortie = PluginHost.Calcule("Titre_V/Test_Boucle_Solaire.xml");
+            XElement boucle = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Boucle solaire d'essai");
+            XElement appoint = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Résistance d'appoint");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").First();
+
+            Assert.Equal(8760, (int)boucle.Element("Nbhcharge_0_ECS"));
+            Assert.True((int)appoint.Element("Nbhcharge_0_ECS") < 8760);
+            Assert.True((double)batiment.Element("O_Cef_ecs_annuel") > 0.0);
+            Assert.Equal((double)batiment.Element("O_Cef_ecs_annuel"), (double)batiment.Element("O_Cef_elec_imp_ecs_annuel"));
         }
     }
 }

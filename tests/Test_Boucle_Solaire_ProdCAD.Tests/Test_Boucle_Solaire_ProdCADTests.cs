@@ -1,4 +1,6 @@
 using System;
+using System.Linq;
+using System.Xml.Linq;
 using System.IO;
 using RT2012.Extensions;
 using RT2012.Extensions.Boucle_Solaire;
@@ -46,6 +48,20 @@ namespace Test_Boucle_Solaire_ProdCAD.Tests
             Assert.Equal(new[] { "initialisation extension", "initialisation horaire", "run ECS", "terminer" },
                 journal.ToString().Split(new[] { Environment.NewLine }, StringSplitOptions.RemoveEmptyEntries));
             Assert.Equal(0.0, moteur.Pmax);
+        }
+
+        [Fact]
+        public void RunRT2012_run_of_a_solar_water_heater_on_the_sample_loop_leaves_the_hot_water_to_the_dwelling_tank_back_up()
+        {
+            // A centralised solar production with its tank in the dwelling (CESCI): the sample loop
+            // is the PCAD's solar loop and gives nothing, so the tank's electric back-up heats all
+            // the hot water.
+            XDocument sortie = PluginHost.Calcule("Titre_V/Test_Boucle_Solaire_ProdCAD.xml");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").First();
+
+            Assert.Equal("Assemblage_Ballon_Decentralise_PCAD", (string)sortie.Descendants("Sortie_PCAD").Single().Descendants("Sortie_Generateur").Single().Element("Name"));
+            Assert.True((double)batiment.Element("O_Cef_ecs_annuel") > 0.0);
+            Assert.Equal((double)batiment.Element("O_Cef_ecs_annuel"), (double)batiment.Element("O_Cef_elec_imp_ecs_annuel"));
         }
     }
 }

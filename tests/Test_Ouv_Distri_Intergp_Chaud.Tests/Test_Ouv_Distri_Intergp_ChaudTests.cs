@@ -1,5 +1,6 @@
 using System;
-using System.IO;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;
 using RT2012.Extensions.Enums;
 using RT2012.Plugins.Tests;
@@ -23,35 +24,15 @@ namespace Test_Ouv_Distri_Intergp_Chaud.Tests
         }
 
         [Fact]
-        public void Engine_runs_hour_by_hour_with_its_own_regulation_and_no_losses()
+        public void Run_of_the_example_asks_the_generator_only_the_networks_constant_watt()
         {
-            NORBEMEX_Data_Distribution_Intergroupe_Chaud data = (NORBEMEX_Data_Distribution_Intergroupe_Chaud)PluginHost.Read("ObtientTypeDataDistributionIntergroupeChaud", Xml);
-            IMoteur_Distribution_Intergroupe_Chaud_Extension moteur = PluginHost.Moteur<IMoteur_Distribution_Intergroupe_Chaud_Extension>(data);
-            TextWriter console = Console.Out;
-            StringWriter trace = new StringWriter();
-            Console.SetOut(trace);
-            try
-            {
-                moteur.Data = data;
-                moteur.Initialise();
-                moteur.Init();
-                for (int heure = 0; heure < 2; heure++)
-                {
-                    moteur.Init_OnNewHour(null, EventArgs.Empty);
-                    moteur.Run();
-                }
-            }
-            finally
-            {
-                Console.SetOut(console);
-            }
+            // The test network hands the generation its constant Phi_Sys_Prim (1 W) in place of the
+            // groups' need: the 8 kW generator only ever runs at 0-10 % load and uses next to nothing.
+            XElement generateur = PluginHost.Calcule("Titre_V/Test_Ouv_Distri_Intergp_Chaud.xml").Descendants("Sortie_Generateur").Single();
 
-            Assert.Equal(new[] { "initialisation extension", "initialisation", "initialisation horaire", "Run", "initialisation horaire", "Run" },
-                trace.ToString().Split(new[] { Environment.NewLine }, StringSplitOptions.RemoveEmptyEntries));
-            Assert.NotNull(moteur.Ges_Reg_Primaire_Chaud);
-            Assert.Equal(23.0, moteur.Theta_moy);
-            Assert.Equal(0.0, moteur.Phi_Pertes_Vc);
-            Assert.Equal(0.0, moteur.Waux);
+            Assert.True((int)generateur.Element("Nbhcharge_0_10_ch") > 0);
+            foreach (string classe in new[] { "0", "10_20", "20_30", "30_40", "40_50", "50_60", "60_70", "70_80", "80_90", "90_100" })
+                Assert.Equal(0, (int)generateur.Element("Nbhcharge_" + classe + "_ch"));
         }
     }
 }

@@ -1,5 +1,6 @@
 using System;
-using System.IO;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
 using RT2012.Plugins.Tests;
@@ -24,36 +25,17 @@ namespace Test_Ouv_Distri_Intergp_ECS.Tests
         }
 
         [Fact]
-        public void Engine_follows_the_host_calls_hour_by_hour_with_no_losses()
+        public void Run_of_the_example_asks_the_water_heater_for_nothing()
         {
-            NORBEMEX_Data_Distribution_Intergroupe_ECS data = (NORBEMEX_Data_Distribution_Intergroupe_ECS)PluginHost.Read("ObtientTypeDataDistributionIntergroupeECS", Xml);
-            IMoteur_Distribution_Intergroupe_ECS_Extension moteur = PluginHost.Moteur<IMoteur_Distribution_Intergroupe_ECS_Extension>(data);
-            TextWriter console = Console.Out;
-            StringWriter trace = new StringWriter();
-            Console.SetOut(trace);
-            try
-            {
-                moteur.Data = data;
-                moteur.Initialise();
-                moteur.Init();
-                for (int heure = 0; heure < 2; heure++)
-                {
-                    moteur.Init_OnNewHour(null, EventArgs.Empty);
-                    moteur.Calcul_Theta_moy_prim_e(55.0);
-                    moteur.Run();
-                }
-                moteur.Termine(null, EventArgs.Empty);
-            }
-            finally
-            {
-                Console.SetOut(console);
-            }
+            // The test network hands the generation a Phi_Sys_Prim_Ecs of 0: the house still needs
+            // hot water, but its instantaneous water heater never runs and uses no energy.
+            XDocument sortie = PluginHost.Calcule("Titre_V/Test_Ouv_Distri_Intergp_ECS.xml");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            XElement chauffeEau = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Chauffe-eau électrique instantané");
 
-            Assert.Equal(new[] { "initialisation extension", "initialisation", "initialisation horaire", "Calcul_Theta_moy_prim_e", "Run",
-                "initialisation horaire", "Calcul_Theta_moy_prim_e", "Run", "terminer" },
-                trace.ToString().Split(new[] { Environment.NewLine }, StringSplitOptions.RemoveEmptyEntries));
-            Assert.Equal(0.0, moteur.phi_pertes_vc_prim_e);
-            Assert.Equal(0.0, moteur.W_aux_e);
+            Assert.True((double)batiment.Element("O_B_Ecs_annuel") > 0);
+            Assert.Equal(0.0, (double)batiment.Element("O_Cef_ecs_annuel"));
+            Assert.Equal(8760, (int)chauffeEau.Element("Nbhcharge_HF_ECS"));
         }
     }
 }

@@ -1,5 +1,8 @@
 using System;
 using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.EspaceTampon;
 using RT2012.Plugins.Tests;
@@ -66,6 +69,29 @@ namespace Test_Ouv_Espace_Tampon.Tests
             Assert.Equal(25.0, moteur.Theta);
             Assert.Equal(25.0, ici.Theta_ET);
             Assert.True(double.IsNaN(ailleurs.Theta_ET));
+        }
+
+        [Fact]
+        public void Run_of_the_example_lowers_the_heating_need_through_the_garage_wall()
+        {
+            // The north wall borders the garage (Id_Et 1): the space's b_therm 0.8 cuts its losses,
+            // so the house needs less heat than the same house with that wall outdoors.
+            Func<XDocument, double> bbio = sortie => (double)sortie.Descendants("Sortie_Batiment_B").Single().Element("O_Bbio_pts_annuel");
+            string exemple = Path.Combine(Path.GetDirectoryName(PluginHost.ExtensionsFolder()), "Exemples", "Titre_V", "Test_Ouv_Espace_Tampon.xml");
+            XDocument sansGarage = XDocument.Load(exemple);
+            sansGarage.Descendants("Espace_Tampon_Collection").Remove();
+            sansGarage.Descendants("Id_Et").Remove();
+            // Calcule takes a rooted path as it is.
+            string fichier = Path.Combine(Path.GetTempPath(), "Maison_sans_garage_" + Guid.NewGuid().ToString("N") + ".xml");
+            sansGarage.Save(fichier);
+            try
+            {
+                Assert.True(bbio(PluginHost.Calcule("Titre_V/Test_Ouv_Espace_Tampon.xml")) < bbio(PluginHost.Calcule(fichier)));
+            }
+            finally
+            {
+                File.Delete(fichier);
+            }
         }
     }
 }

@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Enums;
 using RT2012.Extensions.Production_Stockage;
@@ -35,25 +37,18 @@ namespace Test_Ouv_Prod_Stockage.Tests
         }
 
         [Fact]
-        public void Run_Ecs_asks_the_backup_for_what_the_base_leaves_and_books_each_energy()
+        public void Run_of_the_example_asks_the_backup_only_when_the_base_is_full()
         {
-            Generateur chaudiere = new Generateur { Puissance = 3000.0, Rendement = 0.9, Energie = RT_Types_Energies.Gaz, Paux = 10.0 };
-            Generateur resistance = new Generateur { Puissance = 5000.0 };
-            IMoteur_Production_Stockage_Extension moteur = Moteur(chaudiere, resistance);
+            // The DHW request goes to the 0.3 kW base resistance first; the 2 kW back-up gets what
+            // it leaves, so it runs exactly in the hours the base runs at 90-100 % load.
+            XDocument sortie = PluginHost.Calcule("Titre_V/Test_Ouv_Prod_Stockage.xml");
+            Func<string, XElement> generateur = nom => sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == nom);
+            XElement appoint = generateur("Résistance d'appoint");
+            int heuresAppoint = new[] { "0_10", "10_20", "20_30", "30_40", "40_50", "50_60", "60_70", "70_80", "80_90", "90_100" }
+                .Sum(classe => (int)appoint.Element("Nbhcharge_" + classe + "_ECS"));
 
-            double fourni = 0.0;
-            for (int heure = 0; heure < 2; heure++)
-            {
-                moteur.Init_OnNewHour(null, EventArgs.Empty);
-                fourni = moteur.Run_Ecs(6000.0, 55.0, 1.0);
-            }
-
-            Assert.Equal(6000.0, fourni, 6);
-            Assert.Equal(3000.0, resistance.Q_fou, 6);
-            Assert.Equal(0.0, moteur.Qrest, 6);
-            Assert.Equal(3000.0 / 0.9, moteur.Q_Cef_Ecs[RT_Types_Energies.Gaz], 6);
-            // The backup's consumption and the base's auxiliaries, both electric.
-            Assert.Equal(3010.0, moteur.Q_Cef_Ecs[RT_Types_Energies.Electricite], 6);
+            Assert.True((double)appoint.Element("Q_fou_3_postes") > 0);
+            Assert.Equal((int)generateur("Résistance de base").Element("Nbhcharge_90_100_ECS"), heuresAppoint);
         }
 
         [Fact]

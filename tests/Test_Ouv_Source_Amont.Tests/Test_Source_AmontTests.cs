@@ -1,7 +1,9 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace Test_Ouv_Source_Amont.Tests
@@ -47,7 +49,7 @@ namespace Test_Ouv_Source_Amont.Tests
         [Fact]
         public void Project_element_reads_as_the_grey_water_tank()
         {
-            IRT_Data_Source_Amont data = (IRT_Data_Source_Amont)HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Projet);
+            IRT_Data_Source_Amont data = (IRT_Data_Source_Amont)PluginHost.Read("ObtientTypeDataSourceAmont", Projet);
 
             Assert.Equal("Test_Ouv_Source_Amont.Test_Source_Amont_Data", data.GetType().FullName);
             Assert.Equal(4, data.Index);
@@ -57,17 +59,20 @@ namespace Test_Ouv_Source_Amont.Tests
         [Fact]
         public void Tank_cools_by_its_losses_and_the_heat_pump_draw()
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceAmont", Projet);
-            IMoteur_Source_Amont_Extension source = HoteExtensions.CreeMoteur<IMoteur_Source_Amont_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataSourceAmont", Projet);
+            IMoteur_Source_Amont_Extension source = PluginHost.Moteur<IMoteur_Source_Amont_Extension>(data);
             source.Data = (NORBEMEX_Data_Source_Amont)data;
-            Horloge horloge = new Horloge();
-            HoteExtensions.AjouteEntrees(source, horloge);
+            PluginHost.Entrees(source, new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesCalendrier.T_Simul, 0 }, { RT_Types_SortiesCalendrier.Heure_Legal, 0 },
+                { RT_Types_SortiesCalendrier.IMOIS, default(RT_Mois) }, { RT_Types_SortiesCalendrier.Jsem, RT_Jour.Lundi },
+                { RT_Types_SortiesCalendrier.Jour_Mois, 0 }, { RT_Types_SortiesCalendrier.Jour_annee, 0 },
+                { RT_Types_SortiesClimat.Teau, 0.0 }, { RT_Types_SortiesClimat.Theta_ext, 0.0 },
+            });
             source.Initialise();
             Pac pac = new Pac { Data = new PacData { Rdim = 1 }, Pmax = 1000, Taux_Charge = 0.5, Theta_amb = 20 };
             source.Generateurs_Thermodynamiques_connectes.Add(pac);
 
-            horloge.Heure(0);
-            ((Sortie<RT_Jour>)horloge.Jsem).Valeur = RT_Jour.Lundi;
             source.Init_OnNewHour(this, EventArgs.Empty);
             source.Run_Conso_Aux(0, 0, 0, new List<IMoteur_Generateur>());
             source.Run_Temp_Amont();
@@ -81,6 +86,20 @@ namespace Test_Ouv_Source_Amont.Tests
             // The maximum power: the heat stored above 8 °C in the exchanger (about 5200 W) capped at
             // 2000 W per element.
             Assert.Equal(4000.0, source.Calcul_Puissance_Fournie_Maximale(1, 3, RT_Types_Fonctionnements_Generateur.ECS), 9);
+        }
+
+        [Fact]
+        public void RunRT2012_heat_pump_of_the_example_draws_on_the_grey_water_tank_as_far_as_it_holds_heat()
+        {
+            XElement sortie = PluginHost.Calcule("Titre_V/Test_Ouv_Source_Amont.xml").Root;
+            XElement pac = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "1");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+
+            // The heat pump delivers heat taken from the tank; the tank (grey water at 33 °C, no
+            // heat below 8 °C) covers only part of the heating need, the electric back-up the rest.
+            double fourni = (double)pac.Element("Q_fou_3_postes");
+            Assert.True(fourni > 0);
+            Assert.True(fourni < (double)batiment.Element("O_B_Ch_annuel") * (double)batiment.Element("O_Shon_RT"));
         }
     }
 }

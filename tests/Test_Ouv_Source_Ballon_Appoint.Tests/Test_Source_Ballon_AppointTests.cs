@@ -1,4 +1,6 @@
 using System;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Plugins.Tests;
 using Xunit;
@@ -38,6 +40,20 @@ namespace Test_Ouv_Source_Ballon_Appoint.Tests
 
             Assert.Equal(5000.0, ecs.Q_Cef_Ecs[moteur.Id_En_Gen]);
             Assert.Equal(3000.0, chauffage.Q_Cef_Ch[moteur.Id_En_Gen]);
+        }
+
+        [Fact]
+        public void Run_of_the_example_heats_the_tank_at_its_constant_full_load()
+        {
+            // The test back-up of the DHW tank reports a load rate of 1: it delivers heat, and every
+            // hour it is booked falls in the 90-100 % class.
+            XElement appoint = PluginHost.Calcule("Titre_V/Test_Ouv_Source_Ballon_Appoint.xml").Descendants("Sortie_Generateur")
+                .Single(g => (string)g.Element("Name") == "Appoint d'essai");
+
+            Assert.True((double)appoint.Element("Q_fou_3_postes") > 0);
+            Assert.True((int)appoint.Element("Nbhcharge_90_100_ch") > 0);
+            foreach (string classe in new[] { "0", "0_10", "10_20", "20_30", "30_40", "40_50", "50_60", "60_70", "70_80", "80_90" })
+                Assert.Equal(0, (int)appoint.Element("Nbhcharge_" + classe + "_ch"));
         }
     }
 }

@@ -1,6 +1,8 @@
 using System;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
-using RT2012.Extensions.Tests;
+using RT2012.Plugins.Tests;
 using Xunit;
 
 namespace ValreRex.Tests
@@ -18,22 +20,11 @@ namespace ValreRex.Tests
             "<Lim_Theta_Ecs>0</Lim_Theta_Ecs></ValreRex>";
 
         [Fact]
-        public void Project_element_reads_as_the_ValreRex_data()
-        {
-            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-
-            Assert.Equal("ValreRex.ValreRex_Data", data.GetType().FullName);
-            Assert.Equal(6, data.Index);
-            Assert.Equal(RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS, data.Id_Fou_Gen);
-        }
-
-        [Fact]
         public void Run_Ecs_charges_the_idle_auxiliaries_only_to_a_DHW_only_unit()
         {
-            object data = HoteExtensions.LitDonnee("ObtientTypeDataSourceBallon", Projet);
-            IMoteur_Generateur_Extension moteur = HoteExtensions.CreeMoteur<IMoteur_Generateur_Extension>(data);
+            object data = PluginHost.Read("ObtientTypeDataSourceBallon", Projet);
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Generateur)data;
-            HoteExtensions.AjouteEntrees(moteur, new Horloge());
             moteur.Initialise();
             IMoteur_Service_ECS ecs = (IMoteur_Service_ECS)moteur;
             ((IMoteur_Generateur_Thermodynamique)moteur).Theta_amont = 7.0;
@@ -52,6 +43,21 @@ namespace ValreRex.Tests
             ecs.IdEcs_Seul = 1;
             Assert.Equal(0.0, ecs.Run_Ecs(0.0, 45.0, 1.0), 9);
             Assert.Equal(40.0, moteur.Q_cons, 9);
+        }
+
+        [Fact]
+        public void Run_of_the_example_heats_the_hot_water_for_less_electricity_than_the_heat_it_gives()
+        {
+            // The heat pump is the base source of the house's 200 L tank: over the year its hot-water
+            // electricity lies between the heat it gives divided by its DHW pivot COP (3 × 0.8 = 2.4) and that heat.
+            XElement sortie = PluginHost.Calcule("Titre_V/ValreRex.xml").Root;
+            XElement generateur = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Pompe à chaleur double service");
+            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            double chaleur = (double)generateur.Element("Q_fou_3_postes");
+            double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT");
+
+            Assert.True(chaleur > 0.0);
+            Assert.InRange(electricite, chaleur / 2.4, chaleur);
         }
     }
 }

@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Groupe_ECS;
 using RT2012.Extensions.Distribution_Intergroupe_ECS;
@@ -22,7 +23,7 @@ namespace WELVILIN.Tests
         static readonly string Xml =
             "<T5_ATLANTIC_Distribution_RBT><Index>14</Index><Name>RBT</Name><Lvc_prim_bcl_e>20</Lvc_prim_bcl_e><Lhvc_prim_bcl_e>10</Lhvc_prim_bcl_e>" +
             "<Uprim_e>0.25</Uprim_e><b>1</b><Type_gest_circ_e>1</Type_gest_circ_e><P_circ_e>50</P_circ_e><Pos_Gen>0</Pos_Gen>" +
-            "<V_tot>0.2</V_tot><Statut_faux>Valeur_Par_Defaut</Statut_faux><Valeur_Certifiee_Justifiee_Defaut>Valeur_Par_Defaut_Ballon</Valeur_Certifiee_Justifiee_Defaut><Theta_Max>65</Theta_Max>" +
+            "<V_tot>200</V_tot><Statut_faux>Valeur_Par_Defaut</Statut_faux><Valeur_Certifiee_Justifiee_Defaut>Valeur_Par_Defaut_Ballon</Valeur_Certifiee_Justifiee_Defaut><Theta_Max>65</Theta_Max>" +
             "<z_base>1</z_base><z_reg_base>1</z_reg_base><z_ap>1</z_ap><z_reg_ap>1</z_reg_ap>" +
             "<Rdim>1</Rdim><Sys_Thermo_ECS>Pac_air_ambiant_eau</Sys_Thermo_ECS><Statut_donnees>Aucune_Val_Per_Certifiee_ou_Mesuree</Statut_donnees>" +
             "<Statut_val_pivot>Valeur_Par_Defaut</Statut_val_pivot><Theta_Aval_Air_Ambiant_Eau_Ecs>1</Theta_Aval_Air_Ambiant_Eau_Ecs><Theta_Amont_Air_Ambiant_Eau_Ecs>1</Theta_Amont_Air_Ambiant_Eau_Ecs>" +
@@ -79,6 +80,20 @@ namespace WELVILIN.Tests
             Assert.Equal(0.25 * 10.0 * (52.5 - 0.0), moteur.phi_pertes_hvc_prim_e, 9);
             Assert.Equal(50.0, moteur.W_aux_e, 9);
             Assert.True(moteur.W_rechauf_e > 0.0);
+        }
+
+        [Fact]
+        public void Run_of_the_example_adds_the_loop_heater_to_the_houses_hot_water_use()
+        {
+            // The house's hot water comes from an electric heater, which uses no more than the
+            // need; what it uses beyond is the loop heater's heat pump keeping the 30 m loop and
+            // its 200 l tank hot. The 50 W circulator runs at most all year (438 kWh over
+            // 132.5 m², 3.31 kWh/m²).
+            XElement batiment = PluginHost.Calcule("Titre_V/WELVILIN.xml").Descendants("Sortie_Batiment_C").Single();
+            double besoin = (double)batiment.Element("O_B_Ecs_annuel"), ecs = (double)batiment.Element("O_Cef_ecs_annuel");
+
+            Assert.True(ecs > besoin + 1.0, ecs + " <= " + besoin + " + 1");
+            Assert.InRange((double)batiment.Element("O_Cef_aux_distribution_annuel"), 0.05, 3.31);
         }
     }
 }

@@ -100,8 +100,9 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere
         private double Calcul_Puissance_Fournie_Maximale_(double Rdim, double aRatioCop, RT_Types_Fonctionnements_Generateur aId_Fou_gen = RT_Types_Fonctionnements_Generateur.Chauffage)
         {
 
-            // This source imposes no power limit of its own; the callback always reports 0.
-            return 0.0;
+            // This source imposes no power limit of its own: the heat pumps take the smaller of their
+            // own power and this one, so it reports no bound.
+            return double.PositiveInfinity;
         }
 
         // CallBack to compute the maximum power delivered by an generator_service_echangeur (to a terminal)

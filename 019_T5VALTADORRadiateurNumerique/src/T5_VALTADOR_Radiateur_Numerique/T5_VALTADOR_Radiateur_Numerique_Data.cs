@@ -12,7 +12,7 @@ namespace T5_VALTADOR_Radiateur_Numerique {
     /// </summary>
     [Export(typeof(IData_Generateur_Instantane_Extension))]
     [XmlRoot("T5_VALTADOR_Radiateur_Numerique")]
-    public class T5_VALTADOR_Radiateur_Numerique_Data : Data_Object_Base, IData_Generateur_Instantane_Extension
+    public class T5_VALTADOR_Radiateur_Numerique_Data : Data_Object_Base, IData_Generateur_Instantane_Extension, IData_Service_Chauffage
 
     {
         public T5_VALTADOR_Radiateur_Numerique_Data()

@@ -15,7 +15,7 @@ namespace T5_BralaVio_LiMithra
     /// </summary>
     [Export(typeof(IData_Production_Stockage_Extension))]
     [XmlRoot("T5_BralaVio_LiMithra")]
-    public class T5_BralaVio_LiMithra_Data : IData_Production_Stockage_Extension
+    public class T5_BralaVio_LiMithra_Data : IData_Production_Stockage_Extension, NORBEMEX_Data_Assemblage_Ballon
     {
         #region Constructeur
 

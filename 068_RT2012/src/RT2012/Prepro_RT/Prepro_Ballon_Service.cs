@@ -618,8 +618,9 @@ namespace RT2012.Prepro_RT
             l_Assemblage.nb_sto_b = a_RT_Data_Ballon.nb_sto_b;
             l_Assemblage.Id_Fou_Gen = a_RT_Data_Ballon.Id_Fou_Gen;
 
-            // Only heating or reversible heating/cooling is accepted as the PCAD tank function.
-            if (a_RT_Data_Ballon.Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.Chauffage && a_RT_Data_Ballon.Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement)
+            // A decentralised PCAD tank must serve ECS, alone or with heating; heating only is
+            // rejected.
+            if (a_RT_Data_Ballon.Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.ECS && a_RT_Data_Ballon.Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
                 throw new InputDataException("Le ballon décentralisé d'une PCAD ne peut pas faire que du chauffage", a_RT_Data_Ballon, "Id_Fou_Gen");
 
             // A top-up source is required: an empty collection fails on [0]. A thermodynamic

@@ -178,6 +178,7 @@ namespace RT2012.Prepro_RT
         /// <summary>
         /// Decentralised-tank variant. Every solar loop of the PCAD is set from each zone whose
         /// hot-water or heating emitters draw on one of the PCAD's tanks.
+        /// Plug-in solar loops are left as they are, as in the generation variant.
         /// </summary>
         private void SetDeltaThetaRegBoucleSolaire(RT_Data_Projet a_RT_Data_Projet, RT_Data_PCAD a_RT_Data_PCAD)
         {
@@ -199,7 +200,7 @@ namespace RT2012.Prepro_RT
                                     // distribution, which gives the same result each time.
                                     if (lRT_Data_Emetteur_ECS.Distribution_Groupe_ECS.Id_Ballon == lRT_Data_Ballon_Decentralise.Index)
                                     {
-                                        foreach (RT_Data_Boucle_Solaire_ProdCAD lRT_Data_Boucle_Solaire_ProdCAD in a_RT_Data_PCAD.Boucle_Solaire_ProdCAD_Collection)
+                                        foreach (RT_Data_Boucle_Solaire_ProdCAD lRT_Data_Boucle_Solaire_ProdCAD in a_RT_Data_PCAD.Boucle_Solaire_ProdCAD_Collection.OfType<RT_Data_Boucle_Solaire_ProdCAD>())
                                         {
                                             SetDeltaThetaReg(lRT_Data_Zone, lRT_Data_Boucle_Solaire_ProdCAD);
                                         }
@@ -217,7 +218,7 @@ namespace RT2012.Prepro_RT
                                     {
                                         if (lRT_Data_Emetteur.Distribution_Groupe_Chaud != null && lRT_Data_Emetteur.Distribution_Groupe_Chaud.Id_Ballon == lRT_Data_Ballon_Decentralise.Index)
                                         {
-                                            foreach (RT_Data_Boucle_Solaire_ProdCAD lRT_Data_Boucle_Solaire_ProdCAD in a_RT_Data_PCAD.Boucle_Solaire_ProdCAD_Collection)
+                                            foreach (RT_Data_Boucle_Solaire_ProdCAD lRT_Data_Boucle_Solaire_ProdCAD in a_RT_Data_PCAD.Boucle_Solaire_ProdCAD_Collection.OfType<RT_Data_Boucle_Solaire_ProdCAD>())
                                             {
                                                 SetDeltaThetaReg(lRT_Data_Zone, lRT_Data_Boucle_Solaire_ProdCAD);
                                             }

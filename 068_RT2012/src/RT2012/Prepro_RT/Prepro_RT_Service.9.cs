@@ -39,7 +39,10 @@ namespace RT2012.Prepro_RT
             Boolean b_Existe_BE = false;
             foreach (IRT_Data_Source_Amont iRT_Data_Source_Amont in a_RTData_Generation.Source_Amont_Collection)
             {
-                if (iRT_Data_Source_Amont.Source_Amont_Eau == RT_Source_Amont_Eau.Boucle_Eau && iRT_Data_Source_Amont.Id_Fl_Amont == RT_Type_Fluide.Eau)
+                // A plug-in source models its network itself: the water-loop management only
+                // drives the engine's own loop source (it skips plug-in sources).
+                if (iRT_Data_Source_Amont.Source_Amont_Eau == RT_Source_Amont_Eau.Boucle_Eau && iRT_Data_Source_Amont.Id_Fl_Amont == RT_Type_Fluide.Eau
+                    && !(iRT_Data_Source_Amont is IData_Source_Amont_Extension))
                 {
                     // Only a glycol-water loop source counts as a water loop here. A second one
                     // throws, so at most one water-loop management object is ever built per

@@ -11,7 +11,7 @@ namespace COMETH.Moteur.Gen
     /// <summary>
     /// Represente la zone de l'interaction ambiance/generateur thermodynamique/bouclage gnr
     /// </summary>
-    internal class COMETH_Interaction_Source_Amont :  IMoteur_Generateur_Thermodynamique
+    internal class COMETH_Interaction_Source_Amont :  IMoteur_Generateur_Thermodynamique, IMoteur_Service_Refroidissement
     {
         #region CLASS VARIABLE DECLARATIONS
 

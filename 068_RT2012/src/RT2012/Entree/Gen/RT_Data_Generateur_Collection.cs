@@ -27,13 +27,13 @@ namespace RT2012.Entree.Gen
         /// <summary>
         ///     Accession aux données d'un élément de la collection par son identifiant de position
         ///     </summary>
-        public IRT_Data_Generateur_Instantane this[int aIndice]   //attention indice doit etre égale pour toute les collection de type emission, distribution et generateur sur la base() l'IEnumerable
+        public IRT_Data_Generateur this[int aIndice]   //attention indice doit etre égale pour toute les collection de type emission, distribution et generateur sur la base() l'IEnumerable
         {
             get
             {
                 // Indexes by list position; to look up by the element's own Index, use
                 // GetElementAtIndex or GetIdAtIndex.
-                return ((IRT_Data_Generateur_Instantane)this.List[aIndice]);
+                return ((IRT_Data_Generateur)this.List[aIndice]);
             }
         }
 
@@ -41,7 +41,7 @@ namespace RT2012.Entree.Gen
         ///     Ajout d'un générateur à la liste
         ///     </summary>
         /// <param name="aGenerateur">le générateur à ajouter</param>
-        public void Add(IRT_Data_Generateur_Instantane aGenerateur)
+        public void Add(IRT_Data_Generateur aGenerateur)
         {
             this.List.Add(aGenerateur);
         }
@@ -152,8 +152,8 @@ namespace RT2012.Entree.Gen
                 // A new serializer is built for each element because the concrete type can vary.
                 XmlSerializer lExtSerialiseur = new XmlSerializer(lType);
                 // The cast throws if the resolved type does not implement
-                // IRT_Data_Generateur_Instantane.
-                IRT_Data_Generateur_Instantane lGenerateur = (IRT_Data_Generateur_Instantane)lExtSerialiseur.Deserialize(reader);
+                // IRT_Data_Generateur (the built-in generators and the IData_Generateur_Instantane_Extension plug-ins).
+                IRT_Data_Generateur lGenerateur = (IRT_Data_Generateur)lExtSerialiseur.Deserialize(reader);
                 this.Add(lGenerateur);
             }
 
@@ -162,7 +162,7 @@ namespace RT2012.Entree.Gen
 
         public void WriteXml(XmlWriter writer)
         {
-            foreach (IRT_Data_Generateur_Instantane lGenerateur in this)
+            foreach (IRT_Data_Generateur lGenerateur in this)
             {
                 // Each generator is written under its own type's root, which must match one of the
                 // names in ReadXml for the file to be read back.

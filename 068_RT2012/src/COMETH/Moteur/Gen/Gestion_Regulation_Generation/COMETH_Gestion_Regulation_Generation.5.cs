@@ -505,26 +505,26 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
                 foreach (RT2012.Extensions.IMoteur_Generateur_Thermodynamique Gen in Moteur.Generateurs_Thermodynamiques_connectes)
                 {
-                    // The branch order decides classification. Mono-post generators are tested
+                    // The branch order decides classification. DHW generators are tested
                     // first. A generator implementing both cooling and heating services lands in
                     // the cooling branch, and one matching no branch adds nothing. Totals
                     // accumulate across all upstream sources.
-                    if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement)
+                    if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS)
                     {
                         Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.ECS_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.ECS_Electricite] + Gen.Waux_Am;
-                        // Assumes a mono-post generator also implements IMoteur_Service_ECS,
-                        // otherwise this cast throws. Only its electricity consumption is added.
-                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.ECS_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.ECS_Electricite] + ((IMoteur_Service_ECS)Gen).Q_Cef_Ecs[RT_Types_Energies.Electricite];
+                        // A DHW generator implements IMoteur_Service_ECS. Its electricity is booked
+                        // with the generation's service; only its supply-network energy is added.
+                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.ECS_Reseau_de_fourniture] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.ECS_Reseau_de_fourniture] + ((IMoteur_Service_ECS)Gen).Q_Cef_Ecs[RT_Types_Energies.Reseau_de_fourniture];
                     }
                     else if (Gen is IMoteur_Service_Refroidissement && !(Gen is COMETH_Interaction_Source_Amont))
                     {
                         Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Refroidissement_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Refroidissement_Electricite] + Gen.Waux_Am;
-                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Refroidissement_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Refroidissement_Electricite] + ((IMoteur_Service_Refroidissement)Gen).Q_Cef_Fr[RT_Types_Energies.Electricite];
+                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Refroidissement_Reseau_de_fourniture] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Refroidissement_Reseau_de_fourniture] + ((IMoteur_Service_Refroidissement)Gen).Q_Cef_Fr[RT_Types_Energies.Reseau_de_fourniture];
                     }
                     else if (Gen is IMoteur_Service_Chauffage)
                     {
                         Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Chauffage_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Chauffage_Electricite] + Gen.Waux_Am;
-                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Chauffage_Electricite] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Chauffage_Electricite] + ((IMoteur_Service_Chauffage)Gen).Q_Cef_Ch[RT_Types_Energies.Electricite];
+                        Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Chauffage_Reseau_de_fourniture] = Q_Cef_Gen[E_Fonction_Gen_Id_En_Gen.Chauffage_Reseau_de_fourniture] + ((IMoteur_Service_Chauffage)Gen).Q_Cef_Ch[RT_Types_Energies.Reseau_de_fourniture];
                     }
                 }
                 #endregion

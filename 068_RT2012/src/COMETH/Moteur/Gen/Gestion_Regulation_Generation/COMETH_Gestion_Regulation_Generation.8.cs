@@ -194,8 +194,9 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     }
                 }
 
-                //Gérer les sources amonts aur air extrait
-                if (ISource_Amont_Temp.Idamont_Air_Type == RT_Types_Source_Amont_Air.Air_Extrait)
+                //Gérer les sources amonts aur air extrait (et les sources amont extensions qui nomment la VMC qu'elles lisent)
+                if (ISource_Amont_Temp.Idamont_Air_Type == RT_Types_Source_Amont_Air.Air_Extrait
+                    || (ISource_Amont_Temp is IMoteur_Source_Amont_Extension && ISource_Amont_Temp.Id_DF_SF_Extraction != 0))
                 {
                     // This value is overwritten for each extract-air source, so the method returns
                     // the value of the last one.

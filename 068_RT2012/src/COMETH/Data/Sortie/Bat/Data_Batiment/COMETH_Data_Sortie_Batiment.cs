@@ -33,6 +33,7 @@ namespace COMETH.Data.Sortie.Bat.Data_Batiment
             this.O_Pvent = new double[aDuree_Simul];
             this.m_Data_Sortie_Zone_Collection = new System.Collections.Generic.List<COMETH.Data.Sortie.Bat.Data_Zone.COMETH_Data_Sortie_Zone>();
             this.m_Data_Sortie_Onduleur_Collection = new System.Collections.Generic.List<COMETH.COMETH_Data_Sortie_Onduleur>();
+            this.m_Data_Sortie_Espace_Tampon_Collection = new System.Collections.Generic.List<COMETH.COMETH_Data_Sortie_Espace_Tampon>();
             this.O_Q_elecTsus_cons = new double[aDuree_Simul];
             this.m_Data_Sortie_Ascenseur_Collection = new System.Collections.Generic.List<COMETH_Data_Sortie_Ascenseur>();
         }
