@@ -66,6 +66,12 @@ namespace COMETH.Moteur.Gen.Generateur
                 //On ajoute l'energie fournie aux conso
                 this.Q_Cef_Ch[RT_Types_Energies.Electricite] += m_Q_fou;
 
+                //On sauvegarde les valeurs pour le bilan par type de service
+                int indice_t = Cadenceur.T_Simul.Valeur;
+                this.m_Data_Sortie_Generateur.O_Q_Cef[indice_t].Add(E_Fonction_Generateur.Chauffage, this.Q_Cef_Ch);
+                this.m_Data_Sortie_Generateur.O_Q_Cep[indice_t].AddToCep(E_Fonction_Generateur.Chauffage, this.Q_Cef_Ch);
+                this.m_Data_Sortie_Generateur.O_Q_fou_Ch[indice_t] += m_Q_fou;
+
                 return m_Q_fou;
             }
 
@@ -95,8 +101,6 @@ namespace COMETH.Moteur.Gen.Generateur
 
                 //On sauvegarde les valeurs pour le bilan par type de service
                 int indice_t = Cadenceur.T_Simul.Valeur;
-                // Only the hot-water path writes the per-step service totals; heating results stay
-                // in Q_Cef_Ch and are not added here.
                 this.m_Data_Sortie_Generateur.O_Q_Cef[indice_t].Add(E_Fonction_Generateur.ECS, this.Q_Cef_Ecs);
                 this.m_Data_Sortie_Generateur.O_Q_Cep[indice_t].AddToCep(E_Fonction_Generateur.ECS, this.Q_Cef_Ecs);
                 this.m_Data_Sortie_Generateur.O_Q_fou_Ecs[indice_t] += m_Q_fou;
