@@ -101,9 +101,9 @@ namespace T5_BralaVio_Selbevo.Tests
         [Fact]
         public void RunRT2012_run_of_the_example_house_heats_its_hot_water_with_less_electricity_than_the_heat_drawn()
         {
-            XElement batiment = PluginHost.Calcule("Titre_V/T5_BralaVio_Selbevo.xml").Descendants("Sortie_Batiment_C").First();
-            double besoin = (double)batiment.Element("O_B_Ecs_annuel");
-            double electricite = (double)batiment.Element("O_Cef_ecs_annuel");
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_BralaVio_Selbevo.xml");
+            double besoin = PluginHost.BatimentParM2(sortie, "O_B_Ecs_annuel");
+            double electricite = PluginHost.BatimentParM2(sortie, "O_Cef_ecs_annuel");
 
             // The heat pump drawing on the solar collectors covers the draw-off and the tank's
             // losses with less electricity than the hot water it gives.

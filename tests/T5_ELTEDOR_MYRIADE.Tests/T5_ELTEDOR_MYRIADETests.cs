@@ -100,14 +100,12 @@ namespace T5_ELTEDOR_MYRIADE.Tests
         [Fact]
         public void RunRT2012_heat_pump_of_the_example_heats_the_house_from_the_tank_the_extract_air_warms()
         {
-            XElement sortie = PluginHost.Calcule("Titre_V/T5_ELTEDOR_MYRIADE.xml").Root;
-            XElement pac = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "1");
-            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_ELTEDOR_MYRIADE.xml");
 
             // The source tank, warmed by the extract air of the ventilation, lets the heat pump
             // meet most of the heating need for less electricity than that need.
-            Assert.True((double)pac.Element("Q_fou_3_postes") > (double)batiment.Element("O_B_Ch_annuel") * (double)batiment.Element("O_Shon_RT") / 2);
-            Assert.True((double)batiment.Element("O_Cef_ch_annuel") < (double)batiment.Element("O_B_Ch_annuel"));
+            Assert.True(PluginHost.Chaleur(sortie, "Pompe à chaleur air/eau") > PluginHost.Batiment(sortie, "O_B_Ch_annuel") / 2);
+            Assert.True(PluginHost.BatimentParM2(sortie, "O_Cef_ch_annuel") < PluginHost.BatimentParM2(sortie, "O_B_Ch_annuel"));
         }
     }
 }

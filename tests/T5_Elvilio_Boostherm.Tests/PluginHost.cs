@@ -70,6 +70,34 @@ namespace RT2012.Plugins.Tests
         }
 
         /// <summary>
+        /// The heat (kWh) the generator named <paramref name="generateur"/> delivered over the year
+        /// for all its services: Q_fou_3_postes of its Sortie_Generateur in the output
+        /// <paramref name="sortie"/> of <see cref="Calcule"/>.
+        /// </summary>
+        public static double Chaleur(XDocument sortie, string generateur)
+        {
+            return (double)sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == generateur).Element("Q_fou_3_postes");
+        }
+
+        /// <summary>
+        /// One figure of the building's output (Sortie_Batiment_C) as written: a yearly figure
+        /// <paramref name="sortieAnnuelle"/> (e.g. "O_Cef_ecs_annuel") per m² of SHON RT.
+        /// </summary>
+        public static double BatimentParM2(XDocument sortie, string sortieAnnuelle)
+        {
+            return (double)sortie.Descendants("Sortie_Batiment_C").Single().Element(sortieAnnuelle);
+        }
+
+        /// <summary>
+        /// A yearly figure of the building in kWh: its <see cref="BatimentParM2"/> times the
+        /// building's SHON RT (O_Shon_RT).
+        /// </summary>
+        public static double Batiment(XDocument sortie, string sortieAnnuelle)
+        {
+            return BatimentParM2(sortie, sortieAnnuelle) * BatimentParM2(sortie, "O_Shon_RT");
+        }
+
+        /// <summary>
         /// Reads one project element as the engine's collections do: its element name is looked up
         /// by the ExtensionsManager method named <paramref name="lookup"/> (e.g.
         /// "ObtientTypeDataProductionStockage"), then the element is deserialized as that type.

@@ -74,11 +74,11 @@ namespace T5_Elvilio_ModuleAppartement.Tests
             // need: what it uses beyond is the 50 m module loop's losses, and the distribution
             // auxiliaries are the loop's 60 W constant-speed circulator, running all year
             // (60 W × 8760 h over 132.5 m², 3.97 kWh/m²).
-            XElement batiment = PluginHost.Calcule("Titre_V/T5_Elvilio_ModuleAppartement.xml").Descendants("Sortie_Batiment_C").Single();
-            double besoin = (double)batiment.Element("O_B_Ecs_annuel"), ecs = (double)batiment.Element("O_Cef_ecs_annuel");
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_Elvilio_ModuleAppartement.xml");
+            double besoin = PluginHost.BatimentParM2(sortie, "O_B_Ecs_annuel"), ecs = PluginHost.BatimentParM2(sortie, "O_Cef_ecs_annuel");
 
             Assert.True(ecs > besoin + 1.0, ecs + " <= " + besoin + " + 1");
-            Assert.InRange((double)batiment.Element("O_Cef_aux_distribution_annuel"), 3.9, 4.0);
+            Assert.InRange(PluginHost.BatimentParM2(sortie, "O_Cef_aux_distribution_annuel"), 3.9, 4.0);
         }
     }
 }

@@ -92,13 +92,11 @@ namespace T5_Elvilio_SThG_Source_am.Tests
         [Fact]
         public void RunRT2012_heat_pump_of_the_example_heats_the_house_from_the_ground_loop()
         {
-            XElement sortie = PluginHost.Calcule("Titre_V/T5_Elvilio_SThG_Source_am.xml").Root;
-            XElement pac = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "1");
-            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_Elvilio_SThG_Source_am.xml");
 
             // The loop's ground recoverer keeps the heat pump's upstream side warm enough for it to
             // meet most of the heating need; the electric back-up only tops up.
-            Assert.True((double)pac.Element("Q_fou_3_postes") > (double)batiment.Element("O_B_Ch_annuel") * (double)batiment.Element("O_Shon_RT") / 2);
+            Assert.True(PluginHost.Chaleur(sortie, "Pompe à chaleur eau glycolée/eau") > PluginHost.Batiment(sortie, "O_B_Ch_annuel") / 2);
         }
     }
 }

@@ -108,15 +108,15 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem.Tests
         [Fact]
         public void RunRT2012_run_of_the_example_house_heats_its_hot_water_with_less_electricity_than_the_heat_drawn()
         {
-            XElement batiment = PluginHost.Calcule("Titre_V/T5_JALVAVIK_Jalvaviksystem_Geopacsystem.xml").Descendants("Sortie_Batiment_C").First();
-            double besoin = (double)batiment.Element("O_B_Ecs_annuel");
-            double electricite = (double)batiment.Element("O_Cef_ecs_annuel");
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_JALVAVIK_Jalvaviksystem_Geopacsystem.xml");
+            double besoin = PluginHost.BatimentParM2(sortie, "O_B_Ecs_annuel");
+            double electricite = PluginHost.BatimentParM2(sortie, "O_Cef_ecs_annuel");
 
             // The heat pump on the solar loop covers the draw-off and both tanks' losses: what it
             // uses is electricity, and less of it than the hot water it gives.
             Assert.True(besoin > 0.0);
             Assert.True(electricite > 0.0 && electricite < besoin, electricite + " < " + besoin);
-            Assert.Equal(electricite, (double)batiment.Element("O_Cef_elec_imp_ecs_annuel"));
+            Assert.Equal(electricite, PluginHost.BatimentParM2(sortie, "O_Cef_elec_imp_ecs_annuel"));
         }
     }
 }

@@ -51,11 +51,9 @@ namespace T5_Lorvolin_PAC_TripleService.Tests
         {
             // The heat pump is the base source of the house's 200 L tank: over the year its hot-water
             // electricity lies between the heat it gives divided by its DHW pivot COP (2.56, from its table) and that heat.
-            XElement sortie = PluginHost.Calcule("Titre_V/T5_Lorvolin_PAC_TripleService.xml").Root;
-            XElement generateur = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Pompe à chaleur Aquarea");
-            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
-            double chaleur = (double)generateur.Element("Q_fou_3_postes");
-            double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT");
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_Lorvolin_PAC_TripleService.xml");
+            double chaleur = PluginHost.Chaleur(sortie, "Pompe à chaleur Aquarea");
+            double electricite = PluginHost.Batiment(sortie, "O_Cef_ecs_annuel");
 
             Assert.True(chaleur > 0.0);
             Assert.InRange(electricite, chaleur / 2.56, chaleur);

@@ -52,14 +52,12 @@ namespace T5_SELRAREL_ERS.Tests
         [Fact]
         public void RunRT2012_reversible_heat_pump_of_the_example_draws_on_the_ERS_grey_water_tank()
         {
-            XElement sortie = PluginHost.Calcule("Titre_V/T5_SELRAREL_ERS.xml").Root;
-            XElement pac = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "1");
-            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_SELRAREL_ERS.xml");
 
             // The ERS tank (grey water at 33 °C, its 200 l buffer) feeds the water-loop heat pump:
             // it meets most of the heating need for less electricity than that need.
-            Assert.True((double)pac.Element("Q_fou_3_postes") > (double)batiment.Element("O_B_Ch_annuel") * (double)batiment.Element("O_Shon_RT") / 2);
-            Assert.True((double)batiment.Element("O_Cef_ch_annuel") < (double)batiment.Element("O_B_Ch_annuel"));
+            Assert.True(PluginHost.Chaleur(sortie, "Pompe à chaleur réversible sur boucle d'eau") > PluginHost.Batiment(sortie, "O_B_Ch_annuel") / 2);
+            Assert.True(PluginHost.BatimentParM2(sortie, "O_Cef_ch_annuel") < PluginHost.BatimentParM2(sortie, "O_B_Ch_annuel"));
         }
     }
 }

@@ -75,11 +75,9 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1.Tests
         {
             // A 3 kW boiler (30 W auxiliaries) is the base source of the example house's 200 L tank:
             // it gives the hot water heat, and the DHW electricity is little more than its auxiliaries.
-            XElement sortie = PluginHost.Calcule("Titre_V/T5_Valtador_Computing_Chaudiere_Numerique_QB1.xml").Root;
-            XElement chaudiere = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Chaudière numérique QB1");
-            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
-            double chaleur = (double)chaudiere.Element("Q_fou_3_postes");
-            double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT");
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_Valtador_Computing_Chaudiere_Numerique_QB1.xml");
+            double chaleur = PluginHost.Chaleur(sortie, "Chaudière numérique QB1");
+            double electricite = PluginHost.Batiment(sortie, "O_Cef_ecs_annuel");
 
             Assert.True(chaleur > 0.0);
             Assert.InRange(electricite, 0.0, 30.0 * 8760.0 / 1000.0);

@@ -91,15 +91,13 @@ namespace Test_Ouv_Source_Amont.Tests
         [Fact]
         public void RunRT2012_heat_pump_of_the_example_draws_on_the_grey_water_tank_as_far_as_it_holds_heat()
         {
-            XElement sortie = PluginHost.Calcule("Titre_V/Test_Ouv_Source_Amont.xml").Root;
-            XElement pac = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "1");
-            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
+            XDocument sortie = PluginHost.Calcule("Titre_V/Test_Ouv_Source_Amont.xml");
 
             // The heat pump delivers heat taken from the tank; the tank (grey water at 33 °C, no
             // heat below 8 °C) covers only part of the heating need, the electric back-up the rest.
-            double fourni = (double)pac.Element("Q_fou_3_postes");
+            double fourni = PluginHost.Chaleur(sortie, "Pompe à chaleur eau glycolée/eau");
             Assert.True(fourni > 0);
-            Assert.True(fourni < (double)batiment.Element("O_B_Ch_annuel") * (double)batiment.Element("O_Shon_RT"));
+            Assert.True(fourni < PluginHost.Batiment(sortie, "O_B_Ch_annuel"));
         }
     }
 }

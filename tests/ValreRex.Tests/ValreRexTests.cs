@@ -50,11 +50,9 @@ namespace ValreRex.Tests
         {
             // The heat pump is the base source of the house's 200 L tank: over the year its hot-water
             // electricity lies between the heat it gives divided by its DHW pivot COP (3 × 0.8 = 2.4) and that heat.
-            XElement sortie = PluginHost.Calcule("Titre_V/ValreRex.xml").Root;
-            XElement generateur = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Pompe à chaleur double service");
-            XElement batiment = sortie.Descendants("Sortie_Batiment_C").Single();
-            double chaleur = (double)generateur.Element("Q_fou_3_postes");
-            double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT");
+            XDocument sortie = PluginHost.Calcule("Titre_V/ValreRex.xml");
+            double chaleur = PluginHost.Chaleur(sortie, "Pompe à chaleur double service");
+            double electricite = PluginHost.Batiment(sortie, "O_Cef_ecs_annuel");
 
             Assert.True(chaleur > 0.0);
             Assert.InRange(electricite, chaleur / 2.4, chaleur);

@@ -89,11 +89,11 @@ namespace WELVILIN.Tests
             // need; what it uses beyond is the loop heater's heat pump keeping the 30 m loop and
             // its 200 l tank hot. The 50 W circulator runs at most all year (438 kWh over
             // 132.5 m², 3.31 kWh/m²).
-            XElement batiment = PluginHost.Calcule("Titre_V/WELVILIN.xml").Descendants("Sortie_Batiment_C").Single();
-            double besoin = (double)batiment.Element("O_B_Ecs_annuel"), ecs = (double)batiment.Element("O_Cef_ecs_annuel");
+            XDocument sortie = PluginHost.Calcule("Titre_V/WELVILIN.xml");
+            double besoin = PluginHost.BatimentParM2(sortie, "O_B_Ecs_annuel"), ecs = PluginHost.BatimentParM2(sortie, "O_Cef_ecs_annuel");
 
             Assert.True(ecs > besoin + 1.0, ecs + " <= " + besoin + " + 1");
-            Assert.InRange((double)batiment.Element("O_Cef_aux_distribution_annuel"), 0.05, 3.31);
+            Assert.InRange(PluginHost.BatimentParM2(sortie, "O_Cef_aux_distribution_annuel"), 0.05, 3.31);
         }
     }
 }
