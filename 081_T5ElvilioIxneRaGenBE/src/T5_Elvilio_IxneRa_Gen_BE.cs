@@ -236,7 +236,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE
 
     [Export(typeof(IData_Generateur_Instantane_Extension))]
     [XmlRoot("T5_Elvilio_IxneRa_Gen_BE")]
-    public class T5_Elvilio_IxneRa_Gen_BE_Data : RT2012.Extensions.IData_Generateur_Instantane_Extension, IData_Service_Chauffage, IData_Service_Refroidissement
+    public class T5_Elvilio_IxneRa_Gen_BE_Data : RT2012.Extensions.IData_Generateur_Instantane_Extension, IData_Service_Chauffage, IData_Service_Refroidissement, IData_Generateur_Thermodynamique
     {
 
         #region Constructeur
@@ -261,8 +261,9 @@ namespace T5_Elvilio_IxneRa_Gen_BE
         [XmlIgnore]
         public RT_Id_Fl_Amont Id_Fl_Amont
         {
-            // The getter always returns Eau; the value stored by the setter is never read.
-            get { return RT_Id_Fl_Amont.Eau; }
+            // The getter always returns Air (the extract air of its upstream source, 064); the value
+            // stored by the setter is never read.
+            get { return RT_Id_Fl_Amont.Air; }
             private set { _Id_Fl_Amont = value; }
         }
 

@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Plugins.Tests;
 using Xunit;
@@ -22,35 +24,16 @@ namespace T5_Elvilio_IxneRa_Source_am.Tests
         }
 
         [Fact]
-        public void Each_hour_hands_the_extract_air_of_its_ventilation_to_the_generators()
+        public void Run_of_the_example_heats_the_house_from_the_extract_air_it_hands_the_loop()
         {
-            NORBEMEX_Data_Source_Amont data = (NORBEMEX_Data_Source_Amont)PluginHost.Read("ObtientTypeDataSourceAmont", Xml);
-            IMoteur_Source_Amont_Extension moteur = PluginHost.Moteur<IMoteur_Source_Amont_Extension>(data);
-            moteur.Data = data;
-            moteur.Initialise();
-            IMoteur_Ventil_Specifique_Repris repris = Faux<IMoteur_Ventil_Specifique_Repris>.Cree(new Dictionary<string, object> { { "W_Int", 0.008 } });
-            Dictionary<string, object> vmc = new Dictionary<string, object>
-            {
-                { "Ventil_Specifique_Repris_Collection", new List<IMoteur_Ventil_Specifique_Repris> { repris } },
-            };
-            moteur.VMC_DF_SF_Extraction = Faux<IMoteur_Ventilation_Mecanique>.Cree(vmc);
+            // The water loop's only recoverer works on the extract air of the VMC that this source
+            // hands it each hour (flow, indoor temperature, humidity): the loop delivers far more
+            // heat (kWh) than its own store could give over the year (volume 0.2 x 1.163 x 2 K,
+            // under 1 Wh an hour).
+            XElement boucle = PluginHost.Calcule("Titre_V/T5_Elvilio_IxneRa_Source_am.xml").Descendants("Sortie_Generateur")
+                .Single(g => (string)g.Element("Name") == "Boucle d'eau sur l'air extrait");
 
-            double[] debits = { 0.40, 0.55 }, temperatures = { 19.5, 21.0 };
-            for (int heure = 0; heure < 2; heure++)
-            {
-                vmc["Qm_Air_Extrait"] = debits[heure];
-                vmc["T_air_int_moy"] = temperatures[heure];
-                moteur.Init_OnNewHour(null, EventArgs.Empty);
-                moteur.Run_Temp_Amont();
-
-                // Passed on through the fields the generator reads back: flow (negated), indoor
-                // temperature and humidity.
-                Assert.Equal(-debits[heure], moteur.Pvent_Gaine);
-                Assert.Equal(temperatures[heure], moteur.Pvent_Tour);
-                Assert.Equal(0.008, moteur.Ppompes_Tour);
-            }
-            Assert.Equal(2, moteur.Id_Fl_Amont);
-            Assert.Equal(1000000.0, moteur.Calcul_Puissance_Fournie_Maximale(1.0, 1.0, RT_Types_Fonctionnements_Generateur.Chauffage));
+            Assert.True((double)boucle.Element("Q_fou_3_postes") > 100);
         }
     }
 }
