@@ -395,8 +395,7 @@ namespace T5_ELTEDOR_MYRIADE
             }
             Calcul_Final_Donnees_Sortie(aQreq);
 
-            // Gas consumption is booked under Id_En_Gen, which the base class fixes as
-            // electricity.
+            // Gas consumption is booked under Id_En_Gen, which the base class fixes as gas.
             Q_Cef_Ch[Id_En_Gen] = m_Pgaz_LR * Data.Rdim;
             return Q_fou;
         }

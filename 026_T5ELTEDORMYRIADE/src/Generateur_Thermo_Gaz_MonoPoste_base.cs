@@ -262,7 +262,7 @@ namespace T5_ELTEDOR_MYRIADE
 
         #region Interface IMoteur_Generateur_Thermodynamique
 
-        public RT_Types_Energies Id_En_Gen => RT_Types_Energies.Electricite;
+        public RT_Types_Energies Id_En_Gen => RT_Types_Energies.Gaz;
 
         public double Phi_Rejet { get; protected set; }
 

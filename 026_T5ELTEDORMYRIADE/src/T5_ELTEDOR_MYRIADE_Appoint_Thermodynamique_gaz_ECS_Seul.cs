@@ -480,7 +480,7 @@ namespace T5_ELTEDOR_MYRIADE
         public double Waux_Am { get; set; }
         public int IdEcs_Seul { get; set; } //T5_BILAN_ENERGETIQUE matérialise la présence de l'ECS seule ou en double service
 
-        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Electricite; } }
+        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Gaz; } }
 
         public double Phi_Rejet { get; set; }
         #endregion //Implémentation IMoteur_Generateur
@@ -669,7 +669,7 @@ namespace T5_ELTEDOR_MYRIADE
         public double Waux_Am { get; set; }
         public int IdEcs_Seul { get; set; } //T5_BILAN_ENERGETIQUE matérialise la présence de l'ECS seule ou en double service
 
-        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Electricite; } }
+        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Gaz; } }
 
         public double Phi_Rejet { get; set; }
         #endregion //Implémentation IMoteur_Generateur

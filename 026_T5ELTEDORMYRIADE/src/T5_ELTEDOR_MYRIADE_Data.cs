@@ -554,8 +554,9 @@ namespace T5_ELTEDOR_MYRIADE
         [XmlIgnore]
         public RT_Type_Fluide Id_Fl_Amont
         {
-            // These values are fixed here and not read from XML: the upstream fluid is always air.
-            get { return RT_Type_Fluide.Air; }
+            // These values are fixed here and not read from XML: the generators draw the water (or
+            // glycol water) of the source tank, as its engine's Id_Fl_Amont (1) says.
+            get { return RT_Type_Fluide.Eau; }
         }
 
         [XmlIgnore]

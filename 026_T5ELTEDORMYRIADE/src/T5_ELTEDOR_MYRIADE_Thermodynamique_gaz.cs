@@ -102,7 +102,7 @@ namespace T5_ELTEDOR_MYRIADE
         /// The energy type is fixed here and also picks which slot of the sub-generator's
         /// consumptions is copied in Run_Ecs. Changing it changes which consumption gets reported.
         /// </summary>
-        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Electricite; } }  // Type d'énergie utilisée par le générateur (combustible)
+        public RT_Types_Energies Id_En_Gen { get { return RT_Types_Energies.Gaz; } }  // Type d'énergie utilisée par le générateur (combustible)
         public double Phi_Rejet { get; set; }
         /// <summary>
         /// Read straight from Data on each access, so Data must be set before anyone reads this.

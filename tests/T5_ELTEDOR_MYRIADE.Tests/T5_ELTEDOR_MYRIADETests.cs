@@ -104,8 +104,22 @@ namespace T5_ELTEDOR_MYRIADE.Tests
 
             // The source tank, warmed by the extract air of the ventilation, lets the heat pump
             // meet most of the heating need for less electricity than that need.
-            Assert.True(PluginHost.Chaleur(sortie, "Pompe à chaleur air/eau") > PluginHost.Batiment(sortie, "O_B_Ch_annuel") / 2);
+            Assert.True(PluginHost.Chaleur(sortie, "Pompe à chaleur eau/eau") > PluginHost.Batiment(sortie, "O_B_Ch_annuel") / 2);
             Assert.True(PluginHost.BatimentParM2(sortie, "O_Cef_ch_annuel") < PluginHost.BatimentParM2(sortie, "O_B_Ch_annuel"));
+        }
+
+        [Fact]
+        public void RunRT2012_gas_heat_pump_heats_the_tank_water_from_the_source_tank_for_less_gas_than_its_heat()
+        {
+            XDocument sortie = PluginHost.Calcule("Titre_V/T5_ELTEDOR_MYRIADE_Ballon.xml");
+
+            // The gas heat pump of the MYRIADE tank, drawing the water of the source tank, gives
+            // most of the hot water (the electric back-up the rest) and burns the building's only
+            // gas: its yearly gas utilisation is above a boiler's 1 and below its declared pivot 1.5.
+            double chaleur = PluginHost.Chaleur(sortie, "PAC gaz eau/eau");
+            double gaz = PluginHost.Batiment(sortie, "O_Cef_gaz_imp_ecs_annuel");
+            Assert.True(chaleur > 10 * PluginHost.Chaleur(sortie, "Résistance d'appoint"));
+            Assert.InRange(chaleur / gaz, 1.0, 1.5);
         }
     }
 }
