@@ -578,18 +578,27 @@ namespace T5_MELMELOR_MELMELORBionic
             }
 
             // The engine calls Run_Ch without Run_Ecs in a heating hour with no draw: the hour's
-            // columns and DHW shares start here, as Calcul_fourniture_ECS starts them.
+            // columns and DHW shares start here too.
+            Debut_Colonnes_Heure();
+            Qreq_ecs = 0;
+            Qcons_tot_ecs = 0;
+
+            // This carries the unmet DHW energy into the next hour's first draw.
+            Qw_sto_unit_report_h_moins_1 = Qw_sto_unit_report;
+        }
+
+        /// <summary>
+        /// The hour's tank columns start from the end-of-last-hour stratification, and the shared
+        /// column counter i restarts.
+        /// </summary>
+        private void Debut_Colonnes_Heure()
+        {
             Tz_i = new double[5, (3 * (int)Nb_iter + 3)];
             for (int z = 1; z < 5; z++)
             {
                 Tz_i[z, 0] = Tz_h_moins_1[z];
             }
             i = 0;
-            Qreq_ecs = 0;
-            Qcons_tot_ecs = 0;
-
-            // This carries the unmet DHW energy into the next hour's first draw.
-            Qw_sto_unit_report_h_moins_1 = Qw_sto_unit_report;
         }
         #endregion
 
@@ -610,19 +619,13 @@ namespace T5_MELMELOR_MELMELORBionic
             Qw_sto_unit_i = new double[(int)Nb_iter + 3];
             Qw_sto_unit_report_i = new double[(int)Nb_iter + 3];
             Vp_eq_i = new double[(int)Nb_iter + 3];
-            Tz_i = new double[5, (3 * (int)Nb_iter + 3)];
+            Debut_Colonnes_Heure();
             // The first draw step serves this hour's request plus whatever could not be served in
             // the previous hour.
             Qw_sto_unit_i[1] = Qreq_ecs + Qw_sto_unit_report_h_moins_1;
 
             Vp_eq = 0;
 
-            for (int z = 1; z < 5; z++)
-            {
-                Tz_i[z, 0] = Tz_h_moins_1[z];
-            }
-
-            i = 0;
             do
             {
                 i = i + 1;
