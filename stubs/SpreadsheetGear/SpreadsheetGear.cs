@@ -240,6 +240,9 @@ namespace SpreadsheetGear
                 }
                 else if (value is string s)
                 {
+                    // NPOI keeps the text of an inline-string cell (t="inlineStr", as the
+                    // workbooks are written) and sets only its cached value: clear the cell first.
+                    cell.SetBlank();
                     cell.SetCellValue(s);
                 }
                 else if (value is bool b)

@@ -50,8 +50,7 @@ namespace CYVELIN.Tests
             return pwt;
         }
 
-        [Fact]
-        public void Milazo_RWT_OutletStatesBalanceTheHeat()
+        private static CYVELINDefinitions.RWT Rotor()
         {
             var rwt = new CYVELINDefinitions.RWT();
             rwt.definition[3] = 1;     // einfaches Modell
@@ -66,15 +65,45 @@ namespace CYVELIN.Tests
             double[] parameter = { 1, 40, 1, 0.6, 0, 0, 0, 1, 1, 0, 1, 0, -0.02, 0.8, 0, 1, 0, 80 };
             Array.Copy(parameter, rwt.parameter, parameter.Length);
             rwt.parameter[26] = 1;
+            return rwt;
+        }
+
+        private static CYVELINDefinitions.Control RotorControl()
+        {
             var control = new CYVELINDefinitions.Control();
             control.values[8] = 100;
+            return control;
+        }
 
-            var res = new CYVELIN().Milazo_RWT(WinterAir(), rwt, control);
+        [Fact]
+        public void Milazo_RWT_OutletStatesBalanceTheHeat()
+        {
+            var res = new CYVELIN().Milazo_RWT(WinterAir(), Rotor(), RotorControl());
 
             Assert.All(res.errorcodes.values, v => Assert.Equal(0, v));
             AssertEnergyBalance(res.air);
             // Moisture goes from the exhaust to the outdoor air.
             Assert.True(res.air.x[3] > res.air.x[2] && res.air.x[1] < res.air.x[0]);
+        }
+
+        [Fact]
+        public void Milazo_RWT_Summer_ExhaustTakesTheHeatTheSupplyGives()
+        {
+            // Outdoor air warmer than the exhaust, equal flows.
+            var air = new CYVELINDefinitions.AIR();
+            air.T[0] = 26; air.rF[0] = 0.55; air.p[0] = 101325;
+            air.T[2] = 32; air.rF[2] = 0.40; air.p[2] = 101325;
+            air.Vdot_h[0] = 3000; air.Vdot_h[3] = 3000;
+
+            var res = new CYVELIN().Milazo_RWT(air, Rotor(), RotorControl());
+
+            // No moisture moves, so the exhaust warms by what the supply cools.
+            Assert.Equal(res.air.x[0], res.air.x[1], 9);
+            // The enthalpies of h_t_x_p match the temperatures that t_h_x_p gave the outlets.
+            double taken = res.air.mdot[0] * (Enthalpy(res.air, 1) - Enthalpy(res.air, 0));
+            double given = res.air.mdot[2] * (Enthalpy(res.air, 2) - Enthalpy(res.air, 3));
+            Assert.True(taken > 0 && Math.Abs(given - taken) / taken < 0.03, $"given {given} kW, taken {taken} kW");
+            Assert.InRange((res.air.T[1] - res.air.T[0]) - (res.air.T[2] - res.air.T[3]), -0.1, 0.1);
         }
 
         [Fact]

@@ -113,6 +113,21 @@ Public Class LanvorixEngineTests
     End Sub
 
     <Fact>
+    Public Sub GetPriceAndWeight_CodeLettersReachTheWorkbooksFormulas()
+        Dim oRequest As New JObject From {
+            {"CMD", "GETPRICEANDWEIGHT"}, {"ProgKey", ""}, {"DataPath", DataPath}, {"ProdType", "PT"},
+            {"Zone", "02"}, {"Expert", 0}, {"Rebate1", 15}, {"Rebate2", 5},
+            {"Code", "FWK800/-3/1200/BS-250/--,H,-/-,--,--,--/----/-"}}
+
+        Dim oResult As JToken = Execute(New LanvorixEngine, oRequest)
+
+        ' Execution F (written over the sheet's "S") adds 150: (730 + 1890 * 1.2 + 250 * 0.8 + 150)
+        ' * 1.12 for zone 2, less 15 % and 5 %.
+        Assert.Equal(3749.76, CDbl(oResult("PriceIntern")))
+        Assert.Equal(3027.93, CDbl(oResult("Price")))
+    End Sub
+
+    <Fact>
     Public Sub CalcPWT_AirflowOutOfRange_GivesLimitTesterMessage()
         Dim oRequest As JObject = WinterRequest("CALCPWT")
         oRequest("V1w") = 90000

@@ -20,9 +20,9 @@ namespace MatlabCommon
         public static Res Fkt(double t, double x, double p)
         {
             Res res;
-            // Dry air plus vapour: cp(t)*t + x*(r0 + cpD*t), with r0 = hv_t(0) = 2501 kJ/kg and
-            // cpD = 1.86 kJ/(kg*K); t_h_x_p is the inverse.
-            res.h = cp.Fkt(t) * t + x * (hv_t.Fkt(0) + 1.86 * t);
+            // Dry air plus vapour: cp(t)*t + x*(hv_t(t) + cpD*t), with cpD = 1.86 kJ/(kg*K), the
+            // evaporation enthalpy taken at t as in t_h_x_p, of which this is the inverse.
+            res.h = cp.Fkt(t) * t + x * (hv_t.Fkt(t) + 1.86 * t);
             return res;
         }
     }
