@@ -344,10 +344,15 @@ namespace gbXML2dsb
             _saveAdjacentZone = adjacentZone;
             _saveOther = other;
             HtmlSurfaceReportRow(elementType, area, GetAdjacency(extInt), adjacentZone, _orientation, _slope, other);
-            // Every wall row adds its net area to the external wall total, including internal
-            // partitions; other rows pass zero.
+            // A wall row adds its net area to the internal wall total when marked "I", else to the
+            // external wall total; other rows pass zero.
             if (dArea > 0)
-                _zoneExtWallArea += dArea;
+            {
+                if (extInt == "I")
+                    _zoneIntWallArea += dArea;
+                else
+                    _zoneExtWallArea += dArea;
+            }
         }
 
         private void AddOpeningRow(string elementType, string extInt, double area)

@@ -204,8 +204,12 @@ namespace Sketch
                     }
                 }
             }
+            // Each line is drawn at the line height that the click's hit test divides by.
             _lineHeight = Font.GetHeight(e.Graphics);
-            e.Graphics.DrawString(string.Join(Environment.NewLine, lines), Font, Brushes.Black, 8, 8);
+            for (int i = 0; i < lines.Count; i++)
+            {
+                e.Graphics.DrawString(lines[i], Font, Brushes.Black, 8, 8 + i * _lineHeight);
+            }
         }
     }
 }

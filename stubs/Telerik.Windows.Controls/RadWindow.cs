@@ -19,7 +19,14 @@ namespace Telerik.Windows.Controls
 
         public event EventHandler<WindowPreviewClosedEventArgs> PreviewClosed;
 
-        public string Header { get; set; }
+        public static readonly DependencyProperty HeaderProperty =
+            DependencyProperty.Register("Header", typeof(string), typeof(RadWindow));
+
+        public string Header
+        {
+            get { return (string)GetValue(HeaderProperty); }
+            set { SetValue(HeaderProperty, value); }
+        }
 
         public bool IsTopmost
         {

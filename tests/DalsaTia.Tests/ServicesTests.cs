@@ -29,7 +29,10 @@ namespace DalsaTia.Tests
             Assert.Equal(2, etude.Logements.Count);
             Assert.Equal(0, calcul.RealiseCalculs(etude));
             var caissons = calcul.Rechercher(etude);
-            Assert.NotEmpty(caissons);
+            // A collective building: the flows of all ten dwellings, not the first T2's alone.
+            Assert.Equal(200, etude.Debits.QMin, 0);
+            Assert.Equal(1265, etude.Debits.QMax, 0);
+            Assert.Equal("CEC 1200", caissons[0].Nom);
 
             etude.Caisson = caissons[0];
             Assert.True(io.EcrireDonneesSorties(etude, resultat));

@@ -55,8 +55,9 @@ public class GbXML2DsbFormTests : IDisposable
 
             string summary = new BuildingReport(Building(form)).GetSurfaceReports()[0];
             Assert.Contains("Ground Floor : Office", summary);
-            // Totals: volume 120, floor 40, ceiling 40, walls incl. openings 103.8, internal door 4.2, glazing 4.5.
-            Assert.Contains("<td class=\"number\">120.000</td><td class=\"number\">40.000</td><td class=\"number\">40.000</td><td class=\"number\">103.800</td><td class=\"number\">4.200</td><td class=\"number\">4.500</td>", summary);
+            // Totals: volume 120, floor 40, ceiling 40, outside walls incl. openings 84, the partition
+            // (9.9 net plus its 2.1 door, seen from each room) 24, glazing 4.5.
+            Assert.Contains("<td class=\"number\">120.000</td><td class=\"number\">40.000</td><td class=\"number\">40.000</td><td class=\"number\">84.000</td><td class=\"number\">24.000</td><td class=\"number\">4.500</td>", summary);
         }
     }
 
