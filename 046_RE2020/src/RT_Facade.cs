@@ -159,7 +159,6 @@ public class RT_Facade : Facade
                 if (aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_B || aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_C || aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DB || aData_Projet.Simu.Mode_Calcul_RT == E_Mode_de_calcul.Th_DC)
                 {
                     // SetUpClimat must run before Zone_Climatique_Th_BC is read for the output.
-                    // Only this branch records the winter zone.
                     Services.Factory_Climat.Factory_RE2020_Calcul_ThBC _Factory = new Services.Factory_Climat.Factory_RE2020_Calcul_ThBC(aData_Projet.Simu);
                     _Factory.SetUpClimat();
                     Services.Simu.RT_DonneesSimulations.Instance.Zone_Climatique_ThBC = _Factory.Zone_Climatique_Th_BC;

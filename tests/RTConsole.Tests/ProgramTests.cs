@@ -34,6 +34,9 @@ namespace RTConsole.Tests
             double cep = (double)sortie.Descendants("O_Cep_annuel").First();
             Assert.True(bbio > 0);
             Assert.True(cep > 0);
+            // The simulator carries the zones of the example's department (Paris, 75).
+            Assert.Equal("Eb", (string)sortie.Element("Zone_Climatique_Ete"));
+            Assert.Equal("H1A", (string)sortie.Element("Zone_Climatique_Hiver"));
         }
 
         [Fact]

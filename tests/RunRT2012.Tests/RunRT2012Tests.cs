@@ -20,6 +20,9 @@ namespace RunRT2012.Tests
             var chaudiere = sortie.Descendants("Sortie_Generateur").Single(e => e.Element("Name").Value == "Chaudière numérique");
             Assert.True(double.Parse(chaudiere.Element("Q_fou_3_postes").Value, CultureInfo.InvariantCulture) > 0);
             Assert.NotEqual("", sortie.Root.Attribute("HashKey").Value);
+            // The simulator carries the zones of the example's department (Rhône, 69).
+            Assert.Equal("Ec", sortie.Root.Element("Zone_Climatique_Ete").Value);
+            Assert.Equal("H1C", sortie.Root.Element("Zone_Climatique_Hiver").Value);
         }
 
         [Fact]

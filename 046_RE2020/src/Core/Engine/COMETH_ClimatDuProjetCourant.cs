@@ -107,6 +107,14 @@ namespace RE2020.Core.Engine
 
         public E_Zone_Ete Zone_Ete_Int_Lit { get; set; }
 
+        /// <summary>
+        /// The department's summer zone (Ea to Ed) and winter zone (H1A to H3), set by the climate
+        /// factory with the altitude correction.
+        /// </summary>
+        public string Zone_Climatique_Ete { get; set; }
+
+        public string Zone_Climatique_Hiver { get; set; }
+
         public double CorrAlt { get; set; }
 
         public ISortieMoteur<E_Mode_de_calcul> Mode { get; set; }

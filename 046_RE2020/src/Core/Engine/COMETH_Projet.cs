@@ -75,6 +75,8 @@ namespace RE2020.Core.Engine
 			this.Data_Sortie_Projet.Index = aProjet.Index;
 			this.Data_Sortie_Projet.Name = aProjet.Name;
 			this.Data_Sortie_Projet.Altitude = this.Climat.CorrAlt;
+			this.Data_Sortie_Projet.Zone_Climatique_Ete = this.Climat.Zone_Climatique_Ete;
+			this.Data_Sortie_Projet.Zone_Climatique_Hiver = this.Climat.Zone_Climatique_Hiver;
 			IEnumerator<NORBEMEX_Batiment> iBatiment_iterator = aProjet.IBatiment_iterator;
 			// Orientation angles are copied into arrays before the near environment is reset, so
 			// the reset works on this project's values.

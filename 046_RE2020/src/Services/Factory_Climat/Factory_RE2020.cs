@@ -1,11 +1,13 @@
 namespace RE2020.Services.Factory_Climat
 {
     using RE2020.Core.Engine;
+    using System.Collections.Generic;
 
 
     /// <summary>
     /// Base for the climate factories. The constructor fixes the thermal zone and the mean annual
-    /// temperature, and SetUpClimat fills the altitude correction, mode and fixed coefficients.
+    /// temperature, and SetUpClimat fills the altitude correction, mode, summer and winter zones
+    /// and fixed coefficients.
     /// Subclasses add the weather data and base temperature.
     /// </summary>
     internal abstract class Factory_RE2020 : COMETH_Objet, COMETH_IFactory_climat
@@ -13,6 +15,16 @@ namespace RE2020.Services.Factory_Climat
         protected readonly RT_Data_Simu m_RT_Data_Simu;
 
         public E_Zone_Climatique Zone_Climatique_Th_BC { get; private set; }
+
+        /// <summary>
+        /// The summer zones' departments. The four lists are tested in the order Ea, Eb, Ec, Ed,
+        /// and the first list containing the department wins. A department listed twice therefore
+        /// takes the earlier group, and a department in no list makes the Th-E SetUpClimat throw.
+        /// </summary>
+        protected static List<int> mDepartementDeEa = new List<int> { 2, 14, 27, 59, 60, 61, 62, 76, 80, 22, 29, 35, 50, 56 };
+        protected static List<int> mDepartementDeEb = new List<int> { 8, 10, 45, 51, 52, 54, 55, 57, 58, 67, 68, 70, 89, 90, 18, 36, 37, 41, 44, 49, 53, 72, 79, 85, 86, 28, 75, 77, 78, 91, 92, 93, 94, 95, 88 };
+        protected static List<int> mDepartementDeEc = new List<int> { 1, 3, 15, 19, 16, 17, 21, 23, 25, 38, 39, 42, 43, 63, 69, 71, 73, 74, 87, 9, 12, 24, 31, 32, 33, 40, 46, 47, 64, 65, 81, 82 };
+        protected static List<int> mDepartementDeEd = new List<int> { 6, 11, 13, 30, 34, 66, 83, 99, 100, 4, 7, 26, 48, 84, 5 };
 
         /// <summary>
         /// Subclasses call this first because they read Climat.Mode and Climat.Zone_Ete_Int_Lit,
@@ -41,6 +53,10 @@ namespace RE2020.Services.Factory_Climat
 
             ((RE2020.Core.SortieMoteur<E_Mode_de_calcul>)Climat.Mode).Valeur = m_RT_Data_Simu.Mode_Calcul_RT;
             Climat.Zone_Ete_Int_Lit = m_RT_Data_Simu.Zone_Ete_Int_Lit;
+            Climat.Zone_Climatique_Hiver = Zone_Climatique_Th_BC.ToString();
+            int lDepartement = (int)m_RT_Data_Simu.Departement;
+            Climat.Zone_Climatique_Ete = mDepartementDeEa.Contains(lDepartement) ? "Ea" : mDepartementDeEb.Contains(lDepartement) ? "Eb"
+                : mDepartementDeEc.Contains(lDepartement) ? "Ec" : mDepartementDeEd.Contains(lDepartement) ? "Ed" : null;
             // These coefficients are the same for every zone, mode and altitude.
             Climat.Cven = 0.9;
             Climat.Vvent_ThD = 1.0;

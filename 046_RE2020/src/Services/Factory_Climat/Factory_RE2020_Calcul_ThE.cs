@@ -2,7 +2,6 @@ namespace RE2020.Services.Factory_Climat
 {
     using RE2020.Core.Engine;
     using RE2020.Services.Meteo;
-    using System.Collections.Generic;
 
 
 
@@ -12,17 +11,6 @@ namespace RE2020.Services.Factory_Climat
     /// </summary>
     internal class Factory_RE2020_Calcul_ThE : Factory_RE2020
     {
-        /// <summary>
-        /// The four lists are tested in the order Ea, Eb, Ec, Ed, and the first list containing the
-        /// department wins. A department listed twice therefore takes the earlier group, and a
-        /// department in no list makes SetUpClimat throw.
-        /// </summary>
-        private List<int> mDepartementDeEa = new List<int> { 2, 14, 27, 59, 60, 61, 62, 76, 80, 22, 29, 35, 50, 56 };
-        private List<int> mDepartementDeEb = new List<int> { 8, 10, 45, 51, 52, 54, 55, 57, 58, 67, 68, 70, 89, 90, 18, 36, 37, 41, 44, 49, 53, 72, 79, 85, 86, 28, 75, 77, 78, 91, 92, 93, 94, 95, 88 };
-        private List<int> mDepartementDeEc = new List<int> { 1, 3, 15, 19, 16, 17, 21, 23, 25, 38, 39, 42, 43, 63, 69, 71, 73, 74, 87, 9, 12, 24, 31, 32, 33, 40, 46, 47, 64, 65, 81, 82 };
-        private List<int> mDepartementDeEd = new List<int> { 6, 11, 13, 30, 34, 66, 83, 99, 100, 4, 7, 26, 48, 84, 5 };
-
-
         public E_Zone_Climatique Zone_Climatique_Th_E { get; private set; }
 
         public Factory_RE2020_Calcul_ThE(RT_Data_Simu aRT_Data_Simu) : base(aRT_Data_Simu)

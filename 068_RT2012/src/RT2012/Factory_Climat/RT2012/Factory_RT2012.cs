@@ -1,3 +1,5 @@
+using System;
+using System.Collections.Generic;
 using RT2012.Entree.Eex;
 using RT2012.Extensions;
 using COMETH;
@@ -20,6 +22,15 @@ namespace RT2012.Factory_Climat.RT2012
         /// derived from them.
         /// </summary>
         protected readonly RT_Data_Simu m_RT_Data_Simu;
+        /// <summary>
+        /// Department numbers for each summer group. The groups are checked in the order Ea, Eb,
+        /// Ec, Ed, so a number listed twice would take the first match. A number in no list throws
+        /// in the Th-E factory.
+        /// </summary>
+        protected static List<Int32> mDepartementDeEa = new List<Int32>() { 2, 14, 27, 59, 60, 61, 62, 76, 80, 22, 29, 35, 50, 56 };
+        protected static List<Int32> mDepartementDeEb = new List<Int32>() { 8, 10, 45, 51, 52, 54, 55, 57, 58, 67, 68, 70, 89, 90, 18, 36, 37, 41, 44, 49, 53, 72, 79, 85, 86, 28, 75, 77, 78, 91, 92, 93, 94, 95, 88 };
+        protected static List<Int32> mDepartementDeEc = new List<Int32>() { 1, 3, 15, 19, 16, 17, 21, 23, 25, 38, 39, 42, 43, 63, 69, 71, 73, 74, 87, 9, 12, 24, 31, 32, 33, 40, 46, 47, 64, 65, 81, 82 };
+        protected static List<Int32> mDepartementDeEd = new List<Int32>() { 6, 11, 13, 30, 34, 66, 83, 99, 100, 4, 7, 26, 48, 84, 5 };
         #endregion Attributes
         #region Properties
         /// <summary>
@@ -30,9 +41,9 @@ namespace RT2012.Factory_Climat.RT2012
         #endregion Properties
 
         /// <summary>
-        /// Fills the altitude correction, calculation mode, Cven and summer zone. Overrides call
-        /// this first because they read Climat.Mode and Climat.Zone_Ete_Int_Lit, which are set
-        /// here.
+        /// Fills the altitude correction, calculation mode, Cven, summer zone and the summer and
+        /// winter climate zones. Overrides call this first because they read Climat.Mode and
+        /// Climat.Zone_Ete_Int_Lit, which are set here.
         /// </summary>
         public virtual void SetUpClimat()
         {
@@ -52,6 +63,10 @@ namespace RT2012.Factory_Climat.RT2012
             ((COMETH.SortieMoteur<global::RT2012.Extensions.Enums.E_Mode_de_calcul>)Climat.Mode).Valeur = m_RT_Data_Simu.Mode_Calcul_RT;
             Climat.Cven = 0.9;
             Climat.Zone_Ete_Int_Lit = m_RT_Data_Simu.Zone_Ete_Int_Lit;
+            Climat.Zone_Climatique_Hiver = Zone_Climatique_Th_BC.ToString();
+            int lDepartement = (int)m_RT_Data_Simu.Departement;
+            Climat.Zone_Climatique_Ete = mDepartementDeEa.Contains(lDepartement) ? "Ea" : mDepartementDeEb.Contains(lDepartement) ? "Eb"
+                : mDepartementDeEc.Contains(lDepartement) ? "Ec" : mDepartementDeEd.Contains(lDepartement) ? "Ed" : null;
         }
         protected void SetZoneClimatique()
         {

@@ -26,14 +26,6 @@ namespace RT2012.Factory_Climat.RT2012
         /// </summary>
         public E_Zone_Climatique Zone_Climatique_Th_E { get; private set; }
 
-        /// <summary>
-        /// Department numbers for each summer group. The groups are checked in the order Ea, Eb,
-        /// Ec, Ed, so a number listed twice would take the first match. A number in no list throws.
-        /// </summary>
-        List<Int32> mDepartementDeEa = new List<Int32>() { 2, 14, 27, 59, 60, 61, 62, 76, 80, 22, 29, 35, 50, 56 };
-        List<Int32> mDepartementDeEb = new List<Int32>() { 8, 10, 45, 51, 52, 54, 55, 57, 58, 67, 68, 70, 89, 90, 18, 36, 37, 41, 44, 49, 53, 72, 79, 85, 86, 28, 75, 77, 78, 91, 92, 93, 94, 95, 88 };
-        List<Int32> mDepartementDeEc = new List<Int32>() { 1, 3, 15, 19, 16, 17, 21, 23, 25, 38, 39, 42, 43, 63, 69, 71, 73, 74, 87, 9, 12, 24, 31, 32, 33, 40, 46, 47, 64, 65, 81, 82 };
-        List<Int32> mDepartementDeEd = new List<Int32>() { 6, 11, 13, 30, 34, 66, 83, 99, 100, 4, 7, 26, 48, 84, 5 };
         #endregion Attributes
 
         public override void SetUpClimat()

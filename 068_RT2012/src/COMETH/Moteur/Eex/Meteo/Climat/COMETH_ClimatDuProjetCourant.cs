@@ -121,6 +121,14 @@ namespace COMETH.Moteur.Eex.Meteo.Climat
         public E_Zone_Ete Zone_Ete_Int_Lit
         { get; set; }
         /// <summary>
+        /// The department's summer zone (Ea to Ed) and winter zone (H1A to H3), set by the climate
+        /// factory with the altitude correction.
+        /// </summary>
+        public string Zone_Climatique_Ete
+        { get; set; }
+        public string Zone_Climatique_Hiver
+        { get; set; }
+        /// <summary>
         /// correction d'altitude du fichier meteo
         /// </summary>
         public double CorrAlt
