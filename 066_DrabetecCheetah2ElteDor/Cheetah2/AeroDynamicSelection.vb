@@ -1,18 +1,28 @@
 ''' <summary>
-''' Finds where a fan's curves meet a duty point. Curves hold volume in m³/s, pressure in Pa and power in W; the
-''' duty point is given in the SelectionInformation units and converted first.
+''' Finds where a fan's curves meet a duty point. Curves hold volume in m³/s, static pressure in Pa and power in W,
+''' at the test density (Conditions.cTestDensity); the duty point is given in the SelectionInformation units and
+''' converted first. The curves' pressure and power are met at the duty's density, and a Total duty is met by the
+''' static pressure plus the outlet's dynamic pressure.
 ''' </summary>
 Public Class AeroDynamicSelection
+
+    ''' <summary>The duty's density over the curves' test density: the factor on the curves' pressure and power.</summary>
+    Private DensityRatio As Double = 1
+    ''' <summary>½ρ/A² for a Total duty (the outlet's dynamic pressure over volume²), else 0.</summary>
+    Private DynamicPressureCoefficient As Double
 
     ''' <summary>
     ''' Selects the fan at the duty point (the active one when none is given): the first curve, lowest
     ''' pitch first, that reaches the duty (100 % or more), stepping between that curve and the one
     ''' below when pitch interpolation is on. Sets the fan's Selection* values and the duty point's
-    ''' SelectionData; a fan that reaches the duty on no curve is Rejected with code 1000.
+    ''' SelectionData (its pressure of the duty's PressureType); a fan that reaches the duty on no
+    ''' curve is Rejected with code 1000.
     ''' </summary>
     Public Function AerodynamicSelection(ByVal Fan As Fan, ByVal Info As SelectionInformation, Optional ByVal DutyPoint As DutyPoint = Nothing) As Constants.SelectionResult
         If DutyPoint Is Nothing Then DutyPoint = Info.Advanced.ActiveDutyPoint
         Dim Density As Double = Info.Conditions.CalculatedDensity
+        DensityRatio = If(Info.Conditions.cTestDensity > 0, Density / Info.Conditions.cTestDensity, 1)
+        DynamicPressureCoefficient = If(Info.PressureType = Constants.PressureType.Total AndAlso Fan.Area > 0, 0.5 * Density / Fan.Area ^ 2, 0)
         Dim Volume As Double = Conversion.ChangeVolumeUnit(DutyPoint.Volume, Info.VolumeUnit, Constants.VolumeUnit.cmps, Info.VolumeType, Constants.VolumeType.Actual, Info.Conditions)
         Dim Pressure As Double = Conversion.ChangePressureUnit(DutyPoint.Pressure, Info.PressureUnit, Constants.PressureUnit.Pascal)
         ' Accessories cost their K factors in dynamic pressure at the fan outlet.
@@ -82,7 +92,7 @@ Public Class AeroDynamicSelection
             .SelectionCurveInterpolationIndex = Selected.Index
             .SelectionPitchAngle = Result.PitchAngle1
             .SelectionVolume = Fan.SelectionVolume
-            .SelectionPressure = Fan.SelectionStaticPressure
+            .SelectionPressure = If(Info.PressureType = Constants.PressureType.Total, Fan.SelectionTotalPressure, Fan.SelectionStaticPressure)
             .SelectionPower = Fan.SelectionPower
             .SelectionInputPower = Fan.SelectionInputPower
             .SelectionSpeed = Fan.SelectionSpeed
@@ -120,8 +130,8 @@ Public Class AeroDynamicSelection
         If Volume <= 0 OrElse Curve.Volume Is Nothing OrElse Curve.Volume.Length < 2 Then Return
         Dim k As Double = Pressure / (Volume * Volume)
         For i As Integer = 0 To Curve.Volume.Length - 2
-            Dim f0 As Double = Curve.Pressure(i) - k * Curve.Volume(i) ^ 2
-            Dim f1 As Double = Curve.Pressure(i + 1) - k * Curve.Volume(i + 1) ^ 2
+            Dim f0 As Double = DutyPressure(Curve, i) - k * Curve.Volume(i) ^ 2
+            Dim f1 As Double = DutyPressure(Curve, i + 1) - k * Curve.Volume(i + 1) ^ 2
             If f0 >= 0 AndAlso f1 <= 0 Then
                 Dim t As Double = If(f0 = f1, 0, f0 / (f0 - f1))
                 SetIntercept(Curve, Curve.Volume(i) + t * (Curve.Volume(i + 1) - Curve.Volume(i)), Volume, Pressure)
@@ -145,7 +155,7 @@ Public Class AeroDynamicSelection
         Curve.InterceptOK = False
         If Curve.Volume Is Nothing OrElse Curve.Volume.Length < 2 Then Return
         For i As Integer = Curve.Volume.Length - 2 To 0 Step -1
-            Dim p0 As Double = Curve.Pressure(i), p1 As Double = Curve.Pressure(i + 1)
+            Dim p0 As Double = DutyPressure(Curve, i), p1 As Double = DutyPressure(Curve, i + 1)
             If p0 >= Pressure AndAlso p1 <= Pressure Then
                 Dim t As Double = If(p0 = p1, 0, (p0 - Pressure) / (p0 - p1))
                 SetIntercept(Curve, Curve.Volume(i) + t * (Curve.Volume(i + 1) - Curve.Volume(i)), Volume, Pressure)
@@ -154,15 +164,21 @@ Public Class AeroDynamicSelection
         Next
     End Sub
 
+    ''' <summary>The curve's pressure at point i in the duty's terms: static at the duty's density, plus the dynamic pressure for a Total duty.</summary>
+    Private Function DutyPressure(ByVal Curve As Curve, ByVal i As Integer) As Double
+        Return Curve.Pressure(i) * DensityRatio + DynamicPressureCoefficient * Curve.Volume(i) ^ 2
+    End Function
+
+    ''' <summary>The intercept at the duty's density; InterceptPressure is the static pressure, InterceptPressureDuty compares the duty's kind.</summary>
     Private Sub SetIntercept(ByVal Curve As Curve, ByVal AtVolume As Double, ByVal Volume As Double, ByVal Pressure As Double)
         Curve.InterceptOK = True
         Curve.InterceptVolume = AtVolume
-        Curve.InterceptPressure = ValueAt(Curve.Volume, Curve.Pressure, AtVolume)
-        Curve.InterceptPower = If(Curve.Power Is Nothing, 0, ValueAt(Curve.Volume, Curve.Power, AtVolume))
-        Curve.InterceptInputPower = If(Curve.InputPower Is Nothing, 0, ValueAt(Curve.Volume, Curve.InputPower, AtVolume))
+        Curve.InterceptPressure = ValueAt(Curve.Volume, Curve.Pressure, AtVolume) * DensityRatio
+        Curve.InterceptPower = If(Curve.Power Is Nothing, 0, ValueAt(Curve.Volume, Curve.Power, AtVolume) * DensityRatio)
+        Curve.InterceptInputPower = If(Curve.InputPower Is Nothing, 0, ValueAt(Curve.Volume, Curve.InputPower, AtVolume) * DensityRatio)
         Curve.InterceptRPM = If(Curve.RPM Is Nothing, Curve.Speed, ValueAt(Curve.Volume, Curve.RPM, AtVolume))
         Curve.InterceptDuty = If(Volume > 0, AtVolume / Volume * 100, 0)
-        Curve.InterceptPressureDuty = If(Pressure > 0, Curve.InterceptPressure / Pressure * 100, 0)
+        Curve.InterceptPressureDuty = If(Pressure > 0, (Curve.InterceptPressure + DynamicPressureCoefficient * AtVolume ^ 2) / Pressure * 100, 0)
     End Sub
 
     ''' <summary>Linear interpolation in ascending X.</summary>

@@ -20,8 +20,10 @@ Public Class SelectionTests
         Completed = ResultCount
     End Sub
 
-    Private Function RunSelection(ByVal VolumeM3h As Double, ByVal PressurePa As Double, Optional ByVal ServiceFactor As Double = 0.15, Optional ByVal FanGroups As ArrayList = Nothing) As Selection
-        Dim Info As New ElteDorSelectionInformation With {.ServiceFactor = ServiceFactor, .FanGroups = FanGroups}
+    Private Function RunSelection(ByVal VolumeM3h As Double, ByVal PressurePa As Double, Optional ByVal ServiceFactor As Double = 0.15, Optional ByVal FanGroups As ArrayList = Nothing,
+                                  Optional ByVal PressureType As Units.PressureType = Units.PressureType.Static, Optional ByVal TemperatureC As Double = 20) As Selection
+        Dim Info As New ElteDorSelectionInformation With {.ServiceFactor = ServiceFactor, .FanGroups = FanGroups, .PressureType = PressureType}
+        Info.Conditions.OperatingTemperature = TemperatureC
         Info.VolumeUnit = Units.VolumeUnit.CubicMetresPerHour
         Info.PressureUnit = Units.PressureUnit.Pascal
         Info.PowerUnit = Units.PowerUnit.kW
@@ -45,15 +47,42 @@ Public Class SelectionTests
         ' On the system curve through 5000 m3/h and 150 Pa the 400 meets its curve beyond the duty.
         Assert.InRange(Fan400.SelectionVolume, 5000.0, 6000.0)
         Assert.Equal(150 / 5000.0 ^ 2, Fan400.SelectionStaticPressure / Fan400.SelectionVolume ^ 2, 6)
-        ' About 430 W shaft power plus 15 % service factor: the 750 W motor is the smallest that fits.
+        ' About 490 W shaft power plus 15 % service factor: the 750 W motor is the smallest that fits.
         Assert.Equal(0.75, Fan400.Motors.ActiveMotor.RatedPower)
+        ' The data's input power is the shaft power over a motor efficiency of 0.8.
+        Assert.Equal(Fan400.SelectionPower / 0.8, Fan400.SelectionInputPower, 6)
         Assert.Equal(76.0, Fan400.BreakoutSpectrum.dB(Units.OctaveBand.Octave63))
-        ' About 50 % overall efficiency at about 0.54 kW input: grade N 58 passes the 2015 axial target (N 40).
-        Assert.Equal("2015 - FMEG 58", Fan400.ERP)
+        ' About 43 % overall efficiency at about 0.62 kW input: grade N 50 passes the 2015 axial target (N 40).
+        Assert.Equal("2015 - FMEG 50", Fan400.ERP)
 
         Dim Fan315 = Rejected.Single()
         Assert.Equal("EDA 315/4", Fan315.Description)
         Assert.Equal(1000, Fan315.RejectionResult)
+    End Sub
+
+    <Fact>
+    Public Sub TotalDutyIsMetByStaticPlusDynamicPressure()
+        RunSelection(5000, 150, PressureType:=Units.PressureType.Total)
+
+        Dim Fan400 = Selected.Single(Function(f) f.Description = "EDA 400/4")
+        ' The total pressure, not the static one, lies on the system curve, and it is what the duty point keeps.
+        Assert.Equal(150 / 5000.0 ^ 2, Fan400.SelectionTotalPressure / Fan400.SelectionVolume ^ 2, 6)
+        Assert.Equal(Fan400.SelectionTotalPressure, Fan400.SelectionData.SelectionPressure)
+    End Sub
+
+    <Fact>
+    Public Sub HotAirLowersTheCurvesPressureAndPower()
+        RunSelection(5000, 150)
+        Dim Cold = Selected.Single(Function(f) f.Description = "EDA 500/4")
+        Selected.Clear()
+        Rejected.Clear()
+
+        RunSelection(5000, 150, TemperatureC:=150)
+
+        ' At 150 °C (0.83 kg/m³ against the curves' 1.2) the 400 no longer reaches the duty.
+        Assert.Equal(1000, Rejected.Single(Function(f) f.Description = "EDA 400/4").RejectionResult)
+        Dim Hot = Selected.Single(Function(f) f.Description = "EDA 500/4")
+        Assert.InRange(Hot.SelectionPower, 0.1, Cold.SelectionPower * 0.75)
     End Sub
 
     <Fact>
@@ -89,8 +118,8 @@ Public Class SelectionTests
 
     <Fact>
     Public Sub FanWithoutAMotorLargeEnoughIsRejected()
-        ' A service factor of 2 asks for three times the shaft power: the 400 (about 0.43 kW) still gets the
-        ' 1.5 kW motor, the 500 (about 1 kW) finds no motor that large.
+        ' A service factor of 2 asks for three times the shaft power: the 400 (about 0.49 kW) still gets the
+        ' 1.5 kW motor, the 500 (about 1.1 kW) finds no motor that large.
         RunSelection(5000, 150, 2)
 
         Assert.Equal({"EDA 400/4"}, Selected.Select(Function(f) f.Description).ToArray())
@@ -113,7 +142,7 @@ Public Class SelectionTests
         Assert.Equal(300.0, Curve.Pressure(0), 9)
         Assert.Equal(0.0, Curve.Pressure(29), 9)
         Assert.Equal(6, Curve.TestVolume.Length)
-        Assert.Equal(430.0, Curve.TestPower(3))
+        Assert.Equal(540.0, Curve.TestPower(3))
     End Sub
 
     <Fact>
