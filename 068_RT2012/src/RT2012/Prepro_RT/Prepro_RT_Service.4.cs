@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using COMETH.Data.Entree.Bat.Data_Paroi_Opaque;
 using COMETH.Moteur;
 using COMETH.Moteur.Constantes;
 using RT2012.Entree.Bat;

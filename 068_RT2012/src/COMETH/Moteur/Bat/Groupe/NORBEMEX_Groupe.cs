@@ -1,4 +1,3 @@
-using COMETH.Data.Entree.Bat.Data_Paroi_Opaque;
 using COMETH.Moteur.Bat.Baie;
 using COMETH.Moteur.Bat.Inertie;
 using COMETH.Moteur.Bat.Lineaire;

@@ -10,7 +10,6 @@ using RT2012.Extensions.Distribution_Intergroupe;
 using RT2012.Extensions.Emetteur_Froid;
 using RT2012.Extensions;
 
-using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_Groupe;
 using COMETH.Moteur.Dis.Distribution_CTA;
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
 

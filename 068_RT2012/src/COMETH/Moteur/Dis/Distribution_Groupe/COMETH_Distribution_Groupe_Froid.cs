@@ -3,7 +3,6 @@ using System;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Groupe_Froid;
 using COMETH.Data.Sortie.Dis.Data_Distribution;
-using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_Groupe;
 
 namespace COMETH.Moteur.Dis.Distribution_Groupe
 {

@@ -7,7 +7,6 @@ using RT2012.Extensions.Distribution_Groupe_Froid;
 using RT2012.Extensions.Distribution_Intergroupe;
 
 using COMETH.Moteur.Dis.Distribution_CTA;
-using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_Groupe;
 using COMETH.Moteur.Bat.Groupe;
 using COMETH.Moteur.Ven.Ventilation_Mecanique;
 

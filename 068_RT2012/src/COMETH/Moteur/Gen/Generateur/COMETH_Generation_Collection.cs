@@ -1,7 +1,5 @@
 using COMETH.Moteur.Bat.Groupe;
 using COMETH.Moteur.Dis.Distribution_Groupe;
-using COMETH.Moteur.Dis.Distribution_Intergroupe;
-using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_Groupe;
 using RT2012.Extensions.Distribution_Groupe_Chaud;
 using RT2012.Extensions.Distribution_Groupe_Froid;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;

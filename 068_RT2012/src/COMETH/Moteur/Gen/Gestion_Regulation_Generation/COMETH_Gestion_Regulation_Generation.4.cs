@@ -4,7 +4,6 @@ using RT2012.Extensions.Production_Stockage;
 using COMETH.Moteur.Gen.Generateur;
 using System;
 using System.Linq;
-using COMETH.Moteur.Dis.Distribution_Intergroupe;
 #if FULL_MODEL || RECYCLAGE_MODEL || VEL120
 
 #endif

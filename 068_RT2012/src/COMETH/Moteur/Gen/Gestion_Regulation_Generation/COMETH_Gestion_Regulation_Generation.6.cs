@@ -3,7 +3,6 @@ using RT2012.Extensions.EspaceTampon;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using COMETH.Moteur.Dis.Distribution_Intergroupe;
 using System.Runtime.CompilerServices;
 using Modeles_RT = COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT;
 using Production_Stockage = RT2012.Extensions.Production_Stockage;

@@ -6,8 +6,6 @@ using COMETH.Data.Sortie.Dis.Data_Distribution;
 using COMETH.Data.Sortie.Dis.Data_Gestion_Regulation_Distribution_Intergroupe;
 using COMETH.Moteur.Dis.Distribution_CTA;
 using COMETH.Moteur.Dis.Distribution_Groupe;
-using COMETH.Moteur.Dis.Distribution_Intergroupe;
-using COMETH.Moteur.Dis.Gestion_Regulation_Distribution_Groupe;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Intergroupe;
 using RT2012.Extensions.Distribution_Intergroupe_Chaud;

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using COMETH.Moteur.Dis.Distribution_Intergroupe;
 using RT2012.Extensions;
 using RT2012.Extensions.EspaceTampon;
 using COMETH.Data.Sortie.Gen.Data_Gestion_Regulation_Generation;

@@ -5,7 +5,6 @@ using RT2012.Extensions.Enums;
 
 
 using COMETH.Moteur.Emi.Emetteur;
-using COMETH.Moteur.Dis.Distribution_Intergroupe;
 using COMETH.Moteur.Bat.Groupe;
 
 namespace COMETH.Moteur.Dis.Distribution_Groupe.Gestion_Regulation_Groupe
