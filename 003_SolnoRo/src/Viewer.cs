@@ -356,7 +356,9 @@ namespace SolnoRo
 
                 /// refresh server status immediately, then stop
                 /// refreshing until refresh jobs is complete
-                _loadJobsTimer = new System.Threading.Timer(tcb, this, 0, Timeout.Infinite);
+                /// (started once the field is set: RefreshJobs stops and restarts the timer through it)
+                _loadJobsTimer = new System.Threading.Timer(tcb, this, Timeout.Infinite, Timeout.Infinite);
+                _loadJobsTimer.Change(0, Timeout.Infinite);
             }
         }
 
