@@ -45,7 +45,12 @@ Namespace Tools
             Dim Pane As New GraphPane With {.Tag = Constants.ChartType.Performance}
             Pane.Title.Text = Fan.Description
             Pane.XAxis.Title.Text = String.Format("{0} ({1})", Options.LangVolumeAxis, Conversion.VolumeUnitToString(Info.VolumeUnit))
-            Pane.YAxis.Title.Text = String.Format("{0} ({1})", Options.LangStaticPressureLabel, Conversion.PressureUnitToString(Info.PressureUnit))
+            ' The curves stand in the pressure that the selection meets and the duty points hold: at the duty's
+            ' density and, for a Total duty, static plus the outlet's dynamic pressure ½ρ(Q/A)².
+            Dim Density As Double = Info.Conditions.CalculatedDensity
+            Dim DynamicPressureCoefficient As Double = If(Info.PressureType = Constants.PressureType.Total AndAlso Fan.Area > 0, 0.5 * Density / Fan.Area ^ 2, 0)
+            Dim PressureLabel As String = If(Info.PressureType = Constants.PressureType.Total, Info.PressureType.ToString() & " " & Options.LangPressureAxis.ToLower(), Options.LangStaticPressureLabel)
+            Pane.YAxis.Title.Text = String.Format("{0} ({1})", PressureLabel, Conversion.PressureUnitToString(Info.PressureUnit))
             Pane.Y2Axis.IsVisible = True
             Pane.Y2Axis.Title.Text = String.Format("{0} ({1})", Options.LangPowerLabel, Conversion.PowerUnitToString(Info.PowerUnit))
 
@@ -58,7 +63,7 @@ Namespace Tools
                 For i As Integer = 0 To Curve.Volume.Length - 1
                     Dim Volume, Pressure, Power, Efficiency, SFP As Double
                     Volume = Curve.Volume(i) : Pressure = Curve.Pressure(i) : Power = If(Curve.Power IsNot Nothing, Curve.Power(i), 0)
-                    ScalePerformance(Fan, Curve, Volume, Pressure, Power, Efficiency, SFP, 1, 1, 1, 0, 0, -1, -1, True)
+                    ScalePerformance(Fan, Curve, Volume, Pressure, Power, Efficiency, SFP, 1, 1, 1, 0, DynamicPressureCoefficient * Volume ^ 2, -1, Density, True)
                     Points.Add(Volume, Pressure)
                     If Power > 0 Then PowerPoints.Add(Volume, Power)
                 Next
@@ -108,7 +113,7 @@ Namespace Tools
                 For i As Integer = 0 To Curve.Volume.Length - 1
                     Dim Volume, Pressure, Power, Efficiency, SFP As Double
                     Volume = Curve.Volume(i) : Pressure = Curve.Pressure(i) : Power = Values(i)
-                    ScalePerformance(Fan, Curve, Volume, Pressure, Power, Efficiency, SFP, 1, 1, 1, 0, 0, -1, -1, True)
+                    ScalePerformance(Fan, Curve, Volume, Pressure, Power, Efficiency, SFP, 1, 1, 1, 0, 0, -1, Info.Conditions.CalculatedDensity, True)
                     Points.Add(Volume, Power)
                 Next
                 Dim Selected As Boolean = Curve Is Fan.Curves.SelectedCurve

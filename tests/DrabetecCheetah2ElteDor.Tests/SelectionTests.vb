@@ -128,6 +128,34 @@ Public Class SelectionTests
     End Sub
 
     <Fact>
+    Public Sub LargestFanGetsAMotorAboveItsShaftPowerWithTheMargin()
+        ' The 500 meets this duty at about 1.38 kW shaft power: with the 15 % margin only the 2.2 kW motor fits.
+        RunSelection(10000, 250)
+
+        Dim Fan500 = Selected.Single(Function(f) f.Description = "EDA 500/4")
+        Assert.Equal(2.2, Fan500.Motors.ActiveMotor.RatedPower)
+    End Sub
+
+    <Fact>
+    Public Sub ChartDrawsTheSelectedPointOnTheSelectedCurve()
+        ' A Total duty in hot air: the curves are drawn at the duty's density, in static plus dynamic pressure.
+        RunSelection(5000, 150, PressureType:=Units.PressureType.Total, TemperatureC:=150)
+        Dim Fan = Selected.Single(Function(f) f.Description = "EDA 500/4")
+
+        Using Chart As New ZedGraph.ZedGraphControl()
+            Tools.Charting.CreateGraph(Chart, Fan, Nothing)
+            Dim Pane = Chart.MasterPane.PaneList(0)
+            Assert.Equal("Total pressure (Pa)", Pane.YAxis.Title.Text)
+            Dim Drawn = CType(Pane.CurveList.Single(Function(c) c.Tag Is Fan.Curves.SelectedCurve).Points, ZedGraph.PointPairList)
+            Assert.Equal(Fan.SelectionData.SelectionPressure, Drawn.InterpolateX(Fan.SelectionVolume), 0.5)
+
+            Tools.Charting.CreateGraph(Chart, Fan, New ChartOptions With {.ChartType = Units.ChartType.Power})
+            Drawn = CType(Chart.MasterPane.PaneList(0).CurveList.Single(Function(c) c.Tag Is Fan.Curves.SelectedCurve).Points, ZedGraph.PointPairList)
+            Assert.Equal(Fan.SelectionPower, Drawn.InterpolateX(Fan.SelectionVolume), 0.005)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PerformanceDataIsResampledToThirtyPoints()
         Dim Fan As New ElteDorFan With {.CurveSetId = "CS400", .SelectionSpeed = 1400, .Diameter = 400}
         Using Connection = New Selection().Connection
