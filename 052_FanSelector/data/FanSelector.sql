@@ -72,11 +72,12 @@ INSERT INTO tHeader VALUES ('FRANCE', 1, 'EDV400', 'CS400', 'EDV 400/?', 'EDV', 
 -- Every fan is offered without smoke venting rating (the fan selection lists the smoke-venting ids of the chosen groups).
 UPDATE tHeader SET fSmokeSpillID = 'SMOKE_NONE' WHERE fSmokeSpillID IS NULL;
 
--- Chart labels (read with no default text, so every language needs its word).
+-- Chart labels and the technical sheet's speed-line title of a variable drive (read with no default text, so every language needs its word).
 INSERT INTO tLexiconLabels VALUES (8, 8, 'langChartPowerInput');
 INSERT INTO tLexiconLabels VALUES (9, 9, 'langChartPowerOutput');
 INSERT INTO tLexiconLabels VALUES (10, 10, 'langChartStaticPressure');
 INSERT INTO tLexiconLabels VALUES (11, 11, 'langChartVolumeFlow');
+INSERT INTO tLexiconLabels VALUES (12, 12, 'frmTechnical.langHz');
 INSERT INTO tLexicon (fWordKey, fWord, fCountryKey) VALUES (8, 'Input power', 3);
 INSERT INTO tLexicon (fWordKey, fWord, fCountryKey) VALUES (8, 'Puissance absorbée', 1);
 INSERT INTO tLexicon (fWordKey, fWord, fCountryKey) VALUES (8, 'Potência absorvida', 2);
@@ -89,3 +90,6 @@ INSERT INTO tLexicon (fWordKey, fWord, fCountryKey) VALUES (10, 'Pressão estát
 INSERT INTO tLexicon (fWordKey, fWord, fCountryKey) VALUES (11, 'Volume flow', 3);
 INSERT INTO tLexicon (fWordKey, fWord, fCountryKey) VALUES (11, 'Débit', 1);
 INSERT INTO tLexicon (fWordKey, fWord, fCountryKey) VALUES (11, 'Caudal', 2);
+INSERT INTO tLexicon (fWordKey, fWord, fCountryKey) VALUES (12, 'Hz', 3);
+INSERT INTO tLexicon (fWordKey, fWord, fCountryKey) VALUES (12, 'Hz', 1);
+INSERT INTO tLexicon (fWordKey, fWord, fCountryKey) VALUES (12, 'Hz', 2);

@@ -81,9 +81,9 @@ Partial Public Class frmFanSelection
 
         With CType(Me.cmbSmokeVenting.Properties.DataSource, ElteDorDataSet.tSmokeSpillDataTable)
             For Each row As ElteDorDataSet.tSmokeSpillRow In .Rows
-                ' The translated text is written back into fSmokespillId itself, the same field it
-                ' was looked up from.
-                row.fSmokespillId = clsLanguageEngine.Lang(row.fSmokespillId, "+|+")
+                ' The translated text goes into fSmokeSpill, the field the box shows; fSmokespillId
+                ' keeps the id that the selection takes.
+                row("fSmokeSpill") = clsLanguageEngine.Lang(row.fSmokespillId, "+|+")
             Next
         End With
 

@@ -67,7 +67,7 @@ Partial Public Class frmFanSelection
         UpdateDynamicLookups()
     End Sub
     Private Sub UpdateDynamicLookups()
-        Dim query As String = "SELECT DISTINCT tHeader.fSmokeSpillID FROM tHeader WHERE (tHeader.fFanGroupId IN (@FanGroups))"
+        Dim query As String = "SELECT DISTINCT tHeader.fSmokeSpillID, tHeader.fSmokeSpillID AS fSmokeSpill FROM tHeader WHERE (tHeader.fFanGroupId IN (@FanGroups))"
         FanGroups.Clear()
         For x As Integer = 0 To navFanGroups.Items.Count - 1
             Dim item As NavBarItem = navFanGroups.Items(x)
@@ -96,6 +96,10 @@ Partial Public Class frmFanSelection
 
             Dim dt As New ElteDorDataSet.tSmokeSpillDataTable
             da.Fill(dt)
+            ' The box shows each id's text (fSmokeSpill), as the selection method's list below does.
+            For Each row As ElteDorDataSet.tSmokeSpillRow In dt
+                row("fSmokeSpill") = clsLanguageEngine.Lang(row.fSmokespillId, "+|+")
+            Next
 
             With cmbSmokeVenting.Properties
                 ' Clearing the data source and columns first means columns from a previous set of

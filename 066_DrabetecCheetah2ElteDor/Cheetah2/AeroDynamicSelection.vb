@@ -14,9 +14,9 @@ Public Class AeroDynamicSelection
     ''' <summary>
     ''' Selects the fan at the duty point (the active one when none is given): the first curve, lowest
     ''' pitch first, that reaches the duty (100 % or more), stepping between that curve and the one
-    ''' below when pitch interpolation is on. Sets the fan's Selection* values and the duty point's
-    ''' SelectionData (its pressure of the duty's PressureType); a fan that reaches the duty on no
-    ''' curve is Rejected with code 1000.
+    ''' below when pitch (or a variable drive's speed) interpolation is on. Sets the fan's Selection*
+    ''' values and the duty point's SelectionData (its pressure of the duty's PressureType); a fan
+    ''' that reaches the duty on no curve is Rejected with code 1000.
     ''' </summary>
     Public Function AerodynamicSelection(ByVal Fan As Fan, ByVal Info As SelectionInformation, Optional ByVal DutyPoint As DutyPoint = Nothing) As Constants.SelectionResult
         If DutyPoint Is Nothing Then DutyPoint = Info.Advanced.ActiveDutyPoint
@@ -51,7 +51,7 @@ Public Class AeroDynamicSelection
 
         Fan.Curves.SelectedCurve = Selected
         Dim Result As Curve = Selected
-        If (Info.InterpolationType = Constants.InterpolationType.PitchAngle OrElse Info.InterpolationType = Constants.InterpolationType.PitchAngleInCurve) _
+        If Info.InterpolationType <> Constants.InterpolationType.None AndAlso Info.InterpolationType <> Constants.InterpolationType.Polynomial _
             AndAlso Info.PitchAngleStepping > 0 AndAlso Selected.Index > 0 Then
             Dim Lower As Curve = Fan.Curves(Selected.Index - 1)
             Dim Pitch As Double = Lower.PitchAngle1 + Info.PitchAngleStepping
@@ -75,6 +75,9 @@ Public Class AeroDynamicSelection
         Fan.SelectionTotalPressure = Conversion.ChangePressureUnit(Result.InterceptPressure + DynamicPressure, Constants.PressureUnit.Pascal, Info.PressureUnit)
         Fan.SelectionPower = Conversion.ChangePowerUnit(Result.InterceptPower, Constants.PowerUnit.Watt, Info.PowerUnit)
         Fan.SelectionInputPower = Conversion.ChangePowerUnit(Result.InterceptInputPower, Constants.PowerUnit.Watt, Info.PowerUnit)
+        ' The most power the curve takes anywhere along it (its shaft power where it has one).
+        Dim PeakPower() As Double = If(Result.Power, Result.InputPower)
+        Fan.SelectionPeakPower = If(PeakPower Is Nothing, 0, Conversion.ChangePowerUnit(PeakPower.Max() * DensityRatio, Constants.PowerUnit.Watt, Info.PowerUnit))
         Fan.SelectionSpeed = Result.InterceptRPM
         Fan.SelectionPitchAngle = Result.PitchAngle1
         Dim AbsorbedPower As Double = If(Result.InterceptPower > 0, Result.InterceptPower, Result.InterceptInputPower)

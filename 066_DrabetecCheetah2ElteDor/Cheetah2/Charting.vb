@@ -58,25 +58,8 @@ Namespace Tools
             Dim PressureColour As Color = If(FanOptions IsNot Nothing, FanOptions.ColorPressure, Color.Blue)
             For Each Curve As Curve In Fan.Curves.Curves
                 If Curve.Volume Is Nothing Then Continue For
-                Dim Points As New PointPairList
-                Dim PowerPoints As New PointPairList
-                For i As Integer = 0 To Curve.Volume.Length - 1
-                    Dim Volume, Pressure, Power, Efficiency, SFP As Double
-                    Volume = Curve.Volume(i) : Pressure = Curve.Pressure(i) : Power = If(Curve.Power IsNot Nothing, Curve.Power(i), 0)
-                    ScalePerformance(Fan, Curve, Volume, Pressure, Power, Efficiency, SFP, 1, 1, 1, 0, DynamicPressureCoefficient * Volume ^ 2, -1, Density, True)
-                    Points.Add(Volume, Pressure)
-                    If Power > 0 Then PowerPoints.Add(Volume, Power)
-                Next
                 Dim Selected As Boolean = Curve Is Fan.Curves.SelectedCurve
-                Dim Line As LineItem = Pane.AddCurve(If(String.IsNullOrEmpty(Curve.Reference), "", Curve.Reference), Points, If(Selected, Options.ColorSelected, PressureColour), SymbolType.None)
-                Line.Line.Width = If(Selected, 2, 1)
-                Line.Line.IsSmooth = True
-                Line.Tag = Curve
-                If Selected AndAlso PowerPoints.Count > 0 Then
-                    Dim PowerLine As LineItem = Pane.AddCurve(Options.LangPowerLabel, PowerPoints, Color.DarkGreen, SymbolType.None)
-                    PowerLine.IsY2Axis = True
-                    PowerLine.Line.Style = Drawing2D.DashStyle.Dash
-                End If
+                AddPerformanceCurve(Pane, Fan, Options, Curve, Curve.Reference, If(Selected, Options.ColorSelected, PressureColour), If(Selected, 2, 1), Selected, DynamicPressureCoefficient, Density)
             Next
 
             Dim Requested As Color = If(FanOptions IsNot Nothing, FanOptions.ColorDutyPointRequested, Color.Red)
@@ -93,11 +76,42 @@ Namespace Tools
                 Next
                 Dim SystemLine As LineItem = Pane.AddCurve("", SystemCurve, SystemColour, SymbolType.None)
                 SystemLine.Line.Style = Drawing2D.DashStyle.Dot
+                ' The selected point is marked first, in front of the requested one it may cover, and
+                ' with the curve between two curves that it was selected on (a pitch or a drive's speed).
+                With Duty.SelectionData
+                    If .SelectionVolume > 0 Then AddPoint(Pane, .SelectionVolume, .SelectionPressure, SelectedColour, Options.SymbolSize)
+                    If .SelectionVolume > 0 AndAlso .SelectionCurveInterpolationIndex > 0 AndAlso .SelectionCurveInterpolationIndex < Fan.Curves.Count _
+                        AndAlso Fan.Curves(.SelectionCurveInterpolationIndex).PitchAngle1 <> .SelectionPitchAngle Then
+                        Dim Curve As Curve = Interpolation.InterpolateCurve(Fan.Curves(.SelectionCurveInterpolationIndex), Fan.Curves(.SelectionCurveInterpolationIndex - 1), .SelectionPitchAngle, Info.InterpolationType)
+                        AddPerformanceCurve(Pane, Fan, Options, Curve, .SelectionPitchAngle.ToString("0.##") & If(FanOptions IsNot Nothing, FanOptions.CurveReferenceSuffix, ""), Options.ColorSelected, 2, False, DynamicPressureCoefficient, Density)
+                    End If
+                End With
                 AddPoint(Pane, Duty.Volume, Duty.Pressure, Requested, Options.SymbolSize)
-                If Duty.SelectionData.SelectionVolume > 0 Then AddPoint(Pane, Duty.SelectionData.SelectionVolume, Duty.SelectionData.SelectionPressure, SelectedColour, Options.SymbolSize)
             Next
             Return Pane
         End Function
+
+        ''' <summary>One curve's pressure (and, with WithPower, its power on the second axis) at the duty's density and pressure type.</summary>
+        Private Shared Sub AddPerformanceCurve(ByVal Pane As GraphPane, ByVal Fan As Fan, ByVal Options As ChartOptions, ByVal Curve As Curve, ByVal Label As String, ByVal Colour As Color, ByVal Width As Single, ByVal WithPower As Boolean, ByVal DynamicPressureCoefficient As Double, ByVal Density As Double)
+            Dim Points As New PointPairList
+            Dim PowerPoints As New PointPairList
+            For i As Integer = 0 To Curve.Volume.Length - 1
+                Dim Volume, Pressure, Power, Efficiency, SFP As Double
+                Volume = Curve.Volume(i) : Pressure = Curve.Pressure(i) : Power = If(Curve.Power IsNot Nothing, Curve.Power(i), 0)
+                ScalePerformance(Fan, Curve, Volume, Pressure, Power, Efficiency, SFP, 1, 1, 1, 0, DynamicPressureCoefficient * Volume ^ 2, -1, Density, True)
+                Points.Add(Volume, Pressure)
+                If Power > 0 Then PowerPoints.Add(Volume, Power)
+            Next
+            Dim Line As LineItem = Pane.AddCurve(If(String.IsNullOrEmpty(Label), "", Label), Points, Colour, SymbolType.None)
+            Line.Line.Width = Width
+            Line.Line.IsSmooth = True
+            Line.Tag = Curve
+            If WithPower AndAlso PowerPoints.Count > 0 Then
+                Dim PowerLine As LineItem = Pane.AddCurve(Options.LangPowerLabel, PowerPoints, Color.DarkGreen, SymbolType.None)
+                PowerLine.IsY2Axis = True
+                PowerLine.Line.Style = Drawing2D.DashStyle.Dash
+            End If
+        End Sub
 
         Private Shared Function PowerPane(ByVal Fan As Fan, ByVal Options As ChartOptions) As GraphPane
             Dim Info As SelectionInformation = Fan.SelectionInformation

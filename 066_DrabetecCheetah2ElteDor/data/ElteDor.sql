@@ -89,5 +89,6 @@ INSERT INTO tVersion VALUES ('2024.1');
 
 INSERT INTO tSpeedControllerType VALUES (0, 'None', 0, 'SC_NONE', 1, 'ED', '2024-01-01');
 INSERT INTO tSpeedControllerType VALUES (8, 'Two-speed motor', 0, 'SC_2SPEED', 2, 'ED', '2024-01-01');
+INSERT INTO tSpeedControllerType VALUES (1, 'Variable speed drive', 1, 'SC_VSD', 3, 'ED', '2024-01-01');
 
 INSERT INTO tAccessory VALUES (1, 'ACC-GRILLE', '1', 1, 'grille.png', 1, 'ACC_GRILLE', 0, 'ED', '2024-01-01');

@@ -724,8 +724,8 @@ Public Class DataLayer
 
                     'Do we have more than one curve ?
                     If Fan.Curves.Count > 1 And Fan.Interpolation = True Then
-                        'yes - set the pitch angle interpolation flag on
-                        Fan.SelectionInformation.InterpolationType = FanBuilder.Constants.InterpolationType.PitchAngleInCurve
+                        'yes - set the pitch angle interpolation flag on (a variable drive interpolates its speed at the specified volume)
+                        Fan.SelectionInformation.InterpolationType = If(Fan.UsingVFD, FanBuilder.Constants.InterpolationType.X_At_Specified_Volume, FanBuilder.Constants.InterpolationType.PitchAngleInCurve)
                         Fan.SelectionInformation.PitchAngleStepping = Fan.InterpolationStep
                         Fan.ChartOptions.CurveReferenceSuffix = Fan.InterpolationUnit
                     Else

@@ -248,8 +248,8 @@ Public Class Selection
         Dim Curve1, Curve2, NewCurve As Curve
         Dim PitchAngle As Double
 
-        ' Pressure is worked in mmwg and volume in actual m3/s.
-        Dim SelectPressure As Double = ChangePressureUnit(primaryDutyPoint.Pressure, Info.PressureUnit, PressureUnit.mmwg)
+        ' Pressure is worked in Pa, as the curves hold it, and volume in actual m3/s.
+        Dim SelectPressure As Double = ChangePressureUnit(primaryDutyPoint.Pressure, Info.PressureUnit, PressureUnit.Pascal)
 
         Dim SpeedChangeFirstPoint As Boolean
         Dim SingleCurve = fan.Curves.Curves(SelectCurveIndex)
@@ -375,8 +375,15 @@ Public Class Selection
 
                     'Calculate Secondary Dutypoint
                     Dim DutyVolume2 = ChangeVolumeUnit(secondaryDutyPoint.Volume, Info.VolumeUnit, VolumeUnit.m3sec, Info.VolumeType, VolumeType.Actual, Info.Conditions)
-                    ' The secondary point is intercepted on whichever curve the loop ended with.
-                    aeroDynamicSelection.InterceptConstantVolume(NewCurve, fan.Curves, DutyVolume2, secondaryDutyPoint.Pressure, SpeedChangeFirstPoint)
+                    Dim DutyPressure2 As Double = ChangePressureUnit(secondaryDutyPoint.Pressure, Info.PressureUnit, PressureUnit.Pascal)
+                    ' The secondary point is intercepted at its volume on the lowest pitch (speed) of
+                    ' the same steps that meets its pressure, or on the last one tried.
+                    For PitchLoaded = 0 To CInt(Math.Floor((Curve1.PitchAngle1 - Curve2.PitchAngle1) / Info.PitchAngleStepping)) + 1
+                        PitchAngle = Math.Round((Curve2.PitchAngle1 + PitchLoaded * Info.PitchAngleStepping) / Info.PitchAngleStepping) * Info.PitchAngleStepping
+                        NewCurve = Interpolation.InterpolateCurve(Curve1, Curve2, PitchAngle, Constants.InterpolationType.X_At_Design_Volume)
+                        aeroDynamicSelection.InterceptConstantVolume(NewCurve, fan.Curves, DutyVolume2, DutyPressure2, SpeedChangeFirstPoint)
+                        If NewCurve.InterceptOK AndAlso NewCurve.InterceptPressureDuty >= 100 Then Exit For
+                    Next
 
                     If Not NewCurve.InterceptOK OrElse NewCurve.InterceptVolume = 0 Then
                         fan.SelectionResult = Constants.SelectionResult.Rejected
@@ -386,10 +393,11 @@ Public Class Selection
                         secondaryDutyPoint.SelectionData.SelectionPitchAngle = NewCurve.PitchAngle1
 
                         secondaryDutyPoint.SelectionData.SelectionVolume = ChangeVolumeUnit(NewCurve.InterceptVolume, VolumeUnit.m3sec, Info.VolumeUnit)
-                        secondaryDutyPoint.SelectionData.SelectionPressure = NewCurve.InterceptPressure
+                        ' The pressure of the duty's type (static, or total for a Total duty): its share of the duty's pressure.
+                        secondaryDutyPoint.SelectionData.SelectionPressure = ChangePressureUnit(NewCurve.InterceptPressureDuty / 100 * DutyPressure2, PressureUnit.Pascal, Info.PressureUnit)
 
-                        secondaryDutyPoint.SelectionData.SelectionPower = NewCurve.InterceptPower
-                        secondaryDutyPoint.SelectionData.SelectionInputPower = NewCurve.InterceptInputPower
+                        secondaryDutyPoint.SelectionData.SelectionPower = ChangePowerUnit(NewCurve.InterceptPower, PowerUnit.Watt, Info.PowerUnit)
+                        secondaryDutyPoint.SelectionData.SelectionInputPower = ChangePowerUnit(NewCurve.InterceptInputPower, PowerUnit.Watt, Info.PowerUnit)
 
                         secondaryDutyPoint.SelectionData.SelectionSpeed = NewCurve.InterceptRPM
 

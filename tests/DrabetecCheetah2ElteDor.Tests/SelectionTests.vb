@@ -21,8 +21,11 @@ Public Class SelectionTests
     End Sub
 
     Private Function RunSelection(ByVal VolumeM3h As Double, ByVal PressurePa As Double, Optional ByVal ServiceFactor As Double = 0.15, Optional ByVal FanGroups As ArrayList = Nothing,
-                                  Optional ByVal PressureType As Units.PressureType = Units.PressureType.Static, Optional ByVal TemperatureC As Double = 20) As Selection
-        Dim Info As New ElteDorSelectionInformation With {.ServiceFactor = ServiceFactor, .FanGroups = FanGroups, .PressureType = PressureType}
+                                  Optional ByVal PressureType As Units.PressureType = Units.PressureType.Static, Optional ByVal TemperatureC As Double = 20,
+                                  Optional ByVal VariableDrive As Boolean = False, Optional ByVal MinimumVolumeM3h As Double = 0) As Selection
+        Dim Info As New ElteDorSelectionInformation With {.ServiceFactor = ServiceFactor, .FanGroups = FanGroups, .PressureType = PressureType, .VariableDrive = VariableDrive}
+        ' A second (minimum) duty point at the same pressure, as the RT import gives it.
+        If MinimumVolumeM3h > 0 Then Info.Advanced.AddDutyPoint(New DutyPoint With {.Volume = MinimumVolumeM3h, .Pressure = PressurePa})
         Info.Conditions.OperatingTemperature = TemperatureC
         Info.VolumeUnit = Units.VolumeUnit.CubicMetresPerHour
         Info.PressureUnit = Units.PressureUnit.Pascal
@@ -152,6 +155,56 @@ Public Class SelectionTests
             Tools.Charting.CreateGraph(Chart, Fan, New ChartOptions With {.ChartType = Units.ChartType.Power})
             Drawn = CType(Chart.MasterPane.PaneList(0).CurveList.Single(Function(c) c.Tag Is Fan.Curves.SelectedCurve).Points, ZedGraph.PointPairList)
             Assert.Equal(Fan.SelectionPower, Drawn.InterpolateX(Fan.SelectionVolume), 0.005)
+        End Using
+    End Sub
+
+    ''' <summary>The EDA 500 on a variable drive, for Total 5000 m3/h (maximum) and 2500 m3/h (minimum) at 150 Pa.</summary>
+    Private Function VariableDriveFan() As ElteDorFan
+        RunSelection(5000, 150, PressureType:=Units.PressureType.Total, VariableDrive:=True, MinimumVolumeM3h:=2500)
+        Return Selected.Single(Function(f) f.Description = "EDA 500/4")
+    End Function
+
+    <Fact>
+    Public Sub VariableDriveMeetsEachDutyPointAtItsOwnSpeed()
+        Dim Fan = VariableDriveFan()
+        Dim MaxPoint = Fan.SelectionInformation.Advanced.ActiveDutyPoint.SelectionData
+        Dim MinPoint = Fan.SelectionInformation.Advanced.DutyPoints(1).SelectionData
+        ' Each point at its volume, on the lowest drive frequency (0.1 Hz steps below 50 Hz) that gives its Total pressure.
+        Assert.Equal(5000.0, MaxPoint.SelectionVolume, 6)
+        Assert.Equal(2500.0, MinPoint.SelectionVolume, 6)
+        Assert.InRange(MaxPoint.SelectionPressure, 150.0, 152.0)
+        Assert.InRange(MinPoint.SelectionPressure, 150.0, 152.0)
+        Assert.InRange(MinPoint.SelectionPitchAngle, 25.0, MaxPoint.SelectionPitchAngle - 0.1)
+        Assert.InRange(MaxPoint.SelectionPitchAngle, 25.0, 49.9)
+        Assert.Equal(Fan.SelectionPitchAngle, MaxPoint.SelectionPitchAngle)
+        ' The minimum point takes less power, in the selection's unit (kW), and its SFP follows from it.
+        Assert.InRange(MinPoint.SelectionInputPower, 0.01, MaxPoint.SelectionInputPower - 0.01)
+        Assert.Equal(MinPoint.SelectionInputPower / (2500 / 3600.0), MinPoint.SelectionSpecificFanPower, 6)
+    End Sub
+
+    <Fact>
+    Public Sub SpeedControllersOfferTheVariableDriveTheSelectionScreenStartsOn()
+        ' The selection screen starts on controller 1 and offers Variable Drive only while it is chosen.
+        Using Adapter As New ElteDorDataSetTableAdapters.tSpeedControllerTypeTableAdapter
+            Dim Controller = Adapter.GetData().Single(Function(r) r.fSpeedControllerTypeId = 1)
+            Assert.True(Controller.fInverter)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChartDrawsEachVariableDrivePointOnTheCurveOfItsSpeed()
+        Dim Fan = VariableDriveFan()
+
+        Using Chart As New ZedGraph.ZedGraphControl()
+            Tools.Charting.CreateGraph(Chart, Fan, Nothing)
+            Dim Pane = Chart.MasterPane.PaneList(0)
+            For Each Point In Fan.SelectionInformation.Advanced.DutyPoints.Select(Function(d) d.SelectionData)
+                Dim Drawn = CType(Pane.CurveList.Single(Function(c) c.Label.Text = Point.SelectionPitchAngle.ToString("0.##") & "Hz").Points, ZedGraph.PointPairList)
+                Assert.Equal(Point.SelectionPressure, Drawn.InterpolateX(Point.SelectionVolume), 0.5)
+                ' Its marker is drawn in front of the requested point at the same place.
+                Dim Marker = Pane.CurveList.First(Function(c) c.Points.Count = 1 AndAlso c.Points(0).X = Point.SelectionVolume)
+                Assert.Equal(Fan.ChartOptions.ColorDutyPointSelected, CType(Marker, ZedGraph.LineItem).Symbol.Border.Color)
+            Next
         End Using
     End Sub
 

@@ -17,6 +17,15 @@ Public Class LanguageTests
     End Sub
 
     <Fact>
+    Public Sub TechnicalSheetTitlesTheSpeedOfAVariableDrive()
+        ' A variable drive's speed line is titled by frmTechnical's key of its interpolation title (langHz).
+        For Each Language As Integer In {1, 2, 3}
+            clsLanguageEngine.InitialiseLanguageEngine(Language)
+            Assert.Equal("Hz", clsLanguageEngine.Lang("frmTechnical.langHz", "+|+"))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ExportedLexiconImportsBackUnchanged()
         Dim File As String = Path.Combine(Path.GetTempPath(), "fanselector-lexicon-" & Guid.NewGuid().ToString("N") & ".xml")
         Try
