@@ -68,8 +68,8 @@ Partial Public Class frmFanSelection
         ' current, so they expect the translated caption to be in place already.
         clsLanguageEngine.ProcessLanguage(Me)
 
-        Me.colActualConsumptionMax.Caption = String.Format("{0} ({1})", Me.colActualConsumptionMax.Caption, Drabetec.Cheetah2.Conversion.PowerUnitToString(CType(frmMain.User.GetUserField("fPowerUnit", PowerUnit.Watts), PowerUnit)))
-        Me.colActualConsumptionMin.Caption = String.Format("{0} ({1})", Me.colActualConsumptionMin.Caption, Drabetec.Cheetah2.Conversion.PowerUnitToString(CType(frmMain.User.GetUserField("fPowerUnit", PowerUnit.Watts), PowerUnit)))
+        Me.colActualConsumptionMax.Caption = String.Format("{0} ({1})", Me.colActualConsumptionMax.Caption, Drabetec.Cheetah2.Conversion.PowerUnitToString(CType(frmMain.User.GetUserField("fPowerUnit", PowerUnit.kW), PowerUnit)))
+        Me.colActualConsumptionMin.Caption = String.Format("{0} ({1})", Me.colActualConsumptionMin.Caption, Drabetec.Cheetah2.Conversion.PowerUnitToString(CType(frmMain.User.GetUserField("fPowerUnit", PowerUnit.kW), PowerUnit)))
 
         ' Translations overwrite the fields of the bound rows in place, so the lookups show
         ' translated text from the same data source.

@@ -44,4 +44,31 @@ Public Class LanguageTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ConsumptionCaptionsNameThePowerUnitOfTheSelection()
+        ' The demo user saved with no power unit (the service being out of reach, the program starts on it offline):
+        ' the selection computes in kW, fPowerUnit's default, so the two captions say kW.
+        Dim Home As String = Path.Combine(Path.GetTempPath(), "fanselector-" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Home)
+        Dim Folder As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Contoso Software\Northwind Ventilation\"
+        Directory.CreateDirectory(Folder)
+        Try
+            Dim Saved As New Data.DataSet("Users")
+            Saved.Tables.Add("tUsers").Columns.AddRange({New Data.DataColumn("fUserId"), New Data.DataColumn("fUsername"), New Data.DataColumn("fPassword")})
+            Saved.Tables(0).Rows.Add(1, "demo@fanselector.example", "/gHOKn+6yPr67XyYKgTiKQ==")
+            Saved.WriteXml(Folder & "user.fau")
+            Using Window As New frmFanSelection, Ranges As New Drabetec.Cheetah2.ElteDor.ElteDorDataSet.tFanRangesDataTable
+                ' As the products screen hands the window its range before it shows it.
+                Call New Drabetec.Cheetah2.ElteDor.ElteDorDataSetTableAdapters.tFanRangesTableAdapter().FillByProgramModeProfile(Ranges, "FRANCE")
+                Window.SetupFanGroups(Ranges(0))
+                Window.Show()
+                Dim Results = CType(Window.Controls.Find("trResults", True).Single(), DevExpress.XtraTreeList.TreeList)
+                Assert.EndsWith("(kW)", Results.Columns("Max Point Actual Consumption").Caption)
+                Assert.EndsWith("(kW)", Results.Columns("Min Point Actual Consumption").Caption)
+            End Using
+        Finally
+            Directory.Delete(Home, True)
+        End Try
+    End Sub
+
 End Class
