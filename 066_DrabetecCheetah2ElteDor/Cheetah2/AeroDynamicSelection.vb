@@ -8,7 +8,7 @@ Public Class AeroDynamicSelection
 
     ''' <summary>The duty's density over the curves' test density: the factor on the curves' pressure and power.</summary>
     Private DensityRatio As Double = 1
-    ''' <summary>½ρ/A² for a Total duty (the outlet's dynamic pressure over volume²), else 0.</summary>
+    ''' <summary>The TotalDutyCoefficient of the fan and duty being selected.</summary>
     Private DynamicPressureCoefficient As Double
 
     ''' <summary>
@@ -22,7 +22,7 @@ Public Class AeroDynamicSelection
         If DutyPoint Is Nothing Then DutyPoint = Info.Advanced.ActiveDutyPoint
         Dim Density As Double = Info.Conditions.CalculatedDensity
         DensityRatio = If(Info.Conditions.cTestDensity > 0, Density / Info.Conditions.cTestDensity, 1)
-        DynamicPressureCoefficient = If(Info.PressureType = Constants.PressureType.Total AndAlso Fan.Area > 0, 0.5 * Density / Fan.Area ^ 2, 0)
+        DynamicPressureCoefficient = TotalDutyCoefficient(Fan, Info)
         Dim Volume As Double = Conversion.ChangeVolumeUnit(DutyPoint.Volume, Info.VolumeUnit, Constants.VolumeUnit.cmps, Info.VolumeType, Constants.VolumeType.Actual, Info.Conditions)
         Dim Pressure As Double = Conversion.ChangePressureUnit(DutyPoint.Pressure, Info.PressureUnit, Constants.PressureUnit.Pascal)
         ' Accessories cost their K factors in dynamic pressure at the fan outlet.
@@ -166,6 +166,12 @@ Public Class AeroDynamicSelection
             End If
         Next
     End Sub
+
+    ''' <summary>½ρ/A² at the duty's density for a Total duty (the outlet's dynamic pressure over volume²), else 0: what the
+    ''' selection, and the chart that draws it, add to the curves' static pressure.</summary>
+    Public Shared Function TotalDutyCoefficient(ByVal Fan As Fan, ByVal Info As SelectionInformation) As Double
+        Return If(Info.PressureType = Constants.PressureType.Total AndAlso Fan.Area > 0, 0.5 * Info.Conditions.CalculatedDensity / Fan.Area ^ 2, 0)
+    End Function
 
     ''' <summary>The curve's pressure at point i in the duty's terms: static at the duty's density, plus the dynamic pressure for a Total duty.</summary>
     Private Function DutyPressure(ByVal Curve As Curve, ByVal i As Integer) As Double

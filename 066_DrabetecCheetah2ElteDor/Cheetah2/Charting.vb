@@ -48,7 +48,7 @@ Namespace Tools
             ' The curves stand in the pressure that the selection meets and the duty points hold: at the duty's
             ' density and, for a Total duty, static plus the outlet's dynamic pressure ½ρ(Q/A)².
             Dim Density As Double = Info.Conditions.CalculatedDensity
-            Dim DynamicPressureCoefficient As Double = If(Info.PressureType = Constants.PressureType.Total AndAlso Fan.Area > 0, 0.5 * Density / Fan.Area ^ 2, 0)
+            Dim DynamicPressureCoefficient As Double = AeroDynamicSelection.TotalDutyCoefficient(Fan, Info)
             Dim PressureLabel As String = If(Info.PressureType = Constants.PressureType.Total, Info.PressureType.ToString() & " " & Options.LangPressureAxis.ToLower(), Options.LangStaticPressureLabel)
             Pane.YAxis.Title.Text = String.Format("{0} ({1})", PressureLabel, Conversion.PressureUnitToString(Info.PressureUnit))
             Pane.Y2Axis.IsVisible = True

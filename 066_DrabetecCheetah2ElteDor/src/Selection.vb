@@ -246,7 +246,6 @@ Public Class Selection
         Dim SelectCurveIndex As Integer = fan.Curves.SelectedCurve.Index
         Dim InterceptCurveIndex As Integer
         Dim Curve1, Curve2, NewCurve As Curve
-        Dim PitchAngle As Double
 
         ' Pressure is worked in Pa, as the curves hold it, and volume in actual m3/s.
         Dim SelectPressure As Double = ChangePressureUnit(primaryDutyPoint.Pressure, Info.PressureUnit, PressureUnit.Pascal)
@@ -330,14 +329,7 @@ Public Class Selection
                 If Not Reject Then
 
 
-                    ' PitchAngleStepping must be positive here. Pitches run from Curve2 upward and
-                    ' go one step past Curve1. For example, 20 to 30 with a step of 5 tries 20,
-                    ' 25, 30 and 35.
-                    For PitchLoaded = 0 To CInt(Math.Floor((Curve1.PitchAngle1 - Curve2.PitchAngle1) / Info.PitchAngleStepping)) + 1
-                        PitchAngle = Curve2.PitchAngle1 + PitchLoaded * Info.PitchAngleStepping
-                        PitchAngle = Math.Round(PitchAngle / Info.PitchAngleStepping) * Info.PitchAngleStepping
-
-                        NewCurve = Interpolation.InterpolateCurve(Curve1, Curve2, PitchAngle, Constants.InterpolationType.X_At_Design_Volume)
+                    For Each NewCurve In PitchStepCurves(Curve1, Curve2, Info.PitchAngleStepping)
 
                         'Intercept Reject
                         Select Case Info.InterceptionType
@@ -378,9 +370,7 @@ Public Class Selection
                     Dim DutyPressure2 As Double = ChangePressureUnit(secondaryDutyPoint.Pressure, Info.PressureUnit, PressureUnit.Pascal)
                     ' The secondary point is intercepted at its volume on the lowest pitch (speed) of
                     ' the same steps that meets its pressure, or on the last one tried.
-                    For PitchLoaded = 0 To CInt(Math.Floor((Curve1.PitchAngle1 - Curve2.PitchAngle1) / Info.PitchAngleStepping)) + 1
-                        PitchAngle = Math.Round((Curve2.PitchAngle1 + PitchLoaded * Info.PitchAngleStepping) / Info.PitchAngleStepping) * Info.PitchAngleStepping
-                        NewCurve = Interpolation.InterpolateCurve(Curve1, Curve2, PitchAngle, Constants.InterpolationType.X_At_Design_Volume)
+                    For Each NewCurve In PitchStepCurves(Curve1, Curve2, Info.PitchAngleStepping)
                         aeroDynamicSelection.InterceptConstantVolume(NewCurve, fan.Curves, DutyVolume2, DutyPressure2, SpeedChangeFirstPoint)
                         If NewCurve.InterceptOK AndAlso NewCurve.InterceptPressureDuty >= 100 Then Exit For
                     Next
@@ -415,6 +405,18 @@ Public Class Selection
         End Select
 
     End Sub
+
+    ''' <summary>
+    ''' The curves between Curve2 and Curve1 at each pitch (or drive speed) step, in order. Stepping must be positive here.
+    ''' Pitches run from Curve2 upward and go one step past Curve1. For example, 20 to 30 with a step of 5 tries 20,
+    ''' 25, 30 and 35.
+    ''' </summary>
+    Private Shared Iterator Function PitchStepCurves(ByVal Curve1 As Curve, ByVal Curve2 As Curve, ByVal Stepping As Double) As IEnumerable(Of Curve)
+        For PitchLoaded = 0 To CInt(Math.Floor((Curve1.PitchAngle1 - Curve2.PitchAngle1) / Stepping)) + 1
+            Dim PitchAngle As Double = Math.Round((Curve2.PitchAngle1 + PitchLoaded * Stepping) / Stepping) * Stepping
+            Yield Interpolation.InterpolateCurve(Curve1, Curve2, PitchAngle, Constants.InterpolationType.X_At_Design_Volume)
+        Next
+    End Function
 
     ''' <summary>
     ''' Opens the connection and resets the count. GetData raises OnFanData for each candidate fan.
