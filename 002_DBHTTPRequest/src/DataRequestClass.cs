@@ -23,10 +23,11 @@ namespace DBHTTPRequest
 			thread.Start(this);
 		}
 		private void Get(Object o) {
+			HttpWebResponse response = null;
 			try {
 				HttpWebRequest req = (HttpWebRequest) HttpWebRequest.Create(url);
 				ProxySetter.SetProxy(req);
-				HttpWebResponse response = (HttpWebResponse) req.GetResponse();
+				response = (HttpWebResponse) req.GetResponse();
 
 				Stream stream = response.GetResponseStream();
 				// The body is decoded as ASCII regardless of the response charset.
@@ -40,6 +41,7 @@ namespace DBHTTPRequest
 				errorMessage = e.Message;
 			}
 			finally {
+				if (response != null) response.Close();
 				done = true;
 			}
 		}

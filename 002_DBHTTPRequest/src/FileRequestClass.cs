@@ -22,16 +22,18 @@ namespace DBHTTPRequest
 			thread.Start(this);
 		}
 		private void Get(Object o) {
+			HttpWebResponse response = null;
+			Stream target = null;
 			try {
 				HttpWebRequest req = (HttpWebRequest) HttpWebRequest.Create(url);
 				ProxySetter.SetProxy(req);
-				HttpWebResponse response = (HttpWebResponse) req.GetResponse();
+				response = (HttpWebResponse) req.GetResponse();
 
 				Stream stream = response.GetResponseStream();
 				fileSize = response.ContentLength;
 					
 				// FileMode.Create overwrites any existing file at path.
-				Stream target = new FileStream(path, FileMode.Create);
+				target = new FileStream(path, FileMode.Create);
 				Byte[] buffer = new Byte[16384]; 
 				int n;
 				n = stream.Read(buffer,0,16384);
@@ -50,6 +52,11 @@ namespace DBHTTPRequest
 				errorMessage = String.Copy(e.Message);
 			}
 			finally {
+				try {
+					if (target != null) target.Close();
+				}
+				catch (IOException) { }
+				if (response != null) response.Close();
 				done = true;
 			}
 		}
