@@ -347,7 +347,15 @@ namespace SolnoRo
                 }
             }
 
+            if (_loadJobsTimer != null)
+            {
+                _loadJobsTimer.Change(Timeout.Infinite, Timeout.Infinite);
+                _loadJobsTimer.Dispose();
+                _loadJobsTimer = null;
+            }
+
             _jobs = new List<JobDetails>();
+            ViewerGrid.RowCount = 0;
 
             // With no usable server line no timer is created, so the grid stays empty.
             if (_serverDetails.Count > 0)
