@@ -123,7 +123,7 @@ namespace DBJobProcessor
             CheckResult(_jobProcessor.GetJobStatus(strId, ref result));
             // The reply is one tab-separated list of records, each the job id followed by the nine
             // fields read below.
-            string[] jobs = result.Split('\t');
+            string[] jobs = result == "" ? new string[0] : result.Split('\t');
             name = new string[id.Length];
             tag = new string[id.Length];
             description = new string[id.Length];
