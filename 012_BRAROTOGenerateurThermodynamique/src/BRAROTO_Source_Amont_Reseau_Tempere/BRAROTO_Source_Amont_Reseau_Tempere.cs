@@ -70,8 +70,8 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere
         {
             m_Generateurs_Thermodynamiques_connectes = new List<IMoteur_Generateur_Thermodynamique>();
 
-            // Filled per generator by Init_OnNewHour; Run_Conso_Aux reads it with the indexer, so
-            // a generator absent from it throws a KeyNotFoundException.
+            // Filled per generator by Init_OnNewHour; Run_Conso_Aux reads it with TryGetValue, so
+            // a generator absent from it gets a ratio of 0.
             m_Rat_Pn_gen = new Dictionary<IMoteur_Generateur_Thermodynamique, double>(0);
             m_Qcef_rdc = new Dictionary<IMoteur_Generateur_Thermodynamique, double>(0);
 
@@ -292,7 +292,7 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere
                 {
                     // With no heat rejected the split falls back to rated-power ratios; since the
                     // amount shared is then zero, each generator still receives 0.
-                    Prorata_generateur = m_Rat_Pn_gen[Generateur];
+                    m_Rat_Pn_gen.TryGetValue(Generateur, out Prorata_generateur);
                 }
 
                 m_Qcef_rdc[Generateur] = Qcalo_sh_utile_cumulee * Prorata_generateur;
