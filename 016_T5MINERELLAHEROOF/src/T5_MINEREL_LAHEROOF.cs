@@ -183,9 +183,9 @@ namespace T5_MINEREL_LAHEROOF
                 // Cm_la/(D*Cp_air). When Inf[k] is exactly zero, neither branch runs and
                 // theta_la_e[k+1] keeps its previous value.
                 if (Inf[k] > 0)
-                    theta_la_e[k + 1] = (theta_la_e_h0[k + 1] - theta_la_e_p0) * Math.Exp(-D[k + 1] * Cp_air * tsimulation.Valeur / Cm_la[k]) + theta_la_e_p0;
+                    theta_la_e[k + 1] = (theta_la_e[k + 1] - theta_la_e_p0) * Math.Exp(-D[k + 1] * Cp_air * 1 / Cm_la[k]) + theta_la_e_p0;
                 else if (Inf[k] < 0)
-                    theta_la_e[k + 1] = (theta_la_e_h0[k + 1] - theta_la_e_p1) * Math.Exp(-D[k + 1] * Cp_air * tsimulation.Valeur / Cm_la[k]) + theta_la_e_p1;
+                    theta_la_e[k + 1] = (theta_la_e[k + 1] - theta_la_e_p1) * Math.Exp(-D[k + 1] * Cp_air * 1 / Cm_la[k]) + theta_la_e_p1;
             }
             // The gap temperature reported is that of the last section, index 8. Arrays are sized
             // 10, and the code uses indices 1..9.
