@@ -303,15 +303,14 @@ namespace BRIROTO
 
 
         /// <summary>
-        /// Explicit interface implementations keep their own storage, separate from the public
-        /// Index and Name, so a value set through NORBEMEX_Data_Generateur is not seen through the
-        /// class, and the reverse.
+        /// Explicit interface implementations forward to the public Index and Name, so a value set
+        /// through NORBEMEX_Data_Generateur is seen through the class, and the reverse.
         /// </summary>
         int NORBEMEX_Data_Generateur.Index
-        { get; set; }
+        { get { return this.Index; } set { this.Index = value; } }
 
         string NORBEMEX_Data_Generateur.Name
-        { get; set; }
+        { get { return this.Name; } set { this.Name = value; } }
 
         [RentaRo_Property(Title = "Type de production avec stockage", Unit = "-", Min = "1", Max = "2")]
         /// <summary>
