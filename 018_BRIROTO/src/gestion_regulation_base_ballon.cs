@@ -323,7 +323,10 @@ namespace BRIROTO
 							Pe = Pe + ballon.Pez[i];
 						}
 						Qreq_sto_base = Math.Max(cw * (Qsum_zone * (ballon.thetac_base - Qsum_Q / Qsum_zone)) + Pe, 0.0);
-						Qreq_sto_base = Qreq_sto_base / nbh_rest;
+						if (this.type_gest_base == E_Gestion_ThermostatBallon.Chauffage_De_Nuit)
+						{
+							Qreq_sto_base = Qreq_sto_base / nbh_rest;
+						}
 					}
 				}
 			}
