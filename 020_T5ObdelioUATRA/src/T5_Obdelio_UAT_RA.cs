@@ -465,9 +465,9 @@ namespace T5_Obdelio_UAT_RA
                 // sign.
                 W_int = (m_Qm_rep_spec * T_air_int_moy + (m_Qm_rep_cond - m_Qm_rep_spec) * W_ext) / m_Qm_rep_cond;
                 // Standard exponential duct loss: the outlet moves from W_int toward W_ext by 1 -
-                // exp(-R / (Ca * Qm)). With a negative Qm the exponent is positive, so the factor
-                // 1 - exp(...) is negative.
-                T_air_ext = (W_int - (W_int - W_ext) * (1 - Math.Exp(-R / (m_Ca * m_Qm_rep_cond))));
+                // exp(-R / (Ca * |Qm|)). The absolute flow keeps the factor 1 - exp(...) between
+                // 0 and 1.
+                T_air_ext = (W_int - (W_int - W_ext) * (1 - Math.Exp(-R / (m_Ca * Math.Abs(m_Qm_rep_cond)))));
                 T_recy = T_air_ext;
                 m_T_recy = T_recy;
                 m_W_recy = m_Ventil_Specifique_Repris_Collection[0].W_Int;
@@ -481,6 +481,7 @@ namespace T5_Obdelio_UAT_RA
             double Resistance_Suppl = 0.02, R, W_int;
             double W_ext, T_recy = 0;
             double T_extr_Ponderee = 0;
+            double Qm_extr_Ponderee = 0;
             double W_extr;
 
             foreach (IMoteur_Ventil_Specifique_Repris aVentil_Repris in m_Ventil_Specifique_Repris_Collection)
@@ -488,13 +489,14 @@ namespace T5_Obdelio_UAT_RA
                 R = ((1 - aVentil_Repris.Ratfuitevc) * aVentil_Repris.A_cond_rep) / (aVentil_Repris.R_rep + Resistance_Suppl);
                 W_ext = (1 - B2nd) * aVentil_Repris.Temp_Int + B2nd * Theta_ext.Valeur;
                 W_int = (m_Qm_rep_spec * T_air_int_moy + (m_Qm_rep_cond - m_Qm_rep_spec) * W_ext) / m_Qm_rep_cond;
-                // Unlike the two-damper case, this uses the absolute flow in the exponent, so the
+                // As in the two-damper case, this uses the absolute flow in the exponent, so the
                 // duct loss factor stays between 0 and 1.
                 T_recy = (W_int - (W_int - W_ext) * (1 - Math.Exp(-R / (m_Ca * Math.Abs(m_Qm_rep_cond)))));
-                // The same class-level m_Qm_rep_cond weights every terminal. T_extr1 is therefore
-                // the plain average of the per-terminal values, scaled by the terminal count over
-                // one.
-                T_extr_Ponderee += T_recy * m_Qm_rep_cond;
+                // Each terminal is weighted by its own conditioned mass flow, so T_extr1 is the
+                // flow-weighted mean of the per-terminal values.
+                double Qm_BC = aVentil_Repris.Rho_Int * Math.Min(-Math.Pow(10, -6), aVentil_Repris.Qv_rep_cond);
+                T_extr_Ponderee += T_recy * Qm_BC;
+                Qm_extr_Ponderee += Qm_BC;
 
             }
 
@@ -503,7 +505,7 @@ namespace T5_Obdelio_UAT_RA
             
             
             
-            m_T_extr1 = T_extr_Ponderee / m_Qm_rep_cond;
+            m_T_extr1 = T_extr_Ponderee / Qm_extr_Ponderee;
             
             // Below 1e-3 kg/s in absolute value, fan heat is not added, so a near-zero flow cannot
             // blow the temperature up.
