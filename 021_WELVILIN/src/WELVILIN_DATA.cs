@@ -810,11 +810,11 @@ namespace WELVILIN
         /// <summary>
         /// Puissance fournie en fonctionnement nominal
         /// </summary>
-        [RentaRo_Property(Title = "Puissance fournie en fonctionnement nominal(100% de charge) du générateur appoint EJ.", Unit = "W", Min = "0", Max = "+infini")]
+        [RentaRo_Property(Title = "Puissance fournie en fonctionnement nominal(100% de charge) du générateur appoint EJ.", Unit = "kW", Min = "0", Max = "+infini")]
         public double Pngen
         {
             // The stored power is in watts and this property exposes it divided by 1000. A stored
-            // 12000 reads as 12, and writing 12 stores 12000. Callers see kilowatts, whatever the
+            // 12000 reads as 12, and writing 12 stores 12000. Callers see kilowatts, as the
             // Unit attribute says.
             get { return prod_stockage.gen_EJ.Pngen / 1000; }
             set { prod_stockage.gen_EJ.Pngen = value * 1000; }
