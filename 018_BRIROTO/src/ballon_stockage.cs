@@ -344,7 +344,7 @@ namespace BRIROTO
                 // Example with four equal zones, hrel_ech = 0.3 and z_ech = 1: zones 1 and 2 give
                 // 0.5, so z_max_ech = 2 and hrel_rest = 0.25 − 0.25·0? No: hrel_rest = 0.3 − 0.25
                 // = 0.05.
-                for (int k = 1; k <= (N_zone - z_ech); k++)
+                for (int k = 0; k <= (N_zone - z_ech); k++)
                 {
                     double hrel = 0;
                     for (int l = z_ech; l <= (z_ech + k); l++)

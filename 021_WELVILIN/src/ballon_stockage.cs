@@ -368,9 +368,8 @@ namespace WELVILIN
             z_max_ech = 0;
             hrel_rest = 0;
 
-            // This loop's bound is 1, so it never runs and hrel_z keeps whatever values it already
-            // holds.
-            for (int iz = 1; iz < 1 + 1 - 1; iz++)
+            // Each zone's relative height is its share of the total volume.
+            for (int iz = 1; iz < 1 + 1; iz++)
             {
                 hrel_z[iz] = Vz[iz] / V_tot;
             }
@@ -387,8 +386,8 @@ namespace WELVILIN
             {
                 // Adds zones above z_ech until their cumulative relative height reaches hrel_ech;
                 // hrel_rest is the share of the topmost zone z_max_ech still covered. With N_zone
-                // = 1 and z_ech = 1 the loop does not run and z_max_ech stays 0.
-                for (int iz = 1; iz <= N_zone - z_ech; iz++)
+                // = 1 and z_ech = 1 only zone 1 is examined and z_max_ech becomes 1.
+                for (int iz = 0; iz <= N_zone - z_ech; iz++)
                 {
                     double HREL = 0;
 
