@@ -512,10 +512,9 @@ public class generateur_PAC
     /// </summary>
     public generateur_PAC()
     {
-        // ValCOP is allocated 7x5 here but indexed up to column 5 when the tables are built, so
-        // the caller must supply a 7x6 array.
+        // ValCOP is allocated 7x6 here, matching the columns indexed when the tables are built.
         Q_Cef_Ecs = new RT_Consommations_Energies();
-        ValCOP = new double[7, 5];
+        ValCOP = new double[7, 6];
     }
 
     internal void Initialize()
@@ -694,8 +693,8 @@ public class generateur_PAC
         }
 
 
-        // Column 2 is completed from the pivot cell [4,2] with fixed ratios. Row 0 is tested on
-        // the built matrix, while the other rows are tested on the user's ValCOP.
+        // Column 2 is completed from the pivot cell [4,2] with fixed ratios. Every row is tested
+        // on the built matrix.
         if (Matrice_Performances[0, 2] == 0)
         {
             Matrice_Performances[0, 2] = Matrice_Performances[4, 2] * k5;
@@ -703,31 +702,31 @@ public class generateur_PAC
         else
         { Matrice_Performances[0, 2] = Matrice_Performances[0, 2]; }
 
-        if (_ValCOP[1, 2] == 0)
+        if (Matrice_Performances[1, 2] == 0)
         {
             Matrice_Performances[1, 2] = Matrice_Performances[4, 2] * k3;
         }
         else
         { Matrice_Performances[1, 2] = Matrice_Performances[1, 2]; }
-        if (_ValCOP[2, 2] == 0)
+        if (Matrice_Performances[2, 2] == 0)
         {
             Matrice_Performances[2, 2] = Matrice_Performances[4, 2] * k1;
         }
         else
         { Matrice_Performances[2, 2] = Matrice_Performances[2, 2]; }
-        if (_ValCOP[3, 2] == 0)
+        if (Matrice_Performances[3, 2] == 0)
         {
             Matrice_Performances[3, 2] = Matrice_Performances[4, 2] * k0;
         }
         else
         { Matrice_Performances[3, 2] = Matrice_Performances[3, 2]; }
-        if (_ValCOP[5, 2] == 0)
+        if (Matrice_Performances[5, 2] == 0)
         {
             Matrice_Performances[5, 2] = Matrice_Performances[4, 2] * k2;
         }
         else
         { Matrice_Performances[5, 2] = Matrice_Performances[5, 2]; }
-        if (_ValCOP[6, 2] == 0)
+        if (Matrice_Performances[6, 2] == 0)
         {
             Matrice_Performances[6, 2] = Matrice_Performances[4, 2] * k4;
         }
@@ -798,37 +797,37 @@ public class generateur_PAC
             Matrice_Puissance_Absorbee_Pleine_Charge[0, 2] = _ValPabs[4, 2] * k9 * 1000;
         }
         else
-        { Matrice_Puissance_Absorbee_Pleine_Charge[0, 2] = _ValPabs[0, 2]; }
+        { Matrice_Puissance_Absorbee_Pleine_Charge[0, 2] = _ValPabs[0, 2] * 1000; }
         if (_ValPabs[1, 2] == 0)
         {
             Matrice_Puissance_Absorbee_Pleine_Charge[1, 2] = _ValPabs[4, 2] * k8 * 1000;
         }
         else
-        { Matrice_Puissance_Absorbee_Pleine_Charge[1, 2] = _ValPabs[1, 2]; }
+        { Matrice_Puissance_Absorbee_Pleine_Charge[1, 2] = _ValPabs[1, 2] * 1000; }
         if (_ValPabs[2, 2] == 0)
         {
             Matrice_Puissance_Absorbee_Pleine_Charge[2, 2] = _ValPabs[4, 2] * k12 * 1000;
         }
         else
-        { Matrice_Puissance_Absorbee_Pleine_Charge[2, 2] = _ValPabs[2, 2]; }
+        { Matrice_Puissance_Absorbee_Pleine_Charge[2, 2] = _ValPabs[2, 2] * 1000; }
         if (_ValPabs[3, 2] == 0)
         {
             Matrice_Puissance_Absorbee_Pleine_Charge[3, 2] = _ValPabs[4, 2] * k7d * 1000;
         }
         else
-        { Matrice_Puissance_Absorbee_Pleine_Charge[3, 2] = _ValPabs[3, 2]; }
+        { Matrice_Puissance_Absorbee_Pleine_Charge[3, 2] = _ValPabs[3, 2] * 1000; }
         if (_ValPabs[5, 2] == 0)
         {
             Matrice_Puissance_Absorbee_Pleine_Charge[5, 2] = _ValPabs[4, 2] * k0 * 1000;
         }
         else
-        { Matrice_Puissance_Absorbee_Pleine_Charge[5, 2] = _ValPabs[5, 2]; }
+        { Matrice_Puissance_Absorbee_Pleine_Charge[5, 2] = _ValPabs[5, 2] * 1000; }
         if (_ValPabs[6, 2] == 0)
         {
             Matrice_Puissance_Absorbee_Pleine_Charge[6, 2] = _ValPabs[4, 2] * k2 * 1000;
         }
         else
-        { Matrice_Puissance_Absorbee_Pleine_Charge[6, 2] = _ValPabs[6, 2]; }
+        { Matrice_Puissance_Absorbee_Pleine_Charge[6, 2] = _ValPabs[6, 2] * 1000; }
         for (int w = 0; w < 7; w++)
         {
             // The decision to fill a power cell is based on ValCOP being zero, not ValPabs.
@@ -837,32 +836,32 @@ public class generateur_PAC
                 Matrice_Puissance_Absorbee_Pleine_Charge[w, 0] = Matrice_Puissance_Absorbee_Pleine_Charge[w, 2] * k6;
             }
             else
-            { Matrice_Puissance_Absorbee_Pleine_Charge[w, 0] = _ValPabs[w, 0]; }
+            { Matrice_Puissance_Absorbee_Pleine_Charge[w, 0] = _ValPabs[w, 0] * 1000; }
             if (_ValCOP[w, 1] == 0)
             {
 
                 Matrice_Puissance_Absorbee_Pleine_Charge[w, 1] = Matrice_Puissance_Absorbee_Pleine_Charge[w, 2] * k1;
             }
             else
-            { Matrice_Puissance_Absorbee_Pleine_Charge[w, 1] = _ValPabs[w, 1]; }
+            { Matrice_Puissance_Absorbee_Pleine_Charge[w, 1] = _ValPabs[w, 1] * 1000; }
             if (_ValCOP[w, 3] == 0)
             {
                 Matrice_Puissance_Absorbee_Pleine_Charge[w, 3] = Matrice_Puissance_Absorbee_Pleine_Charge[w, 2] * k4;
             }
             else
-            { Matrice_Puissance_Absorbee_Pleine_Charge[w, 3] = _ValPabs[w, 3]; }
+            { Matrice_Puissance_Absorbee_Pleine_Charge[w, 3] = _ValPabs[w, 3] * 1000; }
             if (_ValCOP[w, 4] == 0)
             {
                 Matrice_Puissance_Absorbee_Pleine_Charge[w, 4] = Matrice_Puissance_Absorbee_Pleine_Charge[w, 2] * 1.1;
             }
             else
-            { Matrice_Puissance_Absorbee_Pleine_Charge[w, 4] = _ValPabs[w, 4]; }
+            { Matrice_Puissance_Absorbee_Pleine_Charge[w, 4] = _ValPabs[w, 4] * 1000; }
             if (_ValCOP[w, 5] == 0)
             {
                 Matrice_Puissance_Absorbee_Pleine_Charge[w, 5] = Matrice_Puissance_Absorbee_Pleine_Charge[w, 2] * k5;
             }
             else
-            { Matrice_Puissance_Absorbee_Pleine_Charge[w, 5] = _ValPabs[w, 5]; }
+            { Matrice_Puissance_Absorbee_Pleine_Charge[w, 5] = _ValPabs[w, 5] * 1000; }
         }
         // Re-sets the first air temperature, which is already 5 in the table above.
         Val_Temp_Amont[0] = 5;
@@ -996,7 +995,7 @@ public class generateur_PAC
             {
 
 
-                if (aTheta_aval < Val_Temp_Aval[i])
+                if (aTheta_aval <= Val_Temp_Aval[i])
                 {
                     i_T_av_1 = i - 1;
                     i_T_av_2 = i;
@@ -1034,10 +1033,10 @@ public class generateur_PAC
         }
         else if (theta_amont > Val_Temp_Amont[Val_Temp_Amont.Count() - 1])
         {
-            // Index 4 is used here although the air table has 6 entries. Above the last air
-            // temperature, column 4 of the matrices is read.
-            i_T_am_1 = 4; // si changement mettre à 8 : indice maximal dans la matrice 9x6
-            i_T_am_2 = 4;// si changement mettre à 8 : indice maximal dans la matrice 9x6
+            // The last air column: 5 for the ambient-air tables (6 columns), 4 for the external-air
+            // ones (5 columns). Above the last air temperature, that column is read.
+            i_T_am_1 = Val_Temp_Amont.Count() - 1; // si changement mettre à 8 : indice maximal dans la matrice 9x6
+            i_T_am_2 = Val_Temp_Amont.Count() - 1;// si changement mettre à 8 : indice maximal dans la matrice 9x6
 
             T_am_1 = Val_Temp_Amont[Val_Temp_Amont.Count() - 1];
             T_am_2 = theta_amont;
@@ -1048,9 +1047,9 @@ public class generateur_PAC
             for (int i = 1; i < Val_Temp_Amont.Count(); i++)
             {
 
-                // As for the water side, a value equal to the last air entry matches nothing and
-                // leaves the previous indices in place.
-                if (theta_amont < Val_Temp_Amont[i])
+                // As for the water side, a value equal to a table entry takes the interval ending
+                // at that entry.
+                if (theta_amont <= Val_Temp_Amont[i])
                 {
                     i_T_am_1 = i - 1;
                     i_T_am_2 = i;
@@ -1120,9 +1119,9 @@ public class generateur_PAC
             if ((LR_contmin * Pabs_pc) < (Ccp_LRcontmin * Wcpabs)) throw new Exception("Les données de la machine thermodynamique entrées ne permettent pas un calcul correct et ne permettent pas de juger de la conformité réglementaire du projet");
 
             // Linear shift of the efficiency from cop_brut at full load (LRreq = 1) to cop_brut *
-            // cst at LRreq = LR_contmin. When LR_contmin is 1, this divides by zero. That case can
-            // only reach this branch when LRreq is also 1, and 0/0 then gives NaN.
-            double COP_eff_pc = cop_brut * (1 + (cst - 1) * (1 - LRreq) / (1 - LR_contmin));
+            // cst at LRreq = LR_contmin. When LR_contmin is 1, only the full-load value cop_brut
+            // applies, so it is used directly.
+            double COP_eff_pc = LR_contmin == 1 ? cop_brut : cop_brut * (1 + (cst - 1) * (1 - LRreq) / (1 - LR_contmin));
 
             // Consommation d'electricité du compresseur 
             Pabs_courant = (Pfou_LR / COP_eff_pc) + Wcpabs;
