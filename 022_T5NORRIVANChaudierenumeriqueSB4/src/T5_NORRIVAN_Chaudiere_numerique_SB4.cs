@@ -181,8 +181,8 @@ namespace T5_NORRIVAN_Chaudiere_numerique_SB4
       // auxiliaries always count. Example: Paux_delestage = 100 W, Trpn = 0.25, Paux_chaudiere =
       // 20 W, Rdim = 3 gives 75 + 60 = 135 W.
       Waux_Pro = Waux;                                // Auxiliaires produits
-      // Unlike Pnmax, this is not multiplied by 1000, so it stays in the unit of Pnom_chaudiere.
-      Pn_Gen_Ecs = _Data.Pnom_chaudiere * _Data.Rdim; // Pnom * Rdim
+      // Like Pnmax, this is multiplied by 1000 to convert Pnom_chaudiere from kW to W.
+      Pn_Gen_Ecs = _Data.Pnom_chaudiere * _Data.Rdim * 1000.0; // Pnom * Rdim
       // The maximum available is reported as the power actually delivered this step, not Pnmax.
       Pmax = Pn;                                      // Puissance disponible maximale [W]
 
