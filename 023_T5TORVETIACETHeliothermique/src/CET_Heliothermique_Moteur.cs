@@ -160,9 +160,8 @@ namespace T5_TORVETIA_CET_Heliothermique
 
 			// Calcul de la performance
 			Q_Cef_Ecs[RT_Types_Energies.Electricite] = lQ_cef;
-			// This reads Taux_Charge before it is updated a few lines below, so R_fonctecs holds
-			// the previous hour's load ratio.
-			R_fonctecs = Taux_Charge;
+			// R_fonctecs holds this hour's load ratio.
+			R_fonctecs = lTauxCharge;
 			Phi_vc = 0.0;
 			Q_cons = lQ_cef;
 			Q_fou = lPvd;
