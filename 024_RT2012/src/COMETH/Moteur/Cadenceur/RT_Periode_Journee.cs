@@ -15,13 +15,13 @@ namespace COMETH.Moteur.Cadenceur
         /// <summary>
         /// Default value for an unset period.
         /// </summary>
-        [XmlEnum("0"), RentaRo_EnumAttribute("Matinée")]
+        [EnumMember, XmlEnum("0"), RentaRo_EnumAttribute("Matinée")]
         Matinee,
-        [XmlEnum("1"), RentaRo_EnumAttribute("Journée")]
+        [EnumMember, XmlEnum("1"), RentaRo_EnumAttribute("Journée")]
         Journee,
-        [XmlEnum("2"), RentaRo_EnumAttribute("Soirée")]
+        [EnumMember, XmlEnum("2"), RentaRo_EnumAttribute("Soirée")]
         Soiree,
-        [XmlEnum("3"), RentaRo_EnumAttribute("Nuit")]
+        [EnumMember, XmlEnum("3"), RentaRo_EnumAttribute("Nuit")]
         Nuit
     }
 }
