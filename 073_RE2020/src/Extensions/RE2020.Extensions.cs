@@ -33,7 +33,7 @@ namespace RE2020.Extensions
 		/// <summary>
 		/// Numbering starts at 1, so default(RT_Departement), which is 0, matches no member here.
 		/// </summary>
-		[RentaRo.RentaRo_Enum("Aisne (H1 c)")]
+		[RentaRo.RentaRo_Enum("Ain (H1 c)")]
 		[XmlEnum("1")]
 		Ain_H1c = 1,
 		

@@ -37,7 +37,7 @@ namespace RT2012.Entree.Eex
         /// 1 - Ain
         /// </summary>
         [XmlEnum("1")]
-        [RentaRo_Enum("Aisne (H1 c)")]
+        [RentaRo_Enum("Ain (H1 c)")]
         Ain_H1c = 1,
         /// <summary>
         /// 2 - Aisne
