@@ -103,9 +103,11 @@ namespace RT2012.Extensions.Collections_PlugOut
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            bool lEmpty = reader.IsEmptyElement;
             // Consumes the wrapper element so that the loop sees its children; an empty
-            // self-closing wrapper would leave no end tag for the ReadEndElement below.
+            // self-closing wrapper has no end tag, so the read stops there.
             reader.ReadStartElement();
+            if (lEmpty) return;
             // Deserialize advances past each child, so the loop ends at the wrapper's end tag.
             while (reader.NodeType == XmlNodeType.Element)
             {
@@ -234,7 +236,9 @@ namespace RT2012.Extensions.Collections_PlugOut
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            bool lEmpty = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (lEmpty) return;
             while (reader.NodeType == XmlNodeType.Element)
             {
                 Type lType = null;
