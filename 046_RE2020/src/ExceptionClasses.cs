@@ -71,6 +71,7 @@ namespace RE2020
 
         public InputDataException(string message, Exception innerException) : base(message, innerException)
         {
+            _Message = message;
         }
 
         protected InputDataException(SerializationInfo info, StreamingContext context) : base(info, context)

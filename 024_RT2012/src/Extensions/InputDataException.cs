@@ -61,6 +61,7 @@ namespace RT2012.Extensions
         public InputDataException(string message, System.Exception innerException)
            : base(message, innerException)
         {
+            _Message = message;
         }
 
         protected InputDataException(System.Runtime.Serialization.SerializationInfo info, System.Runtime.Serialization.StreamingContext context)
