@@ -380,7 +380,7 @@ namespace RE2020
                     {
                         if (COR[i, j] == 2.0)
                         {
-                            Matrice_Puissance_Auxi_Pleine_Charge[i, j] *= 0.9;
+                            Matrice_Puissance_Auxi_Pleine_Charge[i, j] *= 1.1;
                         }
                         else if (COR[i, j] != 1.0 && Matrice_Puissance_Auxi_Pleine_Charge[i, j] != 0.0) { throw new InputDataException("Les valeur de cette matrices sont à choisir parmi 1 et 2"); }
 

@@ -123,14 +123,14 @@ namespace RT2012.Extensions
                     }
                 }
 
-                // The same certification rule applies to auxiliary power, reading the same COR
-                // cells after the performance pass.
+                // The certification rule also applies to auxiliary power, raised by 10 % for COR 2,
+                // reading the same COR cells after the performance pass.
                 for (int x = 0; x < COR.GetLength(0); x++)
                 {
                     for (int y = 0; y < COR.GetLength(1); y++)
                     {
                         if (COR[x, y] == 2)
-                            Matrice_Puissance_Auxi_Pleine_Charge[x, y] = Matrice_Puissance_Auxi_Pleine_Charge[x, y] * 0.9;
+                            Matrice_Puissance_Auxi_Pleine_Charge[x, y] = Matrice_Puissance_Auxi_Pleine_Charge[x, y] * 1.1;
                         else if (COR[x, y] != 1 && Matrice_Puissance_Auxi_Pleine_Charge[x, y] != 0)
                             throw new InputDataException("Les valeur de cette matrices sont à choisir parmi 1 et 2");
                     }

@@ -558,7 +558,7 @@ namespace RE2020.Extensions
 					{
 						if (COR[ligne, colonne] == 2.0)
 						{
-							Matrice_Puissance_Auxi_Pleine_Charge[ligne, colonne] = Matrice_Puissance_Auxi_Pleine_Charge[ligne, colonne] * (1.0 - 0.1);
+							Matrice_Puissance_Auxi_Pleine_Charge[ligne, colonne] = Matrice_Puissance_Auxi_Pleine_Charge[ligne, colonne] * (1.0 + 0.1);
 						}
 						else if (COR[ligne, colonne] != 1.0 && Matrice_Puissance_Auxi_Pleine_Charge[ligne, colonne] != 0.0)
 						{
