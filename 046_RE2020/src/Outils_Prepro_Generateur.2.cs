@@ -482,6 +482,8 @@ namespace RE2020
             {
                 if (Pabs[1, 3] == 0)
                     throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle");
+                if (Performance[1, 3] == 0)
+                    throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle");
 
                 var lTemp_Aval = InstancePartagee.extractTemps_Aval_Air_Eau_Fr(Theta_Aval_Air_Eau_Fr);
                 var lTemp_Amont = InstancePartagee.extractTemps_Amont_Air_Eau_Fr(Theta_Amont_Air_Eau_Fr);

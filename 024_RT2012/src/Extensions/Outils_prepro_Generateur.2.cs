@@ -455,8 +455,13 @@ namespace RT2012.Extensions
             if (Statut_Donnee == 1)
             {
 
-                // Only the absorbed-power pivot is tested here before the tables are copied.
+                // Both pivots are tested here before the tables are copied.
                 if (Pabs[1, 3] == 0)
+                {
+                    throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle");
+                }
+
+                if (Performance[1, 3] == 0)
                 {
                     throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle");
                 }

@@ -633,8 +633,10 @@ namespace RE2020.Core
                 //Eviter une division par zéro.
                 if (Pabs[1, 3] == 0)
                 {
-                    // Only the absorbed power pivot is tested here. A zero performance pivot from
-                    // the user is later filled as 0 × ratio, which stays 0.
+                    throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle");
+                }
+                if (Performance[1, 3] == 0)
+                {
                     throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle");
                 }
 
