@@ -92,7 +92,9 @@ namespace RT2012.Extensions.PlugOut
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            bool lIsEmpty = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (lIsEmpty) return;
             while (reader.NodeType == XmlNodeType.Element)
             {
                 Type lType = null;
@@ -225,7 +227,9 @@ namespace RT2012.Extensions.PlugOut
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            bool lIsEmpty = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (lIsEmpty) return;
             while (reader.NodeType == XmlNodeType.Element)
             {
                 Type lType = null;
@@ -358,7 +362,9 @@ namespace RT2012.Extensions.PlugOut
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            bool lIsEmpty = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (lIsEmpty) return;
             while (reader.NodeType == XmlNodeType.Element)
             {
                 Type lType = null;
@@ -476,7 +482,9 @@ namespace RT2012.Extensions.PlugOut
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            bool lIsEmpty = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (lIsEmpty) return;
             while (reader.NodeType == XmlNodeType.Element)
             {
                 Type lType = null;
