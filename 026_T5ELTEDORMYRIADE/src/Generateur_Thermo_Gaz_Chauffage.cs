@@ -229,7 +229,7 @@ namespace T5_ELTEDOR_MYRIADE
           (int)(pData.Statut_Val_Pivot_Ch),
           pData.Val_Pabs_Ch,
           pData.Val_GUE_Ch,
-          GUE_util_max_eau_de_nappe_eau_Ch,
+          GUE_util_max_eau_glycolee_eau_Ch,
           (int)(pData.Statut_Paux_Pivot_Ch),
           pData.Val_Paux_pc_Ch,
           pData.Pconsgaz_Ch,
@@ -364,10 +364,12 @@ namespace T5_ELTEDOR_MYRIADE
       else
       {
         // In on/off cycling there is no continuous range, so LRcontmin = 1 sends all partial loads
-        // through the cycling formula. Rdt_comb, Pertes_40deg and Paux0 are then left unset, so
-        // they keep their defaults.
+        // through the cycling formula. Rdt_comb and Pertes_40deg take the default-value rules;
+        // Paux0 is left unset, so it keeps its default.
         LRcontmin = 1.0;
         CCP_LRcontmin = 1.0;
+        Pertes_40deg = pData.Pertes_40deg;
+        Rdt_comb = (Echangeur_Eau_Ch_Fumee == E_Presence_Echangeur.Sans_Echangeur) ? 0.8 : 0.92;
       }
 
 
