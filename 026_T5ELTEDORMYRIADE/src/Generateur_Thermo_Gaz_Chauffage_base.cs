@@ -121,12 +121,11 @@ namespace T5_ELTEDOR_MYRIADE
 
             if (pData.Sys_Thermo == E_Systeme_Thermodynamique_Double_Service.Pac_eau_glycolee_eau)
             {
-                // The glycol-water system is passed the groundwater GUE cap (4.7) rather than the
-                // glycol-water constant (3.7).
+                // The glycol-water system is passed the glycol-water GUE cap (3.7).
                 Outils_Prepro_Generateur.InstancePartagee.Create_Matrices_Gahp_eau_glycolee_eau_haute_temperature_Ch(
                     pData.Name,
                     (int)pData.Statut_Donnee_Ch,
-                    (int)pData.Statut_Val_Pivot_Ch, pData.Val_Pabs_Ch, pData.Val_GUE_Ch, GUE_util_max_eau_de_nappe_eau_Ch, (int)pData.Statut_Paux_Pivot_Ch, pData.Val_Paux_pc_Ch,
+                    (int)pData.Statut_Val_Pivot_Ch, pData.Val_Pabs_Ch, pData.Val_GUE_Ch, GUE_util_max_eau_glycolee_eau_Ch, (int)pData.Statut_Paux_Pivot_Ch, pData.Val_Paux_pc_Ch,
                     pData.Pconsgaz_Ch, pData.Performance_Ch, pData.ValPaux_Ch, pData.COR_Ch,
                     ref m_Val_Theta_Amont, ref m_Val_Theta_Aval, ref m_Matrice_Performances, ref m_Matrice_Pconsommation_gaz_Pleine_Charge,
                     ref m_Matrice_Auxiliaires, (int)pData.Theta_Aval_Eau_Glycolee_Eau_Ch, (int)pData.Theta_Amont_Eau_Glycolee_Eau_Ch);
@@ -212,7 +211,7 @@ namespace T5_ELTEDOR_MYRIADE
             {
                 // In pure on/off cycling the continuous-operation threshold is full load, so
                 // m_LR_rel equals m_LR. Paux0, Deq, Pertes_40deg and Rdt_comb keep their previous
-                // values; Rdt_comb therefore starts at 0 and divides the loss term.
+                // values; Rdt_comb therefore starts at 0, and the standby loss term is then omitted.
                 LRcontmin = 1;
                 CCP_LRcontmin = 1;
             }
@@ -337,7 +336,7 @@ namespace T5_ELTEDOR_MYRIADE
             // Algebraically equal to m_LR / LRcontmin, the same scaling as in continuous mode
             // below the floor.
             m_Pgaz_LR = m_Pgaz_LRcontmin * (1.0 - (LRcontmin - m_LR) / LRcontmin);
-            m_Pgazma = m_Pgaz_LRcontmin * Deq * m_LR_rel * (1.0 - m_LR_rel) / Dfou0 + Pertes_40deg / Rdt_comb * (1.0 - m_LR_rel);
+            m_Pgazma = m_Pgaz_LRcontmin * Deq * m_LR_rel * (1.0 - m_LR_rel) / Dfou0 + (Rdt_comb != 0.0 ? Pertes_40deg / Rdt_comb : 0.0) * (1.0 - m_LR_rel);
 
             m_Pconsogaz_LR = m_Pgaz_LR + m_Paux * aRat_puiDispo + m_Pgazma;
         }
