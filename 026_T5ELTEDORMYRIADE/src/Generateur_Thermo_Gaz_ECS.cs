@@ -197,7 +197,7 @@ namespace T5_ELTEDOR_MYRIADE
                                             (int)pData.Statut_Val_Pivot_Ecs,
                                             pData.Val_Pabs_Ecs,
                                             pData.Val_GUE_Ecs,
-                                            GUE_util_max_eau_de_nappe_eau_Ecs,
+                                            GUE_util_max_eau_glycolee_eau_Ecs,
                                             (int)pData.Statut_Paux_Pivot_Ecs,
                                             pData.Val_Paux_pc_Ecs,
                                             pData.Pconsgaz_Ecs,
@@ -428,7 +428,7 @@ namespace T5_ELTEDOR_MYRIADE
             // Builds the net part-load coefficient so that it equals CCP_LRcontmin at LR =
             // LRcontmin and 1 at full load. Example: CCP 0.75, LRcontmin 0.65 and LR 0.65 give 1 −
             // (0.25 / 0.35) × 0.35 = 0.75.
-            double Pert_LRcontmin_net = m_GUE_pc_net * (CCP_LRcontmin - 1.0) / (1.0 - LRcontmin);
+            double Pert_LRcontmin_net = LRcontmin < 1.0 ? m_GUE_pc_net * (CCP_LRcontmin - 1.0) / (1.0 - LRcontmin) : 0.0;
             m_CCP_LRcontmin_net = 1.0 + Pert_LRcontmin_net / m_GUE_pc_net * (1.0 - m_LR);
 
             // Above the continuous minimum the burner modulates. Below it, it cycles on and off.
@@ -454,7 +454,7 @@ namespace T5_ELTEDOR_MYRIADE
                 m_Pgaz_LR = m_Pgaz_LRcontmin * m_LR_rel;
                 // The first term peaks at m_LR_rel = 0.5, and the standby term vanishes at
                 // m_LR_rel = 1.
-                m_Pgazma = m_Pgaz_LRcontmin * Deq * m_LR_rel * (1.0 - m_LR_rel) / Dfou0 + Pertes_40deg / Rdt_comb * (1.0 - m_LR_rel);
+                m_Pgazma = m_Pgaz_LRcontmin * Deq * m_LR_rel * (1.0 - m_LR_rel) / Dfou0 + (Rdt_comb > 0.0 ? Pertes_40deg / Rdt_comb : 0.0) * (1.0 - m_LR_rel);
             }
 
             m_Pconsogaz_LR = m_Pgaz_LR + m_Paux * aRat_puiDispo + m_Pgazma;
