@@ -77,8 +77,7 @@ namespace T5_ELTEDOR_MYRIADE
         [EditorBrowsable(EditorBrowsableState.Never)]
         public string Performance_DTO_Ch
         {
-            // A null matrix makes GetUpperBound throw, so every matrix must be set before
-            // serializing.
+            // A null matrix gives a null string, so the element is left out of the XML.
             get { return (ConvertDouble2DArrayToString(Performance_Ch)); }
             set { Performance_Ch = ConvertStringToDouble2DArray(value); }
         }
@@ -247,6 +246,7 @@ namespace T5_ELTEDOR_MYRIADE
 
         protected string ConvertDouble2DArrayToString(double[,] anArray)
         {
+            if (anArray == null) return null;
             StringBuilder sb = new StringBuilder();
             for (int i = 0; i <= anArray.GetUpperBound(0); i++)
             {
@@ -259,7 +259,8 @@ namespace T5_ELTEDOR_MYRIADE
             // Each row ends in "value ;" (a space, then ';'), so removing the last two characters
             // drops only the final row's trailer. Example: {{1,2},{3,4}} gives "1 2 ;3 4". The
             // inner rows keep their trailing space, which the reader discards as an empty entry.
-            // An array with a zero dimension leaves nothing to remove, so Remove throws.
+            // An array with a zero dimension leaves nothing to remove and gives an empty string.
+            if (sb.Length < 2) return string.Empty;
             sb = sb.Remove(sb.Length - 2, 2);
 
             return (sb.ToString());
