@@ -628,6 +628,10 @@ namespace T5_ELTEDOR_MYRIADE
         }
         protected string ConvertDouble2DArrayToString(double[,] anArray)
         {
+            if (anArray == null)
+            {
+                return null;
+            }
             var strBuilder = new StringBuilder();
             for (int i = 0; i <= anArray.GetUpperBound(0); i++)
             {
@@ -640,6 +644,10 @@ namespace T5_ELTEDOR_MYRIADE
             // Removes the final " ;" pair. Inner rows keep their trailing " ;", which the reader
             // tolerates because empty entries are dropped. Example: [[1,2],[3,4]] gives "1 2 ;3
             // 4".
+            if (strBuilder.Length < 2)
+            {
+                return string.Empty;
+            }
             strBuilder = strBuilder.Remove(strBuilder.Length - 2, 2);
             return strBuilder.ToString();
         }
