@@ -111,7 +111,7 @@ namespace T5_ELTEDOR_MYRIADE
             if (pData.Sys_Thermo == E_Systeme_Thermodynamique_Double_Service.Pac_eau_glycolee_eau)
             {
                 Outils_Prepro_Generateur.InstancePartagee.Create_Matrices_Gahp_eau_glycolee_eau_haute_temperature_Ecs
-                    (pData.Name, (int)pData.Statut_Donnee_Ecs, (int)pData.Statut_Val_Pivot_Ecs, pData.Val_Pabs_Ecs, pData.Val_GUE_Ecs, GUE_util_max_eau_de_nappe_eau_Ecs,
+                    (pData.Name, (int)pData.Statut_Donnee_Ecs, (int)pData.Statut_Val_Pivot_Ecs, pData.Val_Pabs_Ecs, pData.Val_GUE_Ecs, GUE_util_max_eau_glycolee_eau_Ecs,
                      (int)pData.Statut_Paux_Pivot_Ecs, pData.Val_Paux_pc_Ecs, pData.Pconsgaz_Ecs, pData.Performance_Ecs, pData.ValPaux_Ecs, pData.COR_Ecs, ref m_Val_Theta_Amont, ref m_Val_Theta_Aval,
                      ref m_Matrice_Performances, ref m_Matrice_Pconsommation_gaz_Pleine_Charge, ref m_Matrice_Auxiliaires, (int)pData.Theta_Aval_Eau_Glycolee_Eau_Ecs,
                      (int)pData.Theta_Amont_Eau_Glycolee_Eau_Ecs);
@@ -275,7 +275,7 @@ namespace T5_ELTEDOR_MYRIADE
             m_GUE_pc_net = m_Pfou_pc / m_Pcomp_pc;     // Performance nette en pleine charge avec Paux  
 
             // CCP_LRcontmin_net : conditionnement de plage modulante équivalente, on lui ajoute un Facteur légèrement supérieur à 1 pour pénaliser l'abaissement du fonctionnement
-            double d1 = m_GUE_pc_net * (CCP_LRcontmin - 1) / (1 - LRcontmin);
+            double d1 = (LRcontmin < 1) ? m_GUE_pc_net * (CCP_LRcontmin - 1) / (1 - LRcontmin) : 0;
             // Factor runs linearly from CCP_LRcontmin at LR = LRcontmin to 1 at full load, because
             // d1 is multiplied and then divided by m_GUE_pc_net. Example: CCP 0.75 and LRcontmin
             // 0.65 give 1 - 0.714 * (1 - LR), which is 0.75 at LR 0.65 and 1 at LR 1.
@@ -306,7 +306,7 @@ namespace T5_ELTEDOR_MYRIADE
                 // less of the step. Example: at m_LR_rel 0.5 the first term uses 0.25 * Deq /
                 // Dfou0 of the gas at LRcontmin, and the second adds half of Pertes_40deg /
                 // Rdt_comb.
-                m_Pgazma = ((m_Pgaz_LRcontmin * Deq * m_LR_rel * (1 - m_LR_rel)) / Dfou0) + (Pertes_40deg / Rdt_comb) * (1 - m_LR_rel);
+                m_Pgazma = ((m_Pgaz_LRcontmin * Deq * m_LR_rel * (1 - m_LR_rel)) / Dfou0) + (Pertes_40deg == 0 ? 0 : (Pertes_40deg / Rdt_comb) * (1 - m_LR_rel));
             }
             m_Pconsogaz_LR = m_Pgaz_LR + m_Paux * aRat_puiDispo + m_Pgazma;    // Pertes à l'arrêt compatibles avec les unités et prenant en compte Taux_
 
@@ -810,6 +810,7 @@ namespace T5_ELTEDOR_MYRIADE
         {
             lGenerateur.Theta_amb = Theta_amb;
             lGenerateur.Source_Amont = Source_Amont;
+            lGenerateur.Theta_amont = Theta_amont;
         }
 
         //Mise à jour des variables de sortie

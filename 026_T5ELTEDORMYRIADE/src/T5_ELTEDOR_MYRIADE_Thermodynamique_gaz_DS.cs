@@ -418,10 +418,9 @@ namespace T5_ELTEDOR_MYRIADE
         /// </summary>
         private void Transfert_Data(Generateur_Thermo_Gaz_MonoPoste_base lGenerateur)
         {
-            // Only these two inputs are forwarded. Theta_amont and Waux_Am are not passed to the
-            // sub-engines.
             lGenerateur.Theta_amb = Theta_amb;
             lGenerateur.Source_Amont = Source_Amont;
+            lGenerateur.Theta_amont = Theta_amont;
         }
 
         /// <summary>
