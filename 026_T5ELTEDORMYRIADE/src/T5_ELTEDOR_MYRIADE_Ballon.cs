@@ -158,9 +158,10 @@ namespace T5_ELTEDOR_MYRIADE
       this.Q_cons = (this.Generateur_Ballon[0].Generateur_Pour_Stockage.Q_cons + this.Generateur_Ballon[1].Generateur_Pour_Stockage.Q_cons * this.Generateur_Ballon[1].Generateur_Pour_Stockage.Data.Rdim) * _Data.Rdim;
       this.Q_fou = (this.Generateur_Ballon[0].Generateur_Pour_Stockage.Q_fou + this.Generateur_Ballon[1].Generateur_Pour_Stockage.Q_fou) * _Data.Rdim;
       this.Waux_Pro = (this.Generateur_Ballon[0].Generateur_Pour_Stockage.Waux_Pro + this.Generateur_Ballon[1].Generateur_Pour_Stockage.Waux_Pro * this.Generateur_Ballon[1].Generateur_Pour_Stockage.Data.Rdim) * _Data.Rdim;
-      // Overwrites the values set above, so in separate mode the backup tank's losses drop out of
-      // Phi_vc.
-      this.Phi_vc = (this.Generateur_Ballon[0].Generateur_Pour_Stockage.Phi_vc + this.Generateur_Ballon[1].Generateur_Pour_Stockage.Phi_vc) * _Data.Rdim + _Data.ballon_sto.Pe_tot * _Data.Rdim;
+      // Sets Phi_vc except in separate mode, where the value above already includes the backup
+      // tank's losses.
+      if (_Data.Type_prod_stockage != T5_ELTEDOR_MYRIADE_Ballon_Data.E_type_prod.ballon_base_plus_appoint_dans_stockage_separe)
+        this.Phi_vc = (this.Generateur_Ballon[0].Generateur_Pour_Stockage.Phi_vc + this.Generateur_Ballon[1].Generateur_Pour_Stockage.Phi_vc) * _Data.Rdim + _Data.ballon_sto.Pe_tot * _Data.Rdim;
       this.Qprelec = 0;
       this.Taux_Charge = this.Generateur_Ballon[0].Generateur_Pour_Stockage.Taux_Charge;
       return this.Q_fou;
