@@ -327,13 +327,12 @@ namespace T5_ELTEDOR_MYRIADE
         public RT2012.Extensions.Enums.RT_Id_FouGen_Mode1 Id_Fou_Sto => RT_Id_FouGen_Mode1.ECS;
 
         /// <summary>
-        /// These are explicit interface members with their own storage, separate from the public
-        /// Index and Name. A caller that uses the interface sees values that are independent of the
-        /// public properties.
+        /// These are explicit interface members that forward to the public Index and Name. A caller
+        /// that uses the interface sees the same values as the public properties.
         /// </summary>
-        int NORBEMEX_Data_Generateur.Index {get;set;}
+        int NORBEMEX_Data_Generateur.Index { get { return Index; } set { Index = value; } }
 
-        string NORBEMEX_Data_Generateur.Name { get; set; }
+        string NORBEMEX_Data_Generateur.Name { get { return Name; } set { Name = value; } }
 
         [RentaRo_Property(Title = "Indice de priorité de l'ECS", Unit = "-", Min = "1", Max = "+infini")]
         public int Idpriorite_Ecs { get; set; }
