@@ -473,7 +473,7 @@ namespace T5_ELTEDOR_MYRIADE
                 ECS_EG[i, 0] = (int)ballon_ECS_EG.Groupe_Collection[i].Usage;
                 ECS_EG[i, 1] = ballon_ECS_EG.Groupe_Collection[i].SHAB;
                 ECS_EG[i, 1] = ballon_ECS_EG.Groupe_Collection[i].SURT;
-                for (int j = (ECS_EG.GetUpperBound(1) - 1) / 8 - 1, k = 0; k <= j; k++)
+                for (int j = (ECS_EG.GetUpperBound(1) - 1) / 8 - 1, k = 0; k <= j && k < ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count; k++)
                 {
                     ECS_EG[i, 8 * k + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[k].Rat_em_e;
                     ECS_EG[i, 8 * k + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[k].nb_lgt_gr_em_e;
@@ -541,7 +541,11 @@ namespace T5_ELTEDOR_MYRIADE
                 s.Append(";");
             }
             // Drops the final " ;" pair, so the example above ends as "1 2 ;3 4" with no trailing
-            // separator.
+            // separator. A matrix with no rows gives null, so no element is written.
+            if (s.Length < 2)
+            {
+                return null;
+            }
             s = s.Remove(s.Length - 2, 2);
             return s.ToString();
         }
