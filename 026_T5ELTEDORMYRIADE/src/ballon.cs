@@ -134,11 +134,11 @@ namespace T5_ELTEDOR_MYRIADE
                 // mean still exceeds the next zone. Example with equal volumes: 40, 30, 35 gives a
                 // pair mean of 35, which does not exceed 35, so only the pair is merged.
                 if ((j + 1) <= N_zone & thetabz[j] > thetabz[j + 1]){
+                    Vthetab_s1 = V_s1 = Vthetab_s2 = V_s2 = Vthetab_s3 = V_s3 = Vthetab_s4 = V_s4 = 0;
                     for (int k = j; k <= (j + 1); k++ )
                     {
-                        // These accumulators are declared outside the while loop and are never
-                        // reset. After a restart, a later merge adds onto sums left from the
-                        // earlier one.
+                        // These accumulators are declared outside the while loop and are
+                        // reset at the start of each merge.
                         Vthetab_s1 += Vz[k] * thetabz[k];
                         V_s1 += Vz[k];
                     }
@@ -212,6 +212,7 @@ namespace T5_ELTEDOR_MYRIADE
             double V_s4 = 0;
             while (!(thetabz[j] <= thetabz[j + 1]) || !(thetabz[j + 1] <= thetabz[j + 2]) || !(thetabz[j + 2] <= thetabz[j + 3]) || !(thetabz[j + 3] <= thetabz[j + 4])){
                 if ((j + 1) <= N_zone & thetabz[j] > thetabz[j + 1]){
+                    Vthetab_s1 = V_s1 = Vthetab_s2 = V_s2 = Vthetab_s3 = V_s3 = Vthetab_s4 = V_s4 = 0;
                     for (int k = j; k <= (j + 1); k++){
                         Vthetab_s1 += Vz[k] * thetabz[k];
                         V_s1 += Vz[k];
@@ -285,6 +286,7 @@ namespace T5_ELTEDOR_MYRIADE
             double V_s4 = 0;
             while (!(thetabz[j] <= thetabz[j + 1]) || !(thetabz[j + 1] <= thetabz[j + 2]) || !(thetabz[j + 2] <= thetabz[j + 3]) || !(thetabz[j + 3] <= thetabz[j + 4])){
                 if ((j + 1) <= N_zone & thetabz[j] > thetabz[j + 1]){
+                    Vthetab_s1 = V_s1 = Vthetab_s2 = V_s2 = Vthetab_s3 = V_s3 = Vthetab_s4 = V_s4 = 0;
                     for (int k = j; k <= (j + 1); k++){
                         Vthetab_s1 += Vz[k] * thetabz[k];
                         V_s1 += Vz[k];
