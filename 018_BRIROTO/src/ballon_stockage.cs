@@ -145,6 +145,7 @@ namespace BRIROTO
             while (!(thetabz[j] <= thetabz[j + 1]) || !(thetabz[j + 1] <= thetabz[j + 2]) || !(thetabz[j + 2] <= thetabz[j + 3]))
             {
                 if ((j + 1) <= N_zone & thetabz[j] > thetabz[j + 1]){
+                    Vthetab_s1 = 0; V_s1 = 0; Vthetab_s2 = 0; V_s2 = 0; Vthetab_s3 = 0; V_s3 = 0;
                     for (int k = j; k <= (j + 1); k++)
                     {
                         Vthetab_s1 += Vz[k] * thetabz[k];
@@ -210,6 +211,7 @@ namespace BRIROTO
             double V_s3 = 0;
             while (!(thetabz[j] <= thetabz[j + 1]) || !(thetabz[j + 1] <= thetabz[j + 2]) || !(thetabz[j + 2] <= thetabz[j + 3])){
                 if ((j + 1) <= N_zone & thetabz[j] > thetabz[j + 1]){
+                    Vthetab_s1 = 0; V_s1 = 0; Vthetab_s2 = 0; V_s2 = 0; Vthetab_s3 = 0; V_s3 = 0;
                     for (int k = j; k <= (j + 1); k++){
                         Vthetab_s1 += Vz[k] * thetabz[k];
                         V_s1 += Vz[k];
@@ -275,6 +277,7 @@ namespace BRIROTO
             double V_s3 = 0;
             while (!(thetabz[j] <= thetabz[j + 1]) || !(thetabz[j + 1] <= thetabz[j + 2]) || !(thetabz[j + 2] <= thetabz[j + 3])){
                 if ((j + 1) <= N_zone & thetabz[j] > thetabz[j + 1]){
+                    Vthetab_s1 = 0; V_s1 = 0; Vthetab_s2 = 0; V_s2 = 0; Vthetab_s3 = 0; V_s3 = 0;
                     for (int k = j; k <= (j + 1); k++){
                         Vthetab_s1 += Vz[k] * thetabz[k];
                         V_s1 += Vz[k];

@@ -148,6 +148,7 @@ namespace T5_ELTEDOR_MYRIADE
             while (!(thetabz[j] <= thetabz[j + 1]) || !(thetabz[j + 1] <= thetabz[j + 2]) || !(thetabz[j + 2] <= thetabz[j + 3]))
             {
                 if ((j + 1) <= N_zone & thetabz[j] > thetabz[j + 1]){
+                    Vthetab_s1 = 0; V_s1 = 0; Vthetab_s2 = 0; V_s2 = 0; Vthetab_s3 = 0; V_s3 = 0;
                     for (int k = j; k <= (j + 1); k++)
                     {
                         Vthetab_s1 += Vz[k] * thetabz[k];
@@ -213,6 +214,7 @@ namespace T5_ELTEDOR_MYRIADE
             double V_s3 = 0;
             while (!(thetabz[j] <= thetabz[j + 1]) || !(thetabz[j + 1] <= thetabz[j + 2]) || !(thetabz[j + 2] <= thetabz[j + 3])){
                 if ((j + 1) <= N_zone & thetabz[j] > thetabz[j + 1]){
+                    Vthetab_s1 = 0; V_s1 = 0; Vthetab_s2 = 0; V_s2 = 0; Vthetab_s3 = 0; V_s3 = 0;
                     for (int k = j; k <= (j + 1); k++){
                         Vthetab_s1 += Vz[k] * thetabz[k];
                         V_s1 += Vz[k];
@@ -278,6 +280,7 @@ namespace T5_ELTEDOR_MYRIADE
             double V_s3 = 0;
             while (!(thetabz[j] <= thetabz[j + 1]) || !(thetabz[j + 1] <= thetabz[j + 2]) || !(thetabz[j + 2] <= thetabz[j + 3])){
                 if ((j + 1) <= N_zone & thetabz[j] > thetabz[j + 1]){
+                    Vthetab_s1 = 0; V_s1 = 0; Vthetab_s2 = 0; V_s2 = 0; Vthetab_s3 = 0; V_s3 = 0;
                     for (int k = j; k <= (j + 1); k++){
                         Vthetab_s1 += Vz[k] * thetabz[k];
                         V_s1 += Vz[k];
@@ -347,7 +350,7 @@ namespace T5_ELTEDOR_MYRIADE
                 // Example with four equal zones, hrel_ech = 0.3 and z_ech = 1: zones 1 and 2 give
                 // 0.5, so z_max_ech = 2 and hrel_rest = 0.25 − 0.25·0? No: hrel_rest = 0.3 − 0.25
                 // = 0.05.
-                for (int k = 1; k <= (N_zone - z_ech); k++)
+                for (int k = 0; k <= (N_zone - z_ech); k++)
                 {
                     double hrel = 0;
                     for (int l = z_ech; l <= (z_ech + k); l++)
