@@ -100,7 +100,8 @@ namespace T5_ELTEDOR_MYRIADE
                 // tank inlet temperature.
                 T_20 = Eff_nom * C_trans * T_20 * (Tcuve_e - T_21) + T_21;
                 // P_pompe_EG / 6 is the energy in Wh for a ten-minute step.
-                W_pompeEG += P_pompe_EG / 6;
+                if (id_EG)
+                    W_pompeEG += P_pompe_EG / 6;
                 return;
             }
             if (Type_recup_EG == T5_ELTEDOR_MYRIADE_Data.E_type_recup_EG.Recuperation_stockage) //Récupération des eaux grises dans une cuve de préchauffage
