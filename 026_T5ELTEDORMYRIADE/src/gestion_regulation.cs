@@ -61,6 +61,11 @@ namespace T5_ELTEDOR_MYRIADE
                 Vp_i = Math.Min(Vp_i, ballon.Vz[4]);
                 Vp_i = Math.Min(Vp_i, ballon.Vz[5]);
                 V_p += Vp_i;
+                if (V_p > Vp_PAC){
+                    V_p -= Vp_i;
+                    Vp_i = Vp_PAC - V_p;
+                    V_p = Vp_PAC;
+                }
                 ballon.iteration_PAC(Vp_i, theta[6 - N_inter]);
                 N_inter++;
                 // At most five slices, one per entry of theta; N_inter < 6 keeps theta[6 −
