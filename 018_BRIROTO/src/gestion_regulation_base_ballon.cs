@@ -199,9 +199,12 @@ namespace BRIROTO
 			{
 				nbh_report = nbh_report + 1;
 			}
+			else
+			{
+				nbh_report = 0;
+			}
 
-			// nbh_report is never reset here, so more than 24 hours of unmet demand in total makes
-			// the run fail.
+			// More than 24 consecutive hours of unmet demand make the run fail.
 			if (nbh_report > 24.0)
 			{
 				throw new ArgumentException("Les besoins conventionnels d'ECS ne peuvent pas assurés par la production avec stockage.");
@@ -334,6 +337,10 @@ namespace BRIROTO
 			if (Math.Round(Qw_sto_unit_report, 8) != 0.0)
 			{
 				nbh_report = nbh_report + 1;
+			}
+			else
+			{
+				nbh_report = 0;
 			}
 
 			if (nbh_report > 24.0)

@@ -45,8 +45,7 @@ namespace T5_ELTEDOR_MYRIADE
     /// </summary>
     internal double Qw_sto_unit_report;
     /// <summary>
-    /// Consecutive hours with unmet demand; it is never reset, so it only ever grows across the
-    /// run.
+    /// Consecutive hours with unmet demand; it is reset to zero whenever the demand is met.
     /// </summary>
     internal double nbh_report;
     internal double nbh;
@@ -225,14 +224,14 @@ namespace T5_ELTEDOR_MYRIADE
       //% On compte le nombre d'heures consécutives ou le besoin n'est pas satisfait ==> PLANTAGE : BESOIN PAS ASSURE
       if (Math.Round(Qw_sto_unit_report, 8) == 0)
       {
-        nbh_report = nbh_report;
+        nbh_report = 0;
       }
       else
       {
         nbh_report = nbh_report + 1;
       }
 
-      // More than 24 hours of unmet demand, counted cumulatively, stops the simulation with an
+      // More than 24 consecutive hours of unmet demand stop the simulation with an
       // exception.
       if (nbh_report > 24)
       {
@@ -404,7 +403,7 @@ namespace T5_ELTEDOR_MYRIADE
       //% On compte le nombre d'heures consécutives ou le besoin n'est pas satisfait ==> BESOIN PAS ASSURE
       if (Math.Round(Qw_sto_unit_report, 8) == 0)
       {
-        nbh_report = nbh_report;
+        nbh_report = 0;
       }
       else
       {
