@@ -117,6 +117,7 @@ namespace Test_Ouv_Prod_Stockage
             else
             {
                 lQ_obt_Gen = aQreq;
+                lQrest = aQreq;
             }
             // Only two generators are chained; a third entry is ignored, and a second one that
             // lacks heating service is skipped.
@@ -158,8 +159,8 @@ namespace Test_Ouv_Prod_Stockage
                 lQ_obt_Gen = aQreq; 
                 (Generateur_Ballon[0].Generateur_Pour_Stockage as IMoteur_Service_ECS).Run_Ecs(lQ_obt_Gen, aTheta_aval, aRat_puiDispo);
 
-                // If generator 0 does not serve DHW, lQrest stays 0, so with no second generator
-                // Qrest reports 0 even though nothing was supplied.
+                // If generator 0 does not serve DHW, lQrest holds the full request, so with no
+                // second generator Qrest reports all of it as unmet.
                 lQrest = Generateur_Ballon[0].Generateur_Pour_Stockage.Qrest;
                 lQ_Fourni = lQ_Fourni + Generateur_Ballon[0].Generateur_Pour_Stockage.Q_fou;
                 Q_cons = Q_cons + Generateur_Ballon[0].Generateur_Pour_Stockage.Q_cons;
@@ -171,6 +172,7 @@ namespace Test_Ouv_Prod_Stockage
             else
             {
                 lQ_obt_Gen = aQreq;
+                lQrest = aQreq;
             }
             if (Generateur_Ballon.Count == 2 && Generateur_Ballon[1].Generateur_Pour_Stockage is IMoteur_Service_ECS)
             {
