@@ -26,6 +26,7 @@ namespace T5_SOLRIBEX_PacF7
         public T5_SOLRIBEX_PacF7_Data()
         {
             this.EC = new ballon_EC();
+            this.ballon_ECS_EG = new Eauxgrises();
         }
 
         #endregion
@@ -365,10 +366,15 @@ namespace T5_SOLRIBEX_PacF7
 
         /// <summary>
         /// Row-major, unlike ConvertDouble2DArrayToString: each ";" closes one group row. The last
-        /// two characters removed are the final " ;". An empty array throws at Remove.
+        /// two characters removed are the final " ;". An array with no rows gives null, so no
+        /// element is written.
         /// </summary>
         protected string ConvertDouble2DArrayToString_ECSEG(double[,] anArray)
         {
+            if (anArray.GetLength(0) == 0)
+            {
+                return null;
+            }
             StringBuilder tBuilder = new StringBuilder();
             for (int i = 0; i <= anArray.GetUpperBound(0); i++)
             {
@@ -465,7 +471,7 @@ namespace T5_SOLRIBEX_PacF7
 
                 // For a width of 2+8n, (2+8n-1-1)/8 equals n, the same emitter count the reader
                 // derives.
-                for (int j = 0; j < (ECS_EG_OUT.GetUpperBound(1) - 1) / 8; j++)//On devrait déjà avoir le bon nombre d'émetteurs
+                for (int j = 0; j < (ECS_EG_OUT.GetUpperBound(1) - 1) / 8 && j < ball.Groupe_Collection[i].Emetteur_ECS_Collection.Count; j++)//On devrait déjà avoir le bon nombre d'émetteurs
                 {
                     ECS_EG_OUT[i, 8 * j + 2] = ball.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
                     ECS_EG_OUT[i, 8 * j + 3] = ball.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e;
