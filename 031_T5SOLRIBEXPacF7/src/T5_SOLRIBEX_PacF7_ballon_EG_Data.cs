@@ -90,6 +90,10 @@ namespace T5_SOLRIBEX_PacF7
             {
                 // Round-trips through ECS_EG, so serialization rebuilds the matrix from
                 // ballon_ECS_EG.
+                if (this.ballon_ECS_EG == null)
+                {
+                    return null;
+                }
                 return ConvertDouble2DArrayToString(this.ECS_EG);
             }
             set
@@ -250,8 +254,8 @@ namespace T5_SOLRIBEX_PacF7
 
 
 
-            // Rows are padded to the largest emitter count; groups with fewer emitters throw in
-            // the loop below.
+            // Rows are padded to the largest emitter count; groups with fewer emitters leave
+            // their remaining columns at zero.
             double[,] toRet = new double[ballon_ECS_EG.Groupe_Collection.Count, 2 + (nombreEmetteurMax * 8)];
 
             for (int i = 0; i <= toRet.GetUpperBound(0); i++)
@@ -263,7 +267,7 @@ namespace T5_SOLRIBEX_PacF7
 
 
 
-                for (int j = ((toRet.GetUpperBound(1) - 1) / 8) - 1, a = 0; a <= j; a++)
+                for (int j = ((toRet.GetUpperBound(1) - 1) / 8) - 1, a = 0; a <= j && a < ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count; a++)
                 {
                     toRet[i, 8 * a + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[a].Rat_em_e;
                     toRet[i, 8 * a + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[a].nb_lgt_gr_em_e;
