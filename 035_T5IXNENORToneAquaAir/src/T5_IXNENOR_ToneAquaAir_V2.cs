@@ -265,10 +265,15 @@ namespace T5_IXNENOR_ToneAquaAir
 
         private RT2012.Extensions.IMoteur_Source_Amont m_Source_Amont;
         /// <summary>
-        /// Set by the first heating call, or the first cooling call with demand, in an hour;
+        /// Set by the first cooling call with demand in an hour;
         /// cleared only in Init_OnNewHour.
         /// </summary>
         private bool FlagSecuriteProductionChFr;
+
+        /// <summary>
+        /// Set by the first heating call with demand in an hour; cleared only in Init_OnNewHour.
+        /// </summary>
+        private bool FlagSecuriteProductionCh;
 
         #endregion
 
@@ -496,6 +501,7 @@ namespace T5_IXNENOR_ToneAquaAir
             // Reopens the hour to a single heating or cooling service; without this reset, every
             // later Run_Ch or Run_Fr would throw.
             this.FlagSecuriteProductionChFr = false;
+            this.FlagSecuriteProductionCh = false;
 
             Q_fou = 0;
             Qrest = 0;
@@ -587,16 +593,17 @@ namespace T5_IXNENOR_ToneAquaAir
         public double Run_Ch(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {
 
-            // Any earlier heating call in the hour, or a cooling call with demand, makes this
-            // throw; a second Run_Ch in the same hour also throws.
+            // An earlier cooling call with demand in the hour makes this throw.
             if (this.FlagSecuriteProductionChFr)
             {
                 throw new Exception("T5_IXNENOR_ToneAquaAir: Interdiction de produire du chaud, car du froid à déjà été produit dans la même heure");
             }
 
-            // Set even when aQreq is zero, so a heating call with no demand still blocks cooling
-            // for the rest of the hour.
-            this.FlagSecuriteProductionChFr = true;
+            // Only a positive demand blocks cooling for the rest of the hour.
+            if (aQreq > 0)
+            {
+                this.FlagSecuriteProductionCh = true;
+            }
 
             Q_Cef_Ch.Clear();
             Q_Cef_Ecs.Clear();
@@ -628,7 +635,7 @@ namespace T5_IXNENOR_ToneAquaAir
                 return 0;
             }
 
-            if (this.FlagSecuriteProductionChFr)
+            if (this.FlagSecuriteProductionChFr || this.FlagSecuriteProductionCh)
             {
                 throw new Exception("T5_IXNENOR_TondeDual: Interdiction de produire du froid, car du chaud à déjà été produit dans la même heure");
             }
