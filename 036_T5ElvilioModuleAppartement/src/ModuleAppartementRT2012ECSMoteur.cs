@@ -239,6 +239,7 @@ namespace T5_Elvilio_ModuleAppartement
 
             H_Tubes_ECS = _ModuleAppartementRT2012ECSData.U_ECS * _ModuleAppartementRT2012ECSData.L_ECS;
 
+            S_Module = 0.8;
             Num_Slave = 0.26 + _ModuleAppartementRT2012ECSData.R_Module;
             H_Module = 0;
             if (Num_Slave != 0)
@@ -552,6 +553,7 @@ namespace T5_Elvilio_ModuleAppartement
             // Gestion du signal d'enclenchement circulateur
 
             int i;
+            id_encl_e = 0;
             // Scans groups for this simulation hour and stops at the first that signals draw. Once
             // id_encl_e is 1, the loop body is skipped.
             for (i = 0; i < Dist_Second_ECS_Collection.Count & id_encl_e == 0; i++)
