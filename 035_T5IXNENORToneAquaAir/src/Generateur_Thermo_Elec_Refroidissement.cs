@@ -633,8 +633,8 @@ namespace T5_IXNENOR_ToneAquaAir
       // Outputs are scaled by Data.Rdim, while the request was divided by pData.Rdim in Run_Fr.
       Q_cons = Data.Rdim * m_Pabs_LR;
       Q_fou = Data.Rdim * m_Pfou_LR;
-      // When m_Pabs_LR and m_Pfou_LR are both 0 this is NaN. Only a positive m_Paux avoids that.
-      Eta_eff = Q_fou / Q_cons;
+      // Zero when m_Pabs_LR is 0.
+      Eta_eff = (Q_cons == 0) ? 0 : Q_fou / Q_cons;
 
       Qrest = Data.Rdim * (Qreqact - m_Pfou_LR);
       // Heat-balance term limited to values ≤ 0. Any positive result is reported as 0.

@@ -373,9 +373,9 @@ namespace T5_Lorvolin_PAC_TripleService
             Q_cons = Data.Rdim * m_Pabs_LR;
 
             Q_fou = Data.Rdim * m_Pfou_LR;
-            // NaN when both Q_fou and Q_cons are zero, which happens on the idle path when no
+            // Zero when Q_cons is zero, which happens on the idle path when no
             // power is available.
-            Eta_eff = Q_fou / Q_cons;
+            Eta_eff = (Q_cons == 0) ? 0 : Q_fou / Q_cons;
             Qrest = Data.Rdim * (Qreqact - m_Pfou_LR);
             Phi_Rejet = Math.Min(0, (m_Pcomp_LR + m_Pcompma - m_Pfou_LR) * Data.Rdim);
             Pmax = m_Pfou_pc;

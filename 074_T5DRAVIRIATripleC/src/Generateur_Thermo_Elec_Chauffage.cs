@@ -309,8 +309,8 @@ namespace T5_DRAVIRIA_Triple_C
         }
 
         /// <summary>
-        /// Converts per-unit powers back to totals through Rdim; Eta_eff becomes NaN when both
-        /// Q_fou and Q_cons are zero.
+        /// Converts per-unit powers back to totals through Rdim; Eta_eff is zero when Q_cons is
+        /// zero.
         /// </summary>
         protected override void Calcul_Final_Donnees_Sortie(double aQreq)
         {
@@ -325,7 +325,7 @@ namespace T5_DRAVIRIA_Triple_C
         
             Q_cons = Data.Rdim * m_Pabs_LR;
             Q_fou = Data.Rdim * m_Pfou_LR;
-            Eta_eff = Q_fou / Q_cons;
+            Eta_eff = (Q_cons == 0) ? 0 : Q_fou / Q_cons;
             Qrest = Data.Rdim * (Qreqact - m_Pfou_LR);
 
             // Math.Min(0, …) keeps only non-positive values of compressor power minus delivered

@@ -285,7 +285,7 @@ namespace T5_DRAVIRIA_Triple_C
         }
 
         /// <summary>
-        /// Eta_eff is NaN when delivery and consumption are both zero.
+        /// Eta_eff is zero when consumption is zero.
         /// </summary>
         protected override void Calcul_Final_Donnees_Sortie(double aQreq)
         {
@@ -300,7 +300,7 @@ namespace T5_DRAVIRIA_Triple_C
 
             Q_cons = Data.Rdim * m_Pabs_LR;
             Q_fou = Data.Rdim * m_Pfou_LR;
-            Eta_eff = Q_fou / Q_cons;
+            Eta_eff = (Q_cons == 0) ? 0 : Q_fou / Q_cons;
             Qrest = Data.Rdim * (Qreqact - m_Pfou_LR);
 
             // Only non-positive values of compressor power minus delivered cold are kept.

@@ -452,7 +452,7 @@ namespace RE2020.Core
             // Rdim scales per-unit results to the whole generator share.
             Q_cons = Data.Rdim * m_Pabs_LR;
             Q_fou = Data.Rdim * m_Pfou_LR;
-            Eta_eff = Q_fou / Q_cons;
+            Eta_eff = (Q_cons == 0) ? 0 : Q_fou / Q_cons;
             // Unmet demand, converted back to the full-scale units of the request.
             Qrest = Data.Rdim * (Qreqact - m_Pfou_LR);
             // Positive values are clamped to 0, so only a negative balance is reported.
