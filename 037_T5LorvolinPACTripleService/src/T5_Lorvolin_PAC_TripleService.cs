@@ -19,6 +19,9 @@ namespace T5_Lorvolin_PAC_TripleService
         /// </summary>
         private bool FlagSecuriteProductionChFr;
 
+        //vrai si le flag a été positionné par la production de froid
+        private bool FlagProductionFroid;
+
         //les generateurs  
         private Generateur_Thermo_Elec_Chauffage m_Generateur_Thermo_Chauffage;
         private Generateur_Thermo_Elec_Refroidissement m_Generateur_Thermo_Refroidissement;
@@ -216,6 +219,7 @@ namespace T5_Lorvolin_PAC_TripleService
             // Unlocks both heating and cooling for the new hour; without this reset, an hour with
             // heating would block cooling for the rest of the simulation.
             FlagSecuriteProductionChFr = false;
+            FlagProductionFroid = false;
             Q_fou=0;
             Qrest = 0;
             Rat_Fonct_ECS = 0;
@@ -281,15 +285,18 @@ namespace T5_Lorvolin_PAC_TripleService
 
         public double Run_Ch(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {
-            // Throws if cooling has already produced this hour. The flag is set even when aQreq is
-            // zero, so any heating call also blocks cooling for that hour.
-            if (FlagSecuriteProductionChFr )
+            // Throws if cooling has already produced this hour. Only a heating call with demand
+            // blocks cooling for that hour.
+            if (FlagSecuriteProductionChFr && FlagProductionFroid)
             {
             throw new System.Exception("T5_Lorvolin_PacTripleService: Interdiction de produire du chaud, car du froid à déjà été produit dans la même heure");
             }
     
             //positionnement du flag empechant la production de froid dans la methode chauffage
+            if (aQreq > 0)
+            {
             FlagSecuriteProductionChFr = true;
+            }
             #region Initialisation
 
             Q_Cef_Ch.Clear();
@@ -319,12 +326,12 @@ namespace T5_Lorvolin_PAC_TripleService
             return Q_fou;
         }
         /// <summary>
-        /// Unlike heating, cooling locks out heating only when aQreq is positive, so a zero-demand
+        /// As for heating, cooling locks out heating only when aQreq is positive, so a zero-demand
         /// cooling call leaves heating free for that hour.
         /// </summary>
         public double Run_Fr(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {
-            if (FlagSecuriteProductionChFr)
+            if (FlagSecuriteProductionChFr && !FlagProductionFroid)
             {
                 throw new System.Exception("T5_Lorvolin_PacTripleService: Interdiction de produire du froid, car du chaud à déjà été produit dans la même heure");
             }
@@ -335,6 +342,7 @@ namespace T5_Lorvolin_PAC_TripleService
 
             //positionnement du flag empechant la production de chauffage dans la methode chauffage
             FlagSecuriteProductionChFr = true;
+            FlagProductionFroid = true;
             }
             #region Initialisation
 
