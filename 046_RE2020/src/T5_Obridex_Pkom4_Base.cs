@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using RE2020.Core;
 using RE2020.Core.Engine;
 
@@ -209,7 +210,7 @@ namespace RE2020
             if (typeof(T) == typeof(double))
             {
                 double val;
-                if (!double.TryParse(ipChaine, out val) && !double.TryParse(ipChaine.Replace('.', ','), out val) && !double.TryParse(ipChaine.Replace(',', '.'), out val))
+                if (!double.TryParse(ipChaine, NumberStyles.Float, CultureInfo.CurrentCulture, out val) && !double.TryParse(ipChaine.Replace('.', ','), NumberStyles.Float, CultureInfo.CurrentCulture, out val) && !double.TryParse(ipChaine.Replace(',', '.'), NumberStyles.Float, CultureInfo.CurrentCulture, out val))
                 {
                     val = 0;
                 }

@@ -1,5 +1,6 @@
 using RT2012.Extensions;
 using System;
+using System.Globalization;
 
 namespace T5_OBRIDEX_PKOM4_CLASSIC.interne.elementbase
 {
@@ -472,9 +473,9 @@ namespace T5_OBRIDEX_PKOM4_CLASSIC.interne.elementbase
                 Double lDouble;
                 // Tries the current culture first, then with '.' swapped to ',', then the reverse,
                 // so either decimal separator is accepted; anything else becomes 0 without error.
-                if (!Double.TryParse(ipChaine, out lDouble) &&
-                    !Double.TryParse(ipChaine.Replace('.', ','), out lDouble)&& 
-                    !Double.TryParse(ipChaine.Replace(',', '.'), out lDouble))
+                if (!Double.TryParse(ipChaine, NumberStyles.Float, CultureInfo.CurrentCulture, out lDouble) &&
+                    !Double.TryParse(ipChaine.Replace('.', ','), NumberStyles.Float, CultureInfo.CurrentCulture, out lDouble)&& 
+                    !Double.TryParse(ipChaine.Replace(',', '.'), NumberStyles.Float, CultureInfo.CurrentCulture, out lDouble))
                 {
                     lDouble = 0; // On passe à 0 tout ce qui n'est pas un double
                 }
