@@ -133,11 +133,11 @@ namespace RE2020
             // Demand left unmet after this generator, scaled back by Rdim.
             this.Qrest = dQreq_act * this.Donnees.Rdim;
 
-            // In cooling the delivered flow is added, in heating it is subtracted, and only zero
-            // or negative results are kept.
+            // In cooling the delivered flow is added and only zero or positive results are kept;
+            // in heating it is subtracted and only zero or negative results are kept.
             if (this is IMoteur_Service_Refroidissement)
             {
-                this.Phi_Rejet = this.Donnees.Rdim * Math.Min(0, dTemp12 + dTemp13 + this.Q_fou);//(IMoteur_Service_Refroidissement)
+                this.Phi_Rejet = this.Donnees.Rdim * Math.Max(0, dTemp12 + dTemp13 + this.Q_fou);//(IMoteur_Service_Refroidissement)
             }
             else
             {

@@ -427,8 +427,8 @@ namespace T5_ALDENEX_PAC_NRP.interne.elementbase
             //Différenciation des variables de sortie suivants qu'on est en froid ou échange
             if (this is IMoteur_Service_Refroidissement)
             {
-                // Math.Min with 0 keeps only negative values, so Phi_Rejet is never positive.
-                Phi_Rejet = Donnees.Rdim * Math.Min(0, dPac + dfou + Q_fou);
+                // Math.Max with 0 keeps only positive values, so Phi_Rejet is never negative.
+                Phi_Rejet = Donnees.Rdim * Math.Max(0, dPac + dfou + Q_fou);
                 // Cooling full-load output is stored in a shared static, which heating recovery
                 // later reads as Pfou_pc_Fr.
                 GenPacBase.Pfou_pc_Fr = dPfou;
@@ -522,8 +522,8 @@ namespace T5_ALDENEX_PAC_NRP.interne.elementbase
                 dGfour = dPfour / dPfour0;
                 dTauxmaxfour = dGfour * dC2;
 
-                // Unlike the aerothermal method, here Continu or reaching dC1 is enough.
-                if (Statut_Fonct_Part == EnumStatutFonctPart.Declare && (Fonctionnement_Compresseur == EnumFoncCompr.Continu || dQfourc >= dC1))
+                // As in the aerothermal method, both Continu and reaching dC1 are required.
+                if (Statut_Fonct_Part == EnumStatutFonctPart.Declare && (Fonctionnement_Compresseur == EnumFoncCompr.Continu && dQfourc >= dC1))
                 {
                     double dGfour1 = dGfour * (1.0 + (dC2 - 1.0) * ((1 - dGfouc) / (1.0 - LRContminAjuste)));
                     dPacc = dQfourc / dGfour1;
