@@ -262,7 +262,7 @@ namespace BRAROTO_PAC_MG
         public RT_Types_Energies Id_En_Gen
         {
             // These generator identifiers are constants and do not depend on any configured input.
-            get { return RT_Types_Energies.Electricite; }
+            get { return RT_Types_Energies.Gaz; }
         }
 
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen
@@ -272,7 +272,7 @@ namespace BRAROTO_PAC_MG
 
         public E_Id_Fluide Id_Fl_Aval
         {
-            get { return E_Id_Fluide.Eau; }
+            get { return E_Id_Fluide.Air; }
         }
 
         public RT_Id_Fl_Amont Id_Fl_Amont
