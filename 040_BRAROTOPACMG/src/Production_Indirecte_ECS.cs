@@ -320,7 +320,7 @@ namespace BRAROTO_PAC_MG
 
             Qecs_dispo = Qecs_dispo * m_LIM_ecs;
 
-            Q_fou = Qecs_dispo;
+            Q_fou = Math.Min(aQreq, Qecs_dispo * aRat_puiDispo);
 
             // The pump draws its full nominal power in any hour with positive delivery, and none
             // otherwise.
