@@ -409,10 +409,10 @@ namespace T5_Elvilio_SThG_Source_am
                     {
                         Ah[(int)E_Usage_zone.Residence_medicalisee, i, j] = 0.00904;
                         Ah[(int)E_Usage_zone.Gymnase_municipal_privee, i, j] = 0.0117;
-                        // This hour's value for Hopital_partie_nuit stands as written. The profile
-                        // totals depend on it, so any change must be checked against the source
-                        // table.
-                        Ah[(int)E_Usage_zone.Hopital_partie_nuit, i, j] = 0.0904;
+                        // This hour's value for Hopital_partie_nuit matches Residence_medicalisee.
+                        // The profile totals depend on it, so any change must be checked against
+                        // the source table.
+                        Ah[(int)E_Usage_zone.Hopital_partie_nuit, i, j] = 0.00904;
                         Ah[(int)E_Usage_zone.Hotel_3_4_etoile_partie_jour, i, j] = 0.0178;
                         Ah[(int)E_Usage_zone.Aerogare, i, j] = 0.0079;
                     }
@@ -1094,7 +1094,7 @@ namespace T5_Elvilio_SThG_Source_am
                         F_cor_sem[(int)E_Usage_zone.Residence_etudiante, k, H] = 0.5;
                         F_cor_sem[(int)E_Usage_zone.Foyer_jeunes_travailleurs, k, H] = 0.5;
                     }
-                    if (k == 1 && H == 1 || k == 10 && H == 4 || H == 5 || k == 12 && H == 4 || H == 5)
+                    if (k == 1 && H == 1 || k == 10 && (H == 4 || H == 5) || k == 12 && (H == 4 || H == 5))
                     {
                         F_cor_sem[(int)E_Usage_zone.Creche_garderie_pouponniere, k, H] = 0.5;
                         F_cor_sem[(int)E_Usage_zone.Ecole_primaire, k, H] = 0;

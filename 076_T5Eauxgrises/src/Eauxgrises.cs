@@ -503,7 +503,7 @@ namespace T5_Eaux_grises
                             ah[(int)E_Usage_zone.Residence_medicalisee, j, h] = 0.00904d;
                             ah[(int)E_Usage_zone.Gymnase_Sportif_Scolaire, j, h] = 0.5d;
                             ah[(int)E_Usage_zone.Gymnase_Municipal_Privee, j, h] = 0.011764705882352941d;
-                            ah[(int)E_Usage_zone.Hopital_partie_nuit, j, h] = 0.0904d;
+                            ah[(int)E_Usage_zone.Hopital_partie_nuit, j, h] = 0.00904d;
                             ah[(int)E_Usage_zone.Hotel_3_4_etoile_partie_jour, j, h] = 0.017857142857142856d;
                         }
                         if (h == 17)
@@ -794,7 +794,7 @@ namespace T5_Eaux_grises
                             ah[(int)E_Usage_zone.Residence_Etudiante, j, h] = 0.01098901098901099d;
                             ah[(int)E_Usage_zone.Residence_medicalisee, j, h] = 0.00904d;
                             ah[(int)E_Usage_zone.Gymnase_Municipal_Privee, j, h] = 0.011764705882352941d;
-                            ah[(int)E_Usage_zone.Hopital_partie_nuit, j, h] = 0.0904d;
+                            ah[(int)E_Usage_zone.Hopital_partie_nuit, j, h] = 0.00904d;
                             ah[(int)E_Usage_zone.Hotel_3_4_etoile_partie_jour, j, h] = 0.017857142857142856d;
                         }
                         if (h == 17)
@@ -1076,7 +1076,7 @@ namespace T5_Eaux_grises
                             ah[(int)E_Usage_zone.Occupation_Continue, j, h] = 0.01098901098901099d;
                             ah[(int)E_Usage_zone.Residence_Etudiante, j, h] = 0.01098901098901099d;
                             ah[(int)E_Usage_zone.Residence_medicalisee, j, h] = 0.00904d;
-                            ah[(int)E_Usage_zone.Hopital_partie_nuit, j, h] = 0.0904d;
+                            ah[(int)E_Usage_zone.Hopital_partie_nuit, j, h] = 0.00904d;
                             ah[(int)E_Usage_zone.Hotel_3_4_etoile_partie_jour, j, h] = 0.017857142857142856d;
                         }
                         if (h == 17)
@@ -1384,7 +1384,7 @@ namespace T5_Eaux_grises
                             ah[(int)E_Usage_zone.Residence_medicalisee, j, h] = 0.00904d;
                             ah[(int)E_Usage_zone.Gymnase_Sportif_Scolaire, j, h] = 0.5d;
                             ah[(int)E_Usage_zone.Gymnase_Municipal_Privee, j, h] = 0.011764705882352941d;
-                            ah[(int)E_Usage_zone.Hopital_partie_nuit, j, h] = 0.0904d;
+                            ah[(int)E_Usage_zone.Hopital_partie_nuit, j, h] = 0.00904d;
                             ah[(int)E_Usage_zone.Hotel_3_4_etoile_partie_jour, j, h] = 0.017857142857142856d;
                         }
                         if (h == 17)

@@ -271,7 +271,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE
                     {
                         Ah[(Int32)E_Usage_zone.Residence_medicalisee, i, j] = 0.00904;
                         Ah[(Int32)E_Usage_zone.Gymnase_municipal_privee, i, j] = 0.0117; 
-                        Ah[(Int32)E_Usage_zone.Hopital_partie_nuit, i, j] = 0.0904;
+                        Ah[(Int32)E_Usage_zone.Hopital_partie_nuit, i, j] = 0.00904;
                         Ah[(Int32)E_Usage_zone.Hotel_3_4_etoile_partie_jour, i, j] = 0.0178; 
                         Ah[(Int32)E_Usage_zone.Aerogare, i, j] = 0.0079; 
                     }
