@@ -266,7 +266,7 @@ namespace T5_Elvilio_SThG_Source_am
             }
 
             //lancement machine de calcul
-            if (mQm_air != 0.0)
+            if (mQm_air != 0.0 && mQm_eau != 0.0)
             {
                 // Side conductances are rescaled from the reference point with flow exponents 0.8
                 // for water and 0.67 for air. Initialise must run first, or Qm_eau_ref and
@@ -321,8 +321,7 @@ namespace T5_Elvilio_SThG_Source_am
                 // the air is warmer than the water, so heat flows into the loop.
                 W = CmMin * (mTae - Tee);
                 Qtot_recup_air = E * W;
-                // Water outlet temperature from the power taken by the water stream; Cm2 is zero
-                // when the water flow is zero, which divides by zero.
+                // Water outlet temperature from the power taken by the water stream.
                 Tes_recup_air = Tee + Qtot_recup_air / Cm2;//calcul de Tee en sortie pour l'eau glycolée
 
 
@@ -362,7 +361,7 @@ namespace T5_Elvilio_SThG_Source_am
 
                     // Wet case: the air is taken as partly brought to the saturated humidity Wd at
                     // temperature Td, weighted by the efficiency E.
-                    Was = E * (mWae - Wd);
+                    Was = mWae - E * (mWae - Wd);
 
                     //CALCUL T SORTIE AIR
 
@@ -412,8 +411,8 @@ namespace T5_Elvilio_SThG_Source_am
             }
             else
             {
-                // With no air flow nothing is exchanged: outlets copy the inlets and the recovered
-                // power is zero.
+                // With no air or water flow nothing is exchanged: outlets copy the inlets and the
+                // recovered power is zero.
                 Tas = mTae;
                 Was = mWae;
                 Qm_eau_cond = 0.0;

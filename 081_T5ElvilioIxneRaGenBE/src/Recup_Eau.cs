@@ -248,7 +248,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE {
             //----------------A faire dans le bon ordre !!!! --- debut
 
             //2 calcul à ecrire comme ça pour respecter les dénominations et formules de CECB
-            if (mQm_air != 0) {
+            if (mQm_air != 0 && mQm_eau != 0) {
 
                 //t_ugw
                 var UAw_int = UA_int_ref / Math.Pow(Qm_eau_ref, 0.8) * Math.Pow(mQm_eau, 0.8);
@@ -312,7 +312,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE {
 
                     var Wh = 0.62198 * t_pest / (Patm - t_pest);
 
-                    Was = E * (mWae - Wh);
+                    Was = mWae - E * (mWae - Wh);
                     Tas = mTae - E * ((Ca + Wh * Cv) / (Ca + Was * Cv)) * (mTae - Tm_chauffe);
 
                     // Condensate mass flow in kg/s is the moisture the air loses across the
@@ -336,7 +336,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE {
                 Hum_rel_sortie = Was / (0.62198 + Was) * (Patm / t_pest) * 100;
             }
             else {
-                // No air: the outlet equals the inlet and recovery is zero.
+                // No air or water: the outlet equals the inlet and recovery is zero.
                 Tas = mTae;
                 Was = mWae;
                 Qm_eau_cond = 0;
