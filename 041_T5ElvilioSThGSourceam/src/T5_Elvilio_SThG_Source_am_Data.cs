@@ -384,11 +384,11 @@ namespace T5_Elvilio_SThG_Source_am
                 anArray[i, 1] = connectes_ECS.Groupe_Collection[i].SURT;
 
                 // The outlet count comes from the array width, not from each group. With 18
-                // columns the upper bound is 17, so (17 - 1) / 8 - 1 = 1 and j runs over two
-                // outlets.
+                // columns the upper bound is 17, so (17 - 1) / 8 - 1 = 1 and j runs over at most
+                // two outlets, stopping at the group's own outlet count.
                 int Numberofemetteur = (int)(anArray.GetUpperBound(1) - 1) / 8 - 1;
 
-                for (int j = 0; j <= Numberofemetteur; j++)
+                for (int j = 0; j <= Numberofemetteur && j < connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection.Count; j++)
                 {
                     anArray[i, 8 * j + 2] = connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
                     anArray[i, 8 * j + 3] = connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection[j].Nb_lgt_gr_em_e;
@@ -502,7 +502,10 @@ namespace T5_Elvilio_SThG_Source_am
             }
             // Drops the trailing " ;" after the last row, so {{1,2},{3,4}} is written as "1 2 ;3
             // 4". The parser accepts the space left before each inner ';'.
-            sb = sb.Remove(sb.Length - 2, 2);
+            if (sb.Length >= 2)
+            {
+                sb = sb.Remove(sb.Length - 2, 2);
+            }
             return sb.ToString();
         }
 
