@@ -92,8 +92,8 @@ namespace RE2020
         public double[,] Performance_Ch { get; set; }
 
         /// <summary>
-        /// Text form of Performance_Ch in XML. Serializing needs a non-null matrix with at least
-        /// one row and one column, otherwise the converter throws.
+        /// Text form of Performance_Ch in XML. A null matrix is omitted and an empty one is
+        /// written as an empty string.
         /// </summary>
         [XmlElement("Performance_Ch")]
         [Browsable(false), EditorBrowsable(EditorBrowsableState.Never)]
@@ -109,7 +109,7 @@ namespace RE2020
         public double[,] Pabs_Ch { get; set; }
 
         /// <summary>
-        /// Same text encoding and same non-empty precondition as Performance_DTO_Ch.
+        /// Same text encoding as Performance_DTO_Ch.
         /// </summary>
         [XmlElement("Pabs_Ch")]
         [Browsable(false), EditorBrowsable(EditorBrowsableState.Never)]
@@ -229,6 +229,10 @@ namespace RE2020
         /// </summary>
         protected string ConvertDouble2DArrayToString(double[,] anArray)
         {
+            if (anArray == null)
+                return null;
+            if (anArray.Length == 0)
+                return string.Empty;
             StringBuilder result = new StringBuilder();
             for (int i = 0; i <= anArray.GetUpperBound(0); i++)
             {
@@ -239,8 +243,8 @@ namespace RE2020
                 result.Append(";");
             }
             // Drops the last row's trailing " ;", so [[1,2],[3,4]] becomes "1 2 ;3 4". Earlier
-            // rows keep the space before ';', which the reader discards. A null matrix, or one
-            // with no rows or no columns, throws here or in the loop above.
+            // rows keep the space before ';', which the reader discards. A null matrix gives null
+            // and one with no rows or no columns gives an empty string, both handled above.
             result = result.Remove(result.Length - 2, 2);
             return result.ToString();
         }

@@ -536,9 +536,12 @@ namespace RE2020
         protected string ConvertDouble2DArrayToString(double[,] anArray)
         {
             // The output format is "v v ;v v": each cell is followed by a space and each row by
-            // ";". For example {{1,2},{3,4}} gives "1 2 ;3 4 ;" before trimming. The matrix must
-            // not be null. Because the DTO getters call this method, a null matrix makes XML
-            // writing throw.
+            // ";". For example {{1,2},{3,4}} gives "1 2 ;3 4 ;" before trimming. A null matrix
+            // gives null (the element is omitted) and an empty one an empty string.
+            if (anArray == null)
+                return null;
+            if (anArray.Length == 0)
+                return string.Empty;
             System.Text.StringBuilder aString = new System.Text.StringBuilder();
             for (int i = 0; i <= anArray.GetUpperBound(0); i++)
             {
@@ -550,8 +553,6 @@ namespace RE2020
                 aString.Append(";");
             }
             // This removes the final " ;" (two characters), so {{1,2},{3,4}} ends as "1 2 ;3 4".
-            // It needs at least one cell; a matrix with no cells leaves too few characters to
-            // remove.
             aString = aString.Remove(aString.Length - 2, 2);
             return aString.ToString();
         }
