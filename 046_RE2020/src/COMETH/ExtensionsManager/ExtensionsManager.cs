@@ -437,7 +437,7 @@ namespace COMETH.ExtensionsManager
             {
                 Distribution_Intergroupe_ECS.IMoteur_Distribution_Intergroupe_ECS_Extension moteurDistributionIntergroupeEcs = (Distribution_Intergroupe_ECS.IMoteur_Distribution_Intergroupe_ECS_Extension)Activator.CreateInstance(laValeur.GetType());
                 moteurDistributionIntergroupeEcs.Data = (Distribution_Intergroupe_ECS.NORBEMEX_Data_Distribution_Intergroupe_ECS)unDataDistributionIntergroupeEcs;
-                moteurDistributionIntergroupeEcs.Index = moteurDistributionIntergroupeEcs.Index;
+                moteurDistributionIntergroupeEcs.Index = ((Distribution_Intergroupe_ECS.IRT_Data_Distribution_Intergroupe_ECS)unDataDistributionIntergroupeEcs).Index;
                 AjouteEntreesExtension(moteurDistributionIntergroupeEcs);
                 mCadenceur.OnNewHour += moteurDistributionIntergroupeEcs.Init_OnNewHour;
                 mCadenceur.OnFinalization += moteurDistributionIntergroupeEcs.Termine;
@@ -493,7 +493,7 @@ namespace COMETH.ExtensionsManager
             {
                 Distribution_Intergroupe_Chaud.IMoteur_Distribution_Intergroupe_Chaud_Extension moteurDistributionIntergroupeChaud = (Distribution_Intergroupe_Chaud.IMoteur_Distribution_Intergroupe_Chaud_Extension)Activator.CreateInstance(laValeur.GetType());
                 moteurDistributionIntergroupeChaud.Data = (Distribution_Intergroupe_Chaud.NORBEMEX_Data_Distribution_Intergroupe_Chaud)unDataDistributionIntergroupeChaud;
-                moteurDistributionIntergroupeChaud.Index = moteurDistributionIntergroupeChaud.Index;
+                moteurDistributionIntergroupeChaud.Index = ((Distribution_Intergroupe_Chaud.IRT_Data_Distribution_Intergroupe_Chaud)unDataDistributionIntergroupeChaud).Index;
                 AjouteEntreesExtension(moteurDistributionIntergroupeChaud);
                 mCadenceur.OnNewHour += moteurDistributionIntergroupeChaud.Init_OnNewHour;
                 mCadenceur.OnFinalization += moteurDistributionIntergroupeChaud.Termine;
