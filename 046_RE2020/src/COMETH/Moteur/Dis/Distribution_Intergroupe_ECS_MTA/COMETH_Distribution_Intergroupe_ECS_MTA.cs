@@ -221,7 +221,10 @@ namespace COMETH.Moteur.Dis.Distribution_Intergroupe_ECS_MTA
                 m_Dist_Second_ECS_MTA_Collection.Add(lCOMETH_Distribution_Groupe_ECS_MTA);
                 // Each new group's output block is registered with the intergroup output, so group
                 // results are collected alongside this one's.
-                m_Data_Sortie_Distribution_Intergroupe.Data_Sortie_Gestion_Regulation_Distribution_Intergroupe.Data_Sortie_Distribution_Collection.Add(lCOMETH_Distribution_Groupe_ECS_MTA.Data_Sortie_Distribution_Groupe_Ecs);
+                if (m_Data_Sortie_Distribution_Intergroupe != null)
+                {
+                    m_Data_Sortie_Distribution_Intergroupe.Data_Sortie_Gestion_Regulation_Distribution_Intergroupe.Data_Sortie_Distribution_Collection.Add(lCOMETH_Distribution_Groupe_ECS_MTA.Data_Sortie_Distribution_Groupe_Ecs);
+                }
 
             }
         }
@@ -233,8 +236,6 @@ namespace COMETH.Moteur.Dis.Distribution_Intergroupe_ECS_MTA
             // Fixed per-module flow. For example, 10 modules give q_ECS = 7.2.
             q_ECS_Mod = 0.72;       // OBLIGATOIRE poour les distributions MTA
             q_ECS = q_ECS_Mod * lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.Nb_Mod;
-            // 1163 × flow × temperature rise. For example, 7.2 × 1163 × 50 gives about 418,680.
-            P_ECS = 1163.0 * q_ECS * (Theta_2nde - m_Teau);
             S_Echangeur_ECS = 0.3;
             R_Echangeur_ECS = 0;
 
@@ -257,6 +258,7 @@ namespace COMETH.Moteur.Dis.Distribution_Intergroupe_ECS_MTA
 
             H_Tubes_ECS = lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.U_ECS * lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.L_ECS;
 
+            S_Module = 0.8;
             denominator = 0.26 + lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.R_Module;
             H_Module = 0;
             if (denominator != 0)
@@ -304,6 +306,9 @@ namespace COMETH.Moteur.Dis.Distribution_Intergroupe_ECS_MTA
                
                 Theta_2nde = m_Teau;
             }
+
+            // 1163 × flow × temperature rise. For example, 7.2 × 1163 × 50 gives about 418,680.
+            P_ECS = 1163.0 * q_ECS * (Theta_2nde - m_Teau);
 
             //CALCUL PARAMETRES
             if (lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.Nb_Mod > 0)
@@ -537,7 +542,7 @@ namespace COMETH.Moteur.Dis.Distribution_Intergroupe_ECS_MTA
             switch (lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.Id_Regulation_Circ)
             {
                 case   E_Mode_Regulation_Circulateur.a_vitesse_constante:   
-                    Mod_Circ = 0;
+                    Mod_Circ = Mod_Pertes;
                     break;
 
                 case   E_Mode_Regulation_Circulateur.a_vitesse_variable:
@@ -619,7 +624,7 @@ namespace COMETH.Moteur.Dis.Distribution_Intergroupe_ECS_MTA
 
             m_Data_Sortie_Distribution_Intergroupe.O_Phi_Pertes_Vc[IT_Sim] = phi_pertes_vc_gaines_MTA;
             m_Data_Sortie_Distribution_Intergroupe.O_Phi_Pertes_Hvc[IT_Sim] = phi_pertes_hvc_gaines_MTA;
-            m_Data_Sortie_Distribution_Intergroupe.O_Waux[IT_Sim] = Q_Totale;
+            m_Data_Sortie_Distribution_Intergroupe.O_Waux[IT_Sim] = W_aux_e;
 
             m_Data_Sortie_Distribution_Intergroupe.O_Theta_Depart[IT_Sim] = Theta_In_Prim_ECS;
             m_Data_Sortie_Distribution_Intergroupe.O_Theta_Retour[IT_Sim] = Theta_Out_Prim_ECS;
