@@ -135,13 +135,9 @@ namespace COMETH.Moteur.Dis.Distribution_Intergroupe_Mixte_MTA
 
         public Data.Entree.Dis.Data_Distribution_Intergroupe_Mixte_MTA.COMETH_Data_Distribution_Intergroupe_Mixte_MTA Data
         {
-            // Every read flags the first secondary heating network as connected to duct outlet 1
-            // before returning the data. An empty collection therefore throws on access, and the
-            // flags overwrite whatever values were set before.
+            // Returns the wrapped input data without changing it.
             get
             {
-                this.lCOMETH_Data_Dist_Intergroupe_Mixte.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection[0].IsConnectedToBoucheConduit = true;
-                this.lCOMETH_Data_Dist_Intergroupe_Mixte.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection[0].IdBoucheConduit = 1;
                 
                 return this.lCOMETH_Data_Dist_Intergroupe_Mixte;
             }
@@ -198,9 +194,10 @@ namespace COMETH.Moteur.Dis.Distribution_Intergroupe_Mixte_MTA
 
         public void Initialise()
         {
-            // Reading through Data already sets this flag and the outlet id, so this call also
-            // needs a non-empty secondary collection.
+            // Flags the first secondary heating network as connected to duct outlet 1, so this
+            // call needs a non-empty secondary collection.
             this.Data.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection[0].IsConnectedToBoucheConduit = true;
+            this.Data.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection[0].IdBoucheConduit = 1;
         }
 
         public void Termine(Object sender, EventArgs e)
