@@ -349,7 +349,7 @@ namespace RE2020.Core.Engine
                 for (int j = 24 * (i - 1); j < 24 * i; j++)
                 {
                     num += m_Matrice_Meteo.Data_Meteo[j, 1] -
-                        0.005 * CorrAlt;
+                        0.005 * (m_IsCorrectionMeteo ? CorrAlt : 0);
                 }
                 num /= 24.0;
                 array[i] = 0.8 * array[i - 1] + 0.2 * num;

@@ -456,7 +456,7 @@ namespace COMETH.Moteur.Eex.Meteo.Climat
                 {
                     // Same 0.005-per-unit altitude correction as Traitement_Climat; CorrAlt 400
                     // lowers each hour by 2°C.
-                    moyenne = moyenne + (m_Matrice_Meteo.Data_Meteo[h, 1] - 0.005 * CorrAlt);
+                    moyenne = moyenne + (m_Matrice_Meteo.Data_Meteo[h, 1] - 0.005 * (m_IsCorrectionMeteo ? CorrAlt : 0));
                 }
                 moyenne = moyenne / 24;
                 // Day i uses the mean of day i - 1, matching UpdateValues, which at a day's first

@@ -503,14 +503,14 @@ namespace COMETH.Moteur.Eex.Meteo.Climat
         {
             double[] aTheta_ref_J = new double[365];
             // Day 0 has no previous day; day i uses the mean of day i-1's hours, corrected for
-            // altitude like Theta_ext, whether or not the correction flag is set.
+            // altitude like Theta_ext when the correction flag is set.
             aTheta_ref_J[0] = 0;
             for (int i = 1; i < 365; i++)
             {
                 double aTemp = 0;
                 for (int j = 24 * (i - 1); j < 24 * i; j++)
                 {
-                    aTemp += m_Matrice_Meteo.Data_Meteo[j, 1] - 0.005 * CorrAlt;
+                    aTemp += m_Matrice_Meteo.Data_Meteo[j, 1] - 0.005 * (m_IsCorrectionMeteo ? CorrAlt : 0);
                 }
                 aTemp = aTemp / 24;
                 aTheta_ref_J[i] = 0.8 * aTheta_ref_J[i - 1] + 0.2 * aTemp;
