@@ -314,6 +314,7 @@ namespace COMETH.Moteur.Projet
             //Création distributions et raccord au niveau des groupes des bâtiments
             double sum_Aw_Em_Ch = 0;
             double sum_Aw_Em_Fr = 0;
+            HashSet<IMoteur_Distribution_Intergroupe_ECS> primaires_ECS_clonees = new HashSet<IMoteur_Distribution_Intergroupe_ECS>();
             foreach (COMETH_Batiment Bat in this.Batiment_Collection)
             {
                 foreach (COMETH.Moteur.Bat.Zone.COMETH_Zone Z in Bat.Zone_Collection)
@@ -888,7 +889,7 @@ namespace COMETH.Moteur.Projet
                                                 if (Dist_Primaire.List_Gr.Contains(G.Index) == false)
                                                 {
                                                     Dist_Primaire.List_Gr.Add(G.Index);
-                                                    Dist_Primaire.List_Gr.Add(G.Index);
+                                                    Dist_Primaire.Dist_Second_ECS_Collection.List_Gr.Add(G.Index);
                                                     Bldcd.Broadcast_Pertes_vc_Prim_distri_ecs += G.Pertes_Recuperable.Receive_Pertes_vc_Prim_e;
                                                     Bldcd.Broadcast_Conso_Prim_distri_ecs += G.Receive_Q_cef_aux_dp;
                                                     Bldcd.Distribution_Intergroupe_ECS_Collection.Broadcast_Pertes_vc_Prim_Collection[Dist_Primaire.Index].Add(G.Pertes_Recuperable.Receive_Pertes_vc_Prim_e);
@@ -922,6 +923,7 @@ namespace COMETH.Moteur.Projet
                                     // Boucle sur les distributions primaires d'eau chaude
                                     foreach (IMoteur_Distribution_Intergroupe_Chaud Dist_Primaire in Bldcd.Distribution_Intergroupe_Chaud_Collection)
                                     {
+                                        sum_Aw_Em_Ch = 0;
                                         // Parcours des groupes reliés à la distribution primaire
                                         foreach (IMoteur_Distribution_Groupe_Chaud Dist_Second in Dist_Primaire.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection)
                                         {
@@ -995,6 +997,7 @@ namespace COMETH.Moteur.Projet
                                     {
                                         // Boucle sur les décentralisés pour récupérer toutes les distributions groupes connectées verticalement au niveau de 
                                         // chaque primaire valable pour les réseaux DAV
+                                        if (primaires_ECS_clonees.Add(Dist_Primaire))
                                         foreach(COMETH_Ballon_Decentralise_PCAD Bal in PCAD.Ballon_Decentralise_PCAD_Collection)
                                         {
                                             foreach (IMoteur_Distribution_Intergroupe_ECS Dist_Inter in Bal.Distribution_Intergroupe_ECS_Collection)
@@ -1243,11 +1246,14 @@ namespace COMETH.Moteur.Projet
                             {
                                 if (em.Evacuation_eg.Echangeur != null)
                                 {
-                                    em.Evacuation_eg.Echangeur.Data_Sortie_Echangeur = new COMETH_Data_Sortie_Echangeur_EG();
+                                    if (!liste_echangeurs.Contains(em.Evacuation_eg.Echangeur))
+                                    {
+                                        em.Evacuation_eg.Echangeur.Data_Sortie_Echangeur = new COMETH_Data_Sortie_Echangeur_EG();
+                                        liste_echangeurs.Add(em.Evacuation_eg.Echangeur);
+                                    }
                                     em.Evacuation_eg.Echangeur.Data_Sortie_Echangeur.Liste_Index_Groupes_Connectes.Add(g.Index);
                                     em.Evacuation_eg.Echangeur.Data_Sortie_Echangeur.Temps_moyen_puisage_par_heure_relies = em.Evacuation_eg.Temps_moyen_puisage_par_heure_relies;
                                     g.Data_Sortie_Groupe.Liste_Index_Echangeur_EG_connectes.Add(em.Evacuation_eg.Echangeur.Index);
-                                    liste_echangeurs.Add(em.Evacuation_eg.Echangeur);
                                 }
                             }
                         }

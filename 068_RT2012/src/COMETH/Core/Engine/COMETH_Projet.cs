@@ -102,6 +102,7 @@ namespace COMETH
 			this.Data_Sortie_Projet = aData_Sortie_Projet;
 			double ratioEmetteursChaud = 0.0;
 			double ratioEmetteursFroid = 0.0;
+			HashSet<IMoteur_Distribution_Intergroupe_ECS> primairesEcsClonees = new HashSet<IMoteur_Distribution_Intergroupe_ECS>();
 			// A fresh building collection is made for each transfer, so buildings from an earlier
 			// run are not kept.
 			this.Batiment_Collection = new COMETH_Batiment_Collection();
@@ -688,6 +689,7 @@ namespace COMETH
 										}
 										foreach (IMoteur_Distribution_Intergroupe_Chaud moteur_Distribution_Intergroupe_Chaud in cometh_Ballon_Decentralise_PCAD.Distribution_Intergroupe_Chaud_Collection)
 										{
+											ratioEmetteursChaud = 0.0;
 											foreach (IMoteur_Distribution_Groupe_Chaud moteur_Distribution_Groupe_Chaud2 in moteur_Distribution_Intergroupe_Chaud.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection)
 											{
 												if (moteur_Distribution_Groupe_Chaud2 is COMETH_Distribution_Groupe_Chaud && ((COMETH_Distribution_Groupe_Chaud)moteur_Distribution_Groupe_Chaud2).Id_Gr == cometh_Groupe.Index)
@@ -726,12 +728,13 @@ namespace COMETH
 									}
 									// For CESCAI set-ups, every decentralised secondary ECS
 									// distribution is cloned into the centralised tank's
-									// intergroup distributions. The clones have zero secondary
-									// lengths, while the decentralised originals keep theirs.
+									// intergroup distributions, once per primary. The clones have zero
+									// secondary lengths, while the decentralised originals keep theirs.
 									if (cometh_PCAD2.Type_PCAD == E_Type_PCAD.CESCAI)
 									{
 										foreach (IMoteur_Distribution_Intergroupe_ECS moteur_Distribution_Intergroupe_ECS3 in cometh_PCAD2.Ballon_Centralise_PCAD.Distribution_Intergroupe_ECS_Collection)
 										{
+											if (primairesEcsClonees.Add(moteur_Distribution_Intergroupe_ECS3))
 											foreach (COMETH_Ballon_Decentralise_PCAD cometh_Ballon_Decentralise_PCAD2 in cometh_PCAD2.Ballon_Decentralise_PCAD_Collection)
 											{
 												foreach (IMoteur_Distribution_Intergroupe_ECS moteur_Distribution_Intergroupe_ECS4 in cometh_Ballon_Decentralise_PCAD2.Distribution_Intergroupe_ECS_Collection)
