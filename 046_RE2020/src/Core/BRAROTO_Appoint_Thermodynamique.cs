@@ -190,7 +190,8 @@ namespace RE2020.Core
             Taux_Charge += m_Generateur_Thermo_ECS.Taux_Charge;  //NB utile en eco dans le cas d'un désurchauffeur, avec cumul c'est une sécu
             m_Poste_Utilise_En_Dernier = m_Generateur_Thermo_ECS;
             //! Resistance Elec en secours:
-            if((pData.Is_Resistance_Elec == E_Presence_Resistance_Electrique.Jour_Et_Nuit || pData.Is_Resistance_Elec == E_Presence_Resistance_Electrique.Nuit_Seulement && (Hleg.Valeur > 23 || Hleg.Valeur < 5)))
+            bool lAppoint_Actif = pData.Is_Resistance_Elec == E_Presence_Resistance_Electrique.Jour_Et_Nuit || pData.Is_Resistance_Elec == E_Presence_Resistance_Electrique.Nuit_Seulement && (Hleg.Valeur > 23 || Hleg.Valeur < 5);
+            if (lAppoint_Actif)
             {
                 // The backup is asked for Rat_faux of the unmet need. Example: need 1000, heat
                 // pump 600, Rat_faux 0.5 gives 200.
@@ -201,9 +202,12 @@ namespace RE2020.Core
             // must be added after it.
             Calcul_Final_Donnees_Sortie();
 
-            Q_cons += m_Generateur_Elec_Appoint.Qcons;
-            Q_Cef_Ecs[Id_En_Gen] += m_Generateur_Elec_Appoint.Qcons;
-            Q_fou += m_Generateur_Elec_Appoint.Qfou;
+            if (lAppoint_Actif)
+            {
+                Q_cons += m_Generateur_Elec_Appoint.Qcons;
+                Q_Cef_Ecs[Id_En_Gen] += m_Generateur_Elec_Appoint.Qcons;
+                Q_fou += m_Generateur_Elec_Appoint.Qfou;
+            }
             return Q_fou;
         }
         /// <summary>

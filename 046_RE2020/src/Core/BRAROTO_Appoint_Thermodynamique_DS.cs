@@ -161,8 +161,9 @@ namespace RE2020.Core
             m_Poste_Utilise_En_Dernier = m_Generateur_Thermo_ECS;
 
             // At night only, the backup runs when Hleg is above 23 or below 5.
-            if (pData.Is_Resistance_Elec == RE2020.Core.Enums.E_Presence_Resistance_Electrique.Jour_Et_Nuit ||
-               (pData.Is_Resistance_Elec == RE2020.Core.Enums.E_Presence_Resistance_Electrique.Nuit_Seulement && (Hleg.Valeur > 23 || Hleg.Valeur < 5)))
+            bool lAppoint_Actif = pData.Is_Resistance_Elec == RE2020.Core.Enums.E_Presence_Resistance_Electrique.Jour_Et_Nuit ||
+               (pData.Is_Resistance_Elec == RE2020.Core.Enums.E_Presence_Resistance_Electrique.Nuit_Seulement && (Hleg.Valeur > 23 || Hleg.Valeur < 5));
+            if (lAppoint_Actif)
             {
                 // Complément fourni par l'appoint electrique
                 Qreq_Resistance_Elec = pData.Rat_faux * (aQreq - Q_fou);
@@ -173,9 +174,12 @@ namespace RE2020.Core
             // must be added after it.
             Calcul_Final_Donnees_Sortie();
 
-            Q_cons += m_Generateur_Elec_Appoint.Qcons;
-            Q_Cef_Ecs[Id_En_Gen] += m_Generateur_Elec_Appoint.Qcons;
-            Q_fou += m_Generateur_Elec_Appoint.Qfou;
+            if (lAppoint_Actif)
+            {
+                Q_cons += m_Generateur_Elec_Appoint.Qcons;
+                Q_Cef_Ecs[Id_En_Gen] += m_Generateur_Elec_Appoint.Qcons;
+                Q_fou += m_Generateur_Elec_Appoint.Qfou;
+            }
 
             return Q_fou;
         }
