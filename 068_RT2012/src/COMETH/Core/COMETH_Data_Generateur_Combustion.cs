@@ -92,8 +92,12 @@ namespace COMETH
         public E_Combustible_Gaz Combustible_Gaz { get; set; }
 
         /// <summary>
-        /// Hides the base Id_Saisonnier_ECS. Code holding the base type sees the base copy.
+        /// Forwards to the base Id_Saisonnier_ECS, so code holding the base type sees the same value.
         /// </summary>
-        public E_Id_Saisonnier_ECS Id_Saisonnier_ECS { get; set; } = E_Id_Saisonnier_ECS.Annuel;
+        public new E_Id_Saisonnier_ECS Id_Saisonnier_ECS
+        {
+            get { return base.Id_Saisonnier_ECS; }
+            set { base.Id_Saisonnier_ECS = value; }
+        }
     }
 }
