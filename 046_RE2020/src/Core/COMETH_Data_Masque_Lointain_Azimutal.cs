@@ -30,11 +30,15 @@ namespace RE2020.Core
                 var aNORBEMEX_MasqueLoin = (COMETH_Data_Masque_Lointain_Azimutal)aCOMETH_Masque;
                 if (Id_Ori != aNORBEMEX_MasqueLoin.Id_Ori)
                     return false;
-                for (int i = 0; i < this.Az.Length; i++)
+                if (this.Az?.Length != aNORBEMEX_MasqueLoin.Az?.Length)
+                    return false;
+                for (int i = 0; i < (this.Az?.Length ?? 0); i++)
                 {
                     if (Az[i] != aNORBEMEX_MasqueLoin.Az[i])
                         return false;
                 }
+                if (this.Gamma?.Length != aNORBEMEX_MasqueLoin.Gamma?.Length)
+                    return false;
                 for (int i = 0; i < this.Gamma.Length; i++)
                 {
                     if (Gamma[i] != aNORBEMEX_MasqueLoin.Gamma[i])
