@@ -27,14 +27,17 @@ namespace RE2020.Core
         /// <exception cref="RE2020.Core.Exceptions.SimulationException"></exception>
         public static ObjectFactory get_ExtensionsManager(int managedThreadId)
         {
-            if (_map == null)
-                _map = new Dictionary<int, ObjectFactory>(0);
-            // A thread that never called AddExtensionsManager gets a SimulationException here
-            // rather than a null factory.
-            if (!_map.ContainsKey(managedThreadId))
-                throw new SimulationException("L'Extensions Manager " + managedThreadId + " n'a pas été initialisé." +
-                                                           "Vérifiez l'appel à la méthode ExtensionsManager.Add_ExtensionsManager().");
-            return _map[managedThreadId];
+            lock (syncRoot)
+            {
+                if (_map == null)
+                    _map = new Dictionary<int, ObjectFactory>(0);
+                // A thread that never called AddExtensionsManager gets a SimulationException here
+                // rather than a null factory.
+                if (!_map.ContainsKey(managedThreadId))
+                    throw new SimulationException("L'Extensions Manager " + managedThreadId + " n'a pas été initialisé." +
+                                                               "Vérifiez l'appel à la méthode ExtensionsManager.Add_ExtensionsManager().");
+                return _map[managedThreadId];
+            }
         }
         /// <summary>
         /// Removes the extensions manager.
