@@ -896,6 +896,11 @@ namespace RE2020.Core.Engine
                     vQprech_sto = Math.Min(vQ_dispo, Qw_rechauboucle);
                     m_Ballon_Stockage_Collection[1].v_p = vQprech_sto / (m_Rho_Cp_Eau * (vTh_z_dispo - Theta_Retour_Ecs));
                 }
+                else
+                {
+                    m_Ballon_Stockage_Collection[0].v_p = 0;
+                    m_Ballon_Stockage_Collection[1].v_p = 0;
+                }
                 m_Qw_rechauboucle_PREV = Qw_rechauboucle - vQprech_sto;
 
                 m_Qw_sto_unit_report_e += m_Qw_rechauboucle_PREV;
@@ -1284,8 +1289,8 @@ namespace RE2020.Core.Engine
 
         public void Calcul_Puissance_Requise_et_Fournie_par_lappoint_Ecs(E_Ballon aBallon, double aTheta_b_moy_ech, double aRat_puiDispo)
         {
-            // The backup zone's input is cleared before its required power is computed, so the
-            // regulator does not count power that is still to be decided.
+            // The base zone's input is cleared: the base pass's temperature update has already
+            // applied it, and the backup pass must not apply it again.
             m_Ballon_Stockage_Collection[(int)aBallon].p_iz[m_Gestion_Regulation_Thermostat_Ballon[0].z] = 0;
 
             m_Ballon_Stockage_Collection[(int)aBallon].theta_bz_t_prec_2.CopyTo(m_Gestion_Regulation_Thermostat_Ballon[1].theta_z_prec_h_2, 0);
