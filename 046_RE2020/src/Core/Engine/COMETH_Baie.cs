@@ -547,8 +547,8 @@ namespace RE2020.Core.Engine
 
             if ((TETAm < 150) && (TETAm >= 120))
             {
-                m_Usp = ((((m_Usp_Vert - m_Usp_Horiz) * EnvironnementProcheDuProjet.Beta[this.m_Id_Ori]) + (((150 * m_Usp_Horiz) - (120 * m_Usp_Vert)))) / ((150 - 120)));
-                m_Uap = ((((m_Uap_Vert - m_Uap_Horiz) * EnvironnementProcheDuProjet.Beta[this.m_Id_Ori]) + (((150 * m_Uap_Horiz) - (120 * m_Uap_Vert)))) / ((150 - 120)));
+                m_Usp = ((((m_Usp_Horiz - m_Usp_Vert) * EnvironnementProcheDuProjet.Beta[this.m_Id_Ori]) + (((150 * m_Usp_Vert) - (120 * m_Usp_Horiz)))) / ((150 - 120)));
+                m_Uap = ((((m_Uap_Horiz - m_Uap_Vert) * EnvironnementProcheDuProjet.Beta[this.m_Id_Ori]) + (((150 * m_Uap_Vert) - (120 * m_Uap_Horiz)))) / ((150 - 120)));
                 return;
             }
             if ((TETAm <= 180) && (TETAm >= 150))

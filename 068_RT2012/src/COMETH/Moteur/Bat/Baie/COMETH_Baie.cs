@@ -399,10 +399,10 @@ namespace COMETH.Moteur.Bat.Baie
             else if (lBetta < 150 && lBetta >= 120)
             {
                 // Mirror of the 30 to 60 ramp: Usp_Vert at 120 and Usp_Horiz at 150.
-                m_Usp = ((m_Usp_Vert - m_Usp_Horiz) * EnvironnementProcheDuProjet.Beta[m_Id_Ori] +
-                    (150 * m_Usp_Horiz - 120 * m_Usp_Vert)) / (30);
-                m_Uap = ((m_Uap_Vert - m_Uap_Horiz) * EnvironnementProcheDuProjet.Beta[m_Id_Ori] +
-                     (150 * m_Uap_Horiz - 120 * m_Uap_Vert)) / (30);
+                m_Usp = ((m_Usp_Horiz - m_Usp_Vert) * EnvironnementProcheDuProjet.Beta[m_Id_Ori] +
+                    (150 * m_Usp_Vert - 120 * m_Usp_Horiz)) / (30);
+                m_Uap = ((m_Uap_Horiz - m_Uap_Vert) * EnvironnementProcheDuProjet.Beta[m_Id_Ori] +
+                     (150 * m_Uap_Vert - 120 * m_Uap_Horiz)) / (30);
             }
             else if (lBetta <= 180 && lBetta >= 150) { m_Usp = m_Usp_Horiz; m_Uap = m_Uap_Horiz; }
         }
