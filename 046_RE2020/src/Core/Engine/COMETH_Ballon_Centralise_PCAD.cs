@@ -207,8 +207,13 @@ namespace RE2020.Core.Engine
         /// </summary>
         public double Calcul_Energie_Disponible_Distribution_Intergroupe()
         {
-            foreach (COMETH_Distribution_Intergroupe_ECS lDist_inter_Ecs in m_Distribution_Intergroupe_ECS_Collection)
+            foreach (IMoteur_Distribution_Intergroupe_ECS lMoteur_Dist_inter_Ecs in m_Distribution_Intergroupe_ECS_Collection)
             {
+                COMETH_Distribution_Intergroupe_ECS lDist_inter_Ecs = lMoteur_Dist_inter_Ecs as COMETH_Distribution_Intergroupe_ECS;
+                if (lDist_inter_Ecs == null)
+                {
+                    continue;
+                }
                 // The primary mean temperature is taken from the tank's top zone.
                 lDist_inter_Ecs.Calcul_Theta_moy_prim_e(Theta_bz_Derniere_Zone);
                 lDist_inter_Ecs.Has_Been_Set_From_PCAD = true;
