@@ -310,7 +310,7 @@ namespace RE2020.Core.Engine
                 // losses and mixes read defined values.
                 m_theta_bz_t_prec[i] = m_Theta_initiale_z[i];
                 m_Theta_bz_t[i] = m_Theta_initiale_z[i];
-                m_theta_bz_t_prec[i] = m_Theta_initiale_z[i];
+                m_Theta_bz[i] = m_Theta_initiale_z[i];
                 m_Theta_bz_t[i] = m_Theta_initiale_z[i];
                 m_Theta_bz_iter_prec[i] = m_Theta_initiale_z[i];
                 m_theta_bz_t_prec_2[i] = m_Theta_initiale_z[i];
@@ -381,7 +381,7 @@ namespace RE2020.Core.Engine
             double hrest = 0.0;
 
             // Entry k accumulates the volume shares of zones a_z_ech to a_z_ech + k.
-            double[] m_Rat_h_Z = new double[4 - a_z_ech];
+            double[] m_Rat_h_Z = new double[m_n_zone - a_z_ech];
             for (int i = a_z_ech; i < m_n_zone; i++)
             {
                 for (int j = i; j < m_n_zone; j++)
