@@ -315,7 +315,7 @@ namespace RE2020.Core.Engine
                         double lT2 = 3600.0 - lT;
 
                         lW_s_ef_moy = Calcul_Humidite_Spe_Moy(lRat_em_ef, lQ_m_recirc, lW_sat, lT, m_W_prev);
-                        lW_s_ef_fin = Calcul_Humidite_Spe_Fin(lRat_em_ef, lQ_m_recirc, lW_sat, lT2, m_W_prev);
+                        lW_s_ef_fin = Calcul_Humidite_Spe_Fin(lRat_em_ef, 0, lW_sat, lT2, lW_sat);
                     }
                 }
                 else //W_prev< W_sat et on travaille avec le Wint
