@@ -34,8 +34,11 @@ namespace RE2020.Core.Engine
             m_Groupe.Wi_fin = 0;
             for (int i = 0; i < m_Groupe.Echange_Air_Souffle.Count; i++)
             {
-                m_Groupe.Croisement_Emetteur_Rc.Rc.Temp_air += m_Groupe.Echange_Air_Souffle[i].Taj * m_Groupe.Echange_Air_Souffle[i].Qmaj;
-                m_Groupe.Wi_fin += m_Groupe.Echange_Air_Souffle[i].Wj * m_Groupe.Echange_Air_Souffle[i].Qmaj;
+                if (m_Groupe.Echange_Air_Souffle[i].Qmaj > 0)
+                {
+                    m_Groupe.Croisement_Emetteur_Rc.Rc.Temp_air += m_Groupe.Echange_Air_Souffle[i].Taj * m_Groupe.Echange_Air_Souffle[i].Qmaj;
+                    m_Groupe.Wi_fin += m_Groupe.Echange_Air_Souffle[i].Wj * m_Groupe.Echange_Air_Souffle[i].Qmaj;
+                }
             }
             // With no positive flow, both temperature and humidity are set to 0.
             if (lSomme_Qm_souf != 0)
