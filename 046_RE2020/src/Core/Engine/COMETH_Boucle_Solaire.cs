@@ -365,7 +365,7 @@ namespace RE2020.Core.Engine
             m_Q_rest = Math.Max(aQreq - m_Q_fou, 0);
 
             int l_iPas = this.Cadenceur.T_Simul.Valeur;
-            m_Data_Sortie_Generateur.O_Q_Cef[l_iPas].Add(E_Fonction_Generateur.ECS, Q_Cef_Ch);
+            m_Data_Sortie_Generateur.O_Q_Cef[l_iPas].Add(E_Fonction_Generateur.Chauffage, Q_Cef_Ch);
             m_Data_Sortie_Generateur.O_Q_fou_Ch[l_iPas] += m_Q_fou;
 
             return m_Q_fou;
@@ -389,6 +389,7 @@ namespace RE2020.Core.Engine
             else
                 Calcul_Puissance_Solaire_Intermediaire = Calcul_Puissance_Solaire_Intermediaire_Sans_Echangeur;
 
+            // The pre-processing sets Is_regulateur_temperature for regulation on solar radiation.
             if (aNORBEMEXBoucleSolaire.Is_regulateur_temperature)
                 Calcul_Puissance_Solaire = Calcul_Puissance_Solaire_Avec_Regulateur_Irradiance;
             else

@@ -378,7 +378,7 @@ namespace COMETH
             m_Q_rest = Math.Max(aQreq - m_Q_fou, 0);
 
             int l_iPas = this.Cadenceur.T_Simul.Valeur;
-            m_Data_Sortie_Generateur.O_Q_Cef[l_iPas].Add(E_Fonction_Generateur.ECS, Q_Cef_Ch);
+            m_Data_Sortie_Generateur.O_Q_Cef[l_iPas].Add(E_Fonction_Generateur.Chauffage, Q_Cef_Ch);
             m_Data_Sortie_Generateur.O_Q_fou_Ch[l_iPas] += m_Q_fou;
 
             return m_Q_fou;
