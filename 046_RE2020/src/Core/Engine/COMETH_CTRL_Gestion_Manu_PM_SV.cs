@@ -52,7 +52,7 @@ namespace RE2020.Core.Engine
             {
                 // The second protection can be active only in these modes. The Th-E modes force it
                 // off.
-                m_Is_PM2_active = gi;
+                m_Is_PM2_active = aPM2;
                 Calcul_Position_Protection_Mobile_Mode = Calcul_Position_Protection_Mobile_ThBC;
 
 
@@ -69,6 +69,8 @@ namespace RE2020.Core.Engine
                 if (m_Type_GPM_SV == E_Type_GPM_SV.Toujours_Ferme)
                 {
                     Part_GPM_manu = 1;
+                    m_Rprot1_manu_Occ_b = 1;
+                    m_Rprot1_manu_inocc_b = 1;
 
 
                     return;

@@ -51,6 +51,8 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                 if (m_Type_GPM_SV == E_Type_GPM_SV.Toujours_Ferme)
                 {
                     Part_GPM_manu = 1;
+                    m_Rprot1_manu_Occ_b = 1;
+                    m_Rprot1_manu_inocc_b = 1;
                 }
                 else
                 {
