@@ -144,14 +144,14 @@ namespace RE2020.Core.Engine
 		private void Calcul_Inconfort_chaud_CatAmb2()
 		{
 			var lPlageHoraire = this.Cadenceur.T_Simul.Valeur;
-			Theta_op_conf_ch = Math.Min(m_theta_ii_fr[lPlageHoraire] + delta_theta_op_inc_c1, m_theta_op_inc_max_c2);
+			Theta_op_conf_ch = Math.Min(m_theta_ii_fr[lPlageHoraire] + delta_theta_op_inc_c2, m_theta_op_inc_max_c2);
 		}
 		private void Calcul_Inconfort_chaud_CatAmb3()
 		{
 			var lPlageHoraire = this.Cadenceur.T_Simul.Valeur;
 			if (this.Cadenceur.Heure_Legal.Valeur > 6 && this.Cadenceur.Heure_Legal.Valeur <= 22)
 			{
-				Theta_op_conf_ch = Math.Min(m_theta_ii_fr[lPlageHoraire] + delta_theta_op_inc_c1, m_theta_op_inc_max_c3);
+				Theta_op_conf_ch = Math.Min(m_theta_ii_fr[lPlageHoraire] + delta_theta_op_inc_c3, m_theta_op_inc_max_c3);
 			}
 			else
 			{
