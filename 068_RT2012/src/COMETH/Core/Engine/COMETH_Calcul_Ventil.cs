@@ -49,6 +49,9 @@ namespace COMETH
         private COMETH_Groupe m_Hall;
 
         private NORBEMEX_Solveur_Zero m_Solveur_Zero;
+
+        [NonSerialized]
+        private List<Action> m_Desabonnements;
         #endregion
         /// <summary>
         /// A NaN total means the balance could not be computed. The simulation stops here with a
@@ -139,6 +142,7 @@ namespace COMETH
         public double Calcul_Debit_Massique_Total(double aPib)
         {
             m_Pib = aPib;
+            m_Debit_Massique_Total = 0;
             // Raising the event with no subscriber throws, so Load_Data_Ventil must run first.
             Calcul_DebitMassiqueZone_Event(this);
             return m_Debit_Massique_Total;
@@ -153,8 +157,13 @@ namespace COMETH
             #region Reset collection
             // This runs every time the pressure is solved. Lists and totals are rebuilt from
             // scratch, otherwise entries from the previous step would remain.
+            if (m_Desabonnements != null)
+                foreach (Action lDesabonnement in m_Desabonnements) lDesabonnement();
+            m_Desabonnements = new List<Action>();
             foreach (COMETH_Groupe li in m_Groupe_Collection)
             {
+                aCalcul.Calcul_GroupesEntrees_Event -= li.Calcul_Horaire_Groupe;
+                aCalcul.Calcul_GroupesExtracteurs_Event -= li.Calcul_Horaire_Groupe;
                 li.Echange_Air_Souffle.Clear();
                 li.Echange_Air_Repris.Clear();
                 li.Debit_Air_Neuf = 0;
@@ -281,6 +290,10 @@ namespace COMETH
                             // step each time the hall publishes new values.
                             m_Hall.Croisement_Emetteur_Rc.Rc.Broadcast_Ti_Event += grp.Echange_Air_Souffle.Current.Get_T_From_Groupe;
                             m_Hall.Bilan_Hydrique.Broadcast_Wi_Event += grp.Echange_Air_Souffle.Current.Get_W_From_Groupe;
+                            var lEchange = grp.Echange_Air_Souffle.Current;
+                            var lRc = m_Hall.Croisement_Emetteur_Rc.Rc;
+                            var lBilan = m_Hall.Bilan_Hydrique;
+                            m_Desabonnements.Add(() => { lRc.Broadcast_Ti_Event -= lEchange.Get_T_From_Groupe; lBilan.Broadcast_Wi_Event -= lEchange.Get_W_From_Groupe; });
 
                             m_Hall.Echange_Air_Repris.MoveNext();
                             grp.Echange_Air_Souffle.MoveNext();
@@ -304,6 +317,10 @@ namespace COMETH
 
                             grp.Croisement_Emetteur_Rc.Rc.Broadcast_Ti_Event += m_Hall.Echange_Air_Souffle.Current.Get_T_From_Groupe;
                             grp.Bilan_Hydrique.Broadcast_Wi_Event += m_Hall.Echange_Air_Souffle.Current.Get_W_From_Groupe;
+                            var lEchange = m_Hall.Echange_Air_Souffle.Current;
+                            var lRc = grp.Croisement_Emetteur_Rc.Rc;
+                            var lBilan = grp.Bilan_Hydrique;
+                            m_Desabonnements.Add(() => { lRc.Broadcast_Ti_Event -= lEchange.Get_T_From_Groupe; lBilan.Broadcast_Wi_Event -= lEchange.Get_W_From_Groupe; });
 
                             m_Hall.Echange_Air_Souffle.MoveNext();
                             grp.Echange_Air_Repris.MoveNext();
