@@ -258,6 +258,8 @@ namespace RE2020.Core.Engine
             m_Boite_Melange.Set_System((COMETH_System_Ventilation_Mecanique)m_Echangeur_Securite_Antigel);
             m_Ventilateur_Soufflage.Set_System(m_Boite_Melange);
             m_Batterie_Prechaud.Set_System(m_Ventilateur_Soufflage);
+            // mise en place collection ventilateur dans ventilaetur soufflage
+            m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection = new List<IMoteur_Ventil_Specifique_Souffle>();
 
             if (aCentrale_Double_Flux_DAC.Type_Humidification_Ete != E_Type_Humidification_Ete.Aucun_Humidificateur_Ete)
             {
@@ -285,8 +287,6 @@ namespace RE2020.Core.Engine
             // The dispatcher draws from the last treatment stage; Get_Conso may reroute it each
             // hour.
             m_Dispatcheur_Soufflage.Set_System(m_Avant_Dernier);
-            // mise en place collection ventilateur dans ventilaetur soufflage
-            m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection = new List<IMoteur_Ventil_Specifique_Souffle>();
 
             m_Dispatcheur_Soufflage.Ventil_Specifique_Soufflage_Collection = m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection;
             m_Echangeur_Securite_Antigel.Ventil_Specifique_Souffle_Collection = m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection;
@@ -910,7 +910,7 @@ namespace RE2020.Core.Engine
 
             m_Echangeur_Securite_Antigel.T_AN = m_Echangeur_Securite_Antigel.Echangeur.T_AN;
 
-            ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).C_air_neuf = m_Ca * m_Qm_Air_Souffle;
+            ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).C_air_neuf = m_Ca * m_Boite_Melange.Qm_air_neuf;
             ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).C_air_repris_rejete = m_Ca * m_Qm_Rejete;
         }
         public override Dictionary<RT_Poste_Conso_Ventil, double> Calcul_Conso_System()

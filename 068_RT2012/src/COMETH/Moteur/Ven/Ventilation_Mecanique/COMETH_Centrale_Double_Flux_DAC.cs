@@ -785,7 +785,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
         {
             m_Echangeur_Securite_Antigel.T_AN = m_T_AN;
             m_Echangeur_Securite_Antigel.Echangeur.T_AN = m_T_AN;
-            ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).C_air_neuf = 1006 * m_Qm_Air_Souffle;
+            ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).C_air_neuf = 1006 * m_Boite_Melange.Qm_air_neuf;
             ((I_COMETH_Echangeur_Detaille)m_Echangeur_Securite_Antigel.Echangeur).C_air_repris_rejete = 1006 * m_Qm_Rejete;
         }
 
