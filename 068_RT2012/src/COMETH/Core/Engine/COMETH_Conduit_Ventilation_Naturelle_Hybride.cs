@@ -494,8 +494,8 @@ namespace COMETH
             }
             else
             {
-                var l_Qv_fuites_Pref_old = 0.0;
-                m_Qv_fuites_Pref = l_Qv_fuites_bea_min;
+                var l_Qv_fuites_Pref_old = l_Qv_fuites_bea_min;
+                m_Qv_fuites_Pref = m_Kres * m_A_cond * Math.Pow(dP_bea[1], m_exp_dP);
                 int i = 1;
                 // The first branch has already handled flows above point 5 plus its leakage, so
                 // this loop stops with i at most 5 and never reads index 6.
