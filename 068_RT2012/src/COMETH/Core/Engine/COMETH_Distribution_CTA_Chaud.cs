@@ -107,16 +107,16 @@ namespace COMETH
         {
             m_Theta_moyen_2nd = (m_Gestion_Regulation_CTA_Chaud.Theta_Depart_2nd + m_Gestion_Regulation_CTA_Chaud.Theta_Retour_2nd) / 2.0;
 
-            // Math.Min keeps only a negative difference, so this term is 0 whenever the mean water
-            // temperature is at or above the mean indoor air temperature.
-            m_Phi_Pertes_Vc_2nd = m_Gestion_Regulation_CTA_Chaud.Mod_pertes * m_Umoyen_Vc * m_Lvc * Math.Min(0, m_Theta_moyen_2nd - m_Gestion_Regulation_CTA_Chaud.Ventilation_Mecanique.T_air_int_moy);
+            // Math.Max keeps only a positive difference, so this term is 0 whenever the mean water
+            // temperature is at or below the mean indoor air temperature.
+            m_Phi_Pertes_Vc_2nd = m_Gestion_Regulation_CTA_Chaud.Mod_pertes * m_Umoyen_Vc * m_Lvc * Math.Max(0, m_Theta_moyen_2nd - m_Gestion_Regulation_CTA_Chaud.Ventilation_Mecanique.T_air_int_moy);
 
             // Blends outside and indoor air by B2nd. For example, B2nd 0.25 with 0 °C outside and
             // 20 °C inside gives 15 °C.
             m_Theta_Hvc_2nd = m_B2nd * Climat.Theta_ext.Valeur + (1 - m_B2nd) * m_Gestion_Regulation_CTA_Chaud.Ventilation_Mecanique.T_air_int_moy;
 
             // B2nd scales the length here and also sets Theta_Hvc_2nd above.
-            m_Phi_Pertes_Hvc_2nd = m_Gestion_Regulation_CTA_Chaud.Mod_pertes * m_Umoyen_Hvc * m_Lhvc * m_B2nd * Math.Min(0, m_Theta_moyen_2nd - m_Theta_Hvc_2nd);
+            m_Phi_Pertes_Hvc_2nd = m_Gestion_Regulation_CTA_Chaud.Mod_pertes * m_Umoyen_Hvc * m_Lhvc * m_B2nd * Math.Max(0, m_Theta_moyen_2nd - m_Theta_Hvc_2nd);
         }
 
         /// <summary>
