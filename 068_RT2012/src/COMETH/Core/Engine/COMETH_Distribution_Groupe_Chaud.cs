@@ -22,9 +22,9 @@ namespace COMETH
 		public COMETH_Distribution_Groupe_Chaud(COMETH_Data_Distribution_Groupe_Chaud aDist_Second_Chaud, COMETH_Data_Sortie_Distribution_Groupe aData_Sortie_Distribution) : base(aDist_Second_Chaud, aData_Sortie_Distribution)
 		{
 			this.Copy(aDist_Second_Chaud);
-			// Replaces the output object assigned by the base constructor; hourly values go to
-			// this new instance.
-			base.Data_Sortie_Distribution = new COMETH_Data_Sortie_Distribution_Groupe();
+			// Keeps the output object supplied by the caller; hourly values go to
+			// that instance.
+			base.Data_Sortie_Distribution = aData_Sortie_Distribution;
 			base.Data_Sortie_Distribution.Name = aDist_Second_Chaud.Name;
 		}
 
