@@ -116,7 +116,7 @@ namespace RE2020.Core.Engine
 		private void Copy(COMETH_Data_Distribution_Groupe_ECS aDist_Second_ECS)
 		{
 
-			gh = aDist_Second_ECS.Index;
+			Index = aDist_Second_ECS.Index;
 			Name = aDist_Second_ECS.Name ?? "COMETH_Distribution_Groupe_ECS";
 
 			nb_bouc = aDist_Second_ECS.nb_bouc;
@@ -173,7 +173,7 @@ namespace RE2020.Core.Engine
 				}
 				else if (m_qw_prec != 0 && Emetteur_ECS.qw != 0)
 				{
-					m_is_successif = (nb_bouc- 1) / nb_bouc;
+					m_is_successif = nb_bouc > 0 ? (nb_bouc- 1) / nb_bouc : 0;
 				}
 			}
 			// Pipe volume is length × π·d²/4 × 1000. Example: length 10 and diameter 0.02 give

@@ -185,7 +185,7 @@ namespace COMETH
 				}
 				else if (m_qw_prec != 0 && Emetteur_ECS.qw != 0)
 				{
-					m_is_successif = (nb_bouc- 1) / nb_bouc;
+					m_is_successif = nb_bouc > 0 ? (nb_bouc- 1) / nb_bouc : 0;
 				}
 			}
 			// Pipe volume is length × π·d²/4 × 1000. Example: length 10 and diameter 0.02 give
