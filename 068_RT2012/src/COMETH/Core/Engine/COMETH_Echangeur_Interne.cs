@@ -97,7 +97,7 @@ namespace COMETH
                 haut_zone = aVz[zone] / aVtot + bas_zone;
                 if (h_bas_ech_rel < haut_zone && h_haut_ech_rel >= bas_zone)
                 {
-                    mUA_ech_zone[zone] = UAech / (h_haut_ech_rel - h_bas_ech_rel) * Math.Min(aVz[zone] / aVtot, Math.Min(haut_zone - h_bas_ech_rel, h_haut_ech_rel - bas_zone));
+                    mUA_ech_zone[zone] = UAech / (h_haut_ech_rel - h_bas_ech_rel) * Math.Min(Math.Min(aVz[zone] / aVtot, h_haut_ech_rel - h_bas_ech_rel), Math.Min(haut_zone - h_bas_ech_rel, h_haut_ech_rel - bas_zone));
                 }
                 if (h_bas_ech_rel >= bas_zone && h_bas_ech_rel < haut_zone)
                 {
