@@ -496,7 +496,7 @@ namespace RE2020.Core.Engine
         /// </summary>
         public void Calcul_Besoins_ECS()
         {
-            int htsmd = Cadenceur.T_Simul.Valeur;
+            int htsmd = Cadenceur.Htsmd.Valeur;
             m_theta_cw = Climat.Teau.Valeur;
             if (Evacuation_eg != null && Evacuation_eg.Echangeur != null)
             {
