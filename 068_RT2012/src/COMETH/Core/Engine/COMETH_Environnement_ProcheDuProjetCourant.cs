@@ -417,8 +417,8 @@ public class COMETH_Environnement_ProcheDuProjetCourant : IObjetBase, ICadenceur
 
     private void Calcul_Hs_Corrige_Baie(int aIdOri)
     {
-        double Hs = mClimat.Hs.Valeur;
-        double cos_Ac = Math.Cos(mClimat.As.Valeur - m_Alpha[aIdOri]);
+        double Hs = mClimat.Hs.Valeur * m_Pi_sur_180;
+        double cos_Ac = Math.Cos((mClimat.As.Valeur - m_Alpha[aIdOri]) * m_Pi_sur_180);
         double Val_Aux = 0;
 
         if (cos_Ac != 0)
