@@ -231,7 +231,7 @@ namespace RE2020.Core.Engine
         {
             foreach (Zone_Connect zone in Data.ZonesConnect)
             {
-                if ((ScVeille== RT_Oui_Non.Oui) && (zone.Mob_Zones[lTsimul]==0))
+                if ((ScVeille== RT_Oui_Non.Oui) && Data.ZonesConnect.All(z => z.Mob_Zones[lTsimul] == 0))
                 {
                     Pesc_h[lTsimul] = Pstandby;
                 }
