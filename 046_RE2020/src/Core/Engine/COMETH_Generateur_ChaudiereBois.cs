@@ -40,8 +40,8 @@ namespace RE2020.Core.Engine
             // Copies the wood fuel type into the output data so that the results carry it.
             m_Data_Sortie_Generateur.TypeCombustibleBois = TypeCombustibleBois;
 
-            // These objects are created once and reused every step. Run_Ch assigns the fuel entry
-            // but adds gk to the Electricite entry, so whatever that entry already holds is kept.
+            // These objects are recreated at each step. Run_Ch assigns the fuel entry
+            // and adds gk to the Electricite entry of the fresh object.
             Q_Cef_Ch = new RT_Consommations_Energies();
             Q_Cef_Ecs = new RT_Consommations_Energies();
         }
@@ -63,6 +63,7 @@ namespace RE2020.Core.Engine
             Post_Calculs_Communs_Tous_Postes(aQreq);
             Calcul_Final_Donnees_Sortie(aQreq);
 
+            Q_Cef_Ch = new RT_Consommations_Energies();
             Q_Cef_Ch[Id_En_Gen] = m_Q_cons;
             Q_Cef_Ch[E_Id_En_Gen.Electricite] += gk;
             // Output slot of the current simulation step. The totals use +=, so several calls
@@ -84,6 +85,7 @@ namespace RE2020.Core.Engine
             Post_Calculs_Communs_Tous_Postes(aQreq);
             Calcul_Final_Donnees_Sortie(aQreq);
 
+            Q_Cef_Ecs = new RT_Consommations_Energies();
             Q_Cef_Ecs[Id_En_Gen] = m_Q_cons;
             Q_Cef_Ecs[E_Id_En_Gen.Electricite] += gk;
             int i = Cadenceur.T_Simul.Valeur;
@@ -141,7 +143,7 @@ namespace RE2020.Core.Engine
             else if  (m_Pint <= Rat_char)
             {
                 // rendement effectif
-                m_ETAeff_pc = m_Rpint - (aRat_puiDispo * m_Pint - m_Qfouact) * ((m_Rpint - m_Rpn) / ( aRat_puiDispo * m_Rpint - m_Pmax));
+                m_ETAeff_pc = m_Rpint - (aRat_puiDispo * m_Pint - m_Qfouact) * ((m_Rpint - m_Rpn) / ( aRat_puiDispo * m_Pint - m_Pmax));
             }
             // calcul des pertes totales
             m_Qpx = (100.0 - m_ETAeff_pc / m_PCSI) * m_Qfouact * m_PCSI / m_ETAeff_pc;
