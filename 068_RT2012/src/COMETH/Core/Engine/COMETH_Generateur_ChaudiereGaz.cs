@@ -61,6 +61,7 @@ namespace COMETH
             Post_Calculs_Communs_Tous_Postes(aQreq);
             Calcul_Final_Donnees_Sortie(aQreq);
 
+            Q_Cef_Ch = new RT_Consommations_Energies();
             Q_Cef_Ch[Id_En_Gen] = m_Q_cons;
             Q_Cef_Ch[RT_Types_Energies.Electricite] += m_Waux_Pro;
             int i = Cadenceur.T_Simul.Valeur;
@@ -80,6 +81,7 @@ namespace COMETH
             Post_Calculs_Communs_Tous_Postes(aQreq);
             Calcul_Final_Donnees_Sortie(aQreq);
 
+            Q_Cef_Ecs = new RT_Consommations_Energies();
             Q_Cef_Ecs[Id_En_Gen] = m_Q_cons;
             Q_Cef_Ecs[RT_Types_Energies.Electricite] += m_Waux_Pro;
             int i = Cadenceur.T_Simul.Valeur;
@@ -157,7 +159,7 @@ namespace COMETH
             else if  (m_Pint <= Rat_char)
             {
                 // rendement effectif
-                m_ETAeff_pc = m_Rpint_theta - (aRat_puiDispo * m_Pint - m_Qfouact) * ((m_Rpint_theta - m_Rpn_theta) / ( aRat_puiDispo * m_Rpint - m_Pmax));
+                m_ETAeff_pc = m_Rpint_theta - (aRat_puiDispo * m_Pint - m_Qfouact) * ((m_Rpint_theta - m_Rpn_theta) / ( aRat_puiDispo * m_Pint - m_Pmax));
                 // calcul des pertes totales
                 m_Qpx = (100.0 - m_ETAeff_pc / m_PCSI) * m_Qfouact * m_PCSI / m_ETAeff_pc;
             }
