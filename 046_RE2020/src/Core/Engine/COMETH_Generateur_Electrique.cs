@@ -36,6 +36,7 @@ namespace RE2020.Core.Engine
         public double Run_Ch(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {
             this.Run(aQreq);
+            this.Q_Cef_Ch = new RT_Consommations_Energies();
             this.Q_Cef_Ch[E_Id_En_Gen.Electricite] += this.m_Q_fou;
             int Pos_Heure = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[Pos_Heure].Add(E_Fonction_Generateur.Chauffage, Q_Cef_Ch);
@@ -48,6 +49,7 @@ namespace RE2020.Core.Engine
         public double Run_Ecs(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {
             this.Run(aQreq);
+            this.Q_Cef_Ecs = new RT_Consommations_Energies();
             this.Q_Cef_Ecs[E_Id_En_Gen.Electricite] += this.m_Q_fou;
             int Pos_Heure = Cadenceur.T_Simul.Valeur;
             m_Data_Sortie_Generateur.O_Q_Cef[Pos_Heure].Add(E_Fonction_Generateur.ECS, Q_Cef_Ecs);
