@@ -664,6 +664,8 @@ namespace COMETH
                 //WC 208  && WC 207
                 m_Pfou1 = aRat_puiDispo * m_Val_Mat[0, m_Ipfou1];
                 m_Pfou2 = aRat_puiDispo * m_Val_Mat[0, m_Ipfou2];
+
+                m_Id_a_fonctionne = E_Mode_Fonctionnement_Matrice.Chauffage;
             }
             // Position of Qfouact between the two load points, 0 at Pfou1 and 1 at Pfou2. Example:
             // Pfou1 4000, Pfou2 4500 and Qfouact 4300 give 0.6. In the stopped branch it is
@@ -683,7 +685,7 @@ namespace COMETH
             // the previous call's state.
             if (m_Idraccord_Gnr == 0)           // gen pric rec liaisons amont
             {
-                if (m_Id_a_fonctionne == E_Mode_Fonctionnement_Matrice.Chauffage     // utilisé pour que le cgc reste opérationnel
+                if (m_Id_a_fonctionne_h_1 == E_Mode_Fonctionnement_Matrice.Chauffage     // utilisé pour que le cgc reste opérationnel
                     || aRat_puiDispo < 1)                                              // utilisé pour ne pas perdre l'énergie thermo recouvrée en pénalité de rendement partiel à l'arrêt
                 {
                     m_Phi_threcact = aRat_puiDispo * Math.Max(m_Val_Mat[4, 3], m_Qp0_prev);
@@ -897,7 +899,7 @@ namespace COMETH
 
             aRat_puiDispo = (1 - m_Rat_Fonct_ECS) * m_IdEcs_Seul;
 
-            m_Eta_eff = m_Val_Mat[1, 2];
+            m_Eta_eff = m_Val_Mat[2, 2];
 
             m_Qconsact = m_Rat_Fonct_ECS * m_Val_Mat[1, 2] + aRat_puiDispo * m_Val_Mat[1, 3];
             m_Phi_threcact = m_Rat_Fonct_ECS * m_Val_Mat[4, 2] + aRat_puiDispo * m_Val_Mat[4, 3];
@@ -1050,6 +1052,10 @@ namespace COMETH
         {
             Init_Variables();
             Pre_Calculs_Communs_Tous_Postes(aQreq, aTheta_aval, aRat_puiDispo);
+            if (m_Id_a_fonctionne != E_Mode_Fonctionnement_Matrice.Arret)
+            {
+                m_Id_a_fonctionne = E_Mode_Fonctionnement_Matrice.Refroidissement;
+            }
             Calcul_Differencies_Par_Poste_Refroidissement();
 
             // Cooling reject is the sum of consumption and delivery, with no Math.Min clamp as in
@@ -1101,6 +1107,10 @@ namespace COMETH
 
             // RE2020 c1-puithecgaz : Calcul Différentiels par poste
 
+            if (m_Id_a_fonctionne != E_Mode_Fonctionnement_Matrice.Arret)
+            {
+                m_Id_a_fonctionne = E_Mode_Fonctionnement_Matrice.ECS;
+            }
             Calcul_Differencies_Par_Poste_ECS(); //=====================================
 
             // RE2020 c1-puithecgaz : Phi_Rejet
