@@ -81,7 +81,9 @@ namespace COMETH
             // Uses the rated m_Rpn, not the corrected value. With Rpn 81, PCSI 0.9, Fmaj 1 and
             // 9000 W, the loss is 1000 W, and the efficiency is 9000/10000 × 90 = 81.
             m_Qpx = m_Fmaj * (100 - m_Rpn / m_PCSI) * m_Qfouact * m_PCSI / m_Rpn;
-            m_ETAeff_pc = m_Qreqact / (m_Qreqact + m_Qpx) * m_PCSI * 100;
+            m_ETAeff_pc = m_Qfouact > 0
+                ? m_Qfouact / (m_Qfouact + m_Qpx) * m_PCSI * 100
+                : m_Rpn * m_PCSI * 100 / (m_Rpn + m_Fmaj * (100 * m_PCSI - m_Rpn));
         }
 
         protected override void RendementEnCharge_Chauffage()

@@ -83,9 +83,11 @@ namespace COMETH
         protected override void PertesEtRendementReel_Chauffage(double aRat_puiDispo)
         {
             m_Qpx = m_Fmaj * (100 - m_Rpn / m_PCSI) * m_Qfouact * m_PCSI / m_Rpn;
-            // Efficiency uses required energy: 9000 W required with 1000 W loss at PCSI 0.9 gives
+            // Efficiency uses delivered energy: 9000 W delivered with 1000 W loss at PCSI 0.9 gives
             // 81.
-            m_ETAeff_pc = m_Qreqact / (m_Qreqact + m_Qpx) * 100 * m_PCSI;
+            m_ETAeff_pc = m_Qfouact > 0
+                ? m_Qfouact / (m_Qfouact + m_Qpx) * 100 * m_PCSI
+                : m_Rpn * m_PCSI * 100 / (m_Rpn + m_Fmaj * (100 * m_PCSI - m_Rpn));
         }
 
         protected override void RendementEnCharge_ECS()
