@@ -192,6 +192,8 @@ namespace RE2020.Core.Engine
             m_R_th_nom = aGenerateur_Pile_Combustible.R_th_nom;
             m_R_elec_nom = aGenerateur_Pile_Combustible.R_elec_nom;
             m_Phi_th_stab_30 = aGenerateur_Pile_Combustible.Phi_th_stab_30;
+            m_Pwaux_nom = aGenerateur_Pile_Combustible.Pwaux_nom;
+            m_Pwaux_0 = aGenerateur_Pile_Combustible.Pwaux_0;
             m_Id_Pos_Gen = aGenerateur_Pile_Combustible.Id_Pos_Gen;
             m_p_Qpg = aGenerateur_Pile_Combustible.p_Qpg;
             Id_Saisonnier_ECS = aGenerateur_Pile_Combustible.Id_Saisonnier_ECS;       
