@@ -176,9 +176,12 @@ namespace RE2020.Core.Engine
             m_Rat_Fonct_ECS = m_Poste_Utilise_En_Dernier.R_fonctecs;
             m_Phi_Rejet = m_Poste_Utilise_En_Dernier.Phi_Rejet;
             var aPhase = Cadenceur.T_Simul.Valeur;
-            m_Data_Sortie_Generateur.O_Q_fou_Ecs[aPhase] = m_Q_fou;
-            m_Data_Sortie_Generateur.O_Taux_Charge_Ecs[aPhase] = m_Taux_Charge;
-            m_Data_Sortie_Generateur.O_Q_Cef[aPhase].Add(E_Fonction_Generateur.ECS, Q_Cef_Ecs);
+            if (ReferenceEquals(m_Poste_Utilise_En_Dernier, m_Generateur_Thermo_Ecs))
+            {
+                m_Data_Sortie_Generateur.O_Q_fou_Ecs[aPhase] = m_Q_fou;
+                m_Data_Sortie_Generateur.O_Taux_Charge_Ecs[aPhase] = m_Taux_Charge;
+                m_Data_Sortie_Generateur.O_Q_Cef[aPhase].Add(E_Fonction_Generateur.ECS, Q_Cef_Ecs);
+            }
         }
 
         /// <summary>
