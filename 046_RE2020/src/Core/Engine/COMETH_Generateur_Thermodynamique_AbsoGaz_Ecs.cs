@@ -145,7 +145,7 @@ namespace RE2020.Core.Engine
                 // Example: Qreqact 4, ratio 1 and Pfou_pc 8 give Pfou_LR 4, a load ratio of 0.5
                 // and gas power 4 / GUE_pc.
                 m_Pfou_LR = Math.Min(Qreqact, aRat_puiDispo * m_Pfou_pc);
-                m_LR = (m_Pfou_LR / (aRat_puiDispo * m_Pfou_pc));
+                m_LR = (m_Pfou_pc == 0) ? 0 : (m_Pfou_LR / (aRat_puiDispo * m_Pfou_pc));
                 m_Pgaz_LR = m_Pfou_LR / m_GUE_pc;
                 m_Pgazma = 0;
 

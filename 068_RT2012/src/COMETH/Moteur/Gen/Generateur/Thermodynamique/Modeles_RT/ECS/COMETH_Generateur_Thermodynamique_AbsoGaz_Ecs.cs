@@ -122,9 +122,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Ecs {
                 // Output is capped by the current demand and by full-load power reduced by the
                 // availability ratio.
                 m_Pfou_LR = Math.Min(Qreqact, aRat_puiDispo * m_Pfou_pc);//le comfort ne fonctionne que si le gaz est juste assez dimensionné, on ne repond plus plus aux qreqaval (à l'aspi) car la puissance fournie au lr est alors le besoin
-                // If full-load output is zero this divides by zero; the guard below protects only
-                // the load rate and Pmax, not LR.
-                m_LR = m_Pfou_LR / (aRat_puiDispo * m_Pfou_pc);
+                m_LR = (m_Pfou_pc == 0) ? 0 : (m_Pfou_LR / (aRat_puiDispo * m_Pfou_pc));
                 m_Pgaz_LR = m_Pfou_LR / m_GUE_pc;
                 m_Pgazma = 0;
                 // Standby auxiliaries count only through the IdEcs_Seul factor at the share (1-LR)
