@@ -100,8 +100,8 @@ namespace RE2020.Core.Engine
 
         protected override void Calcul_Rejet()
         {
-            // Heat rejected is the gas consumed minus the cold delivered, scaled by Rdim.
-            m_Phi_Rejet = (m_Pgaz_Cons_LR - m_Pfou_LR) * Data.Rdim;
+            // Heat rejected is the gas consumed plus the cold delivered, scaled by Rdim.
+            m_Phi_Rejet = (m_Pgaz_Cons_LR + m_Pfou_LR) * Data.Rdim;
         }
         /// <summary>
         /// This is a cooling-only machine, so its share of hot-water running is always zero.

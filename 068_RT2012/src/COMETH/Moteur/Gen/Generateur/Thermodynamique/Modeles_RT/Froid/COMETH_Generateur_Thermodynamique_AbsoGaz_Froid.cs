@@ -100,9 +100,9 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Froid {
         }
 
         protected override void Calcul_Rejet() {
-            // Rejected heat is gas consumed minus cold produced, scaled by Rdim; for example 10 kW
-            // of gas and 12 kW of cold with Rdim 2 gives -4.
-            m_Phi_Rejet = (m_Pgaz_Cons_LR - m_Pfou_LR) * Data.Rdim;
+            // Rejected heat is gas consumed plus cold produced, scaled by Rdim; for example 10 kW
+            // of gas and 12 kW of cold with Rdim 2 gives 44.
+            m_Phi_Rejet = (m_Pgaz_Cons_LR + m_Pfou_LR) * Data.Rdim;
         }
         internal override void Calcul_Rat_Fonct_ECS() { m_Rat_Fonct_ECS = 0; }
     }
