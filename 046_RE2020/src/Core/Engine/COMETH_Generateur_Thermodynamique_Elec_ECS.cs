@@ -65,7 +65,7 @@ namespace RE2020.Core.Engine
             //Initialisation des variables locales
             Init_Variables();
             //Calcul des variables différencié suivant le type de pompe à chaleur
-            Calcul_Differencie(aQreq, aTheta_aval, 1);
+            Calcul_Differencie(aQreq, aTheta_aval, aRat_puiDispo);
 
             //Calcul des données de suorties communes
             Calcul_Final_Donnees_Sortie(aQreq);
@@ -177,7 +177,7 @@ namespace RE2020.Core.Engine
         {
             // Pmax is set to the full-load output here, and the ratio divides Q_fou by it.
             m_Pmax = m_Pfou_pc;
-            m_Rat_Fonct_ECS = m_Q_fou / m_Pmax;
+            m_Rat_Fonct_ECS = m_Pmax != 0 ? m_Q_fou / m_Pmax : 0;
         }
     }
 }

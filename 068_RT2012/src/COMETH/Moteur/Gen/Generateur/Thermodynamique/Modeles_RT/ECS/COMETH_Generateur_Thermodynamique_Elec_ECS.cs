@@ -53,8 +53,7 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.ECS {
 
             Init_Variables();
 
-            // Availability is forced to 1.0 here, so aRat_puiDispo has no effect on this model.
-            Calcul_Differencie(aQreq, aTheta_aval, 1.0);
+            Calcul_Differencie(aQreq, aTheta_aval, aRat_puiDispo);
 
             //test d'erreur une fois le run de l'algo passé
             Calcul_Final_Donnees_Sortie(aQreq);
