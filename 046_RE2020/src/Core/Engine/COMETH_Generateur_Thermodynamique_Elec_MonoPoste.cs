@@ -576,7 +576,7 @@ namespace RE2020.Core.Engine
         {
             // With no demand or no output, only auxiliary power is drawn.
             m_Paux = aRat_puiDispo * m_Waux_0; ///318
-            m_Pabs_LR = aRat_puiDispo * m_Paux; ///319
+            m_Pabs_LR = m_Paux; ///319
         }
 
         #endregion

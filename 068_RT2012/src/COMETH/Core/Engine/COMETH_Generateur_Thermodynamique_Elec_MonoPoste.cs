@@ -586,7 +586,7 @@ namespace COMETH
         {
             // With no demand or no output, only auxiliary power is drawn.
             m_Paux = aRat_puiDispo * m_Waux_0; ///318
-            m_Pabs_LR = aRat_puiDispo * m_Paux; ///319
+            m_Pabs_LR = m_Paux; ///319
         }
 
         #endregion
