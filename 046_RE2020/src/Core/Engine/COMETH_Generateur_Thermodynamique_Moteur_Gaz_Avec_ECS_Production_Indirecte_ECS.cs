@@ -232,7 +232,7 @@ namespace RE2020.Core.Engine
         {
             m_LIM_ecs = Limitation_Ech(aTaval);
             Qecs_dispo = Qecs_dispo * m_LIM_ecs;
-            Q_fou = Qecs_dispo;
+            Q_fou = Math.Min(aQreq, Qecs_dispo);
             Wpompe_ecs = Consommation_Pompe_ECS(Q_fou);
             // Clearing here makes a second call in the same hour deliver nothing unless recovery
             // is computed again.
