@@ -249,9 +249,9 @@ internal class COMETH_Generateur_Thermodynamique_Moteur_Gaz_Avec_ECS_Reversible 
 
 		m_Poste_Utilise_En_Dernier = m_Generateur_Thermo_Refroidissement;
 
-		// Recovery during cooling follows the same ordering rule as in Run_Ch, through the cooling
-		// post's Production_Indirecte_ECS.
-		m_Generateur_Thermo_Refroidissement.Production_Indirecte_ECS.Calcul_RecupECS_Fr(m_Generateur_Thermo_Refroidissement.Q_cons, m_Generateur_Thermo_Refroidissement.Theta_amont, aTheta_aval);
+		// Recovery during cooling follows the same ordering rule as in Run_Ch, through the heating
+		// post's Production_Indirecte_ECS, which is the one that serves hot water.
+		m_Generateur_Thermo_Chauffage.Production_Indirecte_ECS.Calcul_RecupECS_Fr(m_Generateur_Thermo_Refroidissement.Q_cons, m_Generateur_Thermo_Refroidissement.Theta_amont, aTheta_aval);
 
 		Calcul_Final_Donnees_Sortie (aQreq);
 
