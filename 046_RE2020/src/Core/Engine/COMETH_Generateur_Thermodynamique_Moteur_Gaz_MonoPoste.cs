@@ -390,7 +390,7 @@ namespace RE2020.Core.Engine
             m_Q_fou = Data.Rdim * m_Pfou_LR;
             m_Q_rest = Data.Rdim * (Qreqact - m_Pfou_LR);
             m_Q_cons = Data.Rdim * m_Pgaz_Cons_LR;
-            m_Eta_eff = m_Q_fou / m_Q_cons;
+            m_Eta_eff = (m_Q_cons == 0) ? 0 : m_Q_fou / m_Q_cons;
             m_Pmax = m_Pfou_pc;
             // Rejected heat is taken as gas input plus heat delivered, scaled by Rdim.
             m_Phi_Rejet = (m_Pgaz_Cons_LR + m_Pfou_LR) * Data.Rdim;
