@@ -401,7 +401,7 @@ namespace RE2020.Core.Engine
                             // Each generator's share is its ratio divided by the group's ratio
                             // total. The shares therefore always add up to the group request.
                             // Example: ratios 0.6 and 0.4 with a request of 100 give 60 and 40.
-                            double ptch = gen.Rat_Pngen_gr / m_Rat_Tot_Pngen_Ch_Tot[Index] * m_Q_req_BE_Ch[Index];
+                            double ptch = (gen.Data.Rdim * gen.Pn_Gen_Ch / m_Pngen_tot_ch_gr[Index]) / m_Rat_Tot_Pngen_Ch_Tot[Index] * m_Q_req_BE_Ch[Index];
 
                             gen.Run_Ch(ptch, m_Theta_Aval_Ch, 1);
 
@@ -425,6 +425,11 @@ namespace RE2020.Core.Engine
         /// </summary>
         void Gestion_PAC_Boucle_Eau_Refroidissement()
         {
+            foreach (COMETH_Generateur_Sur_Boucle_Eau gen in m_Generateur_Thermodynamique_BE_Collection)
+            {
+                m_generateurs_en_froid.Remove(gen);
+            }
+
             foreach (int Index in m_List_Gr_Fr)
             {
                 double Qsys_BE_1_Gen = m_Q_req_fr[Index];
