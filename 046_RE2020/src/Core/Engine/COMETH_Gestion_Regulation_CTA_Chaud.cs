@@ -135,7 +135,7 @@ namespace RE2020.Core.Engine
 				{
 					this.m_Theta_Depart_2nd = this.m_Theta_Dep_Dim;
 				}
-				if (base.Climat.Theta_ext.Valeur > base.Climat.Temp_Base.Valeur && base.Climat.Theta_ext.Valeur < 15.0)
+				if (base.Climat.Theta_ext.Valeur > base.Climat.Temp_Base.Valeur && base.Climat.Theta_ext.Valeur < this.m_Theta_Ext_Reg_Sup)
 				{
 					// Linear law between design and minimum supply temperature. With Temp_Base -7,
 					// Reg_Sup 15, Dep_Dim 70, Min 30 and 4°C outside: 70 - 40*11/22 = 50, then
