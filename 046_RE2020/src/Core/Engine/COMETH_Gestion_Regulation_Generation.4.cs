@@ -71,7 +71,7 @@ namespace RE2020.Core.Engine
 				if (m_Moteur_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Refroidissement || m_Moteur_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement
 				   || m_Moteur_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
 				{
-					this.m_Pngen_Tot_Fr += ((IMoteur_Service_Refroidissement)m_Moteur_Generateur).Pn_Gen_Fr;
+					this.m_Pngen_Tot_Fr += ((IMoteur_Service_Refroidissement)m_Moteur_Generateur).Pn_Gen_Fr * m_Moteur_Generateur.Data.Rdim;
 					this.m_Rat_Pngen_Fr.Add(i, 0.0);
 
 					this.m_List_Pos_Gen_Fr.Add(i);
@@ -80,7 +80,7 @@ namespace RE2020.Core.Engine
 				if (m_Moteur_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS || m_Moteur_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS
 								 || m_Moteur_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
 				{
-					this.m_Pngen_Tot_Ecs += ((IMoteur_Service_ECS)m_Moteur_Generateur).Pn_Gen_Ecs;
+					this.m_Pngen_Tot_Ecs += ((IMoteur_Service_ECS)m_Moteur_Generateur).Pn_Gen_Ecs * m_Moteur_Generateur.Data.Rdim;
 					this.m_Rat_Pngen_Ecs.Add(i, 0.0);
 
 					this.m_List_Pos_Gen_Ecs.Add(i);

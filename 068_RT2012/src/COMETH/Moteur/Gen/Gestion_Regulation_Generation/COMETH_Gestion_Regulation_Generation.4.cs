@@ -126,14 +126,14 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                 }
                 if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Refroidissement || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                 {
-                    m_Pngen_Tot_Fr += ((IMoteur_Service_Refroidissement)Gen).Pn_Gen_Fr;
+                    m_Pngen_Tot_Fr += ((IMoteur_Service_Refroidissement)Gen).Pn_Gen_Fr * Gen.Data.Rdim;
                     m_Rat_Pngen_Fr.Add(Cpt, 0);
                     m_List_Pos_Gen_Fr.Add(Cpt);
 
                 }
                 if (Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.ECS || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                 {
-                    m_Pngen_Tot_Ecs += ((IMoteur_Service_ECS)Gen).Pn_Gen_Ecs;
+                    m_Pngen_Tot_Ecs += ((IMoteur_Service_ECS)Gen).Pn_Gen_Ecs * Gen.Data.Rdim;
                     m_Rat_Pngen_Ecs.Add(Cpt, 0);
                     m_List_Pos_Gen_Ecs.Add(Cpt);
                 }
