@@ -178,9 +178,8 @@ namespace RE2020.Core.Engine
 
             if (m_Type_Priorite == E_Type_Priorite.Generateurs_Alternes)
             {
-                if (m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.Chauffage
-                    || m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.ECS
-                    || m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.Refroidissement)
+                if (m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS
+                    && m_Generateur_Collection[m_Generateur_Collection.Count - 1].Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                 {
                     Tri_Generateur_Ch_Fr_Ecs(); // Classement des générateurs par fonctionnement
                     Tri_Generateurs_Selon_Puissances_Nominales();  // Classement puissance nominale
