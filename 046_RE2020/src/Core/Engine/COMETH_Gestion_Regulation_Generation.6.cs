@@ -91,6 +91,7 @@ namespace RE2020.Core.Engine
                 {
                     IMoteur_Generateur gen = m_Generateur_Collection[Pos];
                     Q_req_part = 0.0;
+                    Q_rep_part = 0.0;
 
                     if (!(m_generateurs_en_froid.Contains(gen)) || gen is COMETH_Generateur_Thermodynamique_Elec_Ambiance)
                         if (gen is IMoteur_Service_ECS)
@@ -366,6 +367,7 @@ namespace RE2020.Core.Engine
                             (gen as IMoteur_Service_Refroidissement).Id_Refroidi = 1;
                         }
 
+                        nb_gnr = 1;
                         if (m_Nb_Assemblage_Generateurs_Base_Appoint.ContainsKey(gen))
                         {
                             nb_gnr = m_Nb_Assemblage_Generateurs_Base_Appoint[gen];
@@ -435,6 +437,7 @@ namespace RE2020.Core.Engine
                                 // Tank assemblies run even when no heating time is left.
                                 if (RatDepCh > 0 || gen is COMETH_Assemblage_Ballon)
                                 {
+                                    nb_gnr = 1;
                                     if (m_Nb_Assemblage_Generateurs_Base_Appoint.ContainsKey(gen))
                                     {
                                         nb_gnr = m_Nb_Assemblage_Generateurs_Base_Appoint[gen];
@@ -464,7 +467,7 @@ namespace RE2020.Core.Engine
                                 PAC_pob.Run_Ch(Q_req_part, m_Theta_Aval_Ch, ratio);
                                 m_Phi_Vc_Tot += gen.Phi_vc;
                                 m_Qprelec_Tot += gen.Qprelec;
-                                PAC_pob.Phi_Rejet += PAC_pob.Generateur_Thermo_Refroidissement.Q_fou;
+                                PAC_pob.Phi_Rejet -= PAC_pob.Generateur_Thermo_Refroidissement.Q_fou;
 
                                 Q_rep_part = gen.Qrest;
                                 Q_req_part = Q_rep_part;
@@ -582,6 +585,7 @@ namespace RE2020.Core.Engine
 
                     if (m_Nb_Basculements_Generateurs[gen] > 0)
                     {
+                        nb_gnr = 1;
                         if (m_Nb_Assemblage_Generateurs_Base_Appoint.ContainsKey(gen))
                         {
                             nb_gnr = m_Nb_Assemblage_Generateurs_Base_Appoint[gen];
@@ -752,6 +756,7 @@ namespace RE2020.Core.Engine
 
                     if (m_Nb_Basculements_Generateurs[gen] > 0)
                     {
+                        nb_gnr = 1;
                         if (m_Nb_Assemblage_Generateurs_Base_Appoint.ContainsKey(gen))
                         {
                             nb_gnr = m_Nb_Assemblage_Generateurs_Base_Appoint[gen];
@@ -770,7 +775,7 @@ namespace RE2020.Core.Engine
                         if (RatDepCh > 0 && (gen as IMoteur_Service_ECS).IdEcs_Seul == 0)
                         {
                             (gen as IMoteur_Service_Chauffage).Run_Ch(Q_req_part_ch / nb_gnr, m_Theta_Aval_Ch, RatDepCh);
-                            Q_rep_part_ch = gen.Qrest;
+                            Q_rep_part_ch = gen.Qrest * nb_gnr;
                             Q_req_part_ch = Q_rep_part_ch;
 
 
@@ -822,6 +827,7 @@ namespace RE2020.Core.Engine
 
                     if (m_Nb_Basculements_Generateurs[gen] > 0)
                     {
+                    nb_gnr = 1;
                     if (m_Nb_Assemblage_Generateurs_Base_Appoint.ContainsKey(gen))
                     {
                         nb_gnr = m_Nb_Assemblage_Generateurs_Base_Appoint[gen];
@@ -857,7 +863,7 @@ namespace RE2020.Core.Engine
                         if (RatDepFr > 0 && (gen as IMoteur_Service_ECS).IdEcs_Seul == 0)
                         {
                             (gen as IMoteur_Service_Refroidissement).Run_Fr(Q_req_part_fr / nb_gnr, m_Theta_Aval_Fr, RatDepFr);
-                            Q_rep_part_fr = gen.Qrest;
+                            Q_rep_part_fr = gen.Qrest * nb_gnr;
                             Q_req_part_fr = Q_rep_part_fr;
 
                             (gen as IMoteur_Service_Refroidissement).Q_Cef_Fr.Multiply(nb_gnr);

@@ -113,6 +113,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     {
                         IMoteur_Generateur generateur = this.m_Generateur_Collection[i];
                         Q_req = 0;
+                        Q_rep_transitoire = 0;
                         if (!m_generateurs_en_froid.Contains(generateur )|| generateur is COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance) 
                         {
                             if (generateur is IMoteur_Service_ECS)
@@ -144,10 +145,9 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         else
                         {
                             COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance reversible =( generateur as COMETH.COMETH_Generateur_Thermodynamique_Elec_Ambiance);
-                                 // The same switching test as in the cascade. Here the rejected
-                                 // heat is reduced by the cooling supply rather than increased,
-                                 // and when the rejected heat covers the demand this generator's
-                                 // residual is counted as zero.
+                                 // The same switching test as in the cascade. The rejected heat is
+                                 // reduced by the cooling supply, and when the rejected heat covers
+                                 // the demand this generator's residual is counted as zero.
                                  if (Q_req> reversible.Phi_Rejet_Exp_Ch || (Q_req==0 && reversible.Phi_Rejet_Exp_Ch==0))
                                  {
                                     this.m_Q_Cef_Gen.Clear(E_Fonction_Generateur.Refroidissement);
@@ -470,7 +470,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                             this.m_Q_Cef_Gen.Add(E_Fonction_Generateur.Chauffage, (generateur as IMoteur_Service_Chauffage).Q_Cef_Ch);
                             this.m_Phi_Vc_Tot += generateur.Phi_vc;
                             this.m_Qprelec_Tot += generateur.Qprelec;
-                            reversible.Phi_Rejet += reversible.Generateur_Thermo_Refroidissement.Q_fou;
+                            reversible.Phi_Rejet -= reversible.Generateur_Thermo_Refroidissement.Q_fou;
                             Q_rep_transitoire = generateur.Qrest;
                             // Gestion du résiduel pour le prochain générateur de la liste triée
                             Q_rep = Q_rep_transitoire;

@@ -101,10 +101,9 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 				}
 				if (m_Nb_Basculements_Generateurs[generateur] > 0)
 				{
+					nb_Assemblage = 1.0;
 					if (m_Nb_Assemblage_Generateurs_Base_Appoint.ContainsKey(generateur))
 					{
-						// nb_Assemblage is never reset inside the loop, so a generator with no
-						// entry reuses the count of the last one that had one.
 						nb_Assemblage = m_Nb_Assemblage_Generateurs_Base_Appoint[generateur];
 					}
 					ratio_Ecs = 1.0;
@@ -138,7 +137,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 					if (ratio_Fr > 0.0 && (generateur as IMoteur_Service_ECS).IdEcs_Seul == 0)
 					{
 						(generateur as IMoteur_Service_Refroidissement).Run_Fr(qReq_Fr / nb_Assemblage, m_Theta_Aval_Fr, ratio_Fr);
-						qRep_Fr = generateur.Qrest;
+						qRep_Fr = generateur.Qrest * nb_Assemblage;
 						qReq_Fr = qRep_Fr;
 						(generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr.Multiply(nb_Assemblage);
 						m_Q_Cef_Gen.Add(E_Fonction_Generateur.Refroidissement, (generateur as IMoteur_Service_Refroidissement).Q_Cef_Fr);
