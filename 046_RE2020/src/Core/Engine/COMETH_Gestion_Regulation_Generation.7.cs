@@ -35,6 +35,7 @@ namespace RE2020.Core.Engine
                 {
                     if (m_t5_JALVAVIK_Geopacsystem_Collection.Count > 0)// On baisse le niveau de conso Ecs de Jalvavik afin de ne pas les comptabiliser en double
                     {
+                        bool rattache_Jalvavik = false;
                         foreach (IMoteur_Generateur jalvavik in m_t5_JALVAVIK_Geopacsystem_Collection)
                         {
                             // Each jalvavik's hot-water consumption enters the total only once per
@@ -43,19 +44,20 @@ namespace RE2020.Core.Engine
                             // is not counted twice.
                             if (generateur.Id_Parent_Production_Stockage == jalvavik.Data.Index)
                             {
+                                rattache_Jalvavik = true;
                                 if (jalvavik is IMoteur_Jalvavik && (((IMoteur_Jalvavik)jalvavik).drapeau_Q_cef_ECS == 0))
                                 {
                                     m_Q_Cef_Gen.Add(E_Fonction_Generateur.ECS, (jalvavik as IMoteur_Service_ECS).Q_Cef_Ecs);
                                     ((IMoteur_Jalvavik)jalvavik).drapeau_Q_cef_ECS = 1;
                                 }
                             }
-                            else
-                            {
-                                (generateur as IMoteur_Service_ECS).Q_Cef_Ecs.Multiply(naux);
-                                // For each jalvavik this generator does not belong to, its
-                                // Q_Cef_Ecs is multiplied by naux and added again.
-                                m_Q_Cef_Gen.Add(E_Fonction_Generateur.ECS, (generateur as IMoteur_Service_ECS).Q_Cef_Ecs);
-                            }
+                        }
+                        if (!rattache_Jalvavik)
+                        {
+                            (generateur as IMoteur_Service_ECS).Q_Cef_Ecs.Multiply(naux);
+                            // A generator attached to no jalvavik has its Q_Cef_Ecs
+                            // multiplied by naux and added once.
+                            m_Q_Cef_Gen.Add(E_Fonction_Generateur.ECS, (generateur as IMoteur_Service_ECS).Q_Cef_Ecs);
                         }
                     }
                     else
