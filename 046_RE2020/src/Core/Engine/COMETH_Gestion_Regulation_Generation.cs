@@ -92,18 +92,18 @@ namespace RE2020.Core.Engine
                         }
                         else if (IGen.Data.GetType().Name == "T5_SelberaX_Data")
                         {
-                            if (Idpriorite_BSPP < ((IData_Service_Chauffage)IGen.Data).Idpriorite_Ch)
+                            if (IGen.Data is IData_Service_Chauffage lData_Ch_SelberaX && Idpriorite_BSPP < lData_Ch_SelberaX.Idpriorite_Ch)
                             {
-                                Idpriorite_BSPP = ((IData_Service_Chauffage)IGen.Data).Idpriorite_Ch;
-                                Index_BSPP = ((IData_Service_Chauffage)IGen.Data).Index;
+                                Idpriorite_BSPP = lData_Ch_SelberaX.Idpriorite_Ch;
+                                Index_BSPP = lData_Ch_SelberaX.Index;
                             }
                         }
                         else if (IGen is IMoteur_Generateur_Extension)
                         {
-                            if (Idpriorite_BSPP < ((IData_Service_Chauffage)IGen.Data).Idpriorite_Ch)
+                            if (IGen.Data is IData_Service_Chauffage lData_Ch_Extension && Idpriorite_BSPP < lData_Ch_Extension.Idpriorite_Ch)
                             {
-                                Idpriorite_BSPP = ((IData_Service_Chauffage)IGen.Data).Idpriorite_Ch;
-                                Index_BSPP = ((IData_Service_Chauffage)IGen.Data).Index;
+                                Idpriorite_BSPP = lData_Ch_Extension.Idpriorite_Ch;
+                                Index_BSPP = lData_Ch_Extension.Index;
                             }
                         }
                         else
