@@ -533,7 +533,7 @@ namespace RE2020.Core.Engine
 				{
 					m_Theta_Depart_2nd = Theta_Dep_Dim;
 				}
-				if (Climat.Theta_ext.Valeur > Climat.Temp_Base.Valeur && Climat.Theta_ext.Valeur < 15)
+				if (Climat.Theta_ext.Valeur > Climat.Temp_Base.Valeur && Climat.Theta_ext.Valeur < m_Theta_Ext_Reg_Sup)
 				{
 					// Linear slide from Theta_Dep_Dim at base temperature towards the minimum at
 					// Theta_Ext_Reg_Sup. Example: base -7, Reg_Sup 18, Dep_Dim 60, minimum 30 and
