@@ -121,9 +121,9 @@ namespace COMETH
       /// </remarks>
       protected override void Calcul_Temperature_Retour()
       {
-         // With zero Delta_Fonc the return equals the departure, which also keeps a zero Qeff out
-         // of the divisor.
-         if (m_Delta_Fonc == 0)
+         // With no operating share or no effective flow the return equals the departure, which
+         // keeps a zero Qeff out of the divisor.
+         if (m_Delta_Fonc <= 0 || m_Qeff == 0)
             m_Theta_Retour = m_Theta_Depart;
          else
          {
