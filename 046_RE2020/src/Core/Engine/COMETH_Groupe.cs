@@ -871,7 +871,6 @@ namespace RE2020.Core.Engine
                             semo.Ivent = aInd_Vent;
                             m_Ventil_Specifique_Repris_Collection.Add(semo);
                             m_Ventil_Base_Repris_Groupe.Add(semo);
-                            m_Ventil_Base_Repris_Groupe.Add(semo);
 
                         }
                     }

@@ -902,7 +902,6 @@ namespace COMETH
                             semo.Ivent = aInd_Vent;
                             m_Ventil_Specifique_Repris_Collection.Add(semo);
                             m_Ventil_Base_Repris_Groupe.Add(semo);
-                            m_Ventil_Base_Repris_Groupe.Add(semo);
 
                         }
                     }
