@@ -74,7 +74,7 @@ namespace RE2020.Core.Engine
             }
         }
 
-        protected void COMETH_Generateur_OnNewHour(object sender, EventArgs e)
+        protected override void COMETH_Generateur_OnNewHour(object sender, EventArgs e)
         {
             // Clears this hour's requests, supplied heat and the hot-water share. Without this,
             // Run_Ch would blend the temperature with the previous hour's hot-water request.
@@ -220,7 +220,9 @@ namespace RE2020.Core.Engine
                 Q_Cef_Ecs[((COMETH_Data_MicroCogenerationChp)Data).Id_En_Gen] = m_Q_cons;
                 ProdElecEcs = m_Qprelec;
                 Q_Cef_Ecs[E_Id_En_Gen.Electricite] = m_Waux;
-
+                Q_Cef_Ch[((COMETH_Data_MicroCogenerationChp)Data).Id_En_Gen] = 0;
+                Q_Cef_Ch[E_Id_En_Gen.Electricite] = 0;
+                ProdElecCh = 0;
             }
             else
             {
@@ -263,7 +265,7 @@ namespace RE2020.Core.Engine
 
             // Standby loss grows with (inlet − ambient)/30 to the power 1.25. At a 30 K difference
             // PhiStab applies unchanged, and at 60 K it is about 2.38 × PhiStab.
-            PhiThStab = Math.Max(0, ((COMETH_Data_MicroCogenerationChp)Data).PhiStab * Math.Pow((aTheta_aval - Theta_amb) / 30, 1.25));
+            PhiThStab = Math.Max(0, ((COMETH_Data_MicroCogenerationChp)Data).PhiStab * Math.Pow(Math.Max(0, (aTheta_aval - Theta_amb) / 30), 1.25));
         }
 
         public int IdGnr_ecs_saisonnier { get; set; }
