@@ -61,7 +61,7 @@ namespace RE2020.Core.Engine
         {
             get
             {
-                return m_Taux_Ch_Activ_Coge;
+                return m_Taux_activ_coge;
             }
         }
 

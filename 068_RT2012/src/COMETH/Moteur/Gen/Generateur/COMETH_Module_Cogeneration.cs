@@ -51,13 +51,9 @@ namespace COMETH.Moteur.Gen.Generateur
         {
             get { return m_Id_app_inte; }
         }
-        /// <summary>
-        /// Returns m_Taux_Ch_Activ_Coge, not the copied m_Taux_activ_coge, so both properties give
-        /// the same value.
-        /// </summary>
         public double Taux_activ_coge
         {
-            get { return m_Taux_Ch_Activ_Coge; }
+            get { return m_Taux_activ_coge; }
         }
 
         #endregion
