@@ -556,9 +556,15 @@ internal abstract class COMETH_PCAD : COMETH_Objet
 			if (ballon.Distribution_Intergroupe_Chaud_Collection[0].Ges_Reg_Primaire_Chaud.Type_Prim == RT_Type_2nd.Reseau_Distribution_Hydraulique)
 			{
 				ballon.Theta_Aval_Ch = 0.0;
+				double sommeRatios = 0.0;
 				foreach (IMoteur_Distribution_Intergroupe_Chaud distribution in ballon.Distribution_Intergroupe_Chaud_Collection)
 				{
 					ballon.Theta_Aval_Ch += this.m_Rat_Bes_Gen_Ch[distribution.Index] * distribution.Ges_Reg_Primaire_Chaud.Theta_air_aval_eq;
+					sommeRatios += this.m_Rat_Bes_Gen_Ch[distribution.Index];
+				}
+				if (sommeRatios > 0.0)
+				{
+					ballon.Theta_Aval_Ch /= sommeRatios;
 				}
 				this.m_Theta_aval_ch = ballon.Theta_Aval_Ch;
 				continue;
