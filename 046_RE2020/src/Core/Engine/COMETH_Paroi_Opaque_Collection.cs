@@ -41,7 +41,7 @@ namespace RE2020.Core.Engine
             double a = 0;
             foreach (IMoteur_Paroi_Opaque p in this)
             {
-                if (p.Data.Beta >= 60)
+                if (p.Data.Beta > 90)
                     a += p.Data.Ak;
             }
             return a;

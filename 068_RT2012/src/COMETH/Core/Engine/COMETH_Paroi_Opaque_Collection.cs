@@ -48,7 +48,7 @@ namespace COMETH
             double a = 0;
             foreach (IMoteur_Paroi_Opaque p in this)
             {
-                if (p.Data.Beta >= 60)
+                if (p.Data.Beta > 90)
                     a += p.Data.Ak;
             }
             return a;
