@@ -31,13 +31,16 @@ namespace RE2020.Core.Engine
         /// </summary>
         public static COMETH_CadenceurDuProjetCourant get_Cadenceur(int managedThreadId)
         {
-            if (!_map.ContainsKey(managedThreadId))
+            lock (syncRoot)
             {
-                throw new SimulationException("Le cadenceur " + managedThreadId + " n'a pas été initialisé." +
-                                              "Vérifiez l'appel é la méthode COMETH_PoolDeCadenceur.Add_Cadenceur().");
-            }
+                if (!_map.ContainsKey(managedThreadId))
+                {
+                    throw new SimulationException("Le cadenceur " + managedThreadId + " n'a pas été initialisé." +
+                                                  "Vérifiez l'appel é la méthode COMETH_PoolDeCadenceur.Add_Cadenceur().");
+                }
 
-            return _map[managedThreadId];
+                return _map[managedThreadId];
+            }
         }
 
         /// <summary>
