@@ -69,6 +69,7 @@ namespace RE2020.Core.Engine
 			this.Data_Sortie_Projet = aData_Sortie_Projet;
 			double ratioEmetteursChaud = 0.0;
 			double ratioEmetteursFroid = 0.0;
+			HashSet<IMoteur_Distribution_Intergroupe_ECS> primairesEcsClonees = new HashSet<IMoteur_Distribution_Intergroupe_ECS>();
 			// A fresh building collection is made for each transfer, so buildings from an earlier
 			// run are not kept.
 			this.Batiment_Collection = new COMETH_Batiment_Collection();
@@ -655,6 +656,7 @@ namespace RE2020.Core.Engine
 										}
 										foreach (IMoteur_Distribution_Intergroupe_Chaud moteur_Distribution_Intergroupe_Chaud in cometh_Ballon_Decentralise_PCAD.Distribution_Intergroupe_Chaud_Collection)
 										{
+											ratioEmetteursChaud = 0.0;
 											foreach (IMoteur_Distribution_Groupe_Chaud moteur_Distribution_Groupe_Chaud2 in moteur_Distribution_Intergroupe_Chaud.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection)
 											{
 												if (moteur_Distribution_Groupe_Chaud2 is COMETH_Distribution_Groupe_Chaud && ((COMETH_Distribution_Groupe_Chaud)moteur_Distribution_Groupe_Chaud2).Id_Gr == cometh_Groupe.Index)
@@ -693,12 +695,13 @@ namespace RE2020.Core.Engine
 									}
 									// For CESCAI set-ups, every decentralised secondary ECS
 									// distribution is cloned into the centralised tank's
-									// intergroup distributions. The clones have zero secondary
-									// lengths, while the decentralised originals keep theirs.
+									// intergroup distributions, once per primary. The clones have zero
+									// secondary lengths, while the decentralised originals keep theirs.
 									if (cometh_PCAD2.Type_PCAD == E_Type_PCAD.CESCAI)
 									{
 										foreach (IMoteur_Distribution_Intergroupe_ECS moteur_Distribution_Intergroupe_ECS3 in cometh_PCAD2.Ballon_Centralise_PCAD.Distribution_Intergroupe_ECS_Collection)
 										{
+											if (primairesEcsClonees.Add(moteur_Distribution_Intergroupe_ECS3))
 											foreach (COMETH_Ballon_Decentralise_PCAD cometh_Ballon_Decentralise_PCAD2 in cometh_PCAD2.Ballon_Decentralise_PCAD_Collection)
 											{
 												foreach (IMoteur_Distribution_Intergroupe_ECS moteur_Distribution_Intergroupe_ECS4 in cometh_Ballon_Decentralise_PCAD2.Distribution_Intergroupe_ECS_Collection)
@@ -791,7 +794,10 @@ namespace RE2020.Core.Engine
 									try
 									{
 										COMETH_Distribution_Evacuation_EG_Intergroupe elementAtIndex = this.Distribution_Intergroupe_Evacuation_EG_Collection.GetElementAtIndex(id_distribution_inter);
-										elementAtIndex.Echangeur.Data_Sortie_Echangeur = new COMETH_Data_Sortie_Echangeur_EG();
+										if (elementAtIndex.Echangeur.Data_Sortie_Echangeur == null)
+										{
+											elementAtIndex.Echangeur.Data_Sortie_Echangeur = new COMETH_Data_Sortie_Echangeur_EG();
+										}
 										elementAtIndex.Echangeur.Data_Sortie_Echangeur.Liste_Index_Groupes_Connectes.Add(cometh_Groupe2.Index);
 										elementAtIndex.Echangeur.Data_Sortie_Echangeur.Temps_moyen_puisage_par_heure_relies = cometh_Emetteur_ECS4.Evacuation_eg.Temps_moyen_puisage_par_heure_relies;
 										cometh_Groupe2.Data_Sortie_Groupe.Liste_Index_Echangeur_EG_connectes.Add(elementAtIndex.Echangeur.Index);
@@ -867,7 +873,7 @@ namespace RE2020.Core.Engine
 								// way as above.
 								foreach (COMETH_Distribution_Evacuation_EG_Intergroupe cometh_Distribution_Evacuation_EG_Intergroupe2 in this.Distribution_Intergroupe_Evacuation_EG_Collection)
 								{
-									if (cometh_Distribution_Evacuation_EG_Intergroupe2.Echangeur != null)
+									if (cometh_Distribution_Evacuation_EG_Intergroupe2.Echangeur != null && this.Distribution_Intergroupe_Evacuation_EG_Collection.GetElementAtIndex(cometh_Emetteur_ECS5.Evacuation_eg.Id_distribution_inter) == cometh_Distribution_Evacuation_EG_Intergroupe2)
 									{
 										int id_Gen2 = cometh_Distribution_Evacuation_EG_Intergroupe2.Echangeur.Id_Gen;
 										foreach (COMETH_Generation cometh_Generation4 in this.Generation_Collection)
@@ -943,13 +949,16 @@ namespace RE2020.Core.Engine
 										cometh_Groupe4.Data_Sortie_Groupe.Liste_Index_Emetteur_ECS_connectes.Add(cometh_Emetteur_ECS6.Index);
 										if (cometh_Emetteur_ECS6.Evacuation_eg != null && cometh_Emetteur_ECS6.Evacuation_eg.Echangeur != null)
 										{
-											// The exchanger's output record is created anew for
-											// each emitter that uses it.
-											cometh_Emetteur_ECS6.Evacuation_eg.Echangeur.Data_Sortie_Echangeur = new COMETH_Data_Sortie_Echangeur_EG();
+											// The exchanger's output record is created once, by
+											// the first emitter that uses it.
+											if (!echangeursEG.Contains(cometh_Emetteur_ECS6.Evacuation_eg.Echangeur))
+											{
+												cometh_Emetteur_ECS6.Evacuation_eg.Echangeur.Data_Sortie_Echangeur = new COMETH_Data_Sortie_Echangeur_EG();
+												echangeursEG.Add(cometh_Emetteur_ECS6.Evacuation_eg.Echangeur);
+											}
 											cometh_Emetteur_ECS6.Evacuation_eg.Echangeur.Data_Sortie_Echangeur.Liste_Index_Groupes_Connectes.Add(cometh_Groupe4.Index);
 											cometh_Emetteur_ECS6.Evacuation_eg.Echangeur.Data_Sortie_Echangeur.Temps_moyen_puisage_par_heure_relies = cometh_Emetteur_ECS6.Evacuation_eg.Temps_moyen_puisage_par_heure_relies;
 											cometh_Groupe4.Data_Sortie_Groupe.Liste_Index_Echangeur_EG_connectes.Add(cometh_Emetteur_ECS6.Evacuation_eg.Echangeur.Index);
-											echangeursEG.Add(cometh_Emetteur_ECS6.Evacuation_eg.Echangeur);
 										}
 									}
 								}
