@@ -108,7 +108,7 @@ namespace RE2020.Core.Engine
             this.m_gm = aData_PH.gm;
 
             //calcul initial
-            Hi = 0.023 * (m_Lamda_tube / m_d_i) * Math.Pow((Rho_eau_gl / Mu_eau_gl) * (4.0 * m_Q_PH_max) / (3600.0 * Math.PI * m_d_i), 0.8) * Math.Pow(11.46475, 0.3);
+            Hi = 0.023 * (Lambda_eau_gl / m_d_i) * Math.Pow((Rho_eau_gl / Mu_eau_gl) * (4.0 * m_Q_PH_max) / (3600.0 * Math.PI * m_d_i), 0.8) * Math.Pow(11.46475, 0.3);
 
             // Linear transmittance per metre of tube, in W/m.K. It adds the conduction through the
             // tube wall (outer diameter d_i + 2 e_p) to the inner film resistance from Hi. Hi is

@@ -270,7 +270,7 @@ namespace COMETH.Moteur.Ven.Puits_Hydraulique
                 double g = 0f;                  // Efficacité du puits [-]
 
                 //Nombre de Nusselt 
-                b = 0.023 * m_Lamda_tube / m_d_i * Math.Pow(1.1555555555555554 * m_Q_PH / (Math.PI * m_d_i) / 0.001516, 0.8) * Math.Pow(11.46475, 0.3);
+                b = 0.023 * 0.496 / m_d_i * Math.Pow(1.1555555555555554 * m_Q_PH / (Math.PI * m_d_i) / 0.001516, 0.8) * Math.Pow(11.46475, 0.3);
 
                 //Conductance thermique globale de l’échangeur
                 e = 1 / (1 / (2 * Math.PI * m_Lamda_tube) * Math.Log((m_d_i + 2 * m_e_p) / m_d_i) + 1 / (Math.PI * m_d_i * b));
