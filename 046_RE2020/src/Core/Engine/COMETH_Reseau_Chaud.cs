@@ -61,6 +61,7 @@ namespace RE2020.Core.Engine
         public double Run_Ch(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {
             Init_Variables();
+            Q_Cef_Ch = new RT_Consommations_Energies();
 
             Calcul_Energie_Fournie(aQreq, aTheta_aval, aRat_puiDispo);
 
@@ -89,6 +90,7 @@ namespace RE2020.Core.Engine
         public double Run_Ecs(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {
             Init_Variables();
+            Q_Cef_Ecs = new RT_Consommations_Energies();
 
             Calcul_Energie_Fournie(aQreq, aTheta_aval, aRat_puiDispo);
 
