@@ -493,10 +493,10 @@ namespace COMETH
                 else if (l_nbjour <= 182) //03 juillet
                 {
                     m_nbh_occ_somme_fr = m_nbh_occ_somme_fr_j_1;
-                    for (l_i = 1; l_i <= 24; l_i++)
+                    for (l_i = 0; l_i < 24; l_i++)
                     {
-                        // For l_i 1 to 24 this adds steps T_Simul-23 to T_Simul and drops steps
-                        // T_Simul-671 to T_Simul-648. T_Simul must be at least 671.
+                        // For l_i 0 to 23 this adds steps T_Simul-24 to T_Simul-1 and drops steps
+                        // T_Simul-672 to T_Simul-649. T_Simul must be at least 672.
                         m_nbh_occ_somme_fr = m_nbh_occ_somme_fr + (m_Ind_Occ[l_debcenum + l_i - 24]
                                                                      - m_Ind_Occ[l_debcenum + l_i - (672)]);
                     }
