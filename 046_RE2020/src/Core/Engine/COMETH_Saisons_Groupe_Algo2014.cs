@@ -159,7 +159,7 @@ namespace RE2020.Core.Engine
   			double num2 = m_seuil_debut_ch * Math.Max(0.5, m_nbh_occ_somme_ch / (4.0 * m_nbh_occ_ref));
 
   			// A start is refused once m_Nb_fin_ch exceeds the limit it is compared with.
-  			if (m_moyenne_glissante_gr_dh_ch >= num2 && m_Nb_fin_ch <= m_seuil_nb_basculement_fr)
+  			if (m_moyenne_glissante_gr_dh_ch >= num2 && m_Nb_fin_ch <= m_seuil_nb_basculement_ch)
 
   			{
 
