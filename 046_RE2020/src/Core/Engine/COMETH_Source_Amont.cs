@@ -1223,6 +1223,7 @@ namespace RE2020.Core.Engine
             }
             Calcul_Theta_Retour_Amont();
             Calcul_Theta_Depart_Amont();
+            m_Theta_depart_amont_h_1 = m_Theta_depart_amont;
             if (m_Phi_rejet_h_1_Gnr < 0)
             { delta_temp = -m_Delta_Theta_Evap_Ch; }
 

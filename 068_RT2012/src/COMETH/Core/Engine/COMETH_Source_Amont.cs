@@ -1232,6 +1232,7 @@ namespace COMETH
             }
             Calcul_Theta_Retour_Amont();
             Calcul_Theta_Depart_Amont();
+            m_Theta_depart_amont_h_1 = m_Theta_depart_amont;
             if (m_Phi_rejet_h_1_Gnr < 0)
             { delta_temp = -m_Delta_Theta_Evap_Ch; }
 
