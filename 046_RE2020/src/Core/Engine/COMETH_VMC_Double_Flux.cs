@@ -295,8 +295,14 @@ namespace RE2020.Core.Engine
         {
             m_Pvent_tab_rep = null;
             m_Pvent_tab_souf = null;
-            m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection = null;
-            m_Ventilateur_Extraction.Ventil_Specifique_Repris_Collection = null;
+            if (m_Ventilateur_Soufflage != null)
+            {
+                m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection = null;
+            }
+            if (m_Ventilateur_Extraction != null)
+            {
+                m_Ventilateur_Extraction.Ventil_Specifique_Repris_Collection = null;
+            }
             m_Ventilateur_Extraction = null;
             m_Ventilateur_Soufflage = null;
             m_Echangeur = null;
