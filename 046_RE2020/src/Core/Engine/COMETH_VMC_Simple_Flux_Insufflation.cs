@@ -523,13 +523,19 @@ namespace RE2020.Core.Engine
                 }
                 m_Data_Ventilation_Mecanique_sortie.T_air_souffle[cStep] = m_Ventilateur_Soufflage.T_air_out();
                 m_Data_Ventilation_Mecanique_sortie.Omega_air_souffle[cStep] = m_Ventilateur_Soufflage.W_air_out();
-                m_Data_Ventilation_Mecanique_sortie.Rho_air_souffle[cStep] = m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection[0].Rho_Souff;
+                if (m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection.Count > 0)
+                {
+                    m_Data_Ventilation_Mecanique_sortie.Rho_air_souffle[cStep] = m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection[0].Rho_Souff;
+                }
                 m_Data_Ventilation_Mecanique_sortie.O_T_ext[cStep] = Climat.Theta_ext.Valeur;
                 m_Data_Ventilation_Mecanique_sortie.T_AN[cStep] = m_T_AN;
                 m_Data_Ventilation_Mecanique_sortie.T_souf_1[cStep] = m_Ventilateur_Soufflage.T_souf1;
                 m_Data_Ventilation_Mecanique_sortie.T_souf_2[cStep] = m_Ventilateur_Soufflage.T_souf1;
                 m_Data_Ventilation_Mecanique_sortie.C_Vent[cStep] = m_Ventilateur_Soufflage.C_vent;
-                m_H_vent = Math.Abs(m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection[0].Qv_souf_cond) * 1006 * 1;
+                if (m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection.Count > 0)
+                {
+                    m_H_vent = Math.Abs(m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection[0].Qv_souf_cond) * 1006 * 1;
+                }
             }
         }
 
