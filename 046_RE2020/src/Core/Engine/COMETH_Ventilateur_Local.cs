@@ -68,8 +68,8 @@ namespace RE2020.Core.Engine
 				}
 			}
 			// Non-operation depends only on the authorisations of the sides that have a linked
-			// emitter.
-			if (m_Id_em_chaud && m_Id_em_froid)
+			// emitter; with no linked emitter, both authorisations are used.
+			if (m_Id_em_chaud == m_Id_em_froid)
 			{
 				Is_En_Non_Fonctionnement = Is_En_Non_Fonctionnement_Chaud_Froid;
 			}
