@@ -2669,7 +2669,7 @@ namespace RE2020.Core.Engine
             {
                 // The unit outlet temperature is capped at 60 °C.
                 Theta_souf_CH_FR = System.Math.Min(60, Theta_air_souffle_tot_recalc);
-                if (Theta_souf_CH_FR > 60)
+                if (Theta_air_souffle_tot_recalc > 60)
                 {
                     m_Nbsousdim_DAV_Ch = m_Nbsousdim_DAV_Ch_h_1 + 1;
                 }
