@@ -282,7 +282,7 @@ namespace RE2020.Core.Engine
                 {
                     m_Data_Sortie_Ventilation_Naturelle_Hybride.q_spec_repris[lT_Simul] += item.Ventil_Specifique_Repris_Ven_Nat.Qv_rep;
                     m_Data_Sortie_Ventilation_Naturelle_Hybride.q_spec_souffle[lT_Simul] += item.Ventil_Specifique_Souffle_Ven_Nat.Qv_souf;
-                    m_Data_Sortie_Ventilation_Naturelle_Hybride.q_spec_souffle[lT_Simul] += item.Ventil_Specifique_Souffle_Ven_Nat.Temp_Souff;
+                    m_Data_Sortie_Ventilation_Naturelle_Hybride.Omega_air_souffle[lT_Simul] += item.Ventil_Specifique_Souffle_Ven_Nat.W_Souff;
                     m_Data_Sortie_Ventilation_Naturelle_Hybride.Qv_cond[lT_Simul] += item.Ventil_Specifique_Repris_Ven_Nat.Qv_rep_cond;
 
                     //--- Suite à évolution des données C2C
