@@ -607,7 +607,7 @@ namespace RE2020.Core.Engine
                                         // lDAVList receives the group once for each matching motor
                                         // of the listed types. The same list object is then given
                                         // to every DAV-type motor of this unit.
-                                        if (lMoteurVSRCTADAC is COMETH_Ventil_Specifique_Repris_Emetteur)
+                                        if (lMoteurVSRCTADAC is COMETH_Ventil_Specifique_Repris_DAV)
                                         {
                                             lDAVList.Add(lGroupe);
                                         }
@@ -794,6 +794,10 @@ namespace RE2020.Core.Engine
                                         if (lVentilation_Mecanique == null)
                                         {
                                             lVentilation_Mecanique = ExtensionsManager.AjouteVentilationMecaniqueAuMoteur(lVentilationBaseIterator.Current as IData_Ventilation_Mecanique_Extension, lData_Sortie_Ventilation);
+                                            if (lVentilation_Mecanique is T5_Lormevex_Ventilation_Double_Flux_Moteur)
+                                            {
+                                                (lVentilation_Mecanique as T5_Lormevex_Ventilation_Double_Flux_Moteur).ParentZone = this;
+                                            }
                                         }
                                         if (lMoteurVSSVentil_Mecanique is COMETH_Ventil_Specifique_Souffle_Emetteur)
                                         {
@@ -873,6 +877,7 @@ namespace RE2020.Core.Engine
                 lData_Sortie_Puits_Hydraulique = new COMETH_Data_Sortie_Puits_Hydraulique();
                 m_Data_Sortie_Zone.Data_Puits_Hydraulique_Sortie_Collection.Add(lData_Sortie_Puits_Hydraulique);
                 COMETH_Puits_Hydraulique lPuits_Hydraulique = new COMETH_Puits_Hydraulique(lBaseIterator.Current, lData_Sortie_Puits_Hydraulique);
+                bool lPuits_Hydraulique_Lie = false;
                 foreach (IMoteur_Ventilation_Mecanique vMCIterator in m_Ventilation_Mecanique_Collection)
                 {
                     if (vMCIterator is COMETH_VMC_Simple_Flux_Insufflation)
@@ -881,7 +886,7 @@ namespace RE2020.Core.Engine
                         {
                             ((COMETH_VMC_Simple_Flux_Insufflation)vMCIterator).Puits_Hydraulique = lPuits_Hydraulique;
                             lPuits_Hydraulique.Ventilation_Mecanique_Collection.Add((COMETH_Base_Ventilation_Mecanique)vMCIterator);
-                            m_Puits_Hydraulique_Collection.Add(lPuits_Hydraulique);
+                            lPuits_Hydraulique_Lie = true;
                         }
                     }
 
@@ -891,7 +896,7 @@ namespace RE2020.Core.Engine
                         {
                             ((COMETH_VMC_Double_Flux)vMCIterator).Puits_Hydraulique = lPuits_Hydraulique;
                             lPuits_Hydraulique.Ventilation_Mecanique_Collection.Add((COMETH_Base_Ventilation_Mecanique)vMCIterator);
-                            m_Puits_Hydraulique_Collection.Add(lPuits_Hydraulique);
+                            lPuits_Hydraulique_Lie = true;
                         }
                     }
                     else if (vMCIterator is COMETH_Centrale_Double_Flux_DAC)
@@ -900,7 +905,7 @@ namespace RE2020.Core.Engine
                         {
                             ((COMETH_Centrale_Double_Flux_DAC)vMCIterator).Puits_Hydraulique = lPuits_Hydraulique;
                             lPuits_Hydraulique.Ventilation_Mecanique_Collection.Add((COMETH_Base_Ventilation_Mecanique)vMCIterator);
-                            m_Puits_Hydraulique_Collection.Add(lPuits_Hydraulique);
+                            lPuits_Hydraulique_Lie = true;
                         }
                     }
                     else if (vMCIterator is COMETH_Centrale_Double_Flux_DAV)
@@ -909,9 +914,13 @@ namespace RE2020.Core.Engine
                         {
                             ((COMETH_Centrale_Double_Flux_DAV)vMCIterator).Puits_Hydraulique = lPuits_Hydraulique;
                             lPuits_Hydraulique.Ventilation_Mecanique_Collection.Add((COMETH_Base_Ventilation_Mecanique)vMCIterator);
-                            m_Puits_Hydraulique_Collection.Add(lPuits_Hydraulique);
+                            lPuits_Hydraulique_Lie = true;
                         }
                     }
+                }
+                if (lPuits_Hydraulique_Lie)
+                {
+                    m_Puits_Hydraulique_Collection.Add(lPuits_Hydraulique);
                 }
                 // These settings are copied after linking, onto the same object the linked units
                 // already hold.
@@ -930,6 +939,7 @@ namespace RE2020.Core.Engine
                 lData_Sortie_Puits_Climatique = new COMETH_Data_Sortie_Puits_Climatique();
                 m_Data_Sortie_Zone.Data_Puits_Climatique_Sortie_Collection.Add(lData_Sortie_Puits_Climatique);
                 COMETH_Puits_Climatique lPuits_Climatique = new COMETH_Puits_Climatique(lBaseIteratorClimatique.Current, lData_Sortie_Puits_Climatique);
+                bool lPuits_Climatique_Lie = false;
                 foreach (IMoteur_Ventilation_Mecanique vMCIterator in m_Ventilation_Mecanique_Collection)
                 {
                     if (vMCIterator is COMETH_VMC_Simple_Flux_Insufflation)
@@ -942,7 +952,7 @@ namespace RE2020.Core.Engine
                             {
                                 lPuits_Climatique.Ventil_Specifique_Souffle_Collection.Add(lMoteurVSS);
                             }
-                            m_Puits_Climatique_Collection.Add(lPuits_Climatique);
+                            lPuits_Climatique_Lie = true;
                         }
                     }
                     else if (vMCIterator is COMETH_VMC_Double_Flux)
@@ -955,7 +965,7 @@ namespace RE2020.Core.Engine
                             {
                                 lPuits_Climatique.Ventil_Specifique_Souffle_Collection.Add(lMoteurVSS);
                             }
-                            m_Puits_Climatique_Collection.Add(lPuits_Climatique);
+                            lPuits_Climatique_Lie = true;
                         }
                     }
                     else if (vMCIterator is COMETH_Centrale_Double_Flux_DAC)
@@ -967,7 +977,7 @@ namespace RE2020.Core.Engine
                             // From a DAC only its Ventil_Specifique_Soufflage_AN motor is given to
                             // the exchanger. Other unit types pass all their supply motors.
                             lPuits_Climatique.Ventil_Specifique_Souffle_Collection.Add((IMoteur_Ventil_Specifique_Souffle)((COMETH_Centrale_Double_Flux_DAC)vMCIterator).Ventil_Specifique_Soufflage_AN);
-                            m_Puits_Climatique_Collection.Add(lPuits_Climatique);
+                            lPuits_Climatique_Lie = true;
                         }
                     }
                     else if (vMCIterator is COMETH_Centrale_Double_Flux_DAV)
@@ -980,9 +990,13 @@ namespace RE2020.Core.Engine
                             {
                                 lPuits_Climatique.Ventil_Specifique_Souffle_Collection.Add(lMoteurVSS);
                             }
-                            m_Puits_Climatique_Collection.Add(lPuits_Climatique);
+                            lPuits_Climatique_Lie = true;
                         }
                     }
+                }
+                if (lPuits_Climatique_Lie)
+                {
+                    m_Puits_Climatique_Collection.Add(lPuits_Climatique);
                 }
             }
         }

@@ -464,10 +464,10 @@ namespace COMETH.Moteur.Bat.Zone
                                             cta = new COMETH_Centrale_Double_Flux_DAC(iterVentilationMeca.Current as NORBEMEX_Centrale_Double_Flux_DAC, data_sortie);
                                         }
                                         // A group can be added to the list once per matching
-                                        // emitter terminal, so the list may hold duplicates. Every
-                                        // emitter terminal of the unit then shares this same list
+                                        // DAV terminal, so the list may hold duplicates. Every
+                                        // DAV terminal of the unit then shares this same list
                                         // object.
-                                        if (ventilRepris is COMETH_Ventil_Specifique_Repris_Emetteur)
+                                        if (ventilRepris is COMETH_Ventil_Specifique_Repris_DAV)
                                             groupCollection.Add(group);
 
                                         cta.Ventil_Specifique_Repris_Collection.Add(ventilRepris);
@@ -483,7 +483,7 @@ namespace COMETH.Moteur.Bat.Zone
                                     {
                                         if (iterVentilationMeca.Current.Index == ventilSouffle.Index_Systeme_Mecanique)
                                         {
-                                            if (ventilSouffle is COMETH_Ventil_Specifique_Souffle_Emetteur)
+                                            if (ventilSouffle is COMETH_Ventil_Specifique_Souffle_DAV)
                                                 groupCollection.Add(group);
 
                                             cta.Ventil_Specifique_Soufflage_Collection.Add(ventilSouffle);
@@ -500,14 +500,14 @@ namespace COMETH.Moteur.Bat.Zone
 
                         foreach (IMoteur_Ventil_Specifique_Repris ventilRepris in cta.Ventil_Specifique_Repris_Collection)
                         {
-                            if (ventilRepris is COMETH_Ventil_Specifique_Repris_Emetteur)
-                                ((COMETH_Ventil_Specifique_Repris_Emetteur)ventilRepris).Groupe_List = groupCollection;
+                            if (ventilRepris is COMETH_Ventil_Specifique_Repris_DAV)
+                                ((COMETH_Ventil_Specifique_Repris_DAV)ventilRepris).Groupe_List = groupCollection;
                         }
 
                         foreach (IMoteur_Ventil_Specifique_Souffle ventilSouffle in cta.Ventil_Specifique_Soufflage_Collection)
                         {
-                            if (ventilSouffle is COMETH_Ventil_Specifique_Souffle_Emetteur)
-                                ((COMETH_Ventil_Specifique_Souffle_Emetteur)ventilSouffle).Groupe_List = groupCollection;
+                            if (ventilSouffle is COMETH_Ventil_Specifique_Souffle_DAV)
+                                ((COMETH_Ventil_Specifique_Souffle_DAV)ventilSouffle).Groupe_List = groupCollection;
                         }
 
                         if (cta.Ventil_Specifique_Soufflage_Collection.Count == 0)
@@ -688,15 +688,15 @@ namespace COMETH.Moteur.Bat.Zone
             }
 
             IEnumerator<COMETH_Data_Puits_Hydraulique> iterPH = aZone.IPuits_Hydraulique_Iterator;
-            // A hydraulic well is built for every input entry, but it is only kept when a
+            // A hydraulic well is built for every input entry, but it is only kept, once, when a
             // simple-flow insufflation, a double-flow unit or a DAC unit names it by
-            // Id_Puits_Hydraulique. One well is added to the collection again for each system that
-            // names it, so it then runs more than once per hour. Its output record is always null.
+            // Id_Puits_Hydraulique. Its output record is always null.
             while (iterPH.MoveNext())
             {
                 COMETH_Data_Sortie_Puits_Hydraulique data_sortie = null;
 
                 COMETH_Puits_Hydraulique puitsHydraulique = new COMETH_Puits_Hydraulique(iterPH.Current, data_sortie);
+                bool puitsHydrauliqueLie = false;
 
                 foreach (COMETH_Base_Ventilation_Mecanique ventil in m_Ventilation_Mecanique_Collection)
                 {
@@ -709,7 +709,7 @@ namespace COMETH.Moteur.Bat.Zone
                             {
                                 puitsHydraulique.Ventil_Specifique_Souffle_Collection.Add(VentilSpe);
                             }
-                            m_Puits_Hydraulique_Collection.Add(puitsHydraulique);
+                            puitsHydrauliqueLie = true;
                         }
 
                     }
@@ -722,7 +722,7 @@ namespace COMETH.Moteur.Bat.Zone
                             {
                                 puitsHydraulique.Ventil_Specifique_Souffle_Collection.Add(VentilSpe);
                             }
-                            m_Puits_Hydraulique_Collection.Add(puitsHydraulique);
+                            puitsHydrauliqueLie = true;
                         }
                     }
                     else if (ventil is COMETH_Centrale_Double_Flux_DAC)
@@ -731,20 +731,23 @@ namespace COMETH.Moteur.Bat.Zone
                         {
                             ((COMETH_Centrale_Double_Flux_DAC)ventil).Puits_Hydraulique = puitsHydraulique;
                             puitsHydraulique.Ventil_Specifique_Souffle_Collection.Add((((COMETH_Centrale_Double_Flux_DAC)ventil).Ventil_Specifique_Soufflage_AN));
-                            m_Puits_Hydraulique_Collection.Add(puitsHydraulique);
+                            puitsHydrauliqueLie = true;
                         }
                     }
                 }
+                if (puitsHydrauliqueLie)
+                    m_Puits_Hydraulique_Collection.Add(puitsHydraulique);
             }
 
             // Same matching rule as for the hydraulic wells, using Id_Puits_Climatique. Unmatched
-            // air wells are dropped, and a shared well is added once per system that names it.
+            // air wells are dropped, and a shared well is added once.
             IEnumerator<NORBEMEX_Puits_Climatique> iterPC = aZone.IPuits_Climatique_Iterator;
             while (iterPC.MoveNext())
             {
                 COMETH_Data_Sortie_Puits_Climatique data_sortie = null;
 
                 COMETH_Puits_Climatique puitsClimatique = new COMETH_Puits_Climatique(iterPC.Current, data_sortie);
+                bool puitsClimatiqueLie = false;
 
                 foreach (IMoteur_Ventilation_Mecanique ventil in m_Ventilation_Mecanique_Collection)
                 {
@@ -757,7 +760,7 @@ namespace COMETH.Moteur.Bat.Zone
                             {
                                 puitsClimatique.Ventil_Specifique_Souffle_Collection.Add(VentilSpe);
                             }
-                            m_Puits_Climatique_Collection.Add(puitsClimatique);
+                            puitsClimatiqueLie = true;
                         }
 
                     }
@@ -770,7 +773,7 @@ namespace COMETH.Moteur.Bat.Zone
                             {
                                 puitsClimatique.Ventil_Specifique_Souffle_Collection.Add(VentilSpe);
                             }
-                            m_Puits_Climatique_Collection.Add(puitsClimatique);
+                            puitsClimatiqueLie = true;
                         }
                     }
                     else if (ventil is COMETH_Centrale_Double_Flux_DAC)
@@ -779,10 +782,12 @@ namespace COMETH.Moteur.Bat.Zone
                         {
                             ((COMETH_Centrale_Double_Flux_DAC)ventil).Puits_Climatique = puitsClimatique;
                             puitsClimatique.Ventil_Specifique_Souffle_Collection.Add((((COMETH_Centrale_Double_Flux_DAC)ventil).Ventil_Specifique_Soufflage_AN));
-                            m_Puits_Climatique_Collection.Add(puitsClimatique);
+                            puitsClimatiqueLie = true;
                         }
                     }
                 }
+                if (puitsClimatiqueLie)
+                    m_Puits_Climatique_Collection.Add(puitsClimatique);
             }
         }
 
