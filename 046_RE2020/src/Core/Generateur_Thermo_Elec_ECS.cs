@@ -298,7 +298,7 @@ namespace RE2020.Core
                     (int)pData.Theta_Amont_Air_Ambiant_Eau_Ecs
                 );
                 Pabs_Nom = m_Matrice_Puissance_Absorbee_Pleine_Charge[4, 2];
-                Pn_Gen_Ecs = m_Matrice_Puissance_Absorbee_Pleine_Charge[4, 2] * m_Matrice_Performances[4, 1];
+                Pn_Gen_Ecs = m_Matrice_Puissance_Absorbee_Pleine_Charge[4, 2] * m_Matrice_Performances[4, 2];
             }
             else
             {
