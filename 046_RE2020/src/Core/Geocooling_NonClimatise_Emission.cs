@@ -109,7 +109,7 @@ namespace RE2020.Core
                 // Emitter outlet at full nominal flow. It exchanges with air and radiant
                 // temperatures weighted by the convective share, with Kem_100 scaled by 1/(1 −
                 // Pper_em).
-                double ldQs = (pData.qv_nom_em * m_RhoSur3600 * m_Ce - pData.Kem_100 / ldQs_denom / 2) * ldUd + (pData.Kem_100 / ldQs_denom) * (pData.Pem_conv * Theta_i_moy + (1 - pData.Pem_conv) * Theta_rm_moy);
+                double ldQs = (pData.qv_nom_em * m_RhoSur3600 * m_Ce - pData.Kem_100 / ldQs_denom / 2) * ldUd + (pData.Kem_100 / ldQs_denom) * (m_Pem_Conv * Theta_i_moy + (1 - m_Pem_Conv) * Theta_rm_moy);
                 double ldQs_denom2 = pData.qv_nom_em * m_RhoSur3600 * m_Ce + pData.Kem_100 / ldQs_denom / 2;
                 double ldUs = ldQs / ldQs_denom2;
                 double ldPhi_utile_100 = (1 - pData.Pper_em) * pData.qv_nom_em * m_RhoSur3600 * m_Ce * (ldUd - ldUs);
@@ -120,21 +120,21 @@ namespace RE2020.Core
                 // losses keep their hourly reset values.
                 if (ldPhi_utile < 0)
                 {
-                    double ldQs30 = (0.3 * pData.qv_nom_em * m_RhoSur3600 * m_Ce - pData.Kem_30 / (1- pData.Pper_em) / 2) * ldUd + (pData.Kem_30 / (1- pData.Pper_em)) * (pData.Pem_conv * Theta_i_moy + (1 - pData.Pem_conv) * Theta_rm_moy);
+                    double ldQs30 = (0.3 * pData.qv_nom_em * m_RhoSur3600 * m_Ce - pData.Kem_30 / (1- pData.Pper_em) / 2) * ldUd + (pData.Kem_30 / (1- pData.Pper_em)) * (m_Pem_Conv * Theta_i_moy + (1 - m_Pem_Conv) * Theta_rm_moy);
                     double ldQs30_denom2 = 0.3 * pData.qv_nom_em * m_RhoSur3600 * m_Ce + pData.Kem_30 / (1 - pData.Pper_em) / 2;
                     double ldUs30 = ldQs30 / ldQs30_denom2;
-                    double ldPhi_utile_30 = 0.3 * pData.qv_nom_em * m_RhoSur3600 * m_Ce * (ldUd - ldUs30);
+                    double ldPhi_utile_30 = (1 - pData.Pper_em) * 0.3 * pData.qv_nom_em * m_RhoSur3600 * m_Ce * (ldUd - ldUs30);
                     // Above the 30 % power point, flow is interpolated between 30 % and 100 % of
                     // nominal; below it, flow is proportional. Example: Phi100 = −1000, Phi30 =
                     // −400, demand −700 gives (300/600) × 0.7 + 0.3 = 65 % of qv_nom_em; demand
-                    // −200 gives 0.2 × 0.3 = 6 %.
+                    // −200 gives 0.5 × 0.3 = 15 %.
                     if (Abs(ldPhi_utile) > Abs(ldPhi_utile_30))
                     {
                         Qeff = (Abs((ldPhi_utile - ldPhi_utile_30) / (ldPhi_utile_100 - ldPhi_utile_30)) * 0.7 + 0.3) * pData.qv_nom_em;
                     }
                     else
                     {
-                        Qeff = Abs(ldPhi_utile / ldPhi_utile_100) * 0.3 * pData.qv_nom_em;
+                        Qeff = Abs(ldPhi_utile / ldPhi_utile_30) * 0.3 * pData.qv_nom_em;
                     }
                     // Flow never falls below qv_resid_em, and the outlet temperature is derived
                     // from the final flow.
