@@ -236,17 +236,13 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
 
 		private void Init_OnNewHour_Ballons_Stockage()
         {
-            // These assignments share arrays rather than copying them. Afterwards Tz_stock and
-            // Tz_stock_h_moins_1 are the same array, so writing Tz_stock later in the hour also
-            // changes the "previous hour" values. The strat and loss arrays below behave the same
-            // way.
-            Tz_stock_h_moins_2 = Tz_stock_h_moins_1;
-            Tz_stock_h_moins_1 = Tz_stock;
-            Pez_stock_h_moins_1 = Pez_stock;
+            Array.Copy(Tz_stock_h_moins_1, Tz_stock_h_moins_2, Tz_stock_h_moins_1.Length);
+            Array.Copy(Tz_stock, Tz_stock_h_moins_1, Tz_stock.Length);
+            Array.Copy(Pez_stock, Pez_stock_h_moins_1, Pez_stock.Length);
 
-            Tz_strat_h_moins_2 = Tz_strat_h_moins_1;
-            Tz_strat_h_moins_1 = Tz_strat;
-            Pez_strat_h_moins_1 = Pez_strat;
+            Array.Copy(Tz_strat_h_moins_1, Tz_strat_h_moins_2, Tz_strat_h_moins_1.Length);
+            Array.Copy(Tz_strat, Tz_strat_h_moins_1, Tz_strat.Length);
+            Array.Copy(Pez_strat, Pez_strat_h_moins_1, Pez_strat.Length);
             Qw_sto_unit_report_h_moins_1 = Qw_sto_unit_report;
         }
 
@@ -569,7 +565,7 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
 			}
 			else
 			{
-				Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(Beta),0);		// Emission infrarouge de puissance en W/m2
+				Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(Beta * Math.PI / 180),0);		// Emission infrarouge de puissance en W/m2
 			}
 	
 			Tsortie_capteur=(_Data.S_capteur*(1-_Data.Rat_capt_masq/100)*(Qer_star+Isr_star*_Data.Eta_0*_Data.K_theta*(1-_Data.bu*V_vent.Valeur))+_Data.S_capteur*(_Data.b1+_Data.b2*V_vent.Valeur)*(Theta_ext.Valeur-Tentree_capteur/2)+Dv_boucle_sol*Rho_wg*C_wg*Tentree_capteur)/(Dv_boucle_sol*Rho_wg*C_wg+(_Data.b1+_Data.b2*V_vent.Valeur)*_Data.S_capteur/2);

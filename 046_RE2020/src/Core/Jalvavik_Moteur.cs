@@ -473,12 +473,12 @@ namespace RE2020.Core
         /// </summary>
         private void Init_OnNewHour_Ballons_Stockage()
         {
-            Tz_stock_h_moins_2 = Tz_stock_h_moins_1;
-            Tz_stock_h_moins_1 = Tz_stock;
-            Pez_stock_h_moins_1 = Pez_stock;
-            Tz_strat_h_moins_2 = Tz_strat_h_moins_1;
-            Tz_strat_h_moins_1 = Tz_strat;
-            Pez_strat_h_moins_1 = Pez_strat;
+            Array.Copy(Tz_stock_h_moins_1, Tz_stock_h_moins_2, Tz_stock_h_moins_1.Length);
+            Array.Copy(Tz_stock, Tz_stock_h_moins_1, Tz_stock.Length);
+            Array.Copy(Pez_stock, Pez_stock_h_moins_1, Pez_stock.Length);
+            Array.Copy(Tz_strat_h_moins_1, Tz_strat_h_moins_2, Tz_strat_h_moins_1.Length);
+            Array.Copy(Tz_strat, Tz_strat_h_moins_1, Tz_strat.Length);
+            Array.Copy(Pez_strat, Pez_strat_h_moins_1, Pez_strat.Length);
             Qw_sto_unit_report_h_moins_1 = Qw_sto_unit_report;
         }
 
@@ -811,7 +811,7 @@ namespace RE2020.Core
             if (Hauteur_soleil.Valeur > 0.01)
                 Qer_star = 0;
             else
-                Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(Beta), 0);
+                Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(Beta * Math.PI / 180), 0);
             // Collector energy balance: gains on the unshaded area (Rat_capt_masq is a
             // percentage), exchange with outside air, and the loop water's own heat capacity.
             Tsortie_capteur = ((_Data.S_capteur * (1 - _Data.Rat_capt_masq / 100) * (Qer_star + Isr_star * _Data.Eta_0 * _Data.K_theta * (1 - _Data.bu * V_vent.Valeur)) + _Data.S_capteur * (_Data.b1 + _Data.b2 * V_vent.Valeur) * (Theta_ext.Valeur - Tentree_capteur / 2) + Dv_boucle_sol * Rho_wg * C_wg * Tentree_capteur) /

@@ -69,16 +69,15 @@ namespace RE2020.Core
             // so Init_OnNewHour must run before Run_Ch.
             Tentree_capteur = Tsortie_PAC_h_moins_1 - _Data.Ue * (Tsortie_PAC_h_moins_1 - Theta_ext.Valeur) / (2 * Dv_boucle_sol * Rho_wg * C_wg);
 
-            // Sky longwave exchange counts only when the sun height is at or below 0.01. Math.Cos
-            // takes Beta in radians and is floored at 0, so collectors tilted past vertical get
-            // none.
+            // Sky longwave exchange counts only when the sun height is at or below 0.01. Beta is in
+            // degrees and the cosine is floored at 0, so collectors tilted past vertical get none.
             if (Hauteur_soleil.Valeur > 0.01)
             {
                 Qer_star = 0;
             }
             else
             {
-                Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(_Data.Beta), 0);
+                Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(_Data.Beta * Math.PI / 180), 0);
             }
             // Steady-state balance solved for the collector outlet, with the collector mean
             // temperature taken as (inlet + outlet) / 2. That is why half the loss coefficient

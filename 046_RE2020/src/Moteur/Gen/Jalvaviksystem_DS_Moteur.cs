@@ -266,9 +266,8 @@ namespace RE2020.Core
             }
             else
             {
-                // Math.Cos takes radians, so Beta must be in radians. Collectors facing downward
-                // get no sky term.
-                Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(_Data.Beta), 0);
+                // Beta is in degrees. Collectors facing downward get no sky term.
+                Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(_Data.Beta * Math.PI / 180), 0);
             }
 
             // Rat_capt_masq is a percentage. Collector losses use the mean of inlet and outlet
