@@ -519,19 +519,19 @@ namespace RE2020.Core
                 }
                 if (TableauPabs[0, 2] == 0)
                 {
-                    TableauPabs[0, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * 1.1;
+                    TableauPabs[0, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_25;
                 }
                 if (TableauPabs[2, 2] == 0)
                 {
-                    TableauPabs[2, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * 0.8;
+                    TableauPabs[2, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_45;
                 }
                 if (TableauPabs[3, 2] == 0)
                 {
-                    TableauPabs[3, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_55;
+                    TableauPabs[3, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_55;
                 }
                 if (TableauPabs[4, 2] == 0)
                 {
-                    TableauPabs[4, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_65;
+                    TableauPabs[4, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_65;
                 }
 
                 for (int l = 0; l < TableauValTempAval.Length; l++)
@@ -833,9 +833,9 @@ namespace RE2020.Core
 
         #region IMoteur_Generateur_Extension
 
-        E_Id_En_Gen IMoteur_Generateur.Id_En_Gen { get; }
+        E_Id_En_Gen IMoteur_Generateur.Id_En_Gen { get { return Id_En_Gen; } }
 
-        double IMoteur_Generateur.Q_fou { get; set; }
+        double IMoteur_Generateur.Q_fou { get { return Q_fou; } set { Q_fou = value; } }
 
         #endregion
 
