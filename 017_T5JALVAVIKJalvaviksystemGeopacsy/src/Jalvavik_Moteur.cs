@@ -236,13 +236,14 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
 
 		private void Init_OnNewHour_Ballons_Stockage()
         {
-            Array.Copy(Tz_stock_h_moins_1, Tz_stock_h_moins_2, Tz_stock_h_moins_1.Length);
-            Array.Copy(Tz_stock, Tz_stock_h_moins_1, Tz_stock.Length);
-            Array.Copy(Pez_stock, Pez_stock_h_moins_1, Pez_stock.Length);
+            // Copies, so writing the current arrays later in the hour leaves the history as it was.
+            Tz_stock_h_moins_2 = (double[])Tz_stock_h_moins_1.Clone();
+            Tz_stock_h_moins_1 = (double[])Tz_stock.Clone();
+            Pez_stock_h_moins_1 = (double[])Pez_stock.Clone();
 
-            Array.Copy(Tz_strat_h_moins_1, Tz_strat_h_moins_2, Tz_strat_h_moins_1.Length);
-            Array.Copy(Tz_strat, Tz_strat_h_moins_1, Tz_strat.Length);
-            Array.Copy(Pez_strat, Pez_strat_h_moins_1, Pez_strat.Length);
+            Tz_strat_h_moins_2 = (double[])Tz_strat_h_moins_1.Clone();
+            Tz_strat_h_moins_1 = (double[])Tz_strat.Clone();
+            Pez_strat_h_moins_1 = (double[])Pez_strat.Clone();
             Qw_sto_unit_report_h_moins_1 = Qw_sto_unit_report;
         }
 

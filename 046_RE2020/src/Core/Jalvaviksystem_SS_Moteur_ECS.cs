@@ -202,13 +202,13 @@ namespace RE2020.Core
         /// </summary>
         private void Init_OnNewHour_Ballons_Stockage()
         {
-            Tz_stock_h_moins_2 = Tz_stock_h_moins_1;
-            Tz_stock_h_moins_1 = Tz_stock;
-            Pez_stock_h_moins_1 = Pez_stock;
+            Tz_stock_h_moins_2 = (double[])Tz_stock_h_moins_1.Clone();
+            Tz_stock_h_moins_1 = (double[])Tz_stock.Clone();
+            Pez_stock_h_moins_1 = (double[])Pez_stock.Clone();
 
-            Tz_strat_h_moins_2 = Tz_strat_h_moins_1;
-            Tz_strat_h_moins_1 = Tz_strat;
-            Pez_strat_h_moins_1 = Pez_strat;
+            Tz_strat_h_moins_2 = (double[])Tz_strat_h_moins_1.Clone();
+            Tz_strat_h_moins_1 = (double[])Tz_strat.Clone();
+            Pez_strat_h_moins_1 = (double[])Pez_strat.Clone();
             Qw_sto_unit_report_h_moins_1 = Qw_sto_unit_report;
         }
 
@@ -552,15 +552,15 @@ namespace RE2020.Core
         {
             Tentree_capteur = Tsortie_PAC_h_moins_1 - _Data.Ue * (Tsortie_PAC_h_moins_1 - Theta_ext.Valeur) / (2 * Dv_boucle_sol * Rho_wg * C_wg);
 
-            // Sky long-wave exchange is counted only with the sun at or below 0.01. Math.Cos takes
-            // Beta in radians, and a negative cosine counts as 0.
+            // Sky long-wave exchange is counted only with the sun at or below 0.01. Beta is in
+            // degrees, and a negative cosine counts as 0.
             if (Hauteur_soleil.Valeur > 0.01)
             {
                 Qer_star = 0;
             }
             else
             {
-                Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(_Data.Beta), 0);
+                Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(_Data.Beta * Math.PI / 180), 0);
             }
 
             // Rat_capt_masq is a percentage.
@@ -752,7 +752,7 @@ namespace RE2020.Core
             else
             { // Régime nominal
                 COP_pc = interpolerDepuisMatriceAvalAmont(TableauPerformance, aTheta_amont, aTheta_aval);
-                Pabs_pc = interpolerDepuisMatriceAvalAmont(TableauPabs, aTheta_amont, aTheta_aval) * 1000.0;
+                Pabs_pc = interpolerDepuisMatriceAvalAmont(TableauPabs, aTheta_amont, aTheta_aval);
 
                 double lBlocer = Pabs_pc * COP_pc;
                 lQfou = Math.Min(Qreq_act, lBlocer);
@@ -814,7 +814,7 @@ namespace RE2020.Core
             else
             { // Régime nominal
                 COP_pc = interpolerDepuisMatriceAvalAmont(TableauPerformance, aTheta_amont, aTheta_aval);
-                Pabs_pc = interpolerDepuisMatriceAvalAmont(TableauPabs, aTheta_amont, aTheta_aval) * 1000.0;
+                Pabs_pc = interpolerDepuisMatriceAvalAmont(TableauPabs, aTheta_amont, aTheta_aval);
 
                 double lBlocer = Pabs_pc * COP_pc;
                 lQfou = Math.Min(Qreq_act, Rpuis_dispo * lBlocer);
@@ -1181,19 +1181,19 @@ namespace RE2020.Core
 
                 if (TableauPabs[0, 2] == 0)
                 {
-                    TableauPabs[0, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_25;
+                    TableauPabs[0, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_25;
                 }
                 if (TableauPabs[2, 2] == 0)
                 {
-                    TableauPabs[2, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_45;
+                    TableauPabs[2, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_45;
                 }
                 if (TableauPabs[3, 2] == 0)
                 {
-                    TableauPabs[3, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_55;
+                    TableauPabs[3, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_55;
                 }
                 if (TableauPabs[4, 2] == 0)
                 {
-                    TableauPabs[4, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_65;
+                    TableauPabs[4, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_65;
                 }
 
                 for (int i = 0; i < TableauValTempAval.Length; i++)
@@ -1244,7 +1244,7 @@ namespace RE2020.Core
                 case 4:
                     return new double[] { 32.5, 42.5, 51.0, 60.0 };
                 case 5:
-                    return new double[] { 32.5, 42.5, 51.0, 60.0, 22.5 };
+                    return new double[] { 32.5, 42.5, 51.0, 60.0, 23.5 };
                 default:
                     return null;
             }
@@ -1436,9 +1436,9 @@ namespace RE2020.Core
             }
         }
 
-        E_Id_En_Gen IMoteur_Generateur.Id_En_Gen { get; }
+        E_Id_En_Gen IMoteur_Generateur.Id_En_Gen { get { return Id_En_Gen; } }
 
-        double IMoteur_Generateur.Q_fou { get; set; }
+        double IMoteur_Generateur.Q_fou { get { return Q_fou; } set { Q_fou = value; } }
 
         public double Phi_vc { get; internal set; }
         public double Pmax { get; internal set; }
@@ -1504,6 +1504,7 @@ namespace RE2020.Core
 
         public void Init_OnNewHour(object sender, EventArgs e)
         {
+            T_Simul = this.Cadenceur.T_Simul.Valeur;
             switch (_Data.Type_Systeme)
             {
                 case E_Type_systeme_Jalvavik.Jalvaviksystem:
