@@ -158,9 +158,9 @@ namespace RE2020.Core {
             // The hour's total consumption is the ECS pass (Qcons_tot_ecs) plus this heating pass.
             // It is shared between ECS and heating in proportion to the energy each requested.
             // Example: ECS 3000, heating 1000 and a total of 1600 give 1200 to ECS and 400 to
-            // heating.
-            Q_Cef_Ecs[this.Id_En_Gen] = Qreq_ecs * (Qcons_tot_ecs + Q_fourni_ch_ecs) / (Qreq_ecs + Q_fourni_ch);
-            Q_Cef_Ch[this.Id_En_Gen] = Q_fourni_ch * (Qcons_tot_ecs + Q_fourni_ch_ecs) / (Qreq_ecs + Q_fourni_ch);
+            // heating. An hour with no request books the standby consumption to heating.
+            Q_Cef_Ecs[this.Id_En_Gen] = (Qreq_ecs + Q_fourni_ch) == 0 ? 0 : Qreq_ecs * (Qcons_tot_ecs + Q_fourni_ch_ecs) / (Qreq_ecs + Q_fourni_ch);
+            Q_Cef_Ch[this.Id_En_Gen] = (Qreq_ecs + Q_fourni_ch) == 0 ? Qcons_tot_ecs + Q_fourni_ch_ecs : Q_fourni_ch * (Qcons_tot_ecs + Q_fourni_ch_ecs) / (Qreq_ecs + Q_fourni_ch);
             Q_fou = Qfou_PAC_Eau_Eau + Qsout_PAC_Eau_Eau + Qfou_PAC_CO2;
             Tcharge_PAC = Tcharge_PAC_Eau_Eau + Tcharge_PAC_CO2;
             Taux_Charge = Tcharge_PAC;
