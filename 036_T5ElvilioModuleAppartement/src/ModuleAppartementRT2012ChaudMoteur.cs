@@ -1125,7 +1125,8 @@ namespace T5_Elvilio_ModuleAppartement
 				MonMoteurAssocieECS.theta_moy_prim_e = Theta_moy;
 
 				// The hot water engine's flag is raised once any of its groups has a draw in this
-				// time step. The loop stops as soon as the flag is set.
+				// time step. It is cleared first, and the loop stops as soon as it is set.
+				MonMoteurAssocieECS.id_encl_e = 0;
 				for (int i_encl = 0; i_encl < MonMoteurAssocieECS.Dist_Second_ECS_Collection.Count & MonMoteurAssocieECS.id_encl_e == 0; i_encl++)
 				{
 					if (MonMoteurAssocieECS.Dist_Second_ECS_Collection[i_encl].i_ecs[(MonObjetParent as ModuleAppartementRT2012MixteMoteur).TempsSimulation.Valeur] == 1) MonMoteurAssocieECS.id_encl_e = 1;

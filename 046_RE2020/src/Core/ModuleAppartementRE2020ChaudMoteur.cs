@@ -1258,8 +1258,9 @@ namespace RE2020.Core
                 MonMoteurAssocieECS.phi_pertes_vc_prim_e = Phi_Pertes_Vc;
                 MonMoteurAssocieECS.theta_moy_prim_e = Theta_moy;
                 // This sets id_encl_e to 1 as soon as any ECS group has i_ecs equal to 1 at the
-                // current simulation time. The loop condition stops scanning once the flag is set.
-                // Nothing in this method sets it back to 0.
+                // current simulation time. The flag is cleared before the scan each hour, and the
+                // loop condition stops scanning once it is set.
+                MonMoteurAssocieECS.id_encl_e = 0;
                 for (int i = 0; i < MonMoteurAssocieECS.Dist_Second_ECS_Collection.Count & MonMoteurAssocieECS.id_encl_e == 0; i++)
                 {
                     // i_ecs is indexed by TempsSimulation.Valeur, so that value must be a valid

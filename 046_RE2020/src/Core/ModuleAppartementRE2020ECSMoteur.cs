@@ -265,6 +265,7 @@ namespace RE2020.Core
             H_Tubes_ECS = _ModuleAppartementRE2020ECSData.U_ECS * _ModuleAppartementRE2020ECSData.L_ECS;
 
             // resistance du tube du module
+            S_Module = 0.8;
             divD = 0.26d + _ModuleAppartementRE2020ECSData.R_Module;
             H_Module = 0d;
             if (divD != 0d) H_Module = S_Module / divD;
@@ -588,11 +589,12 @@ namespace RE2020.Core
 
             // pertes thermiques du reseau de distribution primaire - XP X50-410 3.3.1.2 mod 3.3.1.3
             // pertes thermiques module
+            id_encl_e = 0;
             for (i = 0; i < Dist_Second_ECS_Collection.Count && id_encl_e == 0;)
             {
                 // Sets id_encl_e to 1 at the first group whose i_ecs flag for the current
-                // simulation hour is 1. The loop condition ends the scan then, and skips it
-                // entirely when id_encl_e is already non-zero.
+                // simulation hour is 1. The flag is cleared before the scan each hour, and the
+                // loop condition ends the scan once it is set.
                 if (Dist_Second_ECS_Collection[i].i_ecs[TempsSimulation.Valeur] == 1d)
                 {
                     id_encl_e = 1;
