@@ -220,7 +220,7 @@ namespace RE2020.Core
                 #region Creation de l'extension
                 IMoteur_Distribution_Intergroupe_ECS_Extension aDistrib = (IMoteur_Distribution_Intergroupe_ECS_Extension)Activator.CreateInstance(TitreVList.KwnowTitresV[indexOfAssociatedDistrib].CoreDictionnary[0].ObjectType);
                 aDistrib.Data = unDataDistributionIntergroupeEcs;
-                aDistrib.Index = aDistrib.Index;
+                aDistrib.Index = ((IRT_Data_Distribution_Intergroupe_ECS)unDataDistributionIntergroupeEcs).Index;
                 AjouteEntreesExtension(aDistrib);
                 #endregion
                 mCadenceur.OnNewHour += aDistrib.Init_OnNewHour;
@@ -257,7 +257,7 @@ namespace RE2020.Core
                 #region Creation de l'extension
                 IMoteur_Distribution_Intergroupe_Chaud_Extension aDistrib = (IMoteur_Distribution_Intergroupe_Chaud_Extension)Activator.CreateInstance(TitreVList.KwnowTitresV[indexOfAssociatedDistrib].CoreDictionnary[0].ObjectType);
                 aDistrib.Data = unDataDistributionIntergroupeChaud;
-                aDistrib.Index = aDistrib.Index;
+                aDistrib.Index = ((IRT_Data_Distribution_Intergroupe_Chaud)unDataDistributionIntergroupeChaud).Index;
                 AjouteEntreesExtension(aDistrib);
                 #endregion
                 mCadenceur.OnNewHour += aDistrib.Init_OnNewHour;
