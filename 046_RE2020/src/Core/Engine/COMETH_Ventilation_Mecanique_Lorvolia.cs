@@ -2826,6 +2826,14 @@ namespace RE2020.Core.Engine
             // W_2_td must stay positive for the logarithm.
             double W_2_td = System.Math.Max(0, 0.2545 * Theta - 363.6 * W);
             double F = (Theta + C_HR_Base - 2.5 * W_2_td) * (A_HR_Base - System.Math.Log(W + W_2_td)) - B_HR_Base;
+            // A guess at or past the zero is first stepped down; air at or above saturation gives 0.
+            while (F <= 0 && W_2_td > 0)
+            {
+                W_2_td = System.Math.Max(0, W_2_td - 0.1);
+                F = (Theta + C_HR_Base - 2.5 * W_2_td) * (A_HR_Base - System.Math.Log(W + W_2_td)) - B_HR_Base;
+            }
+            if (F <= 0)
+                return 0;
             double Ftd = 0;
             while (F > 0)
             {

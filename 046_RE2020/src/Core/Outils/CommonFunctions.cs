@@ -25,14 +25,21 @@ namespace RE2020.Core.Outils
             const double b = 4110.34;
             const double c = 235.0;
 
-            // Starting guess, clamped at 0 so the search never goes below w; the loop only moves
-            // it upward.
+            // Starting guess, clamped at 0 so the search never goes below w; it is first stepped
+            // down if already at or past the zero, then the loop moves it upward.
             double WadiabP = Math.Max(0, 0.2545 * T - 0.3636 * w);
             double WadiabM = 0.0;
 
             // Residual of ln(w + WadiabP) = a - b / (T - 2.5 * WadiabP + c); it is positive while
             // w + WadiabP is below the right-hand side. The log needs w + WadiabP above 0.
             Wadiab = (T + c - 2.5 * WadiabP) * (a - Math.Log(w + WadiabP)) - b;
+            while (Wadiab <= 0 && WadiabP > 0)
+            {
+                WadiabP = Math.Max(0, WadiabP - 0.1);
+                Wadiab = (T + c - 2.5 * WadiabP) * (a - Math.Log(w + WadiabP)) - b;
+            }
+            if (Wadiab <= 0)
+                return 0.0;
             // Steps WadiabP by 0.1 g/kg until the residual is no longer positive; WadiabM keeps
             // the residual of the step before, so the zero lies between the last two steps.
             while (Wadiab > 0)

@@ -30,9 +30,15 @@ namespace COMETH.Extensions.Outils
             // humidity.
             wsc = Math.Max(0, (0.2545 * T - (0.3636 * w)));
             Tc = 0;
-            // The loop runs while res is positive; if this first value is already zero or
-            // negative, the loop is skipped and Tc stays at 0.
+            // A guess at or past the zero is first stepped down; air at or above saturation gives 0.
             res = (T + c - 2.5 * wsc) * (a - (Math.Log(w + wsc))) - b;
+            while (res <= 0 && wsc > 0)
+            {
+                wsc = Math.Max(0, wsc - 0.1);
+                res = (T + c - 2.5 * wsc) * (a - (Math.Log(w + wsc))) - b;
+            }
+            if (res <= 0)
+                return 0;
             // Moves wsc up in 0.1 g/kg steps and keeps the previous residual in Tc so the crossing
             // point can be interpolated.
             while (res > 0)
@@ -41,9 +47,7 @@ namespace COMETH.Extensions.Outils
                 Tc = res;
                 res = (T + c - 2.5 * wsc) * (a - (Math.Log(w + wsc))) - b;
             }
-            // Linear interpolation between the last two residuals, converted back to kg/kg. With
-            // Tc equal to 0 because the loop never ran, the fraction becomes 1 and the result is
-            // wsc minus 0.1, divided by 1000.
+            // Linear interpolation between the last two residuals, converted back to kg/kg.
             return (0.001 * (wsc - 0.1 * res / (res - Tc)));
         }
 

@@ -172,6 +172,14 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
             // The residual becomes zero when w+h equals the saturation content at the cooled
             // temperature T - 2.5*h.
             w_Sat = (T + g - r / 1000 * h) * (b - Math.Log(w + h)) - e;
+            // A guess at or past the zero is first stepped down; air at or above saturation gives 0.
+            while (w_Sat <= 0 && h > 0)
+            {
+                h = Math.Max(0d, h - 0.1);
+                w_Sat = (T + g - r / 1000 * h) * (b - Math.Log(w + h)) - e;
+            }
+            if (w_Sat <= 0)
+                return 0d;
 
             while (w_Sat > 0)
             {
