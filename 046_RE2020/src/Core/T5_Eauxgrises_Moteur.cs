@@ -267,7 +267,7 @@ internal class T5_Eauxgrises_Moteur
                         ah[19, i, j] = 0.00904;
                         ah[18, i, j] = 0.5;
                         ah[28, i, j] = 0.011273957158962795;
-                        ah[20, i, j] = 0.0904;
+                        ah[20, i, j] = 0.00904;
                     }
 
                     if (j == 17)
@@ -516,7 +516,7 @@ internal class T5_Eauxgrises_Moteur
                     {
                         ah[19, i, j] = 0.00904;
                         ah[28, i, j] = 0.011273957158962795;
-                        ah[20, i, j] = 0.0904;
+                        ah[20, i, j] = 0.00904;
                     }
                     if (j == 17)
                     {
@@ -755,7 +755,7 @@ internal class T5_Eauxgrises_Moteur
                     if (j == 16)
                     {
                         ah[19, i, j] = 0.00904;
-                        ah[20, i, j] = 0.0904;
+                        ah[20, i, j] = 0.00904;
                         ah[28, i, j] = 0.011273957158962795;
                     }
 
@@ -1034,7 +1034,7 @@ internal class T5_Eauxgrises_Moteur
                         ah[19, i, j] = 0.00904;
                         ah[18, i, j] = 0.5;
                         ah[28, i, j] = 0.011273957158962795;
-                        ah[20, i, j] = 0.0904;
+                        ah[20, i, j] = 0.00904;
                     }
 
                     if (j == 17)
@@ -1097,7 +1097,7 @@ internal class T5_Eauxgrises_Moteur
                     {
                         ah[2, i, j] = 0.022;
                         ah[19, i, j] = 0.00898;
-                        ah[25, i, j] = 0.028;
+                        ah[25, i, j] = 0.035;
                         ah[28, i, j] = 0.012401352874859077;
                         ah[20, i, j] = 0.009;
                     }
