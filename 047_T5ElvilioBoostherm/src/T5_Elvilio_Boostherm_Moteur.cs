@@ -179,8 +179,8 @@ namespace T5_Elvilio_Boostherm
         }
 
         /// <summary>
-        /// Clears the hour's values; debit_pompe and debit_bridage are not reset here and keep what
-        /// the previous Run_Ecs left.
+        /// Clears the hour's values; debit_bridage is not reset here and keeps what the previous
+        /// Run_Ecs left.
         /// </summary>
         public void Init_OnNewHour(object sender, EventArgs e)
         {
@@ -203,6 +203,7 @@ namespace T5_Elvilio_Boostherm
             this.Besoin_ECS = num;
             this.teta_aval_ECS = aTheta_aval;
             this.Puissance_dispo = 0.0;
+            this.debit_pompe = 0.0;
             if (num > 0.0)
             {
                 // Heat is supplied only while the downstream temperature is below 55 and the hour
