@@ -44,7 +44,7 @@ namespace RE2020.Core
         {
             get
             {
-                return E_Id_En_Gen.Electricite;
+                return E_Id_En_Gen.Gaz;
             }
         }
         public double Qrest { get; private set; }
