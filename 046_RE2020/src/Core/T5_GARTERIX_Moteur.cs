@@ -35,13 +35,14 @@ namespace RE2020.Core
 		#endregion
 		#region getters/setters
 		/// <summary>
-		/// pData is null whenever Data holds any type other than T5_GARTERIX_Data.
+		/// pData falls back to the T5_GARTERIX_Data kept at initialisation whenever Data holds another type.
 		/// </summary>
+		private T5_GARTERIX_Data m_pData;
 		private T5_GARTERIX_Data pData
 		{
 			get
 			{
-				return Data as T5_GARTERIX_Data;
+				return Data as T5_GARTERIX_Data ?? m_pData;
 			}
 		}
 		public NORBEMEX_Data_Generateur Data { get; set; }
@@ -147,6 +148,7 @@ namespace RE2020.Core
 		/// </summary>
 		public void Initialise()
 		{
+			m_pData = pData;
 			this.m_Id = pData.Index;
 			this.m_Name = pData.Name;
 			this.aData_gen_ch = Create_Generateur_Generique_Electrique(pData);
