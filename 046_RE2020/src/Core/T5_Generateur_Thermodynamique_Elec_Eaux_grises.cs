@@ -553,8 +553,8 @@ namespace RE2020.Core {
                 }
 
                 // Puissance fournie en pleine charge, limitée par la puissance maximale de la source amont
-                if (Source_Amont is T5_BELDAVIO_PACF7_Source_Amont_Data && ((T5_BELDAVIO_PACF7_Source_Amont_Data)Source_Amont.Data).ballon_ECS_EG.f_cor_sem[2, i_mois, i_semaine].Equals(0d)
-                    || Source_Amont is T5_SELRAREL_ERS_Data && ((T5_SELRAREL_ERS_Data)Source_Amont.Data).ecs.f_cor_sem[2, i_mois, i_semaine].Equals(0d)) {
+                if (Source_Amont.Data is T5_BELDAVIO_PACF7_Source_Amont_Data && ((T5_BELDAVIO_PACF7_Source_Amont_Data)Source_Amont.Data).ballon_ECS_EG.f_cor_sem[2, i_mois, i_semaine].Equals(0d)
+                    || Source_Amont.Data is T5_SELRAREL_ERS_Data && ((T5_SELRAREL_ERS_Data)Source_Amont.Data).ecs.f_cor_sem[2, i_mois, i_semaine].Equals(0d)) {
                     P_fou_pc = Pabs_pc * COP_pc;
                 } else {
                     P_fou_pc = Math.Min(Pabs_pc * COP_pc, Source_Amont.Calcul_Puissance_Fournie_Maximale(1, 3, RT_Types_Fonctionnements_Generateur.Chauffage) / _Data.Rdim);
