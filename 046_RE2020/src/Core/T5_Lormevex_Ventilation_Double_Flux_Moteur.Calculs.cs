@@ -181,7 +181,7 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur
             m_Qm_supply = m_Rho_air_souffle * Qv_souf_entree / 3600;
 
             sous.Rho_Souff = m_Rho_air_souffle;
-            sous.Temp_Souff = m_T_air_souffle - (m_T_air_souffle - Theta_int) * (1 - Math.Exp(-K_souf / m_Ca * sous.Rho_Souff * sous.Qv_souf_cond));
+            sous.Temp_Souff = m_T_air_souffle - (m_T_air_souffle - Theta_int) * (1 - Math.Exp(-K_souf / (m_Ca * sous.Rho_Souff * sous.Qv_souf_cond)));
             sous.Qv_souf = Qv_souf_entree / 3600;
 
             // Refreshes the terminal mass flows from the new values; Calcul_Conso_Bouches depends
@@ -451,7 +451,7 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur
             Qv_souf_entree = sous.Qv_modeECS_souf;
 
             sous.Rho_Souff = m_Rho_air_souffle;
-            sous.Temp_Souff = m_T_air_souffle - (m_T_air_souffle - Theta_int) * (1 - Math.Exp(-K_souf / m_Ca * sous.Rho_Souff * sous.Qv_souf_cond));
+            sous.Temp_Souff = m_T_air_souffle - (m_T_air_souffle - Theta_int) * (1 - Math.Exp(-K_souf / (m_Ca * sous.Rho_Souff * sous.Qv_souf_cond)));
             sous.Qv_souf = Qv_souf_entree / 3600;
 
             sous.Calcul_Massique_Specifique();
