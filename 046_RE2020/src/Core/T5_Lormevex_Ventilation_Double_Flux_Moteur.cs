@@ -155,12 +155,12 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
                 // extract-side fields are not written here, so they keep whatever value they held.
                 if (pData.Qsouf_modeCH_dep_saisi > 0 && pData.Qrep_modeCH_dep_saisi > 0)
                 {
-                    if (pData.Qrep_modeCH_dep_saisi < Qv_reprise_vent_seule)
+                    if (pData.Qrep_modeCH_dep_saisi / 3600 < Qv_reprise_vent_seule)
                     {
                         throw new Exception("Le débit volumique d’air repris en mode de chauffage doit être supérieur ou égal au débit volumique en mode ventilation seule");
                     }
 
-                    if (pData.Qsouf_modeCH_dep_saisi < Qv_soufflage_vent_seule)
+                    if (pData.Qsouf_modeCH_dep_saisi / 3600 < Qv_soufflage_vent_seule)
                     {
                         throw new Exception("Le débit volumique d’air soufflé en mode de chauffage doit être supérieur ou égal au débit volumique en mode ventilation seule");
                     }
@@ -252,12 +252,12 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
                     // Cooling follows the same rules and formulas as heating, applied to the FR
                     // inputs and fields. A change to one mode usually has to be repeated in the
                     // other two.
-                    if (pData.Qrep_modeFR_dep_saisi < Qv_reprise_vent_seule)
+                    if (pData.Qrep_modeFR_dep_saisi / 3600 < Qv_reprise_vent_seule)
                     {
                         throw new Exception("Le débit volumique d’air repris en mode de Refroidissement doit être supérieur ou égal au débit volumique en mode ventilation seule");
                     }
 
-                    if (pData.Qsouf_modeFR_dep_saisi < Qv_soufflage_vent_seule)
+                    if (pData.Qsouf_modeFR_dep_saisi / 3600 < Qv_soufflage_vent_seule)
                     {
                         throw new Exception("Le débit volumique d’air soufflé en mode de Refroidissement doit être supérieur ou égal au débit volumique en mode ventilation seule");
                     }
@@ -322,12 +322,12 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
                         // untouched.
                         if (pData.Qsouf_modeFR_dep_saisi > 0 && pData.Qrep_modeFR_dep_saisi > 0)
                         {
-                            if (pData.Qrep_modeFR_dep_saisi < Qv_reprise_vent_seule)
+                            if (pData.Qrep_modeFR_dep_saisi / 3600 < Qv_reprise_vent_seule)
                             {
                                 throw new Exception("Le débit volumique d’air repris en mode de Refroidissement doit être supérieur ou égal au débit volumique en mode ventilation seule");
                             }
 
-                            if (pData.Qsouf_modeFR_dep_saisi < Qv_soufflage_vent_seule)
+                            if (pData.Qsouf_modeFR_dep_saisi / 3600 < Qv_soufflage_vent_seule)
                             {
                                 throw new Exception("Le débit volumique d’air soufflé en mode de Refroidissement doit être supérieur ou égal au débit volumique en mode ventilation seule");
                             }
@@ -413,12 +413,12 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
             // ECS_seul as well as the combined functions.
             if (pData.Id_mode_ECS == E_Type_Mode_Boost.Pas_de_recyclage_air)
             {
-                if (pData.Qrep_modeECS_dep_saisi < Qv_reprise_vent_seule)
+                if (pData.Qrep_modeECS_dep_saisi / 3600 < Qv_reprise_vent_seule)
                 {
                     throw new Exception("Le débit volumique d’air repris en mode ECS doit être supérieur ou égal au débit volumique en mode ventilation seule");
                 }
 
-                if (pData.Qsouf_modeECS_dep_saisi < Qv_soufflage_vent_seule)
+                if (pData.Qsouf_modeECS_dep_saisi / 3600 < Qv_soufflage_vent_seule)
                 {
                     throw new Exception("Le débit volumique d’air soufflé en mode ECS doit être supérieur ou égal au débit volumique en mode ventilation seule");
                 }
@@ -481,12 +481,12 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
                 // supply is recycled plus occupancy flows only.
                 if (pData.Qsouf_modeECS_dep_saisi > 0 && pData.Qrep_modeECS_dep_saisi > 0)
                 {
-                    if (pData.Qrep_modeECS_dep_saisi < Qv_reprise_vent_seule)
+                    if (pData.Qrep_modeECS_dep_saisi / 3600 < Qv_reprise_vent_seule)
                     {
                         throw new Exception("Le débit volumique d’air repris en mode ECS doit être supérieur ou égal au débit volumique en mode ventilation seule");
                     }
 
-                    if (pData.Qsouf_modeECS_dep_saisi < Qv_soufflage_vent_seule)
+                    if (pData.Qsouf_modeECS_dep_saisi / 3600 < Qv_soufflage_vent_seule)
                     {
                         throw new Exception("Le débit volumique d’air soufflé en mode ECS doit être supérieur ou égal au débit volumique en mode ventilation seule");
                     }
@@ -583,7 +583,7 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
             }
         }
         else if (pData.Id_fonction == E_Type_Fonct.Chauffage_seul || pData.Id_fonction == E_Type_Fonct.Chauffage_Refroidissement
-        || pData.Id_fonction == E_Type_Fonct.Chauffage_Refroidissement_ECS)
+        || pData.Id_fonction == E_Type_Fonct.Chauffage_ECS || pData.Id_fonction == E_Type_Fonct.Chauffage_Refroidissement_ECS)
         {
             // A mode-specific certificate takes precedence, and its entered value is used without
             // flow correction. Only when none of the three mode-specific statuses matches does the
