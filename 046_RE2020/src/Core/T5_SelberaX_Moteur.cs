@@ -322,8 +322,8 @@ namespace RE2020.Core
 
             double Tz_moyen = 0;
 
-            // Only zones 1 to 3 enter this sum, each weighted by its share of Vtot.
-            for (int n = 1; n < 4; n++)
+            // All four zones enter this sum, each weighted by its share of Vtot.
+            for (int n = 1; n < 5; n++)
             {
                 Tz_moyen = Tz_moyen + Vz[n] * Tz_i[n, i] / _Data.Vtot;
             }
