@@ -814,7 +814,7 @@ namespace RE2020.Core
             // Example with Rdim 2: m_Pabs_LR 0.5 gives Q_cons_ECS = 2 * 0.5 * 1000 = 1000 Wh.
             Q_cons_ECS = _Data.Rdim * m_Pabs_LR * 1000.0;
             Q_fou_ECS = _Data.Rdim * m_Pfou_LR * 1000.0;
-            Q_rest_ECS = _Data.Rdim * (Qreqact - m_Pfou_LR);
+            Q_rest_ECS = _Data.Rdim * (Qreqact - m_Pfou_LR) * 1000.0;
             R_fonctecs = m_LR;
             // Phi_rejet is never positive. It is 0 whenever absorbed power exceeds supplied power,
             // as in an hour with the unit off (Paux against 0).
