@@ -16,8 +16,8 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere.Tests
             "<Delta_theta_Evap_Ecs>3</Delta_theta_Evap_Ecs><Delta_theta_Evap_Ch>-4</Delta_theta_Evap_Ch>" +
             "</BRAROTO_Source_Amont_Reseau_Tempere>";
 
-        /// <summary>A heating heat pump connected to the network (stand-in for the engine's generator).</summary>
-        class Pac : IMoteur_Generateur_Thermodynamique, IMoteur_Service_Chauffage
+        /// <summary>A generator connected to the network (stand-in for the engine's generator).</summary>
+        class Generateur : IMoteur_Generateur_Thermodynamique
         {
             public NORBEMEX_Data_Generateur Data { get; set; }
             public double Theta_amb { get; set; }
@@ -35,6 +35,11 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere.Tests
             public double Theta_amont { get; set; }
             public double Waux_Am { get; set; }
             public double Phi_Rejet { get; set; }
+        }
+
+        /// <summary>A heating heat pump connected to the network.</summary>
+        class Pac : Generateur, IMoteur_Service_Chauffage
+        {
             public double Pn_Gen_Ch { get; set; }
             public RT_Consommations_Energies Q_Cef_Ch { get; } = new RT_Consommations_Energies();
             public double Run_Ch(double aQreq, double aTheta_aval, double aRat_puiDispo) { return 0.0; }
@@ -84,6 +89,23 @@ namespace BRAROTO_Source_Amont_Reseau_Tempere.Tests
             Assert.Equal(19.5, pac2.Theta_amont, 9);
             // The network puts no bound on the pumps' power.
             Assert.Equal(double.PositiveInfinity, source.Calcul_Puissance_Fournie_Maximale(1, 3.0, RT_Types_Fonctionnements_Generateur.Chauffage));
+        }
+
+        [Fact]
+        public void Generator_offering_neither_heating_nor_hot_water_takes_no_share_in_an_hour_without_rejection()
+        {
+            object data = PluginHost.Read("ObtientTypeDataSourceAmont", Projet);
+            IMoteur_Source_Amont_Extension source = PluginHost.Moteur<IMoteur_Source_Amont_Extension>(data);
+            source.Data = (NORBEMEX_Data_Source_Amont)data;
+            source.Initialise();
+            Pac pac = new Pac { Pn_Gen_Ch = 10000 };
+            source.Generateurs_Thermodynamiques_connectes.Add(pac);
+            source.Generateurs_Thermodynamiques_connectes.Add(new Generateur());
+
+            source.Init_OnNewHour(this, EventArgs.Empty);
+            source.Run_Conso_Aux(1, 0, 1, new List<IMoteur_Generateur>());
+
+            Assert.Equal(0.0, pac.Q_Cef_Ch[RT_Types_Energies.Electricite], 9);
         }
 
         [Fact]
