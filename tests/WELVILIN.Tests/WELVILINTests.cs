@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Reflection;
 using System.Xml.Linq;
 using RT2012.Extensions;
 using RT2012.Extensions.Distribution_Groupe_ECS;
@@ -80,6 +81,18 @@ namespace WELVILIN.Tests
             Assert.Equal(0.25 * 10.0 * (52.5 - 0.0), moteur.phi_pertes_hvc_prim_e, 9);
             Assert.Equal(50.0, moteur.W_aux_e, 9);
             Assert.True(moteur.W_rechauf_e > 0.0);
+        }
+
+        [Fact]
+        public void Exchanger_over_half_the_tank_sees_the_tank_temperature()
+        {
+            object data = PluginHost.Read("ObtientTypeDataDistributionIntergroupeECS", Xml.Replace("<z_base>", "<hrel_ech_base>0.5</hrel_ech_base><z_base>"));
+            object ballon = PluginHost.Lit(PluginHost.Lit(data, "prod_stockage"), "ballon_sto");
+            const BindingFlags interne = BindingFlags.Instance | BindingFlags.NonPublic;
+            ballon.GetType().GetMethod("Initialize", interne).Invoke(ballon, null);
+
+            // The filled tank starts at 54 °C throughout.
+            Assert.Equal(54.0, (double)ballon.GetType().GetMethod("calcul_temp_moyenne_echangeur", interne).Invoke(ballon, new object[] { 0 }), 9);
         }
 
         [Fact]
