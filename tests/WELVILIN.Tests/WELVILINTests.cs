@@ -96,6 +96,16 @@ namespace WELVILIN.Tests
         }
 
         [Fact]
+        public void Ambient_air_heat_pump_without_a_COP_table_starts_on_its_default_one()
+        {
+            // No ValCOP element: the heat pump keeps the empty table it is built with.
+            object data = PluginHost.Read("ObtientTypeDataDistributionIntergroupeECS", Xml.Replace("<ValCOP>" + Zeros(7, 6) + "</ValCOP>", ""));
+            IMoteur_Distribution_Intergroupe_ECS_Extension moteur = PluginHost.Moteur<IMoteur_Distribution_Intergroupe_ECS_Extension>(data);
+            moteur.Data = (NORBEMEX_Data_Distribution_Intergroupe_ECS)data;
+            moteur.Initialise();
+        }
+
+        [Fact]
         public void Run_of_the_example_adds_the_loop_heater_to_the_houses_hot_water_use()
         {
             // The house's hot water comes from an electric heater, which uses no more than the
