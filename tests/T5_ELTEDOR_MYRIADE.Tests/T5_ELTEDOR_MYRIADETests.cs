@@ -98,6 +98,29 @@ namespace T5_ELTEDOR_MYRIADE.Tests
         }
 
         [Fact]
+        public void Gas_heat_pump_on_its_default_burner_cycles_at_part_load_for_a_finite_gas_use()
+        {
+            // The example's gas heat pump with its burner status left at the default (on/off cycling).
+            object data = PluginHost.Read("ObtientTypeDataSourceBallon",
+                "<T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_ECS><Index>2</Index><Name>PAC gaz eau/eau</Name><Rdim>1</Rdim><Sys_Thermo>2</Sys_Thermo>" +
+                "<Statut_Donnee_Ecs>2</Statut_Donnee_Ecs><Statut_Val_Pivot_Ecs>1</Statut_Val_Pivot_Ecs><Val_GUE_Ecs>1.5</Val_GUE_Ecs><Val_Pabs_Ecs>1</Val_Pabs_Ecs>" +
+                "<Statut_Paux_Pivot_Ecs>1</Statut_Paux_Pivot_Ecs><Val_Paux_pc_Ecs>0.05</Val_Paux_pc_Ecs><Theta_Max_Av_Ecs>65</Theta_Max_Av_Ecs><Theta_Min_Am_Ecs>-5</Theta_Min_Am_Ecs>" +
+                "</T5_ELTEDOR_MYRIADE_Thermodynamique_gaz_ECS>");
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
+            moteur.Data = (NORBEMEX_Data_Generateur)data;
+            moteur.Initialise();
+            IMoteur_Generateur_Thermodynamique pac = (IMoteur_Generateur_Thermodynamique)moteur;
+            pac.Theta_amont = 10;
+            pac.Theta_amb = 20;
+
+            // A third of the 1.2 kW it gives at full load: it burns less gas than a boiler would,
+            // but more than at its declared GUE of 1.5.
+            ((IMoteur_Service_ECS)moteur).Run_Ecs(400, 50, 1);
+
+            Assert.InRange(pac.Q_cons, 400 / 1.5, 400);
+        }
+
+        [Fact]
         public void RunRT2012_heat_pump_of_the_example_heats_the_house_from_the_tank_the_extract_air_warms()
         {
             XDocument sortie = PluginHost.Calcule("Titre_V/T5_ELTEDOR_MYRIADE.xml");
