@@ -1,7 +1,9 @@
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Linq;
 using System.Xml.Linq;
+using System.Xml.Serialization;
 using RT2012.Extensions;
 using RT2012.Plugins.Tests;
 using Xunit;
@@ -75,6 +77,18 @@ namespace T5_ELTEDOR_MYRIADE.Tests
             object ds = PluginHost.Read("ObtientTypeDataSourceBallonAppoint", "<T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_DS><Index>5</Index></T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_DS>");
             Assert.Equal("T5_ELTEDOR_MYRIADE.T5_ELTEDOR_MYRIADE_Appoint_Thermodynamique_gaz_DS_Data", ds.GetType().FullName);
             Assert.Equal(RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS, ((NORBEMEX_Data_Generateur)ds).Id_Fou_Gen);
+        }
+
+        [Fact]
+        public void Source_tank_without_grey_water_emitters_saves_and_reads_back()
+        {
+            // The tank above has no grey-water group, so its ECS_EG matrix has no row.
+            object data = PluginHost.Read("ObtientTypeDataSourceAmont", Source);
+            XmlSerializer serializer = new XmlSerializer(data.GetType());
+            StringWriter texte = new StringWriter();
+            serializer.Serialize(texte, data);
+
+            Assert.Equal(300.0, (double)PluginHost.Lit(serializer.Deserialize(new StringReader(texte.ToString())), "V_tot"));
         }
 
         [Fact]
