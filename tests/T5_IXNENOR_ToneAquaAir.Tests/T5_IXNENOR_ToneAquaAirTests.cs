@@ -70,6 +70,11 @@ namespace T5_IXNENOR_ToneAquaAir.Tests
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             Assert.Equal(6400.0, ((IMoteur_Service_Refroidissement)moteur).Run_Fr(10000.0, 27.0, 1.0), 6);
             Assert.Equal(3600.0, moteur.Qrest, 6);
+
+            // Hour 2: a heating call with no demand leaves cooling free.
+            moteur.Init_OnNewHour(this, EventArgs.Empty);
+            ((IMoteur_Service_Chauffage)moteur).Run_Ch(0.0, 20.0, 1.0);
+            Assert.Equal(6400.0, ((IMoteur_Service_Refroidissement)moteur).Run_Fr(10000.0, 27.0, 1.0), 6);
         }
 
         [Fact]
