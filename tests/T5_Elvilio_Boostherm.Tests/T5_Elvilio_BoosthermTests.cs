@@ -72,6 +72,23 @@ namespace T5_Elvilio_Boostherm.Tests
         }
 
         [Fact]
+        public void Run_Ecs_books_the_capped_pump_power_in_an_hour_without_recovery_after_one_with()
+        {
+            IMoteur_Generateur_Extension moteur = Moteur();
+            IMoteur_Service_ECS ecs = (IMoteur_Service_ECS)moteur;
+
+            Heure[RT_Types_SortiesCalendrier.Heure_Legal] = 8;
+            moteur.Init_OnNewHour(null, EventArgs.Empty);
+            ecs.Run_Ecs(20000.0, 40.0, 1.0);
+            Heure[RT_Types_SortiesCalendrier.Heure_Legal] = 22;
+            moteur.Init_OnNewHour(null, EventArgs.Empty);
+            ecs.Run_Ecs(20000.0, 40.0, 1.0);
+
+            // No flow at night: the capped pump power of group 01 (17 W) plus 5 W of regulation.
+            Assert.Equal(22.0, ecs.Q_Cef_Ecs[RT_Types_Energies.Electricite], 6);
+        }
+
+        [Fact]
         public void Run_of_the_example_preheats_the_tank_for_its_pump_power_only()
         {
             // 5 kW of condensation heat in the example's 200 l tank, an electric back-up above
