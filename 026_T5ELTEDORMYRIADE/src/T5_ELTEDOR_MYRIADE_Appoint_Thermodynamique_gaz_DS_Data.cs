@@ -244,28 +244,6 @@ namespace T5_ELTEDOR_MYRIADE
             return ret;
         }
 
-        protected string ConvertDouble2DArrayToString(double[,] anArray)
-        {
-            if (anArray == null) return null;
-            StringBuilder sb = new StringBuilder();
-            for (int i = 0; i <= anArray.GetUpperBound(0); i++)
-            {
-                for (int j = 0; j <= anArray.GetUpperBound(1); j++)
-                {
-                    sb.Append(anArray[i, j].ToString(CultureInfo.InvariantCulture) + " ");
-                }
-                sb.Append(";");
-            }
-            // Each row ends in "value ;" (a space, then ';'), so removing the last two characters
-            // drops only the final row's trailer. Example: {{1,2},{3,4}} gives "1 2 ;3 4". The
-            // inner rows keep their trailing space, which the reader discards as an empty entry.
-            // An array with a zero dimension leaves nothing to remove and gives an empty string.
-            if (sb.Length < 2) return string.Empty;
-            sb = sb.Remove(sb.Length - 2, 2);
-
-            return (sb.ToString());
-        }
-
         /// <summary>
         /// This is the float counterpart of ConvertStringToDouble2DArray, with the same format, the
         /// same zero-padding and the same exceptions.

@@ -225,31 +225,6 @@ namespace RE2020
         }
 
         /// <summary>
-        /// Writes each value followed by a space and ends each row with ';'.
-        /// </summary>
-        protected string ConvertDouble2DArrayToString(double[,] anArray)
-        {
-            if (anArray == null)
-                return null;
-            if (anArray.Length == 0)
-                return string.Empty;
-            StringBuilder result = new StringBuilder();
-            for (int i = 0; i <= anArray.GetUpperBound(0); i++)
-            {
-                for (int j = 0; j <= anArray.GetUpperBound(1); j++)
-                {
-                    result.Append(anArray[i, j].ToString(System.Globalization.CultureInfo.InvariantCulture) + " ");
-                }
-                result.Append(";");
-            }
-            // Drops the last row's trailing " ;", so [[1,2],[3,4]] becomes "1 2 ;3 4". Earlier
-            // rows keep the space before ';', which the reader discards. A null matrix gives null
-            // and one with no rows or no columns gives an empty string, both handled above.
-            result = result.Remove(result.Length - 2, 2);
-            return result.ToString();
-        }
-
-        /// <summary>
         /// Same layout and padding as the double version, parsed at float precision.
         /// </summary>
         protected float[,] ConvertStringToFloat2DArray(string anArray)
