@@ -144,7 +144,7 @@ namespace RE2020.Core
 			// Overwrites Mu, NOCT and Pc on the input data itself. Running it twice applies the
 			// derating factors twice, for example 1.1 × 1.1 on Mu.
 			Convert_Data_Capteur_PV_Twido(pdata, pdata.aCollect_COMETH_Data_Masque_Collection, pdata.aCollect_Ori_Alpha, pdata.aCollect_Ori_Beta, pdata.aMode);
-            m_Fm = this.Fm;
+            m_Fm = pdata.Fm;
             // The annual counters are zeroed once here, and Run_Ecs adds to them every hour
             // afterwards.
             foreach (RT_Data_Batiment aBati in pData.generationParentData.projetParentData.Batiment_Collection)
@@ -502,8 +502,8 @@ namespace RE2020.Core
             a_RT_Data_Capteur.Fm = 0.97;
 
             // Calcul de Fr et F
-            a_RT_Data_Capteur.Fr = (1 + Math.Cos(30)) / 2;
-            a_RT_Data_Capteur.F = (1 + Math.Cos(a_RT_Data_Capteur.Beta)) / 2;
+            a_RT_Data_Capteur.Fr = (1 + Math.Cos(30 * m_Pi_Par_180)) / 2;
+            a_RT_Data_Capteur.F = (1 + Math.Cos(a_RT_Data_Capteur.Beta * m_Pi_Par_180)) / 2;
 
             // Calcul du facteur de perte U1
             a_RT_Data_Capteur.U1 = (1 / a_RT_Data_Capteur.Ct) * (coef_reduc_solaire * 800 / (a_RT_Data_Capteur.NOCT - 20) - (a_RT_Data_Capteur.Fr * a_RT_Data_Capteur.U2 * (a_RT_Data_Capteur.NOCT - a_RT_Data_Capteur.DeltaThetaCR - 20) / (a_RT_Data_Capteur.NOCT - 20)));
