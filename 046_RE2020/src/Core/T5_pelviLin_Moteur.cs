@@ -892,9 +892,9 @@ namespace RE2020.Core
             }
             else
             {
-                // When the passive share covers the whole request, the machine receives the full
-                // aQreq.
-                m_Generateur_Thermo_Froid.Run_Fr(aQreq, aTheta_aval, aRat_puiDispo);
+                // When the passive share covers the whole request, the machine receives no active
+                // request.
+                m_Generateur_Thermo_Froid.Run_Fr(Q_froid_Actif, aTheta_aval, aRat_puiDispo);
             }
             // Only the electricity entry is copied from the machine. Other energy entries stay as
             // cleared at the start of the hour.
@@ -907,7 +907,7 @@ namespace RE2020.Core
 
             Waux_Am = m_Generateur_Thermo_Froid.Waux_Am;
 
-            Waux_Pro = m_Generateur_Thermo_Froid.m_Eta_eff;
+            Waux_Pro = m_Generateur_Thermo_Froid.Waux_Pro;
             Taux_Charge = m_Generateur_Thermo_Froid.Taux_Charge;
 
             Phi_vc = m_Generateur_Thermo_Froid.Phi_vc;
