@@ -133,6 +133,11 @@ namespace RE2020
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            if (reader.IsEmptyElement)
+            {
+                reader.Read();
+                return;
+            }
 
             // Consumes the wrapper's start tag. Each Deserialize then consumes one whole child,
             // until the reader reaches the wrapper's end tag. Elements are appended to existing
