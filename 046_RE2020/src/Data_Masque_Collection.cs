@@ -131,10 +131,15 @@ namespace RE2020
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            bool isEmptyElement = reader.IsEmptyElement;
 
             // Consumes the wrapper's start tag. Children are read until the reader reaches its end
             // tag and are appended to existing content.
             reader.ReadStartElement();
+            if (isEmptyElement)
+            {
+                return;
+            }
             while (reader.NodeType == XmlNodeType.Element)
             {
                 // Every child type comes from the factory, with no built-in name. An unknown name
