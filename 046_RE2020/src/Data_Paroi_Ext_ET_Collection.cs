@@ -135,10 +135,12 @@ namespace RE2020
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            bool isEmptyElement = reader.IsEmptyElement;
 
             // Consumes the wrapper's start tag. Each Deserialize takes one whole child, until the
             // reader reaches the wrapper's end tag. Walls are appended to existing content.
             reader.ReadStartElement();
+            if (isEmptyElement) { return; }
             while (reader.NodeType == XmlNodeType.Element)
             {
                 // The type comes only from the factory. An unknown name throws and leaves the
