@@ -197,6 +197,8 @@ namespace RE2020.Data_RE2020.Entree.Dis
       return num;
     }
 
+    private static XmlSerializer _serialiseurRacineCollection;
+
     public XmlSchema GetSchema()
     {
       return null;
@@ -213,16 +215,18 @@ namespace RE2020.Data_RE2020.Entree.Dis
       while (reader.NodeType == XmlNodeType.Element)
       {
         Type type = null;
-        // The built-in element name here, Distribution_Intergroupe_ECS, differs from the name
-        // returned by GetCollectionTypes, Distribution_Intergroupe_ECS_MTA. Any other name must
-        // resolve to a registered extension type, or the read throws.
-        if (reader.Name == "Distribution_Intergroupe_ECS")
+        // The built-in element is named either as returned by GetCollectionTypes,
+        // Distribution_Intergroupe_ECS_MTA, or after the class as written by WriteXml. Any other
+        // name must resolve to a registered extension type, or the read throws.
+        if (reader.Name == "Distribution_Intergroupe_ECS_MTA" || reader.Name == "RT_Data_Distribution_Intergroupe_ECS_MTA")
           type = typeof(RT_Data_Distribution_Intergroupe_ECS_MTA);
         else
           type = ExtensionsManager.ObtientTypeDataDistributionIntergroupeECS (reader.Name);
         if (type == null)
           throw new InputDataException(string.Format("L'élément {0} n'est pas reconnu", (object)reader.Name), this, reader.Name);
-        XmlSerializer serializer = new XmlSerializer (type);
+        XmlSerializer serializer = reader.Name == "Distribution_Intergroupe_ECS_MTA" && type == typeof(RT_Data_Distribution_Intergroupe_ECS_MTA)
+          ? (_serialiseurRacineCollection ?? (_serialiseurRacineCollection = new XmlSerializer (type, new XmlRootAttribute ("Distribution_Intergroupe_ECS_MTA"))))
+          : new XmlSerializer (type);
         // Extension types must derive from this class, or the cast fails.
         RT_Data_Distribution_Intergroupe_ECS_MTA item = (RT_Data_Distribution_Intergroupe_ECS_MTA) serializer.Deserialize (reader);
         this.Add (item);
