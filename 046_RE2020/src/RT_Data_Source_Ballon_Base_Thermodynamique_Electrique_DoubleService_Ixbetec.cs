@@ -28,6 +28,16 @@ namespace RE2020
             m_generateur = new RT_Data_Generateur_Thermodynamique_Electrique_DoubleService_Ixbetec();
         }
 
+        /// <summary>
+        /// DataContractSerializer does not call the constructor, so the generator is set here
+        /// before any data member is assigned.
+        /// </summary>
+        [OnDeserializing]
+        private void Initialiser_Generateur_Deserialisation(StreamingContext context)
+        {
+            m_generateur = new RT_Data_Generateur_Thermodynamique_Electrique_DoubleService_Ixbetec();
+        }
+
         ~RT_Data_Source_Ballon_Base_Thermodynamique_Electrique_DoubleService_Ixbetec()
         {
             m_generateur = null;

@@ -940,6 +940,14 @@ namespace RE2020.Data_RE2020.Entree.Gen.Data_RT_Generateurs.Ballons_Base {
         }
 
         /// <summary>
+        /// Installs the generator before DataContractSerializer sets the data members.
+        /// </summary>
+        [OnDeserializing]
+        private void Init_Generateur_Deserialisation(StreamingContext context) {
+            m_generateur = new RT_Data_Generateur_Thermodynamique_Electrique_DoubleService_Ixbetec();
+        }
+
+        /// <summary>
         /// The garbage collector's finalizer thread runs this at an unspecified time, and it only
         /// drops the generator reference.
         /// </summary>
