@@ -33,6 +33,7 @@ namespace RE2020
         ballon_base_plus_appoint_separe_instantane,
 
         /// <remarks/>
+        [XmlEnum(Name = "5")]
         [RentaRo_Enum("5 : SSC avec appoint chauffage par système indépendant")]
         SSC_appoint_chauffage_independant,
 

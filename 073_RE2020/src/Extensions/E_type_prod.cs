@@ -22,10 +22,7 @@ namespace RE2020.Extensions
         ballon_base_plus_appoint_dans_stockage_separe = 3,
         [XmlEnum("4"), RentaRo_Enum("4 : Ballon base plus appoint séparé instantané")]
         ballon_base_plus_appoint_separe_instantane = 4,
-        /// <summary>
-        /// This member carries no XmlEnum attribute, unlike its neighbours.
-        /// </summary>
-        [RentaRo_Enum("5 : SSC avec appoint chauffage par système indépendant")]
+        [XmlEnum("5"), RentaRo_Enum("5 : SSC avec appoint chauffage par système indépendant")]
         SSC_appoint_chauffage_independant = 5,
         [XmlEnum("6"), RentaRo_Enum("6 : SSC avec appoint chauffage raccordé à l’assemblage")]
         SSC_appoint_chauffage_raccorde = 6
