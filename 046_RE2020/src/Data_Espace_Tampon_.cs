@@ -103,6 +103,7 @@ namespace RE2020
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            if (reader.IsEmptyElement) { reader.Read(); return; }
             reader.ReadStartElement();
 
             while (reader.NodeType == XmlNodeType.Element)

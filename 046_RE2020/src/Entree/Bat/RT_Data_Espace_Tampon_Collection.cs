@@ -111,6 +111,7 @@ namespace RE2020.Entree.Bat
         public void ReadXml(System.Xml.XmlReader reader)
         {
             reader.MoveToContent();
+            if (reader.IsEmptyElement) { reader.Read(); return; }
             // Consumes the wrapper element, so the loop sees only the children.
             reader.ReadStartElement(); // read the root element          
             // Each pass deserializes one child. Deserialize leaves the reader past that child's

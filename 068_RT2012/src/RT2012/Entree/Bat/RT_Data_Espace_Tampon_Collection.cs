@@ -87,6 +87,7 @@ namespace RT2012.Entree.Bat
         public void ReadXml(System.Xml.XmlReader reader)
         {
             reader.MoveToContent();
+            if (reader.IsEmptyElement) { reader.Read(); return; }
             reader.ReadStartElement();
 
             while (reader.NodeType == System.Xml.XmlNodeType.Element)
