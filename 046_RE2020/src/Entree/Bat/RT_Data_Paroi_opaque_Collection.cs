@@ -53,7 +53,10 @@ namespace RE2020.Entree.Bat
             foreach (extensions.IRT_Data_Paroi_Opaque item in this)
             {
                 if (item.Index == aIndex)
+                {
                     List.Remove(item);
+                    return;
+                }
             }
             throw new IndexOutOfRangeException("L'élement d'index " + aIndex.ToString() + " dans la collection " + this.GetType().ToString() + " n'existe pas");
         }
@@ -85,6 +88,11 @@ namespace RE2020.Entree.Bat
             /// Il n'est pas possible de récupérer toute la sous arbo en une passe
             /// Une boucle est nécessaire : chaque élément rencontré reçoit un traitement particulier
             reader.MoveToContent();
+            if (reader.IsEmptyElement)
+            {
+                reader.Read();
+                return;
+            }
             reader.ReadStartElement();
             while (reader.NodeType == XmlNodeType.Element)
             {
