@@ -231,7 +231,7 @@ namespace RE2020.Entree.Dis
         }
 
         /// <summary>
-        /// Set to 1 by the hydraulic-service loop in Init_OnNewHour and never cleared there.
+        /// Reset to 0 and set to 1 by the hydraulic-service loop in Init_OnNewHour each hour.
         /// </summary>
         public int id_encl_e
         {
@@ -322,6 +322,7 @@ namespace RE2020.Entree.Dis
             rep = 0.26 + _ModuleAppartementRE2020ECSData.R_Module;
 
             H_Module = 0;
+            S_Module = 0.8;
             if (rep != 0)
             {
                 H_Module = S_Module / rep;
@@ -729,8 +730,9 @@ namespace RE2020.Entree.Dis
             #endregion
 
             #region Calcul du service de l’hydraulique
-            // The loop stops at the first group drawing at the current time step. Nothing here
-            // resets id_encl_e to 0, so once it is set it stays 1 for the later hours of the run.
+            // The loop stops at the first group drawing at the current time step. id_encl_e is
+            // reset to 0 each hour, so it is 1 only for hours with a draw.
+            id_encl_e = 0;
             for (i = 0; (i < Dist_Second_ECS_Collection.Count) && (id_encl_e == 0); i++)
             {
                 if (Dist_Second_ECS_Collection[i].i_ecs[TempsSimulation.Valeur] == 1)
