@@ -100,7 +100,10 @@ namespace RE2020.Entree.Dis
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            bool isEmpty = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (isEmpty)
+                return;
 
             while (reader.NodeType == XmlNodeType.Element)
             {
