@@ -125,8 +125,11 @@ namespace RE2020.Entree.Dis
             // MoveToContent skips the declaration and whitespace so that ReadStartElement consumes
             // the collection's own wrapper element.
             reader.MoveToContent();
+            bool isEmpty = reader.IsEmptyElement;
 
             reader.ReadStartElement();
+            if (isEmpty)
+                return;
 
             while (reader.NodeType == XmlNodeType.Element)
             {

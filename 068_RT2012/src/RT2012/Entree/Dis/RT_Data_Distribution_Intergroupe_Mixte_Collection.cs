@@ -114,9 +114,12 @@ namespace RT2012.Entree.Dis
         {
             // Avance jusqu'au prochain element non vide
             reader.MoveToContent();
+            bool isEmpty = reader.IsEmptyElement;
 
             // Passe l'element <Intergroupe_Mixte>
             reader.ReadStartElement();
+            if (isEmpty)
+                return;
 
             // Les distributions intergroupe mixte ne peuvent être définies que par le biais des extensions
             while (reader.NodeType == System.Xml.XmlNodeType.Element)
