@@ -699,6 +699,7 @@ namespace RE2020.Entree.Ecl
             m_Locaux_Industrie_3_8 = aSource.Locaux_Industrie_3_8;
             m_Locaux_Industrie_8h_18 = aSource.Locaux_Industrie_8h_18;
             m_Eff_ecl_immo_projet = aSource.Eff_ecl_immo_projet;
+            m_Eiproj = aSource.Eiproj;
         }
     }
 }

@@ -132,6 +132,7 @@ namespace RT2012.Entree.Ecl
             this.m_Locaux_Industrie_3_8 = aSource.Locaux_Industrie_3_8;
             this.m_Locaux_Industrie_8h_18 = aSource.Locaux_Industrie_8h_18;
             this.m_Locaux_Tribunal = aSource.Locaux_Tribunal;
+            m_Eiproj = aSource.Eiproj;
             // Copied last but it is an ordinary field; order here has no effect since no
             // assignment reads another.
             m_Eff_ecl_immo_projet = aSource.Eff_ecl_immo_projet;
