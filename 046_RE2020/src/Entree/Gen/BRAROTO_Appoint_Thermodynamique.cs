@@ -155,19 +155,24 @@ namespace RE2020.Entree.Gen
             m_Poste_Utilise_En_Dernier = m_Generateur_Thermo_ECS;
 
             //Calcul des propriétés spécifiques aux résistances élecetriques
+            bool lAppoint_Actif = false;
             if (pData.Is_Resistance_Elec == E_Presence_Resistance_Electrique.sans_limit || (pData.Is_Resistance_Elec == E_Presence_Resistance_Electrique.Horaire_Limite && (Hleg.Valeur > 23 || Hleg.Valeur < 5)))
             {
                 // Backup runs when unlimited, or, in limited mode, only when Hleg is below 5 or
                 // above 23. Example: aQreq 1000, Q_fou 800, Rat_faux 0.5 gives 100 Wh.
                 Qreq_Resistance_Elec = pData.Rat_faux * (aQreq - Q_fou);
                 m_Generateur_Elec_Appoint.Run_Ecs(Qreq_Resistance_Elec);
+                lAppoint_Actif = true;
             }
             // This overwrites Q_cons and Q_fou with the thermodynamic post's values, so the backup
             // additions must come after it.
             Calcul_Final_Donnees_Sortie();
-            Q_cons += m_Generateur_Elec_Appoint.Qcons;
-            Q_Cef_Ecs[Id_En_Gen] += m_Generateur_Elec_Appoint.Qcons;
-            Q_fou += m_Generateur_Elec_Appoint.Qfou;
+            if (lAppoint_Actif)
+            {
+                Q_cons += m_Generateur_Elec_Appoint.Qcons;
+                Q_Cef_Ecs[Id_En_Gen] += m_Generateur_Elec_Appoint.Qcons;
+                Q_fou += m_Generateur_Elec_Appoint.Qfou;
+            }
             return Q_fou;
         }
         private void Transfert_Data(Generateur_Thermo_Elec_MonoPoste lGenerateur)
