@@ -369,7 +369,7 @@ namespace RE2020.Entree.Gen
 
             this.Q_fou = this.Data.Rdim * this.m_Pfou_LR;
 
-            this.Eta_eff = this.Q_fou / this.Q_cons;
+            this.Eta_eff = (this.Q_cons != 0) ? this.Q_fou / this.Q_cons : 0;
 
             // Unmet demand, zero whenever full-load output covers the request.
             this.Qrest = this.Data.Rdim * (this.Qreqact - this.m_Pfou_LR);
