@@ -287,7 +287,7 @@ namespace RE2020.Entree.Gen
                                                         (int)pData.Theta_Amont_Air_Ambiant_Eau_Ecs) ;
                 Pabs_Nom = m_Matrice_Puissance_Absorbee_Pleine_Charge[4, 2] ;
                 Pn_Gen_Ecs = m_Matrice_Puissance_Absorbee_Pleine_Charge[4, 2] *
-                             m_Matrice_Performances[4, 1] ;
+                             m_Matrice_Performances[4, 2] ;
             }
             else
                 throw new Exception("La valeur prise par Sys_Thermo est inconnue, il doit être compris entre 1 et 6") ;
