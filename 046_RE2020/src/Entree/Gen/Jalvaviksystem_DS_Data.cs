@@ -225,15 +225,15 @@ namespace RE2020.Entree.Gen
         #region implicit functions
 
 
-        Data_Masque_Collection IRT_Data_Boucle_Solaire.Masque_Collection { get; }
+        Data_Masque_Collection IRT_Data_Boucle_Solaire.Masque_Collection { get { return this.Masque_Collection; } }
 
 
         /// <summary>
-        /// Through NORBEMEX_Data_Boucle_Solaire this member has its own storage. A value set through
-        /// the interface is not seen by the public COMETH_Masque_Collection, and the reverse is
-        /// also true.
+        /// Through NORBEMEX_Data_Boucle_Solaire this member uses the storage of the public
+        /// COMETH_Masque_Collection. A value set through the interface is seen by the public
+        /// property, and the reverse is also true.
         /// </summary>
-        NORBEMEX_Data_Masque_Collection NORBEMEX_Data_Boucle_Solaire.COMETH_Masque_Collection { get; set; }
+        NORBEMEX_Data_Masque_Collection NORBEMEX_Data_Boucle_Solaire.COMETH_Masque_Collection { get { return this.COMETH_Masque_Collection; } set { this.COMETH_Masque_Collection = value; } }
 
         #endregion
     }
