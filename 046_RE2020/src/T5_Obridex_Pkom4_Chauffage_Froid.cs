@@ -114,13 +114,13 @@ namespace RE2020
                 dCOP_LR = 0;
                 dTaux_Charge = 0;
 
+                dPauxChFr = ipRat_puiDispo * this.Paux_Commune;
+
                 dTemp11 = dPauxChFr; //PauxChFr
 
                 dQf_FR_PLR = 0;
                 dTemp12 = 0;
                 dTemp13 = 0;
-
-                dPauxChFr = ipRat_puiDispo * this.Paux_Commune;
 
             }
 

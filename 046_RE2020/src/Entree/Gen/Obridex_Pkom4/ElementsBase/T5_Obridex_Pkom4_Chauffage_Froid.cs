@@ -236,11 +236,11 @@ namespace RE2020.Entree.Gen.Obridex_Pkom4.ElementsBase
                 // Idle hour: nothing is delivered and the whole demand is reported as unmet.
                 dCOP_LR = 0;
                 lTauxCharge = 0;
+                dPauxChFr = ipRat_puiDispo * Paux_Commune;
                 lMBR = dPauxChFr;
                 lLoad = 0;
                 lChargeCalc = lQchargeCalc;
                 MBR = 0; MBA = 0; QRech = 0;
-                dPauxChFr = ipRat_puiDispo * Paux_Commune;
             }
             // En mode charge partielle on considere des consommations auxiliaires 
             Phi_vc = 0;
@@ -252,7 +252,7 @@ namespace RE2020.Entree.Gen.Obridex_Pkom4.ElementsBase
             // rejet sur l'amont du generateur
             if (this is IMoteur_Service_Refroidissement)
             {
-                Phi_Rejet = this.Donnees.Rdim * Math.Min(0, MBR + MBA + Q_fou);
+                Phi_Rejet = this.Donnees.Rdim * Math.Max(0, MBR + MBA + Q_fou);
             }
             else
             {
