@@ -246,7 +246,7 @@ namespace RE2020
             Taux_Charge = PLR;
 
             Qrest = BesoinSurCapacite * Donnees.Rdim; // met a jour le besoin non satisfait
-            Phi_Rejet = Donnees.Rdim * Math.Min(0, EnergieConsommeeComp + EnergieConsommeeAux - Q_fou);
+            Phi_Rejet = Donnees.Rdim * Math.Min(0, EnergieConsommeeComp + EnergieConsommeeAux - opQ_cons);
             Pmax = Q_fou;
             Qprelec = 0;
 

@@ -137,11 +137,11 @@ namespace RE2020
             // in heating it is subtracted and only zero or negative results are kept.
             if (this is IMoteur_Service_Refroidissement)
             {
-                this.Phi_Rejet = this.Donnees.Rdim * Math.Max(0, dTemp12 + dTemp13 + this.Q_fou);//(IMoteur_Service_Refroidissement)
+                this.Phi_Rejet = this.Donnees.Rdim * Math.Max(0, dTemp12 + dTemp13 + dQf_FR_PLR);//(IMoteur_Service_Refroidissement)
             }
             else
             {
-                this.Phi_Rejet = this.Donnees.Rdim * Math.Min(0, dTemp12 + dTemp13 - this.Q_fou);//(IMoteur_Service_Chauffage)
+                this.Phi_Rejet = this.Donnees.Rdim * Math.Min(0, dTemp12 + dTemp13 - dQf_FR_PLR);//(IMoteur_Service_Chauffage)
             }
 
             this.Pmax = this.Q_fou;

@@ -428,14 +428,14 @@ namespace T5_ALDENEX_PAC_NRP.interne.elementbase
             if (this is IMoteur_Service_Refroidissement)
             {
                 // Math.Max with 0 keeps only positive values, so Phi_Rejet is never negative.
-                Phi_Rejet = Donnees.Rdim * Math.Max(0, dPac + dfou + Q_fou);
+                Phi_Rejet = Donnees.Rdim * Math.Max(0, dPac + dfou + dQfou);
                 // Cooling full-load output is stored in a shared static, which heating recovery
                 // later reads as Pfou_pc_Fr.
                 GenPacBase.Pfou_pc_Fr = dPfou;
             }
             else
             {
-                Phi_Rejet = Donnees.Rdim * Math.Min(0, dPac + dfou - Q_fou); //ligne 169 et 7
+                Phi_Rejet = Donnees.Rdim * Math.Min(0, dPac + dfou - dQfou); //ligne 169 et 7
             }
             //Assignation des variables partagées par tous les données
             Pmax = dPfou; //Pour ligne 96

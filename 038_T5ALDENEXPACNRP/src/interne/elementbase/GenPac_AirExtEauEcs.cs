@@ -421,7 +421,7 @@ namespace T5_ALDENEX_PAC_NRP.interne.elementbase
             Qrest = VlQrest * Donnees.Rdim;
 
             // Math.Min caps the value at 0, so Phi_Rejet is never positive.
-            this.Phi_Rejet = Donnees.Rdim * Math.Min(0, vlPauxResteChaudiere + vlPabsCyclage - Q_fou);
+            this.Phi_Rejet = Donnees.Rdim * Math.Min(0, vlPauxResteChaudiere + vlPabsCyclage - vlQdis);
 
 
             Pmax = vlPmax;

@@ -421,7 +421,7 @@ namespace T5_OBRIDEX_PKOM4_CLASSIC.interne.elementbase
             Qrest = VlQrest * Donnees.Rdim;
 
             // Math.Min caps the value at 0, so Phi_Rejet is never positive.
-            this.Phi_Rejet = Donnees.Rdim * Math.Min(0, vlPauxResteChaudiere + vlPabsCyclage - Q_fou);
+            this.Phi_Rejet = Donnees.Rdim * Math.Min(0, vlPauxResteChaudiere + vlPabsCyclage - vlQdis);
 
 
             Pmax = vlPmax;

@@ -252,11 +252,11 @@ namespace RE2020.Entree.Gen.Obridex_Pkom4.ElementsBase
             // rejet sur l'amont du generateur
             if (this is IMoteur_Service_Refroidissement)
             {
-                Phi_Rejet = this.Donnees.Rdim * Math.Max(0, MBR + MBA + Q_fou);
+                Phi_Rejet = this.Donnees.Rdim * Math.Max(0, MBR + MBA + lLoad);
             }
             else
             {
-                Phi_Rejet = this.Donnees.Rdim * Math.Min(0, MBR + MBA - Q_fou);
+                Phi_Rejet = this.Donnees.Rdim * Math.Min(0, MBR + MBA - lLoad);
             }
             //Modif 25/01/2012 B2C22B : Version 1.0.1.1, variant multizone : Modif de la puissance max
             Pmax = Q_fou;

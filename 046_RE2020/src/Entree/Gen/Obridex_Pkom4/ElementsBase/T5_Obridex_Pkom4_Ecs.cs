@@ -283,7 +283,7 @@ namespace RE2020.Entree.Gen.Obridex_Pkom4.ElementsBase
             Taux_Charge = lTaux_charge;
 
             Qrest = lQreqpr_act * Donnees.Rdim;
-            Phi_Rejet = Donnees.Rdim * Math.Min(0, lQutipr_act_charge + lQutipr_act_neu - Q_fou);
+            Phi_Rejet = Donnees.Rdim * Math.Min(0, lQutipr_act_charge + lQutipr_act_neu - lQutipr);
             Pmax = Q_fou;
             Qprelec = 0;
             // Example: 100 m3/h of fresh air at load ratio 0.5 gives 0.24 × 100 × 0.5 = 12.
