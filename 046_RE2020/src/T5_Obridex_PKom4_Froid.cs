@@ -134,7 +134,7 @@ namespace RE2020
                 };
                 // Only the pivot cell of the entered absorbed-power matrix is kept; row 3 and
                 // column 1 are 35 °C and 27 °C.
-                lPabs_am_27_32 = _TableauPabs[_indexPivotTav, _indexPivotTam];
+                lPabs_am_27_32 = _TableauPabs[_indexPivotTav, _indexPivotTam] * 1000.0;
 
                 // TA 9.5
                 _TableauPabs = new double[,]
@@ -149,8 +149,8 @@ namespace RE2020
 
                     { lPabs_am_27_32 * Cnn_Pabs_am_27_22 * Cnn_Pabs_av_35_45, lPabs_am_27_32 * Cnn_Pabs_av_35_45, lPabs_am_27_32 * Cnn_Pabs_am_27_32 * Cnn_Pabs_av_35_45, lPabs_am_27_32 * Cnn_Pabs_am_27_37 * Cnn_Pabs_av_35_45 },
                 };
-                // The default path returns here, so its absorbed-power matrix is neither
-                // COR-corrected nor multiplied by 1000 like the entered one below.
+                // The default path returns here, so its absorbed-power matrix is not
+                // COR-corrected; its pivot was already multiplied by 1000 above.
                 return;
             }
 

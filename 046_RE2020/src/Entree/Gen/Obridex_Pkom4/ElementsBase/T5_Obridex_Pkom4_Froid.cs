@@ -132,7 +132,7 @@ namespace RE2020.Entree.Gen.Obridex_Pkom4.ElementsBase
                 };
 
                 // Must be read before _TableauPabs is replaced below.
-                var lPabsPivot = _TableauPabs[_indexPivotTav,_indexPivotTam];
+                var lPabsPivot = _TableauPabs[_indexPivotTav,_indexPivotTam] * 1000;
 
                     // Pabs en convention Cnn
                 _TableauPabs = new double[5, 4]
