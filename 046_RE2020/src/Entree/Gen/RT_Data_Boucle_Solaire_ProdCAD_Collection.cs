@@ -92,6 +92,11 @@ namespace RE2020.Entree.Gen
         public void ReadXml(System.Xml.XmlReader reader)
         {
             reader.MoveToContent();
+            if (reader.IsEmptyElement)
+            {
+                reader.Read();
+                return;
+            }
             // Consumes the collection's own start tag so that the loop sees its child elements.
             reader.ReadStartElement();
             while (reader.NodeType == System.Xml.XmlNodeType.Element)

@@ -120,6 +120,11 @@ namespace RT2012.Entree.Gen
         {
             // Steps inside the wrapper element so that each loop pass starts on one child element.
             reader.MoveToContent();
+            if (reader.IsEmptyElement)
+            {
+                reader.Read();
+                return;
+            }
             reader.ReadStartElement();
 
             while (reader.NodeType == XmlNodeType.Element)
