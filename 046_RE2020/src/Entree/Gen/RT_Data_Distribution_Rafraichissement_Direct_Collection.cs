@@ -47,7 +47,10 @@ namespace RE2020.Entree.Gen
             foreach (IRT_Data_Distribution_Rafraichissement_Direct item in this)
             {
                 if (item.Index == aIndex)
+                {
                     List.Remove(item);
+                    return;
+                }
             }
             throw new IndexOutOfRangeException("L'élement d'index " + aIndex.ToString() + " dans la collection " + this.GetType().ToString() + " n'existe pas");
         }
@@ -105,7 +108,10 @@ namespace RE2020.Entree.Gen
             /// Il n'est pas possible de récupérer toute la sous arbo en une passe
             /// Une boucle est nécessaire : chaque élément rencontré reçoit un traitement particulier
             reader.MoveToContent();
+            bool isEmpty = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (isEmpty)
+                return;
             while (reader.NodeType == XmlNodeType.Element)
             {
                 Type dataType = null;

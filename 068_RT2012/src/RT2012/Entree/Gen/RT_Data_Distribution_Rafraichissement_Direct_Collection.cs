@@ -120,7 +120,10 @@ namespace RT2012.Entree.Gen
         {
             // Steps inside the wrapper element so that each loop pass starts on one child element.
             reader.MoveToContent();
+            bool isEmpty = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (isEmpty)
+                return;
 
             while (reader.NodeType == XmlNodeType.Element)
             {
