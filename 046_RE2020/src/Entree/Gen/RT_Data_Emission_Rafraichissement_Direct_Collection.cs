@@ -53,7 +53,10 @@ namespace RE2020.Entree.Gen
             foreach (IRT_Data_Emission_Rafraichissement_Direct item in this)
             {
                 if (item.Index == aIndex)
+                {
                     List.Remove(item);
+                    return;
+                }
             }
             throw new IndexOutOfRangeException("L'élement d'index " + aIndex.ToString() + " dans la collection " + this.GetType().ToString() + " n'existe pas");
         }
@@ -114,7 +117,10 @@ namespace RE2020.Entree.Gen
             // Il n'est pas possible de récupérer toute la sous arbo en une passe
             // Une boucle est nécessaire : chaque élément rencontré reçoit un traitement particulier
             reader.MoveToContent();
+            bool isEmptyElement = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (isEmptyElement)
+                return;
             while (reader.NodeType == System.Xml.XmlNodeType.Element)
             {
                 Type dataType = null;

@@ -121,9 +121,12 @@ namespace RT2012.Entree.Gen
             // Moves to the collection's wrapper element and steps inside it, so that each loop
             // pass starts on one child element.
             reader.MoveToContent();
+            bool isEmptyElement = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (isEmptyElement)
+                return;
 
-            // Stops at the wrapper's end tag; an empty wrapper adds nothing.
+            // Stops at the wrapper's end tag.
             while (reader.NodeType == XmlNodeType.Element)
             {
                 Type lType = null;
