@@ -100,8 +100,11 @@ namespace RE2020.Entree.Gen
         public void ReadXml(System.Xml.XmlReader reader)
         {
             reader.MoveToContent();
+            bool tVide = reader.IsEmptyElement;
             // Consumes the collection's own start tag so that the loop sees its child elements.
             reader.ReadStartElement();
+            if (tVide)
+                return;
             while (reader.NodeType == System.Xml.XmlNodeType.Element) 
             {
                 Type tType = null;

@@ -118,8 +118,11 @@ namespace RT2012.Entree.Gen
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            bool tVide = reader.IsEmptyElement;
             // Steps inside the wrapper element so that each loop pass starts on one child element.
             reader.ReadStartElement();
+            if (tVide)
+                return;
 
             while (reader.NodeType == XmlNodeType.Element)
             {
