@@ -107,6 +107,7 @@ namespace RE2020
 		/// <summary>
 		/// Type des services autorisés pour un générateur thermodynamique hybride sans stockage
 		/// </summary>
+		[XmlIgnore]
 		[DataMember]
 		[RentaRo_Property(Title = "Type des services autorisés pour un générateur thermodynamique hybride sans stockage", Value = "1")]
 		public E_Id_FouGen_Mode16 Id_FouGen
@@ -116,8 +117,8 @@ namespace RE2020
 				// Combines the heat-pump services and the boiler services into one value. For
 				// example, heat pump Chauffage_et_Refroidissement plus boiler Chauffage_et_ECS
 				// gives Chauffage_et_Refroidissement_et_ECS. Any other pair, including an unset
-				// side, throws InputDataException naming Id_FouGen. There is no setter; change the
-				// two parts instead.
+				// side, throws InputDataException naming Id_FouGen. The private setter ignores its value;
+				// change the two parts instead.
 				if ((m_Id_FouGen_Thermo == E_Id_FouGen_Mode13.Chauffage) && (m_Id_FouGen_Comb == E_Id_FouGen_Mode15.Chauffage))
 				{ return E_Id_FouGen_Mode16.Chauffage; }
 				else if ((m_Id_FouGen_Thermo == E_Id_FouGen_Mode13.Chauffage) && (m_Id_FouGen_Comb == E_Id_FouGen_Mode15.Chauffage_et_ECS))
@@ -128,6 +129,7 @@ namespace RE2020
 				{ return E_Id_FouGen_Mode16.Chauffage_et_Refroidissement_et_ECS; }
 				else { throw new InputDataException("Le fonctionnement du générateur thermodynamique hybride n'est pas reconnu", this, "Id_FouGen"); }
 			}
+			private set { }
 		}
 
 		/// <summary>
@@ -323,7 +325,6 @@ namespace RE2020
 		/// Matrice des performances (COP ou EER) pour le générateur thermodynamique en mode chauffage
 		/// </summary>
 		[XmlIgnore]
-		[DataMember]
 		[RentaRo_Property(Title = "Matrice des performances (COP ou EER) pour le générateur thermodynamique en mode chauffage", Value = "0", Min = "0")]
 		[RentaRo_Matrix(IsColored = true)]
 		public double[,] COP
@@ -344,6 +345,7 @@ namespace RE2020
 		/// editors and property grids because it exists only for serialization.
 		/// </summary>
 		[XmlElement("COP")]
+		[DataMember(Name = "COP")]
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		[Browsable(false)]
 		public string COP_DTO
@@ -368,7 +370,6 @@ namespace RE2020
 		/// <summary>
 		///  Puissances absorbées en mode chauffage
 		/// </summary>
-		[DataMember]
 		[RentaRo_Property(Title = "Matrice des puissances absorbées à pleine charge pour le générateur thermodynamique en mode chauffage", Unit = "kW", Value = "0", Min = "0")]
 		[RentaRo_Matrix(IsColored = true)]
 		public double[,] Pabs_Ch
@@ -388,6 +389,7 @@ namespace RE2020
 		/// as COP_DTO.
 		/// </summary>
 		[XmlElement("Pabs_Ch")]
+		[DataMember(Name = "Pabs_Ch")]
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		[Browsable(false)]
 		public string Pabs_Ch_DTO
@@ -413,7 +415,6 @@ namespace RE2020
 		/// <summary>
 		/// CORs pour la production de chaleur utile
 		/// </summary>
-		[DataMember]
 		[RentaRo_Property(Title = "Matrice des indiateurs de certification (1) ou de justification (2) pour le générateur thermodynamique en mode chauffage.", Value = "0", Min = "0", Max = "2")]
 		[RentaRo_Matrix(IsColored = true)]
 		public double[,] COR_Ch
@@ -433,6 +434,7 @@ namespace RE2020
 		/// COP_DTO.
 		/// </summary>
 		[XmlElement("COR_Ch")]
+		[DataMember(Name = "COR_Ch")]
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		[Browsable(false)]
 		public string COR_Ch_DTO
@@ -750,7 +752,6 @@ namespace RE2020
 		/// Matrice des performances (COP ou EER) pour le générateur thermodynamique en mode refroidissement
 		/// </summary>
 		[XmlIgnore]
-		[DataMember]
 		[RentaRo_Property(Title = "Matrice des performances (COP ou EER) pour le générateur thermodynamique en mode refroidissement", Value = "0", Min = "0")]
 		[RentaRo_Matrix(IsColored = true)]
 		public double[,] EER
@@ -770,6 +771,7 @@ namespace RE2020
 		/// through the cooling part's table.
 		/// </summary>
 		[XmlElement("EER")]
+		[DataMember(Name = "EER")]
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		[Browsable(false)]
 		public string EER_DTO
@@ -791,7 +793,6 @@ namespace RE2020
 		/// <summary>
 		///  Puissances absorbées en mode Refroidissement
 		/// </summary>
-		[DataMember]
 		[RentaRo_Property(Title = "Matrice des puissances absorbées à pleine charge pour le générateur thermodynamique en mode refroidissement", Unit = "kW", Value = "0", Min = "0")]
 		[RentaRo_Matrix(IsColored = true)]
 		public double[,] Pabs_Fr
@@ -811,6 +812,7 @@ namespace RE2020
 		/// as COP_DTO.
 		/// </summary>
 		[XmlElement("Pabs_Fr")]
+		[DataMember(Name = "Pabs_Fr")]
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		[Browsable(false)]
 		public string Pabs_Fr_DTO
@@ -835,7 +837,6 @@ namespace RE2020
 		/// <summary>
 		/// CORs pour la production de froid utile
 		/// </summary>
-		[DataMember]
 		[RentaRo_Property(Title = "Matrice des indiateurs de certification (1) ou de justification (2) pour le générateur thermodynamique en mode refroidissement.", Value = "0", Min = "0", Max = "2")]
 		[RentaRo_Matrix(IsColored = true)]
 		public double[,] COR_Fr
@@ -855,6 +856,7 @@ namespace RE2020
 		/// COP_DTO.
 		/// </summary>
 		[XmlElement("COR_Fr")]
+		[DataMember(Name = "COR_Fr")]
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		[Browsable(false)]
 		public string COR_Fr_DTO

@@ -404,7 +404,12 @@ namespace RE2020.Entree.Gen
                 //on détruit le générateur thermo nonReversible
                 m_Generateur_Thermo_Refroidissement = null;
             }
-            else throw new InputDataException("Le type de fonctionnement de la machine thermodynamique" + m_Id_FouGen_Thermo.ToString() + "n'est pas reconnu", this, "Id_FouGen_Thermo");
+            else
+            {
+                m_Generateur_Thermo_Reversible = null;
+                m_Generateur_Thermo_Chauffage = null;
+                m_Generateur_Thermo_Refroidissement = null;
+            }
             m_Generateur_Combustion = null;
         }
 
@@ -453,6 +458,7 @@ namespace RE2020.Entree.Gen
         ///Définit le mode de fonctionnement du générateur : Chauffage, Refroidissement, Chauffage et refroidissement ou chauffage et ecs
         ///</summary>
         [RentaRo_Property(Title = "Type des services autorisés pour un générateur thermodynamique hybride sans stockage", Value = "1")]
+        [XmlIgnore]
         [DataMember]
         public E_Id_FouGen_Mode16 Id_FouGen
         {
@@ -461,7 +467,7 @@ namespace RE2020.Entree.Gen
             // decides whether hot water is added: thermo Chauffage_Refroidissement with combustion
             // ECS_seul gives Chauffage_Refroidissement_ECS. Any other pairing throws
             // InputDataException, so reading this is only valid once both modes hold one of the
-            // listed values. There is no setter; the result changes only through Id_FouGen_Thermo
+            // listed values. The private setter ignores its value; the result changes only through Id_FouGen_Thermo
             // and Id_FouGen_Comb.
             get
             {
@@ -485,6 +491,7 @@ namespace RE2020.Entree.Gen
                 else throw new InputDataException("Le fonctionnement du générateur thermodynamique hybride n'est pas reconnu", this, "Id_FouGen");
 
             }
+            private set { }
         }
 
         /// <summary>
@@ -696,7 +703,6 @@ namespace RE2020.Entree.Gen
         [RentaRo_Property(Title = "Matrice des performances (COP ou EER) pour le générateur thermodynamique en mode chauffage", Min = "0", Value = "0")]
         [RentaRo_Matrix(IsColored = true)]
         [XmlIgnore]
-        [DataMember]
         public double[,] COP
         {
             get { return m_Generateur_Thermo_Chauffage.Performance; }
@@ -704,6 +710,7 @@ namespace RE2020.Entree.Gen
             set { m_Generateur_Thermo_Chauffage.Performance = value; }
         }
         [XmlElement("COP")]
+        [DataMember(Name = "COP")]
         [EditorBrowsable(EditorBrowsableState.Never)]
         [Browsable(false)]
         public string COP_DTO
@@ -724,7 +731,6 @@ namespace RE2020.Entree.Gen
         [RentaRo_Property(Title = "Matrice des puissances absorbées à pleine charge pour le générateur thermodynamique en mode chauffage", Unit = "kW", Min = "0", Value = "0")]
         [RentaRo_Matrix(IsColored = true)]
         [XmlIgnore]
-        [DataMember]
         public double[,] Pabs_Ch
         {
             get { return m_Generateur_Thermo_Chauffage.Pabs; }
@@ -732,6 +738,7 @@ namespace RE2020.Entree.Gen
             set { m_Generateur_Thermo_Chauffage.Pabs = value; }
         }
         [XmlElement("Pabs_Ch")]
+        [DataMember(Name = "Pabs_Ch")]
         [EditorBrowsable(EditorBrowsableState.Never)]
         [Browsable(false)]
         public string Pabs_Ch_DTO
@@ -748,7 +755,6 @@ namespace RE2020.Entree.Gen
         [RentaRo_Property(Title = "Matrice des indiateurs de certification (1) ou de justification (2) pour le générateur thermodynamique en mode chauffage.", Min = "0", Max = "2", Value = "0")]
         [RentaRo_Matrix(IsColored = true)]
         [XmlIgnore]
-        [DataMember]
         public double[,] COR_Ch
         {
             get { return m_Generateur_Thermo_Chauffage.COR; }
@@ -757,6 +763,7 @@ namespace RE2020.Entree.Gen
             set { m_Generateur_Thermo_Chauffage.COR = value; }
         }
         [XmlElement("COR_Ch")]
+        [DataMember(Name = "COR_Ch")]
         [EditorBrowsable(EditorBrowsableState.Never)]
         [Browsable(false)]
         public string COR_Ch_DTO
@@ -1029,7 +1036,6 @@ namespace RE2020.Entree.Gen
         [RentaRo_Property(Title = "Matrice des performances (COP ou EER) pour le générateur thermodynamique en mode refroidissement", Min = "0", Value = "0")]
         [RentaRo_Matrix(IsColored = true)]
         [XmlIgnore]
-        [DataMember]
         public double[,] EER
         {
             // The EER matrix is the cooling machine's Performance, the same member that holds the
@@ -1038,6 +1044,7 @@ namespace RE2020.Entree.Gen
             set { m_Generateur_Thermo_Refroidissement.Performance = value; }
         }
         [XmlElement("EER")]
+        [DataMember(Name = "EER")]
         [EditorBrowsable(EditorBrowsableState.Never)]
         [Browsable(false)]
         public string EER_DTO
@@ -1054,7 +1061,6 @@ namespace RE2020.Entree.Gen
         [RentaRo_Property(Title = "Matrice des puissances absorbées à pleine charge pour le générateur thermodynamique en mode refroidissement", Unit = "kW", Min = "0", Value = "0")]
         [RentaRo_Matrix(IsColored = true)]
         [XmlIgnore]
-        [DataMember]
         public double[,] Pabs_Fr
         {
             get { return m_Generateur_Thermo_Refroidissement.Pabs; }
@@ -1062,6 +1068,7 @@ namespace RE2020.Entree.Gen
             set { m_Generateur_Thermo_Refroidissement.Pabs = value; }
         }
         [XmlElement("Pabs_Fr")]
+        [DataMember(Name = "Pabs_Fr")]
         [EditorBrowsable(EditorBrowsableState.Never)]
         [Browsable(false)]
         public string Pabs_Fr_DTO
@@ -1077,7 +1084,6 @@ namespace RE2020.Entree.Gen
         [RentaRo_Property(Title = "Matrice des indiateurs de certification (1) ou de justification (2) pour le générateur thermodynamique en mode refroidissement.", Min = "0", Max = "2", Value = "0")]
         [RentaRo_Matrix(IsColored = true)]
         [XmlIgnore]
-        [DataMember]
         public double[,] COR_Fr
         {
             get { return m_Generateur_Thermo_Refroidissement.COR; }
@@ -1086,6 +1092,7 @@ namespace RE2020.Entree.Gen
             set { m_Generateur_Thermo_Refroidissement.COR = value; }
         }
         [XmlElement("COR_Fr")]
+        [DataMember(Name = "COR_Fr")]
         [EditorBrowsable(EditorBrowsableState.Never)]
         [Browsable(false)]
         public string COR_Fr_DTO
@@ -1327,16 +1334,16 @@ namespace RE2020.Entree.Gen
         {
             get
             {
-                // The category is derived from m_Id_FouGen on every read and cached into
+                // The category is derived from m_Id_FouGen_Thermo on every read and cached into
                 // m_Cat_Thermo_Elec before returning, so reading has a side effect on that field.
                 // Values other than the two listed throw. There is no setter and the property is
                 // [XmlIgnore], so it is never restored from XML.
-                if (m_Id_FouGen == E_Id_FouGen_Mode13.Chauffage_seul)
+                if (m_Id_FouGen_Thermo == E_Id_FouGen_Mode13.Chauffage_seul)
                 {
                     m_Cat_Thermo_Elec = E_Categorie_Generateur_Thermodynamique_Elec_Hybride.PAC_Chauffage_Seul;
                     return m_Cat_Thermo_Elec;
                 }
-                else if (m_Id_FouGen == E_Id_FouGen_Mode13.Chauffage_Refroidissement)
+                else if (m_Id_FouGen_Thermo == E_Id_FouGen_Mode13.Chauffage_Refroidissement)
                 {
                     m_Cat_Thermo_Elec = E_Categorie_Generateur_Thermodynamique_Elec_Hybride.PAC_Reversible;
                     return m_Cat_Thermo_Elec;
