@@ -86,6 +86,12 @@ namespace RE2020.Entree.Gen
         {
             reader.MoveToContent();
 
+            if (reader.IsEmptyElement)
+            {
+                reader.Read();
+                return;
+            }
+
             // Consumes the wrapper start tag; the loop then reads child elements until it meets
             // the closing tag.
             reader.ReadStartElement();
