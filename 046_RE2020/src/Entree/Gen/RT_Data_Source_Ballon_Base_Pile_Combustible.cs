@@ -56,6 +56,7 @@ namespace RE2020.Entree.Gen
         {
             // Read-only view decided by the generator. XmlIgnore keeps it out of the XML form.
             get => M_Generateur.Id_Fou_Gen;
+            private set { }
         }
 
 
@@ -68,6 +69,7 @@ namespace RE2020.Entree.Gen
         {
             // Read-only. The downstream fluid comes from the generator, not from user input.
             get => this.M_Generateur.Id_Fl_Aval;
+            private set { }
         }
 
 
@@ -87,6 +89,7 @@ namespace RE2020.Entree.Gen
         {
             // Read-only, like Id_Fou_Gen. It has no display metadata and is never written to XML.
             get => this.M_Generateur.Id_En_Gen;
+            private set { }
         }
 
 
@@ -151,11 +154,12 @@ namespace RE2020.Entree.Gen
         [XmlIgnore]
         public int Idpriorite_Ecs
         {
-            // No setter here. Change it only through M_Generateur.
+            // No public setter here. Change it only through M_Generateur.
             get
             {
                 return this.M_Generateur.Idpriorite_Ecs;
             }
+            private set { }
         }
 
 
@@ -170,6 +174,7 @@ namespace RE2020.Entree.Gen
             {
                 return this.M_Generateur.Idpriorite_Ch;
             }
+            private set { }
         }
 
 
@@ -442,6 +447,7 @@ namespace RE2020.Entree.Gen
         {
             // Derived by the generator and read-only here. XmlIgnore keeps it out of the XML form.
             get => this.M_Generateur.p_Qpg;
+            private set { }
 
         }
 
