@@ -425,13 +425,13 @@ namespace RE2020.Entree.Gen
         /// Statut de la valeur pivot en refroidissement, 1: valeur déclarée, 2: valeur par défaut
         /// </summary>
         [DataMember, RentaRo_Property(Title = "Statut de la valeur pivot en refroidissement, 1: valeur déclarée, 2: valeur par défaut", Value = "1")]
-        public RT_Valeur_Declaree_Defaut Statut_Val_EER_Pivot { get => Gen_Thermo_MG_Avec_ECS_Rev.Statut_Val_GUE_Pivot; set => Gen_Thermo_MG_Avec_ECS_Rev.Statut_Val_GUE_Pivot = value; }
+        public RT_Valeur_Declaree_Defaut Statut_Val_EER_Pivot { get => Gen_Thermo_MG_Avec_ECS_Rev.Statut_Val_EER_Pivot; set => Gen_Thermo_MG_Avec_ECS_Rev.Statut_Val_EER_Pivot = value; }
 
         /// <summary>
         /// Valeur de substitution en refroidissement pour la performance
         /// </summary>
         [DataMember, RentaRo_Property(Title = "Valeur pivot déclarée de la performance des machines en refroidissement lorsqu’il n’y a pas de performance certifiée ou justifiée", Value = "0", Min = "0")]
-        public double Val_EER_Pivot { get => Gen_Thermo_MG_Avec_ECS_Rev.Val_GUE_Pivot; set => Gen_Thermo_MG_Avec_ECS_Rev.Val_GUE_Pivot = value; }
+        public double Val_EER_Pivot { get => Gen_Thermo_MG_Avec_ECS_Rev.Val_EER_Pivot; set => Gen_Thermo_MG_Avec_ECS_Rev.Val_EER_Pivot = value; }
 
         /// <summary>
         /// Valeur pivot en refroidissement pour la puissance absorbée
