@@ -220,7 +220,7 @@ namespace RE2020.Core
 		{
 			Q_fou = m_Generateur_Ch.Run_Ch(aQreq, aTheta_aval, aRat_puiDispo);
 			Pmax = m_Generateur_Ch.Pmax;
-			Waux_Pro = m_Generateur_Ch.m_Eta_eff;
+			Waux_Pro = m_Generateur_Ch.Waux_Pro;
 
 			Taux_Charge = m_Generateur_Ch.Taux_Charge;
 
@@ -229,7 +229,7 @@ namespace RE2020.Core
 			Eta_eff = m_Generateur_Ch.m_Eta_eff;
 			Pn_Gen_Ch = m_Generateur_Ch.Pn_Gen_Ch;
 			Qrest = m_Generateur_Ch.Qrest;
-			Q_Cef_Ch[this.Id_En_Gen] += 0;
+			Q_Cef_Ch[this.Id_En_Gen] += m_Generateur_Ch.Q_cons;
 			return Q_fou;
 		}
 	}

@@ -27,6 +27,7 @@ namespace RE2020.Entree.Gen
         private double m_Theta_d_aval_pc;
         private double m_Theta_r_aval;
         private double m_qv_aval;
+        private RT_Id_Fl_Amont m_Id_Fl_Amont;
 
         private COMETH.Moteur.Gen.Generateur.COMETH_Generateur_Electrique m_Generateur_Ch;
         private RT_Data_Sortie_Groupe_B m_RT_Data_Sortie_Groupe_B;
@@ -91,7 +92,7 @@ namespace RE2020.Entree.Gen
         {
             get
             {
-                return pData.Id_Fl_Amont;
+                return pData != null ? pData.Id_Fl_Amont : m_Id_Fl_Amont;
             }
         }
         public double Qrest { get; private set; }
@@ -128,6 +129,7 @@ namespace RE2020.Entree.Gen
         {
             m_Id = pData.Index;
             m_Name = pData.Name;
+            m_Id_Fl_Amont = pData.Id_Fl_Amont;
 
             aData_gen_ch = Create_Generateur_Generique_Electrique(pData);
             // Pmax is entered in kW and converted to W, e.g. 8 kW gives 8000.
@@ -185,14 +187,14 @@ namespace RE2020.Entree.Gen
         {
             Q_fou = m_Generateur_Ch.Run_Ch(aQreq, aTheta_aval, aRat_puiDispo);
             Pmax = m_Generateur_Ch.Pmax;
-            Waux_Pro = m_Generateur_Ch.m_Eta_eff;
+            Waux_Pro = m_Generateur_Ch.Waux_Pro;
             Taux_Charge = m_Generateur_Ch.Taux_Charge;
             Phi_vc = m_Generateur_Ch.Phi_vc;
             Qprelec = m_Generateur_Ch.Qprelec;
             Eta_eff = m_Generateur_Ch.m_Eta_eff;
             Pn_Gen_Ch = m_Generateur_Ch.Pn_Gen_Ch;
             Qrest = m_Generateur_Ch.Qrest;
-            Q_Cef_Ch[Id_En_Gen] += 0;
+            Q_Cef_Ch[Id_En_Gen] += m_Generateur_Ch.Q_cons;
             return Q_fou;
         }
     }
