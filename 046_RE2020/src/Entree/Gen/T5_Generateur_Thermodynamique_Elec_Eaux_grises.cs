@@ -699,10 +699,10 @@ namespace RE2020.Entree.Gen
 				// When the weekly correction factor at index 2 is zero, the output is not limited
 				// by the upstream source. Otherwise it is capped by the upstream maximum power per
 				// unit, which needs Source_Amont to be set.
-				if ((Source_Amont is T5_BELDAVIO_PACF7_Source_Amont_Data &&
+				if ((Source_Amont.Data is T5_BELDAVIO_PACF7_Source_Amont_Data &&
 				     ((T5_BELDAVIO_PACF7_Source_Amont_Data)Source_Amont.Data).ballon_ECS_EG
 				     .f_cor_sem[2, mois, semaine].Equals(0)) ||
-				    (Source_Amont is T5_SELRAREL_ERS_Data &&
+				    (Source_Amont.Data is T5_SELRAREL_ERS_Data &&
 				     ((T5_SELRAREL_ERS_Data)Source_Amont.Data).ecs.f_cor_sem[2, mois, semaine].Equals(0)))
 				{
 					P_fou_pc = (Pabs_pc * COP_pc);
