@@ -319,7 +319,7 @@ namespace RE2020.Entree.Gen
             Qsto_fou_ch = 0;
 
             double Tz_moy = 0;
-            for (int j = 1; j < 4; ++j)
+            for (int j = 1; j < 5; ++j)
             {
                 Tz_moy += Vz[j] * Tz_i[j, i] / _Data.Vtot;
             }
