@@ -66,7 +66,7 @@ namespace RE2020.Entree.Gen
         public List<int> List_Gr { get; set; }
         public IMoteur_Distribution_Groupe_ECS_Collection Dist_Second_ECS_Collection { get; set; }
         public double B2nd { get; set; }
-        int IMoteur_Distribution_Intergroupe_ECS.Index { get; }
+        int IMoteur_Distribution_Intergroupe_ECS.Index { get { return this.Index; } }
 
         #endregion
 
