@@ -151,7 +151,7 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1
 
             // Delivered heat is capped by available power over the one-hour step, e.g. 8000 Wh
             // asked with 6000 W available gives 6000 Wh and a Qrest of 2000 Wh.
-            Q_fou = Math.Min(aQreq, Pn_Gen_Ecs);                   //Q_fou  [Wh] ! Puissance fournie par la chaudiere a  l heure de calcul
+            Q_fou = Math.Min(aQreq, Pn_Gen_Ecs * aRat_puiDispo);                   //Q_fou  [Wh] ! Puissance fournie par la chaudiere a  l heure de calcul
             Qrest = aQreq - Q_fou;               //Qrest  [Wh] ! Quantite de chaleur restante non couverte - Energie manquante
 
             // Conso de chauffage de la chaudiere à rejet thermique

@@ -123,7 +123,7 @@ namespace RE2020.Core
 
             // Demand above the limit is passed on as Qrest: 5000 requested against 3000 available
             // gives Q_fou 3000 and Qrest 2000.
-            Q_fou = Math.Min(aQreq, Pn_Gen_Ecs);
+            Q_fou = Math.Min(aQreq, Pn_Gen_Ecs * aRat_puiDispo);
             Qrest = aQreq - Q_fou;
             Q_Cef_Ecs[Id_En_Gen] = 0;
 

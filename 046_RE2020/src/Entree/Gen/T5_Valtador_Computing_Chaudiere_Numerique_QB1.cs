@@ -153,7 +153,7 @@ namespace RE2020.Entree.Gen
             { Pn_Gen_Ecs = 0; }
 
             //Calcul des calories fournies en vase clos pour le compteur des calories fournies par vase clos
-            Q_fou = Math.Min(aQreq, Pn_Gen_Ecs);
+            Q_fou = Math.Min(aQreq, Pn_Gen_Ecs * aRat_puiDispo);
             //Calcul du besoin résiduel à l'ambiant quel que soit le resultat de la condition
             Qrest = aQreq - Q_fou;
 
