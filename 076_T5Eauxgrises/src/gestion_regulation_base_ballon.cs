@@ -68,7 +68,7 @@ namespace T5_Eaux_grises
                 // needed has been drawn.
                 Qw_sto_unit_report = Qw_sto_unit - c_w * Vp_i * (ballon.T_z_B - theta_cw);
             }
-            else if (ballon.T_z_B < Theta_Max & ballon.T_z_B>theta_cw)
+            else if (ballon.T_z_B <= Theta_Max & ballon.T_z_B>theta_cw)
             {
                 // Cas où la demande reste en partie partielle
                 Vp_i = System.Math.Min(Qw_sto_unit / (c_w * (Theta_Max - theta_cw)), ballon.V_z_B);//VSTO en L
@@ -118,7 +118,7 @@ namespace T5_Eaux_grises
                     // temperature.
                     Qw_sto_unit_report = Qw_sto_unit - c_w * Vp_i * (ballon.T_z_B - theta_cw);
                 }
-                else if (ballon.T_z_B < Theta_Max & ballon.T_z_B > theta_cw)
+                else if (ballon.T_z_B <= Theta_Max & ballon.T_z_B > theta_cw)
                 {
                     // Cas où la demande reste en partie partielle
                     Vp_i = System.Math.Min(Qw_sto_unit / (c_w * (Theta_Max - theta_cw)), ballon.V_z_B);//VSTO en L

@@ -57,12 +57,12 @@ namespace RE2020.Core {
                 Vp_i = Math.Min((Qw_sto_unit / (c_w * (ballon.T_z_B - theta_cw))), ballon.V_z_B); // Volume de l'eau chaude puisée dans la partie basse pour chaque itération
                 Vp_i = Math.Min(Vp_i, ballon.V_z_H);
                 Qw_sto_unit_report = Qw_sto_unit - (c_w * Vp_i * (ballon.T_z_B - theta_cw));  // On rapporte la différence
-            } else if (ballon.T_z_B < Theta_Max && ballon.T_z_B > theta_cw) {
+            } else if (ballon.T_z_B <= Theta_Max && ballon.T_z_B > theta_cw) {
                 Vp_i = Math.Min((Qw_sto_unit / (c_w * (Theta_Max - theta_cw))), ballon.V_z_B); // Volume de l'eau chaude puisée dans la partie basse pour chaque itération
                 Vp_i = Math.Min(Vp_i, ballon.V_z_H);
                 Qw_sto_unit_report = Qw_sto_unit - (c_w * Vp_i * (ballon.T_z_B - theta_cw));
             } else {
-                // A zone exactly at Theta_Max, or no warmer than the cold water, gives no draw and
+                // A zone no warmer than the cold water gives no draw and
                 // carries all the energy over.
                 Vp_i = 0.0;
                 Qw_sto_unit_report = Qw_sto_unit;
@@ -81,7 +81,7 @@ namespace RE2020.Core {
                     Vp_i = Math.Min((Qw_sto_unit / (c_w * (ballon.T_z_B - theta_cw))), ballon.V_z_B); // Volume de l'eau chaude puisée dans la partie basse pour chaque itération
                     Vp_i = Math.Min(Vp_i, ballon.V_z_H);
                     Qw_sto_unit_report = Qw_sto_unit - (c_w * Vp_i * (ballon.T_z_B - theta_cw));  // On rapporte la différence
-                } else if (ballon.T_z_B < Theta_Max && ballon.T_z_B > theta_cw) {
+                } else if (ballon.T_z_B <= Theta_Max && ballon.T_z_B > theta_cw) {
                     Vp_i = Math.Min((Qw_sto_unit / (c_w * (Theta_Max - theta_cw))), ballon.V_z_B); // Volume de l'eau chaude puisée dans la partie basse pour chaque itération
                     Vp_i = Math.Min(Vp_i, ballon.V_z_H);
                     Qw_sto_unit_report = Qw_sto_unit - (c_w * Vp_i * (ballon.T_z_B - theta_cw));

@@ -45,7 +45,7 @@ namespace RE2020.Entree.Gen
 			Nbiter_vp = 4;
 			int Compteur_vp = 1;
 			V_p = 0;
-			// A zone temperature equal to Theta_Max or at or below theta_cw falls to the last
+			// A zone temperature at or below theta_cw falls to the last
 			// branch, and nothing is drawn. Example: 1163 Wh with theta_cw 10 and Theta_Max 55
 			// gives 1163 / (1.163 × 45) ≈ 22.2 L.
 			if (ballon.T_z_B > Theta_Max)
@@ -59,7 +59,7 @@ namespace RE2020.Entree.Gen
 				// bilan entre la demande de l'appoint et ce qu'il permet de fournir en énergie
 				Qw_sto_unit_report = Qw_sto_unit - c_w * (Vp_i) * (ballon.T_z_B - theta_cw);
 			}
-			else if (ballon.T_z_B < Theta_Max && ballon.T_z_B > theta_cw)
+			else if (ballon.T_z_B <= Theta_Max && ballon.T_z_B > theta_cw)
 			{
 				// Situation où l'energie fournie par l'appoint est incapable de réchauffer le ballon intégralement à la température de Consigne, en effet la ECS couvre seule les besoins de l'occupant en considérant que l'appoint fonctionne bien tout en délivrant les niveaux de température alors tout le puisage est fait à la consigne 
 				// Volume puisé avec d'une première estimation
@@ -94,7 +94,7 @@ namespace RE2020.Entree.Gen
 					// bilan entre la demande de l'appoint et ce qu'il permet de fournir en énergie
 					Qw_sto_unit_report = Qw_sto_unit - c_w * (Vp_i) * (ballon.T_z_B - theta_cw);
 				}
-				else if (ballon.T_z_B < Theta_Max && ballon.T_z_B > theta_cw)
+				else if (ballon.T_z_B <= Theta_Max && ballon.T_z_B > theta_cw)
 				{
 					// Situation où l'energie fournie par l'appoint est incapable de réchauffer le ballon intégralement à la température de Consigne, en effet la ECS couvre seule les besoins de l'occupant en considérant que l'appoint fonctionne bien tout en délivrant les niveaux de température alors tout le puisage est fait à la consigne 
 					// Volume puisé avec d'une première estimation
