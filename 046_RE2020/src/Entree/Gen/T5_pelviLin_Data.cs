@@ -62,10 +62,11 @@ namespace RE2020.Entree.Gen
         public RT_Id_Fl_Amont Id_Fl_Amont { get { return RT_Id_Fl_Amont.Air_exterieur; } }
 
         /// <summary>
-        /// This is XmlIgnore and has no initializer, so an XML-read instance holds 0 here. The
-        /// attribute's Value of 1 is never assigned by this class.
+        /// This is written to and read from XML. The constructor sets it to 1, which is kept when
+        /// the XML has no value for it.
         /// </summary>
-        [XmlIgnore]
+        [DataMember]
+        [XmlElement("Rdim")]
         [RentaRo_Property(Title = "Nombre de générateur identique", Value = "1", Min = "1")]
         public override int Rdim { get; set; }
 
@@ -104,11 +105,12 @@ namespace RE2020.Entree.Gen
         private double m_Val_Pabs;
 
 		/// <summary>
-		/// Nothing is initialised, so the matrices stay null until they are assigned or read from
+		/// Only Rdim is initialised, so the matrices stay null until they are assigned or read from
 		/// XML.
 		/// </summary>
 		public T5_pelviLin_Data()
         {
+            Rdim = 1;
         }
 
         ~T5_pelviLin_Data() { }
