@@ -795,12 +795,11 @@ namespace RE2020.Entree.Gen
             _Qprec = Math.Min(aQreq, Qa * _tableauRatiosEcsFroid[(int)pData.Modele - 1, (int)pData.Regime_Eau_Glacee - 1]);
             _Qrest = aQreq - _Qprec;
             // When the covered part already meets the demand (_Qrest = 0, e.g. aQreq = 500 with
-            // the figures above), the generator still runs, but on the whole demand rather than on
-            // zero.
+            // the figures above), the generator still runs, but on zero.
             if (_Qrest > 0)             
                 m_Generateur_Thermo_Froid.Run_Fr(_Qrest, aTheta_aval, aRat_puiDispo);
             else
-                m_Generateur_Thermo_Froid.Run_Fr(aQreq, aTheta_aval, aRat_puiDispo);
+                m_Generateur_Thermo_Froid.Run_Fr(0.0, aTheta_aval, aRat_puiDispo);
             // consommations d'énergies
             Q_Cef_Fr[Id_En_Gen] = m_Generateur_Thermo_Froid.Q_Cef_Fr[Id_En_Gen];
 
@@ -811,7 +810,7 @@ namespace RE2020.Entree.Gen
             Phi_Rejet = m_Generateur_Thermo_Froid.Phi_Rejet; // Energie fournie par le système de production [Wh]
             Pmax = m_Generateur_Thermo_Froid.Pmax;
             Waux_Am = m_Generateur_Thermo_Froid.Waux_Am;
-            Waux_Pro = m_Generateur_Thermo_Froid.m_Eta_eff;
+            Waux_Pro = m_Generateur_Thermo_Froid.Waux_Pro;
             Taux_Charge = m_Generateur_Thermo_Froid.Taux_Charge;
 
             Phi_vc = m_Generateur_Thermo_Froid.Phi_vc;
