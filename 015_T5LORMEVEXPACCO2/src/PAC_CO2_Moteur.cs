@@ -336,10 +336,10 @@ namespace T5_LORMEVEX_PAC_CO2
 			if ( typeof( T ) == typeof( double ) )
 			{
 				double result;
-				// Parsing is tried with the current culture first, then with '.' swapped to ',',
+				// Parsing is tried with the invariant culture (',' read as '.') first, then with '.' swapped to ',',
 				// then the reverse. Unreadable text becomes 0, which later counts as an empty cell
 				// to be filled from the pivot.
-				if ( !double.TryParse( ipChaine, out result ) )
+				if ( !double.TryParse( ipChaine.Replace( ',', '.' ), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, out result ) )
 					if ( !double.TryParse( ipChaine.Replace( '.', ',' ), out result ) )
 						if ( !double.TryParse( ipChaine.Replace( ',', '.' ), out result ) )
 							result = 0d;

@@ -419,10 +419,10 @@ namespace RE2020.Core
             if (typeof(T) == typeof(double))
             {
                 double lResultatDouble;
-                // Parsing tries the current culture first, then with '.' swapped for ',', then the
+                // Parsing tries the invariant culture with ',' read as '.', then with '.' swapped for ',', then the
                 // reverse, so either decimal separator is accepted. Text that still fails becomes
                 // 0 without any error.
-                if (!double.TryParse(ipChaine, out lResultatDouble))
+                if (!double.TryParse(ipChaine.Replace(',', '.'), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, out lResultatDouble))
                 {
                     if (!double.TryParse(ipChaine.Replace('.', ','), out lResultatDouble))
                     {

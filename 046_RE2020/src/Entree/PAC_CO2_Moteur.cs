@@ -7,6 +7,7 @@ namespace RE2020.Entree
     using RE2020.Entree.Gen;
     using System;
     using System.ComponentModel.Composition;
+    using System.Globalization;
     using System.Linq;
 
     /// <summary>
@@ -504,10 +505,10 @@ namespace RE2020.Entree
             if (typeof(T) == typeof(double))
             {
                 double Out;
-                // Tries the current culture, then swaps the decimal separator both ways, so "1.5"
-                // and "1,5" both parse. Text that still fails becomes 0, which later counts as an
-                // empty cell to complete.
-                if (!Double.TryParse(ipChaine, out Out))
+                // Tries the invariant culture with ',' read as the decimal separator, then swaps
+                // the decimal separator both ways, so "1.5" and "1,5" both parse. Text that still
+                // fails becomes 0, which later counts as an empty cell to complete.
+                if (!Double.TryParse(ipChaine.Replace(',', '.'), NumberStyles.Float, CultureInfo.InvariantCulture, out Out))
                 {
                     if (!Double.TryParse(ipChaine.Replace('.', ','), out Out))
                     {
