@@ -114,6 +114,11 @@ namespace RE2020.Entree.PostTraitement
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
+            if (reader.IsEmptyElement)
+            {
+                reader.ReadStartElement();
+                return;
+            }
             reader.ReadStartElement();
 
             while (reader.NodeType == XmlNodeType.Element)
