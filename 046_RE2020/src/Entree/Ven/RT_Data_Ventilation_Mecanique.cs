@@ -1970,8 +1970,8 @@ namespace RE2020.Entree.Ven
             // start null, so any code reading them must allow for null. DataContractSerializer
             // does not run constructors, so an instance it creates gets none of these allocations.
             // Members absent from the stream stay null or zero.
-            m_Param_Rafnoc_MiSaison = new double[4];
-            m_Param_Rafnoc_Ete = new double[4];
+            m_Param_Rafnoc_MiSaison = new double[6];
+            m_Param_Rafnoc_Ete = new double[6];
             // Created up front so distributions can be added to a new instance without a null
             // check. After DataContract deserialization it is null instead, because the collection
             // has no DataMember.
