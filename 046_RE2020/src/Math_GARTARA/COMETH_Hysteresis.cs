@@ -130,7 +130,7 @@ internal class COMETH_Hysteresis
     }
 
 
-    // Rising input interpolates on A–B up to B.X, then on A–C. Falling input uses A–D up to D.X,
+    // Rising input interpolates on A–B up to B.X, then on B–C. Falling input uses A–D up to D.X,
     // then D–C.
     if (x_t_1 < x_t)
     {
@@ -141,7 +141,7 @@ internal class COMETH_Hysteresis
       }
       else
       {
-        l_Couple.Couple_Point[0] = m_A;
+        l_Couple.Couple_Point[0] = m_B;
         l_Couple.Couple_Point[1] = m_C;
       }
     }
