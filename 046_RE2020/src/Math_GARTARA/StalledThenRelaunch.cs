@@ -27,6 +27,7 @@ namespace RE2020.Math_GARTARA
         public bool IsStalled(double aRTol)
         {
             double Terme0 = 0;
+            mEcartType = 0;
             if (Tolerances.Count < 100)
             {
                Tolerances.Add(aRTol);
@@ -50,7 +51,7 @@ namespace RE2020.Math_GARTARA
                 mEcartType+= Math.Pow( Tolerances[i]- mAverage,2);
             }
             // A stall is reported when the summed squared deviation drops below 0.001.
-            if (mEcartType < 0.001) return true;
+            if (Tolerances.Count >= 100 && mEcartType < 0.001) return true;
             return false;
         }
 
