@@ -276,10 +276,10 @@ namespace T5_BRINETIX_Geocooling_NonClimatise
                     }
                     else
                     {
-                        // At or below the 30 % point, flow scales with the power ratio to Phi_Eq.
-                        // For example, Phi_aux = -500 and Phi_Eq = -2000 give 0.25 * 0.3 = 7.5 %
+                        // At or below the 30 % point, flow scales with the power ratio to Phi_aux_30.
+                        // For example, Phi_aux = -500 and Phi_aux_30 = -2000 give 0.25 * 0.3 = 7.5 %
                         // of qv_nom_em.
-                        this.Qeff = Math.Abs(Phi_aux / Phi_Eq) * 0.3 * this.pData.qv_nom_em;
+                        this.Qeff = Math.Abs(Phi_aux / Phi_aux_30) * 0.3 * this.pData.qv_nom_em;
                     }
 
                     // Verification si Qeff < qv_resid_em

@@ -171,8 +171,8 @@ namespace RE2020.Moteur.Gen
                     else
                     {
                         // Below the 30 % power, the flow is scaled from 30 % in proportion to the
-                        // nominal power. Example: −200 against −1000 gives 0.06 × qv_nom_em.
-                        Qeff = Math.Abs(Phi_em100crois / Phi_em100mod) * 0.3 * pData.qv_nom_em;
+                        // 30 % power. Example: −200 against −1000 gives 0.06 × qv_nom_em.
+                        Qeff = Math.Abs(Phi_em100crois / Phi_em30mod) * 0.3 * pData.qv_nom_em;
                     }
                     // The flow never drops below the residual flow. The leaving temperature below
                     // is computed with this clamped flow.
