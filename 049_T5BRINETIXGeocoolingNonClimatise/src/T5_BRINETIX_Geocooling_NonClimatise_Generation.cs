@@ -206,10 +206,14 @@ namespace T5_BRINETIX_Geocooling_NonClimatise
             {
                 // Mean-temperature balance: (m·c − UL/2)·θin + UL·θamb = (m·c + UL/2)·θout.
                 lTheta_l = ((aQ_dist * m_RhoSur3600 * m_Ce - aU * aL / 2) * aTheta + aU * aL * m_Theta_amb_fr) / (aQ_dist * m_RhoSur3600 * m_Ce + aU * aL / 2);
-                // Clamped so the result never drops below the colder of the ambient and the inlet.
+                // Clamped between the ambient and the inlet, so U·L/2 above the capacity rate cannot overshoot.
                 if (lTheta_l < Math.Min(m_Theta_amb_fr, aTheta))
                 {
                     lTheta_l = Math.Min(m_Theta_amb_fr, aTheta);
+                }
+                if (lTheta_l > Math.Max(m_Theta_amb_fr, aTheta))
+                {
+                    lTheta_l = Math.Max(m_Theta_amb_fr, aTheta);
                 }
             }
             return lTheta_l;

@@ -149,6 +149,10 @@ namespace RE2020.Core
                 {
                     lTheta_l = Min(m_Theta_amb_fr, aTheta);
                 }
+                if (lTheta_l > Max(m_Theta_amb_fr, aTheta))
+                {
+                    lTheta_l = Max(m_Theta_amb_fr, aTheta);
+                }
             }
             return lTheta_l;
         }

@@ -177,6 +177,7 @@ namespace RE2020.Moteur.Gen
                 r = ((aQ_dist * m_RhoSur3600 * m_Ce - aU * aL / 2) * aTheta + aU * aL * m_Theta_amb_fr) / (aQ_dist * m_RhoSur3600 * m_Ce + aU * aL / 2);
                 // This clamp stops overshoot when U·L/2 exceeds the capacity rate.
                 if (r < Math.Min(m_Theta_amb_fr, aTheta)) r = Math.Min(m_Theta_amb_fr, aTheta);
+                if (r > Math.Max(m_Theta_amb_fr, aTheta)) r = Math.Max(m_Theta_amb_fr, aTheta);
             }
             return r;
         }
