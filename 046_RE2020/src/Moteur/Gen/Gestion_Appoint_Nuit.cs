@@ -209,7 +209,7 @@ namespace RE2020.Moteur.Gen
                         Q_disponible = P_PAC * Nh_restant;
                         // Activation de l'appoint
 
-                        if ((Q_disponible < Q_requis && b_Active_App) || (Heure_Legale.Valeur == 4 && Q_requis > 0))
+                        if ((Q_disponible < Q_requis || b_Active_App) || (Heure_Legale.Valeur == 4 && Q_requis > 0))
                         {
                             b_Active_App = true;
                             return b_Active_App;
