@@ -261,15 +261,15 @@ namespace RE2020.Moteur.Gen
 
         private void Init_OnNewHour_Ballons_Stockage()
         {
-            // Each h-2 takes the old h-1 before h-1 takes the current value. Array references are
-            // moved, not their contents.
-            Tz_stock_h_moins_2 = Tz_stock_h_moins_1;
-            Tz_stock_h_moins_1 = Tz_stock;
-            Pez_stock_h_moins_1 = Pez_stock;
+            // Each h-2 takes the old h-1 before h-1 takes the current value. Array contents are
+            // copied, so later in-place writes do not alter the history.
+            Tz_stock_h_moins_2 = (double[])Tz_stock_h_moins_1.Clone();
+            Tz_stock_h_moins_1 = (double[])Tz_stock.Clone();
+            Pez_stock_h_moins_1 = (double[])Pez_stock.Clone();
 
-            Tz_strat_h_moins_2 = Tz_strat_h_moins_1;
-            Tz_strat_h_moins_1 = Tz_strat;
-            Pez_strat_h_moins_1 = Pez_strat;
+            Tz_strat_h_moins_2 = (double[])Tz_strat_h_moins_1.Clone();
+            Tz_strat_h_moins_1 = (double[])Tz_strat.Clone();
+            Pez_strat_h_moins_1 = (double[])Pez_strat.Clone();
 
             Qw_sto_unit_report_h_moins_1 = Qw_sto_unit_report;
         }
@@ -642,7 +642,7 @@ namespace RE2020.Moteur.Gen
             {
                 // At night only sky radiation acts. Math.Max(·,0) keeps a negative cosine of Beta
                 // from reversing the sign.
-                Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(Beta), 0);
+                Qer_star = hre * (Te_ciel.Valeur - Theta_ext.Valeur) * Math.Max(Math.Cos(Beta * Math.PI / 180), 0);
             }
 
             // [°C] Température de sortie de la boucle solaire du champ de capteurs
