@@ -748,13 +748,13 @@ namespace RE2020.Moteur.Gen
 
 				//AVAL = 35
 				if (TableauPabs[0, 2] == 0.0)
-					TableauPabs[0, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_25;
+					TableauPabs[0, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_25;
 				if (TableauPabs[2, 2] == 0.0)
-					TableauPabs[2, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_45;
+					TableauPabs[2, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_45;
 				if (TableauPabs[3, 2] == 0.0)
-					TableauPabs[3, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_55;
+					TableauPabs[3, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_55;
 				if (TableauPabs[4, 2] == 0.0)
-					TableauPabs[4, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_65;
+					TableauPabs[4, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_65;
 
 				//AMONT = 10
 				for (var iTempAval = 0; iTempAval < TableauValTempAval.Length; iTempAval++)
@@ -1074,12 +1074,12 @@ namespace RE2020.Moteur.Gen
 		}
 
 		/// <summary>
-		/// Explicit implementations with their own storage: callers through IMoteur_Generateur read
-		/// these, not the public Q_fou and Id_En_Gen set in Run_Ch and Initialise.
+		/// Explicit implementations that forward to the public Q_fou and Id_En_Gen set in Run_Ch
+		/// and Initialise, so callers through IMoteur_Generateur read the same values.
 		/// </summary>
-		double IMoteur_Generateur.Q_fou { get; set; }
+		double IMoteur_Generateur.Q_fou { get => Q_fou; set => Q_fou = value; }
 
-		E_Id_En_Gen IMoteur_Generateur.Id_En_Gen { get; }
+		E_Id_En_Gen IMoteur_Generateur.Id_En_Gen { get => Id_En_Gen; }
 
 
 		#endregion
