@@ -299,12 +299,12 @@ namespace RE2020.Moteur.Gen
         {
 
             Tz_stock_h_moins_2 = Tz_stock_h_moins_1;
-            Tz_stock_h_moins_1 = Tz_stock;
-            Pez_stock_h_moins_1 = Pez_stock;
+            Tz_stock_h_moins_1 = (double[])Tz_stock.Clone();
+            Pez_stock_h_moins_1 = (double[])Pez_stock.Clone();
 
             Tz_strat_h_moins_2 = Tz_strat_h_moins_1;
-            Tz_strat_h_moins_1 = Tz_strat;
-            Pez_strat_h_moins_1 = Pez_strat;
+            Tz_strat_h_moins_1 = (double[])Tz_strat.Clone();
+            Pez_strat_h_moins_1 = (double[])Pez_strat.Clone();
 
             // Energy not delivered in the previous hour is added to the next draw-off.
             Qw_sto_unit_report_h_moins_1 = Qw_sto_unit_report;//report heure précédente
@@ -925,7 +925,7 @@ namespace RE2020.Moteur.Gen
                 COP_pc = interpolerDepuisMatriceAvalAmont(TableauPerformance, aTheta_amont, aTheta_aval);
 
                 // Calcul Puissance absorbée nominal
-                Pabs_pc = interpolerDepuisMatriceAvalAmont(TableauPabs, aTheta_amont, aTheta_aval) * 1000;
+                Pabs_pc = interpolerDepuisMatriceAvalAmont(TableauPabs, aTheta_amont, aTheta_aval);
 
                 // Qfou_p_max is the full-load output at the current temperatures. Demand above it
                 // is clipped, so Tcharge_p_partielle stays in [0, 1].
@@ -1000,7 +1000,7 @@ namespace RE2020.Moteur.Gen
                 COP_pc = interpolerDepuisMatriceAvalAmont(TableauPerformance, aTheta_amont, aTheta_aval);
 
                 // Calcul Puissance absorbée
-                Pabs_pc = interpolerDepuisMatriceAvalAmont(TableauPabs, aTheta_amont, aTheta_aval) * 1000;
+                Pabs_pc = interpolerDepuisMatriceAvalAmont(TableauPabs, aTheta_amont, aTheta_aval);
 
                 double Qfou_p_max = Pabs_pc * COP_pc;
 
@@ -1303,8 +1303,8 @@ namespace RE2020.Moteur.Gen
                 //Pabs: Contrôle en sortie des incréments PAA et PAB 
                 if (TableauPabs[0, 2] == 0) TableauPabs[0, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * 1.1;
                 if (TableauPabs[2, 2] == 0) TableauPabs[2, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * 0.8;
-                if (TableauPabs[3, 2] == 0) TableauPabs[3, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_55;
-                if (TableauPabs[4, 2] == 0) TableauPabs[4, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_COP_av_35_65;
+                if (TableauPabs[3, 2] == 0) TableauPabs[3, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_55;
+                if (TableauPabs[4, 2] == 0) TableauPabs[4, 2] = TableauPabs[Ind_pivot_lign, Ind_pivot_coll] * Cnn_Pabs_av_35_65;
                 for (int i = 0; i < TableauValTempAval.Length; i++)
                 {
                     if (TableauPabs[i, 0] == 0) TableauPabs[i, 0] = TableauPabs[i, Ind_pivot_coll] * 0.8; //Cnn_Pabs_am_10_moins5;
@@ -1334,7 +1334,7 @@ namespace RE2020.Moteur.Gen
             else if (etempAval == 3) return (new double[] { 32.5, 42.5, 51 });
             else if (etempAval == 4) return (new double[] { 32.5, 42.5, 51, 60 });
             else if (etempAval != 5) return (null);
-            else return (new double[] { 32.5, 42.5, 51, 60, 22.5 });
+            else return (new double[] { 32.5, 42.5, 51, 60, 23.5 });
         }
         public double[] ExtraireTemps_Amont(int etempAmont)
         {
@@ -1711,6 +1711,7 @@ namespace RE2020.Moteur.Gen
         /// </summary>
         public void Init_OnNewHour(object sender, EventArgs e)
         {
+            T_Simul = Cadenceur.T_Simul.Valeur;
             switch (_Data.Type_Systeme)
             {
                 case Entree.Gen.Jalvaviksystem_SS_Data_ECS.E_Type_systeme.Jalvaviksystem:
