@@ -166,8 +166,8 @@ namespace T5_MELMELOR_MELMELORBionic
                 // hour. The source side is zone 1 minus DeltaT_ech.
                 Calcul_puissance_fournie_PAC_Eau_Eau_ECS(
                     Qreq_ball_PAC_Eau_Eau, (Tz_i[2, i]+Tz_h_moins_1[2])/2, Tz_i[1, i] + -DeltaT_ech );
-                Calcul_temperatures_apres_apports_PAC_Eau_Eau_et_pertes_ECS();
             }
+            Calcul_temperatures_apres_apports_PAC_Eau_Eau_et_pertes_ECS();
 
             // Calcul PAC_CO2 en ECS
             Calcul_puissance_requise_PAC_CO2_ECS();
@@ -1769,11 +1769,11 @@ namespace T5_MELMELOR_MELMELORBionic
                 // The value is first tried in the current culture, then with each decimal
                 // separator swapped. Anything unparseable becomes 0, which later counts as an
                 // empty cell.
-                if (!double.TryParse(ipChaine, out mValeurDouble)) // TryParse essaie de convertir la chaine mais renvoi 0 si cela échoue.
+                if (!double.TryParse(ipChaine, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, out mValeurDouble)) // TryParse essaie de convertir la chaine mais renvoi 0 si cela échoue.
                 {
-                    if (!double.TryParse(ipChaine.Replace('.', ','), out mValeurDouble))
+                    if (!double.TryParse(ipChaine.Replace('.', ','), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, out mValeurDouble))
                     {
-                        if (!double.TryParse(ipChaine.Replace(',', '.'), out mValeurDouble))
+                        if (!double.TryParse(ipChaine.Replace(',', '.'), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, out mValeurDouble))
                         {
                             mValeurDouble = 0;
                         }

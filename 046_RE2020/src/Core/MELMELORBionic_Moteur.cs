@@ -82,8 +82,8 @@ namespace RE2020.Core {
                 // Downstream is the mean of zone 2 now and at hour start; upstream is zone 1 minus
                 // the 2.5 K hysteresis.
                 this.Calcul_puissance_fournie_PAC_Eau_Eau_ECS(Qreq_ball_PAC_Eau_Eau, (this.Tz_i[2, this.i] + this.Tz_h_moins_1[2]) / 2, this.Tz_i[1, this.i] - DeltaT_hyst_PAC_Eau_Eau);
-                this.Calcul_temperatures_apres_apports_PAC_Eau_Eau_et_pertes_ECS();
             }
+            this.Calcul_temperatures_apres_apports_PAC_Eau_Eau_et_pertes_ECS();
             //PAC CO2
             this.Calcul_puissance_requise_PAC_CO2_ECS();
             // The CO2 demand is the tank charge plus the carried-over draw-off. Zone 1 is the
@@ -1402,9 +1402,9 @@ namespace RE2020.Core {
                 double valeur;
                 //On essaye de parser de différentes façons avant d'abandonner
 
-                if (!Double.TryParse(ipChaine, out valeur)) {
-                    if (!Double.TryParse(ipChaine.Replace('.', ','), out valeur)) {
-                        if (!Double.TryParse(ipChaine.Replace(',', '.'), out valeur)) {
+                if (!Double.TryParse(ipChaine, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, out valeur)) {
+                    if (!Double.TryParse(ipChaine.Replace('.', ','), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, out valeur)) {
+                        if (!Double.TryParse(ipChaine.Replace(',', '.'), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, out valeur)) {
                             valeur = 0;
                         }
                     }

@@ -4,6 +4,7 @@ namespace RE2020.Moteur.Gen
 
     using System;
     using System.ComponentModel.Composition;
+    using System.Globalization;
 
 
     using COMETH.Moteur;
@@ -187,8 +188,8 @@ namespace RE2020.Moteur.Gen
                 // Upstream is zone 1 less the hysteresis. The cap DeltaT_hyst_PAC_Eau_Eau below
                 // zone 1 is what this call interpolates on.
                 Calcul_puissance_fournie_PAC_Eau_Eau_ECS(Qreq_ball_PAC_Eau_Eau, (Tz_i[2, i] + Tz_h_moins_1[2]) / 2, Tz_i[1, i] - DeltaT_hyst_PAC_Eau_Eau);
-                Calcul_temperatures_apres_apports_PAC_Eau_Eau_et_pertes_ECS();
             }
+            Calcul_temperatures_apres_apports_PAC_Eau_Eau_et_pertes_ECS();
             
             //ECS : PAC CO2
             Calcul_puissance_requise_PAC_CO2_ECS();
@@ -277,8 +278,9 @@ namespace RE2020.Moteur.Gen
             // to the two demands. Example: Qreq_ecs 1000 Wh, heating demand 3000 Wh and 1200 Wh
             // consumed give 300 Wh to ECS and 900 Wh to heating. This overwrites any ECS value
             // written by Run_Ecs.
-            Q_Cef_Ecs[Id_En_Gen] = Qreq_ecs*(Qcons_tot_ecs + Qreq_auxi_pro)/(Qreq_ecs+Qreq_inst);
-            Q_Cef_Ch[Id_En_Gen] = Qreq_inst * (Qcons_tot_ecs + Qreq_auxi_pro) / (Qreq_ecs + Qreq_inst);
+            double lReqTotal = Qreq_ecs + Qreq_inst;
+            Q_Cef_Ecs[Id_En_Gen] = lReqTotal != 0 ? Qreq_ecs*(Qcons_tot_ecs + Qreq_auxi_pro)/lReqTotal : 0;
+            Q_Cef_Ch[Id_En_Gen] = lReqTotal != 0 ? Qreq_inst * (Qcons_tot_ecs + Qreq_auxi_pro) / lReqTotal : (Qcons_tot_ecs + Qreq_auxi_pro);
             
             Q_fou = Qfou_PAC_Eau_Eau + Qsout_PAC_Eau_Eau + Qfou_PAC_CO2;
 
@@ -1474,11 +1476,11 @@ namespace RE2020.Moteur.Gen
 
                 // The first attempt uses the machine's culture. The two retries swap the decimal
                 // separator so that both '.' and ',' are accepted.
-                if (!double.TryParse(ipChaine, out lValeur))
+                if (!double.TryParse(ipChaine, NumberStyles.Float, CultureInfo.CurrentCulture, out lValeur))
                 {
-                    if (!double.TryParse(ipChaine.Replace('.', ','), out lValeur))
+                    if (!double.TryParse(ipChaine.Replace('.', ','), NumberStyles.Float, CultureInfo.CurrentCulture, out lValeur))
                     {
-                        if (!double.TryParse(ipChaine.Replace(',', '.'), out lValeur))
+                        if (!double.TryParse(ipChaine.Replace(',', '.'), NumberStyles.Float, CultureInfo.CurrentCulture, out lValeur))
                         {
                             // An unreadable entry becomes 0, which the extension fill later treats
                             // as a missing value.
