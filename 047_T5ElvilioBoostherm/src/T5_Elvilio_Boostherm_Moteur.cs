@@ -203,6 +203,7 @@ namespace T5_Elvilio_Boostherm
             this.Besoin_ECS = num;
             this.teta_aval_ECS = aTheta_aval;
             this.Puissance_dispo = 0.0;
+            this.Pfou = 0.0;
             this.debit_pompe = 0.0;
             if (num > 0.0)
             {

@@ -117,6 +117,7 @@ namespace RE2020.Core
             Besoin_ECS = aQreq;  // Besoin ECS en W
             teta_aval_ECS = aTheta_aval;
             Puissance_dispo = 0;
+            Pfou = 0;
             debit_pompe = 0;
             double lPaux;
             // Recovery runs only with a positive need and a downstream temperature below 55 °C.

@@ -214,10 +214,12 @@ namespace RE2020.Moteur.Gen
             Besoin_ECS = aQreq;
             teta_aval_ECS = aTheta_aval;
             Puissance_dispo = 0;
+            Pfou = 0;
+            debit_pompe = 0;
             if (Besoin_ECS > 0)
             {
                 // Heat is recovered only while the water arrives below 55 °C. At or above that,
-                // Pfou keeps the 0 set by Init_OnNewHour.
+                // Pfou keeps the 0 set at the start of this call.
                 if (teta_aval_ECS < 55)
                 {
                     // Example: with a condenser power of 100 the available power is 45 and
