@@ -647,6 +647,7 @@ namespace RE2020.Moteur.Gen
                 // Température de référence pour le calcul des fuites et du rendement de l'échangeur
 
                 aTheta_ref = (1 - m_b) * ventil_r.Temp_Int + m_b * Theta_ext.Valeur;
+                aQv = 3600 * ventil_r.Qv_rep_cond;
 
                 // Only the leak share not counted as served enters at the reference temperature.
                 aTemp_repris = (aTemp_systeme + (1 - ventil_r.Ratfuitevc) * aQm_Rep_fuites * aTheta_ref) / (aQm_Rep_Systeme + (1 - ventil_r.Ratfuitevc) * aQm_Rep_fuites);
@@ -903,6 +904,7 @@ namespace RE2020.Moteur.Gen
                 aG_cond_rep = aAutre / (ventil_r.R_rep + aR_resi_filtre);
                 // Température de référence pour le calcul des fuites et du rendement de l'échangeur
                 aTheta_ref = (1 - m_b) * ventil_r.Temp_Int + m_b * Theta_ext.Valeur;
+                aQv = 3600 * ventil_r.Qv_rep_cond;
                 aTemp_repris = (aTemp_systeme + (1 - ventil_r.Ratfuitevc) * aQm_Rep_fuites * aTheta_ref) / (aQm_Rep_Systeme + (1 - ventil_r.Ratfuitevc) * aQm_Rep_fuites);
 
 
