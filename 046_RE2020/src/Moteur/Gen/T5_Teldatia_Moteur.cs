@@ -573,7 +573,7 @@ namespace RE2020.Moteur.Gen
             // installation, by multiplying by Rdim and by 1000.
             Q_cons_ECS = _Data.Rdim * m_Pabs_LR * 1000;  //Besoin ECS Consommée en Wh pas de temps horaire
             Q_fou_ECS = _Data.Rdim * m_Pfou_LR * 1000;   //Besoin ECS produite en Wh pas de temps horaire
-            Q_rest_ECS = _Data.Rdim * (Qreqact - m_Pfou_LR);  //Besoin ECS Excédentaire en Wh pas de temps horaire
+            Q_rest_ECS = _Data.Rdim * (Qreqact - m_Pfou_LR) * 1000;  //Besoin ECS Excédentaire en Wh pas de temps horaire
 
             // Fin spécifique ECS ------------------------------------------------------------------------------------------------------
 
