@@ -168,7 +168,7 @@ namespace RE2020.Moteur.Gen
             // F, which the irradiance and cell temperature formulas read.
             Convert_Data_Capteur_PV_Twido(pdata, pdata.aCollect_COMETH_Data_Masque_Collection, pdata.aCollect_Ori_Alpha, pdata.aCollect_Ori_Beta, pdata.aMode);
 
-            m_Fm = Fm;
+            m_Fm = pdata.Fm;
 
             // Raz des sorties de production en ECS sur compteurs résidentiels
             foreach (RE2020.Entree.Bat.RT_Data_Batiment item in pData.generationParentData.projetParentData.Batiment_Collection)
@@ -574,8 +574,8 @@ namespace RE2020.Moteur.Gen
             a_RT_Data_Capteur.U2 = 5.0;
             a_RT_Data_Capteur.DeltaThetaCR = -13.0;
             a_RT_Data_Capteur.Fm = 0.97;
-            a_RT_Data_Capteur.Fr = (1 + Math.Cos(30)) / 2;
-            a_RT_Data_Capteur.F = (1 + Math.Cos(a_RT_Data_Capteur.Beta)) / 2;
+            a_RT_Data_Capteur.Fr = (1 + Math.Cos(30 * m_Pi_Par_180)) / 2;
+            a_RT_Data_Capteur.F = (1 + Math.Cos(a_RT_Data_Capteur.Beta * m_Pi_Par_180)) / 2;
             // Ct is always 1, 1.5 or 2, so its division is defined. A NOCT of exactly 20 makes
             // both fractions divide by zero.
             a_RT_Data_Capteur.U1 = (1 / a_RT_Data_Capteur.Ct) * ((a_RT_Data_Capteur.CoefReducSolaire * 800) / (a_RT_Data_Capteur.NOCT - 20) - (a_RT_Data_Capteur.Fr * a_RT_Data_Capteur.U2 * (a_RT_Data_Capteur.NOCT - a_RT_Data_Capteur.DeltaThetaCR - 20)) / (a_RT_Data_Capteur.NOCT - 20));
