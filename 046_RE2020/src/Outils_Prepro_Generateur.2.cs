@@ -481,7 +481,7 @@ namespace RE2020
             if (Statut_Donnee == 1)
             {
                 if (Pabs[1, 3] == 0)
-                    throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle");
+                    throw new InputDataException("La valeur 'pivot' de la matrice  des puissances absorbées à pleine charge est nulle");
                 if (Performance[1, 3] == 0)
                     throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle");
 
