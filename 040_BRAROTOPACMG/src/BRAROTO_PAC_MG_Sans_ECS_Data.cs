@@ -407,7 +407,7 @@ namespace BRAROTO_PAC_MG
                 // after the checkValeursDefauts calls, so those checks still compare against the
                 // original grid. The ref array returned to the caller carries the substituted
                 // value, which is -3 when the caller passes Theta_am_moteur_seul. The pivot-only
-                // branch never does this, so there the second entry stays -7.
+                // branch substitutes it as well.
                 Val_Temp_Amont[1] = aTheta_am_moteur_seul;
 
                 //on remplit les cases non zero numériques dans la matrice
@@ -463,6 +463,7 @@ namespace BRAROTO_PAC_MG
 
             else if (Statut_Donnee == 2)//prepro à partir des pivots
             {
+                Val_Temp_Amont[1] = aTheta_am_moteur_seul;
                 // lecture des valeurs utilisateur
                 if (Val_Pabs != 0) Matrice_Puissance_Absorbee_Pleine_Charge[LigVI_C, ColVI_C] = Val_Pabs;
                 else throw new Exception("Générateur: " + Name + ", La valeur 'pivot' de la matrice  des puissances absorbées à pleine charge est nulle");

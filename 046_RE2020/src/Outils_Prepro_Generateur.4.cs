@@ -176,6 +176,8 @@ namespace RE2020
             }
             else if (Statut_Donnee == 2)
             {
+                // Pour les GHP, Temp_Amont la valeur de -7 n'existe pas. Il faut remplacer cette valeur pour notre cas.
+                Val_Temp_Amont[1] = aTheta_am_moteur_seul;
                 // Only zero is rejected. This check must stay ahead of the 3 % floor below, which
                 // is computed from Val_Pabs.
                 if (Val_Pabs != 0)

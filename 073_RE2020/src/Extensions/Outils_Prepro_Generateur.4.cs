@@ -199,6 +199,8 @@ namespace RE2020.Extensions
 
             if (Statut_Donnee == 2)
             {
+                // Temperature ambiant pour le fonctionnement en moteur seul
+                Val_Temp_Amont[1] = aTheta_am_moteur_seul;
                 // In pivot mode only the pivot cell is set. All other cells stay zero and are
                 // derived below. Val_Pabs is in kW and becomes watts in the conversion below.
                 if (Val_Pabs != 0) { Matrice_Puissance_Absorbee_Pleine_Charge[Ind_temp_aval_pivot, Ind_temp_amont_pivot] = Val_Pabs; }
