@@ -528,12 +528,12 @@ namespace RE2020
                     if (Val_Paux_pc_Pivot == 0) { throw new InputDataException("Générateur: " + Name + ", La valeur 'pivot' de la matrice des puissances d'auxiliares à pleine charge est nulle"); }
                     // For example, 0.3 kW declared with Pabs 10 kW gives max(0.36, 0.416) = 0.416
                     // kW.
-                    Matrice_Puissance_Auxi_Pleine_Charge[2, 3] = Math.Max(1.2 * Val_Paux_pc_Pivot, 0.0416 * Val_Pabs_Pivot);
+                    Matrice_Puissance_Auxi_Pleine_Charge[1, 3] = Math.Max(1.2 * Val_Paux_pc_Pivot, 0.0416 * Val_Pabs_Pivot);
                 }
                 else
                 {
                     // The floor is 0.4 kW. Pabs 6 kW gives 0.4, and Pabs 10 kW gives 0.5.
-                    Matrice_Puissance_Auxi_Pleine_Charge[2, 3] = Math.Max(0.4, 0.05 * Val_Pabs_Pivot);
+                    Matrice_Puissance_Auxi_Pleine_Charge[1, 3] = Math.Max(0.4, 0.05 * Val_Pabs_Pivot);
                 }
             }
 
