@@ -1047,26 +1047,30 @@ namespace RE2020.PostPro_RT
             // column 12 for solar thermal. The GPL and coal columns (1 and 3) are never filled,
             // and wood columns exist only for heating and hot water.
             double[,] ListeEnergieUsageMax = new double[3, 13];
+            int lNb_Stockage = 0;
+            foreach (var lGeneration_Stockage in aRT_Data_Projet.Generation_Collection)
+                foreach (IRT_Data_Production_Stockage lStockage in lGeneration_Stockage.Production_Stockage_ECS_Collection)
+                    lNb_Stockage++;
             foreach (var lRT_Data_Generation in aRT_Data_Projet.Generation_Collection)
             {
                 foreach (IRT_Data_Production_Stockage lData_Production_Stockage_ECS in lRT_Data_Generation.Production_Stockage_ECS_Collection)
                 {
                     foreach (RT_Data_Sortie_Zone_C lRT_Data_Sortie_Zone_C in sortie_Batiment_C.Data_Sortie_Zone_C_Collection)
                     {
-                        // For every storage of every generation, each zone's solar yield is added
-                        // once per m² and divided by 1000. A mixed storage splits it half to
+                        // Each zone's solar yield per m², divided by 1000, is shared equally among
+                        // all storages of all generations. A mixed storage splits its share half to
                         // heating and half to hot water; any other storage puts it all on hot
                         // water. Example: 40000 over 100 m² gives 0.2 on each row when mixed, or
                         // 0.4 on hot water otherwise. Each term is rounded to 0.1 before summing.
                         if (lData_Production_Stockage_ECS is RT_Data_Production_Stockage && (((RT_Data_Production_Stockage)lData_Production_Stockage_ECS).Type_prod_stockage == RT_Type_Ballon.Mixte || ((RT_Data_Production_Stockage)lData_Production_Stockage_ECS).Type_prod_stockage == RT_Type_Ballon.Mixte_Appoint))
                         {
                             // combiner les valeurs brutes et vécteur principal
-                            ListeEnergieUsageMax[0, 12] += Math.Round(lRT_Data_Sortie_Zone_C.O_E_Sol_zone/lRT_Data_Sortie_Zone_C.O_SREF/2/1000,1);
-                            ListeEnergieUsageMax[1, 12] += Math.Round(lRT_Data_Sortie_Zone_C.O_E_Sol_zone/lRT_Data_Sortie_Zone_C.O_SREF/2/1000,1);
+                            ListeEnergieUsageMax[0, 12] += Math.Round(lRT_Data_Sortie_Zone_C.O_E_Sol_zone/lRT_Data_Sortie_Zone_C.O_SREF/2/1000/lNb_Stockage,1);
+                            ListeEnergieUsageMax[1, 12] += Math.Round(lRT_Data_Sortie_Zone_C.O_E_Sol_zone/lRT_Data_Sortie_Zone_C.O_SREF/2/1000/lNb_Stockage,1);
                         }
                         else
                         {
-                            ListeEnergieUsageMax[1, 12] += Math.Round(lRT_Data_Sortie_Zone_C.O_E_Sol_zone/lRT_Data_Sortie_Zone_C.O_SREF/1000,1);
+                            ListeEnergieUsageMax[1, 12] += Math.Round(lRT_Data_Sortie_Zone_C.O_E_Sol_zone/lRT_Data_Sortie_Zone_C.O_SREF/1000/lNb_Stockage,1);
                         }
                     }
                 }
@@ -1122,37 +1126,51 @@ namespace RE2020.PostPro_RT
                     E_PEBN_Energie_Principale.Reseau,
                     E_PEBN_Energie_Principale.SolaireThermique,
                 };
+            // Entry of Liste_Energie_principal for each column of ListeEnergieUsageMax.
+            int[] lIndex_Energie = { 2, 3, 4, 5, 8, 10, 9, 7, 10, 9, 11, 12, 13 };
 
             // Chauffage //
             // sélection valeur dans ListeEnergieUsageMax par usage
             // Energie principale par usage
             sortie_Batiment_C.vecteur_energie_principal_ch = Liste_Energie_principal[0];
-            // A row of zeros, or one that never rises from one column to the next, leaves Aucune.
+            // A row of zeros leaves Aucune.
             // Aucune then makes the generator search for that usage return Dummy.
-            for (int i = 0; i < 12; i++)
+            double lMax_ch = 0;
+            for (int i = 0; i < 13; i++)
             {
-                if (ListeEnergieUsageMax[0, i] < ListeEnergieUsageMax[0, i + 1])
-                    sortie_Batiment_C.vecteur_energie_principal_ch = Liste_Energie_principal[i + 2];
+                if (lMax_ch < ListeEnergieUsageMax[0, i])
+                {
+                    lMax_ch = ListeEnergieUsageMax[0, i];
+                    sortie_Batiment_C.vecteur_energie_principal_ch = Liste_Energie_principal[lIndex_Energie[i]];
+                }
             }
 
             // ECS //
             // sélection valeur dans ListeEnergieUsageMax par usage
             // Energie principale par usage
             sortie_Batiment_C.vecteur_energie_principal_ecs = Liste_Energie_principal[0];
-            for (int i = 0; i < 12; i++)
+            double lMax_ecs = 0;
+            for (int i = 0; i < 13; i++)
             {
-                if (ListeEnergieUsageMax[1, i] < ListeEnergieUsageMax[1, i + 1])
-                    sortie_Batiment_C.vecteur_energie_principal_ecs = Liste_Energie_principal[i + 2];
+                if (lMax_ecs < ListeEnergieUsageMax[1, i])
+                {
+                    lMax_ecs = ListeEnergieUsageMax[1, i];
+                    sortie_Batiment_C.vecteur_energie_principal_ecs = Liste_Energie_principal[lIndex_Energie[i]];
+                }
             }
 
             // Froid //
             // sélection valeur dans ListeEnergieUsageMax par usage
             // Energie principale par usage
             sortie_Batiment_C.vecteur_energie_principal_fr = Liste_Energie_principal[0];
-            for (int i = 0; i < 12; i++)
+            double lMax_fr = 0;
+            for (int i = 0; i < 13; i++)
             {
-                if (ListeEnergieUsageMax[2, i] < ListeEnergieUsageMax[2, i + 1])
-                    sortie_Batiment_C.vecteur_energie_principal_fr = Liste_Energie_principal[i + 2];
+                if (lMax_fr < ListeEnergieUsageMax[2, i])
+                {
+                    lMax_fr = ListeEnergieUsageMax[2, i];
+                    sortie_Batiment_C.vecteur_energie_principal_fr = Liste_Energie_principal[lIndex_Energie[i]];
+                }
             }
         }
         public void get_main_generator_per_usage(RT_Data_Sortie_Batiment_C sortieBatC, RT_Data_Projet aRT_Data_Projet)
@@ -1345,11 +1363,12 @@ namespace RE2020.PostPro_RT
             }
 
             // froid 
-            foreach (RT_Data_Production_Stockage stockage in RTGenerateurFR_Data.Production_Stockage_ECS_Collection)
+            foreach (IRT_Data_Production_Stockage stockage in RTGenerateurFR_Data.Production_Stockage_ECS_Collection)
             {
                 foreach (IRT_Data_Generateur gen in stockage.Source_Ballon_Base_Collection)
                 {
-                    creation_liste_generateur_par_Id_Fou_GenFR(LesGenerateursFR, gen, RT_Types_Fonctionnements_Generateur.Froid, stockage);
+                    if (stockage is RT_Data_Production_Stockage)
+                        creation_liste_generateur_par_Id_Fou_GenFR(LesGenerateursFR, gen, RT_Types_Fonctionnements_Generateur.Froid, (RT_Data_Production_Stockage)stockage);
                 }
             }
             foreach (IRT_Data_Generateur gen in RTGenerateurFR_Data.Generateur_Collection)

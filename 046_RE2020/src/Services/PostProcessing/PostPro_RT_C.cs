@@ -2087,15 +2087,14 @@ namespace RE2020.Services.PostProcessing
                 }
             }
 
-            // The loop variable has the concrete storage type, so foreach casts each element. Any
-            // other IRT_Data_Production_Stockage implementation in this collection throws
-            // InvalidCastException.
-            foreach (RT_Data_Production_Stockage prodStock in g_fr.Production_Stockage_ECS_Collection)
+            // Only sources of RT_Data_Production_Stockage storages are considered for cooling.
+            foreach (IRT_Data_Production_Stockage prodStock in g_fr.Production_Stockage_ECS_Collection)
             {
 
                 foreach (IRT_Data_Generateur genFr in prodStock.Source_Ballon_Base_Collection)
                 {
-                    creation_liste_generateur_par_Id_Fou_GenFR(listeGeneFR, genFr, RT_Types_Fonctionnements_Generateur.Refroidissement, prodStock);
+                    if (prodStock is RT_Data_Production_Stockage)
+                        creation_liste_generateur_par_Id_Fou_GenFR(listeGeneFR, genFr, RT_Types_Fonctionnements_Generateur.Refroidissement, (RT_Data_Production_Stockage)prodStock);
 
                 }
             }
