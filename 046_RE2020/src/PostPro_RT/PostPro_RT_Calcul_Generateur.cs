@@ -264,7 +264,6 @@ namespace RE2020.PostPro_RT
                          (null != aRT_Data_Sortie_Generateur.ProdElecEcs && aRT_Data_Sortie_Generateur.ProdElecEcs.Sum() > 0))
                 {
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_ch_bat[aBatId][T] += aData_Sortie_Generateur.O_Qprelec[T] * aRatChECS;   
-                    aRT_Data_Sortie_Generateur.O_Ef_prelec_ecs_bat[aBatId][T] += aData_Sortie_Generateur.O_Qprelec[T] * aRatChECS;
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_mois[aBatId][Imois].Valeur += aData_Sortie_Generateur.O_Qprelec[T] * aRatChECS;
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_annuel[aBatId] += aData_Sortie_Generateur.O_Qprelec[T] * aRatChECS;
                 }

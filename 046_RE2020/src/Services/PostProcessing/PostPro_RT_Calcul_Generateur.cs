@@ -361,7 +361,6 @@ namespace RE2020.Services.PostProcessing
                     (aRT_Data_Sortie_Generateur.ProdElecEcs != null && aRT_Data_Sortie_Generateur.ProdElecEcs.Sum() > 0))
                 {                    
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_ch_bat[aBatId][lIndexT_Simul] += aData_Sortie_Generateur.O_Qprelec[lIndexT_Simul] * aRatChECS;
-                    aRT_Data_Sortie_Generateur.O_Ef_prelec_ecs_bat[aBatId][lIndexT_Simul] += aData_Sortie_Generateur.O_Qprelec[lIndexT_Simul] * aRatChECS;
 
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_mois[aBatId][lIndexMois].Valeur += aData_Sortie_Generateur.O_Qprelec[lIndexT_Simul] * aRatChECS ;
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_annuel[aBatId] += aData_Sortie_Generateur.O_Qprelec[lIndexT_Simul] * aRatChECS;

@@ -287,11 +287,10 @@ namespace RT2012.PostPro_RT
 
                 else if (aRT_Data_Sortie_Generateur.ProdElecCh != null && aRT_Data_Sortie_Generateur.ProdElecCh.Sum() > 0 || (aRT_Data_Sortie_Generateur.ProdElecEcs != null && aRT_Data_Sortie_Generateur.ProdElecEcs.Sum() > 0))
                 { // PV
-                    // In this branch the full electricity share is added to both the heating and
-                    // the hot-water hourly arrays, and to the heating month and annual totals,
-                    // without a split. The hot-water month and annual totals are left unchanged.
+                    // In this branch the full electricity share is added to the heating hourly
+                    // array and to the heating month and annual totals, without a split. The
+                    // hot-water hourly, month and annual values are left unchanged.
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_ch_bat[aBatId][lTSimul] += aData_Sortie_Generateur.O_Qprelec[lTSimul] * aRatChECS;
-                    aRT_Data_Sortie_Generateur.O_Ef_prelec_ecs_bat[aBatId][lTSimul] += aData_Sortie_Generateur.O_Qprelec[lTSimul] * aRatChECS;
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_mois[aBatId][lMois].Valeur += aData_Sortie_Generateur.O_Qprelec[lTSimul] * aRatChECS;
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_annuel[aBatId] += aData_Sortie_Generateur.O_Qprelec[lTSimul] * aRatChECS;
                 }
