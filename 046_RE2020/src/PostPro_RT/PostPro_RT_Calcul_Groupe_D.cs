@@ -35,7 +35,7 @@ namespace RE2020.PostPro_RT
             aRT_Data_Sortie_Groupe_D.O_NbDegresHeures = aData_Sortie_Groupe.NbDegresHeures.Sum();
             // Mean discomfort per uncomfortable hour. It reads O_Dies, so it must stay after the
             // sum above. Example: 120 summed over 40 hours gives 3.
-            aRT_Data_Sortie_Groupe_D.O_PPDMoyen = aRT_Data_Sortie_Groupe_D.O_Dies / aData_Sortie_Groupe.Nb_h_inconf;
+            aRT_Data_Sortie_Groupe_D.O_PPDMoyen = aData_Sortie_Groupe.Nb_h_inconf != 0 ? aRT_Data_Sortie_Groupe_D.O_Dies / aData_Sortie_Groupe.Nb_h_inconf : 0;
 
         }
         #endregion

@@ -32,9 +32,8 @@ namespace RT2012.PostPro_RT
             aRT_Data_Sortie_Groupe_D.O_Nb_h_inconf_2 = aData_Sortie_Groupe.Nb_h_inconf_2;
             aRT_Data_Sortie_Groupe_D.O_Dies = aData_Sortie_Groupe.DiesHoraire.Sum();
             aRT_Data_Sortie_Groupe_D.O_NbDegresHeures = aData_Sortie_Groupe.NbDegresHeures.Sum();
-            // Divides by the count of discomfort hours; when it is zero the result is NaN or
-            // infinity.
-            aRT_Data_Sortie_Groupe_D.O_PPDMoyen = (aRT_Data_Sortie_Groupe_D.O_Dies / aData_Sortie_Groupe.Nb_h_inconf);
+            // Divides by the count of discomfort hours; when it is zero the mean is 0.
+            aRT_Data_Sortie_Groupe_D.O_PPDMoyen = aData_Sortie_Groupe.Nb_h_inconf != 0 ? (aRT_Data_Sortie_Groupe_D.O_Dies / aData_Sortie_Groupe.Nb_h_inconf) : 0;
 
             for (int i = 0; i < 12; i++)
             {
