@@ -107,15 +107,7 @@ namespace RE2020.PostPro_RT
             {
                 foreach (RT_Data_Sortie_Batiment_D l_Batiment in aSortie_Projet.Data_Sortie_Batiment_D_Collection)
                 {
-                    foreach (RT_Data_Sortie_Zone_D l_Zone in l_Batiment.Data_Sortie_Zone_D_Collection)
-                    {
-                        foreach (RT_Data_Sortie_Groupe_D l_Groupe in l_Zone.Data_Sortie_Groupe_D_Collection)
-                        {
-
-                            foreach (RT_Data_Sortie_Batiment_D l_Bat in aSortie_Projet.Data_Sortie_Batiment_D_Collection)
-                                Send_To_Output_D(l_Bat, l_TitleCara, aMode);
-                        }
-                    }
+                    Send_To_Output_D(l_Batiment, l_TitleCara, aMode);
                 }
             }
             else
@@ -412,8 +404,8 @@ namespace RE2020.PostPro_RT
 
             aTable_Conso_Dist.Append(";Zone" + aZone.Index.ToString() + ";;Elec importée;");
             for (int i = 0; i < 12; i++)
-                aTable_Conso_Dist.Append(aZone.O_Cef_elec_cons_auxdist_mois[i].Valeur.ToString() + ";");
-            aTable_Conso_Dist.Append(aZone.O_Cef_elec_cons_auxdist_annuel.ToString() + "\n;");
+                aTable_Conso_Dist.Append(aZone.O_Cef_elec_imp_auxdist_mois[i].Valeur.ToString() + ";");
+            aTable_Conso_Dist.Append(aZone.O_Cef_elec_imp_auxdist_annuel.ToString() + "\n;");
             aTable_Conso_Dist.Append(";;;Elec consommée;");
             for (int i = 0; i < 12; i++)
                 aTable_Conso_Dist.Append(aZone.O_Cef_elec_cons_auxdist_mois[i].Valeur.ToString() + ";");
@@ -754,7 +746,7 @@ namespace RE2020.PostPro_RT
                 l_Table.Append(l_Zone.O_Cep_annuel.ToString()+";");
                 l_Table.Append(";");
                 l_Table.Append(l_Zone.O_Cep_nr_annuel.ToString()+";");
-                l_Table.Append(";;;;;;");
+                l_Table.Append(";;;;;;;");
                 l_Table.Append(l_Zone.O_BilanBEPOS_max_1.ToString() + ";");
                 l_Table.Append(l_Zone.O_BilanBEPOS_max_2.ToString() + ";");
                 l_Table.Append(l_Zone.O_BilanBEPOS_max_3.ToString() + ";");

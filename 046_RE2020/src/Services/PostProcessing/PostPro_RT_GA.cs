@@ -496,9 +496,9 @@ namespace RE2020.Services.PostProcessing
             aTable_Conso_Dist.Append(";" + "Zone" + aZone.Index.ToString() + ";;" + "Elec importée" + ";");
             for (int l = 0; l < 12; l++)
             {
-                aTable_Conso_Dist.Append(aZone.O_Cef_elec_cons_auxdist_mois[l].Valeur.ToString() + ";");
+                aTable_Conso_Dist.Append(aZone.O_Cef_elec_imp_auxdist_mois[l].Valeur.ToString() + ";");
             }
-            aTable_Conso_Dist.Append(aZone.O_Cef_elec_cons_auxdist_annuel.ToString() + "\n;");
+            aTable_Conso_Dist.Append(aZone.O_Cef_elec_imp_auxdist_annuel.ToString() + "\n;");
             aTable_Conso_Dist.Append(";" + ";;" + "Elec consommée" + ";");
             for (int l = 0; l < 12; l++)
             {
@@ -905,7 +905,7 @@ namespace RE2020.Services.PostProcessing
                 l_Title.Append(l_Data_Zone.O_Cep_nr_annuel.ToString() + ";");
                 l_Title.Append(";;;");
                 //bilan bepos
-                l_Title.Append(";;;");
+                l_Title.Append(";;;;");
                 l_Title.Append(l_Data_Zone.O_BilanBEPOS_max_1.ToString() + ";");
                 l_Title.Append(l_Data_Zone.O_BilanBEPOS_max_2.ToString() + ";");
                 l_Title.Append(l_Data_Zone.O_BilanBEPOS_max_3.ToString() + ";");
