@@ -498,6 +498,8 @@ namespace RE2020.PostPro_RT
           aRT_Data_Sortie_Generateur.O_Ef_prelec_bat_mois.Add(m_Dico_Gr_Bat[lIndexGroupe], new RT_Data_Sortie_Mensuelle_Collection());
           aRT_Data_Sortie_Generateur.O_Ef_prelec_ch_bat.Add(m_Dico_Gr_Bat[lIndexGroupe], new double[Cadenceur.T_Simul.Valeur]);
           aRT_Data_Sortie_Generateur.O_Ef_prelec_ecs_bat.Add(m_Dico_Gr_Bat[lIndexGroupe], new double[Cadenceur.T_Simul.Valeur]);
+          aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_annuel.Add(m_Dico_Gr_Bat[lIndexGroupe], 0);
+          aRT_Data_Sortie_Generateur.O_Ef_prelec_ECS_bat_annuel.Add(m_Dico_Gr_Bat[lIndexGroupe], 0);
           aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_mois.Add(m_Dico_Gr_Bat[lIndexGroupe], new RT_Data_Sortie_Mensuelle_Collection());
           aRT_Data_Sortie_Generateur.O_Ef_prelec_ECS_bat_mois.Add(m_Dico_Gr_Bat[lIndexGroupe], new RT_Data_Sortie_Mensuelle_Collection());
         }

@@ -447,6 +447,8 @@ namespace RE2020.Services.PostProcessing
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_bat_mois.Add(m_Dico_Gr_Bat[lGr], new RT_Data_Sortie_Mensuelle_Collection());
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_ch_bat.Add(m_Dico_Gr_Bat[lGr], new double[Cadenceur.T_Simul.Valeur]);
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_ecs_bat.Add(m_Dico_Gr_Bat[lGr], new double[Cadenceur.T_Simul.Valeur]);
+                    aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_annuel.Add(m_Dico_Gr_Bat[lGr], 0);
+                    aRT_Data_Sortie_Generateur.O_Ef_prelec_ECS_bat_annuel.Add(m_Dico_Gr_Bat[lGr], 0);
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_mois.Add(m_Dico_Gr_Bat[lGr], new RT_Data_Sortie_Mensuelle_Collection());
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_ECS_bat_mois.Add(m_Dico_Gr_Bat[lGr], new RT_Data_Sortie_Mensuelle_Collection());
                 }

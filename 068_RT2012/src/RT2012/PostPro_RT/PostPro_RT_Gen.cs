@@ -493,6 +493,8 @@ namespace RT2012.PostPro_RT
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_bat_mois.Add(lIndexBat, new RT_Data_Sortie_Mensuelle_Collection());
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_ch_bat.Add(lIndexBat, new double[Cadenceur.T_Simul.Valeur]);
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_ecs_bat.Add(lIndexBat, new double[Cadenceur.T_Simul.Valeur]);
+                    aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_annuel.Add(lIndexBat, 0);
+                    aRT_Data_Sortie_Generateur.O_Ef_prelec_ECS_bat_annuel.Add(lIndexBat, 0);
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_Ch_bat_mois.Add(lIndexBat, new RT_Data_Sortie_Mensuelle_Collection());
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_ECS_bat_mois.Add(lIndexBat, new RT_Data_Sortie_Mensuelle_Collection());
                 }
