@@ -37,6 +37,8 @@ namespace RE2020.Prepro_RT
         /// </summary>
         public static Prepro_Scenario Get_Prepro_Scenario(int index)
         {
+            lock (syncRoot)
+            {
             if (_map == null || !_map.ContainsKey(index))
             {
                 throw (new COMETH.Exceptions.SimulationException("Le scenario " + index.ToString() + " n'a pas été initialisé." +
@@ -44,6 +46,7 @@ namespace RE2020.Prepro_RT
             }
 
             return _map[index];
+            }
         }
     }
 }
