@@ -88,10 +88,10 @@ namespace RE2020.Prepro_RT
                 {
                     //En l'absence de données certifiées éditeur, applique la valeur par défaut; le caractère non régulé n'est pas lié au caractère certifiée
                     aData_Generateur_Thermodynamique.LRcontmin = m_LRContMin_MG_Default;
-                    // Picks the cooling default for CCP_LRcontmin only when the target is already
-                    // marked as non-regulated cooling; every other value takes the general
+                    // Picks the cooling default for CCP_LRcontmin only when the generator is in
+                    // cooling mode; heating takes the general
                     // default.
-                    if (aData_Generateur_Thermodynamique.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Thermodynamique_Moteur_Gaz_Refroidissement_Non_Regule)
+                    if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode14.Pour_Refroidissement)
                     {
                         aData_Generateur_Thermodynamique.CCP_LRcontmin = m_CCP_LRContMin_MG_Default_fr;
                     }
