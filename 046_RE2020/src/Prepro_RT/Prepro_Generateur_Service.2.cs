@@ -40,7 +40,7 @@ namespace RE2020.Prepro_RT
                     microCogenerationChp.PCSI = 1.11;
                     break;
                 case E_Combustible.Gaz_propane:
-                    microCogenerationChp.Id_En_Gen = E_Id_En_Gen.Gaz_Naturel;
+                    microCogenerationChp.Id_En_Gen = E_Id_En_Gen.GPL;
                     microCogenerationChp.PCSI = 1.09;
                     break;
                 case E_Combustible.Gaz_butane:
