@@ -3235,21 +3235,21 @@ namespace RE2020.Prepro_RT
                             // before the scaling loop.
                             Refroidissement.Pn_Gen = Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[1, 1] * Refroidissement.Matrice_Performances[1, 1] * 1000;
 
-                            if (Refroidissement.Matrice_Performances[0, 3] == 0)
+                            if (Refroidissement.Matrice_Performances[0, 1] == 0)
                             {
-                                Refroidissement.Matrice_Performances[0, 3] = Refroidissement.Matrice_Performances[1, 3] * (Alpha_418);
+                                Refroidissement.Matrice_Performances[0, 1] = Refroidissement.Matrice_Performances[1, 1] * (Alpha_418);
                             }
-                            if (Refroidissement.Matrice_Performances[2, 3] == 0)
+                            if (Refroidissement.Matrice_Performances[2, 1] == 0)
                             {
-                                Refroidissement.Matrice_Performances[2, 3] = Refroidissement.Matrice_Performances[1, 3] * (Alpha_218);
+                                Refroidissement.Matrice_Performances[2, 1] = Refroidissement.Matrice_Performances[1, 1] * (Alpha_218);
                             }
-                            if (Refroidissement.Matrice_Performances[3, 3] == 0)
+                            if (Refroidissement.Matrice_Performances[3, 1] == 0)
                             {
-                                Refroidissement.Matrice_Performances[3, 3] = Refroidissement.Matrice_Performances[1, 3] * (Alpha_118);
+                                Refroidissement.Matrice_Performances[3, 1] = Refroidissement.Matrice_Performances[1, 1] * (Alpha_118);
                             }
-                            if (Refroidissement.Matrice_Performances[4, 3] == 0)
+                            if (Refroidissement.Matrice_Performances[4, 1] == 0)
                             {
-                                Refroidissement.Matrice_Performances[4, 3] = Refroidissement.Matrice_Performances[1, 3] * (Alpha_318);
+                                Refroidissement.Matrice_Performances[4, 1] = Refroidissement.Matrice_Performances[1, 1] * (Alpha_318);
                             }
                             for (int k = 0; k < Refroidissement.Nb_Temp_Aval; k++)
                             {
@@ -3269,21 +3269,21 @@ namespace RE2020.Prepro_RT
 
 
 
-                            if (Refroidissement.Matrice_Performances[0, 3] == 0)
+                            if (Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[0, 1] == 0)
                             {
-                                Refroidissement.Matrice_Performances[0, 3] = Refroidissement.Matrice_Performances[1, 3] * (Alpha_1118);
+                                Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[0, 1] = Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[1, 1] * (Alpha_1118);
                             }
-                            if (Refroidissement.Matrice_Performances[2, 3] == 0)
+                            if (Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[2, 1] == 0)
                             {
-                                Refroidissement.Matrice_Performances[2, 3] = Refroidissement.Matrice_Performances[1, 3] * (Alpha_918);
+                                Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[2, 1] = Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[1, 1] * (Alpha_918);
                             }
-                            if (Refroidissement.Matrice_Performances[3, 3] == 0)
+                            if (Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[3, 1] == 0)
                             {
-                                Refroidissement.Matrice_Performances[3, 3] = Refroidissement.Matrice_Performances[1, 3] * (Alpha_818);
+                                Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[3, 1] = Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[1, 1] * (Alpha_818);
                             }
-                            if (Refroidissement.Matrice_Performances[4, 3] == 0)
+                            if (Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[4, 1] == 0)
                             {
-                                Refroidissement.Matrice_Performances[4, 3] = Refroidissement.Matrice_Performances[1, 3] * (Alpha_1018);
+                                Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[4, 1] = Refroidissement.Matrice_Puissance_Absorbee_Pleine_Charge[1, 1] * (Alpha_1018);
                             }
                             for (int k = 0; k < Refroidissement.Nb_Temp_Aval; k++)
                             {
