@@ -649,8 +649,7 @@ namespace RE2020.Prepro_RT
 
                     double CopDefautAvGe35Am15 = 2.64;
 
-                    // Ratios shared by the performance and absorbed power fills along column 3 in
-                    // this branch.
+                    // Ratios for the performance fill along column 3 in this branch.
                     double ExpCoeffAirExtAvw45 = 1.2;
                     double ExpCoeffAirExtAvw35 = 1.4;
                     double ExpCoeffAirExtAvw15 = 0.8;
@@ -665,7 +664,7 @@ namespace RE2020.Prepro_RT
                     double ExpCoeffLiAv5 = 0.8;
                     double ExpCoeffLiAve0 = 1.4;
 
-                    // Per-column ratios for both matrices in this branch. Columns 4 and 5 have a
+                    // Per-column performance ratios in this branch. Columns 4 and 5 have a
                     // ratio of 1, so they repeat column 3.
                     double ExpCoeffLiAvg65Amg30 = 0.8;
                     double ExpCoeffLiAvg65Am25 = 0.84;
@@ -847,36 +846,36 @@ namespace RE2020.Prepro_RT
                     // ---PUISSANCE ABSORBEE Défauts ---------------------------------------------------------------------------
 
                     if (DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[0, 3] == 0)
-                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[0, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffEirAv15;
-                    // The absorbed power column reuses the same ratios as the performance column
-                    // above, each applied to the row 4 power.
+                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[0, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffLiAve0;
+                    // The absorbed power column uses the ExpCoeffLiAv ratios, each applied to the
+                    // row 4 power.
                     if (DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[1, 3] == 0)
-                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[1, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffAirExtAve0;
+                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[1, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffLiAv15;
                     if (DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[2, 3] == 0)
-                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[2, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffAirExtAvw35;
+                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[2, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffLiAv35;
                     if (DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[3, 3] == 0)
-                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[3, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffAirExtAvw45;
+                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[3, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffLiAv55;
                     if (DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[5, 3] == 0)
-                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[5, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffAirExtAvw15;
+                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[5, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffLiAv25;
                     if (DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[6, 3] == 0)
-                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[6, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffEirAv5;
+                        DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[6, 3] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * ExpCoeffLiAv5;
 
 
 
-                    // The absorbed power rows use the same ratios as the performance rows. Example
-                    // with a column 3 value of 2 kW: 1.6, 1.68, 1.72, 2, 2, 2.
+                    // The absorbed power rows use the PabsAm ratios. Example with a column 3
+                    // value of 2 kW: 1.34, 1.56, 1.78, 2, 2.22, 2.44.
                     for (int i = 0; i < DataGenerateurThermodynamiqueEcs_Cometh.Nb_Temp_Aval; i++)
                     {
                         if (DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 0] == 0)
-                            DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 0] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * ExpCoeffLiAvg65Amg30;
+                            DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 0] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * PabsAm100;
                         if (DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 1] == 0)
-                            DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 1] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * ExpCoeffLiAvg65Am25;
+                            DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 1] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * PabsAm15;
                         if (DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 2] == 0)
-                            DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 2] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * ExpCoeffLiAvg65Am20;
+                            DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 2] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * PabsAm10;
                         if (DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 4] == 0)
-                            DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 4] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * ExpCoeffLiAvg65Am15;
+                            DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 4] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * PabsAm5;
                         if (DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 5] == 0)
-                            DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 5] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * ExpCoeffLiAvg65Am10;
+                            DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 5] = DataGenerateurThermodynamiqueEcs_Cometh.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * PabsAm0;
 
                     }
 

@@ -652,9 +652,9 @@ namespace RE2020.Services.PreProcessing
                 COMETH_Pac_Ecs.Name = RT_Pac_Ecs.Name;
                 Copy_Generateur_Thermodynamique_Algo_RT(RT_Pac_Ecs, COMETH_Pac_Ecs);
 
-                // Same column ratios as Ixbetec ECS for performance, but Ratio_7_2 to Ratio_11_2 here
-                // are row ratios shared by both matrices. The absorbed power column 3 reuses
-                // Ratio_1_2 to Ratio_6_2.
+                // Same column ratios as Ixbetec ECS for performance. Ratio_7_2 to Ratio_11_2 are
+                // the performance row ratios; absorbed power has its own column ratios
+                // Ratio_Pabs_*_2 and row ratios Ratio_Pabs_Am*_2.
                 const double Borne_Haute_Performances_2 = 2.64;
                 const double Ratio_1_2 = 1.2;
                 const double Ratio_2_2 = 1.4;
@@ -667,6 +667,18 @@ namespace RE2020.Services.PreProcessing
                 const double Ratio_9_2 = 0.86;
                 const double Ratio_10_2 = 1;
                 const double Ratio_11_2 = 1;
+                const double Ratio_Pabs_Ave0_2 = 1.4;
+                const double Ratio_Pabs_Av15_2 = 1.3;
+                const double Ratio_Pabs_Av35_2 = 1.2;
+                const double Ratio_Pabs_Av55_2 = 1.1;
+                const double Ratio_Pabs_Av25_2 = 0.9;
+                const double Ratio_Pabs_Av5_2 = 0.8;
+                //Puissances absorbées pour données de puissance avec DT=10°C
+                const double Ratio_Pabs_Am100_2 = 0.67;
+                const double Ratio_Pabs_Am15_2 = 0.78;
+                const double Ratio_Pabs_Am10_2 = 0.89;
+                const double Ratio_Pabs_Am5_2 = 1.11;
+                const double Ratio_Pabs_Am0_2 = 1.22;
 
                 //**** Initialisation des variables d'entrée
                 //-- Donnée du moteur
@@ -859,46 +871,46 @@ namespace RE2020.Services.PreProcessing
                 // ETAPE 1
                 //**********************
                 if (COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[0, 3] == 0)
-                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[0, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_6_2;
+                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[0, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_Pabs_Ave0_2;
 
-                // The absorbed power column uses the same ratios as performance. From 0.5 kW, rows
-                // 0 to 3 get 0.9, 0.8, 0.7 and 0.6, and rows 5 and 6 get 0.4 and 0.3.
+                // The absorbed power column has its own ratios. From 0.5 kW, rows 0 to 3 get
+                // 0.7, 0.65, 0.6 and 0.55, and rows 5 and 6 get 0.45 and 0.4.
                 if (COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[1, 3] == 0)
-                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[1, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_4_2;
+                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[1, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_Pabs_Av15_2;
 
                 if (COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[2, 3] == 0)
-                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[2, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_2_2;
+                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[2, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_Pabs_Av35_2;
 
                 if (COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[3, 3] == 0)
-                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[3, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_1_2;
+                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[3, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_Pabs_Av55_2;
 
                 if (COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[5, 3] == 0)
-                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[5, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_3_2;
+                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[5, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_Pabs_Av25_2;
 
                 if (COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[6, 3] == 0)
-                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[6, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_5_2;
+                    COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[6, 3] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[4, 3] * Ratio_Pabs_Av5_2;
 
                 //**********************
                 // ETAPE 2
                 //**********************
                 for (int i = 0; i < COMETH_Pac_Ecs.Nb_Temp_Aval; i++)
                 {
-                    // The same row ratios as performance. From 0.5 kW, the row gives 0.4, 0.42,
-                    // 0.43, 0.5 and 0.5.
+                    // Absorbed power row ratios. From 0.5 kW, the row gives 0.335, 0.39, 0.445,
+                    // 0.555 and 0.61.
                     if (COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 0] == 0)
-                        COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 0] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * Ratio_7_2;
+                        COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 0] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * Ratio_Pabs_Am100_2;
 
                     if (COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 1] == 0)
-                        COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 1] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * Ratio_8_2;
+                        COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 1] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * Ratio_Pabs_Am15_2;
 
                     if (COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 2] == 0)
-                        COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 2] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * Ratio_9_2;
+                        COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 2] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * Ratio_Pabs_Am10_2;
 
                     if (COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 4] == 0)
-                        COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 4] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * Ratio_10_2;
+                        COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 4] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * Ratio_Pabs_Am5_2;
 
                     if (COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 5] == 0)
-                        COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 5] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * Ratio_11_2;
+                        COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 5] = COMETH_Pac_Ecs.Matrice_Puissance_Absorbee_Pleine_Charge[i, 3] * Ratio_Pabs_Am0_2;
                 }
 
                 //** Mise en forme de la matrice de puissances absorbées pour conversion kW -> W
