@@ -43,7 +43,7 @@ namespace RE2020.Prepro_RT
             vDataGenerateur.Id_Fl_Amont = aT_Data_Generateur.Id_Fl_Amont;
             vDataGenerateur.Id_Source_Amont = aT_Data_Generateur.Id_Source_Amont;
             vDataGenerateur.Idpriorite_Ch = aT_Data_Generateur.Idpriorite_Ch;
-            vDataGenerateur.Idpriorite_Fr = aT_Data_Generateur.Idpriorite_Ecs;
+            vDataGenerateur.Idpriorite_Ecs = aT_Data_Generateur.Idpriorite_Ecs;
             vDataGenerateur.Id_En_Gen = E_Id_En_Gen.CHAUFFAGE_GAZ;
             vDataGenerateur.Pn_Gen = 0;
             vDataGenerateur.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Fonctionnement_Gaz_PAC_absorption_double_service;
