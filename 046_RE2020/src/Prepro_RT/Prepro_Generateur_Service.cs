@@ -303,6 +303,7 @@ namespace RE2020.Prepro_RT
             // Nominal temperature is the mean of supply and return. For example, 55 and 45 give
             // 50.
             lRetour.Tnom = 0.5 * (aRT_Data_Generateur_Pile_Combustible.T_dep_nom + aRT_Data_Generateur_Pile_Combustible.T_ret_nom);
+            lRetour.Type_Pile = aRT_Data_Generateur_Pile_Combustible.Type_Pile;
 
 
             // The stop threshold depends on the cell type: 3 for high temperature, 6 for low
