@@ -120,7 +120,7 @@ namespace RE2020.Prepro_RT
         {
             // Only the Th_C modes produce aeration records. Any other mode leaves the group
             // unchanged.
-            if (a_Mode == E_Mode_de_calcul.Th_C || a_Mode == E_Mode_de_calcul.RepartitionEnergie_Th_C)
+            if (a_Mode == E_Mode_de_calcul.Th_C || a_Mode == E_Mode_de_calcul.RepartitionEnergie_Th_C || a_Mode == E_Mode_de_calcul.Empreinte_Carbone_Th_C)
             {
                 // Input flows are per hour. Dividing by 3600 gives m3/s.
                 double seconds_converter = 3600.0;
