@@ -840,7 +840,8 @@ namespace RE2020.Prepro_RT
                     tVal.T_ext_bp_ete = a_RT_Data_Ven_Meca.T_ext_bp_ete;
                     tVal.T_int_bp_hiver = a_RT_Data_Ven_Meca.T_int_bp_hiver;
                     tVal.T_int_bp_ete = a_RT_Data_Ven_Meca.T_int_bp_ete;
-                    tVal.T_sec_h_rep_LIM = a_RT_Data_Ven_Meca.T_sec_h_rep_LIM;
+                    if (a_RT_Data_Ven_Meca.Is_Antigel == Extensions.RT_Oui_Non.OUI && a_RT_Data_Ven_Meca.Statut_Regulation_Antigel == Extensions.Interfaces_Extension.Enums.RT_Statut_Regulation_Antigel.SAISIE)
+                        tVal.T_sec_h_rep_LIM = a_RT_Data_Ven_Meca.T_sec_h_rep_LIM;
                     tVal.Is_Rafnoc = (int)a_RT_Data_Ven_Meca.Is_Rafnoc;
 
                     tVal.Is_Prechaud = a_RT_Data_Ven_Meca.Is_Prechaud == Extensions.RT_Oui_Non.OUI;
