@@ -2180,6 +2180,7 @@ namespace RE2020.Prepro_RT
                                     // Under modes 5 and 6, [5,1] goes from 0.4 to 0.7.
                                     if (isCalc_5to8)
                                     {
+                                        current.M_Rprot1_Manu[2, 1] = 0.9d;
                                         current.M_Rprot1_Manu[5, 1] = 0.7d;
                                     }
 
@@ -2217,6 +2218,7 @@ namespace RE2020.Prepro_RT
 
                                     if (isCalc_5to8)
                                     {
+                                        current.M_Rprot1_Manu[2, 1] = 0.9d;
                                         current.M_Rprot1_Manu[5, 1] = 0.7d;
                                     }
 
@@ -2255,6 +2257,7 @@ namespace RE2020.Prepro_RT
 
                                     if (isCalc_5to8)
                                     {
+                                        current.M_Rprot1_Manu[2, 1] = 0.9d;
                                         current.M_Rprot1_Manu[5, 1] = 0.7d;
                                     }
 
@@ -2295,6 +2298,7 @@ namespace RE2020.Prepro_RT
 
                                     if (isCalc_5to8)
                                     {
+                                        current.M_Rprot1_Manu[2, 1] = 0.9d;
                                         current.M_Rprot1_Manu[5, 1] = 0.7d;
                                     }
 
@@ -2329,6 +2333,7 @@ namespace RE2020.Prepro_RT
 
                                     if (isCalc_5to8)
                                     {
+                                        current.M_Rprot1_Manu[2, 1] = 0.9d;
                                         current.M_Rprot1_Manu[5, 1] = 0.7d;
                                     }
 
@@ -2368,6 +2373,7 @@ namespace RE2020.Prepro_RT
 
                                     if (isCalc_5to8)
                                     {
+                                        current.M_Rprot1_Manu[2, 1] = 0.9d;
                                         current.M_Rprot1_Manu[5, 1] = 0.7d;
                                     }
 
@@ -2486,24 +2492,24 @@ namespace RE2020.Prepro_RT
                                 current.Sw_Dif[5, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 18];
                                 current.Sw_Dif[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 19];
                                 current.Sw_Dif[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 20];
-                                current.Sw_Ref[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 18];
-                                current.Sw_Ref[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 19];
-                                current.Sw_Ref[0, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 20];
-                                current.Sw_Ref[1, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 18];
-                                current.Sw_Ref[1, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 19];
-                                current.Sw_Ref[1, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 20];
-                                current.Sw_Ref[2, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 18];
-                                current.Sw_Ref[2, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 19];
-                                current.Sw_Ref[2, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 20];
-                                current.Sw_Ref[3, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 18];
-                                current.Sw_Ref[3, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 19];
-                                current.Sw_Ref[3, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 20];
-                                current.Sw_Ref[4, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 18];
-                                current.Sw_Ref[4, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 19];
-                                current.Sw_Ref[4, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 20];
-                                current.Sw_Ref[5, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 18];
-                                current.Sw_Ref[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 19];
-                                current.Sw_Ref[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 20];
+                                current.Sw_Ref[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 21];
+                                current.Sw_Ref[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 22];
+                                current.Sw_Ref[0, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 23];
+                                current.Sw_Ref[1, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 21];
+                                current.Sw_Ref[1, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 22];
+                                current.Sw_Ref[1, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 23];
+                                current.Sw_Ref[2, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 21];
+                                current.Sw_Ref[2, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 22];
+                                current.Sw_Ref[2, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 23];
+                                current.Sw_Ref[3, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 21];
+                                current.Sw_Ref[3, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 22];
+                                current.Sw_Ref[3, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 23];
+                                current.Sw_Ref[4, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 21];
+                                current.Sw_Ref[4, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 22];
+                                current.Sw_Ref[4, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 23];
+                                current.Sw_Ref[5, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 21];
+                                current.Sw_Ref[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 22];
+                                current.Sw_Ref[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 23];
 
                                 double[,] vTl_Bac_Bce_Est = a_RT_Data_Baie.M_suntracking_Tl_BCE;
                                 // Same block pattern with two columns per row: row r receives
@@ -3318,6 +3324,8 @@ namespace RE2020.Prepro_RT
                                 }
                             case RT_Usage.Hotel:
                             case RT_Usage.Restaurant:
+                            case RT_Usage.Commerce:
+                            case RT_Usage.Cuisine:
                             case RT_Usage.Sanitaire:
                                 {
                                     vSecond_Protection_Mobile.M_Ecl2_Occ[0] = 60000d;
@@ -3422,6 +3430,8 @@ namespace RE2020.Prepro_RT
                                 }
                             case RT_Usage.Hotel:
                             case RT_Usage.Restaurant:
+                            case RT_Usage.Commerce:
+                            case RT_Usage.Cuisine:
                             case RT_Usage.Sanitaire:
                                 {
                                     vSecond_Protection_Mobile.M_Ecl2_Occ[0] = 60000d;

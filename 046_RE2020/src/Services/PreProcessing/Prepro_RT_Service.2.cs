@@ -2347,7 +2347,10 @@ namespace RE2020.Services.PreProcessing
                             // 0.7. It has to follow the column 1 assignments, or they would
                             // overwrite it.
                             if (Is_Maf_Tbase)
+                            {
+                                aProtection_Venitien.M_Rprot1_Manu[2, 1] = 0.9;
                                 aProtection_Venitien.M_Rprot1_Manu[5, 1] = 0.7;
+                            }
 
                             // Column 2 for this group is 0.8 on rows 0 to 2 and 0.7 on rows 3 to
                             // 5.
@@ -2387,7 +2390,10 @@ namespace RE2020.Services.PreProcessing
                             // The same [5, 1] override as the Maison_individuelle group; it must
                             // stay after the column 1 block.
                             if (Is_Maf_Tbase)
+                            {
+                                aProtection_Venitien.M_Rprot1_Manu[2, 1] = 0.9;
                                 aProtection_Venitien.M_Rprot1_Manu[5, 1] = 0.7;
+                            }
 
                             // Column 2 repeats column 0 in this group.
                             aProtection_Venitien.M_Rprot1_Manu[0, 2] = 0.2;
@@ -2426,7 +2432,10 @@ namespace RE2020.Services.PreProcessing
 
                             // The same [5, 1] override; it must stay after the column 1 block.
                             if (Is_Maf_Tbase)
+                            {
+                                aProtection_Venitien.M_Rprot1_Manu[2, 1] = 0.9;
                                 aProtection_Venitien.M_Rprot1_Manu[5, 1] = 0.7;
+                            }
 
                             // Column 2 is low on rows 0 to 2 and 0.9 on rows 3 to 5.
                             aProtection_Venitien.M_Rprot1_Manu[0, 2] = 0.2;
@@ -2466,7 +2475,10 @@ namespace RE2020.Services.PreProcessing
 
                             // The same [5, 1] override; it must stay after the column 1 block.
                             if (Is_Maf_Tbase)
+                            {
+                                aProtection_Venitien.M_Rprot1_Manu[2, 1] = 0.9;
                                 aProtection_Venitien.M_Rprot1_Manu[5, 1] = 0.7;
+                            }
 
                             aProtection_Venitien.M_Rprot1_Manu[0, 2] = 0.2;
                             aProtection_Venitien.M_Rprot1_Manu[1, 2] = 0.1;
@@ -2501,7 +2513,10 @@ namespace RE2020.Services.PreProcessing
 
                             // The same [5, 1] override; it must stay after the column 1 block.
                             if (Is_Maf_Tbase)
+                            {
+                                aProtection_Venitien.M_Rprot1_Manu[2, 1] = 0.9;
                                 aProtection_Venitien.M_Rprot1_Manu[5, 1] = 0.7;
+                            }
 
                             // Column 2 matches the Maison_individuelle group: 0.8 on rows 0 to 2,
                             // 0.7 on rows 3 to 5.
@@ -2543,7 +2558,10 @@ namespace RE2020.Services.PreProcessing
 
                             // The same [5, 1] override; it must stay after the column 1 block.
                             if (Is_Maf_Tbase)
+                            {
+                                aProtection_Venitien.M_Rprot1_Manu[2, 1] = 0.9;
                                 aProtection_Venitien.M_Rprot1_Manu[5, 1] = 0.7;
+                            }
 
                             // Column 2 repeats column 0 in this group.
                             aProtection_Venitien.M_Rprot1_Manu[0, 2] = 0.2;
@@ -2619,7 +2637,7 @@ namespace RE2020.Services.PreProcessing
                             // Sw_Dir is filled in diagonal bands. Row r takes columns 3r to 3r+2
                             // of the same row of M_suntracking_Sw_BC; for example, row 2 takes
                             // columns 6, 7 and 8. Cells outside the bands are not written. The
-                            // source needs at least 6 rows and 21 columns, or these reads throw
+                            // source needs at least 6 rows and 24 columns, or these reads throw
                             // IndexOutOfRangeException.
                             aProtection_Venitien.Sw_Dir[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 0];
                             aProtection_Venitien.Sw_Dir[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 1];
@@ -2671,29 +2689,29 @@ namespace RE2020.Services.PreProcessing
                             aProtection_Venitien.Sw_Dif[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 19];
                             aProtection_Venitien.Sw_Dif[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 20];
 
-                            aProtection_Venitien.Sw_Ref[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 18];
-                            aProtection_Venitien.Sw_Ref[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 19];
-                            aProtection_Venitien.Sw_Ref[0, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 20];
+                            aProtection_Venitien.Sw_Ref[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 21];
+                            aProtection_Venitien.Sw_Ref[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 22];
+                            aProtection_Venitien.Sw_Ref[0, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 23];
 
-                            aProtection_Venitien.Sw_Ref[1, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 18];
-                            aProtection_Venitien.Sw_Ref[1, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 19];
-                            aProtection_Venitien.Sw_Ref[1, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 20];
+                            aProtection_Venitien.Sw_Ref[1, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 21];
+                            aProtection_Venitien.Sw_Ref[1, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 22];
+                            aProtection_Venitien.Sw_Ref[1, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 23];
 
-                            aProtection_Venitien.Sw_Ref[2, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 18];
-                            aProtection_Venitien.Sw_Ref[2, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 19];
-                            aProtection_Venitien.Sw_Ref[2, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 20];
+                            aProtection_Venitien.Sw_Ref[2, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 21];
+                            aProtection_Venitien.Sw_Ref[2, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 22];
+                            aProtection_Venitien.Sw_Ref[2, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 23];
 
-                            aProtection_Venitien.Sw_Ref[3, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 18];
-                            aProtection_Venitien.Sw_Ref[3, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 19];
-                            aProtection_Venitien.Sw_Ref[3, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 20];
+                            aProtection_Venitien.Sw_Ref[3, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 21];
+                            aProtection_Venitien.Sw_Ref[3, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 22];
+                            aProtection_Venitien.Sw_Ref[3, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 23];
 
-                            aProtection_Venitien.Sw_Ref[4, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 18];
-                            aProtection_Venitien.Sw_Ref[4, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 19];
-                            aProtection_Venitien.Sw_Ref[4, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 20];
+                            aProtection_Venitien.Sw_Ref[4, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 21];
+                            aProtection_Venitien.Sw_Ref[4, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 22];
+                            aProtection_Venitien.Sw_Ref[4, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 23];
 
-                            aProtection_Venitien.Sw_Ref[5, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 18];
-                            aProtection_Venitien.Sw_Ref[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 19];
-                            aProtection_Venitien.Sw_Ref[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 20];
+                            aProtection_Venitien.Sw_Ref[5, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 21];
+                            aProtection_Venitien.Sw_Ref[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 22];
+                            aProtection_Venitien.Sw_Ref[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 23];
 
                             // Local alias for M_suntracking_Tl_BCE; the reads below need at least
                             // 6 rows and 15 columns.

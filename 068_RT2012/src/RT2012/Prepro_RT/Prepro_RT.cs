@@ -1829,7 +1829,7 @@ namespace RT2012.Prepro_RT
 
                             // Sw_Dif row r takes source columns 18, 19 and 20 into its columns 0,
                             // 1 and 2, for every row 0 to 5. The source matrix therefore needs at
-                            // least 6 rows and 21 columns, or these reads throw
+                            // least 6 rows and 24 columns (Sw_Ref reads 21 to 23), or these reads throw
                             // IndexOutOfRangeException.
                             t_PM_Venitien.Sw_Dif[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 18] ;
                             t_PM_Venitien.Sw_Dif[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 19] ;
@@ -1855,29 +1855,29 @@ namespace RT2012.Prepro_RT
                             t_PM_Venitien.Sw_Dif[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 19] ;
                             t_PM_Venitien.Sw_Dif[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 20] ;
 
-                            t_PM_Venitien.Sw_Ref[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 18];
-                            t_PM_Venitien.Sw_Ref[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 19] ;
-                            t_PM_Venitien.Sw_Ref[0, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 20] ;
+                            t_PM_Venitien.Sw_Ref[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 21];
+                            t_PM_Venitien.Sw_Ref[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 22] ;
+                            t_PM_Venitien.Sw_Ref[0, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 23] ;
                                 
-                            t_PM_Venitien.Sw_Ref[1, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 18] ;
-                            t_PM_Venitien.Sw_Ref[1, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 19] ;
-                            t_PM_Venitien.Sw_Ref[1, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 20] ;
+                            t_PM_Venitien.Sw_Ref[1, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 21] ;
+                            t_PM_Venitien.Sw_Ref[1, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 22] ;
+                            t_PM_Venitien.Sw_Ref[1, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 23] ;
 
-                            t_PM_Venitien.Sw_Ref[2, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 18] ;
-                            t_PM_Venitien.Sw_Ref[2, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 19] ;
-                            t_PM_Venitien.Sw_Ref[2, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 20] ;
+                            t_PM_Venitien.Sw_Ref[2, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 21] ;
+                            t_PM_Venitien.Sw_Ref[2, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 22] ;
+                            t_PM_Venitien.Sw_Ref[2, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 23] ;
 
-                            t_PM_Venitien.Sw_Ref[3, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 18] ;
-                            t_PM_Venitien.Sw_Ref[3, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 19] ;
-                            t_PM_Venitien.Sw_Ref[3, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 20] ;
+                            t_PM_Venitien.Sw_Ref[3, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 21] ;
+                            t_PM_Venitien.Sw_Ref[3, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 22] ;
+                            t_PM_Venitien.Sw_Ref[3, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 23] ;
 
-                            t_PM_Venitien.Sw_Ref[4, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 18] ;
-                            t_PM_Venitien.Sw_Ref[4, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 19] ;
-                            t_PM_Venitien.Sw_Ref[4, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 20] ;
+                            t_PM_Venitien.Sw_Ref[4, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 21] ;
+                            t_PM_Venitien.Sw_Ref[4, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 22] ;
+                            t_PM_Venitien.Sw_Ref[4, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 23] ;
 
-                            t_PM_Venitien.Sw_Ref[5, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 18] ;
-                            t_PM_Venitien.Sw_Ref[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 19] ;
-                            t_PM_Venitien.Sw_Ref[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 20] ;
+                            t_PM_Venitien.Sw_Ref[5, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 21] ;
+                            t_PM_Venitien.Sw_Ref[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 22] ;
+                            t_PM_Venitien.Sw_Ref[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 23] ;
 
                             // Tl_Dir uses a band two columns wide. Row r takes source columns 2r
                             // and 2r+1; for example, row 5 gets 10 and 11. Column 12 then feeds

@@ -1777,7 +1777,7 @@ namespace RT2012.Prepro_RT
                             // Block-diagonal copy: output row i takes source columns 3i to 3i+2.
                             // Worked example: row 2 takes columns 6, 7 and 8. Cells outside those
                             // blocks are not written, so the source array needs at least 6 rows
-                            // and 21 columns.
+                            // and 24 columns.
                             aStore.Sw_Dir[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 0];
                             aStore.Sw_Dir[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 1];
                             aStore.Sw_Dir[0, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 2];
@@ -1815,27 +1815,26 @@ namespace RT2012.Prepro_RT
                             aStore.Sw_Dif[5, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 18];
                             aStore.Sw_Dif[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 19];
                             aStore.Sw_Dif[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 20];
-                            // The reflected table is filled from the same columns 18 to 20 as the
-                            // diffuse one, so Sw_Ref always equals Sw_Dif on this path. The
-                            // fixed-position branches below read columns 21 to 23 instead.
-                            aStore.Sw_Ref[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 18];
-                            aStore.Sw_Ref[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 19];
-                            aStore.Sw_Ref[0, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 20];
-                            aStore.Sw_Ref[1, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 18];
-                            aStore.Sw_Ref[1, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 19];
-                            aStore.Sw_Ref[1, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 20];
-                            aStore.Sw_Ref[2, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 18];
-                            aStore.Sw_Ref[2, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 19];
-                            aStore.Sw_Ref[2, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 20];
-                            aStore.Sw_Ref[3, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 18];
-                            aStore.Sw_Ref[3, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 19];
-                            aStore.Sw_Ref[3, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 20];
-                            aStore.Sw_Ref[4, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 18];
-                            aStore.Sw_Ref[4, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 19];
-                            aStore.Sw_Ref[4, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 20];
-                            aStore.Sw_Ref[5, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 18];
-                            aStore.Sw_Ref[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 19];
-                            aStore.Sw_Ref[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 20];
+                            // The reflected table is filled from columns 21 to 23, as in the
+                            // fixed-position branches below.
+                            aStore.Sw_Ref[0, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 21];
+                            aStore.Sw_Ref[0, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 22];
+                            aStore.Sw_Ref[0, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[0, 23];
+                            aStore.Sw_Ref[1, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 21];
+                            aStore.Sw_Ref[1, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 22];
+                            aStore.Sw_Ref[1, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[1, 23];
+                            aStore.Sw_Ref[2, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 21];
+                            aStore.Sw_Ref[2, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 22];
+                            aStore.Sw_Ref[2, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[2, 23];
+                            aStore.Sw_Ref[3, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 21];
+                            aStore.Sw_Ref[3, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 22];
+                            aStore.Sw_Ref[3, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[3, 23];
+                            aStore.Sw_Ref[4, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 21];
+                            aStore.Sw_Ref[4, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 22];
+                            aStore.Sw_Ref[4, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[4, 23];
+                            aStore.Sw_Ref[5, 0] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 21];
+                            aStore.Sw_Ref[5, 1] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 22];
+                            aStore.Sw_Ref[5, 2] = a_RT_Data_Baie.M_suntracking_Sw_BC[5, 23];
 
                             // This takes a reference to the input array. Only reads are made here,
                             // so the window data is not changed.
