@@ -120,9 +120,9 @@ namespace RE2020.Prepro_RT
                     lListId_Pcad_InterGpe_ECS.Add(lIRT_Data_Distribution_Intergroupe_ECS.Index);
                 }
 
-                // Keyed by group. The final check near the end only asks whether a group is
-                // present as a key, not whether its value is true. A group added here with false
-                // still counts as attached to a cooling source.
+                // Keyed by group. The final check near the end asks whether a group is present
+                // with the value true. A group added here with false does not count as attached
+                // to a cooling source.
                 Dictionary<RT_Data_Groupe, bool> lGroupe_Associe_PCAD_Ou_Gene = new Dictionary<RT_Data_Groupe, bool>(0); // utilisé pour savoir si les groupe climatisés sont reliés à des générateurs (ou pcad)
                 foreach (RT_Data_Batiment lRT_Data_Batiment in a_RT_Data_Projet.Batiment_Collection)
                 {
@@ -891,7 +891,8 @@ namespace RE2020.Prepro_RT
                         {
                             if (lNORBEMEX_Data_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage
                                 || lNORBEMEX_Data_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_ECS
-                                || lNORBEMEX_Data_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_Refroidissement)
+                                || lNORBEMEX_Data_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_Refroidissement
+                                || lNORBEMEX_Data_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Thermofrigopompe)
                             {
                                 lHas_HeatingGeneratorConnection = true;
 
@@ -1193,8 +1194,8 @@ namespace RE2020.Prepro_RT
                                     {
                                         // Every group of every building gets a key here, with
                                         // false, as soon as one generation has a cold intergroup
-                                        // distribution naming it. Given the key-only test, this
-                                        // alone lets every climatised group pass the final check.
+                                        // distribution naming it. Only the value true counts in
+                                        // the final check.
                                         if (!lGroupe_Associe_PCAD_Ou_Gene.ContainsKey(lRT_Data_Groupe))
                                             lGroupe_Associe_PCAD_Ou_Gene.Add(lRT_Data_Groupe, false);
 
@@ -1601,11 +1602,11 @@ namespace RE2020.Prepro_RT
                         foreach (RT_Data_Groupe lRT_Data_Groupe in lRT_Data_Zone.Groupe_Collection)
                         {
                             // A group that is climatised, or in category RT_RCBCAiEC, passes if it
-                            // has any key in lGroupe_Associe_PCAD_Ou_Gene (true or false). It also
+                            // has the value true in lGroupe_Associe_PCAD_Ou_Gene. It also
                             // passes if any mechanical ventilation of its zone carries a cold CTA
                             // distribution. Otherwise the project is rejected.
                             if ((lRT_Data_Groupe.Is_Climatise == RT_Oui_Non.Oui || lRT_Data_Groupe.Categorie_CE == E_Categorie_CE.RT_RCBCAiEC)
-                                && !lGroupe_Associe_PCAD_Ou_Gene.ContainsKey(lRT_Data_Groupe) && !lHas_Distribution_CTA_Froid)
+                                && !(lGroupe_Associe_PCAD_Ou_Gene.ContainsKey(lRT_Data_Groupe) && lGroupe_Associe_PCAD_Ou_Gene[lRT_Data_Groupe]) && !lHas_Distribution_CTA_Froid)
                             {
                                 throw new InputDataException("Le groupe " + lRT_Data_Groupe.Index.ToString() + " du projet est supposé climatisé alors qu'il n'est pas relié à un système de production de froid", lRT_Data_Groupe);
                             }

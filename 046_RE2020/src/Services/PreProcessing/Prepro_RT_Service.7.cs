@@ -2090,9 +2090,9 @@ namespace RE2020.Services.PreProcessing
                             if (lGrou.Is_Climatise == RT_Oui_Non.Oui || lGrou.Categorie_CE == E_Categorie_CE.Categorie_2)
                             {
                                 // A group that is climatised or in category 2 passes when it has
-                                // an entry in the group dictionary or when its zone has an
+                                // the value true in the group dictionary or when its zone has an
                                 // air-handler cooling distribution.
-                                if (!lDictIdGroupeConnecteDistFroid.ContainsKey(lGrou) && !lZoneHaveCTA)
+                                if (!(lDictIdGroupeConnecteDistFroid.ContainsKey(lGrou) && lDictIdGroupeConnecteDistFroid[lGrou]) && !lZoneHaveCTA)
                                 {
                                     throw new InputDataException(@"Le groupe " + lGrou.Index + " du projet est supposé climatisé alors qu'il n'est pas relié à un système de production de froid", lGrou);
                                 }

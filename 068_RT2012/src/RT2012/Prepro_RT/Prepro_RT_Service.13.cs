@@ -2058,9 +2058,9 @@ namespace RT2012.Prepro_RT
                             if (lGrou.Is_Climatise == RT_Oui_Non.Oui || lGrou.Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE2)
                             {
                                 // A group that is climatised or in category 2 passes when it has
-                                // an entry in the group dictionary or when its zone has an
+                                // the value true in the group dictionary or when its zone has an
                                 // air-handler cooling distribution.
-                                if (!lDictIdGroupeConnecteDistFroid.ContainsKey(lGrou) && !lZoneHaveCTA)
+                                if (!(lDictIdGroupeConnecteDistFroid.ContainsKey(lGrou) && lDictIdGroupeConnecteDistFroid[lGrou]) && !lZoneHaveCTA)
                                 {
                                     throw new InputDataException(@"Le groupe " + lGrou.Index + " du projet est supposé climatisé alors qu'il n'est pas relié à un système de production de froid", lGrou);
                                 }
