@@ -167,7 +167,7 @@ namespace RE2020.Prepro_RT
                             LDeltaP1_AR = item.Delta_P1_AR;
                             LDeltaP2_AR = item.Delta_P2_AR;
 
-                            LmodulePourcentageDebitPasse += item.Module_1;
+                            LmodulePourcentageDebitPasse += item.R_f * item.Module_1;
                             if (item.Type_entree_air == E_Type_entree_air.fixe)
                             {
                                 if (item.Module == 0)
