@@ -24,7 +24,7 @@ public enum E_Temperatures_Amont_Eau_Air_Fr
     [System.Xml.Serialization.XmlEnumAttribute("4")]
     [global::RE2020.GARTARADecoration.RentaRo_EnumAttribute("2.5°C, 12.5°C, 22.5°C, 32.5°C")]
     Deux_Point_Cinq_Douze_Point_Cinq_VingtDeux_Point_Cinq_Trentre_Deux_Point_Cinq_Celsius,
-    [System.Xml.Serialization.XmlEnumAttribute("4")]
+    [System.Xml.Serialization.XmlEnumAttribute("5")]
     [global::RE2020.GARTARADecoration.RentaRo_EnumAttribute("2.5°C, 12.5°C, 22.5°C, 32.5°C, 42.5°C")]
-    Deux_Point_Cinq_Douz_Point_Cinqe_VingtDeux_Point_Cinq_Trentre_Deux_Point_Cinq_QuaranteDeux_Point_Cinq_Celsius = 4,
+    Deux_Point_Cinq_Douz_Point_Cinqe_VingtDeux_Point_Cinq_Trentre_Deux_Point_Cinq_QuaranteDeux_Point_Cinq_Celsius = 5,
 }
