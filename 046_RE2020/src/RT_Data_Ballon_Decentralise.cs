@@ -128,7 +128,10 @@ namespace RE2020
       reader.MoveToContent();
       // Reads the wrapper start tag, then one child element per Deserialize call until the end
       // tag.
+      bool curIsEmpty = reader.IsEmptyElement;
       reader.ReadStartElement();
+      if (curIsEmpty)
+        return;
       while (reader.NodeType == System.Xml.XmlNodeType.Element)
       {
         System.Type curNewType = null;

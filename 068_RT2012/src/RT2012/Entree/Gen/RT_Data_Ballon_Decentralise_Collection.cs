@@ -105,7 +105,10 @@ namespace RT2012.Entree.Gen
 		{
 			reader.MoveToContent();
 			// Consumes the collection's wrapper element, so the loop starts on the first child.
+			bool lIsEmpty = reader.IsEmptyElement;
 			reader.ReadStartElement();
+			if (lIsEmpty)
+				return;
 
 			// Each Deserialize call consumes one whole child element and leaves the reader after
 			// it. The loop therefore stops on the wrapper's end tag, which ReadEndElement then
