@@ -124,7 +124,10 @@ namespace RE2020
 			// MoveToContent skips the declaration and whitespace. ReadStartElement then consumes
 			// the collection's own wrapper element.
 			reader.MoveToContent();
+			bool curIsEmpty = reader.IsEmptyElement;
 			reader.ReadStartElement();
+			if (curIsEmpty)
+				return;
 			// Each Deserialize call consumes one whole child element, so the loop stops on the
 			// wrapper's end tag.
 			while (reader.NodeType == System.Xml.XmlNodeType.Element)
