@@ -154,7 +154,9 @@ namespace RE2020
             // Skips to the collection's own wrapper element and consumes its start tag before
             // reading the children.
             reader.MoveToContent();
+            bool lIsEmpty = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (lIsEmpty) { return; }
             // Each Deserialize call consumes one whole child element. The loop stops at the first
             // node that is not an element, expected to be the wrapper's end tag.
             while (reader.NodeType == System.Xml.XmlNodeType.Element)

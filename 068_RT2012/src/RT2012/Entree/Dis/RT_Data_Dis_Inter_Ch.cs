@@ -194,6 +194,7 @@ namespace RT2012.Entree.Dis
         {
             // Avance jusqu'au prochain element non vide
             reader.MoveToContent();
+            if (reader.IsEmptyElement) { reader.Read(); return; }
 
             // Passe l'element <Intergroupe_Chaud>
             reader.ReadStartElement();
