@@ -207,6 +207,7 @@ namespace RE2020
             // MoveToContent positions the reader on the collection's wrapper element, and
             // ReadStartElement then consumes that start tag so the loop sees the children.
             reader.MoveToContent();
+            if (reader.IsEmptyElement) { reader.Read(); return; }
             reader.ReadStartElement();
             // Each child element is one distribution. The loop ends at the first non-element node,
             // normally the wrapper's end tag, which ReadEndElement consumes.

@@ -286,6 +286,7 @@ namespace RT2012.Entree.Dis
         {
             // Avance jusqu'au prochain element non vide
             reader.MoveToContent();
+            if (reader.IsEmptyElement) { reader.Read(); return; }
 
             // Passe l'element <Intergroupe_ECS>
             reader.ReadStartElement();
