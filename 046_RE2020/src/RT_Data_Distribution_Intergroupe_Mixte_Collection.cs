@@ -115,7 +115,9 @@ namespace RE2020
         public void ReadXml(System.Xml.XmlReader reader)
         {
             reader.MoveToContent();
+            bool lEstVide = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (lEstVide) { return; }
             while (reader.NodeType == System.Xml.XmlNodeType.Element)
             {
                 // There is no built-in mixed type. Every element name goes through the extensions
