@@ -91,6 +91,11 @@ namespace RE2020
             // Skips the declaration, whitespace and comments so the reader sits on the wrapper
             // element, which ReadStartElement then consumes.
             reader.MoveToContent();
+            if (reader.IsEmptyElement)
+            {
+                reader.Read();
+                return;
+            }
             reader.ReadStartElement();
             while (reader.NodeType == System.Xml.XmlNodeType.Element)
             {
