@@ -64,6 +64,7 @@ namespace RE2020
 			Locaux_Transport_Aerogare = aSource.Locaux_Transport_Aerogare;
 			Locaux_Industrie_3_8 = aSource.Locaux_Industrie_3_8;
 			Locaux_Industrie_8h_18 = aSource.Locaux_Industrie_8h_18;
+			Eiproj = aSource.Eiproj;
     			Eff_ecl_immo_projet = aSource.Eff_ecl_immo_projet;
 		}
 
