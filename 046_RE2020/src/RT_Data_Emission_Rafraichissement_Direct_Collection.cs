@@ -92,7 +92,12 @@ namespace RE2020
     public void ReadXml(XmlReader reader)
     {
       reader.MoveToContent();
+      bool mIsEmpty = reader.IsEmptyElement;
       reader.ReadStartElement();
+      if (mIsEmpty)
+      {
+        return;
+      }
       while (reader.NodeType == XmlNodeType.Element)
       {
         #region collection serialization
