@@ -111,7 +111,12 @@ namespace RE2020
             // Skips to the wrapper element and consumes its start tag. Each Deserialize call then
             // consumes one whole child element, and the loop stops at the wrapper's end tag.
             reader.MoveToContent();
+            bool isEmpty = reader.IsEmptyElement;
             reader.ReadStartElement();
+            if (isEmpty)
+            {
+                return;
+            }
             while (reader.NodeType == System.Xml.XmlNodeType.Element)
             {
                 Type type = null;
