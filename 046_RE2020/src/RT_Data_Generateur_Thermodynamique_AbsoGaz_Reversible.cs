@@ -1054,8 +1054,9 @@ namespace RE2020
         public RT_Data_Generateur_Thermodynamique_AbsoGaz_Reversible()
             : base()
         {
-            // Both sub-generators are created here and never replaced in this class, so every
-            // forwarding property below needs this constructor to have run first. XmlSerializer
+            // Both sub-generators are created here, or before data-contract deserialization, which
+            // skips constructors, and are never replaced afterwards. Every forwarding property
+            // below therefore needs one of these to have run first. XmlSerializer
             // calls this public parameterless constructor before it sets any property. Sys_Thermo
             // is not assigned here, so the absorption types of both sub-generators keep their own
             // defaults until Sys_Thermo is set.
@@ -1073,6 +1074,18 @@ namespace RE2020
         {
             m_Generateur_Thermo_Chauffage = null;
             m_Generateur_Thermo_Refroidissement = null;
+        }
+
+        /// <summary>
+        /// Initialisation des sous-générateurs avant la désérialisation par contrat de données
+        /// </summary>
+        [OnDeserializing]
+        private void InitialiserAvantDeserialisation(StreamingContext context)
+        {
+            m_Generateur_Thermo_Chauffage = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
+            m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = E_Id_FouGen_Mode7.Chauffage;
+            m_Generateur_Thermo_Refroidissement = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
+            m_Generateur_Thermo_Refroidissement.Id_FouGen_Mod = E_Id_FouGen_Mode7.Refroidissement;
         }
         #endregion
 

@@ -592,6 +592,18 @@ namespace RT2012.Entree.Gen
 			m_Generateur_Thermo_Chauffage = null;
 			m_Generateur_Thermo_Refroidissement = null;
 		}
+
+		/// <summary>
+		/// Initialisation des sous-générateurs avant la désérialisation par contrat de données
+		/// </summary>
+		[OnDeserializing]
+		private void InitialiserAvantDeserialisation(StreamingContext context)
+		{
+			m_Generateur_Thermo_Chauffage = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
+			m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.Chauffage;
+			m_Generateur_Thermo_Refroidissement = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
+			m_Generateur_Thermo_Refroidissement.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.Refroidissement;
+		}
 		#endregion
 	}
 }
