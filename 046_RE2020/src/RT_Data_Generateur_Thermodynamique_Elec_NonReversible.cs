@@ -1284,11 +1284,12 @@ namespace RE2020
             {
                 if (m_Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage)
                 {
-                    // Pac_air_extrait_eau has no case in this switch, so in heating it yields
-                    // Sans_objet, while PositionValeurPivot does return a pivot for that type.
+                    // Pac_air_extrait_eau maps to Air in heating, and PositionValeurPivot also
+                    // returns a pivot for that type.
                     switch (m_Sys_Thermo_Ch)
                     {
                         case E_Systeme_Thermodynamique_Chauffage.Pac_air_eau:
+                        case E_Systeme_Thermodynamique_Chauffage.Pac_air_extrait_eau:
                         case E_Systeme_Thermodynamique_Chauffage.Pac_air_exterieur_air_recycle:
                         case E_Systeme_Thermodynamique_Chauffage.Pac_air_extrait_air_neuf:
                             return RT_Id_Fl_Amont.Air;
