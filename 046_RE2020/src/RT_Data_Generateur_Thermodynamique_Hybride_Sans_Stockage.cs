@@ -1170,12 +1170,12 @@ namespace RE2020
 				// Heating only maps to NonReversible, and heating plus cooling maps to Reversible.
 				// Any other mode throws. The result is also cached in m_Cat_Thermo_Elec on every
 				// read.
-				if (m_Id_FouGen == E_Id_FouGen_Mode13.Chauffage)
+				if (m_Id_FouGen_Thermo == E_Id_FouGen_Mode13.Chauffage)
 				{
 					m_Cat_Thermo_Elec = E_Categorie_Generateur_Thermodynamique_Elec_Hybride.NonReversible;
 					return m_Cat_Thermo_Elec;
 				}
-				else if (m_Id_FouGen == E_Id_FouGen_Mode13.Chauffage_et_Refroidissement)
+				else if (m_Id_FouGen_Thermo == E_Id_FouGen_Mode13.Chauffage_et_Refroidissement)
 				{
 					m_Cat_Thermo_Elec = E_Categorie_Generateur_Thermodynamique_Elec_Hybride.Reversible;
 					return m_Cat_Thermo_Elec;
@@ -1710,29 +1710,28 @@ namespace RE2020
 		#endregion
 
 		/// <summary>
-		/// Creates the sub-generators that nearly every property dereferences. In the
-		/// heating-and-cooling branch, the heating and cooling parts are not created. They are
-		/// taken from the reversible generator, so this class and the reversible generator share
-		/// those two instances. A mode outside both branches throws before anything else is built.
+		/// Creates the sub-generators that nearly every property dereferences. The heating and
+		/// cooling parts are not created directly. They are taken from the reversible generator,
+		/// so this class and the reversible generator share those two instances.
 		/// </summary>
 		public RT_Data_Generateur_Thermodynamique_Hybride_Sans_Stockage()
         {
-			if (m_Id_FouGen == E_Id_FouGen_Mode13.Chauffage)
-			{
-				m_Generateur_Thermo_Chauffage = new RT_Data_Generateur_Thermodynamique_Elec_NonReversible();
-			}
-			else if (m_Id_FouGen == E_Id_FouGen_Mode13.Chauffage_et_Refroidissement)
-			{
-				m_Generateur_Thermo_Reversible = new RT_Data_Generateur_Thermodynamique_Elec_Autre();
-				m_Generateur_Thermo_Chauffage = m_Generateur_Thermo_Reversible.Generateur_Thermo_Chauffage;
-				m_Generateur_Thermo_Refroidissement = m_Generateur_Thermo_Reversible.Generateur_Thermo_Refroidissement;
-			}
-			else
-			{
-				throw new InputDataException("Le type de fonctionnement de la machine thermodynamique" + m_Id_FouGen_Thermo.ToString() + "n'est pas reconnu", this, "Id_FouGen_Thermo");
-			}
+			Creer_Sous_Generateurs();
+		}
 
-			// The combustion part is created whichever heat-pump branch ran.
+		[OnDeserializing]
+		private void Creer_Sous_Generateurs_Avant_Deserialisation(StreamingContext context)
+		{
+			Creer_Sous_Generateurs();
+		}
+
+		private void Creer_Sous_Generateurs()
+		{
+			m_Generateur_Thermo_Reversible = new RT_Data_Generateur_Thermodynamique_Elec_Autre();
+			m_Generateur_Thermo_Chauffage = m_Generateur_Thermo_Reversible.Generateur_Thermo_Chauffage;
+			m_Generateur_Thermo_Refroidissement = m_Generateur_Thermo_Reversible.Generateur_Thermo_Refroidissement;
+
+			// The combustion part is created alongside the heat-pump parts.
 			m_Generateur_Combustion = new RT_Data_Generateur_Combustion();
 		}
 
@@ -1750,7 +1749,9 @@ namespace RE2020
 			}
 			else
 			{
-				throw new InputDataException("Le type de fonctionnement de la machine thermodynamique" + m_Id_FouGen_Thermo.ToString() + "n'est pas reconnu", this, "Id_FouGen_Thermo");
+				m_Generateur_Thermo_Reversible = null;
+				m_Generateur_Thermo_Chauffage = null;
+				m_Generateur_Thermo_Refroidissement = null;
 			}
 
 			m_Generateur_Combustion = null;
