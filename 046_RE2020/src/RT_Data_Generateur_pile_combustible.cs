@@ -208,6 +208,7 @@ namespace RE2020
             // Always 1; m_Idpriorite_Ecs is not read here, so whatever that field holds has no
             // effect through this property.
             get { return 1; }
+            private set { m_Idpriorite_Ecs = value; }
         }
         /// <summary>
         /// Indice de priorité en chauffage
@@ -219,6 +220,7 @@ namespace RE2020
         {
             // Always 1; m_Idpriorite_Ch is likewise not read here.
             get { return 1; }
+            private set { m_Idpriorite_Ch = value; }
         }
 
         /// <summary>
@@ -452,6 +454,7 @@ namespace RE2020
         {
             // Always 0.5; m_p_Qpg is not read by this getter, and the property is left out of XML.
             get { return 0.5; }
+            private set { m_p_Qpg = value; }
         }
         #endregion
     }

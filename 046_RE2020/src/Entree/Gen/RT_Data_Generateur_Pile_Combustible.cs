@@ -78,12 +78,12 @@ namespace RE2020.Entree.Gen
         private int m_Idpriorite_Ecs;
 
         /// <summary>
-        /// Always 1 whatever is stored. With no setter, neither the editor nor a file can change
-        /// the DHW priority.
+        /// Always 1 whatever is stored. The getter ignores the private setter, so neither the
+        /// editor nor a file can change the DHW priority.
         /// </summary>
         [XmlIgnore()]
         [DataMember]
-        public int Idpriorite_Ecs { get { return 1; }}
+        public int Idpriorite_Ecs { get { return 1; } private set { m_Idpriorite_Ecs = value; } }
 
         /// <summary>
         /// indice de priorité du chauffage
@@ -95,7 +95,7 @@ namespace RE2020.Entree.Gen
         /// </summary>
         [XmlIgnore()]
         [DataMember]
-        public int Idpriorite_Ch { get { return 1; } }
+        public int Idpriorite_Ch { get { return 1; } private set { m_Idpriorite_Ch = value; } }
 
         /// <summary>
         /// Position du générateur ou de son sous-système de production à extérieur/intérieur d’un logement collectif/Dans les volumes chauffés/non chauffés
@@ -365,11 +365,11 @@ namespace RE2020.Entree.Gen
         private double m_p_Qpg;
 
         /// <summary>
-        /// Always 0.5. There is no setter, and XmlIgnore keeps it out of XML.
+        /// Always 0.5. The getter ignores the private setter, and XmlIgnore keeps it out of XML.
         /// </summary>
         [XmlIgnore()]
         [DataMember]
-        public double p_Qpg { get { return 0.5; } }
+        public double p_Qpg { get { return 0.5; } private set { m_p_Qpg = value; } }
 
 
         #endregion right_properties
