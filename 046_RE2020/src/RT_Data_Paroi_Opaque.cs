@@ -168,7 +168,10 @@ namespace RE2020
 		public void ReadXml(XmlReader reader)
 		{
 			reader.MoveToContent();
+			bool vIsEmpty = reader.IsEmptyElement;
 			reader.ReadStartElement();
+			if (vIsEmpty)
+				return;
 			while (reader.NodeType == XmlNodeType.Element)
 			{
 				Type vType = null;

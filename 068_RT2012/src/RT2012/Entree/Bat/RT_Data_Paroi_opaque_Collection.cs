@@ -85,6 +85,7 @@ namespace RT2012.Entree.Bat
             // This positions the reader on the collection element and then consumes its start tag,
             // so the loop sees the child elements.
             reader.MoveToContent();
+            if (reader.IsEmptyElement) { reader.Read(); return; }
             reader.ReadStartElement();
 
             // The loop ends at the first non-element node, which is normally the end tag. Each
@@ -104,7 +105,6 @@ namespace RT2012.Entree.Bat
             }
 
             // This consumes the collection's end tag so the parent serializer continues after it.
-            // An empty self-closing element has no end tag to consume.
             reader.ReadEndElement();
         }
 
