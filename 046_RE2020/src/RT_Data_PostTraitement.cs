@@ -136,7 +136,10 @@ namespace RE2020
 		{
 			// Vérifie que l'on a bien un noeud avec contenu
 			reader.MoveToContent();
+			bool isEmptyElement = reader.IsEmptyElement;
 			reader.ReadStartElement();
+			if (isEmptyElement)
+				return;
 
 			while (reader.NodeType == XmlNodeType.Element)
 			{
