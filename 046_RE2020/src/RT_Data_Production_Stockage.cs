@@ -148,9 +148,12 @@ namespace RE2020
 		public void ReadXml(System.Xml.XmlReader reader)
 		{
 			reader.MoveToContent();
+			bool curIsEmpty = reader.IsEmptyElement;
 			// Consumes the wrapper element. Each child is then deserialized whole until the
 			// closing tag is reached.
 			reader.ReadStartElement();
+			if (curIsEmpty)
+				return;
 			while (reader.NodeType == System.Xml.XmlNodeType.Element)
 			{
 				System.Type curNewType = null;

@@ -106,6 +106,7 @@ namespace RT2012.Entree.Gen
 		public void ReadXml(XmlReader reader)
 		{
 			reader.MoveToContent();
+			if (reader.IsEmptyElement) { reader.Read(); return; }
 			// Consumes the wrapper element so the loop begins on the first child.
 			reader.ReadStartElement();
 
