@@ -626,6 +626,7 @@ namespace RE2020
         {
             // Vérifie que l'on a bien un noeud avec contenu
             reader.MoveToContent();
+            if (reader.IsEmptyElement) { reader.Read(); return; }
             // Consumes the wrapper element's start tag, so the loop below sees the child elements.
             reader.ReadStartElement();
 

@@ -113,8 +113,8 @@ namespace RT2012.Entree.Gen
         public void ReadXml(XmlReader reader)
         {
             reader.MoveToContent();
-            // Consumes the wrapper element so the loop below starts on the first child; an empty
-            // wrapper written as a self-closing tag has no children and no end tag to consume.
+            if (reader.IsEmptyElement) { reader.Read(); return; }
+            // Consumes the wrapper element so the loop below starts on the first child.
             reader.ReadStartElement();   // Intitule (Portant les valeurs)
             // Each pass deserializes one child element, which leaves the reader on the next
             // sibling or on the wrapper's end tag, ending the loop.
