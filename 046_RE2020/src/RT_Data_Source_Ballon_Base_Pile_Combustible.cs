@@ -41,6 +41,7 @@ namespace RE2020
             // Read-only here: the value comes from the generator and cannot be set through the
             // source.
             get { return this.M_Generateur.Id_Fou_Gen; }
+            private set { }
         }
 
         /// <summary>
@@ -51,6 +52,7 @@ namespace RE2020
         public E_Id_Fluide Id_Fl_Aval
         {
             get { return this.M_Generateur.Id_Fl_Aval; }
+            private set { }
         }
 
         /// <summary>
@@ -61,6 +63,7 @@ namespace RE2020
         public E_Id_En_Gen Id_En_Gen
         {
             get { return this.M_Generateur.Id_En_Gen; }
+            private set { }
         }
 
         /// <summary>
@@ -109,6 +112,7 @@ namespace RE2020
         {
             // Priorities are read-only for this source and taken from the generator as it stands.
             get { return this.M_Generateur.Idpriorite_Ecs; }
+            private set { }
         }
 
         /// <summary>
@@ -119,6 +123,7 @@ namespace RE2020
         public int Idpriorite_Ch
         {
             get { return this.M_Generateur.Idpriorite_Ch; }
+            private set { }
         }
 
         /// <summary>
@@ -294,6 +299,7 @@ namespace RE2020
         {
             // Read-only and not in the XML form.
             get { return this.M_Generateur.p_Qpg; }
+            private set { }
         }
 
         /// <summary>
