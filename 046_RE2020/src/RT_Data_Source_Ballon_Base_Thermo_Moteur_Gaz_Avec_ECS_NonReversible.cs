@@ -134,16 +134,24 @@ namespace RE2020
 		[XmlIgnore]
 		[RE2020.GARTARADecoration.RentaRo_Property(Title = "Température maximale de production indirecte ECS (température de sortie moteur)", Value = "55,0", Min = "0")]
 		[DataMember]
-		public double Taval_ecs_nom => M_Generateur.Taval_ecs_nom;
+		public double Taval_ecs_nom
+		{
+			get => M_Generateur.Taval_ecs_nom;
+			private set { }
+		}
 
 		/// <summary>
 		/// This is read-only like Taval_ecs_nom, and it is left out of XML for the same reason. Its
-		/// attribute Value is a display default only, since no setter exists here to apply it.
+		/// attribute Value is a display default only, since the private setter here does not apply it.
 		/// </summary>
 		[XmlIgnore]
 		[RE2020.GARTARADecoration.RentaRo_Property(Title = "Température maximale de production indirecte ECS (température de sortie moteur)", Value = "75,0", Min = "0")]
 		[DataMember]
-		public double Tecs_max => M_Generateur.Tecs_max;
+		public double Tecs_max
+		{
+			get => M_Generateur.Tecs_max;
+			private set { }
+		}
 
 		[RE2020.GARTARADecoration.RentaRo_Group("Production indirecte d'ECS")]
 		[RE2020.GARTARADecoration.RentaRo_Property(Title = "Puissance nominale absorbée par la pompe de charge de la production indirecte d'ECS", Value = "50,0", Min = "0", Unit = "W")]

@@ -189,7 +189,7 @@ namespace RE2020.Entree.Gen
         [XmlIgnore]
         [DataMember()]
         [RentaRo_PropertyAttribute(Title = "Température maximale de production indirecte ECS (température de sortie moteur)", Value = "55,0", Min = "0")]
-        public double Taval_ecs_nom { get => this.M_Generateur.Taval_ecs_nom; }
+        public double Taval_ecs_nom { get => this.M_Generateur.Taval_ecs_nom; private set { } }
 
 
         /// <summary>
@@ -198,7 +198,7 @@ namespace RE2020.Entree.Gen
         [XmlIgnore]
         [DataMember()]
         [RentaRo_PropertyAttribute(Title = "Température maximale de production indirecte ECS (température de sortie moteur)", Value = "75,0", Min = "0")]
-        public double Tecs_max { get => this.M_Generateur.Tecs_max;}
+        public double Tecs_max { get => this.M_Generateur.Tecs_max; private set { } }
 
 
 
