@@ -88,6 +88,7 @@ public class RT_Data_Source_Ballon_Base_Thermo_Moteur_Gaz_Avec_ECS_Reversible : 
         // This value is read-only and comes from the generator. XmlIgnore keeps it out of the XML,
         // so loading a file never sets it, and it always reflects the generator's own value.
         get {  return Gen_Thermo_MG_Avec_ECS_Rev.Taval_ecs_nom; } 
+        private set { }
     }
 
     [RentaRo_Property(Title = "Température maximale de production indirecte ECS (température de sortie moteur)", Value = "75,0", Min = "0")]
@@ -98,6 +99,7 @@ public class RT_Data_Source_Ballon_Base_Thermo_Moteur_Gaz_Avec_ECS_Reversible : 
         // This value is read-only and is taken from the generator, as with Taval_ecs_nom. Because
         // of XmlIgnore, a file cannot change it.
         get { return Gen_Thermo_MG_Avec_ECS_Rev.Tecs_max; }
+        private set { }
     }
 
     [RentaRo_Property(Title = "Type de machine", Value = "1")]
@@ -640,16 +642,16 @@ public class RT_Data_Source_Ballon_Base_Thermo_Moteur_Gaz_Avec_ECS_Reversible : 
     [DataMember]
     public RT_Valeur_Declaree_Defaut Statut_Val_EER_Pivot
     {
-        get { return Gen_Thermo_MG_Avec_ECS_Rev.Statut_Val_GUE_Pivot; }
-        set { Gen_Thermo_MG_Avec_ECS_Rev.Statut_Val_GUE_Pivot = value; }
+        get { return Gen_Thermo_MG_Avec_ECS_Rev.Statut_Val_EER_Pivot; }
+        set { Gen_Thermo_MG_Avec_ECS_Rev.Statut_Val_EER_Pivot = value; }
     }
 
     [RentaRo_Property(Title = "Valeur pivot déclarée de la performance des machines en refroidissement lorsqu’il n’y a pas de performance certifiée ou justifiée", Value = "0", Min = "0")]
     [DataMember]
     public double Val_EER_Pivot
     {
-        get { return Gen_Thermo_MG_Avec_ECS_Rev.Val_GUE_Pivot; }
-        set { Gen_Thermo_MG_Avec_ECS_Rev.Val_GUE_Pivot = value; }
+        get { return Gen_Thermo_MG_Avec_ECS_Rev.Val_EER_Pivot; }
+        set { Gen_Thermo_MG_Avec_ECS_Rev.Val_EER_Pivot = value; }
     }
 
     [RentaRo_Property(Title = "Valeur pivot déclarée de la puissance absorbée en gaz en refroidissement lorsqu’il n’y a pas de performance certifiée ou justifiée", Unit = "kW", Value = "0", Min = "0")]

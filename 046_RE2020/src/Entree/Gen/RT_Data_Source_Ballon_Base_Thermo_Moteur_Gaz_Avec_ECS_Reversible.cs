@@ -93,14 +93,14 @@ namespace RE2020.Entree.Gen
         /// </summary>
         [XmlIgnore]
         [DataMember, RentaRo_Property(Title = "Température maximale de production indirecte ECS (température de sortie moteur)", Value = "55,0", Min = "0")]
-        public double Taval_ecs_nom => Gen_Thermo_MG_Avec_ECS_Rev.Taval_ecs_nom;
+        public double Taval_ecs_nom { get => Gen_Thermo_MG_Avec_ECS_Rev.Taval_ecs_nom; private set { } }
 
         /// <summary>
         /// Température maximale pour la production d'ECS indirecte au sein de la pompe à chaleur
         /// </summary>
         [XmlIgnore]
         [DataMember, RentaRo_Property(Title = "Température maximale de production indirecte ECS (température de sortie moteur)", Value = "75,0", Min = "0")]
-        public double Tecs_max => Gen_Thermo_MG_Avec_ECS_Rev.Tecs_max;
+        public double Tecs_max { get => Gen_Thermo_MG_Avec_ECS_Rev.Tecs_max; private set { } }
 
         /// <summary>
         /// Type de machine à sélectionner dans le listing des types de machine. Celui-ci est adapté suivant le type de machine. Le listing des types est présenté en annexe 1.
