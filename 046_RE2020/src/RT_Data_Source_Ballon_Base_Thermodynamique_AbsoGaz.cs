@@ -27,6 +27,16 @@ namespace RE2020 {
         }
 
         /// <summary>
+        /// DataContractSerializer does not call the constructor, so the generator and its ECS mode
+        /// are set here before any data member is assigned.
+        /// </summary>
+        [OnDeserializing]
+        private void Initialiser_Generateur_Deserialisation(StreamingContext context) {
+            m_generateur = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
+            M_Generateur.Id_FouGen_Mod = E_Id_FouGen_Mode7.ECS;
+        }
+
+        /// <summary>
         /// The as-cast yields null whenever m_generateur holds any other generator type, and every
         /// accessor below then throws NullReferenceException. Only this class's constructor is
         /// shown setting the field, and it stores the matching type.

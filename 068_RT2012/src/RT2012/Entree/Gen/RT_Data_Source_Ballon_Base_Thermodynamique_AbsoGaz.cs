@@ -39,6 +39,17 @@ namespace RT2012.Entree.Gen
             M_Generateur.Id_FouGen_Mod = E_Id_FouGen_Mode7.ECS;
         }
 
+        /// <summary>
+        /// DataContractSerializer does not call the constructor, so the generator and its ECS mode
+        /// are set here before any data member is assigned.
+        /// </summary>
+        [OnDeserializing]
+        private void Initialiser_Generateur_Deserialisation(StreamingContext context)
+        {
+            m_generateur = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
+            M_Generateur.Id_FouGen_Mod = E_Id_FouGen_Mode7.ECS;
+        }
+
         #endregion
 
         #region Variables membres
