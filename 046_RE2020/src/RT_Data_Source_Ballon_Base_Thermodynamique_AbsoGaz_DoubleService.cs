@@ -172,14 +172,14 @@ namespace RE2020
         ///// </summary>
         [XmlIgnore]
         [RentaRo_Property(Title = "Matrice des puissances d’auxiliaires à pleine charge en chauffage", Value = "0", Min = "0", Unit = "kW"), RentaRo_Matrix(IsColored = true)]
-        [DataMember]
         public double[,] Paux_pc_Ch { get => Generateur_Thermo_DS.Paux_pc_Ch; set => Generateur_Thermo_DS.Paux_pc_Ch = value; }
 
         /// <summary>
         /// This is the string form of the auxiliary power matrix for XML. Unlike the GUE, Pabs and
-        /// COR matrices, the matrix property above also carries DataMember, so it takes part in
+        /// COR matrices, this string also carries DataMember, so the matrix takes part in
         /// data contract serialization as well.
         /// </summary>
+        [DataMember(Name = "Paux_pc_Ch")]
         [XmlElement("Paux_pc_Ch")]
         [Browsable(false)]
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -331,13 +331,13 @@ namespace RE2020
         ///// </summary>
         [XmlIgnore]
         [RentaRo_Property(Title = "Matrice des puissances d’auxiliaires à pleine charge en ECS", Value = "0", Min = "0", Unit = "kW"), RentaRo_Matrix(IsColored = true)]
-        [DataMember]
         public double[,] Paux_pc_Ecs { get => Generateur_Thermo_DS.Paux_pc_Ecs; set => Generateur_Thermo_DS.Paux_pc_Ecs = value; }
 
         /// <summary>
         /// This is the XML string form of the ECS auxiliary power matrix. As in heating, the matrix
-        /// property itself also has DataMember.
+        /// string also has DataMember.
         /// </summary>
+        [DataMember(Name = "Paux_pc_Ecs")]
         [XmlElement("Paux_pc_Ecs")]
         [Browsable(false)]
         [EditorBrowsable(EditorBrowsableState.Never)]

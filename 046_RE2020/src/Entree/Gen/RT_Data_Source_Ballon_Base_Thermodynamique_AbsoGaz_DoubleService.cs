@@ -164,10 +164,10 @@ namespace RE2020.Entree.Gen
         }
 
         /// <summary>
-        /// Unlike Performance_Ch and Pabs_Ch, this matrix also has DataMember. Data-contract
-        /// serialization uses the array directly, and XML uses the string in Paux_pc_Ch_DTO.
+        /// Like Performance_Ch and Pabs_Ch, this matrix has no DataMember, since data-contract
+        /// serialization does not support double[,]. XML uses the string in Paux_pc_Ch_DTO.
         /// </summary>
-        [XmlIgnore, DataMember, RentaRo_Property(Title = "Matrice des puissances d’auxiliaires à pleine charge en chauffage", Unit = "kW", Value = "0", Min = "0"), RentaRo_Matrix(IsColored = true)]
+        [XmlIgnore, RentaRo_Property(Title = "Matrice des puissances d’auxiliaires à pleine charge en chauffage", Unit = "kW", Value = "0", Min = "0"), RentaRo_Matrix(IsColored = true)]
         public double[,] Paux_pc_Ch { get { return Generateur_Thermo_DS.Paux_pc_Ch; } set { Generateur_Thermo_DS.Paux_pc_Ch = value; } }
 
         [XmlElement("Paux_pc_Ch"), Browsable(false), EditorBrowsable(EditorBrowsableState.Never)]
@@ -309,10 +309,10 @@ namespace RE2020.Entree.Gen
         }
 
         /// <summary>
-        /// Like Paux_pc_Ch, this matrix has DataMember and also an XML string form in
+        /// Like Paux_pc_Ch, this matrix has no DataMember and an XML string form in
         /// Paux_pc_ECS_DTO.
         /// </summary>
-        [XmlIgnore, DataMember, RentaRo_Property(Title = "Matrice des puissances d’auxiliaires à pleine charge en ECS", Unit = "kW", Value = "0", Min = "0"), RentaRo_Matrix(IsColored = true)]
+        [XmlIgnore, RentaRo_Property(Title = "Matrice des puissances d’auxiliaires à pleine charge en ECS", Unit = "kW", Value = "0", Min = "0"), RentaRo_Matrix(IsColored = true)]
         public double[,] Paux_pc_Ecs { get { return Generateur_Thermo_DS.Paux_pc_Ecs; } set { Generateur_Thermo_DS.Paux_pc_Ecs = value; } }
 
         [XmlElement("Paux_pc_Ecs"), Browsable(false), EditorBrowsable(EditorBrowsableState.Never)]
