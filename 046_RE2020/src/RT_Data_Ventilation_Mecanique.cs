@@ -107,8 +107,8 @@ namespace RE2020
         protected double m_Pvent_pointe = 0;
 
         private RT_Type_Rafnoc m_Is_Rafnoc;
-        private double[] m_Param_Rafnoc_MiSaison = new double[4]; // m_Hleg_deb_tafnoc_MiSaison, m_Hleg_fin_rafnoc_MiSaison, m_Theta_sd_dec_rafnoc_MiSaison, m_Theta_sd_arr_rafnoc_MiSaison
-        private double[] m_Param_Rafnoc_Ete = new double[4];  // m_Hleg_deb_tafnoc_Ete, m_Hleg_fin_rafnoc_Ete, m_Theta_sd_dec_rafnoc_Ete; , m_Theta_sd_arr_rafnoc_Ete; 
+        private double[] m_Param_Rafnoc_MiSaison = new double[6]; // m_Hleg_deb_tafnoc_MiSaison, m_Hleg_fin_rafnoc_MiSaison, m_Theta_sd_dec_rafnoc_MiSaison, m_Theta_sd_arr_rafnoc_MiSaison, m_Delta_Theta_lim_rafnoc_MiSaison, m_Theta_ext_rafnoc_MiSaison
+        private double[] m_Param_Rafnoc_Ete = new double[6];  // m_Hleg_deb_tafnoc_Ete, m_Hleg_fin_rafnoc_Ete, m_Theta_sd_dec_rafnoc_Ete; , m_Theta_sd_arr_rafnoc_Ete; , m_Delta_Theta_lim_rafnoc_Ete, m_Theta_ext_rafnoc_Ete
         private double m_Pvent_rafnoc_rep = 0;
         private double m_Pvent_rafnoc_souf = 0;
 
