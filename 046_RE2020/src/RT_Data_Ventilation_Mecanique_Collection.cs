@@ -121,6 +121,12 @@ namespace RE2020
         {
             reader.MoveToContent();
 
+            if (reader.IsEmptyElement)
+            {
+                reader.Read();
+                return;
+            }
+
             // Consumes the wrapper's start tag. Children are then read one by one until the reader
             // reaches the wrapper's end tag. Read elements are appended to what the collection
             // already holds.

@@ -120,6 +120,11 @@ namespace RT2012.Entree.Ven
         public void  ReadXml(XmlReader reader)
         {
  	        reader.MoveToContent();
+            if (reader.IsEmptyElement)
+            {
+                reader.Read();
+                return;
+            }
             // Consumes the collection's own start element so the loop sees only child elements; on
             // an empty collection the loop does not run.
             reader.ReadStartElement();
