@@ -93,6 +93,20 @@ namespace RE2020
         /// bypasses the check of HSP_moy against Hauteur_Zone.
         /// </summary>
         internal double _hspMoy;
+
+        private bool _isDeserializing;
+
+        [OnDeserializing]
+        private void OnDeserializingZone(StreamingContext context)
+        {
+            _isDeserializing = true;
+        }
+
+        [OnDeserialized]
+        private void OnDeserializedZone(StreamingContext context)
+        {
+            _isDeserializing = false;
+        }
         /// <summary>
         /// Hauteur sous plafond moyenne
         /// </summary>
@@ -104,12 +118,12 @@ namespace RE2020
             get { return _hspMoy; }
             set
             {
-                // The value is compared with Hauteur_Zone as it stands at the moment of
-                // assignment, so Hauteur_Zone must be set first. While Hauteur_Zone is still 0,
-                // any positive value throws. Equality passes: with Hauteur_Zone at 2.5, 2.5 is
+                // Outside data-contract deserialization, the value is compared with Hauteur_Zone as
+                // it stands at the moment of assignment, so Hauteur_Zone must be set first. While
+                // Hauteur_Zone is still 0, any positive value throws. Equality passes: with Hauteur_Zone at 2.5, 2.5 is
                 // accepted and 2.7 is rejected. Lowering Hauteur_Zone afterwards does not recheck
                 // HSP_moy. NaN passes because the comparison is false.
-                if (value > Hauteur_Zone)
+                if (!_isDeserializing && value > Hauteur_Zone)
                 {
                     // The zone Index is included in the message so the offending zone can be found
                     // when there are several.
