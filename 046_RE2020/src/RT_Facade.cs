@@ -354,7 +354,7 @@ public class RT_Facade : Facade
         if (m_Is_AutoWriting_XMLFile)
             _Data_Projet.Write_XMLFile(mDirectoryOutpuPath, "Entree.xml");
 
-        if (m_Is_AutoWriting_XMLFile)
+        if (m_Is_AutoWriting_XMLFile && _Output != null)
         {
             var _Sortie_Projet_Xml = _Output.GetXelement();
             // The hash covers both input and output XML, so it must be computed after Run has
@@ -379,7 +379,7 @@ public class RT_Facade : Facade
             if (m_Is_AutoWriting_XMLFile)
                 (((RT_Data_Projet)aData_Projet)).Write_XMLFile(mDirectoryOutpuPath, "Entree.xml");
 
-            if (m_Is_AutoWriting_XMLFile)
+            if (m_Is_AutoWriting_XMLFile && _Output != null)
                 _Output.Write_XMLFile(mDirectoryOutpuPath, "", "Sortie.xml");
 
             return _Output;
@@ -403,7 +403,7 @@ public class RT_Facade : Facade
         if (m_Is_AutoWriting_XMLFile)
             aData_Projet.Write_XMLFile(mDirectoryOutpuPath, "Entree.xml");
 
-        if (m_Is_AutoWriting_XMLFile)
+        if (m_Is_AutoWriting_XMLFile && _Output != null)
         {
             var _Sortie_Projet_Xml = _Output.GetXelement();
             string _Nom_Projet_Crypté = Cryptographie.HashRT.Run(aData_Projet.GetXelement(), _Sortie_Projet_Xml);

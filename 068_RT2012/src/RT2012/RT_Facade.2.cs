@@ -476,7 +476,7 @@ namespace RT2012
                 // restored mode and option set by Run.
                 lData_Projet.Write_XMLFile(mDirectoryOutpuPath, "Entree.xml");
             }  
-            if (m_Is_AutoWriting_XMLFile)
+            if (m_Is_AutoWriting_XMLFile && _SortieProjet != null)
             {
                 XElement lSortie_Eltree = _SortieProjet.GetXelement();
 
@@ -510,7 +510,7 @@ namespace RT2012
                 {
                     ((RT_Data_Projet)aData_Projet).Write_XMLFile(mDirectoryOutpuPath, "Entree.xml");
                 }  
-                if (m_Is_AutoWriting_XMLFile)
+                if (m_Is_AutoWriting_XMLFile && _SortieProjet != null)
                 {
                     // This path writes the output with an empty hash string.
                     _SortieProjet.Write_XMLFile(mDirectoryOutpuPath, "", "Sortie.xml");
@@ -536,7 +536,7 @@ namespace RT2012
             {
                 aData_Projet.Write_XMLFile(mDirectoryOutpuPath, "Entree.xml");
             }
-            if (m_Is_AutoWriting_XMLFile)
+            if (m_Is_AutoWriting_XMLFile && _lSortieProjet != null)
             {
                 XElement lSortie_Eltree = _lSortieProjet.GetXelement();
 
