@@ -793,21 +793,27 @@ namespace RE2020.PostPro_RT
         }
 
         /// <summary>
-        /// Any exception, not only a locked file, posts a status asking the user to close the file,
-        /// waits one second and retries. The method returns only with an open writer. The writer
-        /// overwrites an existing file rather than appending.
+        /// An I/O failure other than a missing directory or drive or a too long path posts a status
+        /// asking the user to close the file, waits one second and retries; other exceptions
+        /// propagate. The method returns only with an open writer. The writer overwrites an
+        /// existing file rather than appending.
         /// </summary>
         private void TryCatchOpenStreanWriter(StringBuilder a_FileName, Encoding a_Encoding, ref StreamWriter a_Stream)
         {
-            try
+            while (true)
             {
-                a_Stream = new StreamWriter(m_DLL_Directory + a_FileName, false, a_Encoding);
-            }
-            catch
-            {
-                COMETH.COMETH_Status.Status.Declenche_Status("Veuillez fermer le fichier " + a_FileName.ToString());
-                System.Threading.Thread.Sleep(1000);
-                TryCatchOpenStreanWriter(a_FileName, a_Encoding, ref a_Stream);
+                try
+                {
+                    a_Stream = new StreamWriter(m_DLL_Directory + a_FileName, false, a_Encoding);
+                    return;
+                }
+                catch (IOException e)
+                {
+                    if (e is DirectoryNotFoundException || e is DriveNotFoundException || e is PathTooLongException)
+                        throw;
+                    COMETH.COMETH_Status.Status.Declenche_Status("Veuillez fermer le fichier " + a_FileName.ToString());
+                    System.Threading.Thread.Sleep(1000);
+                }
             }
         }
 

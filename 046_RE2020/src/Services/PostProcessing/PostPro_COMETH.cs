@@ -274,7 +274,7 @@ namespace RE2020.Services.PostProcessing
 
             TryCatchOpenStreanWriter(new StringBuilder(aFileName), Encoding.UTF8, ref O_File); // Excel->addins
 
-            TryCatchOpenStreanWriter(new StringBuilder(aFileName), Encoding.UTF8, ref O_FileDFE); // Moteur DFE
+            TryCatchOpenStreanWriter(new StringBuilder("NF" + aFileName), Encoding.UTF8, ref O_FileDFE); // Moteur DFE
 
             List<StringBuilder> O_ListeSortie = new List<StringBuilder>((int)D_Tsim + 4);
             for (int j = 0; j < D_Tsim + 4; j++)
@@ -356,7 +356,7 @@ namespace RE2020.Services.PostProcessing
 
             TryCatchOpenStreanWriter(new StringBuilder(aFileName), Encoding.UTF8, ref O_File);
 
-            TryCatchOpenStreanWriter(new StringBuilder(aFileName), Encoding.UTF8, ref O_FileDFE);
+            TryCatchOpenStreanWriter(new StringBuilder("NF" + aFileName), Encoding.UTF8, ref O_FileDFE);
 
             List<StringBuilder> O_ListeSortie = new List<StringBuilder>((int)D_Tsim + 4);
             for (int j = 0; j < D_Tsim + 4; j++)
@@ -630,28 +630,34 @@ namespace RE2020.Services.PostProcessing
 
 		#region Utilitaires
 		/// <summary>
-		/// Opens a writer at m_DLL_Directory + name that overwrites any existing file. Any
-		/// exception, not only a lock, shows the status message, waits one second and retries with
-		/// no limit. The call returns only once the writer is open, and each retry adds one
-		/// recursion level.
+		/// Opens a writer at m_DLL_Directory + name that overwrites any existing file. An I/O
+		/// failure other than a missing directory or drive or a too long path shows the status
+		/// message, waits one second and retries with no limit; other exceptions propagate. The
+		/// call returns only once the writer is open.
 		/// </summary>
 		private void TryCatchOpenStreanWriter(StringBuilder a_FileName, Encoding a_Encoding, ref StreamWriter a_Stream)
         {
 			
-			try
+			while (true)
 			{
-				a_Stream = new StreamWriter(m_DLL_Directory + a_FileName.ToString(), false, a_Encoding);
-			}
-			catch
-			{
-				COMETH_Status.Status.Declenche_Status("Veuillez fermer le fichier " + a_FileName.ToString());
-				Thread.Sleep(1000);
-				TryCatchOpenStreanWriter(a_FileName, a_Encoding, ref a_Stream);
+				try
+				{
+					a_Stream = new StreamWriter(m_DLL_Directory + a_FileName.ToString(), false, a_Encoding);
+					return;
+				}
+				catch (IOException e)
+				{
+					if (e is DirectoryNotFoundException || e is DriveNotFoundException || e is PathTooLongException)
+						throw;
+					COMETH_Status.Status.Declenche_Status("Veuillez fermer le fichier " + a_FileName.ToString());
+					Thread.Sleep(1000);
+				}
 			}
 
 		}
 		/// <summary>
-		/// Same retry rule as TryCatchOpenStreanWriter; the copy overwrites an existing target.
+		/// Retries on any exception after the status message and a one-second wait; the copy
+		/// overwrites an existing target.
 		/// </summary>
 		private void TryCatchCopy(string aFileFullName, string aCopyName)
         {

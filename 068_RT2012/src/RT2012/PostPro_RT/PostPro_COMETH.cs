@@ -681,28 +681,32 @@ namespace RT2012.PostPro_RT
         #region Méthodes Putils Privées
         /// <summary>
         /// Retries without limit, once per second, until the file can be opened for overwrite in
-        /// UTF-8. Each failure raises a status asking the user to close the file. It recurses
-        /// rather than loops, so a file that stays locked keeps adding stack frames. Any exception
-        /// is caught, not only a sharing violation.
+        /// UTF-8. Each I/O failure raises a status asking the user to close the file; a missing
+        /// directory or drive, a too long path and any other exception propagate.
         /// </summary>
         private void TryCatchOpenStreanWriter(StringBuilder a_FileName, Encoding a_Encoding, ref StreamWriter a_Stream)
         {
-            try
+            while (true)
             {
-                // The path is formed by plain concatenation, so m_DLL_Directory must already end
-                // with a separator.
-                a_Stream = new StreamWriter(m_DLL_Directory + a_FileName.ToString(), false, a_Encoding);
-            }
-            catch
-            {
-                Status.Declenche_Status("Veuillez fermer le fichier " + a_FileName.ToString());
-                Thread.Sleep(1000);
-                TryCatchOpenStreanWriter(a_FileName, a_Encoding, ref a_Stream);
+                try
+                {
+                    // The path is formed by plain concatenation, so m_DLL_Directory must already end
+                    // with a separator.
+                    a_Stream = new StreamWriter(m_DLL_Directory + a_FileName.ToString(), false, a_Encoding);
+                    return;
+                }
+                catch (IOException e)
+                {
+                    if (e is DirectoryNotFoundException || e is DriveNotFoundException || e is PathTooLongException)
+                        throw;
+                    Status.Declenche_Status("Veuillez fermer le fichier " + a_FileName.ToString());
+                    Thread.Sleep(1000);
+                }
             }
         }
         /// <summary>
-        /// Uses the same retry pattern as TryCatchOpenStreanWriter: it overwrites the target copy
-        /// and waits one second between attempts for as long as the copy fails.
+        /// Retries on any exception: it overwrites the target copy and waits one second between
+        /// attempts for as long as the copy fails.
         /// </summary>
         private void TryCatchCopy(string aFileFullName, string aCopyName)
         {
