@@ -1903,7 +1903,8 @@ namespace RE2020.Services.PostProcessing
                                     break;
                                 }
                             }
-                            break;
+                            if (pcad_ch == pc)
+                                break;
                         }
 
                     }
@@ -1979,7 +1980,8 @@ namespace RE2020.Services.PostProcessing
                                 }
                             }
 
-                            break;
+                            if (pcad_ecs == pc)
+                                break;
                         }
                     }
                 }
