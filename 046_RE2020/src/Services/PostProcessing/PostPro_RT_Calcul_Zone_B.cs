@@ -38,8 +38,8 @@ namespace RE2020.Services.PostProcessing
                 }
             }
 
-            aRT_Data_Sortie_Zone_B.H_Vent_Hiver += aData_Sortie_Zone_B.H_vent.Average();
-            aRT_Data_Sortie_Zone_B.H_V_Def_Hiver += aData_Sortie_Zone_B.H_v_def.Average();
+            aRT_Data_Sortie_Zone_B.H_Vent_Hiver = aData_Sortie_Zone_B.H_vent.Average();
+            aRT_Data_Sortie_Zone_B.H_V_Def_Hiver = aData_Sortie_Zone_B.H_v_def.Average();
 
             for (int i = 0; i < 12; i++)
             {

@@ -47,9 +47,10 @@ namespace RT2012.PostPro_RT
             aRT_Data_Sortie_Zone_B.Part_baies_ouest = aRT_Data_Sortie_Zone_B.Part_baies_ouest / aRT_Data_Sortie_Zone_B.A_baies;
             aRT_Data_Sortie_Zone_B.Part_baies_horiz = aRT_Data_Sortie_Zone_B.Part_baies_horiz / aRT_Data_Sortie_Zone_B.A_baies;
 
-            // These averages are added on every call, so they accumulate once per group.
-            aRT_Data_Sortie_Zone_B.H_Vent_Hiver += aData_Sortie_Zone_B.H_vent.Average();
-            aRT_Data_Sortie_Zone_B.H_V_Def_Hiver += aData_Sortie_Zone_B.H_v_def.Average();
+            // These zone averages are set, not added, so repeated calls for each group give the
+            // same value.
+            aRT_Data_Sortie_Zone_B.H_Vent_Hiver = aData_Sortie_Zone_B.H_vent.Average();
+            aRT_Data_Sortie_Zone_B.H_V_Def_Hiver = aData_Sortie_Zone_B.H_v_def.Average();
 
             for (int i = 0; i < 12; i++)
             {
