@@ -41,13 +41,16 @@ namespace RE2020.Services.PreProcessing
         {
             // Throws SimulationException for an index never added, or one cleared by
             // Remove_Prepro_Scenarii.
-            if (!_map.ContainsKey(index))
+            lock (syncRoot)
             {
-                throw new RE2020.Core.Exceptions.SimulationException("Le scenario " + index.ToString() + " n'a pas été initialisé." +
-                    "Vérifiez l'appel à la méthode COMETH_PoolDeCadenceur.Add_Prepro_Scenario.");
-            }
+                if (!_map.ContainsKey(index))
+                {
+                    throw new RE2020.Core.Exceptions.SimulationException("Le scenario " + index.ToString() + " n'a pas été initialisé." +
+                        "Vérifiez l'appel à la méthode COMETH_PoolDeCadenceur.Add_Prepro_Scenario.");
+                }
 
-            return _map[index];
+                return _map[index];
+            }
         }
 
     }

@@ -70,19 +70,21 @@ namespace RT2012.Prepro_RT
             /// </param>
             public static Prepro_Scenario Get_Prepro_Scenario(int index)
             {
-                // This read does not take syncRoot, so it can run at the same time as an Add or a
-                // Remove on another thread.
-                if (_map == null || !_map.ContainsKey(index))
+                // This read takes syncRoot, like Add and Remove.
+                lock (syncRoot)
                 {
-                    // Both a pool that was never created and an unknown index raise
-                    // SimulationException, so callers never receive null.
-                    throw(new SimulationException(
-                        "Le scenario " + index.ToString()
-                        + " n'a pas été initialisé."
-                        + "Vérifiez l'appel à la méthode "
-                        + "COMETH_PoolDeCadenceur.Add_Prepro_Scenario."));
+                    if (_map == null || !_map.ContainsKey(index))
+                    {
+                        // Both a pool that was never created and an unknown index raise
+                        // SimulationException, so callers never receive null.
+                        throw(new SimulationException(
+                            "Le scenario " + index.ToString()
+                            + " n'a pas été initialisé."
+                            + "Vérifiez l'appel à la méthode "
+                            + "COMETH_PoolDeCadenceur.Add_Prepro_Scenario."));
+                    }
+                    return(_map[index]);
                 }
-                return(_map[index]);
             }
 
         #endregion
