@@ -116,8 +116,8 @@ namespace RE2020.Services.PreProcessing
 
             result.L_evac_vc = aRT_Data_RecuperateurEG.L_evac_vc;
             result.L_evac_vnc = aRT_Data_RecuperateurEG.L_evac_vnc;
-            result.L_aval_vc = aRT_Data_RecuperateurEG.L_evac_vc;
-            result.L_aval_vnc = aRT_Data_RecuperateurEG.L_evac_vnc;
+            result.L_aval_vc = aRT_Data_RecuperateurEG.L_aval_vc;
+            result.L_aval_vnc = aRT_Data_RecuperateurEG.L_aval_vnc;
             result.P_relevage_nominale = aRT_Data_RecuperateurEG.P_relevage_nominale;
             result.Id_distribution_inter = aRT_Data_RecuperateurEG.Id_distribution_inter;
 
