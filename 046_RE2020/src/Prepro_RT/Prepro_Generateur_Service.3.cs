@@ -900,7 +900,10 @@ namespace RE2020.Prepro_RT
                 throw new InputDataException(@"Générateur à combustion: la saisie des performances du générateur à combustion conduit à des rendements sur PCS égaux ou supérieurs à l’unité. Modifier les paramètres de rendement thermique.",
                                                   a_RT_Data_Generateur_combustion);
 
-            if (a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.Oui)
+            if ((a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Generateur_Combustion_Radiateur_Gaz)
+            && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Generateur_Combustion_TubeRadiant_gaz)
+            && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Generateur_Combustion_PanneauRadiantGaz)
+            && a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.Oui)
             {
                 // The fuel input is worked back from thermal output and efficiency. Pn_Gen 20000
                 // at R_pn 90 gives about 22222 on the same scale.

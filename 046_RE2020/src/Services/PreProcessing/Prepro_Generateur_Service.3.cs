@@ -696,7 +696,8 @@ namespace RE2020.Services.PreProcessing
                 {
                     _plafondRenda = 86;
                 }
-                else if (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Radiateur_gaz && a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Tube_radiant && a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Panneau_radiant)
+                else if (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Radiateur_gaz && a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Tube_radiant && a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Panneau_radiant
+                && a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Accumulateur_gaz_condensation && a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Accumulateur_gaz_standard && a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
                 {
                     _plafondRenda = 86;
                 }
@@ -887,7 +888,8 @@ namespace RE2020.Services.PreProcessing
                 throw new InputDataException("Générateur à combustion: la saisie des performances du générateur à combustion conduit à des rendements sur PCS égaux ou supérieurs à l’unité. Modifier les paramètres de rendement thermique.", a_RT_Data_Generateur_combustion);
             }
 
-            if (a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.Oui)
+            if (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Radiateur_gaz && a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Tube_radiant && a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Panneau_radiant
+            && a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.Oui)
             {
                 // Fuel input power in W at nominal load. R_pn is a percentage, so 20000 W at 95 %
                 // takes 21052.6 W of fuel.

@@ -909,7 +909,10 @@ namespace RT2012.Prepro_RT
             if (Math.Max(l_COMETH_Data_Generateur.R_pn, l_COMETH_Data_Generateur.R_Pint) / l_COMETH_Data_Generateur.PCSI > 100) throw new InputDataException("Générateur à combustion: la saisie des performances du générateur à combustion conduit à des rendements sur PCS égaux ou supérieurs à l’unité. Modifier les paramètres de rendement thermique.", a_RT_Data_Generateur_combustion);
 
             // Test cogenerateur
-            if (a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.Oui)
+            if ((a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Radiateur_gaz)
+                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Tube_radiant)
+                && (a_RT_Data_Generateur_combustion.Generateur != E_Mode_Generateur_Combustion.Panneau_radiant)
+                && a_RT_Data_Generateur_combustion.Is_Cogeneration == RT_Oui_Non.Oui)
             {
                 // Only reached when cogeneration is on. It rebuilds the fuel input from the final
                 // R_pn and R_Pint (percent), adds the electrical output (R_Prelec percent of that
@@ -919,9 +922,7 @@ namespace RT2012.Prepro_RT
                 // 5000, so the combined efficiency is about 112.5%.
                 var pn_chd_coge = 100.0 * l_COMETH_Data_Generateur.Pn_Gen / l_COMETH_Data_Generateur.R_pn;
                 var pn_chv_coge = 100.0 * l_COMETH_Data_Generateur.Pint / l_COMETH_Data_Generateur.R_Pint;
-                // Module_Cogeneration is only assigned inside the cogeneration block above, which
-                // skips gas radiators, radiant tubes and radiant panels. For those types with
-                // Is_Cogeneration OUI, this line dereferences a module that this method never set.
+                // Module_Cogeneration is assigned in the cogeneration block above, for the same types.
                 var pn_chd_total = l_COMETH_Data_Generateur.Pn_Gen + Math.Min(0.01 * l_COMETH_Data_Generateur.Module_Cogeneration.R_Prelec * pn_chd_coge, l_COMETH_Data_Generateur.Module_Cogeneration.Pn_Prelec);
                 var pn_chv_total = l_COMETH_Data_Generateur.Pint + Math.Min(0.01 * l_COMETH_Data_Generateur.Module_Cogeneration.R_Prelec * pn_chv_coge, l_COMETH_Data_Generateur.Module_Cogeneration.Pn_Prelec);
                 var rendement_chd = 100.0 * pn_chd_total / pn_chd_coge;
