@@ -92,6 +92,7 @@ namespace RE2020.Services.PreProcessing
             Result.COMETH_Masque_Collection = new COMETH_Data_Masque_Collection();
 
             int[] Id_Mas = null;
+            if (aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection != null)
             foreach (RT_Data_Masque aRT_Data_Masque in aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection)
             {
                 if (aRT_Data_Masque is RT_Data_Masque_Vert_Droite || aRT_Data_Masque is RT_Data_Masque_Vert_Gauche || aRT_Data_Masque is RT_Data_Masque_Horizontal)
@@ -193,6 +194,7 @@ namespace RE2020.Services.PreProcessing
             Result.COMETH_Masque_Collection = new COMETH_Data_Masque_Collection();
 
             int[] Id_Mas = null;
+            if (aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection != null)
             foreach (RT_Data_Masque aRT_Data_Masque in aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection)
             {
                 if (aRT_Data_Masque is RT_Data_Masque_Vert_Droite || aRT_Data_Masque is RT_Data_Masque_Vert_Gauche || aRT_Data_Masque is RT_Data_Masque_Horizontal)
