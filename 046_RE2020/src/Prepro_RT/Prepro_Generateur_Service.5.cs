@@ -678,6 +678,7 @@ namespace RE2020.Prepro_RT
                             {
                                 throw new InputDataException("Générateur: " + aRT_Generateur_Thermodynamique.Name + ", La valeur 'pivot' de la matrice  des puissances absorbées à pleine charge est nulle");
                             }
+                            Chauffage.Pabs_Nom = aRT_Generateur_Thermodynamique.Pabs[Sys_Hydrau_Performance_Lig, Sys_Hydrau_Performance_Col] * 1000;
                             // The allowed non-zero cells come from the extracted-air / water
                             // temperature sets selected by the two enum values.
                             double[] Sys_Temp_Int_Values = new Outils_Prepro_Generateur().extractTemps_Aval_Air_Extrait_Eau_Ch((int) aRT_Generateur_Thermodynamique.Theta_Aval_Air_Extrait_Eau_Ch);

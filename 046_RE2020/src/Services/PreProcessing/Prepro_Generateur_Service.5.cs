@@ -585,6 +585,7 @@ namespace RE2020.Services.PreProcessing
                                     throw new InputDataException("Générateur: " + aRT_Generateur_Thermodynamique.Name + ", La valeur 'pivot' de la matrice  des performances est nulle");
                                 if (aRT_Generateur_Thermodynamique.Pabs[indice_pivot_aval, indice_pivot_amont] == 0.0)
                                     throw new InputDataException("Générateur: " + aRT_Generateur_Thermodynamique.Name + ", La valeur 'pivot' de la matrice  des puissances absorbées à pleine charge est nulle");
+                                pTh.Pabs_Nom = aRT_Generateur_Thermodynamique.Pabs[indice_pivot_aval, indice_pivot_amont] * 1000.0;
 
                                 // The declared codes select the temperatures the input must cover;
                                 // the checks below reject non-zero cells outside them.
@@ -2947,17 +2948,17 @@ namespace RE2020.Services.PreProcessing
 					// Taken before the fill-in and scaling at [1,1].
 					pFr.Pn_Gen = pFr.Matrice_Puissance_Absorbee_Pleine_Charge[1, 1] * pFr.Matrice_Performances[1, 1] * 1000.0;
 
-					if (pFr.Matrice_Performances[0, 3] == 0.0)
-						pFr.Matrice_Performances[0, 3] = pFr.Matrice_Performances[1, 3] * Pac_mul_coef_theta_depart_perf_4_3;
+					if (pFr.Matrice_Performances[0, 1] == 0.0)
+						pFr.Matrice_Performances[0, 1] = pFr.Matrice_Performances[1, 1] * Pac_mul_coef_theta_depart_perf_4_3;
 
-					if (pFr.Matrice_Performances[2, 3] == 0.0)
-						pFr.Matrice_Performances[2, 3] = pFr.Matrice_Performances[1, 3] * Pac_mul_coef_theta_depart_perf_3_3;
+					if (pFr.Matrice_Performances[2, 1] == 0.0)
+						pFr.Matrice_Performances[2, 1] = pFr.Matrice_Performances[1, 1] * Pac_mul_coef_theta_depart_perf_3_3;
 
-					if (pFr.Matrice_Performances[3, 3] == 0.0)
-						pFr.Matrice_Performances[3, 3] = pFr.Matrice_Performances[1, 3] * Pac_mul_coef_theta_depart_perf_1_3;
+					if (pFr.Matrice_Performances[3, 1] == 0.0)
+						pFr.Matrice_Performances[3, 1] = pFr.Matrice_Performances[1, 1] * Pac_mul_coef_theta_depart_perf_1_3;
 
-					if (pFr.Matrice_Performances[4, 3] == 0.0)
-						pFr.Matrice_Performances[4, 3] = pFr.Matrice_Performances[1, 3] * Pac_mul_coef_theta_depart_perf_2_3;
+					if (pFr.Matrice_Performances[4, 1] == 0.0)
+						pFr.Matrice_Performances[4, 1] = pFr.Matrice_Performances[1, 1] * Pac_mul_coef_theta_depart_perf_2_3;
 
 					for (int i = 0; i < pFr.Nb_Temp_Aval; i++)
 					{
@@ -2971,17 +2972,17 @@ namespace RE2020.Services.PreProcessing
 							pFr.Matrice_Performances[i, 3] = pFr.Matrice_Performances[i, 1] * Pac_mul_coef_theta_depart_perf_1_1;
 					}
 
-					if (pFr.Matrice_Performances[0, 3] == 0.0)
-						pFr.Matrice_Performances[0, 3] = pFr.Matrice_Performances[1, 3] * Pac_mul_coef_theta_depart_perf_2_4;
+					if (pFr.Matrice_Puissance_Absorbee_Pleine_Charge[0, 1] == 0.0)
+						pFr.Matrice_Puissance_Absorbee_Pleine_Charge[0, 1] = pFr.Matrice_Puissance_Absorbee_Pleine_Charge[1, 1] * Pac_mul_coef_theta_depart_perf_2_4;
 
-					if (pFr.Matrice_Performances[2, 3] == 0.0)
-						pFr.Matrice_Performances[2, 3] = pFr.Matrice_Performances[1, 3] * Pac_mul_coef_theta_depart_perf_2_2;
+					if (pFr.Matrice_Puissance_Absorbee_Pleine_Charge[2, 1] == 0.0)
+						pFr.Matrice_Puissance_Absorbee_Pleine_Charge[2, 1] = pFr.Matrice_Puissance_Absorbee_Pleine_Charge[1, 1] * Pac_mul_coef_theta_depart_perf_2_2;
 
-					if (pFr.Matrice_Performances[3, 3] == 0.0)
-						pFr.Matrice_Performances[3, 3] = pFr.Matrice_Performances[1, 3] * Pac_mul_coef_theta_depart_perf_2_0;
+					if (pFr.Matrice_Puissance_Absorbee_Pleine_Charge[3, 1] == 0.0)
+						pFr.Matrice_Puissance_Absorbee_Pleine_Charge[3, 1] = pFr.Matrice_Puissance_Absorbee_Pleine_Charge[1, 1] * Pac_mul_coef_theta_depart_perf_2_0;
 
-					if (pFr.Matrice_Performances[4, 3] == 0.0)
-						pFr.Matrice_Performances[4, 3] = pFr.Matrice_Performances[1, 3] * Pac_mul_coef_theta_depart_perf_2_1;
+					if (pFr.Matrice_Puissance_Absorbee_Pleine_Charge[4, 1] == 0.0)
+						pFr.Matrice_Puissance_Absorbee_Pleine_Charge[4, 1] = pFr.Matrice_Puissance_Absorbee_Pleine_Charge[1, 1] * Pac_mul_coef_theta_depart_perf_2_1;
 
 					for (int i = 0; i < pFr.Nb_Temp_Aval; i++)
 					{
