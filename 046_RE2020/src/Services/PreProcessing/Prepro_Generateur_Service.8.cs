@@ -29,7 +29,7 @@ namespace RE2020.Services.PreProcessing
             newData.Id_Fl_Amont = aT_Data_Generateur.Id_Fl_Amont;
             newData.Id_Source_Amont = aT_Data_Generateur.Id_Source_Amont;
             newData.Idpriorite_Ch = aT_Data_Generateur.Idpriorite_Ch;
-            newData.Idpriorite_Fr = aT_Data_Generateur.Idpriorite_Ecs;
+            newData.Idpriorite_Ecs = aT_Data_Generateur.Idpriorite_Ecs;
             newData.Id_En_Gen = E_Id_En_Gen.Gaz;
             newData.Pn_Gen = 0; //non utilisé
             newData.Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS;
