@@ -361,6 +361,7 @@ namespace RE2020.Services.PreProcessing
             aCOMETH_Data_Generateur_Pile_Combustible.Id_Saisonnier_ECS = aRT_Data_Generateur_Pile_Combustible.Id_Saisonnier_ECS;
             aCOMETH_Data_Generateur_Pile_Combustible.Id_Pos_Gen = aRT_Data_Generateur_Pile_Combustible.Id_Pos_Gen;
             aCOMETH_Data_Generateur_Pile_Combustible.p_Qpg = aRT_Data_Generateur_Pile_Combustible.p_Qpg;
+            aCOMETH_Data_Generateur_Pile_Combustible.Type_Pile = aRT_Data_Generateur_Pile_Combustible.Type_Pile;
 
 
             aCOMETH_Data_Generateur_Pile_Combustible.Statut_nom = aRT_Data_Generateur_Pile_Combustible.Statut_nom;
