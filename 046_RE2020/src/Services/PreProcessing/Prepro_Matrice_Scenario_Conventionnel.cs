@@ -310,7 +310,7 @@ namespace RE2020.Services.PreProcessing
                 {
                     for (int j = 0; j < 24; j++)
                     {
-                        mIndVentJourHeure[i, j] = (i < 10) || (i >= 18) ? 1 : 0;
+                        mIndVentJourHeure[i, j] = (j < 10) || (j >= 18) ? 1 : 0;
                     }
                 }
 
