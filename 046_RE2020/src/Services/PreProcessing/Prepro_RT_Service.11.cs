@@ -631,7 +631,7 @@ namespace RE2020.Services.PreProcessing
                 // cooling generator.
                 if (!((lGenerateur is COMETH_Data_Assemblage_Ballon_Generateur) || (lGenerateur is IData_Production_Stockage_Extension)))     //Assemblage ballon générateur déjà pris en compte dans la gestion en raccordement hydraulique séparé
                 {
-                    if (lGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage || lGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || lGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement)
+                    if (lGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage || lGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || lGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement || lGenerateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                     {
                         nb_gn_ch++;
                     }

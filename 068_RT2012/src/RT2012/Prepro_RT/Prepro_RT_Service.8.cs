@@ -596,7 +596,7 @@ namespace RT2012.Prepro_RT
                     {
                         // cooling_chauff_froid is counted both as heating and as cooling. A single
                         // reversible unit therefore sets both counters to 1.
-                        if (lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement)
+                        if (lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement || lData_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                         {
                             lNb_Gestion_Regulation_Generateur_Chauffage++;
                         }
