@@ -492,8 +492,8 @@ namespace RE2020.Prepro_RT
             Capteur_Pv.U2 = 5;
             Capteur_Pv.DeltaThetaCR = -13;
             Capteur_Pv.Fm = 0.97;
-            Capteur_Pv.Fr = (1 + Math.Cos(30)) / 2;
-            Capteur_Pv.F = (1 + Math.Cos(a_RT_Data_Capteur.Beta)) / 2;
+            Capteur_Pv.Fr = (1 + Math.Cos(30 * Math.PI / 180)) / 2;
+            Capteur_Pv.F = (1 + Math.Cos(a_RT_Data_Capteur.Beta * Math.PI / 180)) / 2;
             // Both terms are divided by NOCT − 20, so a NOCT of exactly 20 gives infinity or NaN
             // in double arithmetic rather than an exception. U1 scales with 1/Ct, so Important (Ct
             // 1) yields twice the U1 of Faible (Ct 2).

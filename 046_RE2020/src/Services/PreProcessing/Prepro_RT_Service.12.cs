@@ -509,8 +509,8 @@ namespace RE2020.Services.PreProcessing
             aCOMETH_Data_Capteur_PV.U2 = 5;
             aCOMETH_Data_Capteur_PV.DeltaThetaCR = -13;
             aCOMETH_Data_Capteur_PV.Fm = 0.97;
-            aCOMETH_Data_Capteur_PV.Fr = (1 + Math.Cos(30)) / 2;
-            aCOMETH_Data_Capteur_PV.F = (1 + Math.Cos(a_RT_Data_Capteur.Beta)) / 2;
+            aCOMETH_Data_Capteur_PV.Fr = (1 + Math.Cos(30 * Math.PI / 180)) / 2;
+            aCOMETH_Data_Capteur_PV.F = (1 + Math.Cos(a_RT_Data_Capteur.Beta * Math.PI / 180)) / 2;
 
             // U1 divides by (NOCT - 20), so a NOCT of exactly 20 would divide by zero. Because
             // DeltaThetaCR is -13, the second numerator works out to NOCT - 7. With Ct 1 and NOCT
