@@ -835,7 +835,8 @@ namespace RE2020.Services.PreProcessing
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).T_ext_bp_ete = a_RT_Data_Ven_Meca.T_ext_bp_ete;
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).T_int_bp_hiver = a_RT_Data_Ven_Meca.T_int_bp_hiver;
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).T_int_bp_ete = a_RT_Data_Ven_Meca.T_int_bp_ete;
-                ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).T_sec_h_rep_LIM = a_RT_Data_Ven_Meca.T_sec_h_rep_LIM;
+                if (a_RT_Data_Ven_Meca.Is_Antigel == RT_Oui_Non.Oui && a_RT_Data_Ven_Meca.Statut_Regulation_Antigel == RT_Statut_Regulation_Antigel.ValeurConnue)
+                    ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).T_sec_h_rep_LIM = a_RT_Data_Ven_Meca.T_sec_h_rep_LIM;
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).Is_Rafnoc = (int)a_RT_Data_Ven_Meca.Is_Rafnoc;
                 ((Core.COMETH_Data_Centrale_Double_Flux_DAV)res).Is_Prechaud = a_RT_Data_Ven_Meca.Is_Prechaud == RT_Oui_Non.Oui;
                 // Th_DB and Th_DC force precooling off for this unit as well.
