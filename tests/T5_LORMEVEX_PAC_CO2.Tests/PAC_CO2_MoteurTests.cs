@@ -84,6 +84,32 @@ namespace T5_LORMEVEX_PAC_CO2.Tests
         }
 
         [Fact]
+        public void A_certified_COP_written_with_a_decimal_comma_is_read_as_a_decimal()
+        {
+            // Certified tables at the 7 °C air / 15 °C water pivot only: 1 kW absorbed, COP "2,5".
+            string Z = "0 0 0 0 0;";
+            string projet = Projet.Replace("<Statut_Donnee>2</Statut_Donnee>",
+                "<Statut_Donnee>1</Statut_Donnee><Theta_Amont>1</Theta_Amont><Theta_Aval>1</Theta_Aval>" +
+                "<Pabs>" + Z + Z + "0 0 1 0 0;" + Z + "0 0 0 0 0</Pabs>" +
+                "<Performance>" + Z + Z + "0 0 2,5 0 0;" + Z + "0 0 0 0 0</Performance>" +
+                "<COR>" + Z + Z + "0 0 1 0 0;" + Z + "0 0 0 0 0</COR>");
+            object data = PluginHost.Read("ObtientTypeDataSourceBallon", projet);
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
+            moteur.Data = (NORBEMEX_Data_Generateur)data;
+            Dictionary<Enum, object> horloge = new Dictionary<Enum, object> { { RT_Types_SortiesCalendrier.Heure_Legal, 0 }, { RT_Types_SortiesCalendrier.IMOIS, RT_Mois.Janvier } };
+            PluginHost.Entrees(moteur, horloge);
+            ((IMoteur_Generateur_Thermodynamique)moteur).Source_Amont = new Source { Idamont_Air_Type = RT_Types_Source_Amont_Air.Air_Exterieur };
+            moteur.Initialise();
+            horloge[RT_Types_SortiesClimat.Teau] = 15.0;
+            ((IMoteur_Generateur_Thermodynamique)moteur).Theta_amont = 7.0;
+            moteur.Init_OnNewHour(this, EventArgs.Empty);
+            ((IMoteur_Service_ECS)moteur).Run_Ecs(1000.0, 55.0, 1.0);
+
+            // 1000 W × 2.5, not 1000 W × 25.
+            Assert.Equal(2500.0, ((IMoteur_Service_ECS)moteur).Pn_Gen_Ecs, 9);
+        }
+
+        [Fact]
         public void Init_OnNewHour_refuses_a_source_other_than_outdoor_air()
         {
             Dictionary<Enum, object> horloge;
