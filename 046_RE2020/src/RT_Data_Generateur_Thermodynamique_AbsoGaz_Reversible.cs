@@ -1060,12 +1060,7 @@ namespace RE2020
             // calls this public parameterless constructor before it sets any property. Sys_Thermo
             // is not assigned here, so the absorption types of both sub-generators keep their own
             // defaults until Sys_Thermo is set.
-            m_Generateur_Thermo_Chauffage = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
-            // Each sub-generator carries one single mode, heating or cooling. This object reports
-            // the combined mode through Id_FouGen_Mod instead, and that value is fixed.
-            m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = E_Id_FouGen_Mode7.Chauffage;
-            m_Generateur_Thermo_Refroidissement = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
-            m_Generateur_Thermo_Refroidissement.Id_FouGen_Mod = E_Id_FouGen_Mode7.Refroidissement;
+            Creer_Sous_Generateurs();
         }
         /// <summary>
         /// Destructeur
@@ -1082,7 +1077,14 @@ namespace RE2020
         [OnDeserializing]
         private void InitialiserAvantDeserialisation(StreamingContext context)
         {
+            Creer_Sous_Generateurs();
+        }
+
+        private void Creer_Sous_Generateurs()
+        {
             m_Generateur_Thermo_Chauffage = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
+            // Each sub-generator carries one single mode, heating or cooling. This object reports
+            // the combined mode through Id_FouGen_Mod instead, and that value is fixed.
             m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = E_Id_FouGen_Mode7.Chauffage;
             m_Generateur_Thermo_Refroidissement = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
             m_Generateur_Thermo_Refroidissement.Id_FouGen_Mod = E_Id_FouGen_Mode7.Refroidissement;

@@ -577,12 +577,7 @@ namespace RT2012.Entree.Gen
 			// Both one-way records are created here, before any property can be set. Nearly every
 			// public property below reads or writes through them, so they must exist before the
 			// deserialiser or the caller touches the object.
-			m_Generateur_Thermo_Chauffage = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
-          // Each half is tagged with its own one-way mode. The heating record and the cooling
-          // record are therefore told apart by this value and not by which field holds them.
-          m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.Chauffage;
-			m_Generateur_Thermo_Refroidissement = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
-          m_Generateur_Thermo_Refroidissement.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.Refroidissement;
+			Creer_Sous_Generateurs();
 		}
 		/// <summary>
 		/// Destructeur.
@@ -599,10 +594,17 @@ namespace RT2012.Entree.Gen
 		[OnDeserializing]
 		private void InitialiserAvantDeserialisation(StreamingContext context)
 		{
+			Creer_Sous_Generateurs();
+		}
+
+		private void Creer_Sous_Generateurs()
+		{
 			m_Generateur_Thermo_Chauffage = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
-			m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.Chauffage;
+          // Each half is tagged with its own one-way mode. The heating record and the cooling
+          // record are therefore told apart by this value and not by which field holds them.
+          m_Generateur_Thermo_Chauffage.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.Chauffage;
 			m_Generateur_Thermo_Refroidissement = new RT_Data_Generateur_Thermodynamique_AbsoGaz_NonReversible();
-			m_Generateur_Thermo_Refroidissement.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.Refroidissement;
+          m_Generateur_Thermo_Refroidissement.Id_FouGen_Mod = Enums.E_Id_FouGen_Mode7.Refroidissement;
 		}
 		#endregion
 	}
