@@ -140,11 +140,10 @@ namespace RE2020.Services.PreProcessing
                     if (aRT_Data_Ventilation_Naturelle_Hybride.Id_Systeme_Mecanique == a_RT_Data_Ventilation_Mecanique.Index)
                     {
                         aRes_Data_Ventilation_Naturelle_Hybride.Conduit_Ventilation_Naturelle_Hybride_Collection.Add(Convert_Dat_Ventilation_Naturelle_Hybridea(aRT_Data_Ventilation_Naturelle_Hybride, a_RT_Data_Ventilation_Mecanique, aTypologie_Base, groupe.Index, aHauteurZone));
+                        // The type is collected only for ducts linked to this mechanical system,
+                        // so the uniformity check below covers those ducts.
+                        aVentilationMeca.Add(aRT_Data_Ventilation_Naturelle_Hybride.id_type_vent);
                     }
-                    // The type is collected for every natural or hybrid duct in the zone, not only
-                    // those linked to this mechanical system. The uniformity check below therefore
-                    // covers all of the zone's ducts.
-                    aVentilationMeca.Add(aRT_Data_Ventilation_Naturelle_Hybride.id_type_vent);
                 }
             }
             foreach (var typevent in aVentilationMeca)
@@ -154,10 +153,11 @@ namespace RE2020.Services.PreProcessing
                     throw new InputDataException("Des ventilations naturelles assistées et non assistée sont raccordées à la même ventilation mécanique. Ceci est impossible, elles doivent toutes être du même type", a_RT_Data_Ventilation_Mecanique);
                 }
             }
-            // Reading element 0 throws if the zone has no natural or hybrid duct at all. The check
+            // Element 0 is read only when at least one duct is linked to this system. The check
             // above compares every type with the first, so any mix of types throws before this
             // point.
-            aRes_Data_Ventilation_Naturelle_Hybride.id_type_vent = aVentilationMeca[0];
+            if (aVentilationMeca.Count > 0)
+                aRes_Data_Ventilation_Naturelle_Hybride.id_type_vent = aVentilationMeca[0];
             aRes_Data_Ventilation_Naturelle_Hybride.DimArrays(a_RT_Data_Ventilation_Mecanique.V_vent_reg.Length, a_RT_Data_Ventilation_Mecanique.Theta_ext_reg.Length);
             a_RT_Data_Ventilation_Mecanique.V_vent_reg.CopyTo(aRes_Data_Ventilation_Naturelle_Hybride.V_vent_reg, 0);
             a_RT_Data_Ventilation_Mecanique.Theta_ext_reg.CopyTo(aRes_Data_Ventilation_Naturelle_Hybride.Theta_ext_reg, 0);
