@@ -828,6 +828,7 @@ namespace RE2020.Services.PreProcessing
             Cadenceur.OnNewHour_Scenario += Prepro_Scenario_OnNewHour_Scenario;
             Cadenceur.Init_Scenario();
             m_Numero_Mois_Legal = Cadenceur.IMOIS.Valeur;
+            m_Numero_Semaine_Mois = 1;
             while (!Cadenceur.EOF)
             {
                 Cadenceur.Get_Heure_Suivante_Scenario();

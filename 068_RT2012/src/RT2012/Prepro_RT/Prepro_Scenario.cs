@@ -564,9 +564,10 @@ namespace RT2012.Prepro_RT
             // end. This keeps a later scenario from receiving these hourly events.
             Cadenceur.OnNewHour_Scenario += Prepro_Scenario_OnNewHour_Scenario;
             Cadenceur.Init_Scenario();
-            // The month counter starts from the clock's initial month. The week counter starts at
-            // its field initialiser value.
+            // The month counter starts from the clock's initial month and the week counter from
+            // the first week, on every run.
             m_Numero_Mois_Legal = (Extensions.RT_Mois)Cadenceur.IMOIS.Valeur;
+            m_Numero_Semaine_Mois = 1;
 
             while (!Cadenceur.EOF)
             {
