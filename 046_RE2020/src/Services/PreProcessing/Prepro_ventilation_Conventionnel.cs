@@ -20,9 +20,8 @@ namespace RE2020.Services.PreProcessing
 
             if (aIs_Traversant)
             {
-                // Hmoy of exactly 15 or exactly 50 falls in no band and ends at the final return
-                // of 0.0.
-                if (Hmoy < 15.0)
+                // Bands: up to 15, above 15 up to 50, and above 50.
+                if (Hmoy <= 15.0)
                 {
                     switch (aEcrantage)
                     {
@@ -31,7 +30,7 @@ namespace RE2020.Services.PreProcessing
                         case E_Ecrantage.Ecrante: return lFacade_Enc_Ecrante[(int)afacade];
                     }
                 }
-                if (Hmoy > 15 && Hmoy < 50)
+                if (Hmoy > 15 && Hmoy <= 50)
                 {
                     switch (aEcrantage)
                     {
