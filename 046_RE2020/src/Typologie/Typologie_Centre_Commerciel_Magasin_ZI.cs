@@ -223,9 +223,9 @@ namespace RE2020.Typologie
         {
             if (aE_Categorie_Ce == E_Categorie_CE.CE1)
             {
-                // For CE1 the result is zero or negative. Example: 373 gives (373 − 1000) / 6270 =
-                // −0.1. Any value above 1000 gives 0.
-                if (aSREF_Zone <= 1000) { return (aSREF_Zone - 1000) / 6270; }
+                // For CE1 the result is zero or positive. Example: 373 gives (1000 − 373) / 6270 =
+                // 0.1. Any value above 1000 gives 0.
+                if (aSREF_Zone <= 1000) { return (1000 - aSREF_Zone) / 6270; }
                 else {  return 0.0; }
             }
             else

@@ -395,7 +395,7 @@ namespace RE2020.Services.Typologie
             if (aE_Categorie_Ce == E_Categorie_CE.Categorie_1)
             {
                 if (aSREF_Zone <= SREF_LIMITE_CAT1)
-                    return (aSREF_Zone - 1000) / 6270;
+                    return (1000 - aSREF_Zone) / 6270;
                 else
                     return 0.0;
             }

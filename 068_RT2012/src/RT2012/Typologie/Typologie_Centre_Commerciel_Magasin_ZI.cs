@@ -265,14 +265,14 @@ namespace RT2012.Typologie
         {
             if (aE_Categorie_Ce1_Ce2 == E_Categorie_Ce1_Ce2.CE1)
             {
-                // For CE1 this term is zero or negative. At 500 it is (500 − 1000) / 6270 ≈ −0.08,
-                // so smaller CE1 areas lower the limit.
+                // For CE1 this term is zero or positive. At 500 it is (1000 − 500) / 6270 ≈ 0.08,
+                // so smaller CE1 areas raise the limit.
                 if (aShonRt_Zone <= 1000)
-                    return (aShonRt_Zone - 1000) / 6270;
+                    return (1000 - aShonRt_Zone) / 6270;
             }
             else
             {
-                // For CE2 small areas raise the limit instead; at 260 it is (500 − 260) / 2400 =
+                // For CE2 small areas raise the limit too; at 260 it is (500 − 260) / 2400 =
                 // 0.1.
                 if (aShonRt_Zone <= 500)
                     return (500 - aShonRt_Zone) / 2400;
