@@ -60,7 +60,7 @@ namespace RE2020
 
 
         [System.Xml.Serialization.XmlIgnore]
-        public E_Id_Saisonnier_ECS Id_Saisonnier_ECS { get => E_Id_Saisonnier_ECS.Annuel; private set => Id_Saisonnier_ECS = value; }
+        public E_Id_Saisonnier_ECS Id_Saisonnier_ECS { get => E_Id_Saisonnier_ECS.Annuel; private set { } }
 
         [System.Xml.Serialization.XmlIgnore]
         [RentaRo_Property(Title = "Type de fluide amont")]
