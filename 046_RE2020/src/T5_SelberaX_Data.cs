@@ -65,14 +65,14 @@ namespace RE2020
         /// </summary>
         [RentaRo_Property(Title = "Nombre de générateurs identiques", Min = "1", Max = "+infini")]
         [XmlIgnore]
-        public int Rdim { get => 1; set => Rdim = value; }
+        public int Rdim { get => 1; set { } }
 
         /// <summary>
         /// The getter always returns 90 °C, and the value is not saved.
         /// </summary>
         [RentaRo_Property(Title = "Température maximale du générateur en chauffage", Min = "0", Max = "+infini")]
         [XmlIgnore]
-        public double Theta_max_av_IGen { get => 90; set => Theta_max_av_IGen = value; }
+        public double Theta_max_av_IGen { get => 90; set { } }
 
         [RentaRo_Property(Title = "Fonctions assurées par le système (0:ECS; 1:Chauffage et ECS)", Min = "0", Max = "1")]
         public E_Fonct_Systeme Fonct_Systeme { get; set; }
@@ -139,7 +139,7 @@ namespace RE2020
         int IRT_Data_Generateur.Id_Parent_Production_Stockage { get; set; }
 
         [XmlIgnore]
-        public E_Id_Saisonnier_ECS Id_Saisonnier_ECS { get => E_Id_Saisonnier_ECS.Annuel; private set => Id_Saisonnier_ECS = value; }
+        public E_Id_Saisonnier_ECS Id_Saisonnier_ECS { get => E_Id_Saisonnier_ECS.Annuel; private set { } }
 
         #endregion
     }
