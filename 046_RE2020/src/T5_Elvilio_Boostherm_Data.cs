@@ -73,7 +73,7 @@ namespace RE2020
         public int Idpriorite_Ecs { get; set; }
 
         [XmlIgnore]
-        public E_Id_Saisonnier_ECS Id_Saisonnier_ECS { get { return E_Id_Saisonnier_ECS.Annuel; } private set { Id_Saisonnier_ECS = value; } }
+        public E_Id_Saisonnier_ECS Id_Saisonnier_ECS { get { return E_Id_Saisonnier_ECS.Annuel; } private set { } }
 
         [RentaRo_Property(Title = "Nombre de générateurs identiques", Unit = "-", Min = "1", Max = "+infini")]
         public int Rdim { get; set; }

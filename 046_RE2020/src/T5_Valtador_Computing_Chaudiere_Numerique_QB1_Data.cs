@@ -81,7 +81,7 @@ namespace RE2020
 
 
         [System.Xml.Serialization.XmlIgnore]
-        public E_Id_Saisonnier_ECS Id_Saisonnier_ECS { get => E_Id_Saisonnier_ECS.Annuel; private set => Id_Saisonnier_ECS = value; }
+        public E_Id_Saisonnier_ECS Id_Saisonnier_ECS { get => E_Id_Saisonnier_ECS.Annuel; private set { } }
         #endregion
     }
 }
