@@ -46,7 +46,7 @@ namespace RE2020.Typologie
             List<COMETH_Point> PointsOut = new List<COMETH_Point>();
 
             double Eiref = this.getEiref(aRT_Eclairage);
-            double I = 2.0 * Eiref;
+            double I = 2.0 * Eiref + 0.1;
             if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.g0)
             {
                 PointsOut = new List<COMETH_Point>(2);

@@ -34,7 +34,7 @@ namespace RE2020.Services.Typologie
             List<COMETH_Point> out_pointsForC2 = new List<COMETH_Point>();
             // This is a virtual call, so the curve follows the subclass's per-room reference.
             double valEIref = getEiref(aRT_Eclairage);
-            double valJQRE = 2 * valEIref;
+            double valJQRE = 2 * valEIref + 0.1;
 
             if (aRT_Eclairage.Grad_Ecl == E_Grad_Ecl.Pas_gestion_pas_interrupteur_manuel)
             {
