@@ -133,7 +133,7 @@ namespace Test_Ouv_Source_Amont
             Corr_app_em_e = new double[100, 3];
             Vuw_hebdo = new double[100, 3];
             // Weekly volume coefficient per usage number, multiplied by nu_gr_em_e in
-            // Calcul_besoins_ECS. Slot 2 (Residentiel_collectif) is not set here because it is
+            // Calcul_besoins_ECS. Slots 1 and 2 (housing usages) are not set here because they are
             // computed per outlet at run time. Slots with no assignment, such as 25, stay 0 and
             // give a zero weekly volume.
             a_gr_em = new double[100];
@@ -1288,16 +1288,17 @@ namespace Test_Ouv_Source_Amont
 
         /// <summary>
         /// Computes the weekly hot water volume Vuw_hebdo for one outlet of one group. For
-        /// Residentiel_collectif it also writes nu_gr_em_e on the outlet and a_gr_em[2]. For every
+        /// Maison_individuelle and Residentiel_collectif it also writes nu_gr_em_e on the outlet and
+        /// the usage's a_gr_em slot. For every
         /// other usage, nu_gr_em_e is used exactly as stored on the outlet.
         /// </summary>
         internal void Calcul_besoins_ECS(int index_E_ECS, int index_groupe)
         {
 
             double SHAB = 0;
-            // Only collective housing derives the unit count from the area per dwelling. Every
+            // Only housing usages derive the unit count from the area per dwelling. Every
             // other usage takes nu_gr_em_e as given.
-            if (Groupe_Collection[index_groupe].Usage == E_Usage_zone.Residentiel_collectif)
+            if (Groupe_Collection[index_groupe].Usage == E_Usage_zone.Residentiel_collectif || Groupe_Collection[index_groupe].Usage == E_Usage_zone.Maison_individuelle)
             {
                 SHAB = Groupe_Collection[index_groupe].SHAB;
 
@@ -1307,21 +1308,24 @@ namespace Test_Ouv_Source_Amont
                 A_em_e[index_groupe, index_E_ECS] = Groupe_Collection[index_groupe].Emetteur_ECS_Collection[index_E_ECS].Rat_em_e * SHAB;
                 A_em_e[index_groupe, index_E_ECS] = A_em_e[index_groupe, index_E_ECS] / Groupe_Collection[index_groupe].Emetteur_ECS_Collection[index_E_ECS].nb_lgt_gr_em_e;
                 double Ks;
+                // A house uses the breakpoints 30 and 70 and 0.025 per m², collective housing 10
+                // and 50 and 0.035 per m².
+                bool maison = Groupe_Collection[index_groupe].Usage == E_Usage_zone.Maison_individuelle;
 
                 // Ks is piecewise linear in the area per dwelling and continuous at both joins. At
                 // 10 it gives 1.75 − 0.01875 × 40 = 1.0, and at 50 it gives 0.035 × 50 = 1.75. For
-                // example, an area of 30 gives 1.75 − 0.01875 × 20 = 1.375.
-                if (A_em_e[index_groupe, index_E_ECS] <= 10)
+                // example, an area of 30 gives 1.75 − 0.01875 × 20 = 1.375 (collective housing).
+                if (A_em_e[index_groupe, index_E_ECS] <= (maison ? 30 : 10))
                 {
                     Ks = 1;
                 }//"ones(u,1)"
-                else if (A_em_e[index_groupe, index_E_ECS] >= 50)
+                else if (A_em_e[index_groupe, index_E_ECS] >= (maison ? 70 : 50))
                 {
-                    Ks = 0.035 * A_em_e[index_groupe, index_E_ECS];//"0.035*A_em_e"
+                    Ks = (maison ? 0.025 : 0.035) * A_em_e[index_groupe, index_E_ECS];//"0.035*A_em_e"
                 }
                 else
                 {
-                    Ks = 1.75 - 0.01875 * (50 - A_em_e[index_groupe, index_E_ECS]);
+                    Ks = 1.75 - 0.01875 * ((maison ? 70 : 50) - A_em_e[index_groupe, index_E_ECS]);
                 }
 
                 // Above 1.75, only 30% of the excess counts. For example, an area of 80 gives Ks =
@@ -1335,9 +1339,9 @@ namespace Test_Ouv_Source_Amont
                     Groupe_Collection[index_groupe].Emetteur_ECS_Collection[index_E_ECS].nu_gr_em_e = (1.75 + 0.3 * (Ks - 1.75)) * Groupe_Collection[index_groupe].Emetteur_ECS_Collection[index_E_ECS].nb_lgt_gr_em_e;
                 }
                 // This is capped at 500. For example, SHAB 1000 and nu 100 give 40 × 1000 / 100 =
-                // 400. a_gr_em[2] is one shared slot, so it holds the value from the outlet most
+                // 400. The usage's a_gr_em slot is shared, so it holds the value from the outlet most
                 // recently computed, and the next line reads it at once.
-                a_gr_em[2] = Math.Min(500.0, 40 * SHAB / Groupe_Collection[index_groupe].Emetteur_ECS_Collection[index_E_ECS].nu_gr_em_e);
+                a_gr_em[(int)Groupe_Collection[index_groupe].Usage] = Math.Min(500.0, 40 * SHAB / Groupe_Collection[index_groupe].Emetteur_ECS_Collection[index_E_ECS].nu_gr_em_e);
             }
             else
             {

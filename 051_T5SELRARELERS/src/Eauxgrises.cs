@@ -200,7 +200,7 @@ namespace T5_SELRAREL_ERS
             Vuw_hebdo = new double[100, 3];
             a_gr_em = new double[100];
 
-            // Weekly ratio per usage, indexed by the enum value. Slot 2 is recomputed per emitter
+            // Weekly ratio per usage, indexed by the enum value. Slots 1 and 2 are recomputed per emitter
             // in Calcul_besoins_ECS, and slots never set stay 0.
             a_gr_em[29] = 0.24;
             a_gr_em[16] = 189;
@@ -517,10 +517,10 @@ namespace T5_SELRAREL_ERS
         internal void Calcul_besoins_ECS(int i, int l)
         {
             double S = 0;
-            // Only collective housing derives nu_gr_em_e here, from the living area per dwelling.
+            // Only housing usages derive nu_gr_em_e here, from the living area per dwelling.
             // Every other usage uses the nu_gr_em_e already held by the emitter, with SURT as the
             // area.
-            if (Groupe_Collection[l].Usage == E_Usage_zone.Residentiel_collectif)
+            if (Groupe_Collection[l].Usage == E_Usage_zone.Residentiel_collectif || Groupe_Collection[l].Usage == E_Usage_zone.Maison_individuelle)
             {
                 S = Groupe_Collection[l].SHAB;
                 A_em_e[l, i] = Groupe_Collection[l].Emetteur_ECS_Collection[i].Rat_em_e * S;
@@ -528,12 +528,15 @@ namespace T5_SELRAREL_ERS
                 // or NaN rather than an exception.
                 A_em_e[l, i] = A_em_e[l, i] / Groupe_Collection[l].Emetteur_ECS_Collection[i].nb_lgt_gr_em_e;
                 double b_em_e;
+                // A house uses the breakpoints 30 and 70 and 0.025 per m², collective housing 10
+                // and 50 and 0.035 per m².
+                bool maison = Groupe_Collection[l].Usage == E_Usage_zone.Maison_individuelle;
                 // The piecewise curve is continuous: b = 1 at A = 10, and b = 1.75 at A = 50 on
                 // both branches (0.035 × 50). For example, A = 30 gives 1.75 − 0.01875 × 20 =
-                // 1.375.
-                if (A_em_e[l, i] <= 10) { b_em_e = 1; }
-                else if (A_em_e[l, i] >= 50) { b_em_e = 0.035 * A_em_e[l, i]; }
-                else { b_em_e = 1.75 - 0.01875 * (50 - A_em_e[l, i]); }
+                // 1.375 (collective housing).
+                if (A_em_e[l, i] <= (maison ? 30 : 10)) { b_em_e = 1; }
+                else if (A_em_e[l, i] >= (maison ? 70 : 50)) { b_em_e = (maison ? 0.025 : 0.035) * A_em_e[l, i]; }
+                else { b_em_e = 1.75 - 0.01875 * ((maison ? 70 : 50) - A_em_e[l, i]); }
                 // Above 1.75, only 30 % of the excess counts. For example, A = 70 gives b = 2.45,
                 // and the factor becomes 1.75 + 0.3 × 0.7 = 1.96 per dwelling.
                 if (b_em_e < 1.75)
@@ -544,10 +547,10 @@ namespace T5_SELRAREL_ERS
                 {
                     Groupe_Collection[l].Emetteur_ECS_Collection[i].nu_gr_em_e = (1.75 + 0.3 * (b_em_e - 1.75)) * Groupe_Collection[l].Emetteur_ECS_Collection[i].nb_lgt_gr_em_e;
                 }
-                // Overwrites the shared ratio for usage 2 on each call, capped at 500. For
+                // Overwrites the shared ratio for the usage on each call, capped at 500. For
                 // example, S = 1000 and nu = 100 give min(500, 400) = 400. With several emitters,
                 // the value written by the current one is what line 501 uses.
-                a_gr_em[2] = Math.Min(500, 40 * S / Groupe_Collection[l].Emetteur_ECS_Collection[i].nu_gr_em_e);
+                a_gr_em[(int)Groupe_Collection[l].Usage] = Math.Min(500, 40 * S / Groupe_Collection[l].Emetteur_ECS_Collection[i].nu_gr_em_e);
             }
             else
             {
