@@ -375,9 +375,10 @@ namespace Test_Ouv_Source_Amont
 			{
 				// The exchanger receives the old settler water first (up to V_dec litres at
 				// theta_dec_old) and then any overflow already at the new theta_dec. The remaining
-				// V_ech - Vers litres keep theta_ech. This line must run after theta_dec_old has
+				// V_ech - Vers litres keep theta_ech; when Vers exceeds V_ech only the last V_ech
+				// litres received stay. This line must run after theta_dec_old has
 				// been saved and theta_dec has been updated.
-				this.theta_ech = ((this.theta_ech * (this._Data.V_ech - this.Vers)) + (this.theta_dec * Math.Max(0, this.Vers - this._Data.V_dec)) + (this.theta_dec_old * Math.Min(this.Vers, this._Data.V_dec))) / this._Data.V_ech;
+				this.theta_ech = ((this.theta_ech * Math.Max(0, this._Data.V_ech - this.Vers)) + (this.theta_dec * Math.Max(0, this.Vers - this._Data.V_dec)) + (this.theta_dec_old * (Math.Min(this.Vers, this._Data.V_dec) - Math.Max(0, this.Vers - this._Data.V_ech)))) / this._Data.V_ech;
 				// Both the loss to the room and the power drawn by the generator cool the
 				// exchanger zone. With cp in Wh/(l·°C) and W over one hour, this gives a drop in
 				// °C.
