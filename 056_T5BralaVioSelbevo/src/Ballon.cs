@@ -766,13 +766,13 @@ namespace T5_BralaVio_Selbevo
 
 
                 this.T_ballon_i_it = Calcul_melange_zone(this.T_ballon_i_it);
-                // Tb_ini now points to the same array as T_ballon_i_it, so the next sub-step
+                // Tb_ini now holds a copy of T_ballon_i_it, so the next sub-step
                 // starts from the mixed result.
-                Tb_ini = this.T_ballon_i_it;
+                Tb_ini = (double[])this.T_ballon_i_it.Clone();
                 if (this.Solaire_direct == ESolaire_direct.solaire_direct_possible)
                 {
                     this.T_bal_sol_i_it = Calcul_melange_zone_sol(this.T_bal_sol_i_it);
-                    Tb_sol_ini = this.T_bal_sol_i_it;
+                    Tb_sol_ini = (double[])this.T_bal_sol_i_it.Clone();
                 }
 
                 j++;
