@@ -224,8 +224,7 @@ namespace T5_BralaVio_Selbevo
 
       /// <summary>
       /// Computes the mean collector temperature for direct solar use, then decides whether the
-      /// pump runs. teta_m_i must already come from Calcul_boucle_solaire2, because line 241 reads
-      /// it.
+      /// pump runs, using the collector temperature solved here.
       /// </summary>
       public void Calcul_boucle_solaire1(double Isr_star, double T_out_HX)
       {
@@ -263,7 +262,7 @@ namespace T5_BralaVio_Selbevo
         // Heat passed through the exchanger to T_out_HX. It is negative when the collector is
         // colder than that temperature.
         Qsol_int1 = UA_hx1 * (teta_m_i1 - T_out_HX);
-        Delta_theta_m_i1 = (2 * Qsol_int1 + Ue * (teta_m_i - Text) + Ui * (teta_m_i1 - Tamb_sol) - part_recup_pompe * Pp_sol_direct_nom) / (2 * deb_nom * rho_cp_glycol);
+        Delta_theta_m_i1 = (2 * Qsol_int1 + Ue * (teta_m_i1 - Text) + Ui * (teta_m_i1 - Tamb_sol) - part_recup_pompe * Pp_sol_direct_nom) / (2 * deb_nom * rho_cp_glycol);
 
         //si l'écart de température est trop faible, le circulateur reste arrêté
         if (Delta_theta_m_i1 < Delta_theta_min)
@@ -316,8 +315,8 @@ namespace T5_BralaVio_Selbevo
         T_retour_boucle = T_sortie_capteur * coeff_pertes + terme_pertes;
 
         teta_m_i = T_retour_boucle;
-        // The pump power is always the nominal value here, whatever on_off is.
-        W_aux_boucle_solaire = Pp_solaire_nom;
+        // The pump draws its nominal power only while on_off is 1.
+        W_aux_boucle_solaire = on_off * Pp_solaire_nom;
         phi_vc_BS = Math.Max(Ui * (teta_m_i - Tamb_sol), 0);
       }
 
