@@ -41,8 +41,8 @@ namespace T5_BralaVio_Selbevo
             appoint_combustion_parallele
         }
         /// <summary>
-        /// No member maps to 0, so a freshly built instance holds a Type_PAC value with no XmlEnum
-        /// text until a model is assigned.
+        /// No member maps to 0, so the constructor gives Type_PAC the lowest declared model until
+        /// another one is assigned.
         /// </summary>
         public enum EType_PAC
         {
@@ -209,6 +209,8 @@ namespace T5_BralaVio_Selbevo
             Idpriorite_Ch = 99;
             // Matches the lower bound declared on theta_b_max.
             Theta_max_av_IGen = 70.0;
+            // Matches the lower bound declared on Type_PAC; a saved value replaces it on load.
+            Type_PAC = EType_PAC.PAC_10kw;
         }
 
         ~T5_BralaVio_Selbevo_Data()
