@@ -983,7 +983,7 @@ namespace T5_BralaVio_Selbevo
 
 		        this.Waux_Pro = this.Waux_Pro_ecs;
 		
-		        this.Q_Cef_Ecs[this.Id_En_Gen] = this.Q_cons_gen_ecs;
+		        this.Q_Cef_Ecs[this.Id_En_Gen] = this.Q_cons_gen_ecs * this._Data.Rdim;
 		        
 		        if (this.Id_En_Gen == RT_Types_Energies.Electricite)
 		        {

@@ -1361,7 +1361,7 @@ namespace T5_BralaVio_LiMithra
             this.Waux_Pro = this.Waux_Pro_ecs;
 
             // calcul des consommations réelles (à convertir ensuite en CEF)
-            this.Q_Cef_Ecs[this.Id_En_Gen] = this.Q_cons_gen_ecs;
+            this.Q_Cef_Ecs[this.Id_En_Gen] = this.Q_cons_gen_ecs * _Data.Rdim;
 
             // Electric backup: the electricity entry holds everything, consumption and
             // auxiliaries. In the other case it holds only the heat pump part-load input × Rdim
