@@ -21,9 +21,9 @@ namespace DalsaTia.Helpers.Core
 
             for (int i = 0; i < lst.Count; i++)
             {
-                // IndexOf finds the first match, so equal duplicates can be moved in place of each
-                // other, which still yields a sorted order.
-                observable.Move(observable.IndexOf(lst[i]), i);
+                // The search starts at i so that an equal item already placed in the sorted prefix
+                // is not picked again.
+                observable.Move(observable.Skip(i).ToList().IndexOf(lst[i]) + i, i);
             }
         }
 
