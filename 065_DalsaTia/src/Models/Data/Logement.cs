@@ -33,9 +33,9 @@ namespace DalsaTia.Models.Data
                 // TypeAquacosys is raised when TypeLogement changes so bindings reload the allowed
                 // list, though this class never recomputes it.
                 OnPropertyChanged(nameof(TypeAquacosys));
-                // FullCode also includes TypeLogement but is not raised here, so its bindings stay
-                // stale until a count changes.
+                // FullCode also includes TypeLogement, so it is raised here as well.
                 OnPropertyChanged(nameof(Code));
+                OnPropertyChanged(nameof(FullCode));
             }
         }
 
