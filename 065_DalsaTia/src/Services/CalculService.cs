@@ -592,9 +592,9 @@ public class CalculService
         double qmaxi = 0.0;
         string nomBouche = logement.Code;
 
-        // Always uses extraction outlets with a 1.0 addition, whatever the study's flux. The
-        // return value is dereferenced without a null check.
-        _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 0, etude.Domaine, false).calcule(
+        // Always uses extraction outlets with a 1.0 addition, whatever the study's flux. A room
+        // without a matching outlet adds nothing.
+        _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 0, etude.Domaine, false)?.calcule(
             1.0, ref qmaxi, ref qmini, ref puissanceMotor);
 
         int num = (int)qmaxi;
@@ -609,7 +609,8 @@ public class CalculService
                     virtualSlot = true;
                 }
 
-                _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 4, etude.Domaine, virtualSlot).calcule(
+                qmaxi = 0.0;
+                _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 4, etude.Domaine, virtualSlot)?.calcule(
                     1.0, ref qmaxi, ref qmini, ref puissanceMotor);
 
                 num += (int)qmaxi;
@@ -626,7 +627,8 @@ public class CalculService
                     virtualSlot2 = true;
                 }
 
-                _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 1, etude.Domaine, virtualSlot2).calcule(
+                qmaxi = 0.0;
+                _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 1, etude.Domaine, virtualSlot2)?.calcule(
                     1.0, ref qmaxi, ref qmini, ref puissanceMotor);
 
                 num += (int)qmaxi;
@@ -643,7 +645,8 @@ public class CalculService
                     virtualSlot3 = true;
                 }
 
-                _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 2, etude.Domaine, virtualSlot3).calcule(
+                qmaxi = 0.0;
+                _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 2, etude.Domaine, virtualSlot3)?.calcule(
                     1.0, ref qmaxi, ref qmini, ref puissanceMotor);
 
                 num += (int)qmaxi;
@@ -652,7 +655,8 @@ public class CalculService
 
         if (logement.NbSalleEau > 0) 
         {
-            _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 3, etude.Domaine, false).calcule(
+            qmaxi = 0.0;
+            _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 3, etude.Domaine, false)?.calcule(
                 1.0, ref qmaxi, ref qmini, ref puissanceMotor);
 
             // Shower rooms take one lookup, multiplied by their count, and the flow is truncated
