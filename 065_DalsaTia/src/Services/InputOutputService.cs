@@ -81,6 +81,10 @@ public class InputOutputService
                             qMaxIns = Convert.ToInt32(value[5]);
                             qMinIns = qMaxIns;
                             pressionInsufflation = Convert.ToInt32(value[6]);
+                            if (typeFlux.Length > 1 && typeFlux[1] == '2')
+                            {
+                                type = Models.Data.TypeFlux.Insufflation;
+                            }
 
                             // The length check comes after value[6] is read, so a 7 to 9 field
                             // header passes those reads and then returns null.
