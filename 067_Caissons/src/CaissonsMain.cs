@@ -1138,7 +1138,11 @@ namespace Caissons
                         // noise tables and codes are read. It is never added to declinaisons.
                         bool valide = System.Convert.ToBoolean(table["valide"]);
                         if (!valide)
+                        {
+                            if (ft == fanTypeDeclinaison)
+                                ft = null;
                             continue;
+                        }
                     }
 
                     if(fanTypeDeclinaison.listeVariateurs!=null)
