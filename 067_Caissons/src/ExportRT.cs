@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using System.IO;
 using RekPlus;
 
@@ -145,17 +146,17 @@ namespace Caissons
                 // tags become -1.
                 if (bTertiaire)
                 {
-                    puissanceBaseXK = puissanceBaseX.ToString();
+                    puissanceBaseXK = puissanceBaseX.ToString(CultureInfo.InvariantCulture);
                     puissanceBaseX = -1;
                     puissancePointeX = -1;
 
-                    QvPVK = debitBaseX.ToString();
-                    QvSouK = debitBaseI.ToString();
+                    QvPVK = debitBaseX.ToString(CultureInfo.InvariantCulture);
+                    QvSouK = debitBaseI.ToString(CultureInfo.InvariantCulture);
                     debitBaseX = -1;
                     debitPointeX = -1;
                 }
 
-                sortie = string.Format(sortie, typeCalcul, typeSystemeHygro, 0, -1, -1, -1, -1, -1, -1, -1,
+                sortie = string.Format(CultureInfo.InvariantCulture, sortie, typeCalcul, typeSystemeHygro, 0, -1, -1, -1, -1, -1, -1, -1,
                         puissanceBaseX, puissancePointeX,
                         optimise, B12, B10,
                         debitBaseX, debitPointeX, -1, -1, nomCaisson, nomCaissonExt,
@@ -181,10 +182,10 @@ namespace Caissons
                 rendementX = calculRendementDF((int)temperatureExterieure, nomGamme, debitBaseX, debitBaseI, nbSanitaires, ref certificatEchangeur);
                 if (bTertiaire)
                 {
-                    puissanceBaseXK = puissanceBaseX.ToString();
-                    puissancePointeXK = puissanceBaseI.ToString();
-                    QvPVK = debitBaseX.ToString();
-                    QvSouK = debitBaseI.ToString();
+                    puissanceBaseXK = puissanceBaseX.ToString(CultureInfo.InvariantCulture);
+                    puissancePointeXK = puissanceBaseI.ToString(CultureInfo.InvariantCulture);
+                    QvPVK = debitBaseX.ToString(CultureInfo.InvariantCulture);
+                    QvSouK = debitBaseI.ToString(CultureInfo.InvariantCulture);
                     debitBaseX = -1;
                     debitPointeX = -1;
                     debitBaseI = -1;
@@ -218,7 +219,7 @@ namespace Caissons
                 }
 
                 // Bypass temperature limits are fixed: 20/19 in winter, 12/24 in summer.
-                sortie = string.Format(sortie, typeCalcul, typeSystemeHygro, 1, rendementX, 20, 19, 12, 24,
+                sortie = string.Format(CultureInfo.InvariantCulture, sortie, typeCalcul, typeSystemeHygro, 1, rendementX, 20, 19, 12, 24,
                                     puissanceBaseI, puissancePointeI,
                                     puissanceBaseX, puissancePointeX,
                                     optimise, B12, B10,
