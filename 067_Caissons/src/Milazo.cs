@@ -163,12 +163,12 @@ namespace Caissons
                 milazo.faceAirVelocity_exhaustIn = 0;
                 milazo.faceAirVelocity_exhaustIn = 0;
 
-                wArr = extract(resultGete, "DP1w");  // 'Pressure Drop Moy Interieur
-                sArr = extract(resultGete, "DP1s");  // 'Pressure Drop Moy Interieur
+                wArr = extract(resultGete, "DP2w");  // 'Pressure Drop Moy Interieur
+                sArr = extract(resultGete, "DP2s");  // 'Pressure Drop Moy Interieur
                 milazo.pressureDrop_supplyOut = wArr;
                 RecupEte.pressureDrop_supplyOut = sArr;
 
-                // DP1 is read again here, so supply and exhaust pressure drops get the same value.
+                // DP1 is the exhaust side, DP2 above the supply side.
                 wArr = extract(resultGete, "DP1w");  // 'Pressure Drop Moy Interieur
                 sArr = extract(resultGete, "DP1s");  // 'Pressure Drop Moy Interieur
                 milazo.pressureDrop_exhaustOut = wArr;
@@ -246,7 +246,7 @@ namespace Caissons
             double v = 0;
             try
             {
-                v = Convert.ToDouble(text);
+                v = Convert.ToDouble(text, CultureInfo.InvariantCulture);
             }
             catch (Exception)
             {
@@ -261,6 +261,10 @@ namespace Caissons
         /// </summary>
         public static bool bStarted = false;
         public static MilazoDLL milazoDLL = new MilazoDLL();
+
+        static Milazo()
+        {
+        }
     }
 
 
