@@ -21,7 +21,8 @@ namespace COMETH
         ~COMETH_Status()
         {
             m_Duree_Simul = 0;
-            m_Status = null;
+            if (ReferenceEquals(m_Status, this))
+                m_Status = null;
         }
 
         internal static COMETH_Status Status 
