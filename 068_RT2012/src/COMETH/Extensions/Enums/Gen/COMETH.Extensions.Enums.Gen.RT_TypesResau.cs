@@ -44,11 +44,11 @@ namespace COMETH.Extensions.Enums.Gen
         TypeCogBiomasse = 7,
 
         /// <summary>
-        /// The display label duplicates the one for TypeCogBiomasse, so the two entries cannot be
+        /// The display label differs from the one for TypeCogBiomasse, so the two entries can be
         /// told apart by label.
         /// </summary>
         [XmlEnum("8")]
-        [RentaRo_Enum("Type Cogénération Biomasse")]
+        [RentaRo_Enum("Type Cogénération Biogaz")]
         TypeCogeBioGaz = 8,
     }
 
