@@ -221,7 +221,7 @@ namespace COMETH.Moteur.Bat {
     private void Calcul_Debit_autre_jour()
     {
       double H = Cadenceur.Heure_Legal.Valeur;
-      if (H < 6 & H >= 22) m_Qv_air = 0;
+      if (H <= 6 | H > 22) m_Qv_air = 0;
       else Calcul_Debit_autre();
     }
     private void Calcul_Debit_autre()
