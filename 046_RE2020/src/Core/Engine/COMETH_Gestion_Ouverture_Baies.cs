@@ -229,8 +229,8 @@ namespace RE2020.Core.Engine
                 m_Theta_ouv_2[i, j] = Math.Min(
                     m_Theta_op_base[i, j] + m_Delta_Theta_op_1[i, j] + m_Delta_Theta_op_2[i, j],
                             m_Theta_iifr) + dconf;
-                m_Theta_fer_1[i, j] = Math.Min(m_Theta_op_base[i, j] + m_Delta_Theta_op_2[i, j], m_Theta_ouv_2[i, j]) + dconf;
-                m_Theta_fer_2[i, j] = Math.Min(m_Theta_op_base[i, j], m_Theta_ouv_1[i, j]) + dconf;
+                m_Theta_fer_1[i, j] = Math.Min(m_Theta_op_base[i, j] + m_Delta_Theta_op_2[i, j] + dconf, m_Theta_ouv_2[i, j]);
+                m_Theta_fer_2[i, j] = Math.Min(m_Theta_op_base[i, j] + dconf, m_Theta_ouv_1[i, j]);
             }
                         
             i = 1;

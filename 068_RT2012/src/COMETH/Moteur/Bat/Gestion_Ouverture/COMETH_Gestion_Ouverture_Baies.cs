@@ -211,10 +211,10 @@ namespace COMETH.Moteur.Bat.Gestion_Ouverture
             {//Occupées
                 m_Theta_ouv_1[pt, i] = Math.Min(m_Theta_op_base[pt, i] + m_Delta_Theta_op_1[pt, i], m_Theta_iifr - m_Delta_Theta_op_2[pt, i])+lDelta;
                 m_Theta_ouv_2[pt, i] = Math.Min(m_Theta_op_base[pt, i] + m_Delta_Theta_op_1[pt, i] + m_Delta_Theta_op_2[pt, i], m_Theta_iifr)+lDelta;
-                // Because ouv_2 and ouv_1 already include lDelta, the delta is added a second time
-                // whenever the Min picks them.
-                m_Theta_fer_1[pt, i] = Math.Min(m_Theta_op_base[pt, i] + m_Delta_Theta_op_2[pt, i], m_Theta_ouv_2[pt, i])+lDelta;
-                m_Theta_fer_2[pt, i] = Math.Min(m_Theta_op_base[pt, i], m_Theta_ouv_1[pt, i])+lDelta;
+                // Because ouv_2 and ouv_1 already include lDelta, the delta is added only to the
+                // base term so it is counted once whichever term the Min picks.
+                m_Theta_fer_1[pt, i] = Math.Min(m_Theta_op_base[pt, i] + m_Delta_Theta_op_2[pt, i] + lDelta, m_Theta_ouv_2[pt, i]);
+                m_Theta_fer_2[pt, i] = Math.Min(m_Theta_op_base[pt, i] + lDelta, m_Theta_ouv_1[pt, i]);
             }
             pt = 1;
             for (int i = 0; i < 3; i++)
