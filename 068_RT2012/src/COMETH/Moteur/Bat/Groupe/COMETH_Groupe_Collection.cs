@@ -23,11 +23,11 @@ namespace COMETH.Moteur.Bat.Groupe
         private double m_AT_Perm = 0.0;
 
         /// <summary>
-        /// Adds onto m_AT without resetting it, so a second call returns the sum counted twice; the
-        /// result is only right on the first call per instance.
+        /// Resets m_AT and sums it over the groups, so every call returns the same total.
         /// </summary>
         public double Calcul_Surface_Parois_Dep_Groupes()
         {
+            m_AT = 0.0;
             foreach (COMETH_Groupe lGroupe in this)
             {
                 m_AT += lGroupe.O_AT_gr;
@@ -36,10 +36,11 @@ namespace COMETH.Moteur.Bat.Groupe
         }
 
         /// <summary>
-        /// Accumulates into m_AT_Perm with no reset, so repeated calls keep growing the total.
+        /// Resets m_AT_Perm and accumulates into it, so repeated calls return the same total.
         /// </summary>
         public double Calcul_Surface_Parois_Dep_Plancher_Bas_Groupes()
         {
+            m_AT_Perm = 0.0;
             foreach (COMETH_Groupe lGroupe in this)
             {
                 m_AT_Perm += lGroupe.O_AT_Perm_gr;
@@ -48,7 +49,7 @@ namespace COMETH.Moteur.Bat.Groupe
         }
 
         /// <summary>
-        /// Uses a local total, so unlike the two methods above it can be called any number of
+        /// Uses a local total, so it can be called any number of
         /// times.
         /// </summary>
         public double Calcul_Surface_Utile_Groupes()
