@@ -434,9 +434,9 @@ namespace COMETH.Moteur.Bat.MCP
             double l_Partie2 = 0;
 
 
-            // Implicit energy balance over one step: H(θs − θ) + C(θprev − θ)/dt = φ, solved for
+            // Implicit energy balance over one step: H(θs − θ) + C(θprev − θ)/dt + φ = 0, solved for
             // θ. Here C = ρ·e·A·Cp uses the capacity at the previous temperature.
-            l_Partie1 = (m_H_gmcp * m_theta_s_prev + (m_Rho_mcp * m_E_mcp * m_A_mcp * m_Cp_mce_prev * m_theta_mcp_prev) / m_dt - m_phi_mcp);
+            l_Partie1 = (m_H_gmcp * m_theta_s_prev + (m_Rho_mcp * m_E_mcp * m_A_mcp * m_Cp_mce_prev * m_theta_mcp_prev) / m_dt + m_phi_mcp);
             
             l_Partie2 = (m_H_gmcp + (m_Rho_mcp * m_E_mcp * m_A_mcp * m_Cp_mce_prev) / m_dt);
             
