@@ -73,6 +73,7 @@ namespace COMETH.Moteur.Cadenceur
             //On instancie le cadenceur en cours
             m_Cadenceur = this;
             Load_Data_Cadenceur(aHeureDebut, aHeureFin);
+            m_Mode_Old_Simu = -1;
 
             //On charge directement la matrice de données du cadenceur.
             if (m_Data_Cadenceur != null)
