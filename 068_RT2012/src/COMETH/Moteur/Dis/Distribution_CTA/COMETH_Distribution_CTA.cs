@@ -51,6 +51,7 @@ namespace COMETH.Moteur.Dis.Distribution_CTA
         {
             // Copy must run first, because the mode choice reads m_Type_2nd.
             Copy(aDist_CTA);
+            m_Data_Sortie_Distribution = aData_Sortie_Distribution;
 
             if (m_Type_2nd == RT_Type_2nd.Reseau_Distribution_Fictif)
                 m_Mode_Calcul = Mode_Calcul_Reseau_Fictif;
