@@ -51,7 +51,7 @@ namespace RE2020.Core.Engine
 
             // Power through the connection is capped at the generator's Pmax times Rdim rather
             // than the full request.
-            aTheta_av_gen = m_Echangeur_Ballon.CalculThetaAval(aQ_req, aTheta_aval, m_Generateur_Pour_Stockage.Pmax * m_Generateur_Pour_Stockage.Data.Rdim);
+            aTheta_av_gen = m_Echangeur_Ballon != null ? m_Echangeur_Ballon.CalculThetaAval(aQ_req, aTheta_aval, m_Generateur_Pour_Stockage.Pmax * m_Generateur_Pour_Stockage.Data.Rdim) : aTheta_aval;
 
             return (m_Generateur_Pour_Stockage as IMoteur_Service_Chauffage).Run_Ch(aQ_req, aTheta_av_gen, aRat_puiDispo);
         }
@@ -61,7 +61,7 @@ namespace RE2020.Core.Engine
         {
             double aTheta_av_gen;
 
-            aTheta_av_gen = m_Echangeur_Ballon.CalculThetaAval(aQ_req, aTheta_aval, m_Generateur_Pour_Stockage.Pmax * m_Generateur_Pour_Stockage.Data.Rdim);
+            aTheta_av_gen = m_Echangeur_Ballon != null ? m_Echangeur_Ballon.CalculThetaAval(aQ_req, aTheta_aval, m_Generateur_Pour_Stockage.Pmax * m_Generateur_Pour_Stockage.Data.Rdim) : aTheta_aval;
 
             return (m_Generateur_Pour_Stockage as IMoteur_Service_ECS).Run_Ecs(aQ_req, aTheta_av_gen, aRat_puiDispo);
 

@@ -38,7 +38,7 @@ namespace COMETH.Moteur.Gen.Generateur
         {
             // The exchanger turns the temperature downstream into the temperature the generator
             // must inject. It is limited by the usable power: nominal power Pmax scaled by Rdim.
-            double lTheta_Inj = m_Echangeur_Ballon.CalculThetaAval(aQ_req, aTheta_aval, m_Generateur_Pour_Stockage.Pmax * m_Generateur_Pour_Stockage.Data.Rdim);
+            double lTheta_Inj = m_Echangeur_Ballon != null ? m_Echangeur_Ballon.CalculThetaAval(aQ_req, aTheta_aval, m_Generateur_Pour_Stockage.Pmax * m_Generateur_Pour_Stockage.Data.Rdim) : aTheta_aval;
             // The generator runs at the injection temperature, not at the tank temperature. The
             // result returned is the generator's own.
             return (m_Generateur_Pour_Stockage as IMoteur_Service_Chauffage).Run_Ch(aQ_req, lTheta_Inj, aRat_puiDispo);
@@ -47,7 +47,7 @@ namespace COMETH.Moteur.Gen.Generateur
         public double Run_Ecs(double aQ_req, double aTheta_aval, double aRat_puiDispo)
         {
             // Same exchanger step as for heating, here feeding the hot-water service.
-            double lTheta_Inj = m_Echangeur_Ballon.CalculThetaAval(aQ_req, aTheta_aval, m_Generateur_Pour_Stockage.Pmax * m_Generateur_Pour_Stockage.Data.Rdim);
+            double lTheta_Inj = m_Echangeur_Ballon != null ? m_Echangeur_Ballon.CalculThetaAval(aQ_req, aTheta_aval, m_Generateur_Pour_Stockage.Pmax * m_Generateur_Pour_Stockage.Data.Rdim) : aTheta_aval;
             return (m_Generateur_Pour_Stockage as IMoteur_Service_ECS).Run_Ecs(aQ_req, lTheta_Inj, aRat_puiDispo);
         }
     }
