@@ -116,9 +116,9 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.ECS {
                 m_Paux = aRat_puiDispo * m_Paux_commun;
                 m_Pcomp_pc = aRat_puiDispo * (m_Pabs_pc - m_Paux);
                 m_Pfou_LR = Math.Min(Qreqact, m_Pfou_pc);//le comfort ne fonctionne que si le gaz est juste assez dimensionné, on ne repond plus plus aux qreqaval (à l'aspi) car la puissance fournie au lr est alors le besoin
-                // LR is the share of full-load output used; a full-load output of zero divides by
-                // zero here.
-                m_LR = m_Pfou_LR / m_Pfou_pc;
+                // LR is the share of full-load output used; a full-load output of zero gives an LR
+                // of 0.
+                m_LR = m_Pfou_pc == 0 ? 0 : m_Pfou_LR / m_Pfou_pc;
                 m_Pcomp_LR = m_LR * m_Pcomp_pc;
                 m_Pcompma_LR = 0;
                 // This reuses the shared auxiliary already scaled above; with IdEcs_Seul 0 and LR
