@@ -162,9 +162,9 @@ namespace COMETH.Moteur.Gen.Generateur.Thermodynamique.Modeles_RT.Froid
 
         protected override void Calcul_Rejet()
         {
-            // Rejected heat is gas input minus useful output at the load ratio, scaled by Rdim,
-            // e.g. (20 − 26) × 1 = −6.
-            m_Phi_Rejet = (m_Pgaz_Cons_LR - m_Pfou_LR) * Data.Rdim;
+            // Rejected heat is gas input plus the cold produced at the load ratio, scaled by Rdim,
+            // e.g. (20 + 26) × 1 = 46.
+            m_Phi_Rejet = (m_Pgaz_Cons_LR + m_Pfou_LR) * Data.Rdim;
         }
 
         /// <summary>
