@@ -219,6 +219,11 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 					#endregion CreateGenerateur_App_ECS_Ajout_Boucle_Solaire
 
 
+					#region Creation de l'assemblage ballon general
+
+					m_Assemblage_Ballon_Collection.Add(lAssemblageBaseBallon as IMoteur_Generateur);
+					#endregion Creation de l'assemblage ballon general
+
 					#endregion AS Ballon
 				}
 				else if (lEnum_Generateur.Current is COMETH_Data_Assemblage_Ballon_Base_et_Appoint)
