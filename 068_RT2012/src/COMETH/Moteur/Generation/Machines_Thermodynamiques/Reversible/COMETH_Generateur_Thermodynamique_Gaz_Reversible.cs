@@ -134,9 +134,8 @@ namespace COMETH.Moteur.Generation.Machines_Thermodynamiques.Reversible
             m_Pmax = m_Poste_Utilise_En_Dernier.Pfou_pc;
             m_Q_cons = Data.Rdim * m_Poste_Utilise_En_Dernier.Pgaz_Cons_LR;
             m_Q_fou = Data.Rdim * m_Poste_Utilise_En_Dernier.Pfou_LR;
-            // Divides by consumption with no zero test, so zero gas consumption gives NaN or
-            // infinity.
-            m_Eta_eff = m_Q_fou / m_Q_cons;
+            // With zero gas consumption the effective efficiency is set to 0.
+            if (m_Q_cons == 0) m_Eta_eff = 0.0; else m_Eta_eff = m_Q_fou / m_Q_cons;
             m_Q_rest = Data.Rdim * (m_Poste_Utilise_En_Dernier.Qreqact - m_Poste_Utilise_En_Dernier.Pfou_LR);
 
             m_Poste_Utilise_En_Dernier.Calcul_Rat_Fonct_ECS();
