@@ -1327,7 +1327,7 @@ namespace RE2020.Core.Engine
                 // Stored for the exchangers, which read it as their ambient temperature.
                 mTheta_amb = aTheta_amb;
                 m_Ballon_Stockage_Collection[(int)aBallon].Calcul_pertes(aTheta_amb);
-                m_phi_perte_vc_sto = Calcul_Pertes_Stockage_Recuperable(aBallon);
+                m_phi_perte_vc_sto += Calcul_Pertes_Stockage_Recuperable(aBallon);
                 m_Pertes_Deja_Calculees[(int)aBallon] = true;
             }
         }

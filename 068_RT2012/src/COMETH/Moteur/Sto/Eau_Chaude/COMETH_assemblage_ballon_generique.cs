@@ -1071,12 +1071,12 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
         public void Calcul_Pertes(E_Ballon aBallon, double aTheta_amb)
         {
             // Runs only once per tank per hour; the flags are cleared in OnNewHour. The
-            // recoverable loss kept is the value from the last tank computed.
+            // recoverable loss is summed over the tanks computed.
             if (!m_Pertes_Deja_Calculees[(int)aBallon])
             {
                 mTheta_amb = aTheta_amb;
                 m_Ballon_Stockage_Collection[(int)aBallon].Calcul_pertes(aTheta_amb);
-                m_phi_perte_vc_sto = Calcul_Pertes_Stockage_Recuperable((E_Ballon)aBallon);
+                m_phi_perte_vc_sto += Calcul_Pertes_Stockage_Recuperable((E_Ballon)aBallon);
 
                 m_Pertes_Deja_Calculees[(int)aBallon] = true;
             }
