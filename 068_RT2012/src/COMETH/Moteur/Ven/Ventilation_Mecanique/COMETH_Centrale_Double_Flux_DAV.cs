@@ -917,12 +917,12 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 			m_Qv_rep_cond = 0.0;
 			foreach (IMoteur_Ventil_Specifique_Repris tmp_Ventil in m_Ventilateur_Extraction.Ventil_Specifique_Repris_Collection)
 			{
-				tmp_Ventil.Qv_rep_cond = m_Qm_rep_cond / tmp_Ventil.Rho_Int;
+				tmp_Ventil.Qv_rep_cond = m_Qm_rep_cond / m_Ventilateur_Extraction.Ventil_Specifique_Repris_Collection.Count / tmp_Ventil.Rho_Int;
 				m_Qv_rep_cond += tmp_Ventil.Qv_rep_cond;
 			}
 			foreach (IMoteur_Ventil_Specifique_Souffle tmp_Ventil in m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection)
 			{
-				tmp_Ventil.Qv_souf_cond = m_Qm_souf_cond / tmp_Ventil.Rho_Souff;
+				tmp_Ventil.Qv_souf_cond = m_Qm_souf_cond / m_Ventilateur_Soufflage.Ventil_Specifique_Soufflage_Collection.Count / tmp_Ventil.Rho_Souff;
 				m_Qv_souf_cond += tmp_Ventil.Qv_souf_cond;
 			}
 		}
