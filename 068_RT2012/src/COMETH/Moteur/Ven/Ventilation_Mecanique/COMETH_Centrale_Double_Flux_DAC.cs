@@ -982,6 +982,7 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
             // temperature after the well equals the temperature before it.
             if (m_Puits_Hydraulique.Q_PH != 0)
             {
+                double aT_AN_avant = m_T_AN;
                 m_T_AN = m_T_AN + m_Efficacite_PH * (m_Puits_Hydraulique.Theta_PH_out - m_T_AN);
 
                 Calcul_C_air();
@@ -991,9 +992,8 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
                 // difference. It is scaled down when the air capacity is the smaller one.
                 double r = Math.Min(m_C_air_neuf, m_C_eau_PH) / m_C_eau_PH;
 
-                // This uses m_T_AN as already updated above, so the water outlet follows the
-                // heated or cooled fresh air.
-                m_Puits_Hydraulique.Theta_echangeur_out = m_Puits_Hydraulique.Theta_PH_out + m_Efficacite_PH * (m_T_AN - m_Puits_Hydraulique.Theta_PH_out) * r;
+                // This uses the inlet fresh-air temperature, before the well.
+                m_Puits_Hydraulique.Theta_echangeur_out = m_Puits_Hydraulique.Theta_PH_out + m_Efficacite_PH * (aT_AN_avant - m_Puits_Hydraulique.Theta_PH_out) * r;
 
                 m_Puits_Hydraulique.C_air_neuf = m_C_air_neuf;
                 m_Puits_Hydraulique.C_eau_PH = m_C_eau_PH;
@@ -1030,9 +1030,10 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
                 // The air temperature change is the effectiveness times the driving difference,
                 // scaled by the ratio of the minimum capacity to the air capacity.
+                double aT_AN_avant = m_T_AN;
                 m_T_AN += bi * (m_Puits_Hydraulique.Theta_PH_out - m_T_AN) * Math.Min(m_C_air_neuf, m_C_eau_PH) / m_C_air_neuf;
 
-                m_Puits_Hydraulique.Theta_echangeur_out = m_Puits_Hydraulique.Theta_PH_out + bi * (m_T_AN - m_Puits_Hydraulique.Theta_PH_out) * Math.Min(m_C_air_neuf, m_C_eau_PH) / m_C_eau_PH;
+                m_Puits_Hydraulique.Theta_echangeur_out = m_Puits_Hydraulique.Theta_PH_out + bi * (aT_AN_avant - m_Puits_Hydraulique.Theta_PH_out) * Math.Min(m_C_air_neuf, m_C_eau_PH) / m_C_eau_PH;
 
                 m_Puits_Hydraulique.C_air_neuf = m_C_air_neuf;
                 m_Puits_Hydraulique.C_eau_PH = m_C_eau_PH;

@@ -670,14 +670,14 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
             {
                 // Air approaches the loop outlet temperature by the fixed efficiency. Example:
                 // T_AN 0 °C, Theta_PH_out 10 °C and efficiency 0.6 give 6 °C.
+                double aT_AN_avant = this.m_Echangeur.T_AN;
                 this.m_Echangeur.T_AN = this.m_Echangeur.T_AN + this.m_Efficacite_PH * (this.m_Puits_Hydraulique.Theta_PH_out - this.m_Echangeur.T_AN);
                 this.Calcul_C_air();
                 this.Calcul_C_eau();
                 double b = Math.Min(this.m_C_air_neuf, this.m_C_eau_PH) / this.m_C_eau_PH;
-                // This step uses the fresh-air temperature already updated above, not the inlet
-                // value, so these two lines must not be swapped. b lies in (0, 1] and equals 1
+                // This step uses the inlet fresh-air temperature. b lies in (0, 1] and equals 1
                 // when water has the smaller capacity rate.
-                this.m_Puits_Hydraulique.Theta_echangeur_out = this.m_Puits_Hydraulique.Theta_PH_out + this.m_Efficacite_PH * (this.m_Echangeur.T_AN - this.m_Puits_Hydraulique.Theta_PH_out) * b;
+                this.m_Puits_Hydraulique.Theta_echangeur_out = this.m_Puits_Hydraulique.Theta_PH_out + this.m_Efficacite_PH * (aT_AN_avant - this.m_Puits_Hydraulique.Theta_PH_out) * b;
                 this.m_Puits_Hydraulique.C_air_neuf = this.m_C_air_neuf;
                 this.m_Puits_Hydraulique.C_eau_PH = this.m_C_eau_PH;
             }
@@ -712,10 +712,11 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
                 {
                     epsilon_ech = 1 - Math.Exp(-1.0 / b * (1.0 - Math.Exp(-NUT_PH * b)));
                 }
+                double aT_AN_avant = this.m_Echangeur.T_AN;
                 this.m_Echangeur.T_AN = this.m_Echangeur.T_AN + epsilon_ech * (this.m_Puits_Hydraulique.Theta_PH_out - this.m_Echangeur.T_AN) * Math.Min(this.m_C_air_neuf, this.m_C_eau_PH) / this.m_C_air_neuf;
-                // As in the simplified case, the water outlet is computed from the fresh-air
-                // temperature already updated on the line above.
-                this.m_Puits_Hydraulique.Theta_echangeur_out = this.m_Puits_Hydraulique.Theta_PH_out + epsilon_ech * (this.m_Echangeur.T_AN - this.m_Puits_Hydraulique.Theta_PH_out) * Math.Min(this.m_C_air_neuf, this.m_C_eau_PH) / this.m_C_eau_PH;
+                // As in the simplified case, the water outlet is computed from the inlet fresh-air
+                // temperature.
+                this.m_Puits_Hydraulique.Theta_echangeur_out = this.m_Puits_Hydraulique.Theta_PH_out + epsilon_ech * (aT_AN_avant - this.m_Puits_Hydraulique.Theta_PH_out) * Math.Min(this.m_C_air_neuf, this.m_C_eau_PH) / this.m_C_eau_PH;
                 this.m_Puits_Hydraulique.C_air_neuf = this.m_C_air_neuf;
                 this.m_Puits_Hydraulique.C_eau_PH = this.m_C_eau_PH;
             }

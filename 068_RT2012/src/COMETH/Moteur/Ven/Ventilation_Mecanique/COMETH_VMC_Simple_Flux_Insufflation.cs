@@ -520,13 +520,14 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
             {
                 // Air side uses the fixed efficiency. For example, with T_AN = 0, Theta_PH_out =
                 // 10 and efficiency 0.6, T_AN becomes 6.
+                double aT_AN_avant = this.m_T_AN;
                 this.m_T_AN += m_Efficacite_PH * ( m_Puits_Hydraulique.Theta_PH_out - this.m_T_AN);
                 Calcul_C_air();
                 Calcul_C_eau();
-                // The water outlet is computed from the already-updated T_AN. The ratio caps the
+                // The water outlet is computed from the inlet T_AN. The ratio caps the
                 // water-side change when air capacity exceeds water capacity.
                 double aRatio = Math.Min(m_C_air_neuf, m_C_eau_PH) / m_C_eau_PH;
-                m_Puits_Hydraulique.Theta_echangeur_out = m_Puits_Hydraulique.Theta_PH_out + m_Efficacite_PH * (m_T_AN - m_Puits_Hydraulique.Theta_PH_out) * aRatio;
+                m_Puits_Hydraulique.Theta_echangeur_out = m_Puits_Hydraulique.Theta_PH_out + m_Efficacite_PH * (aT_AN_avant - m_Puits_Hydraulique.Theta_PH_out) * aRatio;
 
                 m_Puits_Hydraulique.C_air_neuf = m_C_air_neuf;
                 m_Puits_Hydraulique.C_eau_PH = m_C_eau_PH;
@@ -568,9 +569,10 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
                 // Both temperatures are scaled by Cmin over their own capacity rate, so the heat
                 // gained by the air matches the heat given by the water. The water outlet uses the
-                // already-updated T_AN.
+                // inlet T_AN.
+                double aT_AN_avant = m_T_AN;
                 m_T_AN += aEfficacite * (m_Puits_Hydraulique.Theta_PH_out - m_T_AN) * Math.Min(m_C_air_neuf, m_C_eau_PH) / m_C_air_neuf;
-                m_Puits_Hydraulique.Theta_echangeur_out = m_Puits_Hydraulique.Theta_PH_out + aEfficacite * (m_T_AN - m_Puits_Hydraulique.Theta_PH_out) * Math.Min(m_C_air_neuf, m_C_eau_PH) / m_C_eau_PH;
+                m_Puits_Hydraulique.Theta_echangeur_out = m_Puits_Hydraulique.Theta_PH_out + aEfficacite * (aT_AN_avant - m_Puits_Hydraulique.Theta_PH_out) * Math.Min(m_C_air_neuf, m_C_eau_PH) / m_C_eau_PH;
 
                 m_Puits_Hydraulique.C_air_neuf = m_C_air_neuf;
                 m_Puits_Hydraulique.C_eau_PH = m_C_eau_PH;
