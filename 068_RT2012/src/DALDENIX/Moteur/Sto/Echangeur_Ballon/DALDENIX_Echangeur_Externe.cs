@@ -41,6 +41,7 @@ namespace DALDENIX.Moteur.Sto.Echangeur_Ballon
             Vp_iter = 0;
             Qrest = 0;
             W_circ_prim = 0;
+            ForceArretPuisage = false;
         }
 
         /// <summary>
@@ -75,7 +76,7 @@ namespace DALDENIX.Moteur.Sto.Echangeur_Ballon
 
         /// <summary>
         /// Returns the demand left unmet after drawing through the exchanger. ForceArretPuisage is
-        /// only ever set here and is not cleared by Init_OnNewHour.
+        /// only ever raised here and is cleared by Init_OnNewHour.
         /// </summary>
         public double Run_Generique(double aTheta_depart, double aTheta_entrant, double aTheta_sortie_ballon,
                                     double aQreq, double aV_zone_min, double aqv_aval)
