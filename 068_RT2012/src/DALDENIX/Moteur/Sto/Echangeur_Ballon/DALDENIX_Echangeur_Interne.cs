@@ -80,7 +80,7 @@ namespace DALDENIX.Moteur.Sto.Echangeur_Ballon
                     // UA share is proportional to overlap. Coil 0.2–0.6 with UA 400 gives zone
                     // 0–0.5 a share of 1000 × 0.3 = 300, and zone 0.5–1 a share of 100. Zones the
                     // coil misses keep 0.
-                    mUA_ech_zone[z] = (UAech / (h_haut_ech_rel - h_bas_ech_rel)) * Math.Min(aVz[z] / aVtot, Math.Min(hz_bas - h_bas_ech_rel, h_haut_ech_rel - hz_haut));
+                    mUA_ech_zone[z] = (UAech / (h_haut_ech_rel - h_bas_ech_rel)) * Math.Min(Math.Min(aVz[z] / aVtot, h_haut_ech_rel - h_bas_ech_rel), Math.Min(hz_bas - h_bas_ech_rel, h_haut_ech_rel - hz_haut));
                 }
                 // z_ech_bas and z_ech_haut stay at their default of 0 if no zone boundary matches.
                 if ((h_bas_ech_rel >= hz_haut) && (h_bas_ech_rel < hz_bas)) z_ech_bas = z;
