@@ -2,6 +2,7 @@ using RT2012.Data_RT2012.Service_Sortie.Service_Sortie_Periodique;
 using RT2012.Sortie.RT_Data_Sortie_B;
 using RT2012.Sortie.RT_Data_Sortie_Periodique;
 using System;
+using System.Globalization;
 using System.Xml.Linq;
 using RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B;
 
@@ -88,7 +89,7 @@ namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
             sortie_Batiment_B_XMLElement.Add(new XElement("O_Bbio_Max", Math.Round(sortie_Batiment_B.O_Bbio_Max, 1)));
 
             //Ratio_psi
-            sortie_Batiment_B_XMLElement.Add(new XElement("Ratio_psi", string.Format("{0:0.00}", sortie_Batiment_B.Ratio_psi)));
+            sortie_Batiment_B_XMLElement.Add(new XElement("Ratio_psi", string.Format(CultureInfo.InvariantCulture, "{0:0.00}", sortie_Batiment_B.Ratio_psi)));
 
             //Q4PaSurf
             sortie_Batiment_B_XMLElement.Add(new XElement("Q4PaSurf", Math.Round(sortie_Batiment_B.Q4PaSurf, 2)));
@@ -98,8 +99,8 @@ namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
 
             //O_B_Ch_pts_mois
             XElement O_B_Ch_pts_mois = new XElement("O_B_Ch_pts_mois");
-            // Ratio_psi above is formatted with the current culture, so it can carry a comma, as
-            // in "0,35". Q4PaSurf and Q4Pa_SHON are doubles that LINQ to XML writes with a point,
+            // Ratio_psi above is formatted with the invariant culture, so it uses a point, as
+            // in "0.35". Q4PaSurf and Q4Pa_SHON are doubles that LINQ to XML writes with a point,
             // rounded to two decimals.
             foreach (RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Batiment_B.O_B_Ch_pts_mois)
                 O_B_Ch_pts_mois.Add(new Service_Sortie_Mensuelle().CreeXMLElementAPartirDe(s_mensuelle));
