@@ -1,5 +1,6 @@
 using RT2012.Sortie.RT_Data_Sortie_B;
 using System;
+using System.Globalization;
 using System.Xml.Linq;
 
 namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
@@ -70,9 +71,9 @@ namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
             // Lighting months use the same rule, completing the heating, cooling, lighting order.
             foreach (RT2012.Sortie.RT_Data_Sortie_Periodique.RT_Data_Sortie_Mensuelle s_mensuelle in sortie_Zone_B.O_B_Ecl_mois)
                 O_B_Ecl_mois.Add(new Service_Sortie_Periodique.Service_Sortie_Mensuelle().CreeXMLElementAPartirDe(s_mensuelle));
-            // The Hg_es_hiver and H_ values further down go through string.Format with the current
-            // culture. Each always shows two decimals, so 0.5 becomes "0.50", and under a French
-            // culture the decimal mark is a comma. The trailing 1 argument is not referenced by
+            // The Hg_es_hiver and H_ values further down go through string.Format with the invariant
+            // culture. Each always shows two decimals, so 0.5 becomes "0.50", and
+            // the decimal mark is a point. The trailing 1 argument is not referenced by
             // the format string and has no effect.
             result.Add(O_B_Ecl_mois);
 
@@ -169,28 +170,28 @@ namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_B
             result.Add(new XElement("L_PT_Surf", Math.Round(sortie_Zone_B.L_PT_Surf, 1)));
 
             //Hg_es_hiver
-            result.Add(new XElement("Hg_es_hiver", string.Format("{0:0.00}", sortie_Zone_B.Hg_es_hiver,1)));
+            result.Add(new XElement("Hg_es_hiver", string.Format(CultureInfo.InvariantCulture, "{0:0.00}", sortie_Zone_B.Hg_es_hiver,1)));
 
             //H_Th_op
-            result.Add(new XElement("H_Th_op", string.Format("{0:0.00}", sortie_Zone_B.H_Th_op,1)));
+            result.Add(new XElement("H_Th_op", string.Format(CultureInfo.InvariantCulture, "{0:0.00}", sortie_Zone_B.H_Th_op,1)));
 
             //H_Th_opv
-            result.Add(new XElement("H_Th_opv", string.Format("{0:0.00}", sortie_Zone_B.H_Th_opv, 1)));
+            result.Add(new XElement("H_Th_opv", string.Format(CultureInfo.InvariantCulture, "{0:0.00}", sortie_Zone_B.H_Th_opv, 1)));
 
             //H_Th_ophh
-            result.Add(new XElement("H_Th_ophh", string.Format("{0:0.00}", sortie_Zone_B.H_Th_ophh, 1)));
+            result.Add(new XElement("H_Th_ophh", string.Format(CultureInfo.InvariantCulture, "{0:0.00}", sortie_Zone_B.H_Th_ophh, 1)));
 
             //H_Th_ophb
-            result.Add(new XElement("H_Th_ophb", string.Format("{0:0.00}", sortie_Zone_B.H_Th_ophb, 1)));
+            result.Add(new XElement("H_Th_ophb", string.Format(CultureInfo.InvariantCulture, "{0:0.00}", sortie_Zone_B.H_Th_ophb, 1)));
 
             //H_Th_PT
-            result.Add(new XElement("H_Th_PT", string.Format("{0:0.00}", sortie_Zone_B.H_Th_PT, 1)));
+            result.Add(new XElement("H_Th_PT", string.Format(CultureInfo.InvariantCulture, "{0:0.00}", sortie_Zone_B.H_Th_PT, 1)));
 
             //H_Vent_Hiver
-            result.Add(new XElement("H_Vent_Hiver", string.Format("{0:0.00}", sortie_Zone_B.H_Vent_Hiver, 1)));
+            result.Add(new XElement("H_Vent_Hiver", string.Format(CultureInfo.InvariantCulture, "{0:0.00}", sortie_Zone_B.H_Vent_Hiver, 1)));
 
             //H_V_Def_Hiver
-            result.Add(new XElement("H_V_Def_Hiver", string.Format("{0:0.00}", sortie_Zone_B.H_V_Def_Hiver, 1)));
+            result.Add(new XElement("H_V_Def_Hiver", string.Format(CultureInfo.InvariantCulture, "{0:0.00}", sortie_Zone_B.H_V_Def_Hiver, 1)));
 
             //Sorties Sous-Objets
             //-------------------
