@@ -208,7 +208,7 @@ namespace RT2012.Data_RT2012.Service_Sortie.Service_Sortie_C
             element_Data_Sortie_Batiment_C.Add(new XElement("O_B_Ch_annuel", Math.Round(sortie_Batiment_C.O_B_Ch_annuel, 1)));
             element_Data_Sortie_Batiment_C.Add(new XElement("O_B_Fr_annuel", Math.Round(sortie_Batiment_C.O_B_Fr_annuel, 1)));
             element_Data_Sortie_Batiment_C.Add(new XElement("O_B_Ecs_annuel", Math.Round(sortie_Batiment_C.O_B_Ecs_annuel, 1)));
-            element_Data_Sortie_Batiment_C.Add(new XElement("O_B_Ecl_annuel", Math.Round(sortie_Batiment_C.O_B_Fr_annuel, 1)));
+            element_Data_Sortie_Batiment_C.Add(new XElement("O_B_Ecl_annuel", Math.Round(sortie_Batiment_C.O_B_Ecl_annuel, 1)));
 
             // Electricité produite par PV du projet par m2 du bat
             element_Data_Sortie_Batiment_C.Add(new XElement("O_E_Sol_bat", Math.Round(sortie_Batiment_C.O_E_Sol_bat, 1)));
