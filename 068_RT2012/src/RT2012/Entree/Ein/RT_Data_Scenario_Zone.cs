@@ -261,6 +261,7 @@ namespace RT2012.Entree.Ein
             set { mIndVentJourHeure = value; }
         }
         
+        [XmlIgnore]
         public int[,] IndVentMoisSemaine
         {
             get { return mIndVentMoisSemaine; }
