@@ -885,7 +885,7 @@ namespace RE2020
         [XmlIgnore]
         public RT_Id_Fl_Amont Id_Fl_Amont_Fr
         {
-            get { return m_Generateur_Thermo_Chauffage.Id_Fl_Amont; }
+            get { return m_Generateur_Thermo_Refroidissement.Id_Fl_Amont; }
         }
 
         #region Données de fonctionnement à charge partielle

@@ -475,7 +475,7 @@ namespace RT2012.Entree.Gen
 		/// serialiser.
 		/// </summary>
 		[XmlIgnore]
-		public RT_Id_Fl_Amont Id_Fl_Amont_Fr { get { return m_Generateur_Thermo_Chauffage.Id_Fl_Amont; } }
+		public RT_Id_Fl_Amont Id_Fl_Amont_Fr { get { return m_Generateur_Thermo_Refroidissement.Id_Fl_Amont; } }
 
         #region Données de fonctionnement à charge réelle
 
