@@ -1163,8 +1163,8 @@ namespace RT2012.Entree.Gen
             get
             {
                 // The getter is read-only and marked XmlIgnore, so it is not saved. It reads
-                // Id_Fl_Amont from m_Generateur_Thermo_Chauffage.
-                return m_Generateur_Thermo_Chauffage.Id_Fl_Amont;
+                // Id_Fl_Amont from m_Generateur_Thermo_Refroidissement.
+                return m_Generateur_Thermo_Refroidissement.Id_Fl_Amont;
             }
         }
 
