@@ -32,10 +32,10 @@ public class RT_Data_Ventilation_Mecanique : RT_Data_Objet_Base, IRT_Data_Ventil
     /// </summary>
     public RT_Data_Ventilation_Mecanique() : base()
     {
-        // Four zeros by default, so readers of the mid-season parameters never meet null on a
+        // Six zeros by default, so readers of the mid-season parameters never meet null on a
         // freshly built instance.
-        m_Param_Rafnoc_MiSaison = new double[4];
-        m_Param_Rafnoc_Ete = new double[4];
+        m_Param_Rafnoc_MiSaison = new double[6];
+        m_Param_Rafnoc_Ete = new double[6];
         // Starting with an empty collection lets XML saving write an empty array element, and lets
         // callers add items without a null check.
         m_Distribution_CTA_Chaud_Collection = new();
@@ -833,7 +833,7 @@ public class RT_Data_Ventilation_Mecanique : RT_Data_Objet_Base, IRT_Data_Ventil
     private RT_Type_Rafnoc m_Is_Rafnoc;
 
     /// <summary>
-    /// The matrix metadata here describes six rows, while the constructor allocates four entries.
+    /// The matrix metadata here describes six rows, and the constructor allocates six entries.
     /// </summary>
     [XmlIgnore]
     [DataMember]
