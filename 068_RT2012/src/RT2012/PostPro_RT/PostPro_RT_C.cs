@@ -514,9 +514,9 @@ namespace RT2012.PostPro_RT
                         usageElec += lCOMETH_Data_Sortie_Zone.O_Pvent[lTsimul];
                         usageElec += lCOMETH_Data_Sortie_Zone.O_Pcab[lTsimul];
                         usageElec += lCOMETH_Data_Sortie_Zone.O_C_ef_us_mob[lTsimul];
-                        // This is assigned per zone, not added, so a building holding several
-                        // zones keeps only the last zone's value for each hour.
-                        sortieBat_C.O_Q_elecTsus_cons[lTsimul] = usageElec;
+                        // This is added per zone, so a building holding several zones sums all
+                        // its zones' values for each hour.
+                        sortieBat_C.O_Q_elecTsus_cons[lTsimul] += usageElec;
                     }
                 });
             });
