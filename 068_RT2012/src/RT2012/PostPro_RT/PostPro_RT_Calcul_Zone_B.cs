@@ -23,6 +23,13 @@ namespace RT2012.PostPro_RT
             // pondération des Bilans bbio en fonction de la SHON
             Double lrapport = aRTData_Sortie_Groupe_B.O_Shon_RT / aRT_Data_Sortie_Zone_B.O_Shon_RT;
 
+            // Turn the shares stored by earlier calls back into summed areas.
+            aRT_Data_Sortie_Zone_B.Part_baies_est = aRT_Data_Sortie_Zone_B.Part_baies_est * aRT_Data_Sortie_Zone_B.A_baies;
+            aRT_Data_Sortie_Zone_B.Part_baies_nord = aRT_Data_Sortie_Zone_B.Part_baies_nord * aRT_Data_Sortie_Zone_B.A_baies;
+            aRT_Data_Sortie_Zone_B.Part_baies_sud = aRT_Data_Sortie_Zone_B.Part_baies_sud * aRT_Data_Sortie_Zone_B.A_baies;
+            aRT_Data_Sortie_Zone_B.Part_baies_ouest = aRT_Data_Sortie_Zone_B.Part_baies_ouest * aRT_Data_Sortie_Zone_B.A_baies;
+            aRT_Data_Sortie_Zone_B.Part_baies_horiz = aRT_Data_Sortie_Zone_B.Part_baies_horiz * aRT_Data_Sortie_Zone_B.A_baies;
+
             // Only the engine group whose Index matches the result group contributes. This adds
             // its window areas and its mean Hg_es.
             foreach (COMETH_Data_Sortie_Groupe Groupe_courant in aData_Sortie_Zone_B.Data_Sortie_Groupe_Collection)
