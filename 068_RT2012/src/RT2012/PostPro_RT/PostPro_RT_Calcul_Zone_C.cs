@@ -42,6 +42,8 @@ namespace RT2012.PostPro_RT
                 // engine group collection; both must line up index by index.
                 for (int i = 0; i < aRT_Data_Sortie_Zone_C.Data_Sortie_Groupe_C_Collection.Count; i++)
                 {
+                    if (aRT_Data_Sortie_Zone_C.Data_Sortie_Groupe_C_Collection[i] != aRTData_Sortie_Groupe_C)
+                        continue;
                     aData_Sortie_Zone_C.O_Pz_elec_final[H] += aData_Sortie_Zone_C.Data_Sortie_Groupe_Collection[i].O_Phiint_elec[H];
                     aData_Sortie_Zone_C.O_Pz_gaz_final[H] += aData_Sortie_Zone_C.Data_Sortie_Groupe_Collection[i].O_Phiint_gaz[H];
                 }
@@ -111,15 +113,14 @@ namespace RT2012.PostPro_RT
             aRT_Data_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[1, 10] += aRTData_Sortie_Groupe_C.O_Cef_fr_reseau_chaleur_annuel * H1;
             aRT_Data_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[2, 10] += aRTData_Sortie_Groupe_C.O_Cef_ecs_reseau_chaleur_annuel * H1;
 
-            // Reads the zone matrix after this group has been added, so it holds the running total
-            // of every group so far, and multiplies it by this group's H1 a second time. Row 6 is
+            // Adds this group's own electricity figures weighted by its H1. Row 6 is
             // never written in this method.
-            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRT_Data_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[0, 9] * H1;
-            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRT_Data_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[1, 9] * H1;
-            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRT_Data_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[2, 9] * H1;
-            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRT_Data_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[3, 9] * H1;
-            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRT_Data_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[4, 9] * H1;
-            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRT_Data_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[5, 9] * H1;
+            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRTData_Sortie_Groupe_C.O_Cef_ch_elec_annuel * H1;
+            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRTData_Sortie_Groupe_C.O_Cef_fr_elec_annuel * H1;
+            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRTData_Sortie_Groupe_C.O_Cef_ecs_elec_annuel * H1;
+            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRTData_Sortie_Groupe_C.O_Cef_ecl_annuel * H1;
+            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRTData_Sortie_Groupe_C.O_Cef_aux_ventilateur_annuel * H1;
+            aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRTData_Sortie_Groupe_C.O_Cef_aux_distribution_annuel * H1;
             aRT_Data_Sortie_Zone_C.O_Cef_elec_ts_us_annuel += aRT_Data_Sortie_Zone_C.Matrice_Croise_Cons_EF.Matrice[6, 9] * H1;
             aRT_Data_Sortie_Zone_C.O_Cep_annuel += aRTData_Sortie_Groupe_C.O_Cep_annuel * H1;
             aRT_Data_Sortie_Zone_C.O_Cep_ch_annuel += aRTData_Sortie_Groupe_C.O_Cep_ch_annuel * H1;
