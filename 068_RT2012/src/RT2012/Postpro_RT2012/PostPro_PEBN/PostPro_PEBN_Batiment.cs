@@ -227,9 +227,8 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
                 // index the twelve monthly outputs.
                 int lMois = Cadenceur.Data_Cadenceur[i, (int)E_Colonnes_Std.y_m] - 1;
                 O_E_ef_elec_AC_mois[lMois].Valeur += O_E_ef_elec_AC[i] / lWh_To_kWh_By_Shon;
-                // Every producer adds the building's full self-consumption to its monthly figure,
-                // not only its own share.
-                I_prodElec.ForEach(e => e.O_E_ef_elec_AC_mois[lMois].Valeur += O_E_ef_elec_AC[i] / lWh_To_kWh_By_Shon);
+                // Every producer adds its own share of the self-consumption to its monthly figure.
+                I_prodElec.ForEach(e => e.O_E_ef_elec_AC_mois[lMois].Valeur += e.O_E_ef_elec_AC[i] / lWh_To_kWh_By_Shon);
 
                 I_PostPro_PEBN_Zone_Collection.ForEach(z =>
                 {
@@ -241,7 +240,7 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
 
             // Cacul annuel des sorties
             O_E_ef_elec_AC_annuel = O_E_ef_elec_AC.Sum() / lWh_To_kWh_By_Shon;
-            // The producers' annual self-consumption uses their own proportional share, unlike
+            // The producers' annual self-consumption uses their own proportional share, like
             // their monthly figures above.
             I_prodElec.ForEach(e => e.O_E_ef_elec_AC_annuel = e.O_E_ef_elec_AC.Sum() / lWh_To_kWh_By_Shon);
         }
