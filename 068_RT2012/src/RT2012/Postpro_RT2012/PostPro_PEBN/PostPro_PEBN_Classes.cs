@@ -292,8 +292,8 @@ namespace RT2012.Postpro_RT2012.PostPro_PEBN
             for (int i = 0; i < Cadenceur.Data_Cadenceur.GetLength(0); i++)
             {
                 int m = Cadenceur.Data_Cadenceur[i, 8] - 1;
-                O_Prod_elec_ecs_mois[m].Valeur = I_Prod_elec_ecs[i];
-                O_Prod_elec_ch_mois[m].Valeur = I_Prod_elec_ch[i];
+                O_Prod_elec_ecs_mois[m].Valeur += I_Prod_elec_ecs[i];
+                O_Prod_elec_ch_mois[m].Valeur += I_Prod_elec_ch[i];
             }
 
             // Conversion des valeurs en kWh/m²
