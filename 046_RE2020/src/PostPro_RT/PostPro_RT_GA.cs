@@ -1002,8 +1002,18 @@ namespace RE2020.PostPro_RT
                 // truncates any earlier report of the same name instead of appending to it.
                 a_Stream = new StreamWriter(m_DLL_Directory + a_FileName.ToString(), false, a_Encoding);
             }
-            catch
+            catch (DirectoryNotFoundException)
             {
+                throw;
+            }
+            catch (PathTooLongException)
+            {
+                throw;
+            }
+            catch (IOException)
+            {
+                // Only an I/O failure such as a file held open elsewhere is retried; a bad path or
+                // a missing right is passed to the caller.
                 Status.Declenche_Status("Veuillez fermer le fichier " + a_FileName.ToString());
                 Thread.Sleep(1000);
                 // Each retry is a nested call after a one-second pause, so this method returns

@@ -1216,8 +1216,8 @@ namespace RE2020.Services.PostProcessing
         #region Gestion du Stream Writer
         /// <summary>
         /// Opens the results file for overwrite and retries once a second with no upper limit.
-        /// Every exception type gets the same "close the file" status and another attempt, and the
-        /// caller stays blocked until the open succeeds.
+        /// An I/O failure such as a file held open elsewhere gets the "close the file" status and
+        /// another attempt; a bad path or a missing right is passed to the caller.
         /// </summary>
         private void TryCatchOpenStreanWriter(StringBuilder a_FileName, Encoding a_Encoding, ref StreamWriter a_Stream)
         {
@@ -1228,7 +1228,15 @@ namespace RE2020.Services.PostProcessing
                 // Example: "C:\out\" + "Resultats_Th_C.csv".
                 a_Stream = new StreamWriter(m_DLL_Directory + a_FileName.ToString(), false, a_Encoding);
             }
-            catch
+            catch (DirectoryNotFoundException)
+            {
+                throw;
+            }
+            catch (PathTooLongException)
+            {
+                throw;
+            }
+            catch (IOException)
             {
                 // Envoi d'un Status
                 COMETH_Status.Status.Declenche_Status("Veuillez fermer le fichier " + a_FileName.ToString());

@@ -868,10 +868,18 @@ namespace RT2012.Postpro_RT2012
                 // under a merged name.
                 a_Stream = new StreamWriter(m_DLL_Directory + a_FileName, false, a_Encoding);
             }
-            catch
+            catch (DirectoryNotFoundException)
             {
-                // Any exception, not only a locked file, leads to the same message and retry, so a
-                // bad path or a missing right also loops here.
+                throw;
+            }
+            catch (PathTooLongException)
+            {
+                throw;
+            }
+            catch (IOException)
+            {
+                // Only an I/O failure such as a file held open elsewhere leads to the message and
+                // retry; a bad path or a missing right is passed to the caller.
                 COMETH_Status.Status.Declenche_Status("Veuillez fermer le fichier " + a_FileName.ToString());
                 System.Threading.Thread.Sleep(1000);
                 // Retries with no limit: each failure shows a status message, waits one second and
