@@ -528,15 +528,18 @@ namespace RE2020.PostPro_RT
 
       foreach(var lIndexGroupe in aData_Generation.Data_Sortie_Gestion_Regulation_Generation.O_List_Gr_Ch_Ecs)
       {
-        // Entries are added only when the building has neither a heating nor a hot-water entry. If
-        // an earlier list already created one of them, nothing is added here.
-        if(!aRT_Data_Sortie_Generateur.O_Cef_ch_bat.ContainsKey(m_Dico_Gr_Bat[lIndexGroupe]) && !aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.ContainsKey(m_Dico_Gr_Bat[lIndexGroupe]))
+        // The heating and the hot-water entries are each added unless an earlier list already
+        // created it.
+        if(!aRT_Data_Sortie_Generateur.O_Cef_ch_bat.ContainsKey(m_Dico_Gr_Bat[lIndexGroupe]))
         {
           aRT_Data_Sortie_Generateur.O_Cef_ch_bat.Add(m_Dico_Gr_Bat[lIndexGroupe], 0);
-          aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.Add(m_Dico_Gr_Bat[lIndexGroupe], 0);
           aRT_Data_Sortie_Generateur.O_Cep_ch_bat.Add(m_Dico_Gr_Bat[lIndexGroupe], 0);
-          aRT_Data_Sortie_Generateur.O_Cep_ecs_bat.Add(m_Dico_Gr_Bat[lIndexGroupe], 0);
           aRT_Data_Sortie_Generateur.O_Cef_Ch_comb_coge_bat.Add(m_Dico_Gr_Bat[lIndexGroupe], 0);
+        }
+        if(!aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.ContainsKey(m_Dico_Gr_Bat[lIndexGroupe]))
+        {
+          aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.Add(m_Dico_Gr_Bat[lIndexGroupe], 0);
+          aRT_Data_Sortie_Generateur.O_Cep_ecs_bat.Add(m_Dico_Gr_Bat[lIndexGroupe], 0);
           aRT_Data_Sortie_Generateur.O_Cef_ECS_comb_coge_bat.Add(m_Dico_Gr_Bat[lIndexGroupe], 0);
         }
         if (!aRT_Data_Sortie_Generateur.O_Ef_prelec_bat_annuel.ContainsKey(m_Dico_Gr_Bat[lIndexGroupe])) 
@@ -589,12 +592,15 @@ namespace RE2020.PostPro_RT
 
       foreach(var lIndexGroupe in aData_Generation.Data_Sortie_Gestion_Regulation_Generation.O_List_Gr_Ch_Ecs)
       {
-        // Added only when the zone has neither a heating nor a hot-water entry yet.
-        if(!aRT_Data_Sortie_Generateur.O_Cef_ch_zone.ContainsKey(m_Dico_Gr_Zone[lIndexGroupe]) && !aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.ContainsKey(m_Dico_Gr_Zone[lIndexGroupe]))
+        // Each entry is added unless the zone already has it.
+        if(!aRT_Data_Sortie_Generateur.O_Cef_ch_zone.ContainsKey(m_Dico_Gr_Zone[lIndexGroupe]))
         {
           aRT_Data_Sortie_Generateur.O_Cef_ch_zone.Add(m_Dico_Gr_Zone[lIndexGroupe], 0);
-          aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.Add(m_Dico_Gr_Zone[lIndexGroupe], 0);
           aRT_Data_Sortie_Generateur.O_Cep_ch_zone.Add(m_Dico_Gr_Zone[lIndexGroupe], 0);
+        }
+        if(!aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.ContainsKey(m_Dico_Gr_Zone[lIndexGroupe]))
+        {
+          aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.Add(m_Dico_Gr_Zone[lIndexGroupe], 0);
           aRT_Data_Sortie_Generateur.O_Cep_ecs_zone.Add(m_Dico_Gr_Zone[lIndexGroupe], 0);
         }
       }

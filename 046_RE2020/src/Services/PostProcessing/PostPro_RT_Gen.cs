@@ -474,18 +474,21 @@ namespace RE2020.Services.PostProcessing
                     aRT_Data_Sortie_Generateur.O_Ef_prelec_ECS_bat_mois.Add(m_Dico_Gr_Bat[lGr], new RT_Data_Sortie_Mensuelle_Collection());
                 }
             }
-            // A group serving heating and ECS together needs both keys. They are added only when
-            // neither key exists yet; if exactly one is already there, this branch adds neither.
+            // A group serving heating and ECS together needs both keys. Each is added unless an
+            // earlier heating or ECS group already added it.
             foreach (int lGr in aData_Generation.Data_Sortie_Gestion_Regulation_Generation.O_List_Gr_Ch_Ecs)
             {
-                if (!aRT_Data_Sortie_Generateur.O_Cef_ch_bat.ContainsKey(m_Dico_Gr_Bat[lGr])
-                    && !aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.ContainsKey(m_Dico_Gr_Bat[lGr]))
+                if (!aRT_Data_Sortie_Generateur.O_Cef_ch_bat.ContainsKey(m_Dico_Gr_Bat[lGr]))
                 {
                     aRT_Data_Sortie_Generateur.O_Cef_ch_bat.Add(m_Dico_Gr_Bat[lGr], 0);
-                    aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.Add(m_Dico_Gr_Bat[lGr], 0);
                     aRT_Data_Sortie_Generateur.O_Cep_ch_bat.Add(m_Dico_Gr_Bat[lGr], 0);
-                    aRT_Data_Sortie_Generateur.O_Cep_ecs_bat.Add(m_Dico_Gr_Bat[lGr], 0);
                     aRT_Data_Sortie_Generateur.O_Cef_Ch_comb_coge_bat.Add(m_Dico_Gr_Bat[lGr], 0);
+                }
+
+                if (!aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.ContainsKey(m_Dico_Gr_Bat[lGr]))
+                {
+                    aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.Add(m_Dico_Gr_Bat[lGr], 0);
+                    aRT_Data_Sortie_Generateur.O_Cep_ecs_bat.Add(m_Dico_Gr_Bat[lGr], 0);
                     aRT_Data_Sortie_Generateur.O_Cef_ECS_comb_coge_bat.Add(m_Dico_Gr_Bat[lGr], 0);
                 }
 
@@ -535,12 +538,15 @@ namespace RE2020.Services.PostProcessing
             }
             foreach (int lGr in aData_Generation.Data_Sortie_Gestion_Regulation_Generation.O_List_Gr_Ch_Ecs)
             {
-                if (!aRT_Data_Sortie_Generateur.O_Cef_ch_zone.ContainsKey(m_Dico_Gr_Zone[lGr])
-                    && !aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.ContainsKey(m_Dico_Gr_Zone[lGr]))
+                if (!aRT_Data_Sortie_Generateur.O_Cef_ch_zone.ContainsKey(m_Dico_Gr_Zone[lGr]))
                 {
                     aRT_Data_Sortie_Generateur.O_Cef_ch_zone.Add(m_Dico_Gr_Zone[lGr], 0);
-                    aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.Add(m_Dico_Gr_Zone[lGr], 0);
                     aRT_Data_Sortie_Generateur.O_Cep_ch_zone.Add(m_Dico_Gr_Zone[lGr], 0);
+                }
+
+                if (!aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.ContainsKey(m_Dico_Gr_Zone[lGr]))
+                {
+                    aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.Add(m_Dico_Gr_Zone[lGr], 0);
                     aRT_Data_Sortie_Generateur.O_Cep_ecs_zone.Add(m_Dico_Gr_Zone[lGr], 0);
                 }
             }

@@ -529,16 +529,20 @@ namespace RT2012.PostPro_RT
             {
                 var lIndexBat = m_Dico_Gr_Bat[item];
 
-                // The combined block is skipped when either the heating or the DHW entry already
-                // exists. If only one exists, the other is never created for this building.
-                if (!aRT_Data_Sortie_Generateur.O_Cef_ch_bat.ContainsKey(lIndexBat) && !aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.ContainsKey(lIndexBat))
+                // The heating and the DHW entries are each created unless a heating or DHW group
+                // already opened it for this building.
+                if (!aRT_Data_Sortie_Generateur.O_Cef_ch_bat.ContainsKey(lIndexBat))
                 {
                     aRT_Data_Sortie_Generateur.O_Cef_ch_bat.Add(lIndexBat, 0);
-                    aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.Add(lIndexBat, 0);
                     aRT_Data_Sortie_Generateur.O_Cep_ch_bat.Add(lIndexBat, 0);
-                    aRT_Data_Sortie_Generateur.O_Cep_ecs_bat.Add(lIndexBat, 0);
                     aRT_Data_Sortie_Generateur.O_Cef_Ch_comb_coge_bat.Add(lIndexBat, 0);
                     aRT_Data_Sortie_Generateur.Rdem_coge_Ch_bat.Add(lIndexBat, 0);
+                }
+
+                if (!aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.ContainsKey(lIndexBat))
+                {
+                    aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.Add(lIndexBat, 0);
+                    aRT_Data_Sortie_Generateur.O_Cep_ecs_bat.Add(lIndexBat, 0);
                     aRT_Data_Sortie_Generateur.O_Cef_ECS_comb_coge_bat.Add(lIndexBat, 0);
                     aRT_Data_Sortie_Generateur.Rdem_coge_ECS_bat.Add(lIndexBat, 0);
                 }
@@ -602,11 +606,15 @@ namespace RT2012.PostPro_RT
             {
                 var lIndexZone = m_Dico_Gr_Zone[item];
 
-                if (!aRT_Data_Sortie_Generateur.O_Cef_ch_zone.ContainsKey(lIndexZone) && !aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.ContainsKey(lIndexZone))
+                if (!aRT_Data_Sortie_Generateur.O_Cef_ch_zone.ContainsKey(lIndexZone))
                 {
                     aRT_Data_Sortie_Generateur.O_Cef_ch_zone.Add(lIndexZone, 0);
-                    aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.Add(lIndexZone, 0);
                     aRT_Data_Sortie_Generateur.O_Cep_ch_zone.Add(lIndexZone, 0);
+                }
+
+                if (!aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.ContainsKey(lIndexZone))
+                {
+                    aRT_Data_Sortie_Generateur.O_Cef_ecs_zone.Add(lIndexZone, 0);
                     aRT_Data_Sortie_Generateur.O_Cep_ecs_zone.Add(lIndexZone, 0);
                 }
             }

@@ -268,14 +268,17 @@ namespace RT2012.Postpro_RT2012
             foreach (int gr in aData_Generation.Data_Sortie_Gestion_Regulation_Generation.O_List_Gr_Ch_Ecs)
             {
                 // A combined heating and hot water group opens both the heating and hot water
-                // entries together, so it only adds when neither exists yet; if one was already
-                // opened by an O_List_Gr_Ch or O_List_Gr_ECS group, the other is not added here.
-                if (!aRT_Data_Sortie_Generateur.O_Cef_ch_bat.ContainsKey(m_Dico_Gr_Bat[gr]) && !aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.ContainsKey(m_Dico_Gr_Bat[gr]))
+                // entries, each one only if an O_List_Gr_Ch or O_List_Gr_ECS group has not
+                // already opened it.
+                if (!aRT_Data_Sortie_Generateur.O_Cef_ch_bat.ContainsKey(m_Dico_Gr_Bat[gr]))
                 {
                     aRT_Data_Sortie_Generateur.O_Cef_ch_bat.Add(m_Dico_Gr_Bat[gr], 0);
-                    aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.Add(m_Dico_Gr_Bat[gr], 0);
-
                     aRT_Data_Sortie_Generateur.O_Cep_ch_bat.Add(m_Dico_Gr_Bat[gr], 0);
+                }
+
+                if (!aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.ContainsKey(m_Dico_Gr_Bat[gr]))
+                {
+                    aRT_Data_Sortie_Generateur.O_Cef_ecs_bat.Add(m_Dico_Gr_Bat[gr], 0);
                     aRT_Data_Sortie_Generateur.O_Cep_ecs_bat.Add(m_Dico_Gr_Bat[gr], 0);
                 }
 
