@@ -20,11 +20,11 @@ namespace RT2012.Postpro_RT2012
                 aRT_Data_Sortie_Batiment_B.O_B_Ch_mois[i].Valeur += aRT_Data_Sortie_Zone_B.O_B_Ch_mois[i].Valeur * _Coef_Ssh;
                 aRT_Data_Sortie_Batiment_B.O_B_Fr_mois[i].Valeur += aRT_Data_Sortie_Zone_B.O_B_Fr_mois[i].Valeur * _Coef_Ssh;
                 aRT_Data_Sortie_Batiment_B.O_B_Ecl_mois[i].Valeur += aRT_Data_Sortie_Zone_B.O_B_Ecl_mois[i].Valeur * _Coef_Ssh;
-                // Points are added from the building running total after this zone is added, not
-                // from the zone's own share, so each call adds the whole running total again.
-                aRT_Data_Sortie_Batiment_B.O_B_Ch_pts_mois[i].Valeur += RT_Constantes.m_Alpha1 * aRT_Data_Sortie_Batiment_B.O_B_Ch_mois[i].Valeur;
-                aRT_Data_Sortie_Batiment_B.O_B_Fr_pts_mois[i].Valeur += RT_Constantes.m_Alpha2 * aRT_Data_Sortie_Batiment_B.O_B_Fr_mois[i].Valeur;
-                aRT_Data_Sortie_Batiment_B.O_B_Ecl_pts_mois[i].Valeur += RT_Constantes.m_Beta * aRT_Data_Sortie_Batiment_B.O_B_Ecl_mois[i].Valeur;
+                // Points are added from the zone's own area-weighted share, so each call adds
+                // only this zone's contribution.
+                aRT_Data_Sortie_Batiment_B.O_B_Ch_pts_mois[i].Valeur += RT_Constantes.m_Alpha1 * aRT_Data_Sortie_Zone_B.O_B_Ch_mois[i].Valeur * _Coef_Ssh;
+                aRT_Data_Sortie_Batiment_B.O_B_Fr_pts_mois[i].Valeur += RT_Constantes.m_Alpha2 * aRT_Data_Sortie_Zone_B.O_B_Fr_mois[i].Valeur * _Coef_Ssh;
+                aRT_Data_Sortie_Batiment_B.O_B_Ecl_pts_mois[i].Valeur += RT_Constantes.m_Beta * aRT_Data_Sortie_Zone_B.O_B_Ecl_mois[i].Valeur * _Coef_Ssh;
                 aRT_Data_Sortie_Batiment_B.O_Bbio_pts_mois[i].Valeur += aRT_Data_Sortie_Zone_B.O_Bbio_pts_mois[i].Valeur * _Coef_Ssh;
             }
             // The yearly totals use the same area weight as the monthly ones, so both stay in one
@@ -32,11 +32,11 @@ namespace RT2012.Postpro_RT2012
             aRT_Data_Sortie_Batiment_B.O_B_Ch_annuel += aRT_Data_Sortie_Zone_B.O_B_Ch_annuel * _Coef_Ssh;
             aRT_Data_Sortie_Batiment_B.O_B_Fr_annuel += aRT_Data_Sortie_Zone_B.O_B_Fr_annuel * _Coef_Ssh;
             aRT_Data_Sortie_Batiment_B.O_B_Ecl_annuel += aRT_Data_Sortie_Zone_B.O_B_Ecl_annuel * _Coef_Ssh;
-            // As for the months, the yearly points are taken from the building running total after
-            // this zone is added.
-            aRT_Data_Sortie_Batiment_B.O_B_Ch_pts_annuel += RT_Constantes.m_Alpha1 * aRT_Data_Sortie_Batiment_B.O_B_Ch_annuel;
-            aRT_Data_Sortie_Batiment_B.O_B_Fr_pts_annuel += RT_Constantes.m_Alpha2 * aRT_Data_Sortie_Batiment_B.O_B_Fr_annuel;
-            aRT_Data_Sortie_Batiment_B.O_B_Ecl_pts_annuel += RT_Constantes.m_Beta * aRT_Data_Sortie_Batiment_B.O_B_Ecl_annuel;
+            // As for the months, the yearly points are taken from this zone's area-weighted
+            // share.
+            aRT_Data_Sortie_Batiment_B.O_B_Ch_pts_annuel += RT_Constantes.m_Alpha1 * aRT_Data_Sortie_Zone_B.O_B_Ch_annuel * _Coef_Ssh;
+            aRT_Data_Sortie_Batiment_B.O_B_Fr_pts_annuel += RT_Constantes.m_Alpha2 * aRT_Data_Sortie_Zone_B.O_B_Fr_annuel * _Coef_Ssh;
+            aRT_Data_Sortie_Batiment_B.O_B_Ecl_pts_annuel += RT_Constantes.m_Beta * aRT_Data_Sortie_Zone_B.O_B_Ecl_annuel * _Coef_Ssh;
             aRT_Data_Sortie_Batiment_B.O_Bbio_pts_annuel += aRT_Data_Sortie_Zone_B.O_Bbio_pts_annuel * _Coef_Ssh;
 
         }// fin de fonction Post_Traitement_Final
