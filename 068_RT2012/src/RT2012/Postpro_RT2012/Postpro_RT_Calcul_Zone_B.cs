@@ -20,27 +20,27 @@ namespace RT2012.Postpro_RT2012
                 // Only the group whose index matches the one passed in is added on each call.
                 if (_Data_Sortie_Groupe.Index == aRTData_Sortie_Groupe_B.Index)
                 {
-                    aRT_Data_Sortie_Zone_B.Part_baies_est = aRT_Data_Sortie_Zone_B.Part_baies_est + _Data_Sortie_Groupe.O_Surf_baies_verti_est;
-                    aRT_Data_Sortie_Zone_B.Part_baies_nord = aRT_Data_Sortie_Zone_B.Part_baies_nord + _Data_Sortie_Groupe.O_Surf_baies_verti_nord;
-                    aRT_Data_Sortie_Zone_B.Part_baies_sud = aRT_Data_Sortie_Zone_B.Part_baies_sud + _Data_Sortie_Groupe.O_Surf_baies_verti_sud;
-                    aRT_Data_Sortie_Zone_B.Part_baies_ouest = aRT_Data_Sortie_Zone_B.Part_baies_ouest + _Data_Sortie_Groupe.O_Surf_baies_verti_ouest;
-                    aRT_Data_Sortie_Zone_B.Part_baies_horiz = aRT_Data_Sortie_Zone_B.Part_baies_horiz + _Data_Sortie_Groupe.O_Surf_baies_horiz;
+                    aRT_Data_Sortie_Zone_B.Part_baies_est = aRT_Data_Sortie_Zone_B.Part_baies_est * aRT_Data_Sortie_Zone_B.A_baies + _Data_Sortie_Groupe.O_Surf_baies_verti_est;
+                    aRT_Data_Sortie_Zone_B.Part_baies_nord = aRT_Data_Sortie_Zone_B.Part_baies_nord * aRT_Data_Sortie_Zone_B.A_baies + _Data_Sortie_Groupe.O_Surf_baies_verti_nord;
+                    aRT_Data_Sortie_Zone_B.Part_baies_sud = aRT_Data_Sortie_Zone_B.Part_baies_sud * aRT_Data_Sortie_Zone_B.A_baies + _Data_Sortie_Groupe.O_Surf_baies_verti_sud;
+                    aRT_Data_Sortie_Zone_B.Part_baies_ouest = aRT_Data_Sortie_Zone_B.Part_baies_ouest * aRT_Data_Sortie_Zone_B.A_baies + _Data_Sortie_Groupe.O_Surf_baies_verti_ouest;
+                    aRT_Data_Sortie_Zone_B.Part_baies_horiz = aRT_Data_Sortie_Zone_B.Part_baies_horiz * aRT_Data_Sortie_Zone_B.A_baies + _Data_Sortie_Groupe.O_Surf_baies_horiz;
                     // Winter heat loss adds the mean of the group's hourly values.
                     aRT_Data_Sortie_Zone_B.Hg_es_hiver = aRT_Data_Sortie_Zone_B.Hg_es_hiver + (_Data_Sortie_Groupe.O_Hg_es).Average();                    
                 }
             }//fin foreach sur les groupes
-            // The surfaces summed above are divided by the zone window area on every call, so
-            // earlier groups' shares get divided again. A zero window area makes them infinite or
+            // Earlier shares are turned back into surfaces above before the group is added, and the
+            // sum is divided by the zone window area again here. A zero window area makes them infinite or
             // undefined.
             aRT_Data_Sortie_Zone_B.Part_baies_est = aRT_Data_Sortie_Zone_B.Part_baies_est / aRT_Data_Sortie_Zone_B.A_baies;
             aRT_Data_Sortie_Zone_B.Part_baies_nord = aRT_Data_Sortie_Zone_B.Part_baies_nord / aRT_Data_Sortie_Zone_B.A_baies;
             aRT_Data_Sortie_Zone_B.Part_baies_sud = aRT_Data_Sortie_Zone_B.Part_baies_sud / aRT_Data_Sortie_Zone_B.A_baies;
             aRT_Data_Sortie_Zone_B.Part_baies_ouest = aRT_Data_Sortie_Zone_B.Part_baies_ouest / aRT_Data_Sortie_Zone_B.A_baies;
             aRT_Data_Sortie_Zone_B.Part_baies_horiz = aRT_Data_Sortie_Zone_B.Part_baies_horiz / aRT_Data_Sortie_Zone_B.A_baies;
-            // Ventilation values add the zone mean on every call, so with several groups they are
-            // added once per group.
-            aRT_Data_Sortie_Zone_B.H_Vent_Hiver = aRT_Data_Sortie_Zone_B.H_Vent_Hiver + aData_Sortie_Zone_B.H_vent.Average();
-            aRT_Data_Sortie_Zone_B.H_V_Def_Hiver = aRT_Data_Sortie_Zone_B.H_V_Def_Hiver + aData_Sortie_Zone_B.H_v_def.Average();
+            // Ventilation values take the zone mean on every call, so with several groups they are
+            // set to the same value each time.
+            aRT_Data_Sortie_Zone_B.H_Vent_Hiver = aData_Sortie_Zone_B.H_vent.Average();
+            aRT_Data_Sortie_Zone_B.H_V_Def_Hiver = aData_Sortie_Zone_B.H_v_def.Average();
             for (int i_Mois = 0; i_Mois < 12; i_Mois++)
             {
                 //Postpro des résults agréggés en zone
