@@ -131,8 +131,8 @@ namespace RT2012.Prepro_RT
                 }
 
 
-                // This second block runs after the first, so in heating mode the Rdt_Comp assigned
-                // here replaces the value set above.
+                // This second block runs after the first; in heating mode the Rdt_Comp assigned
+                // here matches the value set above.
                 if (aRT_Generateur_Thermodynamique.Statut_Autres_Donnees == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Par_Defaut)
                 {
                     if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mode7.Chauffage)
@@ -153,10 +153,10 @@ namespace RT2012.Prepro_RT
                             aData_Generateur_Thermodynamique.Paux0 = 300;
                         }
 
-                        // This uses the last element of Val_Temp_Aval rather than Max(), so the
-                        // two agree only if the array is sorted in ascending order. An empty array
-                        // throws here for every heating machine, with or without an exchanger.
-                        aData_Generateur_Thermodynamique.Rdt_Comp = 1.10 - 0.003 * (aData_Generateur_Thermodynamique.Val_Temp_Aval[aData_Generateur_Thermodynamique.Val_Temp_Aval.Length - 1] + 5);
+                        // This applies only with an exchanger and uses Max(), as above. An empty
+                        // array throws here in that case.
+                        if (aData_Generateur_Thermodynamique.EchangeurEauFumees == true)
+                            aData_Generateur_Thermodynamique.Rdt_Comp = 1.10 - 0.003 * (aData_Generateur_Thermodynamique.Val_Temp_Aval.Max() + 5);
 
                         if (aData_Generateur_Thermodynamique.Pn_Gen < 20000)
                         {
