@@ -556,7 +556,7 @@ namespace RE2020.Services.PreProcessing
             }
 
             // Test si tous les générateurs sont du même type si gestion alternée
-            if (a_RTData_Generation.Type_Priorite == E_Type_Priorite.Generateurs_Alternes && lData_Generation.Gestion_Regulation_Generation.Generateur_Collection[lData_Generation.Gestion_Regulation_Generation.Generateur_Collection.Count - 1] is COMETH_Data_Generateur)
+            if (a_RTData_Generation.Type_Priorite == E_Type_Priorite.Generateurs_Alternes && lData_Generation.Gestion_Regulation_Generation.Generateur_Collection.Count > 0 && lData_Generation.Gestion_Regulation_Generation.Generateur_Collection[lData_Generation.Gestion_Regulation_Generation.Generateur_Collection.Count - 1] is COMETH_Data_Generateur)
             {
                 RT_Types_Fonctionnements_Generateur type_gen = (lData_Generation.Gestion_Regulation_Generation.Generateur_Collection[lData_Generation.Gestion_Regulation_Generation.Generateur_Collection.Count - 1] as COMETH_Data_Generateur).Id_Fou_Gen;
                 foreach (NORBEMEX_Data_Generateur lGenerateur in lData_Generation.Gestion_Regulation_Generation.Generateur_Collection)

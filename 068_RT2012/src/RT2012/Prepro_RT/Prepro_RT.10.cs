@@ -363,7 +363,8 @@ namespace RT2012.Prepro_RT
                 // The check runs only when that element is a COMETH_Data_Generateur. When it runs,
                 // every element must share that function, and none may be a combined
                 // heating/cooling unit.
-                if (lData_Generation.Gestion_Regulation_Generation.Generateur_Collection[lData_Generation.Gestion_Regulation_Generation.Generateur_Collection.Count - 1] is COMETH_Data_Generateur)
+                if (lData_Generation.Gestion_Regulation_Generation.Generateur_Collection.Count > 0 &&
+                    lData_Generation.Gestion_Regulation_Generation.Generateur_Collection[lData_Generation.Gestion_Regulation_Generation.Generateur_Collection.Count - 1] is COMETH_Data_Generateur)
                 {
                     Extensions.RT_Types_Fonctionnements_Generateur lId_Fou_Gen = (lData_Generation.Gestion_Regulation_Generation.Generateur_Collection[lData_Generation.Gestion_Regulation_Generation.Generateur_Collection.Count - 1] as COMETH_Data_Generateur).Id_Fou_Gen;
                     foreach (NORBEMEX_Data_Generateur lGENERATEUR in lData_Generation.Gestion_Regulation_Generation.Generateur_Collection)

@@ -518,7 +518,8 @@ namespace RT2012.Prepro_RT
                 // In alternating priority, the role of the last collection entry is the reference.
                 // The check runs only when that entry is a COMETH_Data_Generateur. All entries
                 // must share that role, and none may be a dual heating/cooling generator.
-                if (vGeneration.Gestion_Regulation_Generation.Generateur_Collection[vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Count - 1] is COMETH_Data_Generateur)
+                if (vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Count > 0 &&
+                    vGeneration.Gestion_Regulation_Generation.Generateur_Collection[vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Count - 1] is COMETH_Data_Generateur)
                 {
                     RT_Types_Fonctionnements_Generateur lType = (vGeneration.Gestion_Regulation_Generation.Generateur_Collection[vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Count - 1] as COMETH_Data_Generateur).Id_Fou_Gen;
                     foreach (NORBEMEX_Data_Generateur lData_gen in vGeneration.Gestion_Regulation_Generation.Generateur_Collection)
