@@ -122,7 +122,7 @@ namespace RT2012.Prepro_RT
                         // self-regulating inlet's Delta_P1_AR and Delta_P2_AR reach the engine.
                         lDeltaP1_AR = lRT_Data_Entree_Air.Delta_P1_AR;
                         lDeltaP2_AR = lRT_Data_Entree_Air.Delta_P2_AR;
-                        lR_f += lRT_Data_Entree_Air.Module_1; //MODIF 24/07/2014 seul le Debit_f_1 (minimum) correspond à la ventilation hygiénique => R_f = R_f étendue à MAX(B,A)
+                        lR_f += lRT_Data_Entree_Air.R_f * lRT_Data_Entree_Air.Module_1; //MODIF 24/07/2014 seul le Debit_f_1 (minimum) correspond à la ventilation hygiénique => R_f = R_f étendue à MAX(B,A)
                     }
 
                     if (lHasEntreeAir == true)
