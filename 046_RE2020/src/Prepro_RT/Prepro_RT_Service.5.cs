@@ -440,7 +440,7 @@ namespace RE2020.Prepro_RT
          else if (a_RT_Data_Paroi.Beta < 120 && a_RT_Data_Paroi.Beta >= 60)
             l_COMETH_Data_Paroi_Opaque.Uk_Beta = Uk_Beta_0;
          else if (a_RT_Data_Paroi.Beta < 150 && a_RT_Data_Paroi.Beta >= 120)
-            l_COMETH_Data_Paroi_Opaque.Uk_Beta = ((Uk_Beta_0 - Uk_Beta_150) * a_RT_Data_Paroi.Beta + (150 * Uk_Beta_150 - 120 * Uk_Beta_0)) / 30;
+            l_COMETH_Data_Paroi_Opaque.Uk_Beta = ((Uk_Beta_150 - Uk_Beta_0) * a_RT_Data_Paroi.Beta + (150 * Uk_Beta_0 - 120 * Uk_Beta_150)) / 30;
          else if (a_RT_Data_Paroi.Beta <= 180 && a_RT_Data_Paroi.Beta >= 150)
             l_COMETH_Data_Paroi_Opaque.Uk_Beta = Uk_Beta_150;
 

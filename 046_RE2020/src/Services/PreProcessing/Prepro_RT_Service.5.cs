@@ -207,7 +207,7 @@ namespace RE2020.Services.PreProcessing
 			}
 			else if (a_RT_Data_Paroi.Beta < 150 && a_RT_Data_Paroi.Beta >= 120)
 			{
-				aOutput.Uk_Beta = ((Ubeta_h30 - Ubeta_h150) * a_RT_Data_Paroi.Beta + (150 * Ubeta_h150 - 120 * Ubeta_h30)) / 30;
+				aOutput.Uk_Beta = ((Ubeta_h150 - Ubeta_h30) * a_RT_Data_Paroi.Beta + (150 * Ubeta_h30 - 120 * Ubeta_h150)) / 30;
 			}
 			else if (a_RT_Data_Paroi.Beta <= 180 && a_RT_Data_Paroi.Beta >= 150)
 			{

@@ -130,7 +130,7 @@ namespace RT2012.Prepro_RT
             else if (a_RT_Data_Paroi.Beta < RT_Constantes.m_Beta4 && a_RT_Data_Paroi.Beta >= RT_Constantes.m_Beta3)
             {
                 // Same interpolation from Upv at m_Beta3 to Upd at m_Beta4.
-                _COMETH_Data_Paroi_Opaque.Uk_Beta = ((Upv - Upd) * a_RT_Data_Paroi.Beta + (RT_Constantes.m_Beta4 * Upd - RT_Constantes.m_Beta3 * Upv)) * (1 / (RT_Constantes.m_Beta4 - RT_Constantes.m_Beta3));
+                _COMETH_Data_Paroi_Opaque.Uk_Beta = ((Upd - Upv) * a_RT_Data_Paroi.Beta + (RT_Constantes.m_Beta4 * Upv - RT_Constantes.m_Beta3 * Upd)) * (1 / (RT_Constantes.m_Beta4 - RT_Constantes.m_Beta3));
             }
             else if (a_RT_Data_Paroi.Beta <= 180.0 && a_RT_Data_Paroi.Beta >= RT_Constantes.m_Beta4)
             {

@@ -472,7 +472,7 @@ namespace RT2012.Prepro_RT
             else if (a_RT_Data_Paroi.Beta < 120 && a_RT_Data_Paroi.Beta >= 60)
                 l_Paroi.Uk_Beta = Uk_vert;
             else if (a_RT_Data_Paroi.Beta < 150 && a_RT_Data_Paroi.Beta >= 120)
-                l_Paroi.Uk_Beta = ((Uk_vert - Uk_inc_pplus) * a_RT_Data_Paroi.Beta + (150.0 * Uk_inc_pplus - 120.0 * Uk_vert)) * (1.0 / 30.0);
+                l_Paroi.Uk_Beta = ((Uk_inc_pplus - Uk_vert) * a_RT_Data_Paroi.Beta + (150.0 * Uk_vert - 120.0 * Uk_inc_pplus)) * (1.0 / 30.0);
             else if (a_RT_Data_Paroi.Beta <= 180 && a_RT_Data_Paroi.Beta >= 150)
                 l_Paroi.Uk_Beta = Uk_inc_pplus;
 
