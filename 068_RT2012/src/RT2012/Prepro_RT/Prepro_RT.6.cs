@@ -706,7 +706,7 @@ namespace RT2012.Prepro_RT
                                 // downstream fluid (NonConnecte). With Fictif_BT or HT they must
                                 // have one, except for electric generators and stove/insert
                                 // generators.
-                                if (l_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Resistance || l_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Resistance_Marche_Continue_DT || l_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Pac_Reversible)
+                                if (l_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Resistance || l_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Resistance_Marche_Continue_DT || l_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Pac_Reversible || l_Generateur.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Pac_Reversible_Temperature_Constante)
                                 {
                                     l_est_connect_a_une_dist_primaire_chaude = true;
 
