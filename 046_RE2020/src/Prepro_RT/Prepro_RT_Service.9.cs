@@ -222,8 +222,8 @@ namespace RE2020.Prepro_RT
 
 			aData_Ecl.Ind_Eclairage = Convert_Double(aTypologie.IndEclairageZone);
 
-			// Sensitivity studies change Pecl_tot only after it has been copied to the output, so
-			// the change reaches C1 and the C2 points but not aData_Ecl.Pecl_tot. For example, 5
+			// Sensitivity studies change Pecl_tot, which is copied back to aData_Ecl.Pecl_tot
+			// below and also reaches C1 and the C2 points. For example, 5
 			// becomes 4 under DivPECLI, 5.4 under AugPECLI and 4.6 under DimPECLI.
 			if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.DivPECLI_TMON_TTRA || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.DivPECLI_PECLAUX)
 				aData_Ecl_Entree.Pecl_tot *= 0.8;
@@ -231,6 +231,7 @@ namespace RE2020.Prepro_RT
 				aData_Ecl_Entree.Pecl_tot += 0.4;
 			else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.DimPECLI)
 				aData_Ecl_Entree.Pecl_tot -= 0.4;
+			aData_Ecl.Pecl_tot = aData_Ecl_Entree.Pecl_tot;
 
 			//Data eclairage_entree
 			aData_Ecl.C1 = aTypologie.getC1(aData_Ecl_Entree);

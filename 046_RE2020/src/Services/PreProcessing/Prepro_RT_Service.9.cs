@@ -694,8 +694,8 @@ namespace RE2020.Services.PreProcessing
             a_COMETH_Data_Eclairage.Ind_Eclairage = Convert_Double(aTypologie.IndEclairageZone);
             if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Eclairage_Locaux || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Puiss_Eclair_Locaux)
             {
-                // Pecl_tot was already copied into the output above, so these sensitivity changes
-                // reach only C1 and the C2 curve points. For example, 2.0 becomes 1.6 with ×0.8,
+                // These sensitivity changes are copied back to the output's Pecl_tot below and
+                // also reach C1 and the C2 curve points. For example, 2.0 becomes 1.6 with ×0.8,
                 // 2.4 with +0.4 and 1.6 with −0.4.
                 temp.Pecl_tot *= 0.8;
             }
@@ -707,6 +707,7 @@ namespace RE2020.Services.PreProcessing
             {
                 temp.Pecl_tot -= 0.4;
             }
+            a_COMETH_Data_Eclairage.Pecl_tot = temp.Pecl_tot;
             // C1 and the C2 points are computed from temp after the sensitivity adjustment above.
             a_COMETH_Data_Eclairage.C1 = aTypologie.getC1(temp);
             a_COMETH_Data_Eclairage.Points_Courbe_C2 = aTypologie.getPointsForC2(temp);

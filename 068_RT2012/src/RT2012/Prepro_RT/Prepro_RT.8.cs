@@ -565,8 +565,8 @@ namespace RT2012.Prepro_RT
   
             // The lighting zone index is taken from the typology, not from the input data.
             Ecl.Ind_Eclairage = Convert_Double(aTypologie.IndEclairageZone);
-            // These sensitivity adjustments come after Ecl.Pecl_tot has already been copied, so
-            // they only affect the C1 and C2 values computed from RT_Ecl below. Example: 10
+            // These sensitivity adjustments are copied back to Ecl.Pecl_tot below, and they also
+            // affect the C1 and C2 values computed from RT_Ecl. Example: 10
             // becomes 8 for the lighting studies, 10.4 for the pessimistic scenario and 9.6 for
             // the optimistic one.
             if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Eclairage_Locaux || aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Puiss_Eclair_Locaux)
@@ -581,6 +581,7 @@ namespace RT2012.Prepro_RT
             {
                 RT_Ecl.Pecl_tot -= 0.4;
             }
+            Ecl.Pecl_tot = RT_Ecl.Pecl_tot;
             // C1 and the C2 curve points are read from RT_Ecl after the sensitivity adjustment.
             // They must therefore stay after it.
             Ecl.C1 = aTypologie.getC1(RT_Ecl);

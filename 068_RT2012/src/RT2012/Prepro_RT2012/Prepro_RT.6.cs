@@ -371,8 +371,8 @@ namespace RT2012.Prepro_RT2012
 
             vCOMETH_Data_Eclairage.Ind_Eclairage = Convert_Double(aTypologie.IndEclairageZone);
 
-            // These sensitivity adjustments run after Pecl_tot was copied into the engine record,
-            // so they reach only the getC1 and getPointsForC2 inputs. For example, with 0.8 a
+            // These sensitivity adjustments are copied back into the engine record's Pecl_tot
+            // below and also reach the getC1 and getPointsForC2 inputs. For example, with 0.8 a
             // power of 5 becomes 4 there.
             if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_Eclairage_Locaux ||
                 aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Impact_E_Puiss_Eclair_Locaux)
@@ -389,6 +389,7 @@ namespace RT2012.Prepro_RT2012
             {
                 vRT_Ecl.Pecl_tot -= 0.4;
             }
+            vCOMETH_Data_Eclairage.Pecl_tot = vRT_Ecl.Pecl_tot;
 
             vCOMETH_Data_Eclairage.C1 = aTypologie.getC1(vRT_Ecl);
 
