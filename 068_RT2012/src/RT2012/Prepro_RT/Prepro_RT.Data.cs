@@ -65,7 +65,7 @@ namespace RT2012.Prepro_RT
             lCOMETH_Data_Baie.PM2 = a_RT_Data_Baie.PM2==RT_Oui_Non.Oui;
 
             //- Rouv max -//
-            if (a_RT_Data_Baie.Valeur_Saisie_Defaut_Rouvmax == RT_Valeur_Saisie_Defaut.Defaut)
+            if (a_RT_Data_Baie.Valeur_Saisie_Defaut_Rouvmax != RT_Valeur_Saisie_Defaut.Defaut)
             {
                 lCOMETH_Data_Baie.Rouv_Max = a_RT_Data_Baie.Rouv_Max;
             }
@@ -385,7 +385,7 @@ namespace RT2012.Prepro_RT
                 //Ete
             if (((aSimu.Mode_Calcul_RT==E_Mode_de_calcul.Tic_ref || aSimu.Mode_Calcul_RT==E_Mode_de_calcul.Th_C) && lRT_Type_Gestion_Ouverture_Baie_Ete == RT_Type_Gestion_Ouverture_Baie.AutomatiqueNuit)
                 || ((aSimu.Mode_Calcul_RT==E_Mode_de_calcul.Th_EB || aSimu.Mode_Calcul_RT==E_Mode_de_calcul.Th_EC)
-                && a_RT_Data_Baie.Mode_Gestion_E == RT_Type_Gestion_Ouverture_Baie.AutomatiqueNuit && aIs_Climatise == false))
+                && lRT_Type_Gestion_Ouverture_Baie_Ete == RT_Type_Gestion_Ouverture_Baie.AutomatiqueNuit && aIs_Climatise == false))
             {
                 if (a_RT_Data_Baie.Valeur_Declaree_Defaut_Ouverture_Baie_Auto == RT_Valeur_Declaree_Defaut.Defaut)
                 {
