@@ -198,6 +198,7 @@ namespace RT2012.Prepro_RT
                 aECL.Pecl_tot += 0.4;
             else if (aType_Etude_Sensibilite == E_Type_Etude_Sensibilite.Puiss_Ecl_moins_04)
                 aECL.Pecl_tot -= 0.4;
+            aRes.Pecl_tot = aECL.Pecl_tot;
 
             aRes.C1 = aTypologie.getC1(aECL);
             aRes.Points_Courbe_C2 = aTypologie.getPointsForC2(aECL);
