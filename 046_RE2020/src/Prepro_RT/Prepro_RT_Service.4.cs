@@ -277,10 +277,9 @@ namespace RE2020.Prepro_RT
                                                                                (int)aRT_Data_Simu.Departement,
                                                                                aAltitude, a_COMETH_Data_Groupe.Is_Climatise,
                                                                                a_Type_Etude_Sensibilite));
-                    // Windows use a different split from walls. Beta of 150 or more goes to At,
-                    // and everything below 150, including steep or flat values under 60, goes to
-                    // Af.
-                    if (a_RT_Data_Baie.Beta >= 150.0)
+                    // Unlike walls, every window is counted. Beta under 60 goes to At, and
+                    // everything else goes to Af.
+                    if (a_RT_Data_Baie.Beta < 60.0)
                     {
                         a_COMETH_Data_Groupe.At += a_RT_Data_Baie.Ab;
                     }

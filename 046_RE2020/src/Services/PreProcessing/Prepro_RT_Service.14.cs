@@ -502,9 +502,9 @@ namespace RE2020.Services.PreProcessing
                 {
                     double Beta_ponderee = 0;
 
-                    // Only surfaces with Beta under 60 add to the sum, each weighted by its share
-                    // Ak / At of the group area. Surfaces at 60 or more add nothing but still
-                    // count in At, so they pull the weighted value down.
+                    // Only walls with Beta under 60 add to the sum, each weighted by its share
+                    // Ak / At of the group area. Windows add nothing but still count in At, so
+                    // they pull the weighted value down.
                     foreach (NORBEMEX_Data_Paroi_Opaque item1 in item.Paroi_Opaque_Collection)
                     {
                         if (item1.Beta < 60)

@@ -253,9 +253,9 @@ namespace RE2020.Services.PreProcessing
                         lCOMETH_Data_Groupe.Is_Climatise, 
                         lType_Etude_Sensibilite));
 
-                    // Windows use a different split from walls: Beta of 150 or more counts toward
-                    // At, and everything else, including horizontal, counts toward Af.
-                    if (lRT_Data_Baie.Beta >= 150)
+                    // Unlike walls, every window is counted: Beta under 60 counts toward At, and
+                    // everything else counts toward Af.
+                    if (lRT_Data_Baie.Beta < 60)
                     {
                         lCOMETH_Data_Groupe.At += lRT_Data_Baie.Ab;
                     }

@@ -228,10 +228,9 @@ namespace RT2012.Prepro_RT
                     Result.Baie_Collection.Add(Convert_Data(aData_Baie, aCollect_COMETH_Data_Masque_Collection, aCollect_Ori_Alpha, aCollect_Ori_Beta, aPocc, aTypologie, aRT_Data_Simu, (int)aRT_Data_Simu.Departement, aAltitude, a_RT_Data_Groupe.Is_Climatise == RT_Oui_Non.Oui, typeEtude));
 
 
-                    // Bays use a different split from walls: a tilt of at least 150 counts in At
-                    // and anything else counts in Af. So a bay at 45 degrees goes to Af, while a
-                    // wall at 45 would go to At.
-                    if (aData_Baie.Beta >= 150)
+                    // Unlike walls, every bay is counted: a tilt under 60 counts in At and
+                    // anything else counts in Af.
+                    if (aData_Baie.Beta < 60)
                     {
                         Result.At += aData_Baie.Ab;
                     }

@@ -206,9 +206,9 @@ namespace RT2012.Prepro_RT
                         lType_Etude_Sensibilite));
 
 
-                    // Unlike walls, every window is counted: a tilt of 150 or more adds to At and
-                    // anything below adds to Af.
-                    if (lRT_Data_Baie.Beta >= 150)
+                    // Unlike walls, every window is counted: a tilt under 60 adds to At and
+                    // anything else adds to Af.
+                    if (lRT_Data_Baie.Beta < 60)
                     {
                         aCOMETH_Data_Groupe.At += lRT_Data_Baie.Ab;
                     }

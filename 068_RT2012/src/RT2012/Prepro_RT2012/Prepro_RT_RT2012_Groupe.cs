@@ -184,10 +184,10 @@ namespace RT2012.Prepro_RT2012
                                                                     a_RT_Data_Groupe.Is_Climatise == RT_Oui_Non.Oui,
                                                                     Type_Etude_Sensibilite));
 
-                    // Windows count toward At only when Beta is 150 or more, and toward Af
-                    // otherwise. Opaque walls use different limits: Af for 60 to 120, At below 60,
-                    // and nothing above 120.
-                    if (rt_baie.Beta >= 150)
+                    // Windows count toward At when Beta is under 60, and toward Af otherwise.
+                    // Opaque walls use the same At limit, with Af for 60 to 120 and nothing above
+                    // 120.
+                    if (rt_baie.Beta < 60)
                         voici_cad_graou.At += rt_baie.Ab;
                     else
                         voici_cad_graou.Af += rt_baie.Ab;
