@@ -217,7 +217,7 @@ namespace RT2012.Prepro_RT
                 {
                     if (aRT_Data_Scenario_Local.Name.Contains("logement")) 
                     {
-                        aN_occ_Nom_Al_2012  = m_Al_Nadeq[0] / (aRT_Data_Scenario_Local.Rat_loc * m_Azone);
+                        aN_occ_Nom_Al_2012  = m_Al_Nadeq[0] / (RatLoc[iLocal] * m_Azone);
                     }
                     else 
                     {
