@@ -25,11 +25,11 @@ namespace RT2012.Prepro_RT
 			double [] q2M ={      0.45, -0.5,  -0.2, -0.5, -0.6};
 			double [] q1M ={      0.25, -0.3,  -0.2, -0.4, -0.5};
 			double [] q4G ={      0.8,  -0.7,  -0.2, -0.6, -0.7};
-            // Through dwellings use height bands: below 15, between 15 and 50, and above 50.
-            // Heights of exactly 15 or 50 match no band and fall through to 0.
+            // Through dwellings use height bands: up to 15, above 15 up to 50, and above 50.
+            // A height of exactly 15 uses the lower band and exactly 50 the middle band.
             if (aIs_Traversant)
             {
-                if (Hmoy < 15)
+                if (Hmoy <= 15)
                 {
                     switch (aEcrantage)
                     {
@@ -38,7 +38,7 @@ namespace RT2012.Prepro_RT
                         case Enums.E_Ecrantage.Ecrante: return q1F[(int)afacade];   
                     }
                 }
-                if (Hmoy > 15 && Hmoy < 50)
+                if (Hmoy > 15 && Hmoy <= 50)
                 {
                     switch (aEcrantage)
                     {
