@@ -276,7 +276,7 @@ namespace RT2012.Prepro_RT
             lData_Ventilation_Naturelle_Hybride.V_vent_ref = 8.0;
             lData_Ventilation_Naturelle_Hybride.Epsilon_Extr = a_RT_Data_Ventilation_Naturelle_Hybride.Epsilon_Extr;
 
-            // For a building with overnight occupancy and a zone height above 3 m, the motor
+            // For a building without overnight occupancy and a zone height above 3 m, the motor
             // height is zone height + 2 m. Otherwise it is conduit height + 2 m. GetIHeberg also
             // writes I_Hebergement on the typology as a side effect.
             if (aHauteurZone> 3.0 && GetIHeberg(aTypologie_Base) != 1)
