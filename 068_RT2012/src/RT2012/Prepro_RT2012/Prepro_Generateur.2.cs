@@ -439,7 +439,7 @@ namespace RT2012.Prepro_RT2012
             }
             else if (a_RT_Data_Generateur_combustion.Generateur == E_Mode_Generateur_Combustion.Chauffe_eau_gaz)
             {
-                // Gas water heaters below 10 kW get 82, and those above 10 kW get 84.
+                // Gas water heaters below 10 kW get 82, and those of 10 kW and above get 84.
                 if (a_RT_Data_Generateur_combustion.Pn_gen < 10)
                 {
                     R_Pintln0 = 82;
@@ -447,7 +447,7 @@ namespace RT2012.Prepro_RT2012
                     R_pnln0 = 0;
                     R_pnln1 = 0;
                 }
-                else if (a_RT_Data_Generateur_combustion.Pn_gen > 10)
+                else
                 {
                     R_Pintln0 = 84;
                     R_Pintln1 = 0;
