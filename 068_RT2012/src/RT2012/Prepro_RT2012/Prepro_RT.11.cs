@@ -498,11 +498,17 @@ namespace RT2012.Prepro_RT2012
         {
             COMETH.COMETH_Status.Status.Declenche_Status("Pré-traitement des données d'entrée");
 
-            // The flag is reset only when Convert_Data returns normally. If it throws, the next
-            // line is skipped and IsModifiable stays false.
+            // The flag is reset whether Convert_Data returns normally or throws.
             RT_Data_Projet.IsModifiable = false;
-            COMETH_Data_Projet aCOMETH_Data_Projet = Convert_Data(aRT_Data_Projet);
-            RT_Data_Projet.IsModifiable = true;
+            COMETH_Data_Projet aCOMETH_Data_Projet;
+            try
+            {
+                aCOMETH_Data_Projet = Convert_Data(aRT_Data_Projet);
+            }
+            finally
+            {
+                RT_Data_Projet.IsModifiable = true;
+            }
 
             return aCOMETH_Data_Projet;
         }
