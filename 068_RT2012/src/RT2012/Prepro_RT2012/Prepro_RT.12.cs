@@ -309,12 +309,12 @@ namespace RT2012.Prepro_RT2012
         }
 
         /// <summary>
-        /// Index 0 is the Tic_ref run for the three modes tested here. Any mode or index not
+        /// Index 0 is the Tic_ref run for the modes tested here. Any mode or index not
         /// matched returns Th_EB.
         /// </summary>
         private static E_Mode_de_calcul Set_Mode_E(int lSimulTime, E_Mode_Calcul_E aMode_Calcul_E)
         {
-            if (aMode_Calcul_E == E_Mode_Calcul_E.Calcul_ThEB)
+            if (aMode_Calcul_E == E_Mode_Calcul_E.Calcul_ThEB || aMode_Calcul_E == E_Mode_Calcul_E.Calcul_ThRef_ThEB)
             {
                 if (lSimulTime == 0)
                 {
