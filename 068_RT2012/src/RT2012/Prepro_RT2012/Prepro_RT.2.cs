@@ -90,7 +90,7 @@ namespace RT2012.Prepro_RT2012
             else if (a_RT_Data_Paroi.Beta < RT_Constantes.m_Beta4 && a_RT_Data_Paroi.Beta >= RT_Constantes.m_Beta3)
             {
                 // Linear interpolation from lUkRef at m_Beta3 to luk_Beta3 at m_Beta4.
-                lRes.Uk_Beta = ((lUkRef - luk_Beta3) * a_RT_Data_Paroi.Beta + (RT_Constantes.m_Beta4 * luk_Beta3 - RT_Constantes.m_Beta3 * lUkRef)) * (1 / (RT_Constantes.m_Beta4 - RT_Constantes.m_Beta3));
+                lRes.Uk_Beta = ((luk_Beta3 - lUkRef) * a_RT_Data_Paroi.Beta + (RT_Constantes.m_Beta4 * lUkRef - RT_Constantes.m_Beta3 * luk_Beta3)) * (1 / (RT_Constantes.m_Beta4 - RT_Constantes.m_Beta3));
             }
             else if (a_RT_Data_Paroi.Beta <= 180 && a_RT_Data_Paroi.Beta >= RT_Constantes.m_Beta4)
             {
