@@ -149,9 +149,9 @@ namespace RE2020.Prepro_RT
                 i++;
             }
 
-            // Precondition: the collection holds at least one network. When it is empty, reading
-            // the first element throws IndexOutOfRangeException.
-            value_result = lTmax_admiss[0];
+            // An empty collection returns double.MaxValue, which the intergroup minimum then
+            // ignores.
+            value_result = double.MaxValue;
 
             for (int k = 0; k < lTmax_admiss.Length; k++)
                 value_result = Math.Min(value_result, lTmax_admiss[k]);

@@ -759,10 +759,9 @@ namespace RE2020.Services.PreProcessing
                 i += 1;
             }
 
-            // Seeded with the first element as well, so an empty collection throws
-            // IndexOutOfRangeException here. With departures 7 and 6, and return plus delta 14 and
-            // 9, the result is 6.
-            lmin = ltheta_min[0];
+            // An empty collection returns double.MaxValue, which the intergroup minimum then
+            // ignores. With departures 7 and 6, and return plus delta 14 and 9, the result is 6.
+            lmin = double.MaxValue;
             for (int j = 0; j < ltheta_min.Length; j++)
                 lmin = Math.Min(lmin, ltheta_min[j]);
             return lmin;

@@ -489,10 +489,9 @@ namespace RT2012.Prepro_RT
                 theta_max_tab[i] = Math.Min(lCOMETH_Data_Distribution_Groupe_Froid.IGestion_Regulation_Froid.Theta_Dep_Dim, lCOMETH_Data_Distribution_Groupe_Froid.IGestion_Regulation_Froid.Theta_Ret_Dim + lCOMETH_Data_Distribution_Groupe_Froid.IGestion_Regulation_Froid.Delta_Theta_Em_Dim);
                 i += 1;
             }
-            // The result is seeded from the first entry, so an empty collection throws
-            // IndexOutOfRangeException. Index 0 is compared with itself again in the loop, which
-            // does not change the minimum.
-            res = theta_max_tab[0];
+            // An empty collection returns double.MaxValue, which the intergroup minimum then
+            // ignores.
+            res = double.MaxValue;
             for (int j = 0; j < theta_max_tab.Length; j++)
             {
                 res = Math.Min(res, theta_max_tab[j]);
@@ -687,8 +686,7 @@ namespace RT2012.Prepro_RT
                 i += 1;
             }
             // Seeded from the first primary, so an empty collection throws
-            // IndexOutOfRangeException. Any primary with no secondaries also throws, because the
-            // secondary calculation does the same for an empty list.
+            // IndexOutOfRangeException.
             res = theta_max_tab[0];
             for (int j = 0; j < theta_max_tab.Length; j++)
             {

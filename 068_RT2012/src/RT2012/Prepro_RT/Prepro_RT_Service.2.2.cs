@@ -266,7 +266,7 @@ namespace RT2012.Prepro_RT
         }
 
         /// <summary>
-        /// Seeding from element 0 means an empty collection throws IndexOutOfRangeException.
+        /// An empty collection returns double.MaxValue, which the intergroup minimum then ignores.
         /// </summary>
         internal double Calcul_Theta_Max_Distribution_Secondaire_Fr(COMETH_Data_Distribution_Groupe_Froid_Collection aDist_Second_Froid_Collection)
         {
@@ -280,7 +280,7 @@ namespace RT2012.Prepro_RT
                     lDist_Second_Fr.IGestion_Regulation_Froid.Theta_Ret_Dim + lDist_Second_Fr.IGestion_Regulation_Froid.Delta_Theta_Em_Dim);
                 lCount++;
             }
-            lReturn = lTheta_Fr_All[0];
+            lReturn = double.MaxValue;
             for (int i = 0; i < lTheta_Fr_All.Length; i++)
             {
                 lReturn = Math.Min(lReturn, lTheta_Fr_All[i]);

@@ -313,8 +313,8 @@ namespace RT2012.Prepro_RT2012
             double Theta_Min = 0.0;
 
             double[] Temp_Entree_Groupe = new double[aDist_Second_Froid_Collection.Count];
-            // Only the per-network minimum is kept. An empty collection throws at the [0] seed
-            // below.
+            // Only the per-network minimum is kept. An empty collection returns double.MaxValue,
+            // which the intergroup minimum then ignores.
             foreach (COMETH_Data_Distribution_Groupe_Froid aDist_Gr_Fr in aDist_Second_Froid_Collection)
             {
                 // on calcul la température d'entrée groupe
@@ -322,7 +322,7 @@ namespace RT2012.Prepro_RT2012
                 i++;
             }
 
-            Theta_Min = Temp_Entree_Groupe[0];
+            Theta_Min = double.MaxValue;
             for (int j = 0; j < Temp_Entree_Groupe.Length; j++)
             {
                 Theta_Min = Math.Min(Theta_Min, Temp_Entree_Groupe[j]);
