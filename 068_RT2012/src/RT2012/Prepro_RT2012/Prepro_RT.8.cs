@@ -206,7 +206,7 @@ namespace RT2012.Prepro_RT2012
             else if (a_RTData_Source_Amont.Source_Amont_Eau == RT2012.Extensions.RT_Source_Amont_Eau.sgnappeinter)
             {
                 lData_Source_Amont.Ppompes_Cap = a_RTData_Source_Amont.Ppompes_Nappe;
-                lData_Source_Amont.Ppompes_Cap = a_RTData_Source_Amont.Ppompes_Inter;
+                lData_Source_Amont.Ppompes_Inter = a_RTData_Source_Amont.Ppompes_Inter;
 
             }
             else if (a_RTData_Source_Amont.Source_Amont_Eau == RT2012.Extensions.RT_Source_Amont_Eau.sgnappe)
