@@ -260,7 +260,7 @@ namespace RE2020.Services.PreProcessing
                                 // but plays no part in the average.
                                 somme_debit_reg += it.R_f * it.Module_1;
 
-                                if (it.Type_entree_air == E_Type_entree_air.Entree_air_fixe && it.Module == 0) throw new InputDataException("Le module de l'entrée d'air ne peut pas être nul.", it, nameof(it.Module));
+                                if (it.Module_1 == 0) throw new InputDataException("Le module de l'entrée d'air ne peut pas être nul.", it, nameof(it.Module_1));
 
                             }
 

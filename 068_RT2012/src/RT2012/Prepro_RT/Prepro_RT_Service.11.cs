@@ -173,11 +173,10 @@ namespace RT2012.Prepro_RT
                             ld_delta_Pref_AR = lEntree_Air.Delta_P1_AR;
                             ld_delta_P_Reg_AR = lEntree_Air.Delta_P2_AR;
                             ld_Rf_Module_f += lEntree_Air.R_f * lEntree_Air.Module_1;
-                            // This test is never true here, because this list only holds
-                            // self-adjusting inlets. A zero Module_1 is not rejected on this path.
-                            if (lEntree_Air.Type_entree_air == E_Type_entree_air.Entree_air_fixe)
-                                if (lEntree_Air.Module == 0)
-                                    throw (new InputDataException("Le module de l'entrée d'air ne peut pas être nul.", lEntree_Air, "Module"));
+                            // A zero Module_1 is rejected, because a zero Module_1 sum would make
+                            // the division below produce NaN or Infinity.
+                            if (lEntree_Air.Module_1 == 0.0)
+                                throw (new InputDataException("Le module de l'entrée d'air ne peut pas être nul.", lEntree_Air, "Module_1"));
                         }
 
                         if (lIsEntree_de_Air)

@@ -559,12 +559,11 @@ namespace RT2012.Prepro_RT2012
                             aDelta_P2_AR = a_RT_Data_Entee_Air.Delta_P2_AR;
 
                             aDebit_f += a_RT_Data_Entee_Air.R_f * a_RT_Data_Entee_Air.Module_1;
-                            // This check never matches, because only self-regulating inlets are in
-                            // this list. A zero Module_1 sum would make the division below produce
-                            // NaN or Infinity.
-                            if ((a_RT_Data_Entee_Air.Type_entree_air == E_Type_entree_air.Entree_Air_Fixe) && (a_RT_Data_Entee_Air.Module == 0))
+                            // A zero Module_1 is rejected, because a zero Module_1 sum would make
+                            // the division below produce NaN or Infinity.
+                            if (a_RT_Data_Entee_Air.Module_1 == 0)
                             {
-                                throw new RT_Data_Exception("Le module de l'entrée d'air ne peut pas être nul.", a_RT_Data_Entee_Air, "Module");
+                                throw new RT_Data_Exception("Le module de l'entrée d'air ne peut pas être nul.", a_RT_Data_Entee_Air, "Module_1");
                             }
                         }
 
