@@ -166,22 +166,15 @@ namespace RE2020.Prepro_RT
             if (a_RT_Data_Batiment.Zone_Collection.Count == 0)
                 throw new RE2020.Extensions.InputDataException("Un bâtiment doit contenir au moins une zone.", a_RT_Data_Batiment);
 
-            int? id_ventil = null;
-            // The last index seen carries over from one zone to the next, so the comparison runs
+            HashSet<int> id_ventil = new HashSet<int>();
+            // The indexes seen carry over from one zone to the next, so the comparison runs
             // across the whole building in zone order.
             foreach (RE2020.Entree.Bat.RT_Data_Zone zone_Data in a_RT_Data_Batiment.Zone_Collection)
             {
                 foreach (RE2020.Extensions.IRT_Data_Ventilation_Mecanique VMC_Data in zone_Data.Ventilation_Mecanique_Collection)
                 {
-                    if (id_ventil == null)
-                        id_ventil = VMC_Data.Index;
-                    else
-                    {
-                        if (id_ventil == VMC_Data.Index)
-                            throw new Extensions.InputDataException("Toutes les ventilations mécaniques doivent avoir des identifiants différents");
-                        else
-                            id_ventil = VMC_Data.Index;
-                    }
+                    if (!id_ventil.Add(VMC_Data.Index))
+                        throw new Extensions.InputDataException("Toutes les ventilations mécaniques doivent avoir des identifiants différents");
                 }
             }
 

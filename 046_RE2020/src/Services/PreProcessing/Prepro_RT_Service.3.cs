@@ -201,28 +201,16 @@ namespace RE2020.Services.PreProcessing
                    , a_RT_Data_Batiment);
             }
 
-            var verificationIndexVentMeca = ((int?)null);
-            // Ventilation indexes are compared in the order zones and their ventilations are
-            // listed.
+            var verificationIndexVentMeca = new HashSet<int>();
+            // Each ventilation index is compared with every one listed before it, in the order
+            // zones and their ventilations are listed.
             foreach (RT_Data_Zone local_RT_Data_Zone in a_RT_Data_Batiment.Zone_Collection)
             {
                 foreach (IRT_Data_Ventilation_Mecanique local_RT_Data_VentilationMecanique in local_RT_Data_Zone.Ventilation_Mecanique_Collection)
                 {
-                    if (verificationIndexVentMeca == null)
+                    if (!verificationIndexVentMeca.Add(local_RT_Data_VentilationMecanique.Index))
                     {
-                        verificationIndexVentMeca = local_RT_Data_VentilationMecanique.Index;
-                        continue;
-                    }
-                    else
-                    {
-                        if (verificationIndexVentMeca == local_RT_Data_VentilationMecanique.Index)
-                        {
-                            throw new InputDataException("Toutes les ventilations mécaniques doivent avoir des identifiants différents");
-                        }
-                        else
-                        {
-                            verificationIndexVentMeca = local_RT_Data_VentilationMecanique.Index;
-                        }
+                        throw new InputDataException("Toutes les ventilations mécaniques doivent avoir des identifiants différents");
                     }
                 }
             }

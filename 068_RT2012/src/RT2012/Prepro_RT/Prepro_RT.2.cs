@@ -151,27 +151,16 @@ namespace RT2012.Prepro_RT
             }
 
             // Vérification de l'unicité des ventilations mécanique au sein d'un bâtiment
-            int? lPrecedentVentilation = null;
+            HashSet<int> lVentilations_Vues = new HashSet<int>();
             foreach (RT_Data_Zone lRT_Data_Zone in a_RT_Data_Batiment.Zone_Collection)
             {
-                // Only consecutive ventilations are compared: an index repeated with a different
-                // one in between (e.g. 3, 5, 3) passes this check, and the comparison runs across
-                // zone boundaries in collection order.
+                // Each ventilation is compared with every one met before it, across zone
+                // boundaries in collection order.
                 foreach (IRT_Data_Ventilation_Mecanique lRT_Data_Ventilation_Mecanique in lRT_Data_Zone.Ventilation_Mecanique_Collection)
                 {
-                    // The first ventilation met in the whole building only seeds the comparison
-                    // and can never fail.
-                    if (lPrecedentVentilation == null)
-                    {
-                        lPrecedentVentilation = lRT_Data_Ventilation_Mecanique.Index;
-                    }
-                    else if (lPrecedentVentilation == lRT_Data_Ventilation_Mecanique.Index)
+                    if (!lVentilations_Vues.Add(lRT_Data_Ventilation_Mecanique.Index))
                     {
                         throw new RT_Data_Exception("Toutes les ventilations mécaniques doivent avoir des identifiants différents");
-                    }
-                    else
-                    {
-                        lPrecedentVentilation = lRT_Data_Ventilation_Mecanique.Index;
                     }
                 }
             }

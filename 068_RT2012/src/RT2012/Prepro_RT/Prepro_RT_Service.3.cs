@@ -153,23 +153,15 @@ namespace RT2012.Prepro_RT
             // A building with no zone is rejected before any zone or lift work starts.
             if (a_RT_Data_Batiment.Zone_Collection.Count == 0)
                 throw new InputDataException("Un bâtiment doit contenir au moins une zone.", a_RT_Data_Batiment);
-            int? index_Ventilation = null;
+            HashSet<int> index_Ventilation = new HashSet<int>();
             foreach (RT_Data_Zone rt_Zone in a_RT_Data_Batiment.Zone_Collection)
             {
                 foreach(IRT_Data_Ventilation_Mecanique Idm in rt_Zone.Ventilation_Mecanique_Collection)
                 {
-                    // This only compares each ventilation with the one read just before it, across
-                    // all zones in order. Two equal indices separated by a different one pass this
-                    // check.
-                    if (index_Ventilation == null)
-                        index_Ventilation = Idm.Index;
-                    else
-                    {
-                        if (index_Ventilation == Idm.Index)
-                            throw new InputDataException("Toutes les ventilations mécaniques doivent avoir des identifiants différents");
-                        else
-                            index_Ventilation = Idm.Index;
-                    }
+                    // Each ventilation is compared with every one read before it, across all zones
+                    // in order.
+                    if (!index_Ventilation.Add(Idm.Index))
+                        throw new InputDataException("Toutes les ventilations mécaniques doivent avoir des identifiants différents");
                 }
             }
             // Each zone is converted by a fresh service instance, but all share the same mask

@@ -22,7 +22,7 @@ namespace RT2012.Prepro_RT2012
         /// <summary>
         /// Builds the engine building from the entered building. It converts panel installations,
         /// buffer spaces and zones, in that order. It throws RT_Data_Exception for a solar buffer
-        /// space without outer walls, a building without zones, or two ventilations in a row with
+        /// space without outer walls, a building without zones, or two ventilations with
         /// the same id.
         /// </summary>
         internal static COMETH_Data_Batiment Convert_Data(RT_Data_Batiment a_RT_Data_Batiment, RT_Data_Simu aRT_Data_Simu, List<double> aCollect_Ori_Alpha, List<double> aCollect_Ori_Beta, E_Classe_Altitude aAltitude)
@@ -141,26 +141,18 @@ namespace RT2012.Prepro_RT2012
                 throw new RT_Data_Exception("Un bâtiment doit contenir au moins une zone.", a_RT_Data_Batiment);
             }
 
-            int?
-                PreviousId = null;
+            HashSet<int>
+                SeenIds = new HashSet<int>();
 
             foreach (RT_Data_Zone aZone in a_RT_Data_Batiment.Zone_Collection)
             {
-                // Each ventilation id is compared only with the one visited just before it,
-                // walking all zones in order. The first id only seeds PreviousId.
+                // Each ventilation id is compared with every id visited before it,
+                // walking all zones in order.
                 foreach (IRT_Data_Ventilation_Mecanique aVM in aZone.Ventilation_Mecanique_Collection)
                 {
-                    if (PreviousId == null)
-                    {
-                        PreviousId = aVM.Index;
-                    }
-                    else if (PreviousId == aVM.Index)
+                    if (!SeenIds.Add(aVM.Index))
                     {
                         throw new RT_Data_Exception("Toutes les ventilations mécaniques doivent avoir des identifiants différents");
-                    }
-                    else
-                    {
-                        PreviousId = aVM.Index;
                     }
                 }
             }
