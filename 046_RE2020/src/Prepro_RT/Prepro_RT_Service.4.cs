@@ -413,6 +413,7 @@ namespace RE2020.Prepro_RT
                 (a_Mode_de_calcul == E_Mode_de_calcul.Peldeno_ACTIVE) ||
                 (a_Mode_de_calcul == E_Mode_de_calcul.Cout_Chauffage_Simplifie))
             {
+                if (a_RT_Data_Groupe.Emetteur_Collection != null)
                 foreach (RT_Data_Emetteur item in a_RT_Data_Groupe.Emetteur_Collection)
                 {
                     if (item.Is_emetteur_chaud == RT_Oui_Non.Oui && item.Distribution_Groupe_Chaud == null)

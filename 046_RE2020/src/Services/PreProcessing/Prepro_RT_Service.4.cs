@@ -414,6 +414,7 @@ namespace RE2020.Services.PreProcessing
                     {
 
             // emetteur ou distribution chaud/froid
+            if (a_RT_Data_Groupe.Emetteur_Collection != null)
             foreach (RT_Data_Emetteur lRT_Data_Emetteur in a_RT_Data_Groupe.Emetteur_Collection)
             {
                 if (lRT_Data_Emetteur.Is_emetteur_chaud == RT_Oui_Non.Oui && lRT_Data_Emetteur.Distribution_Groupe_Chaud == null)

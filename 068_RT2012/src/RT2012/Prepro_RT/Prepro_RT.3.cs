@@ -373,6 +373,7 @@ namespace RT2012.Prepro_RT
             if (modeCalcul == E_Mode_de_calcul.Th_C || modeCalcul == E_Mode_de_calcul.Th_EC)
             {
                 //Générer les exceptions pour les émetteurs
+                if (a_RT_Data_Groupe.Emetteur_Collection != null)
                 foreach (RT_Data_Emetteur emetteur in a_RT_Data_Groupe.Emetteur_Collection)
                 {
                     // A hot emitter must have a hot distribution, and a non-hot emitter must not

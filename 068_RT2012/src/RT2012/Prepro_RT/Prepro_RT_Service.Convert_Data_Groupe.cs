@@ -335,10 +335,10 @@ namespace RT2012.Prepro_RT
             #region Vérification distribution aller etretour
 
             // Each emitter's hot and cold flags must match whether a group distribution is
-            // attached, in both directions. Unlike the conversion above, this loop does not check
-            // for a null collection.
+            // attached, in both directions.
             if ((lMode_Calcul == E_Mode_de_calcul.CalculC) || (lMode_Calcul == E_Mode_de_calcul.CalculD_CE1) || (lMode_Calcul == E_Mode_de_calcul.CalculE_Hiver))
             {
+                if (a_RT_Data_Groupe.Emetteur_Collection != null)
                 foreach (RT_Data_Emetteur lRT_Data_Emetteur in a_RT_Data_Groupe.Emetteur_Collection)
                 {
                     if (lRT_Data_Emetteur.Is_emetteur_chaud == RT_Oui_Non.Oui && lRT_Data_Emetteur.Distribution_Groupe_Chaud == null)

@@ -313,6 +313,7 @@ namespace RT2012.Prepro_RT2012
             if (Mode_Calcul_RT == E_Mode_de_calcul.Th_C || Mode_Calcul_RT == E_Mode_de_calcul.Th_EC)
             {
                 // Contrôle des champs distributions groupe
+                if (a_RT_Data_Groupe.Emetteur_Collection != null)
                 foreach (RT_Data_Emetteur rt_Data_Emetteur in a_RT_Data_Groupe.Emetteur_Collection)
                 {
                     if (rt_Data_Emetteur.Is_emetteur_chaud == RT_Oui_Non.Oui && rt_Data_Emetteur.Distribution_Groupe_Chaud == null)
