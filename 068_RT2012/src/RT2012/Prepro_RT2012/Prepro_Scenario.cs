@@ -417,7 +417,7 @@ namespace RT2012.Prepro_RT2012
                 mNB_Logement = aNB_Logement;
                 mUsage = aUsage;
                 mAzone = aAzone;
-                mRat_gr = aRat_gr;
+                mRat_gr = null;
                 mFullPathScenario = aFullPathScenario;
                 mMode = aMode;
                 mType_Etude_Sensibilite = aType_Etude_Sensibilite;
@@ -504,6 +504,7 @@ namespace RT2012.Prepro_RT2012
 
                 // Le scenariio n'est pas stocké en dur pour pouvoir être modifié, il y a donc des variables intermediaires à supprimer
                 Clean();
+                mRat_gr = aRat_gr;
             }
             // If CanConvert returned false, this returns the typologie built by the previous call,
             // unchanged.
@@ -583,6 +584,7 @@ namespace RT2012.Prepro_RT2012
 
             // Le numéro du mois initial dans l'année réglementaire correspond au jour u
             m_Numero_Mois_Legal = COMETH_Cadenceur.get_Cadenceur().IMOIS.Valeur;
+            m_Numero_Semaine_Mois = 1;
 
             // Execution de la boucle de calcul.
             while (!COMETH_Cadenceur.get_Cadenceur().EOF)
