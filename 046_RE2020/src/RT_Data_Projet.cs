@@ -161,13 +161,13 @@ namespace RE2020
 
         internal void Write(string anOutput_Path)
         {
-            // Any existing file at the path is removed before saving.
-            if (File.Exists(anOutput_Path))
-            {
-                File.Delete(anOutput_Path);
-            }
+            // The content is saved to a temporary file first; any existing file is only replaced afterwards.
             COMETH_Status.Status.Declenche_Status("Ecriture du fichier XML d'entrée");
-            this.GetXelement().Save(anOutput_Path);
+            // The temporary name is unique, so runs writing into the same folder do not collide.
+            string theTemp_Path = anOutput_Path + "." + Guid.NewGuid().ToString("N") + ".tmp";
+            this.GetXelement().Save(theTemp_Path);
+            File.Copy(theTemp_Path, anOutput_Path, true);
+            File.Delete(theTemp_Path);
         }
 
         internal XElement GetXelement()
@@ -191,7 +191,7 @@ namespace RE2020
             return theXML;
         }
 
-        internal void Write_XMLFile(string aOutputDirectoryPath = "@", string Filename = "Entree.xml")
+        internal void Write_XMLFile(string aOutputDirectoryPath = "", string Filename = "Entree.xml")
         {
             string theOutput_Path = Path.Combine(aOutputDirectoryPath, Filename);
             Write(theOutput_Path);

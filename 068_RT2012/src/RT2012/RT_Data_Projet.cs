@@ -100,15 +100,17 @@ namespace RT2012
 
         internal void Write(string anOutput_Path)
         {
-            // Any existing file is deleted before the status message and the save.
-            if (File.Exists(anOutput_Path)) File.Delete(anOutput_Path);
-
+            // The content is saved to a temporary file first; any existing file is only replaced afterwards.
             /// E0044 - #1 => "Ecriture du fichier XML d'entrée"
             COMETH.COMETH_Status.Status.Declenche_Status("Ecriture du fichier XML d'entrée");
 
             var XDoc = this.GetXelement();
 
-            XDoc.Save(anOutput_Path);
+            // The temporary name is unique, so runs writing into the same folder do not collide.
+            var tempPath = anOutput_Path + "." + Guid.NewGuid().ToString("N") + ".tmp";
+            XDoc.Save(tempPath);
+            File.Copy(tempPath, anOutput_Path, true);
+            File.Delete(tempPath);
         }
 
         internal XElement GetXelement()
@@ -133,9 +135,9 @@ namespace RT2012
         }
 
         /// <summary>
-        /// The default directory is the literal "@", combined as a relative path.
+        /// The default directory is empty, so the file is written to the current directory.
         /// </summary>
-        internal void Write_XMLFile(string aOutputDirectoryPath = "@", string Filename = "Entree.xml")
+        internal void Write_XMLFile(string aOutputDirectoryPath = "", string Filename = "Entree.xml")
         {
             var FullPathname = Path.Combine(aOutputDirectoryPath, Filename);
             Write(FullPathname);
