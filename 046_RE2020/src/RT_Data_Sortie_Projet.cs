@@ -178,7 +178,7 @@ namespace RE2020
 		/// <summary>
 		/// Ecriture du fichier XML de sortie dans le répertoire fourni
 		/// </summary>
-		public void Write_XMLFile(string aOutputDirectoryPath = "@", string aHashKey="", string Filename = "Sortie.xml")
+		public void Write_XMLFile(string aOutputDirectoryPath = "", string aHashKey="", string Filename = "Sortie.xml")
         {
 
 			// Filename defaults to Sortie.xml. If Filename is rooted, Path.Combine returns it

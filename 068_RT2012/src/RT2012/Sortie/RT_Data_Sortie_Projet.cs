@@ -161,7 +161,7 @@ namespace RT2012.Sortie
         /// The file path is the directory joined with Filename, by default Sortie.xml.
         /// </summary>
         public void Write_XMLFile(
-            String aOutputDirectoryPath = "@",
+            String aOutputDirectoryPath = "",
             String aHashKey = "",
             String Filename = "Sortie.xml")
         {
