@@ -1173,13 +1173,15 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
             
             Qu = Qsol;
             Pertes_SLM = C1;
+            double sum_Vsol = Vsol;
             int Nbiter_solbis = 2;
             do
             {
                 Qsol = 0;
-                // Each later pass takes the loop flow minus the previous pass's slice, capped at
+                C1 = 0;
+                // Each later pass takes the loop flow minus the slices already taken, capped at
                 // one zone. A result of zero or less skips the pass.
-                Vsol = Math.Min(Math.Min(Math.Min(Math.Min(deb_SLM - Vsol, Vz[4]), Vz[3]), Vz[2]), Vz[1]);
+                Vsol = Math.Min(Math.Min(Math.Min(Math.Min(deb_SLM - sum_Vsol, Vz[4]), Vz[3]), Vz[2]), Vz[1]);
                 Debsolm = Vsol / deb_SLM;
                 Psolm = deb_sol * Debsolm;
                 if (Vsol > 0)
@@ -1207,15 +1209,15 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
                             {
                                 if (T1_isol_Nbitersol >= T4_Nbitersol + 3)
                                 {
-                                    T4_Nbitersol = (T4_Nbitersol * (Vz[4] - Vsol) + T1_isol_Nbitersol * Vsol) / Vz[4];
-                                    T3_Nbitersol = (T3_Nbitersol * (Vz[3] - Vsol) + T4_Nbitersol * Vsol) / Vz[3];
-                                    T2_Nbitersol = (T2_Nbitersol * (Vz[2] - Vsol) + T3_Nbitersol * Vsol) / Vz[2];
                                     T1_Nbitersol = (T1_Nbitersol * (Vz[1] - Vsol) + T2_Nbitersol * Vsol) / Vz[1];
+                                    T2_Nbitersol = (T2_Nbitersol * (Vz[2] - Vsol) + T3_Nbitersol * Vsol) / Vz[2];
+                                    T3_Nbitersol = (T3_Nbitersol * (Vz[3] - Vsol) + T4_Nbitersol * Vsol) / Vz[3];
+                                    T4_Nbitersol = (T4_Nbitersol * (Vz[4] - Vsol) + T1_isol_Nbitersol * Vsol) / Vz[4];
                                 }
                                 else
                                 {
-                                    T2_Nbitersol = (T2_Nbitersol * (Vz[2] - Vsol) + T1_isol_Nbitersol * Vsol) / Vz[2];
                                     T1_Nbitersol = (T1_Nbitersol * (Vz[1] - Vsol) + T2_Nbitersol * Vsol) / Vz[1];
+                                    T2_Nbitersol = (T2_Nbitersol * (Vz[2] - Vsol) + T1_isol_Nbitersol * Vsol) / Vz[2];
                                 }
                                 sum_Q_partielle = Vsol + sum_Q_partielle;
 
@@ -1244,6 +1246,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
                 Qu = Qu + Qsol;
                 Pertes_SLM = Pertes_SLM + C1;
                 sum_Q_partielle = Vsol + sum_Q_partielle;
+                sum_Vsol = sum_Vsol + Vsol;
                 Nbiter_solbis++;
             } while (Nbiter_solbis < n_meandres + 1);
             
