@@ -168,8 +168,8 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
 
                 if (aQreq > 0)
                 {   
-                    // Unlike the single-module case, the drawn part uses aQreq rather than Qw_gr.
-                    double deb_besoin = (aQreq - Qw_gr) / (1.163 * 5) + aQreq / (cw * (aTheta_aval - theta_cw));
+                    // As in the single-module case, the drawn part uses Qw_gr.
+                    double deb_besoin = (aQreq - Qw_gr) / (1.163 * 5) + Qw_gr / (cw * (aTheta_aval - theta_cw));
 
                     //nb de module en fonctionnement
                     Nb_modFWM_fonct= Math.Max(Math.Floor(deb_besoin/deb_seuil_cascade)+1,Nb_modFWM_boucl);
