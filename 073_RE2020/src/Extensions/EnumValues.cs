@@ -159,14 +159,11 @@ namespace RE2020.Extensions
         [XmlEnum("1512")]
         Ballon_Base_PAC_Electrique_DoubleService = 1512,
         /// <summary>
-        /// The name says 1513, but the numeric value is 513, the same as
-        /// PAC_Electrique_TripleService. Both names therefore share one integer value, so ToString,
-        /// Enum.GetName and switch statements cannot tell them apart. XmlSerializer writes the
-        /// XmlEnum text of whichever member it matches first for value 513. Renumbering either
-        /// member changes what is stored and read back.
+        /// The value 1513 follows PAC_Electrique_TripleService (513), as for the other tank
+        /// entries. Renumbering either member changes what is stored and read back.
         /// </summary>
         [XmlEnum("1513")]
-        Ballon_Base_PAC_Electrique_TripleService = 513,
+        Ballon_Base_PAC_Electrique_TripleService = 1513,
 
         [XmlEnum("1600")]
         Ballon_Base_Reseau_fourniture = 1600,
