@@ -622,7 +622,7 @@ namespace RE2020.Extensions
 				Matrice_Performances[0, 1] = Matrice_Performances[1, 1] * coef_Perf_Lig0;
 			}
 			// Within each row, column 0 must be filled before the cells that read it. On the first
-			// pass [0,0] is set just before [1,2] copies it.
+			// pass [0,0] is set before any later step reads it.
 			for (int ligne = 0; ligne < nbLignes; ligne++)
 			{
 				if (Matrice_Performances[ligne, 0] == 0.0)
@@ -638,7 +638,7 @@ namespace RE2020.Extensions
 				}
 				if (Matrice_Performances[1, 2] == 0.0)
 				{
-					Matrice_Performances[1, 2] = Matrice_Performances[0, 0];
+					Matrice_Performances[1, 2] = Matrice_Performances[1, 1];
 				}
 				if (Matrice_Performances[0, 3] == 0.0)
 				{
