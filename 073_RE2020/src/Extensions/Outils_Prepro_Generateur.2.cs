@@ -388,7 +388,7 @@ public void Create_Matrices_Pac_air_exterieur_eau_Fr(string Name,int Statut_Donn
     {
         // This is the pivot absorbed-power cell in certified mode. A zero value would make every
         // derived absorbed-power cell zero.
-        if (Pabs[1,3] == 0) throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle");
+        if (Pabs[1,3] == 0) throw new InputDataException("La valeur 'pivot' de la matrice  des puissances absorbées à pleine charge est nulle");
         if (Performance[1,3] == 0) throw new InputDataException("La valeur 'pivot' de la matrice  des performances est nulle");
 
         double[] Val_Temp_Aval_Air_Eau_Fr = InstancePartagee.extractTemps_Aval_Air_Eau_Fr(Theta_Aval_Air_Eau_Fr);
