@@ -197,9 +197,9 @@ namespace T5_DRAVIRIA_Triple_C
         /// </summary>
         private void Init_Calcul_Performance_Charge_Non_Nulle_Partielle(double aRat_puiDispo)
         {
-            // m_Paux here still holds the value from the previous call, since Finalisation
-            // recomputes it only afterwards.
-            m_Pcomp_pc = m_Pabs_pc - m_Paux * aRat_puiDispo;
+            // At full load the auxiliaries draw the whole of Paux_Ecs, so it is taken directly
+            // here rather than m_Paux, which Finalisation computes only afterwards.
+            m_Pcomp_pc = m_Pabs_pc - this.m_Paux_Ecs * aRat_puiDispo;
             m_Pfou_LR = Math.Min(Qreqact, m_Pfou_pc);
             m_LR = m_Pfou_LR / m_Pfou_pc;
 
