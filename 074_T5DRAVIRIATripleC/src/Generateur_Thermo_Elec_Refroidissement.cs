@@ -335,8 +335,8 @@ namespace T5_DRAVIRIA_Triple_C
             Qreqact = aQreq / pData.Rdim;
 
             if (aQreq == 0 || aRat_puiDispo == 0 ||
-                (Lim_Theta == E_Lim_T.Limite_sur_Tmax_et_Tmin && Theta_amont < Theta_Min_Av && aTheta_aval > Theta_Max_Am) ||
-                (Lim_Theta == E_Lim_T.Limite_sur_Tmax_ou_Tmin && (Theta_amont < Theta_Min_Av || aTheta_aval > Theta_Max_Am)))
+                (Lim_Theta == E_Lim_T.Limite_sur_Tmax_et_Tmin && Theta_amont > Theta_Max_Am && aTheta_aval < Theta_Min_Av) ||
+                (Lim_Theta == E_Lim_T.Limite_sur_Tmax_ou_Tmin && (Theta_amont > Theta_Max_Am || aTheta_aval < Theta_Min_Av)))
             {
                 m_LR = 0;
                 m_Pabs_LR = aRat_puiDispo * Paux;
