@@ -755,17 +755,17 @@ namespace T5_BralaVio_LiMithra
             {
                 if (Heure_legal > 23 || Heure_legal < 5)
                 {
-                    // The gate sets marche_appoint, not marche_appoint_ch, and the hysteresis
-                    // below uses the base-heater thresholds T_arret_base_ch and T_decl_base_ch.
-                    marche_appoint = 1;
+                    // The gate sets marche_appoint_ch, and the hysteresis below uses the
+                    // base-heater thresholds T_arret_base_ch and T_decl_base_ch.
+                    marche_appoint_ch = 1;
                 }
             }
             else
             {
-                marche_appoint = 1;
+                marche_appoint_ch = 1;
 
             }
-            if (marche_appoint == 1 && T_ballon_i_moins1[z_appoint] < T_consigne_ballon_ch)
+            if (marche_appoint_ch == 1 && T_ballon_i_moins1[z_appoint] < T_consigne_ballon_ch)
             {
                 if (T_ballon_i_moins1[z_appoint] < T_arret_base_ch)
                 {
@@ -1025,8 +1025,8 @@ namespace T5_BralaVio_LiMithra
 
                 for (int i = 1; i <= 4; i++)
                 {
-                    // This starts from T_bal_ch_i_it rather than from the T_ballon_i parameter.
-                    T_bal_ch_i[i] = T_bal_ch_i_it[i] + Apport_appoint_ch[i];
+                    // This starts from the T_ballon_i parameter.
+                    T_bal_ch_i[i] = T_ballon_i[i] + Apport_appoint_ch[i];
                 }
                 T_bal_ch_i = Calcul_melange_zone_ch(T_bal_ch_i);
             }
