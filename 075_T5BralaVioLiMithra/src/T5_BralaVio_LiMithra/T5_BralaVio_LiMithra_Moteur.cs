@@ -703,6 +703,7 @@ namespace T5_BralaVio_LiMithra
             this.m_P_fournie_PAC_ch = 0;
             this.m_taux_charge_ch = 0;
             this.m_taux_charge_ch_bonus = 0;
+            this.m_taux_charge_ECS_bonus = 0;
             this.Waux_Pro_ch = 0;
             this.Q_cons_gen_ch = 0;
             this.Besoin_ch = 0;
@@ -1566,7 +1567,7 @@ namespace T5_BralaVio_LiMithra
                         // Apel ballon_puissance_PAC_HX_ch - Puissance max disponible sur le HX1 - de quoi charger le ballon si besoin
                         this.mPAC.calcul_conso_PAC(
                             m_T_amont_PAC,
-                            m_T_out_HX_ch);
+                            m_T_aval_PAC);
 
                         // Only the fraction of capacity left over by the ECS service is offered to
                         // heating. For example, 5 kW at full load with an ECS load of 0.4 gives 3
