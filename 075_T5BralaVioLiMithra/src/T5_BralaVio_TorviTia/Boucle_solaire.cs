@@ -161,7 +161,7 @@ namespace T5_BralaVio_TorviTia
             THETA_ecs_moins1 = (S_capteur * Q_er + S_capteur * n_0 * (1 - bu * vitesse_vent) * Isr_star * ki + (b1 + b2 * vitesse_vent) * S_capteur * Text + (dsol * fp - (b1 + b2 * vitesse_vent) * S_capteur / 2) * G_ecs_moins1) / ((b1 + b2 * vitesse_vent) * S_capteur / 2 + dsol * fp);
             GAMA_ecs_moins1 = THETA_ecs_moins1 * GAMA_ecs + THETA_ecs;
             teta_m_i = GAMA_ecs_moins1;
-            this.W_aux_boucle_solaire = this.Pp_solaire_nom;
+            this.W_aux_boucle_solaire = on_off * this.Pp_solaire_nom;
             // Heat released into the interior is floored at zero, so a loop colder than 19 °C
             // never draws heat from the room.
             this.phi_vc_BS = Max(Ui * (teta_m_i - Tamb_sol), 0);
