@@ -1818,10 +1818,11 @@ namespace T5_Eaux_grises
             double SHAB_ou_SURT = new double();
 
 
-            // Only the collective residential zone derives nu_gr_em_e from living area (SHAB).
+            // Only the residential zones (house and collective) derive nu_gr_em_e from living area (SHAB).
             // Every other usage keeps the nu_gr_em_e already held by the emitter and uses SURT
             // only for A_em_e.
-            if (Groupe_Collection[l].Usage == Eauxgrises.E_Usage_zone.Residentiel_collectif)
+            if (Groupe_Collection[l].Usage == Eauxgrises.E_Usage_zone.Residentiel_collectif ||
+                Groupe_Collection[l].Usage == Eauxgrises.E_Usage_zone.Maison_individuelle)
             {
                 SHAB_ou_SURT = Groupe_Collection[l].SHAB;
 
@@ -1834,13 +1835,14 @@ namespace T5_Eaux_grises
                 // The per-dwelling area maps to a coefficient that is continuous at both
                 // breakpoints: 1 up to 10, then linear to 1.75 at 50 (1.75 − 0.01875·40 = 1), then
                 // 0.035·A beyond (0.035·50 = 1.75). Example: A = 30 gives 1.75 − 0.01875·20 =
-                // 1.375.
-                if (A_em_e[l, i] <= 10)
+                // 1.375. A house uses 30, 70 and 0.025·A instead.
+                bool maison = Groupe_Collection[l].Usage == Eauxgrises.E_Usage_zone.Maison_individuelle;
+                if (A_em_e[l, i] <= (maison ? 30 : 10))
                     coef_forfait_salle = 1;
-                else if (A_em_e[l, i] >= 50)
-                    coef_forfait_salle = 0.035 * A_em_e[l, i];
+                else if (A_em_e[l, i] >= (maison ? 70 : 50))
+                    coef_forfait_salle = (maison ? 0.025 : 0.035) * A_em_e[l, i];
                 else
-                    coef_forfait_salle = 1.75 - 0.01875 * (50 - A_em_e[l, i]);
+                    coef_forfait_salle = 1.75 - 0.01875 * ((maison ? 70 : 50) - A_em_e[l, i]);
 
                 // Above 1.75 only 30 % of the excess counts, which damps large dwellings. Example:
                 // A = 70 gives a coefficient of 2.45, and nu per dwelling = 1.75 + 0.3·0.7 = 1.96.
@@ -1854,11 +1856,11 @@ namespace T5_Eaux_grises
                         (1.75 + 0.3 * (coef_forfait_salle - 1.75)) *
                         Groupe_Collection[l].Emetteur_ECS_Collection[i].nb_lgt_gr_em_e;
 
-                // This overwrites the shared per-usage coefficient for the collective residential
+                // This overwrites the shared per-usage coefficient for the group's residential
                 // zone on every call. Its value therefore depends on the group and emitter
                 // processed last, and it must be computed before Vuw_hebdo below reads it.
                 // Example: SHAB = 400 and nu = 20 give min(500, 40·400/20) = 800 → 500.
-                a_gr_em[(int)T5_Eaux_grises.Eauxgrises.E_Usage_zone.Residentiel_collectif] =
+                a_gr_em[(int)Groupe_Collection[l].Usage] =
                     Math.Min(500, 40 * SHAB_ou_SURT / Groupe_Collection[l].Emetteur_ECS_Collection[i].nu_gr_em_e);
             }
             else
@@ -1967,7 +1969,7 @@ namespace T5_Eaux_grises
                 for (int j2 = 0; j2 < Groupe_Collection[i].Emetteur_ECS_Collection.Count; j2++)
                 {
                     // The order is required. Calcul_besoins_ECS sets nu_gr_em_e and, for the
-                    // collective residential zone, rewrites the shared a_gr_em entry before the
+                    // residential zones, rewrites the shared a_gr_em entry before the
                     // weekly volume uses it. Emission_corr must then fill Corr_e before
                     // Calcul_final reads it.
                     Calcul_besoins_ECS(j2, i);
