@@ -252,8 +252,8 @@ namespace T5_Eaux_grises
                 }
 
                 m_Pabs_LR = m_Pcomp_LR + m_Paux + m_Pcompma;
-                // This divides by zero if all three power terms are zero.
-                m_COP_LR = m_Pfou_LR / m_Pabs_LR;
+                // A COP of 0 is used if all three power terms are zero.
+                m_COP_LR = m_Pabs_LR == 0 ? 0 : m_Pfou_LR / m_Pabs_LR;
                 C_pompe = _Data.Ppompe;
                 // Taux de charge en rapport à la branche fonctionnement 
                 if (P_fou_pc != 0)

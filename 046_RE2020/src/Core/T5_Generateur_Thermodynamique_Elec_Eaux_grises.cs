@@ -611,7 +611,7 @@ namespace RE2020.Core {
                 }
                 // Auxiliary power is added at any load, so the net COP below includes it.
                 m_Pabs_LR = m_Pcomp_LR + m_Paux + m_Pcompma;                                            // Puissance électrique absorbée 
-                m_COP_LR = m_Pfou_LR / (m_Pabs_LR);
+                m_COP_LR = m_Pabs_LR == 0 ? 0 : m_Pfou_LR / (m_Pabs_LR);
 
                 C_pompe = _Data.Ppompe;
 

@@ -766,7 +766,7 @@ namespace RE2020.Entree.Gen
 				// Auxiliary power is always added, so with Taux > 0 the absorbed power stays
 				// positive even at zero output.
 				m_Pabs_LR = m_Pcomp_LR + m_Paux + m_Pcompma;
-				m_COP_LR = m_Pfou_LR / m_Pabs_LR;
+				m_COP_LR = m_Pabs_LR == 0 ? 0 : m_Pfou_LR / m_Pabs_LR;
 				C_pompe = _Data.Ppompe;
 
 				// Stays 0 when the capped output is zero, even if m_LR was computed.
