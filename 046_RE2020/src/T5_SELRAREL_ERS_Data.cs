@@ -181,9 +181,12 @@ namespace RE2020
                 // separately.
                 decoupeZones[i, 1] = ballon_ECS_EG.Groupe_Collection[i].SURT;
                 // With width 3 + 8n the upper bound is 8n + 2, and (8n + 1) / 8 - 1 reduces to n -
-                // 1. So j visits every emitter slot of the widest group.
+                // 1. So j visits every emitter slot of the widest group; a group with fewer
+                // emitters stops at its own last one.
                 for (int c = (decoupeZones.GetUpperBound(1) - 1) / 8 - 1, j = 0; j <= c; j++)
                 {
+                    if (j >= ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count)
+                        break;
                     decoupeZones[i, 8 * j + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
                     decoupeZones[i, 8 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e;
                     // Column 8j+3 ends up holding nu_gr_em_e, because it is written after the

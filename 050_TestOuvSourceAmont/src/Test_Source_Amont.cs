@@ -702,8 +702,8 @@ namespace Test_Ouv_Source_Amont
                 if (nb_em < ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count) nb_em = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count;
             }
 
-            // Rows are padded to the widest group. Each group is written using this global emitter
-            // count, so a group with fewer emitters makes the index below go out of range.
+            // Rows are padded to the widest group. A group with fewer emitters writes only its own
+            // emitters and leaves the remaining columns at zero.
             double[,] res = new double[ballon_ECS_EG.Groupe_Collection.Count, nb_em * 8 + 2];
 
             for (int i = 0; i <= res.GetUpperBound(0); i++)
@@ -716,6 +716,8 @@ namespace Test_Ouv_Source_Amont
 
                 for (int j = 0; j <= (((res.GetUpperBound(1) - 1) / 8) - 1); j++)
                 {
+                    if (j >= ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count)
+                        break;
                     res[i, 8 * j + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
                     res[i, 8 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e;
                     // Column 8j+3 ends up holding nu_gr_em_e, because that assignment overwrites

@@ -165,12 +165,14 @@ namespace T5_Eaux_grises
                  value[i, 0] = (int)ballon_ECS_EG.Groupe_Collection[i].Usage;
                 value[i, 1] = ballon_ECS_EG.Groupe_Collection[i].SHAB;
                 value[i, 1] = ballon_ECS_EG.Groupe_Collection[i].SURT;
-                // Every group is written with the widest emitter count, so a group with fewer
-                // emitters runs past the end of its list.
+                // The matrix is as wide as the widest emitter count; a group with fewer emitters
+                // writes only its own emitters and leaves the remaining columns at zero.
                 int nb_em = (value.GetUpperBound(1) - 1) / 8 - 1;
                  
                 for (int j = 0; j <= nb_em; j++)                
                 {
+                    if (j >= ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count)
+                        break;
                     value[i, 8 * j + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
                     value[i, 8 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e;
                     // This overwrites the column written by the line above, so only nu_gr_em_e is

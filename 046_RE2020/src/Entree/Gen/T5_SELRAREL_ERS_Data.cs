@@ -205,6 +205,8 @@ namespace RE2020.Entree.Gen
                 int _nb_emetteurs = (ecs_eg.GetUpperBound(1) - 1) / 8; // 8 caractéristiques par émetteur (-1 car emetteur obligatoire)
                 for (int j = 0; j <= _nb_emetteurs - 1; j++)
                 {
+                    if (j >= ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count)
+                        break;
                     ecs_eg[i, 8 * j + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
                     ecs_eg[i, 8 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e;
                     ecs_eg[i, 8 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e;
