@@ -216,7 +216,7 @@ namespace RE2020
         /// The CO2 pump selects both temperature grids by enum in the range 0 to 5. The water/water
         /// outlet grid reaches 7.
         /// </summary>
-        [RentaRo_Property(Title = "Valeurs des températures aval", Min = "0", Max = "5", Unit = "-")]
+        [RentaRo_Property(Title = "Valeurs des températures aval", Min = "0", Max = "6", Unit = "-")]
         public E_Temperatures_Aval_PAC_CO2 Theta_Aval_PAC_CO2
         {
             get;
@@ -360,7 +360,7 @@ namespace RE2020
             set;
         }
 
-        [RentaRo_Property(Title = "Valeurs des températures amont", Min = "0", Max = "5", Unit = "-")]
+        [RentaRo_Property(Title = "Valeurs des températures amont", Min = "0", Max = "6", Unit = "-")]
         public E_Temperatures_Amont_PAC_Eau_Eau Theta_Amont_PAC_Eau_Eau
         {
             get;

@@ -599,7 +599,7 @@ namespace T5_MELMELOR_MELMELORBionic
         /// <summary>
         /// Valeurs des températures aval
         /// </summary>
-        [RentaRo_PropertyAttribute(Title = "Valeurs des températures aval", Min = "0", Max = "5", Unit = "-")]
+        [RentaRo_PropertyAttribute(Title = "Valeurs des températures aval", Min = "0", Max = "6", Unit = "-")]
         public E_Temperatures_Aval_PAC_CO2 Theta_Aval_PAC_CO2
         {
             // The enum value selects a set of downstream temperatures, and each step adds one more
@@ -802,7 +802,7 @@ namespace T5_MELMELOR_MELMELORBionic
         /// <summary>
         /// Valeurs des températures amont Eau-Eau
         /// </summary>
-        [RentaRo_PropertyAttribute(Title = "Valeurs des températures amont", Min = "0", Max = "5", Unit = "-")]
+        [RentaRo_PropertyAttribute(Title = "Valeurs des températures amont", Min = "0", Max = "6", Unit = "-")]
         public E_Temperatures_Amont_PAC_Eau_Eau Theta_Amont_PAC_Eau_Eau
         {
             // Each higher value adds one upstream temperature. For example, 3 means 8.5, 13.5 and

@@ -250,7 +250,7 @@ namespace RE2020.Entree.Gen
         /// XmlSerializer writes enums by member name, so renaming an enum member stops older files
         /// from loading.
         /// </summary>
-        [RentaRo_Property(Title = "Valeurs des températures aval", Min = "0", Max = "5", Unit = "-")]
+        [RentaRo_Property(Title = "Valeurs des températures aval", Min = "0", Max = "6", Unit = "-")]
         public E_Temperatures_Aval_PAC_CO2 Theta_Aval_PAC_CO2
         {
             get
@@ -545,7 +545,7 @@ namespace RE2020.Entree.Gen
         }
 
 
-        [RentaRo_Property(Title = "Valeurs des températures amont", Min = "0", Max = "5", Unit = "-")]
+        [RentaRo_Property(Title = "Valeurs des températures amont", Min = "0", Max = "6", Unit = "-")]
         public E_Temperatures_Amont_PAC_Eau_Eau Theta_Amont_PAC_Eau_Eau
         {
             get
