@@ -595,7 +595,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE
         {
             // Each read builds a new matrix from recup_ECS. Changing a cell of the returned array
             // does not change recup_ECS; the whole array must be assigned back.
-            get { return ConvertEauxuseesToDouble2DArray(recup_ECS); }
+            get { return ConvertEauxuseesToDouble2DArray(recup_ECS ?? new Eauxusees()); }
             set { recup_ECS = ConvertDouble2DArrayToEauxusees(value); }
         }
 
@@ -629,12 +629,9 @@ namespace T5_Elvilio_IxneRa_Gen_BE
                 tab[i, 1] = connectes_ECS.Groupe_Collection[i].SURT;
 
 
-                // Walks the emitter blocks from the last to the first. The start index equals
-                // max_em - 1, because the column count is 2 + 8*max_em and (upper bound - 1)/8 - 1
-                // reduces to max_em - 1. For example, 3 emitters give 26 columns, an upper bound
-                // of 25, and j runs 2, 1, 0. A group with fewer emitters than max_em is still
-                // indexed up to max_em - 1.
-                for (int j = ((tab.GetUpperBound(1) - 1) / 8) - 1; j >= 0; j--) //nout(i)
+                // Walks the emitter blocks of this group from the last to the first. A group with
+                // fewer emitters than max_em leaves its remaining blocks at 0.0 as padding.
+                for (int j = connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection.Count - 1; j >= 0; j--) //nout(i)
                 {
                     tab[i, 8 * j + 2] = connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
                     // Offset 3 is written twice. The Nu_gr_em_e value on the next line is the one
@@ -759,9 +756,11 @@ namespace T5_Elvilio_IxneRa_Gen_BE
                 result.Append(";");
             }
             // Drops the trailing " ;" left by the last row, so the text ends on the last value.
-            // With an empty array the buffer is empty and this call throws. A row count of zero
-            // therefore cannot be saved.
-            result = result.Remove(result.Length - 2, 2);
+            // With an empty array the buffer is empty and is kept as it is.
+            if (result.Length >= 2)
+            {
+                result = result.Remove(result.Length - 2, 2);
+            }
             return result.ToString();
         }
         #endregion
