@@ -139,7 +139,7 @@ namespace T5_Elvilio_TELDATIA_CET
         public double theta_max_source { get => _theta_max_source; set => _theta_max_source = value; }
 
         // Gest_2nd_Ch
-        private E_Gest_2nd_Ch _Gest_2nd_Ch;
+        private E_Gest_2nd_Ch _Gest_2nd_Ch = E_Gest_2nd_Ch.Modulations_En_Fonction_Temperature_Exterieure;
         [RentaRo_Property(Title = "Mode de régulation de la température du réseau de chauffage du groupe", Unit = "-", Value = "3", Min = "1", Max = "3")]
         public E_Gest_2nd_Ch Gest_2nd_Ch { get => _Gest_2nd_Ch; set => _Gest_2nd_Ch = value; }
 
