@@ -50,16 +50,17 @@ namespace MatlabCommon
                 var h2Neu = h2;
                 var hdiff = h2Neu - h2alt;
 
-                // This loop has no iteration limit; if the damped step does not converge to within
-                // 0.001 in enthalpy, it never ends.
+                // This loop has no iteration limit; it runs until the Newton step brings the
+                // enthalpy to within 0.001.
                 while (Math.Abs(h2Neu - h2alt) > .001)
                 {
                     hdiff = h2Neu - h2alt;
                     
-                    // Damped step of half the enthalpy error: the factor of 1000 converts enthalpy
-                    // to J/kg for cp in J/(kg*K). For example, hdiff=2 and cp=1006 gives a step of
-                    // about 1 K.
-                    t2Neu = t2Neu - 0.5 * hdiff * 1000 / cp_t.Fkt(t2Neu);
+                    // Newton step on the enthalpy error: the slope dh/dT is taken numerically at
+                    // the held relative humidity, so it includes the latent part from x2.
+                    var tProbe = t2Neu + .01;
+                    var hProbe = h_t_x_p.Fkt(tProbe, phi2Ein * xs_t_p.Fkt(tProbe, airOut.p[1]), airOut.p[1]).h;
+                    t2Neu = t2Neu - hdiff * .01 / (hProbe - h2Neu);
                     
                     x2Neu = phi2Ein * xs_t_p.Fkt(t2Neu, airOut.p[1]);
                     
