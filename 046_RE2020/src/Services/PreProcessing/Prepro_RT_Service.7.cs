@@ -1115,14 +1115,15 @@ namespace RE2020.Services.PreProcessing
                         // indépendamment de chaque production de chauffage ou d'ECS !
                         foreach (NORBEMEX_Data_Generateur lCOMETH_Gen in lProjet.Generation_Collection[lProjet.Generation_Collection.Count - 1].Gestion_Regulation_Generation.Generateur_Collection)
                         {
-                            // Generators working on heating (alone, with ECS, or with cooling)
+                            // Generators working on heating (alone, with ECS, with cooling, or with cooling and ECS)
                             // mark the generation as a heating source. Under a fictive network
                             // without a water loop source they must deliver to air. Under a
                             // hydraulic network they must not, except electric generators and
                             // stoves or inserts.
                             if (lCOMETH_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage
                                 || lCOMETH_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS
-                                || lCOMETH_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement)
+                                || lCOMETH_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement
+                                || lCOMETH_Gen.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_Refroidissement_et_ECS)
                             {
                                 lEmetLieGenerateurChaud = true;
 
