@@ -637,6 +637,11 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
             // Calcul T_AN une fois pour toute pendant le pas de temps, il est utilisé 2 fois
             m_T_AN = Calcul_T_AN();
+            if (m_Puits_Hydraulique != null)
+            {
+                m_Puits_Hydraulique.Theta_z_h_1 = m_T_air_int_moy;
+                Calcul_T_Puits_Hydraulique();
+            }
 
 
             // The states of all terminal units are summed and then reduced to 0 or 1 for indexing
