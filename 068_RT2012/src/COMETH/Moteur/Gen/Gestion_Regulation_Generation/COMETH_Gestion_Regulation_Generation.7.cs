@@ -109,7 +109,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 					ratio_Ecs = 1.0;
 					(generateur as IMoteur_Service_ECS).Run_Ecs(qReq_Ecs / nb_Assemblage, m_Theta_Aval_Ecs, ratio_Ecs);
 					qRep_Ecs = generateur.Qrest * nb_Assemblage;
-					qReq_Ecs = qRep_Ecs * nb_Assemblage;
+					qReq_Ecs = qRep_Ecs;
 					(generateur as IMoteur_Service_ECS).Q_Cef_Ecs.Multiply(nb_Assemblage);
 					m_Q_Cef_Gen.Add(E_Fonction_Generateur.ECS, (generateur as IMoteur_Service_ECS).Q_Cef_Ecs);
 					m_Phi_Vc_Tot += generateur.Phi_vc * nb_Assemblage;
