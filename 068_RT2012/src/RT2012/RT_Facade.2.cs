@@ -382,7 +382,7 @@ namespace RT2012
                 Status.ReceiveTimeStep -= Status_ReceiveTimeStep;
             }
             // The return value is null when cancelled, and the public Run_From_* callers then
-            // dereference it when auto-writing XML is on.
+            // skip writing the output file.
             if (m_Cancel) return null;
 
             // The check runs after the original Mode has been restored, so it checks against the
