@@ -256,9 +256,9 @@ namespace T5_Elvilio_Boostherm
             this.Q_fou = this.Pfou;
             // Whatever the recovery unit cannot cover is handed on as remaining demand.
             this.Qrest = aQreq - this.Pfou;
-            // Load rate is pump flow over capped flow, so it lies between 0 and 1 when
-            // debit_bridage is positive.
-            this.Taux_Charge = this.debit_pompe / this.debit_bridage;
+            // Load rate is pump flow over capped flow, between 0 and 1; 0 when there is no
+            // capped flow.
+            this.Taux_Charge = (this.debit_bridage > 0.0) ? (this.debit_pompe / this.debit_bridage) : 0.0;
             this.R_fonctecs = Taux_Charge;
             this.Waux_Pro = 0.0;
             this.Qprelec = 0.0;
