@@ -100,8 +100,7 @@ namespace T5_BRINETIX_Geocooling_NonClimatise
 
         /// <summary>
         /// This gives the convective share from the emitter type, or the user value when the type
-        /// is Pem_personnalise. Run_Emission reads pData.Pem_conv directly and does not use this
-        /// property.
+        /// is Pem_personnalise. Run_Emission uses this property for the inlet temperature.
         /// </summary>
         private double m_Pem_Conv
         {
@@ -242,7 +241,7 @@ namespace T5_BRINETIX_Geocooling_NonClimatise
                 this.m_Phi_Pertes_d = this.pData.qv_nom_em * m_RhoSur3600 * m_Ce * (this.Theta_d_dist - Theta_s_eq);
 
                 // Calcul de la température de "l'eau libre dans les tuyauteries - sonde" en entrée d'émmetteur
-                Double Theta_e_eq = this.pData.Pem_conv * this.Theta_i_moy + (1 - this.pData.Pem_conv) * this.Theta_rm_moy;
+                Double Theta_e_eq = this.m_Pem_Conv * this.Theta_i_moy + (1 - this.m_Pem_Conv) * this.Theta_rm_moy;
 
                 // Calcul de la température de "l'eau libre dans les tuyauteries" en sortie d'échangeur échangeur, puissance récupérée disponible à l'échange
                 Double Kem_10 = this.pData.Kem_100 / (1 - this.pData.Pper_em);
@@ -334,7 +333,7 @@ namespace T5_BRINETIX_Geocooling_NonClimatise
 
             // Calcul des pertes récupérées par le système
             this.Qth_recup_vc = this.W_aux_vent + this.m_Phi_Pertes_d + this.m_Phi_Pertes_r
-                                                               + m_Part_recup_intg * (this.Qeff / aQeff_dist) * (aPhi_pertes_dist_d + aPhi_pertes_dist_r);
+                                                               + m_Part_recup_intg * (aQeff_dist == 0 ? this.pData.qv_nom_em / aQnom_dist : this.Qeff / aQeff_dist) * (aPhi_pertes_dist_d + aPhi_pertes_dist_r);
 
             // Débit nul dans la boucle départ
             if (aQeff_dist == 0)
