@@ -75,7 +75,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE
             // Indexed by E_Type_Appareil_Sanit values 0 to 4. Sans_objet keeps 0, so it gives no
             // appliance correction.
             Gain_app_e = new Double[5];
-            // Indexed by the numeric E_Usage_zone value. Index 2 is written again at run time by
+            // Indexed by the numeric E_Usage_zone value. Indices 1 and 2 are written at run time by
             // Calcul_besoin_hebdo for the dwelling usages, so the value read for a group can
             // depend on the last dwelling emitter processed.
             a_gr_em = new Double[100];
@@ -1054,7 +1054,7 @@ namespace T5_Elvilio_IxneRa_Gen_BE
 
                 // Per-occupant value, capped at 500. For example, 40 × 120 / 2 = 2400 is capped to
                 // 500. If Nu_gr_em_e is 0, the division gives Infinity and the cap returns 500.
-                a_gr_em[2] = Math.Min(500, 40 * A_lgt / Groupe_Collection[gr].Emetteur_ECS_Collection[em].Nu_gr_em_e);
+                a_gr_em[1] = Math.Min(500, 40 * A_lgt / Groupe_Collection[gr].Emetteur_ECS_Collection[em].Nu_gr_em_e);
             }
             else if (Groupe_Collection[gr].Usage == E_Usage_zone.Logements_collectifs)
             {
