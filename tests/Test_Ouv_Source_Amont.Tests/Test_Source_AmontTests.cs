@@ -88,6 +88,43 @@ namespace Test_Ouv_Source_Amont.Tests
             Assert.Equal(4000.0, source.Calcul_Puissance_Fournie_Maximale(1, 3, RT_Types_Fonctionnements_Generateur.ECS), 9);
         }
 
+        /// <summary>Runs the tank fed by one group of the given usage through hours 0 to 9 of a Monday.</summary>
+        static double Temperature_apres_matinee(int usage)
+        {
+            string projet = "<Test_Source_Amont><ECS_EG>" + usage + " 100 1 1 1 0 0 0 1 1</ECS_EG><Index>4</Index><Name>Cuve ERS</Name>" +
+                "<Nb_element>2</Nb_element><V_dec>300</V_dec><V_ech>200</V_ech></Test_Source_Amont>";
+            object data = PluginHost.Read("ObtientTypeDataSourceAmont", projet);
+            IMoteur_Source_Amont_Extension source = PluginHost.Moteur<IMoteur_Source_Amont_Extension>(data);
+            source.Data = (NORBEMEX_Data_Source_Amont)data;
+            var entrees = new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesCalendrier.T_Simul, 0 }, { RT_Types_SortiesCalendrier.Heure_Legal, 0 },
+                { RT_Types_SortiesCalendrier.IMOIS, default(RT_Mois) }, { RT_Types_SortiesCalendrier.Jsem, RT_Jour.Lundi },
+                { RT_Types_SortiesCalendrier.Jour_Mois, 1 }, { RT_Types_SortiesCalendrier.Jour_annee, 1 },
+                { RT_Types_SortiesClimat.Teau, 10.0 }, { RT_Types_SortiesClimat.Theta_ext, 0.0 },
+            };
+            PluginHost.Entrees(source, entrees);
+            source.Initialise();
+            source.Generateurs_Thermodynamiques_connectes.Add(new Pac { Data = new PacData { Rdim = 1 }, Pmax = 1000, Taux_Charge = 0.5, Theta_amb = 20 });
+            for (int h = 0; h < 10; h++)
+            {
+                entrees[RT_Types_SortiesCalendrier.T_Simul] = h;
+                entrees[RT_Types_SortiesCalendrier.Heure_Legal] = h;
+                source.Init_OnNewHour(null, EventArgs.Empty);
+                source.Run_Conso_Aux(0, 0, 0, new List<IMoteur_Generateur>());
+                source.Run_Temp_Amont();
+            }
+            return source.Theta_Amont_Gnr;
+        }
+
+        [Fact]
+        public void House_group_drains_grey_water_into_the_tank()
+        {
+            // A house of 100 m2 draws its hot water in the morning: the settler's warm grey water
+            // reaches the exchanger, which ends warmer than with a usage that draws none (25).
+            Assert.True(Temperature_apres_matinee(1) > Temperature_apres_matinee(25) + 0.01);
+        }
+
         [Fact]
         public void RunRT2012_heat_pump_of_the_example_draws_on_the_grey_water_tank_as_far_as_it_holds_heat()
         {
