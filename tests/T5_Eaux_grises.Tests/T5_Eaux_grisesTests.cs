@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Linq;
 using System.Xml.Linq;
 using RT2012.Extensions;
@@ -102,6 +103,27 @@ namespace T5_Eaux_grises.Tests
             double electricite = (double)batiment.Element("O_Cef_ecs_annuel") * (double)batiment.Element("O_Shon_RT") - (double)appoint.Element("Q_fou_3_postes");
             Assert.True(fourni > (double)appoint.Element("Q_fou_3_postes"));
             Assert.InRange(fourni / electricite, 1.0, 3.5);
+        }
+
+        [Fact]
+        public void A_house_group_feeds_the_recovery_tank_like_a_collective_one()
+        {
+            // The example's grey-water group as a house (usage 1): its weekly volume is computed
+            // from the living area too, so the heat pump still delivers more than the back-up.
+            string dossier = Path.GetDirectoryName(PluginHost.ExtensionsFolder());
+            string maison = Path.Combine(Path.GetTempPath(), "T5_Eaux_grises_maison_" + Guid.NewGuid().ToString("N") + ".xml");
+            File.WriteAllText(maison, File.ReadAllText(Path.Combine(dossier, "Exemples", "Titre_V", "T5_Eaux_grises.xml")).Replace("<ECS_EG>2 ", "<ECS_EG>1 "));
+            try
+            {
+                XElement sortie = PluginHost.Calcule(maison).Root;
+                XElement pac = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "2");
+                XElement appoint = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Index") == "7");
+                Assert.True((double)pac.Element("Q_fou_3_postes") > (double)appoint.Element("Q_fou_3_postes"));
+            }
+            finally
+            {
+                File.Delete(maison);
+            }
         }
     }
 }
