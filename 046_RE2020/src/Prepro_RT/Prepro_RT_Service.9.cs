@@ -201,7 +201,6 @@ namespace RE2020.Prepro_RT
 
 			aData_Ecl_Entree.Ratio_ecl_nat = aData_Ecl_Entree.Ratio_ecl_nat;
 
-			aData_Ecl.Pecl_tot = aData_Ecl_Entree.Pecl_tot;
 
 
 			aData_Ecl.Pecl_aux = aData_Ecl_Entree.Pecl_aux;

@@ -678,7 +678,6 @@ namespace RE2020.Services.PreProcessing
 
             temp.Ratio_ecl_nat = temp.Ratio_ecl_nat;
 
-            a_COMETH_Data_Eclairage.Pecl_tot = temp.Pecl_tot;
             a_COMETH_Data_Eclairage.Pecl_aux = temp.Pecl_aux;
             a_COMETH_Data_Eclairage.Ratio_ecl_nat = temp.Ratio_ecl_nat;
 

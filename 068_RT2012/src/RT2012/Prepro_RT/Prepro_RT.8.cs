@@ -548,7 +548,6 @@ namespace RT2012.Prepro_RT
            
             RT_Ecl.Ratio_ecl_nat = RT_Ecl.Ratio_ecl_nat;
             
-            Ecl.Pecl_tot = RT_Ecl.Pecl_tot;
             Ecl.Pecl_aux = RT_Ecl.Pecl_aux;
             Ecl.Ratio_ecl_nat = RT_Ecl.Ratio_ecl_nat;
             Ecl.Crec_ecl_conv = RT_Constantes.m_Part_Apport_Interne_Convectif;

@@ -178,7 +178,6 @@ namespace RT2012.Prepro_RT
             aECL.Ratio_ecl_nat = aECL.Ratio_ecl_nat;
 
             //propriétés communes
-            aRes.Pecl_tot = aECL.Pecl_tot;
             aRes.Pecl_aux = aECL.Pecl_aux;
             aRes.Ratio_ecl_nat = aECL.Ratio_ecl_nat;
             // The convective and radiant shares add up to 1 and none of the energy is left

@@ -354,7 +354,6 @@ namespace RT2012.Prepro_RT2012
           vRT_Ecl.Ratio_ecl_nat = vRT_Ecl.Ratio_ecl_nat;
 
 
-          vCOMETH_Data_Eclairage.Pecl_tot = vRT_Ecl.Pecl_tot;
           vCOMETH_Data_Eclairage.Pecl_aux = vRT_Ecl.Pecl_aux;
           vCOMETH_Data_Eclairage.Ratio_ecl_nat = vRT_Ecl.Ratio_ecl_nat;
             // The convective and radiative shares always sum to 1, and no share is left unemitted.
