@@ -42,7 +42,7 @@ namespace MatlabPWT
             // If the two heat flows differ by more than 2.5 percent, T2 is derived from Qout
             // instead. If Qout is zero, this gives a division by zero, or NaN when both flows are
             // zero.
-            if (Math.Abs(Qout - QinDry) / Qout > .025)
+            if (Math.Abs(Qout - QinDry) / Math.Abs(Qout) > .025)
             {
                 h2 = h1 - Qout / airOut.mdot[1];
                 var T2Neu = t_h_x_p.Fkt(h2, airOut.x[1], airOut.p[1]);
