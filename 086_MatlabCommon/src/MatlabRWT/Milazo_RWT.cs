@@ -53,7 +53,7 @@ namespace MatlabRWT {
 				warmVdot = air.mdot[kaltindex] / durchstroemte_flaeche;
 				kaltVdot = air.mdot[warmindex] / durchstroemte_flaeche;
 				// Ratio is always cold-over-warm mass flow, whatever the assignment.
-				ratio_mdot_m_KL_WL = kaltVdot / warmVdot;
+				ratio_mdot_m_KL_WL = warmVdot / kaltVdot;
 			} else {
 				kaltindex = 3; warmindex = 1;
 
