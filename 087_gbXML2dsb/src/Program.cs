@@ -60,17 +60,16 @@ namespace gbXML2dsb {
                 // args[2]   -   dsb mappings file (optional)
 
                 gbXMLFile = args[0];
-                // With a single argument this index throws, so command-line mode needs at least
-                // the gbXML and settings files.
-                string settingsFile = args[1];
-                // "-remove" is only searched for with four or more arguments, so with three it is
-                // read as the mapping file and ignored.
-                if (args.Length > 3) {
+                // With a single argument no settings file is given, so the form opens with just
+                // the gbXML file.
+                string settingsFile = args.Length > 1 ? args[1] : "";
+                // "-remove" is searched for with three or more arguments.
+                if (args.Length > 2) {
                     removeOptionIndex = RemoveOption(args, "-remove");
                     if (removeOptionIndex != -1) {
                         // we also might have remove option here
                         gbXMLFile = args[removeOptionIndex == 0 ? 1 : 0];
-                        settingsFile = args[removeOptionIndex == 0 ? 2 : 1];
+                        settingsFile = args[removeOptionIndex <= 1 ? 2 : 1];
                     }
                 }
                 // no gbxml file name
@@ -94,8 +93,8 @@ namespace gbXML2dsb {
                     Properties.Settings.Default.ImportAsBuildingBlocks = _settings["ImportAsBuildingBlocks"].Equals("True");
                     Properties.Settings.Default.ImportShadeSurfaces = _settings["ImportShadeSurfaces"].Equals("True");
                     Properties.Settings.Default.MergeCoplanarSurfaces = _settings["MergeCoplanarSurfaces"].Equals("True");
-                } else {
-                    GbXML2DsbForm.Failed("Can't find dbXML file '" + args[1] + "'");
+                } else if (settingsFile != "") {
+                    GbXML2DsbForm.Failed("Can't find dbXML file '" + settingsFile + "'");
                     return 1;
                 }
             }
