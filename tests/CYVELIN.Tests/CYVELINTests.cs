@@ -104,6 +104,12 @@ namespace CYVELIN.Tests
             double given = res.air.mdot[2] * (Enthalpy(res.air, 2) - Enthalpy(res.air, 3));
             Assert.True(taken > 0 && Math.Abs(given - taken) / taken < 0.03, $"given {given} kW, taken {taken} kW");
             Assert.InRange((res.air.T[1] - res.air.T[0]) - (res.air.T[2] - res.air.T[3]), -0.1, 0.1);
+
+            // With half the exhaust flow, the smaller stream covers more of the temperature span.
+            air.Vdot_h[0] = 1500;
+            var halfFlow = new CYVELIN().Milazo_RWT(air, Rotor(), RotorControl());
+            Assert.True(halfFlow.air.T[1] - halfFlow.air.T[0] > res.air.T[1] - res.air.T[0],
+                $"exhaust warms by {halfFlow.air.T[1] - halfFlow.air.T[0]} K at half flow, {res.air.T[1] - res.air.T[0]} K at equal flows");
         }
 
         [Fact]
