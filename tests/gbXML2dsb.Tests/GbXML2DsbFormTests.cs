@@ -1,6 +1,7 @@
 using System;
 using System.IO;
 using System.Reflection;
+using System.Threading;
 using System.Windows.Forms;
 using gbXML2dsb;
 using Microsoft.Win32;
@@ -85,6 +86,42 @@ public class GbXML2DsbFormTests : IDisposable
             Assert.Contains("<Attribute Name=\"ActivityTemplateId\" Value=\"A4\" />", File.ReadAllText(saved));
             File.Delete(saved);
         }
+    }
+
+    [Fact]
+    public void StartWithOnlyTheGbXMLFileOpensTheForm()
+    {
+        Registry.LocalMachine.CreateSubKey(@"Software\SyraTix\Init").SetValue("Path", Folder);
+        Type program = typeof(GbXML2DsbForm).Assembly.GetType("gbXML2dsb.Program");
+        object result = null;
+        var main = new Thread(() =>
+        {
+            try
+            {
+                result = program.GetMethod("Main", BindingFlags.NonPublic | BindingFlags.Static)
+                    .Invoke(null, new object[] { new[] { Path.Combine(Folder, "TwoRooms.gbxml") } });
+            }
+            catch (TargetInvocationException e)
+            {
+                result = e.InnerException;
+            }
+        });
+        main.SetApartmentState(ApartmentState.STA);
+        main.IsBackground = true;
+        main.Start();
+        // Main returns once the form that it opened is closed.
+        Form form = null;
+        for (int i = 0; i < 300 && main.IsAlive && (form == null || !form.Visible); i++)
+        {
+            Thread.Sleep(100);
+            form = (Form)program.GetProperty("Form").GetValue(null);
+        }
+        if (form != null)
+        {
+            form.Invoke(new Action(form.Close));
+        }
+        Assert.True(main.Join(30000));
+        Assert.Equal(0, result);
     }
 
     [Fact]
