@@ -26,7 +26,6 @@ namespace RE2020.Entree.Gen
     [KnownType(typeof(RT_Data_Source_Ballon_Appoint_Thermodynamique))]
     public abstract class RT_Data_Source_Ballon_Appoint_Thermodynamique : RT_Data_Source_Ballon_Appoint
     {
-        // Ajout du 02/11/2018, Issue 844.
         /// <summary>
         /// Première colonne de la collection, est l'indice de la ligne. Si 0, pas de générateur thermodynamique
         /// </summary>
