@@ -44,22 +44,22 @@ namespace MatlabRWT {
 			air = FillAir1R.Fkt(air, durchstroemte_flaeche);
 
 			int kaltindex, warmindex;
-			double warmVdot, kaltVdot, ratio_mdot_m_KL_WL;
+			double kaltVdot, warmVdot, ratio_mdot_m_KL_WL;
 
 			// Picks the colder inlet; equal temperatures treat index 1 as cold.
 			if (air.T[1] <= air.T[3]) {
 				kaltindex = 1; warmindex = 3;
 
-				warmVdot = air.mdot[kaltindex] / durchstroemte_flaeche;
-				kaltVdot = air.mdot[warmindex] / durchstroemte_flaeche;
-				// Ratio is always cold-over-warm mass flow, whatever the assignment.
-				ratio_mdot_m_KL_WL = warmVdot / kaltVdot;
+				kaltVdot = air.mdot[kaltindex] / durchstroemte_flaeche;
+				warmVdot = air.mdot[warmindex] / durchstroemte_flaeche;
+				// Ratio is always cold-over-warm mass flow.
+				ratio_mdot_m_KL_WL = kaltVdot / warmVdot;
 			} else {
 				kaltindex = 3; warmindex = 1;
 
-				warmVdot = air.mdot[kaltindex] / durchstroemte_flaeche;
-				kaltVdot = air.mdot[warmindex] / durchstroemte_flaeche;
-				ratio_mdot_m_KL_WL = warmVdot / kaltVdot;
+				kaltVdot = air.mdot[kaltindex] / durchstroemte_flaeche;
+				warmVdot = air.mdot[warmindex] / durchstroemte_flaeche;
+				ratio_mdot_m_KL_WL = kaltVdot / warmVdot;
 			}
 
 			double f_Al_wt = RWT.Parameter[1];
@@ -81,10 +81,10 @@ namespace MatlabRWT {
 
 			double A_ts, A_wt;
 
-			A_wt = f_Al_wt * (f_Al_ts * Math.Pow(warmVdot, f_Al_Wrg));
-			A_ts = f_Al_wt * (f_Al_ts * Math.Pow(kaltVdot, f_Al_Wrg));
+			A_wt = f_Al_wt * (f_Al_ts * Math.Pow(kaltVdot, f_Al_Wrg));
+			A_ts = f_Al_wt * (f_Al_ts * Math.Pow(warmVdot, f_Al_Wrg));
 
-			double max_dp_ts = smc_A * (smc_B * Math.Pow(warmVdot, 2) + smc_C * warmVdot + smc_K) * 100;
+			double max_dp_ts = smc_A * (smc_B * Math.Pow(kaltVdot, 2) + smc_C * kaltVdot + smc_K) * 100;
 			max_dp_ts += smc_MB;
 			max_dp_ts = smc_min_y * max_dp_ts + smc_max_deltay;
 			double c_max_dp_ts;
@@ -150,7 +150,7 @@ namespace MatlabRWT {
 
 				double F_dp_wt = 0.4 * ((air.rF[kaltindex] + air.rF[warmindex]) / 2) + 0.8;
 				F_dp_wt = Math.Min(1.1, Math.Max(0.95, F_dp_wt));
-				dp_wt = delta_rF * (eps_a * Math.Pow(warmVdot, 2) + f_dp_wt * warmVdot + f_dp_ts) * 100 * F_dp_wt;
+				dp_wt = delta_rF * (eps_a * Math.Pow(kaltVdot, 2) + f_dp_wt * kaltVdot + f_dp_ts) * 100 * F_dp_wt;
 
 				double F_dp_ts = 0.2 * (air.p[1] + air.p[3]) / 2 / 101325 + 0.8;
 				dp_wt *= Math.Min(1.05, Math.Max(0.95, F_dp_ts));
