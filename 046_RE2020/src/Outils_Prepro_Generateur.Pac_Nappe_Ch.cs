@@ -3,8 +3,8 @@ using System;
 namespace RE2020
 {
     // Heat-pump matrices for groundwater-to-water machines in heating: the RE2020 method as it
-    // stands in the extension library (073_RE2020, Outils_Prepro_Generateur.6.cs), which this
-    // engine calls from Generateur_Thermo_Elec_Chauffage and Prepro_Generateur_Service.5.
+    // stands in the extension library (073_RE2020, Outils_Prepro_Generateur.Eff_ECS_Pac_Nappe.cs), which this
+    // engine calls from Generateur_Thermo_Elec_Chauffage and Prepro_Generateur_Service.Thermodynamique_Elec.
     internal partial class Outils_Prepro_Generateur
     {
         /// <summary>
