@@ -847,19 +847,19 @@ namespace RE2020.Core
 
                 // Calcul Puissance chaud instantanee
                 Theta_in_prim_CH = TmpData.Theta_In_Prim_Nom;
-                double num1 = 0;
+                double Phi_ds_req = 0;
 
                 {
-                    num1 = 0;
-                    num1 = TmpGesReg.Phi_ds_req;
-                    double num2 = 0;
+                    Phi_ds_req = 0;
+                    Phi_ds_req = TmpGesReg.Phi_ds_req;
+                    double Somme_Qeff_Delta_Theta_2nd = 0;
                     foreach (IMoteur_Distribution_Groupe_Chaud TmpDistSec in TmpGesReg.Dist_Second_Chaud_Collection)
                     {
-                        num2 += TmpDistSec.Gestion_Regulation_Chaud.Qeff * (TmpDistSec.Gestion_Regulation_Chaud.Theta_Depart_2nd - TmpDistSec.Gestion_Regulation_Chaud.Theta_Retour_2nd);
+                        Somme_Qeff_Delta_Theta_2nd += TmpDistSec.Gestion_Regulation_Chaud.Qeff * (TmpDistSec.Gestion_Regulation_Chaud.Theta_Depart_2nd - TmpDistSec.Gestion_Regulation_Chaud.Theta_Retour_2nd);
                     }
                     // The requested heating energy in Wh serves as the heating power in W, which
                     // matches over a one-hour step.
-                    P_CH = num1;
+                    P_CH = Phi_ds_req;
 
                     if (TmpData.Nb_Mod > 0)
                     {
@@ -1069,9 +1069,9 @@ namespace RE2020.Core
                             Temps_CH = Temps_CH + TmpDistSec.Gestion_Regulation_Chaud.Mod_pertes;
                         }
 
-                        num1 = 0;
-                        num1 = TmpGesReg.Phi_ds_req;
-                        if (num1 > 0)
+                        Phi_ds_req = 0;
+                        Phi_ds_req = TmpGesReg.Phi_ds_req;
+                        if (Phi_ds_req > 0)
                         {
                             Temps_CH = Temps_CH / List_Gr.Count;
                         }
@@ -1093,9 +1093,9 @@ namespace RE2020.Core
                             Temps_CH = Temps_CH + TmpDistSec.Gestion_Regulation_Chaud.Mod_pertes;
                         }
 
-                        num1 = 0;
-                        num1 = TmpGesReg.Phi_ds_req;
-                        if (num1 > 0)
+                        Phi_ds_req = 0;
+                        Phi_ds_req = TmpGesReg.Phi_ds_req;
+                        if (Phi_ds_req > 0)
                         {
                             Temps_CH = Temps_CH / List_Gr.Count - Temps_ECS;
                         }
