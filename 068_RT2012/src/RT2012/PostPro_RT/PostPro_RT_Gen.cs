@@ -644,7 +644,7 @@ namespace RT2012.PostPro_RT
         /// <param name="e"></param>
         private void Post_Traitement_Horaire(object Sender, EventArgs e)
         {
-            int num = Cadenceur.T_Simul.Valeur;
+            int lT_Simul = Cadenceur.T_Simul.Valeur;
             int count = m_RT_Data_Sortie_Generateur_Collection.Count;
 
             // This first pass runs for every generator, including PCAD and unconnected ones,
@@ -655,9 +655,9 @@ namespace RT2012.PostPro_RT
                                                                        m_Data_Generateur_Sortie_Collection[j]);
             }
 
-            foreach (var lRT_Data_Sortie_Batiment_C_Collection in m_RT_Data_Sortie_Batiment_C_Collection)
+            foreach (var lRT_Data_Sortie_Batiment_C in m_RT_Data_Sortie_Batiment_C_Collection)
             {
-                var IndexBat = lRT_Data_Sortie_Batiment_C_Collection.Index;
+                var IndexBat = lRT_Data_Sortie_Batiment_C.Index;
 
                 foreach (var lData_Gestion_Regulation_Generation in m_Data_Gestion_Regulation_Generation_Sortie_Collection)
                 {
@@ -668,28 +668,28 @@ namespace RT2012.PostPro_RT
 
                     foreach (var group in lData_Gestion_Regulation_Generation.O_List_Gr_Ch)
                     {
-                        if (IndexBat == m_Dico_Gr_Bat[group]) lRat_Bes_Gr_Ch += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ch[num][group];
+                        if (IndexBat == m_Dico_Gr_Bat[group]) lRat_Bes_Gr_Ch += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ch[lT_Simul][group];
                     }
 
                     foreach (var group in lData_Gestion_Regulation_Generation.O_List_Gr_Fr)
                     {
-                        if (IndexBat == m_Dico_Gr_Bat[group]) lRat_Bes_Gr_Fr += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Fr[num][group];
+                        if (IndexBat == m_Dico_Gr_Bat[group]) lRat_Bes_Gr_Fr += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Fr[lT_Simul][group];
                     }
 
                     foreach (var group in lData_Gestion_Regulation_Generation.O_List_Gr_ECS)
                     {
-                        if (IndexBat == m_Dico_Gr_Bat[group]) lRat_Bes_Gr_Ecs += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ecs[num][group];
+                        if (IndexBat == m_Dico_Gr_Bat[group]) lRat_Bes_Gr_Ecs += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ecs[lT_Simul][group];
                     }
 
                     foreach (var group in lData_Gestion_Regulation_Generation.O_List_Gr_Ch_Ecs)
                     {
-                        if (IndexBat == m_Dico_Gr_Bat[group]) lRat_Bes_Gr_Ch_Ecs += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ch_Ecs[num][group];
+                        if (IndexBat == m_Dico_Gr_Bat[group]) lRat_Bes_Gr_Ch_Ecs += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ch_Ecs[lT_Simul][group];
                     }
 
                     foreach (var lData_Boucle_Solaire in m_Data_Sortie_Boucle_Solaire_Collection)
                     {
                         if (lData_Gestion_Regulation_Generation.O_List_BS.Contains(lData_Boucle_Solaire.Index))
-                            m_PostPro_RT_Calcul_Boucle_Solaire.Post_Traitement_Horaire(lRT_Data_Sortie_Batiment_C_Collection, lData_Boucle_Solaire, lRat_Bes_Gr_Ch, lRat_Bes_Gr_Fr, lRat_Bes_Gr_Ecs, lRat_Bes_Gr_Ch_Ecs);
+                            m_PostPro_RT_Calcul_Boucle_Solaire.Post_Traitement_Horaire(lRT_Data_Sortie_Batiment_C, lData_Boucle_Solaire, lRat_Bes_Gr_Ch, lRat_Bes_Gr_Fr, lRat_Bes_Gr_Ecs, lRat_Bes_Gr_Ch_Ecs);
                     }
 
                     for (int j = 0; j < count; j++)
@@ -707,18 +707,18 @@ namespace RT2012.PostPro_RT
 
                     foreach (var item in lData_PCAD.O_List_Gr_Ecs)
                     {
-                        if (IndexBat == m_Dico_Gr_Bat[item]) lRat_Bes_Gr_Ecs += lData_PCAD.O_Rat_Bes_Gr_Ecs[num][item];
+                        if (IndexBat == m_Dico_Gr_Bat[item]) lRat_Bes_Gr_Ecs += lData_PCAD.O_Rat_Bes_Gr_Ecs[lT_Simul][item];
                     }
 
                     foreach (var lData_Boucle_Solaire in m_Data_Sortie_Boucle_Solaire_Collection)
                     {
                         if (lData_PCAD.O_List_BS.Contains(lData_Boucle_Solaire.Index))
-                            m_PostPro_RT_Calcul_Boucle_Solaire.Post_Traitement_Horaire(lRT_Data_Sortie_Batiment_C_Collection, lData_Boucle_Solaire, 0, 0, lRat_Bes_Gr_Ecs, 0);
+                            m_PostPro_RT_Calcul_Boucle_Solaire.Post_Traitement_Horaire(lRT_Data_Sortie_Batiment_C, lData_Boucle_Solaire, 0, 0, lRat_Bes_Gr_Ecs, 0);
                     }
                 }
 
                 //Traitement de l'ajout des generateurs par Zone
-                foreach (var lZone_Sortie_RT in lRT_Data_Sortie_Batiment_C_Collection.Data_Sortie_Zone_C_Collection)
+                foreach (var lZone_Sortie_RT in lRT_Data_Sortie_Batiment_C.Data_Sortie_Zone_C_Collection)
                 {
                     foreach (var lData_Gestion_Regulation_Generation in m_Data_Gestion_Regulation_Generation_Sortie_Collection)
                     {
@@ -734,25 +734,25 @@ namespace RT2012.PostPro_RT
                             foreach (var group in lData_Gestion_Regulation_Generation.O_List_Gr_Ch)
                             {
                                 if (lData_Sortie_Groupe_C.Index == group)
-                                    lRat_Bes_Gr_Ch += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ch[num][group];
+                                    lRat_Bes_Gr_Ch += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ch[lT_Simul][group];
                             }
 
                             foreach (var group in lData_Gestion_Regulation_Generation.O_List_Gr_Fr)
                             {
                                 if (lData_Sortie_Groupe_C.Index == group)
-                                    lRat_Bes_Gr_Fr += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Fr[num][group];
+                                    lRat_Bes_Gr_Fr += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Fr[lT_Simul][group];
                             }
 
                             foreach (var group in lData_Gestion_Regulation_Generation.O_List_Gr_ECS)
                             {
                                 if (lData_Sortie_Groupe_C.Index == group)
-                                    lRat_Bes_Gr_Ecs += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ecs[num][group];
+                                    lRat_Bes_Gr_Ecs += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ecs[lT_Simul][group];
                             }
 
                             foreach (var group in lData_Gestion_Regulation_Generation.O_List_Gr_Ch_Ecs)
                             {
                                 if (lData_Sortie_Groupe_C.Index == group)
-                                    lRat_Bes_Gr_Ch_Ecs += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ch_Ecs[num][group];
+                                    lRat_Bes_Gr_Ch_Ecs += lData_Gestion_Regulation_Generation.O_Rat_Bes_Gr_Ch_Ecs[lT_Simul][group];
                             }
 
                             foreach (var lData_Boucle_Solaire in m_Data_Sortie_Boucle_Solaire_Collection)
