@@ -131,11 +131,11 @@ namespace RE2020.Services.PostProcessing
                     }
                     else if (V_item.PropertyType == typeof(double[][])) // double jagged
                     {
-                        double[][] lstr = (double[][])V_item.GetGetMethod().Invoke(Isortie, null);
+                        double[][] lValeurs = (double[][])V_item.GetGetMethod().Invoke(Isortie, null);
 
                         // One column per inner array, numbered from 1 ("Name 1", "Name 2", ...).
                         // Each inner array needs at least lDuree_Simul values.
-                        for (int i = 0; i < lstr.GetLength(0); i++)
+                        for (int i = 0; i < lValeurs.GetLength(0); i++)
                         {
                             lNewFile[0].Append((Isortie.Name == null ? Isortie.GetType().Name : Isortie.Name) + ":" + (Isortie.Index).ToString() + ";");
                             lNewFile[1].Append(V_item.Name + " " + (i + 1).ToString() + ";");
@@ -144,7 +144,7 @@ namespace RE2020.Services.PostProcessing
 
                             for (int h = 0; h < lDuree_Simul; h++)
                             {
-                                lNewFile[4 + h].Append(lstr[i][h].ToString() + ";");
+                                lNewFile[4 + h].Append(lValeurs[i][h].ToString() + ";");
                             }
                         }
                     }
@@ -168,11 +168,11 @@ namespace RE2020.Services.PostProcessing
                     }
                     else if (V_item.PropertyType == typeof(double[,])) // double 2d
                     {
-                        double[,] lstr = (double[,])V_item.GetGetMethod().Invoke(Isortie, null);
+                        double[,] lValeurs = (double[,])V_item.GetGetMethod().Invoke(Isortie, null);
 
                         // The first dimension gives the columns and the second the hours, so
                         // GetLength(1) must be at least lDuree_Simul.
-                        for (int i = 0; i < lstr.GetLength(0); i++)
+                        for (int i = 0; i < lValeurs.GetLength(0); i++)
                         {
                             lNewFile[0].Append((Isortie.Name == null ? Isortie.GetType().Name : Isortie.Name) + ":" + (Isortie.Index).ToString() + ";");
                             lNewFile[1].Append(V_item.Name + " " + (i + 1).ToString() + ";");
@@ -181,7 +181,7 @@ namespace RE2020.Services.PostProcessing
 
                             for (int h = 0; h < lDuree_Simul; h++)
                             {
-                                lNewFile[4 + h].Append(lstr[i, h].ToString() + ";");
+                                lNewFile[4 + h].Append(lValeurs[i, h].ToString() + ";");
                             }
                         }
                     }

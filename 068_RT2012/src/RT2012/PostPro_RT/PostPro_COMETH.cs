@@ -160,12 +160,12 @@ namespace RT2012.PostPro_RT
                         else if (propriete.PropertyType == typeof(double[][]))
                         {
                             #region WriteFileArrayOfArrayDouble
-                            double[][] array;
+                            double[][] lValeurs;
                             MethodInfo getter = propriete.GetGetMethod();
-                            array = (double[][])getter.Invoke(Isortie, null);
+                            lValeurs = (double[][])getter.Invoke(Isortie, null);
                             // Writes one column per inner array, numbered from 1. An outer array
                             // with no entries adds no column at all. A null array throws.
-                            for (int idx = 0; idx < array.GetLength(0); idx++)
+                            for (int idx = 0; idx < lValeurs.GetLength(0); idx++)
                             {
                                 lNewFile[0].Append((Isortie.Name == null ? Isortie.GetType().Name : Isortie.Name) + ":" + Isortie.Index.ToString() + ";");
                                 lNewFile[1].Append(propriete.Name + " " + (idx + 1).ToString() + ";");
@@ -175,7 +175,7 @@ namespace RT2012.PostPro_RT
 
                                 for (int j = 0; j < lDuree_Simul; j++)
                                 {
-                                    lNewFile[4 + j].Append(array[idx][j].ToString() + ";");
+                                    lNewFile[4 + j].Append(lValeurs[idx][j].ToString() + ";");
                                 }
 
                             }
@@ -184,12 +184,12 @@ namespace RT2012.PostPro_RT
                         else if (propriete.PropertyType == typeof(double[,]))
                         {
                             #region WriteFileMatriceDouble
-                            double[,] array;
+                            double[,] lValeurs;
                             MethodInfo getter = propriete.GetGetMethod();
-                            array = (double[,])getter.Invoke(Isortie, null);
+                            lValeurs = (double[,])getter.Invoke(Isortie, null);
                             // Dimension 0 gives the columns and dimension 1 gives the hours.
                             // Dimension 1 must hold at least lDuree_Simul values.
-                            for (int idx = 0; idx < array.GetLength(0); idx++)
+                            for (int idx = 0; idx < lValeurs.GetLength(0); idx++)
                             {
                                 lNewFile[0].Append((Isortie.Name == null ? Isortie.GetType().Name : Isortie.Name) + ":" + Isortie.Index.ToString() + ";");
                                 lNewFile[1].Append(propriete.Name + " " + (idx + 1).ToString() + ";");
@@ -199,7 +199,7 @@ namespace RT2012.PostPro_RT
 
                                 for (int j = 0; j < lDuree_Simul; j++)
                                 {
-                                    lNewFile[4 + j].Append(array[idx,j].ToString() + ";");
+                                    lNewFile[4 + j].Append(lValeurs[idx,j].ToString() + ";");
                             }
                             
                             }
