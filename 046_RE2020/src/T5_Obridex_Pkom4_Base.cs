@@ -209,21 +209,21 @@ namespace RE2020
             T retour;
             if (typeof(T) == typeof(double))
             {
-                double val;
-                if (!double.TryParse(ipChaine, NumberStyles.Float, CultureInfo.CurrentCulture, out val) && !double.TryParse(ipChaine.Replace('.', ','), NumberStyles.Float, CultureInfo.CurrentCulture, out val) && !double.TryParse(ipChaine.Replace(',', '.'), NumberStyles.Float, CultureInfo.CurrentCulture, out val))
+                double valeur_Convertie;
+                if (!double.TryParse(ipChaine, NumberStyles.Float, CultureInfo.CurrentCulture, out valeur_Convertie) && !double.TryParse(ipChaine.Replace('.', ','), NumberStyles.Float, CultureInfo.CurrentCulture, out valeur_Convertie) && !double.TryParse(ipChaine.Replace(',', '.'), NumberStyles.Float, CultureInfo.CurrentCulture, out valeur_Convertie))
                 {
-                    val = 0;
+                    valeur_Convertie = 0;
                 }
-                retour = (T)(object)val;
+                retour = (T)(object)valeur_Convertie;
             }
             else if(typeof(T) == typeof(int))
             {
-                int val;
-                if (!int.TryParse(ipChaine, out val))
+                int valeur_Convertie;
+                if (!int.TryParse(ipChaine, out valeur_Convertie))
                 {
-                    val = 0;
+                    valeur_Convertie = 0;
                 }
-                retour = (T)(object)val;
+                retour = (T)(object)valeur_Convertie;
             }
             else
             {
