@@ -41,7 +41,7 @@ namespace RE2020.Services.PreProcessing
         {
             // Set to false as soon as either value fails, so that a single exception reports both
             // parameters together.
-            bool flag = true;
+            bool parametrage_ok = true;
             // Types are tried in order with "as", and the first match validates and returns. An
             // input is checked against one family of rules only, and a generator of none of these
             // four types passes without any check.
@@ -56,11 +56,11 @@ namespace RE2020.Services.PreProcessing
                 {
                     // Zero is rejected as well as negative values.
                     if (gener_abs.LRcontmin <= 0)
-                        flag = false;
+                        parametrage_ok = false;
                     if (gener_abs.CCP_LRcontmin <= 0)
-                        flag = false;
+                        parametrage_ok = false;
                 }
-                if (flag == false)
+                if (parametrage_ok == false)
                     throw new InputDataException("Les paramètres LRcontmin et CCP_LRcontmin caractérisent la limite basse de la plage de fonctionnement à charge modulable du compresseur/brûleur du générateur thermodynamique. Ils doivent être strictement positifs", gener_abs, "LRcontmin, CCP_LRcontmin");
                 return;
             }
@@ -74,11 +74,11 @@ namespace RE2020.Services.PreProcessing
                 if ((gener_elec.Valeur_Declaree_Defaut == RT_Valeur_Declaree_Defaut.Valeur_Declaree) && (gener_elec.Fonctionnement_Compresseur == E_Fonctionnement_Compresseur.Fonctionnement_mode_continu_compresseur) && (gener_elec.Statut_Fonctionnement_Continu != E_Valeur_Certifie_Justifiee_Defaut.Valeur_Par_Defaut))
                 {
                     if (gener_elec.LRcontmin <= 0)
-                        flag = false;
+                        parametrage_ok = false;
                     if (gener_elec.CCP_LRcontmin <= 0)
-                        flag = false;
+                        parametrage_ok = false;
                 }
-                if (flag == false)
+                if (parametrage_ok == false)
                     throw new InputDataException("Les paramètres LRcontmin et CCP_LRcontmin caractérisent la limite basse de la plage de fonctionnement à charge modulable du compresseur/brûleur du générateur thermodynamique. Ils doivent être strictement positifs", gener_elec, "LRcontmin, CCP_LRcontmin");
                 return;
             }
@@ -91,11 +91,11 @@ namespace RE2020.Services.PreProcessing
                 if ((gener_mg.Fonct_Moteur == E_Fonctionnement_Moteur.Vitesse_variable) && (gener_mg.Statut_CP != E_Valeur_Certifie_Justifiee_Defaut.Valeur_Par_Defaut))
                 {
                     if (gener_mg.LRcontmin <= 0)
-                        flag = false;
+                        parametrage_ok = false;
                     if (gener_mg.CCP_LRcontmin <= 0)
-                        flag = false;
+                        parametrage_ok = false;
                 }
-                if (flag == false)
+                if (parametrage_ok == false)
                     throw new InputDataException("Les paramètres LRcontmin et CCP_LRcontmin caractérisent la limite basse de la plage de fonctionnement à charge modulable du compresseur/brûleur du générateur thermodynamique. Ils doivent être strictement positifs", gener_mg, "LRcontmin, CCP_LRcontmin");
                 return;
             }
@@ -108,11 +108,11 @@ namespace RE2020.Services.PreProcessing
                 if ((gener_mgecs.Fonct_Moteur == E_Fonctionnement_Moteur.Vitesse_variable) && (gener_mgecs.Statut_CP != E_Valeur_Certifie_Justifiee_Defaut.Valeur_Par_Defaut))
                 {
                     if (gener_mgecs.LRcontmin <= 0)
-                        flag = false;
+                        parametrage_ok = false;
                     if (gener_mgecs.CCP_LRcontmin <= 0)
-                        flag = false;
+                        parametrage_ok = false;
                 }
-                if (flag == false)
+                if (parametrage_ok == false)
                     throw new InputDataException(
                         "Les paramètres LRcontmin et CCP_LRcontmin caractérisent la limite basse de la plage de fonctionnement à charge modulable du compresseur/brûleur du générateur thermodynamique. Ils doivent être strictement positifs",
                         gener_mgecs, "LRcontmin, CCP_LRcontmin");
