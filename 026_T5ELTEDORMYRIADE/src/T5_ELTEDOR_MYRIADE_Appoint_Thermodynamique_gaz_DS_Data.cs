@@ -228,15 +228,15 @@ namespace T5_ELTEDOR_MYRIADE
             var columnCount = rowValues.Select(column => column.Count()).Max();
             double[,] ret = new double[rows.Count(), columnCount];
             var rowIndex = 0;
-            foreach (var val in rowValues)
+            foreach (var cells in rowValues)
             {
                 var colIndex = 0;
-                foreach (var val2 in val)
+                foreach (var cell in cells)
                 {
                     // Commas are turned into dots before invariant parsing, so "1,5" reads as 1.5.
                     // Any value that still fails to parse throws FormatException and aborts the
                     // property setter.
-                    ret[rowIndex, colIndex] = double.Parse(val2.Trim().Replace(",", "."), CultureInfo.InvariantCulture);
+                    ret[rowIndex, colIndex] = double.Parse(cell.Trim().Replace(",", "."), CultureInfo.InvariantCulture);
                     colIndex++;
                 }
                 rowIndex++;
@@ -263,12 +263,12 @@ namespace T5_ELTEDOR_MYRIADE
             var columnCount = rowValues.Select(column => column.Count()).Max();
             float[,] ret = new float[rows.Count(), columnCount];
             var rowIndex = 0;
-            foreach (var val in rowValues)
+            foreach (var cells in rowValues)
             {
                 var colIndex = 0;
-                foreach (var val2 in val)
+                foreach (var cell in cells)
                 {
-                    ret[rowIndex, colIndex] = float.Parse(val2.Trim().Replace(",", "."), CultureInfo.InvariantCulture);
+                    ret[rowIndex, colIndex] = float.Parse(cell.Trim().Replace(",", "."), CultureInfo.InvariantCulture);
                     colIndex++;
                 }
                 rowIndex++;
@@ -333,12 +333,12 @@ namespace T5_ELTEDOR_MYRIADE
             var columnCount = rowValues.Select(column => column.Length).Max();
             int[,] ret = new int[rows.Length, columnCount];
             var rowIndex = 0;
-            foreach (var val in rowValues)
+            foreach (var cells in rowValues)
             {
                 var colIndex = 0;
-                foreach (var val2 in val)
+                foreach (var cell in cells)
                 {
-                    ret[rowIndex, colIndex] = int.Parse(val2.Trim(), CultureInfo.InvariantCulture);
+                    ret[rowIndex, colIndex] = int.Parse(cell.Trim(), CultureInfo.InvariantCulture);
                     colIndex++;
                 }
                 rowIndex++;
