@@ -194,18 +194,18 @@ namespace T5_Elvilio_Boostherm
         }
 
         /// <summary>
-        /// aQreq is the total for all identical units; num is the share of one unit and is only
-        /// used to decide whether there is demand.
+        /// aQreq is the total for all identical units; Besoin_ECS_Unitaire is the share of one unit
+        /// and is only used to decide whether there is demand.
         /// </summary>
         public double Run_Ecs(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {
-            double num = aQreq / ((double)this.i_nombre_gene);
-            this.Besoin_ECS = num;
+            double Besoin_ECS_Unitaire = aQreq / ((double)this.i_nombre_gene);
+            this.Besoin_ECS = Besoin_ECS_Unitaire;
             this.teta_aval_ECS = aTheta_aval;
             this.Puissance_dispo = 0.0;
             this.Pfou = 0.0;
             this.debit_pompe = 0.0;
-            if (num > 0.0)
+            if (Besoin_ECS_Unitaire > 0.0)
             {
                 // Heat is supplied only while the downstream temperature is below 55 and the hour
                 // is 7-12 or 15-20; hours 13 and 14 and the rest of the day give nothing.
@@ -214,43 +214,43 @@ namespace T5_Elvilio_Boostherm
                     // 90 % of condensation power is available. Example: 10000 W gives 9000 W and a
                     // capped flow of min(9000/23.2 ≈ 388, debit_max).
                     this.Puissance_dispo = 0.9 * puissance_condensation;
-                    double num3 = this.Puissance_dispo / 23.2;
-                    this.debit_bridage = Math.Min(num3, this.debit_max);
+                    double l_debit_bridage = this.Puissance_dispo / 23.2;
+                    this.debit_bridage = Math.Min(l_debit_bridage, this.debit_max);
                     // Flow to lift water from aTheta_aval to 55 with factor 1.16. Example: 9000 W
                     // at 40 gives 9000/(1.16·15) ≈ 517, which is then capped by the flow above.
                     this.debit_pompe = Math.Min(this.Puissance_dispo / (1.16 * (55.0 - aTheta_aval)), this.debit_bridage);
-                    double num4 = (1.16 * this.debit_pompe) * (55.0 - aTheta_aval);
+                    double PP_ecs_max = (1.16 * this.debit_pompe) * (55.0 - aTheta_aval);
                     // Supplied heat never exceeds the total requirement, so Qrest below is never
                     // negative.
-                    this.Pfou = Math.Min(aQreq, num4);
+                    this.Pfou = Math.Min(aQreq, PP_ecs_max);
                 }
                 else if ((this.teta_aval_ECS < 55.0) && (this.HeureLeg.Valeur > 14) & (this.HeureLeg.Valeur < 21))
                 {
                     this.Puissance_dispo = 0.9 * puissance_condensation;
-                    double num5 = this.Puissance_dispo / 23.2;
-                    this.debit_bridage = Math.Min(num5, this.debit_max);
+                    double l_debit_bridage = this.Puissance_dispo / 23.2;
+                    this.debit_bridage = Math.Min(l_debit_bridage, this.debit_max);
                     this.debit_pompe = Math.Min(this.Puissance_dispo / (1.16 * (55.0 - aTheta_aval)), this.debit_bridage);
-                    double num6 = (1.16 * this.debit_pompe) * (55.0 - aTheta_aval);
-                    this.Pfou = Math.Min(aQreq, num6);
+                    double PP_ecs_max = (1.16 * this.debit_pompe) * (55.0 - aTheta_aval);
+                    this.Pfou = Math.Min(aQreq, PP_ecs_max);
                 }
             }
             // Pump power: the capped value at zero flow, a linear rise to the full value as flow
             // approaches the capped flow, and the full value at or above it. Example: capped 17,
             // full 27, flow at half the cap gives 22.
-            double num7 = 0.0;
+            double lPaux = 0.0;
             if (this.debit_pompe == 0.0)
             {
-                num7 = this.puissance_bridage;
+                lPaux = this.puissance_bridage;
             }
             else if (this.debit_pompe < this.debit_bridage)
             {
-                num7 = this.puissance_bridage + (((this.puissance_max - this.puissance_bridage) * this.debit_pompe) / this.debit_bridage);
+                lPaux = this.puissance_bridage + (((this.puissance_max - this.puissance_bridage) * this.debit_pompe) / this.debit_bridage);
             }
             else
             {
-                num7 = this.puissance_max;
+                lPaux = this.puissance_max;
             }
-            this.Paux = num7 + this.P_aux_regul;
+            this.Paux = lPaux + this.P_aux_regul;
             this.Pmax = this.Pfou;
             this.Q_cons = this.Paux;
             this.Q_fou = this.Pfou;
