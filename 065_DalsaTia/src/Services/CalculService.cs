@@ -597,7 +597,7 @@ public class CalculService
         _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 0, etude.Domaine, false)?.calcule(
             1.0, ref qmaxi, ref qmini, ref puissanceMotor);
 
-        int num = (int)qmaxi;
+        int debitMax = (int)qmaxi;
 
         if (logement.NbSalleDeBainWc > 0) 
         {
@@ -613,7 +613,7 @@ public class CalculService
                 _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 4, etude.Domaine, virtualSlot)?.calcule(
                     1.0, ref qmaxi, ref qmini, ref puissanceMotor);
 
-                num += (int)qmaxi;
+                debitMax += (int)qmaxi;
             }
         }
 
@@ -631,7 +631,7 @@ public class CalculService
                 _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 1, etude.Domaine, virtualSlot2)?.calcule(
                     1.0, ref qmaxi, ref qmini, ref puissanceMotor);
 
-                num += (int)qmaxi;
+                debitMax += (int)qmaxi;
             }
         }
 
@@ -649,7 +649,7 @@ public class CalculService
                 _luaService.GetInfoBouche(type, etude.Regle, nomBouche, 2, etude.Domaine, virtualSlot3)?.calcule(
                     1.0, ref qmaxi, ref qmini, ref puissanceMotor);
 
-                num += (int)qmaxi;
+                debitMax += (int)qmaxi;
             }
         }
 
@@ -661,10 +661,10 @@ public class CalculService
 
             // Shower rooms take one lookup, multiplied by their count, and the flow is truncated
             // to an integer before that.
-            num += (int)qmaxi * logement.NbSalleEau;
+            debitMax += (int)qmaxi * logement.NbSalleEau;
         }
 
-        return num;
+        return debitMax;
     }
 
     private bool IsBatimentCorrect(Etude etude)
@@ -695,33 +695,33 @@ public class CalculService
             return nom;
         }
 
-        string text = nom.ToUpper().Replace(" ", "");
-        if (text == "BH/10/45/45I" || text == "BE15J" || text == "BE30J" || text == "BN30") {
+        string nomNormalise = nom.ToUpper().Replace(" ", "");
+        if (nomNormalise == "BH/10/45/45I" || nomNormalise == "BE15J" || nomNormalise == "BE30J" || nomNormalise == "BN30") {
             // These names compare after upper-casing and removing spaces, and get an empty
             // reference.
             return "";
         }
 
-        string text2 = string.Empty;
+        string suffixe = string.Empty;
         switch (typeBouche) 
         {
             case 0:
-                text2 = GetSuffixeBouche(
+                suffixe = GetSuffixeBouche(
                     etude.TypeBoucheCuisine);
                 break;
             case 1:
-                text2 = "";
+                suffixe = "";
                 break;
             case 2:
-                text2 = GetSuffixeBouche(
+                suffixe = GetSuffixeBouche(
                     etude.TypeBoucheWc);
                 break;
             case 3:
-                text2 = "";
+                suffixe = "";
                 break;
         }
 
-        return nom + text2;
+        return nom + suffixe;
     }
     
     private static string GetSuffixeBouche(string typeBouche)
@@ -751,7 +751,7 @@ public class CalculService
     {
         //Debit reprise pour les systèmes A flux double
         //Calcul du débit des logements
-        string text = "";
+        string produit = "";
         double debitReprise = 0.0;
         int count = 0;
         etude.Debits.DebitRep1 = 0.0;
@@ -774,7 +774,7 @@ public class CalculService
 
         foreach (Logement currentLogement in etude.Logements) 
         { 
-            InfoLogement info = _luaService.GetInfo(etude.Regle, text, currentLogement.TypeLogement, currentLogement.NbSalleDeBain, currentLogement.NbWc, currentLogement.NbSalleEau, currentLogement.NbSalleDeBainWc, etude.Domaine);
+            InfoLogement info = _luaService.GetInfo(etude.Regle, produit, currentLogement.TypeLogement, currentLogement.NbSalleDeBain, currentLogement.NbWc, currentLogement.NbSalleEau, currentLogement.NbSalleDeBainWc, etude.Domaine);
             
             // APS2008 sums the base flow. The split return flows stay zero for that rule.
             if (etude.Regle == Regle.APS2008) 
