@@ -723,12 +723,12 @@ namespace T5_Elvilio_IxneRa_Gen_BE
             foreach (var column in columns)
             {
                 j = 0;
-                foreach (var val in column)
+                foreach (var value_string in column)
                 {
                     // A comma is turned into a point and the value is parsed with the invariant
                     // culture. This way text typed with a French decimal comma reads the same as
                     // saved text on any machine culture.
-                    result[i, j] = Double.Parse(val.Trim().Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture);
+                    result[i, j] = Double.Parse(value_string.Trim().Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture);
                     j++;
                 }
                 i++;
