@@ -522,11 +522,11 @@ namespace GlaserControl
 			double tickIncrement = 1.0/increment;
 			
 			for (int i=0; i<=increment; ++i) {
-				double num = cr.xMin + (cr.xSize * i * tickIncrement);
-				int xTick = Plot.MapXToPixel(num, cr, rect);
+				double tickValue = cr.xMin + (cr.xSize * i * tickIncrement);
+				int xTick = Plot.MapXToPixel(tickValue, cr, rect);
 				myGraph.DrawLine(axisPen, xTick, axisYPos, xTick, yTick);
 				
-				string value = String.Format("{0," + format + "}", num);
+				string value = String.Format("{0," + format + "}", tickValue);
 				using (var font = new Font(AxisFont.Name,AxisFont.Size)) {
 					SizeF strWidth = myGraph.MeasureString(value, font);
 					myGraph.DrawString(value, font, Brushes.Black, xTick - strWidth.Width / 2, yTick + 5);
@@ -556,11 +556,11 @@ namespace GlaserControl
 			float longestValue = 0;
 			
 			for (int i=0; i<=increment; ++i){
-				double num = myCR.yMin + (myCR.ySize*i*tickIncrement);
-				int yTick = Plot.MapYToPixel(num, myCR, rect);
+				double tickValue = myCR.yMin + (myCR.ySize*i*tickIncrement);
+				int yTick = Plot.MapYToPixel(tickValue, myCR, rect);
 				myGraph.DrawLine(axisPen, axisXPos, yTick, xTick, yTick);
 				
-				string value = String.Format("{0," + format + "}", num);
+				string value = String.Format("{0," + format + "}", tickValue);
 				using (var font = new Font(AxisFont.Name, AxisFont.Size)) {
 					SizeF strWidth = myGraph.MeasureString(value, font);
 					if (longestValue < strWidth.Width) {
