@@ -454,11 +454,11 @@ namespace COMETH
         protected override void Injecte_Data_Sortie(object sender, EventArgs e)
         {
             base.Injecte_Data_Sortie(sender, e);
-            int num;
-            num = Cadenceur.T_Simul.Valeur;
+            int lTsimul;
+            lTsimul = Cadenceur.T_Simul.Valeur;
             // Indexed by the current simulation hour, so T_Simul must stay inside the bounds of
             // O_P_sol.
-            m_Data_Sortie_Assemblage_Ballon_Decentralise_PCAD.O_P_sol[num] = m_Q_sol_fou_unit;
+            m_Data_Sortie_Assemblage_Ballon_Decentralise_PCAD.O_P_sol[lTsimul] = m_Q_sol_fou_unit;
             m_Data_Sortie_Assemblage_Ballon_Decentralise_PCAD.O_Idsousdim_Court_Ch = m_Idsousdim_Court_Ch;
             m_Data_Sortie_Assemblage_Ballon_Decentralise_PCAD.O_Idsousdim_Long_Ch = m_Idsousdim_Long_Ch;
         }
