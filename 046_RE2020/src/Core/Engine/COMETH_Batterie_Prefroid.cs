@@ -160,20 +160,20 @@ namespace RE2020.Core.Engine
                 // This equals min(inlet, setpoint), so the coil can only cool.
                 m_T_souf_prefroid = base.T_air_out() - Math.Max(0.0, base.T_air_out() - T_cons_prefroid);
                 m_T_batt = Theta_dim_fr + 2.0;
-                double num = 0.0;
-                // Guards the division when the inlet equals the coil temperature; num then stays 0
+                double aRatio = 0.0;
+                // Guards the division when the inlet equals the coil temperature; aRatio then stays 0
                 // and the whole excess over saturation is removed. Example: inlet 30, setpoint 18,
-                // coil 12 gives num = 1/3, so two thirds of the excess is removed.
+                // coil 12 gives aRatio = 1/3, so two thirds of the excess is removed.
                 if (base.T_air_out() - T_batt != 0.0)
                 {
-                    num = Math.Min(1.0, (T_cons_prefroid - T_batt) / (base.T_air_out() - T_batt));
+                    aRatio = Math.Min(1.0, (T_cons_prefroid - T_batt) / (base.T_air_out() - T_batt));
                 }
 
                 // Saturation humidity at coil temperature. A coil at 12 gives about 0.0088.
                 m_W_sat = Math.Pow(10.0, -3.0) * Math.Exp(18.8161 - 4110.34 / (T_batt + 235.0));
                 // The Min with 0 keeps Dw at or below zero, so air already below saturation is not
                 // dried.
-                m_Dw = Math.Min(W_sat - base.W_air_out(), 0.0) * (1.0 - num);
+                m_Dw = Math.Min(W_sat - base.W_air_out(), 0.0) * (1.0 - aRatio);
                 m_W_souf_prefroid = base.W_air_out() + Dw;
                 return;
             }
