@@ -341,43 +341,43 @@ namespace RE2020.Core.Engine
         /// </summary>
         private void Calcul_Periode_Conf_Adapt()
         {
-            double[] array = new double[365];
-            array[0] = 0.0;
+            double[] aTheta_ref_J = new double[365];
+            aTheta_ref_J[0] = 0.0;
             for (int i = 1; i < 365; i++)
             {
-                double num = 0.0;
+                double aTemp = 0.0;
                 for (int j = 24 * (i - 1); j < 24 * i; j++)
                 {
-                    num += m_Matrice_Meteo.Data_Meteo[j, 1] -
+                    aTemp += m_Matrice_Meteo.Data_Meteo[j, 1] -
                         0.005 * (m_IsCorrectionMeteo ? CorrAlt : 0);
                 }
-                num /= 24.0;
-                array[i] = 0.8 * array[i - 1] + 0.2 * num;
+                aTemp /= 24.0;
+                aTheta_ref_J[i] = 0.8 * aTheta_ref_J[i - 1] + 0.2 * aTemp;
             }
-            int num2 = 365;
-            bool flag = false;
-            for (int k = 0; !flag && k < 365; k++)
+            int aTemp_debut = 365;
+            bool aSortBoucle = false;
+            for (int k = 0; !aSortBoucle && k < 365; k++)
             {
-                if (array[k] >= 16.0)
+                if (aTheta_ref_J[k] >= 16.0)
                 {
-                    flag = true;
-                    num2 = k;
+                    aSortBoucle = true;
+                    aTemp_debut = k;
                 }
             }
-            int num3 = 0;
-            flag = false;
-            for (int num4 = 364; !flag && num4 >= 0; num4--)
+            int aTemp_fin = 0;
+            aSortBoucle = false;
+            for (int i = 364; !aSortBoucle && i >= 0; i--)
             {
-                if (array[num4] >= 16.0)
+                if (aTheta_ref_J[i] >= 16.0)
                 {
-                    flag = true;
-                    num3 = num4;
+                    aSortBoucle = true;
+                    aTemp_fin = i;
                 }
             }
             // Day indices become hour indices: the start is the first hour of the first day and
             // the end is the last hour of the last day.
-            m_DebutConfAdapt = num2 * 24;
-            m_FinConfAdapt = num3 * 24 + 23;
+            m_DebutConfAdapt = aTemp_debut * 24;
+            m_FinConfAdapt = aTemp_fin * 24 + 23;
         }
     }
 }
