@@ -66,23 +66,23 @@ namespace RE2020.Core.Engine
         private void Calcul_T_air_souffle()
         {
             double r_Magasin = 0.02;
-            foreach (IMoteur_Ventil_Specifique_Souffle ventil_Specifique_Soufflage_Collection in m_Ventil_Specifique_Soufflage_Collection)
+            foreach (IMoteur_Ventil_Specifique_Souffle Vent_Spec_Souf in m_Ventil_Specifique_Soufflage_Collection)
             {
                 // Surrounding temperature: b = 0 gives the indoor temperature and b = 1 the
                 // outdoor one.
-                double num = (1.0 - m_b) * ventil_Specifique_Soufflage_Collection.Temp_Int + m_b * Climat.Theta_ext.Valeur;
-                double num2 = (1.0 - ventil_Specifique_Soufflage_Collection.Ratfuitevc) * ventil_Specifique_Soufflage_Collection.A_cond_souf / (ventil_Specifique_Soufflage_Collection.R_souf + r_Magasin);
+                double Temp_ext_local = (1.0 - m_b) * Vent_Spec_Souf.Temp_Int + m_b * Climat.Theta_ext.Valeur;
+                double Coef_dperd_int = (1.0 - Vent_Spec_Souf.Ratfuitevc) * Vent_Spec_Souf.A_cond_souf / (Vent_Spec_Souf.R_souf + r_Magasin);
                 // Rho_Souff here is still the value from the previous call, since it is refreshed
                 // only below. A zero Qv_souf_cond with positive conductance gives exactly the
                 // surrounding temperature.
-                m_T_souf2 = base.T_air_out() - (base.T_air_out() - num) * (1.0 - Math.Exp(-num2 / (1006.0 * ventil_Specifique_Soufflage_Collection.Rho_Souff * ventil_Specifique_Soufflage_Collection.Qv_souf_cond)));
-                ventil_Specifique_Soufflage_Collection.Temp_Souff = m_T_souf2;
-                ventil_Specifique_Soufflage_Collection.W_Souff = base.W_air_out();
+                m_T_souf2 = base.T_air_out() - (base.T_air_out() - Temp_ext_local) * (1.0 - Math.Exp(-Coef_dperd_int / (1006.0 * Vent_Spec_Souf.Rho_Souff * Vent_Spec_Souf.Qv_souf_cond)));
+                Vent_Spec_Souf.Temp_Souff = m_T_souf2;
+                Vent_Spec_Souf.W_Souff = base.W_air_out();
                 // At 20 °C this gives about 1.196.
-                ventil_Specifique_Soufflage_Collection.Rho_Souff = 350.4 / (273.0 + m_T_souf2);
+                Vent_Spec_Souf.Rho_Souff = 350.4 / (273.0 + m_T_souf2);
                 // Runs after temperature, humidity and density are set, so it sees this call's
                 // values.
-                ventil_Specifique_Soufflage_Collection.Calcul_Massique_Specifique();
+                Vent_Spec_Souf.Calcul_Massique_Specifique();
             }
         }
 
