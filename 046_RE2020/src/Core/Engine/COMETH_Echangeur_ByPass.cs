@@ -146,44 +146,44 @@ namespace RE2020.Core.Engine
         /// </summary>
         public void Calcul_T_Souf()
         {
-            double num = Epsilon_ByPass();
+            double Epsilon_Effectif = Epsilon_ByPass();
             if (I_rafnoc_System == 1)
             {
-                num = 0.0;
+                Epsilon_Effectif = 0.0;
             }
 
-            m_T_souf_echangeur = T_AN + num * (base.T_air_out() - T_AN);
-            m_T_Air_Extrait = base.T_air_out() - num * (base.T_air_out() - T_AN);
+            m_T_souf_echangeur = T_AN + Epsilon_Effectif * (base.T_air_out() - T_AN);
+            m_T_Air_Extrait = base.T_air_out() - Epsilon_Effectif * (base.T_air_out() - T_AN);
         }
 
         /// <summary>
-        /// Returns 0 for full bypass, otherwise Epsilon. num3 is the mass-flow-weighted indoor
+        /// Returns 0 for full bypass, otherwise Epsilon. T_Int_Moyenne is the mass-flow-weighted indoor
         /// temperature over the return terminals. A null collection throws. An empty one gives 0/0
         /// = NaN, every comparison then fails and Epsilon is returned.
         /// </summary>
         private double Epsilon_ByPass()
         {
-            bool flag = false;
-            double num = 0.0;
-            double num2 = 0.0;
-            foreach (IMoteur_Ventil_Specifique_Repris ventil_Specifique_Repris_Collection in m_Ventil_Specifique_Repris_Collection)
+            bool Is_Hiver = false;
+            double Somme_T_Debits = 0.0;
+            double Somme_Debits = 0.0;
+            foreach (IMoteur_Ventil_Specifique_Repris Vent_Spec_Rep in m_Ventil_Specifique_Repris_Collection)
             {
-                num += ventil_Specifique_Repris_Collection.Temp_Int * ventil_Specifique_Repris_Collection.Rho_Int * ventil_Specifique_Repris_Collection.Qv_rep_cond;
-                num2 += ventil_Specifique_Repris_Collection.Rho_Int * ventil_Specifique_Repris_Collection.Qv_rep_cond;
-                if (ventil_Specifique_Repris_Collection.Aut_Ch_Int != 0)
+                Somme_T_Debits += Vent_Spec_Rep.Temp_Int * Vent_Spec_Rep.Rho_Int * Vent_Spec_Rep.Qv_rep_cond;
+                Somme_Debits += Vent_Spec_Rep.Rho_Int * Vent_Spec_Rep.Qv_rep_cond;
+                if (Vent_Spec_Rep.Aut_Ch_Int != 0)
                 {
-                    flag = true;
+                    Is_Hiver = true;
                 }
             }
 
-            double num3 = num / num2;
+            double T_Int_Moyenne = Somme_T_Debits / Somme_Debits;
             // A single terminal with Aut_Ch_Int non-zero selects the winter thresholds for the
             // whole exchanger.
-            if (flag)
+            if (Is_Hiver)
             {
                 // Bypass needs all three conditions: indoors warmer than T_AN, outdoors above its
                 // threshold, and indoors above its threshold.
-                if (num3 > T_AN && Climat.Theta_ext.Valeur > T_ext_bp_hiver && num3 > T_int_bp_hiver)
+                if (T_Int_Moyenne > T_AN && Climat.Theta_ext.Valeur > T_ext_bp_hiver && T_Int_Moyenne > T_int_bp_hiver)
                 {
                     return 0.0;
                 }
@@ -191,7 +191,7 @@ namespace RE2020.Core.Engine
                 return Epsilon;
             }
 
-            if (num3 > T_AN && Climat.Theta_ext.Valeur > T_ext_bp_ete && num3 > T_int_bp_ete)
+            if (T_Int_Moyenne > T_AN && Climat.Theta_ext.Valeur > T_ext_bp_ete && T_Int_Moyenne > T_int_bp_ete)
             {
                 return 0.0;
             }
