@@ -123,28 +123,28 @@ namespace COMETH
         }
 
         /// <summary>
-        /// val is Cmin, num is Cmin/Cmax and NTU = UA/Cmin. Epsilon is recomputed on every call, so
+        /// C_min is Cmin, C_r is Cmin/Cmax and NTU = UA/Cmin. Epsilon is recomputed on every call, so
         /// a value set through the property is overwritten. Calcul_Epsilon_Echangeur must be
         /// assigned unless I_rafnoc_System is 1.
         /// </summary>
         public void Calcul_T_Souf()
         {
-            double val = Math.Min(Math.Abs(m_C_air_neuf), Math.Abs(m_C_air_repris_rejete));
-            double num = val / Math.Max(Math.Abs(m_C_air_neuf), Math.Abs(m_C_air_repris_rejete));
+            double C_min = Math.Min(Math.Abs(m_C_air_neuf), Math.Abs(m_C_air_repris_rejete));
+            double C_r = C_min / Math.Max(Math.Abs(m_C_air_neuf), Math.Abs(m_C_air_repris_rejete));
             if (I_rafnoc_System == 1)
             {
                 m_Epsilon = 0.0;
             }
             else
             {
-                double aNUT = m_UA / val;
-                m_Epsilon = Calcul_Epsilon_Echangeur(aNUT, num);
+                double aNUT = m_UA / C_min;
+                m_Epsilon = Calcul_Epsilon_Echangeur(aNUT, C_r);
             }
 
             // The supply change is ε·Cmin/C_air_neuf times the inlet gap. When C_air_neuf is the
             // smaller capacity this is plain ε: ε 0.7, T_AN 0 and base 20 give 14.
-            m_T_souf_echangeur = T_AN + Epsilon * (base.T_air_out() - T_AN) * val / C_air_neuf;
-            m_T_Air_Extrait = base.T_air_out() - Epsilon * (base.T_air_out() - T_AN) * val / C_air_neuf;
+            m_T_souf_echangeur = T_AN + Epsilon * (base.T_air_out() - T_AN) * C_min / C_air_neuf;
+            m_T_Air_Extrait = base.T_air_out() - Epsilon * (base.T_air_out() - T_AN) * C_min / C_air_neuf;
         }
 
         public double Calcul_Epsilon_Echangeur_Contre_Courant(double aNUT, double aC)
