@@ -191,26 +191,26 @@ namespace RE2020.Core.Engine
         /// </summary>
         public void Calcul_T_Souf()
         {
-            double val = Math.Min(Math.Abs(m_C_air_neuf), Math.Abs(m_C_air_repris_rejete));
-            double num = val / Math.Max(Math.Abs(m_C_air_neuf), Math.Abs(m_C_air_repris_rejete));
-            double num2 ;
+            double C_min = Math.Min(Math.Abs(m_C_air_neuf), Math.Abs(m_C_air_repris_rejete));
+            double C_r = C_min / Math.Max(Math.Abs(m_C_air_neuf), Math.Abs(m_C_air_repris_rejete));
+            double Epsilon_Effectif ;
             if (I_rafnoc_System == 1)
             {
-                num2 = 0.0;
+                Epsilon_Effectif = 0.0;
             }
             else
             {
-                double aNUT = m_UA / val;
+                double aNUT = m_UA / C_min;
                 // Must come before Epsilon_ByPass, which returns this freshly computed value when
                 // not bypassing.
-                m_Epsilon = Calcul_Epsilon_Echangeur(aNUT, num);
-                num2 = Epsilon_ByPass();
+                m_Epsilon = Calcul_Epsilon_Echangeur(aNUT, C_r);
+                Epsilon_Effectif = Epsilon_ByPass();
             }
 
-            // num2 is either 0 or the new ε. The supply change is num2·Cmin/C_air_neuf times the
+            // Epsilon_Effectif is either 0 or the new ε. The supply change is Epsilon_Effectif·Cmin/C_air_neuf times the
             // gap between base.T_air_out() and T_AN.
-            m_T_souf_echangeur = T_AN + num2 * (base.T_air_out() - T_AN) * val / C_air_neuf;
-            m_T_Air_Extrait = base.T_air_out() - num2 * (base.T_air_out() - T_AN) * val / C_air_neuf;
+            m_T_souf_echangeur = T_AN + Epsilon_Effectif * (base.T_air_out() - T_AN) * C_min / C_air_neuf;
+            m_T_Air_Extrait = base.T_air_out() - Epsilon_Effectif * (base.T_air_out() - T_AN) * C_min / C_air_neuf;
         }
 
         public double Calcul_Epsilon_Echangeur_Contre_Courant(double aNUT, double aC)
@@ -238,33 +238,33 @@ namespace RE2020.Core.Engine
         }
 
         /// <summary>
-        /// Returns 0 for bypass, otherwise the current Epsilon. num3 is the mass-flow-weighted
+        /// Returns 0 for bypass, otherwise the current Epsilon. T_Int_Moyenne is the mass-flow-weighted
         /// indoor temperature over the return terminals. An empty collection gives NaN and no
         /// bypass; a null one throws.
         /// </summary>
         private double Epsilon_ByPass()
         {
-            bool flag = false;
-            double num = 0.0;
-            double num2 = 0.0;
-            foreach (IMoteur_Ventil_Specifique_Repris ventil_Specifique_Repris_Collection in m_Ventil_Specifique_Repris_Collection)
+            bool Is_Hiver = false;
+            double Somme_T_Debits = 0.0;
+            double Somme_Debits = 0.0;
+            foreach (IMoteur_Ventil_Specifique_Repris Vent_Spec_Rep in m_Ventil_Specifique_Repris_Collection)
             {
-                num += ventil_Specifique_Repris_Collection.Temp_Int * ventil_Specifique_Repris_Collection.Rho_Int * ventil_Specifique_Repris_Collection.Qv_rep_cond;
-                num2 += ventil_Specifique_Repris_Collection.Rho_Int * ventil_Specifique_Repris_Collection.Qv_rep_cond;
-                if (ventil_Specifique_Repris_Collection.Aut_Ch_Int != 0)
+                Somme_T_Debits += Vent_Spec_Rep.Temp_Int * Vent_Spec_Rep.Rho_Int * Vent_Spec_Rep.Qv_rep_cond;
+                Somme_Debits += Vent_Spec_Rep.Rho_Int * Vent_Spec_Rep.Qv_rep_cond;
+                if (Vent_Spec_Rep.Aut_Ch_Int != 0)
                 {
-                    flag = true;
+                    Is_Hiver = true;
                 }
             }
 
-            double num3 = num / num2;
+            double T_Int_Moyenne = Somme_T_Debits / Somme_Debits;
             // One terminal with Aut_Ch_Int non-zero switches the test to the winter thresholds for
             // all of them.
-            if (flag)
+            if (Is_Hiver)
             {
                 // Unlike COMETH_Echangeur_ByPass, the first test compares indoor with outdoor
                 // temperature rather than with T_AN. All three conditions must hold.
-                if (num3 > Climat.Theta_ext.Valeur && Climat.Theta_ext.Valeur > T_ext_bp_hiver && num3 > T_int_bp_hiver)
+                if (T_Int_Moyenne > Climat.Theta_ext.Valeur && Climat.Theta_ext.Valeur > T_ext_bp_hiver && T_Int_Moyenne > T_int_bp_hiver)
                 {
                     return 0.0;
                 }
@@ -272,7 +272,7 @@ namespace RE2020.Core.Engine
                 return Epsilon;
             }
 
-            if (num3 > Climat.Theta_ext.Valeur && Climat.Theta_ext.Valeur > T_ext_bp_ete && num3 > T_int_bp_ete)
+            if (T_Int_Moyenne > Climat.Theta_ext.Valeur && Climat.Theta_ext.Valeur > T_ext_bp_ete && T_Int_Moyenne > T_int_bp_ete)
             {
                 return 0.0;
             }
