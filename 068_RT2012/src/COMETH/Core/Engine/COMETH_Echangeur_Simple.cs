@@ -77,14 +77,14 @@ namespace COMETH
         /// </summary>
         public void Calcul_T_Souf()
         {
-            double num = Epsilon;
+            double Epsilon_Effectif = Epsilon;
             if (I_rafnoc_System == 1)
             {
-                num = 0.0;
+                Epsilon_Effectif = 0.0;
             }
 
-            m_T_souf_echangeur = T_AN + num * (base.T_air_out() - T_AN);
-            m_T_Air_Extrait = base.T_air_out() - num * (base.T_air_out() - T_AN);
+            m_T_souf_echangeur = T_AN + Epsilon_Effectif * (base.T_air_out() - T_AN);
+            m_T_Air_Extrait = base.T_air_out() - Epsilon_Effectif * (base.T_air_out() - T_AN);
         }
 
         public override double T_air_out()
