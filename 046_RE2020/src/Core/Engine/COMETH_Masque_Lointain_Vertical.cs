@@ -77,16 +77,16 @@ namespace RE2020.Core.Engine
 
         public void calcul_coefficient_affaiblissement_solaire(int aId_Ori)
         {
-            double num = 0.0;
+            double Azs_MoinsAlpha = 0.0;
             m_FfDiff = 1.0;
             m_FfDir = 1.0;
             m_FfDir = 1.0;
-            num = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aId_Ori]) * Math.PI / 180.0;
+            Azs_MoinsAlpha = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aId_Ori]) * Math.PI / 180.0;
             // The cos test keeps the sun within 90° of the facade normal and avoids dividing by
             // zero. The obstacle blocks the sun when the ray height at distance De stays under
             // Hpe. For example, De=10, Hs=45° and a relative azimuth of 0 give 10. With Hpe=12 the
             // sun is hidden. An Hpe of 0 or less never blocks.
-            if (Math.Cos(num) >= 0.00005 && m_Hpe > 0.0 && m_De * Math.Tan(Climat.Hs.Valeur * Math.PI / 180.0) / Math.Cos(num) < m_Hpe)
+            if (Math.Cos(Azs_MoinsAlpha) >= 0.00005 && m_Hpe > 0.0 && m_De * Math.Tan(Climat.Hs.Valeur * Math.PI / 180.0) / Math.Cos(Azs_MoinsAlpha) < m_Hpe)
             {
                 m_FfDir = 0.0;
                 m_FfDir = 0.0;
