@@ -53,23 +53,23 @@ namespace RE2020.Core.Engine
 
         public void calcul_coefficient_affaiblissement_solaire(IMoteur_Baie aBaie)
         {
-            double num = 0.0;
+            double dist_ch_m = 0.0;
             m_FfDiff = 1.0;
             m_FfDir = 1.0;
             // This is an exact floating comparison, so only Beta values that convert to exactly
             // π/2 are treated. Other tilts keep FfDir=1.
             if (EnvironnementProcheDuProjet.Beta[aBaie.Id_Ori] * Math.PI / 180.0 == Math.PI / 2.0)
             {
-                double num2 = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aBaie.Id_Ori]) * Math.PI / 180.0;
-                if (Math.Cos(num2) >= 0.00005 && m_Dvd > 0.0)
+                double AzSoleil_MoinsAlpha = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aBaie.Id_Ori]) * Math.PI / 180.0;
+                if (Math.Cos(AzSoleil_MoinsAlpha) >= 0.00005 && m_Dvd > 0.0)
                 {
                     // The shadow depth is positive only when tan is negative, meaning the sun is
                     // on the fin's side. Otherwise it is 0.
-                    num = Math.Max(0.0, (0.0 - m_Dvd) * Math.Tan(num2));
+                    dist_ch_m = Math.Max(0.0, (0.0 - m_Dvd) * Math.Tan(AzSoleil_MoinsAlpha));
                     // This is the unshaded share of width lp_b, clamped to [0,1]. For example,
-                    // Dvd=0.5 and a relative azimuth of -45° give num=0.5. With Dpd=0.2 and
+                    // Dvd=0.5 and a relative azimuth of -45° give dist_ch_m=0.5. With Dpd=0.2 and
                     // lp_b=1.2 the result is 1-0.3/1.2=0.75. lp_b is expected to be non-zero.
-                    m_FfDir = Math.Min(Math.Max(0.0, 1.0 - (num - m_Dpd) / m_lp_b), 1.0);
+                    m_FfDir = Math.Min(Math.Max(0.0, 1.0 - (dist_ch_m - m_Dpd) / m_lp_b), 1.0);
                 }
             }
         }
@@ -83,10 +83,10 @@ namespace RE2020.Core.Engine
             m_FfDir = 1.0;
             if (EnvironnementProcheDuProjet.Beta[aBoucleSolaire.Id_Ori] * Math.PI / 180.0 == Math.PI / 2.0)
             {
-                double num = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aBoucleSolaire.Id_Ori]) * Math.PI / 180.0;
-                if (Math.Cos(num) >= 0.00005 && m_Dvd > 0.0)
+                double AzSoleil_MoinsAlpha = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aBoucleSolaire.Id_Ori]) * Math.PI / 180.0;
+                if (Math.Cos(AzSoleil_MoinsAlpha) >= 0.00005 && m_Dvd > 0.0)
                 {
-                    Math.Max(0.0, (0.0 - m_Dvd) * Math.Tan(num));
+                    Math.Max(0.0, (0.0 - m_Dvd) * Math.Tan(AzSoleil_MoinsAlpha));
                     m_FfDir = 1.0;
                 }
             }
@@ -104,17 +104,17 @@ namespace RE2020.Core.Engine
 
         public void calcul_coefficient_affaiblissement_solaire(IMoteur_Paroi_Ext_Espace_Tampon aParoi_Ext_Espace_Tampon)
         {
-            double num = 0.0;
+            double dist_ch_m = 0.0;
             m_FfDiff = 1.0;
             m_FfDir = 1.0;
             if (EnvironnementProcheDuProjet.Beta[aParoi_Ext_Espace_Tampon.Id_Ori] * Math.PI / 180.0 == Math.PI / 2.0)
             {
-                double num2 = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aParoi_Ext_Espace_Tampon.Id_Ori]) * Math.PI / 180.0;
-                if (Math.Cos(num2) >= 0.00005 && m_Dvd > 0.0)
+                double AzSoleil_MoinsAlpha = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aParoi_Ext_Espace_Tampon.Id_Ori]) * Math.PI / 180.0;
+                if (Math.Cos(AzSoleil_MoinsAlpha) >= 0.00005 && m_Dvd > 0.0)
                 {
                     // This uses the same shadow formula as for windows.
-                    num = Math.Max(0.0, (0.0 - m_Dvd) * Math.Tan(num2));
-                    m_FfDir = Math.Min(Math.Max(0.0, 1.0 - (num - m_Dpd) / m_lp_b), 1.0);
+                    dist_ch_m = Math.Max(0.0, (0.0 - m_Dvd) * Math.Tan(AzSoleil_MoinsAlpha));
+                    m_FfDir = Math.Min(Math.Max(0.0, 1.0 - (dist_ch_m - m_Dpd) / m_lp_b), 1.0);
                 }
             }
         }
