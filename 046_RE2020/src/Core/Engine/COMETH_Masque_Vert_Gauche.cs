@@ -53,21 +53,21 @@ namespace RE2020.Core.Engine
 
         public void calcul_coefficient_affaiblissement_solaire(IMoteur_Baie aBaie)
         {
-            double num = 0.0;
+            double dist_ch_m = 0.0;
             m_FfDiff = 1.0;
             m_FfDir = 1.0;
             if (EnvironnementProcheDuProjet.Beta[aBaie.Id_Ori] * Math.PI / 180.0 == Math.PI / 2.0)
             {
-                double num2 = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aBaie.Id_Ori]) * Math.PI / 180.0;
-                if (Math.Cos(num2) >= 0.00005 && m_Dvg > 0.0)
+                double AzSoleil_MoinsAlpha = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aBaie.Id_Ori]) * Math.PI / 180.0;
+                if (Math.Cos(AzSoleil_MoinsAlpha) >= 0.00005 && m_Dvg > 0.0)
                 {
                     // There is no sign change here, so shadow appears when tan is positive. That
                     // is the sun on the opposite side from the right fin.
-                    num = Math.Max(0.0, m_Dvg * Math.Tan(num2));
+                    dist_ch_m = Math.Max(0.0, m_Dvg * Math.Tan(AzSoleil_MoinsAlpha));
                     // For example, Dvg=0.5 and a relative azimuth of 30° give tan≈0.577 and
-                    // num≈0.289. With Dpg=0.1 and lp_b=1 the result is 1-0.189≈0.81. The value is
+                    // dist_ch_m≈0.289. With Dpg=0.1 and lp_b=1 the result is 1-0.189≈0.81. The value is
                     // clamped to [0,1].
-                    m_FfDir = Math.Min(Math.Max(0.0, 1.0 - (num - m_Dpg) / m_lp_b), 1.0);
+                    m_FfDir = Math.Min(Math.Max(0.0, 1.0 - (dist_ch_m - m_Dpg) / m_lp_b), 1.0);
                 }
             }
         }
@@ -92,17 +92,17 @@ namespace RE2020.Core.Engine
 
         public void calcul_coefficient_affaiblissement_solaire(IMoteur_Paroi_Ext_Espace_Tampon aParoi_Ext_Espace_Tampon)
         {
-            double num = 0.0;
+            double dist_ch_m = 0.0;
             m_FfDiff = 1.0;
             m_FfDir = 1.0;
             if (EnvironnementProcheDuProjet.Beta[aParoi_Ext_Espace_Tampon.Id_Ori] * Math.PI / 180.0 == Math.PI / 2.0)
             {
-                double num2 = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aParoi_Ext_Espace_Tampon.Id_Ori]) * Math.PI / 180.0;
-                if (Math.Cos(num2) >= 0.00005 && m_Dvg > 0.0)
+                double AzSoleil_MoinsAlpha = (Climat.As.Valeur - EnvironnementProcheDuProjet.Alpha[aParoi_Ext_Espace_Tampon.Id_Ori]) * Math.PI / 180.0;
+                if (Math.Cos(AzSoleil_MoinsAlpha) >= 0.00005 && m_Dvg > 0.0)
                 {
                     // This uses the same shadow formula as for windows.
-                    num = Math.Max(0.0, m_Dvg * Math.Tan(num2));
-                    m_FfDir = Math.Min(Math.Max(0.0, 1.0 - (num - m_Dpg) / m_lp_b), 1.0);
+                    dist_ch_m = Math.Max(0.0, m_Dvg * Math.Tan(AzSoleil_MoinsAlpha));
+                    m_FfDir = Math.Min(Math.Max(0.0, 1.0 - (dist_ch_m - m_Dpg) / m_lp_b), 1.0);
                 }
             }
         }
