@@ -121,19 +121,19 @@ namespace RE2020.Core.Engine
             else if (this.Entree_Parking.Type_Usage == E_Typologie_Parking.Bureau)
             {
                 this.m_NbjO = Enumerable.Range(0, 365).Select(n => 1).ToArray();
-                int num1 = 10;
-                int num2 = 20;
-                this.m_PlagOse = new int[2] { num1, num2 };
+                int heureOuverture = 10;
+                int heureFermeture = 20;
+                this.m_PlagOse = new int[2] { heureOuverture, heureFermeture };
                 // A {0, 0} range means the car park is never open at weekends.
                 this.m_PlagOwe = new int[2];
             }
             else if (this.Entree_Parking.Type_Usage == E_Typologie_Parking.Commerce)
             {
                 this.m_NbjO = Enumerable.Range(0, 365).Select(n => 1).ToArray();
-                int num1 = 8;
-                int num2 = 23;
-                this.m_PlagOse = new int[2] { num1, num2 };
-                this.m_PlagOwe = new int[2] { num1, num2 };
+                int heureOuverture = 8;
+                int heureFermeture = 23;
+                this.m_PlagOse = new int[2] { heureOuverture, heureFermeture };
+                this.m_PlagOwe = new int[2] { heureOuverture, heureFermeture };
             }
             else
                 throw new Exception(string.Format("Usage {0} n'est pas pris en charge !", (object)this.Entree_Parking.Type_Usage));
@@ -261,12 +261,12 @@ namespace RE2020.Core.Engine
             // Jour_annee starts at 1, so it is shifted to index the 365-entry day table.
             if (this.m_NbjO[(int)this.Cadenceur.Jour_annee.Valeur - 1] != 1)
                 return;
-            int index;
+            int heureLegale;
             // Saturday and Sunday follow the weekend range.
             if (this.Cadenceur.Jsem.Valeur < RT_Jour.Samedi && this.m_PlagOse != null)
             {
-                index = this.Cadenceur.Heure_Legal.Valeur;
-                if (this.m_PlagOse[0] <= index && index < this.m_PlagOse[1])
+                heureLegale = this.Cadenceur.Heure_Legal.Valeur;
+                if (this.m_PlagOse[0] <= heureLegale && heureLegale < this.m_PlagOse[1])
                     this.m_Ouv = 1;
                 else
                     this.m_Ouv = 0;
@@ -275,18 +275,18 @@ namespace RE2020.Core.Engine
             {
                 if (this.m_PlagOwe == null)
                     return;
-                index = this.Cadenceur.Heure_Legal.Valeur;
+                heureLegale = this.Cadenceur.Heure_Legal.Valeur;
                 if (this.Entree_Parking.Type_Usage == E_Typologie_Parking.Commerce)
                 {
                     // Retail car parks stay closed all Sunday, even inside the weekend range.
                     if (this.Cadenceur.Jsem.Valeur == RT_Jour.Dimanche)
                         this.m_Ouv = 0;
-                    else if (this.m_PlagOwe[0] <= index && index < this.m_PlagOwe[1])
+                    else if (this.m_PlagOwe[0] <= heureLegale && heureLegale < this.m_PlagOwe[1])
                         this.m_Ouv = 1;
                     else
                         this.m_Ouv = 0;
                 }
-                else if (this.m_PlagOwe[0] <= index && index < this.m_PlagOwe[1])
+                else if (this.m_PlagOwe[0] <= heureLegale && heureLegale < this.m_PlagOwe[1])
                     this.m_Ouv = 1;
                 else
                     this.m_Ouv = 0;
@@ -298,15 +298,15 @@ namespace RE2020.Core.Engine
             this.m_Det = 0;
             if (this.m_NbjO[(int)this.Cadenceur.Jour_annee.Valeur - 1] != 1)
                 return;
-            int index1;
+            int heureLegale;
             if (this.Cadenceur.Jsem.Valeur < RT_Jour.Samedi && this.m_PlagDse != null)
             {
-                index1 = this.Cadenceur.Heure_Legal.Valeur;
+                heureLegale = this.Cadenceur.Heure_Legal.Valeur;
                 // The ranges are flat start/end pairs. Detection is active if any pair contains
                 // the hour, and a trailing unpaired value is ignored.
                 for (int index2 = 0; index2 < this.m_PlagDse.Length / 2; ++index2)
                 {
-                    if (this.m_PlagDse[2 * index2] <= index1 && index1 < this.m_PlagDse[2 * index2 + 1])
+                    if (this.m_PlagDse[2 * index2] <= heureLegale && heureLegale < this.m_PlagDse[2 * index2 + 1])
                     {
                         this.m_Det = 1;
                         break;
@@ -317,10 +317,10 @@ namespace RE2020.Core.Engine
             {
                 if (this.m_PlagDwe == null)
                     return;
-                index1 = this.Cadenceur.Heure_Legal.Valeur;
+                heureLegale = this.Cadenceur.Heure_Legal.Valeur;
                 for (int index3 = 0; index3 < this.m_PlagDwe.Length / 2; ++index3)
                 {
-                    if (this.m_PlagDwe[2 * index3] <= index1 && index1 < this.m_PlagDwe[2 * index3 + 1])
+                    if (this.m_PlagDwe[2 * index3] <= heureLegale && heureLegale < this.m_PlagDwe[2 * index3 + 1])
                     {
                         this.m_Det = 1;
                         break;
@@ -331,11 +331,11 @@ namespace RE2020.Core.Engine
 
         private void Calcul_Puissance_Absorbee_Eclairage()
         {
-            int valeur = this.Cadenceur.Heure_Legal.Valeur;
+            int heureLegale = this.Cadenceur.Heure_Legal.Valeur;
             // When open, power is Pec_ins * Fh, reduced to TauDet under detection. When closed, Ex
             // alone decides, 0 or full Pec_ins. Example: 1500 installed, open, Fh 1, Det 1 gives
             // 300.
-            this.m_Wecl_parking = this.m_Pec_ins * ((double)this.m_Ouv * this.m_Fh[valeur] * (1.0 - (double)this.m_Det + (double)this.m_Det * this.m_TauDet) + (double)(1 - this.m_Ouv) * (double)this.m_Ex);
+            this.m_Wecl_parking = this.m_Pec_ins * ((double)this.m_Ouv * this.m_Fh[heureLegale] * (1.0 - (double)this.m_Det + (double)this.m_Det * this.m_TauDet) + (double)(1 - this.m_Ouv) * (double)this.m_Ex);
             // Running total of hourly lighting power over the simulation.
             this.m_Eec += this.m_Wecl_parking;
         }
@@ -344,10 +344,10 @@ namespace RE2020.Core.Engine
         {
             if (this.m_NbjO[(int)this.Cadenceur.Jour_annee.Valeur - 1] == 1)
             {
-                int valeur = this.Cadenceur.Heure_Legal.Valeur;
+                int heureLegale = this.Cadenceur.Heure_Legal.Valeur;
                 // Example: 100 spaces in a retail car park at hour 8 give Nveh = 55.56, ProdCO ≈
                 // 0.35 * 55.56 * 0.0178 ≈ 0.346, and Dreq ≈ 0.346 / 0.000025 ≈ 13,800.
-                this.m_Nveh = this.m_Npl * (double)this.m_Rutil * this.m_Rmvtpl[valeur];
+                this.m_Nveh = this.m_Npl * (double)this.m_Rutil * this.m_Rmvtpl[heureLegale];
                 this.m_ProdCO = this.m_ProdCOveh * this.m_Nveh * this.m_Dmvmvt;
                 this.m_Dreq = this.m_ProdCO / (this.m_CCOlim * this.m_Effvent);
             }
@@ -358,7 +358,7 @@ namespace RE2020.Core.Engine
         private void Calcul_Pvent_Parking_Ferme_Hors_Habitat()
         {
             this.Calcul_Besoin_Debit_Horaire_Ventilation();
-            int num = this.Cadenceur.T_Simul.Valeur;
+            int pasTempCourant = this.Cadenceur.T_Simul.Valeur;
             // Two-speed fan: flows below Dvent1 are scaled on the low-speed ratio, the rest on the
             // high-speed ratio. Example: Dvent1 45,000 and Pvent1 500 with Dreq 13,800 give about
             // 153.
@@ -380,13 +380,13 @@ namespace RE2020.Core.Engine
 
         private void Calcul_Pvent_Parking_Ferme_Habitat_Regule()
         {
-            int index1 = this.Cadenceur.Jour_annee.Valeur;
-            int num1 = this.Cadenceur.T_Simul.Valeur;
-            int index2 = this.Cadenceur.Heure_Legal.Valeur;
+            int jour_annee = this.Cadenceur.Jour_annee.Valeur;
+            int pasTempCourant = this.Cadenceur.T_Simul.Valeur;
+            int heureLegale = this.Cadenceur.Heure_Legal.Valeur;
             // Regulated fans follow the movement profile, e.g. 40 * 100 spaces * 0.1905 = 762 at
             // hour 8.
-            if (this.m_NbjO[index1 - 1] == 1)
-                this.m_Wvent_parking = this.m_Pvent600 * this.m_Npl * (double)this.m_Rutil * this.m_Rmvtpl[index2];
+            if (this.m_NbjO[jour_annee - 1] == 1)
+                this.m_Wvent_parking = this.m_Pvent600 * this.m_Npl * (double)this.m_Rutil * this.m_Rmvtpl[heureLegale];
             else
                 this.m_Wvent_parking = 0.0;
         }
@@ -405,7 +405,7 @@ namespace RE2020.Core.Engine
 
         public void Run()
         {
-            int num = this.Cadenceur.T_Simul.Valeur;
+            int pasTempCourant = this.Cadenceur.T_Simul.Valeur;
             // Ventilation does not depend on opening, but opening and detection must be set before
             // lighting power is computed.
             this.Calcul_Wvent_parking();
@@ -414,8 +414,8 @@ namespace RE2020.Core.Engine
             this.Calcul_Puissance_Absorbee_Eclairage();
             // Results are stored at the current simulation step, so each step overwrites only its
             // own slot.
-            this.m_Data_Sortie_Parking.O_Wecl_parking[num] = this.m_Wecl_parking;
-            this.m_Data_Sortie_Parking.O_Wvent_parking[num] = this.m_Wvent_parking;
+            this.m_Data_Sortie_Parking.O_Wecl_parking[pasTempCourant] = this.m_Wecl_parking;
+            this.m_Data_Sortie_Parking.O_Wvent_parking[pasTempCourant] = this.m_Wvent_parking;
         }
 
         public E_Type_Parking Type_Parking
