@@ -77,10 +77,10 @@ namespace RE2020.Core.Engine
 
   	{
 
-  		int num = this.Cadenceur.Jour_annee.Valeur;
+  		int jour_annee = this.Cadenceur.Jour_annee.Valeur;
 
   		// True heating season at the start of the year: heating is forced on.
-  		if (num <= m_jour_fin_vrai_ch)
+  		if (jour_annee <= m_jour_fin_vrai_ch)
 
   		{
 
@@ -96,7 +96,7 @@ namespace RE2020.Core.Engine
 
   		}
 
-  		else if (num <= m_jour_debut_faux_ch)
+  		else if (jour_annee <= m_jour_debut_faux_ch)
 
   		{
 
@@ -106,17 +106,17 @@ namespace RE2020.Core.Engine
 
   			{
 
-  				int num2 = 0;
+  				int somme_Aut_ch_pro = 0;
 
   				for (int i = 0; i < 7; i++)
 
   				{
 
-  					num2 += m_Aut_ch_pro[i];
+  					somme_Aut_ch_pro += m_Aut_ch_pro[i];
 
   				}
 
-  				if (m_moyenne_glissante_gr_bb_ch <= m_seuil_fin_ch && num2 == 7)
+  				if (m_moyenne_glissante_gr_bb_ch <= m_seuil_fin_ch && somme_Aut_ch_pro == 7)
 
   				{
 
@@ -148,11 +148,11 @@ namespace RE2020.Core.Engine
 
   				// The start threshold scales with occupancy, floored at half. For example, seuil
   				// 100, somme 8 and ref 10 give max(0.5, 0.2) = 0.5, so 50.
-  				double num3 = m_seuil_debut_ch * Math.Max(0.5, m_nbh_occ_somme_ch / (4.0 * m_nbh_occ_ref));
+  				double seuil_debut_ch_occ = m_seuil_debut_ch * Math.Max(0.5, m_nbh_occ_somme_ch / (4.0 * m_nbh_occ_ref));
 
   				// Each restart counts against m_seuil_nb_redemarrage; this class only increments
   				// the counter.
-  				if (m_moyenne_glissante_gr_dh_ch >= num3 && m_nb_redemarrage < m_seuil_nb_redemarrage)
+  				if (m_moyenne_glissante_gr_dh_ch >= seuil_debut_ch_occ && m_nb_redemarrage < m_seuil_nb_redemarrage)
 
   				{
 
@@ -182,7 +182,7 @@ namespace RE2020.Core.Engine
 
   		}
 
-  		else if (num <= m_jour_fin_faux_ch)
+  		else if (jour_annee <= m_jour_fin_faux_ch)
 
   		{
 
@@ -195,9 +195,9 @@ namespace RE2020.Core.Engine
 
   		{
 
-  			double num4 = m_seuil_debut_ch * Math.Max(0.5, m_nbh_occ_somme_ch / (4.0 * m_nbh_occ_ref));
+  			double seuil_debut_ch_occ = m_seuil_debut_ch * Math.Max(0.5, m_nbh_occ_somme_ch / (4.0 * m_nbh_occ_ref));
 
-  			if (m_moyenne_glissante_gr_dh_ch >= num4)
+  			if (m_moyenne_glissante_gr_dh_ch >= seuil_debut_ch_occ)
 
   			{
 
@@ -248,12 +248,12 @@ namespace RE2020.Core.Engine
 
   	{
 
-  		int num = this.Cadenceur.Jour_annee.Valeur;
+  		int jour_annee = this.Cadenceur.Jour_annee.Valeur;
 
   		_ = this.Cadenceur.T_Simul.Valeur;
 
   		// The comparison is strict, so on m_jour_fin_faux_fr itself the start test applies.
-  		if (num < m_jour_fin_faux_fr)
+  		if (jour_annee < m_jour_fin_faux_fr)
 
   		{
 
@@ -261,7 +261,7 @@ namespace RE2020.Core.Engine
 
   		}
 
-  		else if (num <= m_jour_debut_vrai_fr)
+  		else if (jour_annee <= m_jour_debut_vrai_fr)
 
   		{
 
@@ -269,9 +269,9 @@ namespace RE2020.Core.Engine
 
   			{
 
-  				double num2 = m_seuil_debut_fr * Math.Max(0.5, m_nbh_occ_somme_fr / (4.0 * m_nbh_occ_ref));
+  				double seuil_debut_fr_occ = m_seuil_debut_fr * Math.Max(0.5, m_nbh_occ_somme_fr / (4.0 * m_nbh_occ_ref));
 
-  				if (m_moyenne_glissante_gr_dh_fr >= num2)
+  				if (m_moyenne_glissante_gr_dh_fr >= seuil_debut_fr_occ)
 
   				{
 
@@ -309,7 +309,7 @@ namespace RE2020.Core.Engine
 
   		}
 
-  		else if (num <= m_jour_fin_vrai_fr)
+  		else if (jour_annee <= m_jour_fin_vrai_fr)
 
   		{
 

@@ -84,10 +84,10 @@ namespace COMETH
 
   	{
 
-  		int num = this.Cadenceur.Jour_annee.Valeur;
+  		int jour_annee = this.Cadenceur.Jour_annee.Valeur;
 
   		// True heating season at the start of the year: heating is forced on.
-  		if (num <= m_jour_fin_vrai_ch)
+  		if (jour_annee <= m_jour_fin_vrai_ch)
 
   		{
 
@@ -103,7 +103,7 @@ namespace COMETH
 
   		}
 
-  		else if (num <= m_jour_debut_faux_ch)
+  		else if (jour_annee <= m_jour_debut_faux_ch)
 
   		{
 
@@ -113,17 +113,17 @@ namespace COMETH
 
   			{
 
-  				int num2 = 0;
+  				int somme_Aut_ch_pro = 0;
 
   				for (int i = 0; i < 7; i++)
 
   				{
 
-  					num2 += m_Aut_ch_pro[i];
+  					somme_Aut_ch_pro += m_Aut_ch_pro[i];
 
   				}
 
-  				if (m_moyenne_glissante_gr_bb_ch <= m_seuil_fin_ch && num2 == 7)
+  				if (m_moyenne_glissante_gr_bb_ch <= m_seuil_fin_ch && somme_Aut_ch_pro == 7)
 
   				{
 
@@ -155,11 +155,11 @@ namespace COMETH
 
   				// The start threshold scales with occupancy, floored at half. For example, seuil
   				// 100, somme 8 and ref 10 give max(0.5, 0.2) = 0.5, so 50.
-  				double num3 = m_seuil_debut_ch * Math.Max(0.5, m_nbh_occ_somme_ch / (4.0 * m_nbh_occ_ref));
+  				double seuil_debut_ch_occ = m_seuil_debut_ch * Math.Max(0.5, m_nbh_occ_somme_ch / (4.0 * m_nbh_occ_ref));
 
   				// Each restart counts against m_seuil_nb_redemarrage; this class only increments
   				// the counter.
-  				if (m_moyenne_glissante_gr_dh_ch >= num3 && m_nb_redemarrage < m_seuil_nb_redemarrage)
+  				if (m_moyenne_glissante_gr_dh_ch >= seuil_debut_ch_occ && m_nb_redemarrage < m_seuil_nb_redemarrage)
 
   				{
 
@@ -189,7 +189,7 @@ namespace COMETH
 
   		}
 
-  		else if (num <= m_jour_fin_faux_ch)
+  		else if (jour_annee <= m_jour_fin_faux_ch)
 
   		{
 
@@ -202,9 +202,9 @@ namespace COMETH
 
   		{
 
-  			double num4 = m_seuil_debut_ch * Math.Max(0.5, m_nbh_occ_somme_ch / (4.0 * m_nbh_occ_ref));
+  			double seuil_debut_ch_occ = m_seuil_debut_ch * Math.Max(0.5, m_nbh_occ_somme_ch / (4.0 * m_nbh_occ_ref));
 
-  			if (m_moyenne_glissante_gr_dh_ch >= num4)
+  			if (m_moyenne_glissante_gr_dh_ch >= seuil_debut_ch_occ)
 
   			{
 
@@ -255,12 +255,12 @@ namespace COMETH
 
   	{
 
-  		int num = this.Cadenceur.Jour_annee.Valeur;
+  		int jour_annee = this.Cadenceur.Jour_annee.Valeur;
 
   		_ = this.Cadenceur.T_Simul.Valeur;
 
   		// The comparison is strict, so on m_jour_fin_faux_fr itself the start test applies.
-  		if (num < m_jour_fin_faux_fr)
+  		if (jour_annee < m_jour_fin_faux_fr)
 
   		{
 
@@ -268,7 +268,7 @@ namespace COMETH
 
   		}
 
-  		else if (num <= m_jour_debut_vrai_fr)
+  		else if (jour_annee <= m_jour_debut_vrai_fr)
 
   		{
 
@@ -276,9 +276,9 @@ namespace COMETH
 
   			{
 
-  				double num2 = m_seuil_debut_fr * Math.Max(0.5, m_nbh_occ_somme_fr / (4.0 * m_nbh_occ_ref));
+  				double seuil_debut_fr_occ = m_seuil_debut_fr * Math.Max(0.5, m_nbh_occ_somme_fr / (4.0 * m_nbh_occ_ref));
 
-  				if (m_moyenne_glissante_gr_dh_fr >= num2)
+  				if (m_moyenne_glissante_gr_dh_fr >= seuil_debut_fr_occ)
 
   				{
 
@@ -316,7 +316,7 @@ namespace COMETH
 
   		}
 
-  		else if (num <= m_jour_fin_vrai_fr)
+  		else if (jour_annee <= m_jour_fin_vrai_fr)
 
   		{
 
