@@ -106,11 +106,11 @@ namespace COMETH
 
   	{
 
-  		int num = this.Cadenceur.Jour_annee.Valeur;
+  		int jour_annee = this.Cadenceur.Jour_annee.Valeur;
 
   		// The || is needed because the true heating season wraps the year end. Boundary days fall
   		// through to the later tests. Both counters restart here.
-  		if (num > m_jour_debut_vrai_ch || num < m_jour_fin_vrai_ch)
+  		if (jour_annee > m_jour_debut_vrai_ch || jour_annee < m_jour_fin_vrai_ch)
 
   		{
 
@@ -122,7 +122,7 @@ namespace COMETH
 
   		}
 
-  		else if (num > m_jour_debut_faux_ch && num < m_jour_fin_faux_ch)
+  		else if (jour_annee > m_jour_debut_faux_ch && jour_annee < m_jour_fin_faux_ch)
 
   		{
 
@@ -163,10 +163,10 @@ namespace COMETH
 
   		{
 
-  			double num2 = m_seuil_debut_ch * Math.Max(0.5, m_nbh_occ_somme_ch / (4.0 * m_nbh_occ_ref));
+  			double seuil_debut_ch_occ = m_seuil_debut_ch * Math.Max(0.5, m_nbh_occ_somme_ch / (4.0 * m_nbh_occ_ref));
 
   			// A start is refused once m_Nb_fin_ch exceeds the limit it is compared with.
-  			if (m_moyenne_glissante_gr_dh_ch >= num2 && m_Nb_fin_ch <= m_seuil_nb_basculement_ch)
+  			if (m_moyenne_glissante_gr_dh_ch >= seuil_debut_ch_occ && m_Nb_fin_ch <= m_seuil_nb_basculement_ch)
 
   			{
 
@@ -192,11 +192,11 @@ namespace COMETH
 
   	{
 
-  		int num = this.Cadenceur.Jour_annee.Valeur;
+  		int jour_annee = this.Cadenceur.Jour_annee.Valeur;
 
   		// The true cooling season lies inside the year (&&), while the false one wraps the year
   		// end (||).
-  		if (num > m_jour_debut_vrai_fr && num < m_jour_fin_vrai_fr)
+  		if (jour_annee > m_jour_debut_vrai_fr && jour_annee < m_jour_fin_vrai_fr)
 
   		{
 
@@ -208,7 +208,7 @@ namespace COMETH
 
   		}
 
-  		else if (num > m_jour_debut_faux_fr || num < m_jour_fin_faux_fr)
+  		else if (jour_annee > m_jour_debut_faux_fr || jour_annee < m_jour_fin_faux_fr)
 
   		{
 
@@ -246,9 +246,9 @@ namespace COMETH
 
   		{
 
-  			double num2 = m_seuil_debut_fr * Math.Max(0.5, m_nbh_occ_somme_fr / (4.0 * m_nbh_occ_ref));
+  			double seuil_debut_fr_occ = m_seuil_debut_fr * Math.Max(0.5, m_nbh_occ_somme_fr / (4.0 * m_nbh_occ_ref));
 
-  			if (m_moyenne_glissante_gr_dh_fr >= num2 && m_Nb_fin_fr <= m_seuil_nb_basculement_fr)
+  			if (m_moyenne_glissante_gr_dh_fr >= seuil_debut_fr_occ && m_Nb_fin_fr <= m_seuil_nb_basculement_fr)
 
   			{
 
