@@ -399,20 +399,20 @@ namespace COMETH.Moteur.Gen.Generateur
 
 			// Maps the energy type to its consumption-matrix column as (Id_En_Gen + 1) * 10. For
 			// example, enum value 2 gives column 30.
-			int num = ((int)Id_En_Gen + 1) * 10;
+			int Colonne_Id_En_Gen = ((int)Id_En_Gen + 1) * 10;
 			if (this is RT2012.Extensions.IMoteur_Service_Chauffage)
 			{
-				m_Data_Sortie_Generateur.O_Qcons[valeur] += m_Data_Sortie_Generateur.O_Q_Cef[valeur][E_Fonction_Generateur.Chauffage, (E_Id_En_Gen)num];
+				m_Data_Sortie_Generateur.O_Qcons[valeur] += m_Data_Sortie_Generateur.O_Q_Cef[valeur][E_Fonction_Generateur.Chauffage, (E_Id_En_Gen)Colonne_Id_En_Gen];
 			}
 
 			if (this is RT2012.Extensions.IMoteur_Service_Refroidissement)
 			{
-				m_Data_Sortie_Generateur.O_Qcons[valeur] += m_Data_Sortie_Generateur.O_Q_Cef[valeur][E_Fonction_Generateur.Refroidissement, (E_Id_En_Gen)num];
+				m_Data_Sortie_Generateur.O_Qcons[valeur] += m_Data_Sortie_Generateur.O_Q_Cef[valeur][E_Fonction_Generateur.Refroidissement, (E_Id_En_Gen)Colonne_Id_En_Gen];
 			}
 
 			if (this is RT2012.Extensions.IMoteur_Service_ECS)
 			{
-				m_Data_Sortie_Generateur.O_Qcons[valeur] += m_Data_Sortie_Generateur.O_Q_Cef[valeur][E_Fonction_Generateur.ECS, (E_Id_En_Gen)num];
+				m_Data_Sortie_Generateur.O_Qcons[valeur] += m_Data_Sortie_Generateur.O_Q_Cef[valeur][E_Fonction_Generateur.ECS, (E_Id_En_Gen)Colonne_Id_En_Gen];
 			}
 
 			m_Data_Sortie_Generateur.O_Waux[valeur] = m_Waux;
