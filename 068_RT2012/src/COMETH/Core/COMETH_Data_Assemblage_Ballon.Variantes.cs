@@ -1,4 +1,4 @@
-// Brought from 046_RE2020 (Core/COMETH_Data_Assemblage_Ballon.2.cs): the simulator class 068 calls stands only there; namespace RE2020.* -> COMETH, bound to RT2012.Extensions.
+// Brought from 046_RE2020 (Core/COMETH_Data_Assemblage_Ballon.Variantes.cs): the simulator class 068 calls stands only there; namespace RE2020.* -> COMETH, bound to RT2012.Extensions.
 using System;
 using System.Collections.Generic;
 using System.Linq;

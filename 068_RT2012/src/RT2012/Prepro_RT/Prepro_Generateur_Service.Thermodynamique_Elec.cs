@@ -1,4 +1,4 @@
-// Brought from 046_RE2020 (Services/PreProcessing/Prepro_Generateur_Service.5.cs): Create_Generateur_Thermodynamique, which
+// Brought from 046_RE2020 (Services/PreProcessing/Prepro_Generateur_Service.Thermodynamique_Elec.cs): Create_Generateur_Thermodynamique, which
 // Prepro_Generateur_Service's callers use and only that version holds; namespaces RE2020.* -> RT2012.Prepro_RT / COMETH.
 using System;
 using System.Linq;

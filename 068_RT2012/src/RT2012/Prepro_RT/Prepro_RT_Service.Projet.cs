@@ -1,4 +1,4 @@
-// Brought from 046_RE2020 (Services/PreProcessing/Prepro_RT_Service.7.cs): Convert_Data_Projet, the project-level conversion
+// Brought from 046_RE2020 (Services/PreProcessing/Prepro_RT_Service.Projet.cs): Convert_Data_Projet, the project-level conversion
 // Prepro_RT_Service.Convert calls and only that version holds; namespaces RE2020.* -> RT2012.Prepro_RT / COMETH, calculation passes
 // Th_B..Th_DC -> CalculB..CalculD_CE1, calls put in the form of this engine's Convert_Data_Batiment / Convert_Data_Dist_CTA_*.
 // Left out as RE2020-only (no such input or mode here): the fictitious-cooling pass of the Th_DBC / Th_D_et_C sub-modes and the
