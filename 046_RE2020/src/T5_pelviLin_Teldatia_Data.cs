@@ -521,18 +521,18 @@ namespace RE2020
                 // the exception at the end of the getter.
                 if (m_Id_FouGen_Mod == E_Id_FouGen_Mode7.Refroidissement)
                 {
-                    double[] array = null;
-                    double[] array2 = null;
+                    double[] Temps_Amont = null;
+                    double[] Temps_Aval = null;
                     switch (m_Sys_Thermo_Fr)
                     {
                         case E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_eau:
-                            // In every branch, array holds the upstream temperatures (read with
-                            // PosAmont) and array2 holds the downstream temperatures (read with
+                            // In every branch, Temps_Amont holds the upstream temperatures (read with
+                            // PosAmont) and Temps_Aval holds the downstream temperatures (read with
                             // PosAval). Swapping them changes every result.
-                            array = new double[5] { 5.0, 15.0, 25.0, 35.0, 45.0 };
-                            array2 = new double[5] { 4.0, 9.5, 15.0, 20.5, 26.0 };
-                            // Worked example for air/water chillers: array2[1] = 9.5 downstream
-                            // and array[3] = 35.0 upstream. So ThetaAval = 9.5 and ThetaAmont =
+                            Temps_Amont = new double[5] { 5.0, 15.0, 25.0, 35.0, 45.0 };
+                            Temps_Aval = new double[5] { 4.0, 9.5, 15.0, 20.5, 26.0 };
+                            // Worked example for air/water chillers: Temps_Aval[1] = 9.5 downstream
+                            // and Temps_Amont[3] = 35.0 upstream. So ThetaAval = 9.5 and ThetaAmont =
                             // 35.0.
                             pointPivot.PosAval = 1;
                             pointPivot.PosAmont = 3;
@@ -540,50 +540,50 @@ namespace RE2020
                         // The upstream list matches the air/water case, so ThetaAmont = 35.0. The
                         // downstream list has four entries, so PosAval = 1 gives ThetaAval = 27.0.
                         case E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_exterieur_air_recycle:
-                            array = new double[5] { 5.0, 15.0, 25.0, 35.0, 45.0 };
-                            array2 = new double[4] { 22.0, 27.0, 32.0, 37.0 };
+                            Temps_Amont = new double[5] { 5.0, 15.0, 25.0, 35.0, 45.0 };
+                            Temps_Aval = new double[4] { 22.0, 27.0, 32.0, 37.0 };
                             pointPivot.PosAval = 1;
                             pointPivot.PosAmont = 3;
                             break;
                         // The groundwater upstream list starts at 7.5, so PosAmont = 1 picks 12.5
                         // rather than a value near the middle. Downstream, index 1 gives 27.0.
                         case E_Systeme_Thermodynamique_Refroidissement.Refroidisseur_eau_de_nappe_air:
-                            array = new double[4] { 7.5, 12.5, 17.5, 22.5 };
-                            array2 = new double[4] { 22.0, 27.0, 32.0, 37.0 };
+                            Temps_Amont = new double[4] { 7.5, 12.5, 17.5, 22.5 };
+                            Temps_Aval = new double[4] { 22.0, 27.0, 32.0, 37.0 };
                             pointPivot.PosAval = 1;
                             pointPivot.PosAmont = 1;
                             break;
                         // Here the list lengths are reversed, with four upstream and five
-                        // downstream entries. PosAval = 3 gives array2[3] = 35.0 and PosAmont = 1
-                        // gives array[1] = 27.0.
+                        // downstream entries. PosAval = 3 gives Temps_Aval[3] = 35.0 and PosAmont = 1
+                        // gives Temps_Amont[1] = 27.0.
                         case E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_extrait_air_neuf:
-                            array = new double[4] { 22.0, 27.0, 32.0, 37.0 };
-                            array2 = new double[5] { 5.0, 15.0, 25.0, 35.0, 45.0 };
+                            Temps_Amont = new double[4] { 22.0, 27.0, 32.0, 37.0 };
+                            Temps_Aval = new double[5] { 5.0, 15.0, 25.0, 35.0, 45.0 };
                             pointPivot.PosAval = 3;
                             pointPivot.PosAmont = 1;
                             break;
                         case E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_eau_air_et_eau_de_boucle_air:
-                            // The upstream list is shifted by 2.5 from the air grid, so array[3] =
+                            // The upstream list is shifted by 2.5 from the air grid, so Temps_Amont[3] =
                             // 32.5. Paired with the four-entry downstream list, index 1 gives
                             // ThetaAval = 27.0.
-                            array = new double[5] { 2.5, 12.5, 22.5, 32.5, 42.5 };
-                            array2 = new double[4] { 22.0, 27.0, 32.0, 37.0 };
+                            Temps_Amont = new double[5] { 2.5, 12.5, 22.5, 32.5, 42.5 };
+                            Temps_Aval = new double[4] { 22.0, 27.0, 32.0, 37.0 };
                             pointPivot.PosAval = 1;
                             pointPivot.PosAmont = 3;
                             break;
                         case E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_eau_eau_et_eau_glycolee_eau:
                             // Same upstream list as the water-loop case (ThetaAmont = 32.5),
                             // paired with the five-entry downstream list (ThetaAval = 9.5).
-                            array = new double[5] { 2.5, 12.5, 22.5, 32.5, 42.5 };
-                            array2 = new double[5] { 4.0, 9.5, 15.0, 20.5, 26.0 };
+                            Temps_Amont = new double[5] { 2.5, 12.5, 22.5, 32.5, 42.5 };
+                            Temps_Aval = new double[5] { 4.0, 9.5, 15.0, 20.5, 26.0 };
                             pointPivot.PosAval = 1;
                             pointPivot.PosAmont = 3;
                             break;
                         case E_Systeme_Thermodynamique_Refroidissement.Refroidisseur_eau_de_nappe_eau:
-                            // Groundwater to water: array[1] = 12.5 upstream and array2[1] = 9.5
+                            // Groundwater to water: Temps_Amont[1] = 12.5 upstream and Temps_Aval[1] = 9.5
                             // downstream.
-                            array = new double[4] { 7.5, 12.5, 17.5, 22.5 };
-                            array2 = new double[5] { 4.0, 9.5, 15.0, 20.5, 26.0 };
+                            Temps_Amont = new double[4] { 7.5, 12.5, 17.5, 22.5 };
+                            Temps_Aval = new double[5] { 4.0, 9.5, 15.0, 20.5, 26.0 };
                             pointPivot.PosAval = 1;
                             pointPivot.PosAmont = 1;
                             break;
@@ -595,8 +595,8 @@ namespace RE2020
                     // Positions are zero-based and must stay below the list length. The shortest
                     // lists have four entries, so 3 is the highest safe index. Shortening a list
                     // or raising a position throws IndexOutOfRangeException.
-                    pointPivot.ThetaAval = array2[pointPivot.PosAval];
-                    pointPivot.ThetaAmont = array[pointPivot.PosAmont];
+                    pointPivot.ThetaAval = Temps_Aval[pointPivot.PosAval];
+                    pointPivot.ThetaAmont = Temps_Amont[pointPivot.PosAmont];
                     return pointPivot;
                 }
                 // Thrown for any mode other than Refroidissement. The exception names
