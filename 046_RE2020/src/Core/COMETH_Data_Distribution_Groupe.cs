@@ -141,7 +141,7 @@ namespace RE2020.Core
         {
             // The concrete regulation type implements this interface, so the cast returns the same
             // object. It returns null only when the field was set to null.
-            get { return m_Gestion_Regulation_Froid as Engine.NORBEMEX_Gestion_Regulation_Groupe_Froid; }
+            get { return m_Gestion_Regulation_Froid; }
         }
 
         bool m_IsConnectedToBoucheConduit;

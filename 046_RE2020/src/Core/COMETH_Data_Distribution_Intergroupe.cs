@@ -150,7 +150,7 @@ namespace RE2020.Core
 
         public NORBEMEX_Gestion_Regulation_Intergroupe_Froid IGes_Reg_Primaire_Froid
         {
-            get { return m_Ges_Reg_Primaire_Froid as NORBEMEX_Gestion_Regulation_Intergroupe_Froid; }
+            get { return m_Ges_Reg_Primaire_Froid; }
         }
     }
 
@@ -267,7 +267,7 @@ namespace RE2020.Core
                     {
                         // The element type implements the engine interface, so every non-null
                         // entry is kept as it is.
-                        dist_second_froid.Add(m_Dist_Second_Froid_Collection[i] as NORBEMEX_Distribution_Groupe_Froid);
+                        dist_second_froid.Add(m_Dist_Second_Froid_Collection[i]);
                     }
                 }
                 return dist_second_froid.GetEnumerator();

@@ -161,7 +161,7 @@ namespace RE2020.Core
         {
           for (int i = 0; i < m_Dist_Primaire_Froid_Collection.Count; i++)
           {
-            oOutput.Add((RE2020.Core.Engine.NORBEMEX_Distribution_Intergroupe_Froid)m_Dist_Primaire_Froid_Collection[i]);
+            oOutput.Add(m_Dist_Primaire_Froid_Collection[i]);
           }
         }
         return oOutput.GetEnumerator();
@@ -181,7 +181,7 @@ namespace RE2020.Core
         {
           for (int i = 0; i < m_Dist_CTA_Chaud_Collection.Count; i++)
           {
-            oOutput.Add((RE2020.Core.Engine.NORBEMEX_Distribution_CTA_Chaud)m_Dist_CTA_Chaud_Collection[i]);
+            oOutput.Add(m_Dist_CTA_Chaud_Collection[i]);
           }
         }
         return oOutput.GetEnumerator();
@@ -198,7 +198,7 @@ namespace RE2020.Core
         {
           for (int i = 0; i < m_Dist_CTA_Froid_Collection.Count; i++)
           {
-            oOutput.Add((RE2020.Core.Engine.NORBEMEX_Distribution_CTA_Froid)m_Dist_CTA_Froid_Collection[i]);
+            oOutput.Add(m_Dist_CTA_Froid_Collection[i]);
           }
         }
         return oOutput.GetEnumerator();

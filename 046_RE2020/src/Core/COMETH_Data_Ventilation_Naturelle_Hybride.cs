@@ -87,7 +87,7 @@ namespace RE2020.Core
 				{
 					// The conduit class implements the interface, so this cast yields null only
 					// for a null element.
-					_List.Add(m_Conduit_Ventilation_Naturelle_Hybride_Collection[Index] as NORBEMEX_Conduit_Ventilation_Naturelle_Hybride);
+					_List.Add(m_Conduit_Ventilation_Naturelle_Hybride_Collection[Index]);
 				}
 				return _List.GetEnumerator();
 			}

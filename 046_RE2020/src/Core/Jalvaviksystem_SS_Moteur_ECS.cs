@@ -1048,7 +1048,7 @@ namespace RE2020.Core
 
             if (_Data.Statut_Donnee == E_Existe_Valeur_Certifiee_Mesuree_Jalvavik.Val_Perf_Certifiee_ou_Mesuree)
             {
-                if ((int)_Data.Theta_Amont == 0 || (int)_Data.Theta_Aval == 0)
+                if (_Data.Theta_Amont == 0 || _Data.Theta_Aval == 0)
                 {
                     throw new Exception($"Une des balises Theta_Amont ou Theta_Aval dans {_Data.Name} n'est pas spécifiée");
                 }

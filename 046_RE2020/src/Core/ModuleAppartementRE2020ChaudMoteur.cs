@@ -181,12 +181,12 @@ namespace RE2020.Core
                 // A ModuleAppartementRE2020ChaudData replaces the data object. Mixed data copies
                 // four fields into the existing object, which must already exist. Any other type
                 // is ignored.
-                if ((object)value is ModuleAppartementRE2020ChaudData)
+                if (value is ModuleAppartementRE2020ChaudData)
                 {
                     _ModuleAppartementChaudRE2020Data = (ModuleAppartementRE2020ChaudData)value;
                     return;
                 }
-                if ((object)value is ModuleAppartementRE2020MixteData)
+                if (value is ModuleAppartementRE2020MixteData)
                 {
                     _ModuleAppartementChaudRE2020Data.Ges_Reg_Primaire_Chaud = ((ModuleAppartementRE2020MixteData)(object)value).Ges_Reg_Primaire_Chaud;
                     _ModuleAppartementChaudRE2020Data.Id_Gen = ((ModuleAppartementRE2020MixteData)(object)value).Id_Gen;

@@ -87,7 +87,7 @@ internal class COMETH_Assemblage_Ballon_SSC_ap_ch_Independant : COMETH_Assemblag
 		m_Assemblage_Ballon_Generique.Calcul_Energie_Puise_Boucle_Chauffage_SSC(m_Q_req_ch, ref m_Theta_amb);
 		// Q_rest is per assembly and is scaled to all assemblies. For example, 3 assemblies with
 		// 1.5 left each give 4.5.
-		m_Q_rest = (double)m_Assemblage_Ballon_Generique.nb_assembl * m_Assemblage_Ballon_Generique.Gestion_Regulation_Boucle_Chauffage_pour_SSC.Q_rest;
+		m_Q_rest = m_Assemblage_Ballon_Generique.nb_assembl * m_Assemblage_Ballon_Generique.Gestion_Regulation_Boucle_Chauffage_pour_SSC.Q_rest;
 		m_Assemblage_Ballon_Generique.Ballon_Stockage[0].Init_Piz();
 		// Init_Piz clears the zone powers first, so the heating draw is the only power, applied as
 		// a negative value at the exchanger zone.
@@ -204,7 +204,7 @@ internal class COMETH_Assemblage_Ballon_SSC_ap_ch_Raccorde : COMETH_Assemblage_B
 		Init_Variables();
 		m_Q_req_ch = aQreq;
 		m_Assemblage_Ballon_Generique.Calcul_Energie_Puise_Boucle_Chauffage_SSC(m_Q_req_ch, ref m_Theta_amb);
-		m_Q_rest = (double)m_Assemblage_Ballon_Generique.nb_assembl * m_Assemblage_Ballon_Generique.Gestion_Regulation_Boucle_Chauffage_pour_SSC.Q_rest;
+		m_Q_rest = m_Assemblage_Ballon_Generique.nb_assembl * m_Assemblage_Ballon_Generique.Gestion_Regulation_Boucle_Chauffage_pour_SSC.Q_rest;
 		m_Assemblage_Ballon_Generique.Ballon_Stockage[0].Init_Piz();
 		m_Assemblage_Ballon_Generique.Ballon_Stockage[0].p_iz[m_Assemblage_Ballon_Generique.Gestion_Regulation_Boucle_Chauffage_pour_SSC.z_ech_ch] = 0.0 - m_Assemblage_Ballon_Generique.Gestion_Regulation_Boucle_Chauffage_pour_SSC.Q_puise_ch_SSC;
 		m_Assemblage_Ballon_Generique.Calcul_Temperature_Apres_Multi_Puisage(E_Ballon.Principal);

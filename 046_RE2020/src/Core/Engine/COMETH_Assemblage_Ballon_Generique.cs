@@ -1364,7 +1364,7 @@ namespace RE2020.Core.Engine
 
             double vTheta_z_echang = 99;
 
-            if ((int)Gen_Ballon == 0)
+            if (Gen_Ballon == 0)
             {
                 m_Gestion_Regulation_Thermostat_Ballon[(int)Gen_Ballon].Calcul_fp_et_Puissance_Requise(true);
                 vTheta_z_echang = Recoit_Temperature_Echangeur_Base();

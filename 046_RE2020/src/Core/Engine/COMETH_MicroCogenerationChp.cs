@@ -16,7 +16,7 @@ namespace RE2020.Core.Engine
         COMETH_Data_Sortie_Generateur aData_Sortie_Generateur;
 
         public COMETH_MicroCogenerationChp(COMETH_Data_MicroCogenerationChp aMicroCogeChp, COMETH_Data_Sortie_Generateur aData_Sortie_Generateur, int a_Pos_Gen, int aId_raccord_gnr)
-            : base((COMETH_Data_Generateur)aMicroCogeChp, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr)
+            : base(aMicroCogeChp, aData_Sortie_Generateur, a_Pos_Gen, aId_raccord_gnr)
         {
             Copy(aMicroCogeChp);
             Data = aMicroCogeChp;

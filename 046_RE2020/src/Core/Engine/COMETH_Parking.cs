@@ -136,13 +136,13 @@ namespace RE2020.Core.Engine
                 this.m_PlagOwe = new int[2] { heureOuverture, heureFermeture };
             }
             else
-                throw new Exception(string.Format("Usage {0} n'est pas pris en charge !", (object)this.Entree_Parking.Type_Usage));
+                throw new Exception(string.Format("Usage {0} n'est pas pris en charge !", Entree_Parking.Type_Usage));
             // Null detection ranges leave m_Det at 0, so lighting then runs at full power whenever
             // the car park is open.
             if (this.Entree_Parking.IsParamEclHdDefaut)
             {
-                this.m_PlagDse = (int[])null;
-                this.m_PlagDwe = (int[])null;
+                this.m_PlagDse = null;
+                this.m_PlagDwe = null;
             }
             if (this.Entree_Parking.IsParamEclPuisDefaut)
             {
@@ -247,11 +247,11 @@ namespace RE2020.Core.Engine
         /// </summary>
         private void Calcul_Constantes()
         {
-            this.m_Larg = Math.Sqrt(this.m_Spl * this.m_Npl / (double)(this.m_Net * this.m_Rl));
-            this.m_Long = (double)this.m_Rl * this.m_Larg;
+            this.m_Larg = Math.Sqrt(this.m_Spl * this.m_Npl / (this.m_Net * this.m_Rl));
+            this.m_Long = m_Rl * this.m_Larg;
             this.m_Peri = 2.0 * (this.m_Long + this.m_Larg);
-            this.m_Lmoytraj = this.m_Peri * 0.25 * (double)(this.m_Net + 1);
-            this.m_Dtraj = this.m_Lmoytraj / (double)this.m_Vmoy;
+            this.m_Lmoytraj = this.m_Peri * 0.25 * (this.m_Net + 1);
+            this.m_Dtraj = this.m_Lmoytraj / m_Vmoy;
             this.m_Dmvmvt = this.m_Dfix + this.m_Dtraj;
         }
 
@@ -259,7 +259,7 @@ namespace RE2020.Core.Engine
         {
             this.m_Ouv = 0;
             // Jour_annee starts at 1, so it is shifted to index the 365-entry day table.
-            if (this.m_NbjO[(int)this.Cadenceur.Jour_annee.Valeur - 1] != 1)
+            if (this.m_NbjO[Cadenceur.Jour_annee.Valeur - 1] != 1)
                 return;
             int heureLegale;
             // Saturday and Sunday follow the weekend range.
@@ -296,7 +296,7 @@ namespace RE2020.Core.Engine
         private void Calcul_Mode_Regulation_Eclairage()
         {
             this.m_Det = 0;
-            if (this.m_NbjO[(int)this.Cadenceur.Jour_annee.Valeur - 1] != 1)
+            if (this.m_NbjO[Cadenceur.Jour_annee.Valeur - 1] != 1)
                 return;
             int heureLegale;
             if (this.Cadenceur.Jsem.Valeur < RT_Jour.Samedi && this.m_PlagDse != null)
@@ -335,19 +335,19 @@ namespace RE2020.Core.Engine
             // When open, power is Pec_ins * Fh, reduced to TauDet under detection. When closed, Ex
             // alone decides, 0 or full Pec_ins. Example: 1500 installed, open, Fh 1, Det 1 gives
             // 300.
-            this.m_Wecl_parking = this.m_Pec_ins * ((double)this.m_Ouv * this.m_Fh[heureLegale] * (1.0 - (double)this.m_Det + (double)this.m_Det * this.m_TauDet) + (double)(1 - this.m_Ouv) * (double)this.m_Ex);
+            this.m_Wecl_parking = this.m_Pec_ins * (m_Ouv * this.m_Fh[heureLegale] * (1.0 - m_Det + m_Det * this.m_TauDet) + (1 - this.m_Ouv) * (double)this.m_Ex);
             // Running total of hourly lighting power over the simulation.
             this.m_Eec += this.m_Wecl_parking;
         }
 
         private void Calcul_Besoin_Debit_Horaire_Ventilation()
         {
-            if (this.m_NbjO[(int)this.Cadenceur.Jour_annee.Valeur - 1] == 1)
+            if (this.m_NbjO[Cadenceur.Jour_annee.Valeur - 1] == 1)
             {
                 int heureLegale = this.Cadenceur.Heure_Legal.Valeur;
                 // Example: 100 spaces in a retail car park at hour 8 give Nveh = 55.56, ProdCO ≈
                 // 0.35 * 55.56 * 0.0178 ≈ 0.346, and Dreq ≈ 0.346 / 0.000025 ≈ 13,800.
-                this.m_Nveh = this.m_Npl * (double)this.m_Rutil * this.m_Rmvtpl[heureLegale];
+                this.m_Nveh = this.m_Npl * m_Rutil * this.m_Rmvtpl[heureLegale];
                 this.m_ProdCO = this.m_ProdCOveh * this.m_Nveh * this.m_Dmvmvt;
                 this.m_Dreq = this.m_ProdCO / (this.m_CCOlim * this.m_Effvent);
             }
@@ -386,7 +386,7 @@ namespace RE2020.Core.Engine
             // Regulated fans follow the movement profile, e.g. 40 * 100 spaces * 0.1905 = 762 at
             // hour 8.
             if (this.m_NbjO[jour_annee - 1] == 1)
-                this.m_Wvent_parking = this.m_Pvent600 * this.m_Npl * (double)this.m_Rutil * this.m_Rmvtpl[heureLegale];
+                this.m_Wvent_parking = this.m_Pvent600 * this.m_Npl * m_Rutil * this.m_Rmvtpl[heureLegale];
             else
                 this.m_Wvent_parking = 0.0;
         }
@@ -395,7 +395,7 @@ namespace RE2020.Core.Engine
         {
             // Unregulated fans draw a constant power every hour and ignore open days, e.g. 40 *
             // 100 = 4000.
-            this.m_Wvent_parking = this.m_Pvent600 * this.m_Npl * (double)this.m_Rutil;
+            this.m_Wvent_parking = this.m_Pvent600 * this.m_Npl * m_Rutil;
         }
 
         private void Calcul_Pvent_Nul()

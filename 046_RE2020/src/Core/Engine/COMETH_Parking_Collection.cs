@@ -11,6 +11,6 @@ namespace RE2020.Core.Engine
         /// <summary>
         /// Runs every parking for the current time step of the Cadenceur.
         /// </summary>
-        public void Run_Parkings() => this.ForEach((Action<COMETH_Parking>)(parking => parking.Run()));
+        public void Run_Parkings() => this.ForEach(parking => parking.Run());
     }
 }

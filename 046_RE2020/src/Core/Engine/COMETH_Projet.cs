@@ -849,7 +849,7 @@ namespace RE2020.Core.Engine
 												{
 													if (cometh_Generateur is COMETH_Assemblage_Ballon)
 													{
-														COMETH_Assemblage_Ballon_Generique assemblage_Ballon_Generique = ((COMETH_Assemblage_Ballon)(cometh_Generateur as COMETH_Assemblage_Ballon)).Assemblage_Ballon_Generique;
+														COMETH_Assemblage_Ballon_Generique assemblage_Ballon_Generique = (cometh_Generateur as COMETH_Assemblage_Ballon).Assemblage_Ballon_Generique;
 														assemblage_Ballon_Generique.Evacuation_Eaux_Grise = true;
 														assemblage_Ballon_Generique.V40_h = cometh_Emetteur_ECS5.V40_h;
 														assemblage_Ballon_Generique.Corr_em_e = cometh_Emetteur_ECS5.Corr_em_e;
@@ -885,7 +885,7 @@ namespace RE2020.Core.Engine
 												{
 													if (cometh_Generateur2 is COMETH_Assemblage_Ballon)
 													{
-														COMETH_Assemblage_Ballon_Generique assemblage_Ballon_Generique2 = ((COMETH_Assemblage_Ballon)(cometh_Generateur2 as COMETH_Assemblage_Ballon)).Assemblage_Ballon_Generique;
+														COMETH_Assemblage_Ballon_Generique assemblage_Ballon_Generique2 = (cometh_Generateur2 as COMETH_Assemblage_Ballon).Assemblage_Ballon_Generique;
 														assemblage_Ballon_Generique2.Evacuation_Eaux_Grise = true;
 														assemblage_Ballon_Generique2.V40_h = cometh_Emetteur_ECS5.V40_h;
 														assemblage_Ballon_Generique2.Corr_em_e = cometh_Emetteur_ECS5.Corr_em_e;
@@ -1002,7 +1002,7 @@ namespace RE2020.Core.Engine
 								foreach (COMETH_Distribution_Groupe_ECS cometh_Distribution_Groupe_ECS2 in moteur_Distribution_Intergroupe_ECS5.Dist_Second_ECS_Collection)
 								{
 									COMETH_Emetteur_ECS cometh_Emetteur_ECS7 = (COMETH_Emetteur_ECS)cometh_Distribution_Groupe_ECS2.Emetteur_ECS;
-									((COMETH_Assemblage_Ballon)(moteur_Generateur2 as COMETH_Assemblage_Ballon)).Broadcast_ThetaEC += new COMETH_Assemblage_Ballon.Broadcast_ThetaEC_Handler(cometh_Emetteur_ECS7.SetThetaEC);
+									(moteur_Generateur2 as COMETH_Assemblage_Ballon).Broadcast_ThetaEC += new COMETH_Assemblage_Ballon.Broadcast_ThetaEC_Handler(cometh_Emetteur_ECS7.SetThetaEC);
 								}
 							}
 							continue;
@@ -1136,7 +1136,7 @@ namespace RE2020.Core.Engine
 								{
 									if (iMoteur_Espace_Tampon is COMETH_Espace_Tampon)
 									{
-										((COMETH_Espace_Tampon)(iMoteur_Espace_Tampon as COMETH_Espace_Tampon)).Groupe_Collection.Add(cometh_Groupe5);
+										(iMoteur_Espace_Tampon as COMETH_Espace_Tampon).Groupe_Collection.Add(cometh_Groupe5);
 									}
 									espaceTamponConnecte = true;
 								}
@@ -1145,7 +1145,7 @@ namespace RE2020.Core.Engine
 							// object, so it sees the groups added to the space.
 							if (iMoteur_Espace_Tampon is COMETH_Espace_Tampon_Solarise)
 							{
-								((COMETH_Espace_Tampon_Solarise)iMoteur_Espace_Tampon).Ges_Reg_Espace_Tampon_Solarise.Groupe_Collection = ((COMETH_Espace_Tampon_Solarise)(iMoteur_Espace_Tampon as COMETH_Espace_Tampon_Solarise)).Groupe_Collection;
+								((COMETH_Espace_Tampon_Solarise)iMoteur_Espace_Tampon).Ges_Reg_Espace_Tampon_Solarise.Groupe_Collection = (iMoteur_Espace_Tampon as COMETH_Espace_Tampon_Solarise).Groupe_Collection;
 							}
 							foreach (IMoteur_Ventilation_Mecanique iMoteur_Ventilation_Mecanique in cometh_Zone6.Ventilation_Mecanique_Collection)
 							{

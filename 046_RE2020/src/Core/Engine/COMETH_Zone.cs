@@ -976,7 +976,7 @@ namespace RE2020.Core.Engine
                             ((COMETH_Centrale_Double_Flux_DAC)vMCIterator).Puits_Climatique = lPuits_Climatique;
                             // From a DAC only its Ventil_Specifique_Soufflage_AN motor is given to
                             // the exchanger. Other unit types pass all their supply motors.
-                            lPuits_Climatique.Ventil_Specifique_Souffle_Collection.Add((IMoteur_Ventil_Specifique_Souffle)((COMETH_Centrale_Double_Flux_DAC)vMCIterator).Ventil_Specifique_Soufflage_AN);
+                            lPuits_Climatique.Ventil_Specifique_Souffle_Collection.Add(((COMETH_Centrale_Double_Flux_DAC)vMCIterator).Ventil_Specifique_Soufflage_AN);
                             lPuits_Climatique_Lie = true;
                         }
                     }

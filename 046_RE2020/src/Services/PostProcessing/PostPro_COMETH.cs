@@ -244,7 +244,7 @@ namespace RE2020.Services.PostProcessing
 
             // Four header rows plus one row per hour. For D_Tsim = 8760 the file has 8764 lines,
             // each ending with a semicolon.
-            List<StringBuilder> O_ListeSortie = new List<StringBuilder>((int)D_Tsim + 4);
+            List<StringBuilder> O_ListeSortie = new List<StringBuilder>(D_Tsim + 4);
             for (int j = 0; j < D_Tsim + 4; j++)
             {
                 O_ListeSortie.Add(new StringBuilder());
@@ -276,7 +276,7 @@ namespace RE2020.Services.PostProcessing
 
             TryCatchOpenStreanWriter(new StringBuilder("NF" + aFileName), Encoding.UTF8, ref O_FileDFE); // Moteur DFE
 
-            List<StringBuilder> O_ListeSortie = new List<StringBuilder>((int)D_Tsim + 4);
+            List<StringBuilder> O_ListeSortie = new List<StringBuilder>(D_Tsim + 4);
             for (int j = 0; j < D_Tsim + 4; j++)
             {
                 O_ListeSortie.Add(new StringBuilder());
@@ -322,7 +322,7 @@ namespace RE2020.Services.PostProcessing
 
             TryCatchOpenStreanWriter(new StringBuilder(aFileName), Encoding.UTF8, ref O_File);
 
-            List<StringBuilder> O_ListeSortie = new List<StringBuilder>((int)D_Tsim + 4);
+            List<StringBuilder> O_ListeSortie = new List<StringBuilder>(D_Tsim + 4);
             for (int j = 0; j < D_Tsim + 4; j++)
             {
                 O_ListeSortie.Add(new StringBuilder());
@@ -358,7 +358,7 @@ namespace RE2020.Services.PostProcessing
 
             TryCatchOpenStreanWriter(new StringBuilder("NF" + aFileName), Encoding.UTF8, ref O_FileDFE);
 
-            List<StringBuilder> O_ListeSortie = new List<StringBuilder>((int)D_Tsim + 4);
+            List<StringBuilder> O_ListeSortie = new List<StringBuilder>(D_Tsim + 4);
             for (int j = 0; j < D_Tsim + 4; j++)
             {
                 O_ListeSortie.Add(new StringBuilder());
@@ -399,7 +399,7 @@ namespace RE2020.Services.PostProcessing
 
             TryCatchOpenStreanWriter(new StringBuilder(aFileName), Encoding.UTF8, ref O_File);
 
-            List<StringBuilder> O_ListeSortie = new List<StringBuilder>((int)D_Tsim + 4);
+            List<StringBuilder> O_ListeSortie = new List<StringBuilder>(D_Tsim + 4);
             for (int j = 0; j < D_Tsim + 4; j++)
             {
                 O_ListeSortie.Add(new StringBuilder());
@@ -441,7 +441,7 @@ namespace RE2020.Services.PostProcessing
 
             TryCatchOpenStreanWriter(new StringBuilder(aFileName), Encoding.UTF8, ref O_File);
 
-            List<StringBuilder> O_ListeSortie = new List<StringBuilder>((int)D_Tsim + 4);
+            List<StringBuilder> O_ListeSortie = new List<StringBuilder>(D_Tsim + 4);
             for (int j = 0; j < D_Tsim + 4; j++)
             {
                 O_ListeSortie.Add(new StringBuilder());
@@ -491,7 +491,7 @@ namespace RE2020.Services.PostProcessing
 
             TryCatchOpenStreanWriter(FileName, Encoding.UTF8, ref O_File);
 
-            List<StringBuilder> O_ListeSortie = new List<StringBuilder>((int)D_Tsim + 4);
+            List<StringBuilder> O_ListeSortie = new List<StringBuilder>(D_Tsim + 4);
             for (int j = 0; j < D_Tsim + 4; j++)
             {
                 O_ListeSortie.Add(new StringBuilder());
@@ -530,7 +530,7 @@ namespace RE2020.Services.PostProcessing
 
             TryCatchOpenStreanWriter(new StringBuilder(aFileName), Encoding.UTF8, ref O_File);
 
-            List<StringBuilder> O_ListeSortie = new List<StringBuilder>((int)D_Tsim + 4);
+            List<StringBuilder> O_ListeSortie = new List<StringBuilder>(D_Tsim + 4);
             for (int j = 0; j < D_Tsim + 4; j++)
             {
                 O_ListeSortie.Add(new StringBuilder());
@@ -580,7 +580,7 @@ namespace RE2020.Services.PostProcessing
 
             StringBuilder O_st = new StringBuilder();
 
-            List<StringBuilder> O_ListeSortie = new List<StringBuilder>((int)D_Tsim + 4);
+            List<StringBuilder> O_ListeSortie = new List<StringBuilder>(D_Tsim + 4);
             for (int j = 0; j < D_Tsim + 4; j++)
             {
                 O_ListeSortie.Add(new StringBuilder());

@@ -455,7 +455,7 @@ namespace RE2020.Services.PostProcessing
             lData_Sortie_Groupe_B = m_RT_Data_Sortie_Groupe_B_Collection[lGroupe_Num];
             // The dwelling count is converted to double, so a count of zero yields infinity or NaN
             // rather than an exception.
-            var SREF_logt = aSREF_Zone / (double)aNB_logement;
+            var SREF_logt = aSREF_Zone / aNB_logement;
             if (aRT_Data_Usage != RT_Usage.Maison_individuelle && aRT_Data_Usage != RT_Usage.Residentiel_collectif)
             {
                 // This runs after the group SREF pass in Run and overwrites that value. The Bbio

@@ -751,7 +751,7 @@ namespace RE2020.Services.PostProcessing
                     if (lGen.O_Cep_ecs_bat.ContainsKey(lBatiment_Id))
                     {
                         // The ECS term is multiplied by nb_assembl as stored.
-                        lSumECS += (double)lGen.nb_assembl * Math.Max(0, lGen.O_Cep_ecs_bat[lBatiment_Id] * (lGen.O_n_eff_ecs_an / RT_Coefficients_EP.m_Coef_EP(lGen.O_Id_En_Gen) - 1));
+                        lSumECS += lGen.nb_assembl * Math.Max(0, lGen.O_Cep_ecs_bat[lBatiment_Id] * (lGen.O_n_eff_ecs_an / RT_Coefficients_EP.m_Coef_EP(lGen.O_Id_En_Gen) - 1));
                     }
 
                     if ((lGen.O_Cep_ch_bat.ContainsKey(lBatiment_Id) ||
@@ -806,7 +806,7 @@ namespace RE2020.Services.PostProcessing
                     }
                     if (lGen.O_Cep_ecs_zone.ContainsKey(lZone_Id))
                     {
-                        lSumECS += (double)lGen.nb_assembl * Math.Max(0, lGen.O_Cep_ecs_zone[lZone_Id] * (lGen.O_n_eff_ecs_an / RT_Coefficients_EP.m_Coef_EP(lGen.O_Id_En_Gen) - 1));
+                        lSumECS += lGen.nb_assembl * Math.Max(0, lGen.O_Cep_ecs_zone[lZone_Id] * (lGen.O_n_eff_ecs_an / RT_Coefficients_EP.m_Coef_EP(lGen.O_Id_En_Gen) - 1));
                     }
 
                     if ((lGen.O_Cep_ch_zone.ContainsKey(lZone_Id) ||

@@ -596,7 +596,7 @@ namespace RE2020.Services.PostProcessing
 
             foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment_C in m_RT_Data_Sortie_Batiment_C_Collection)
             {
-                int lBat_Index = (int)lRT_Data_Sortie_Batiment_C.Index;
+                int lBat_Index = lRT_Data_Sortie_Batiment_C.Index;
                 foreach (COMETH_Data_Sortie_Gestion_Regulation_Generation lData_Gestion_Regulation_Generation in m_Data_Gestion_Regulation_Generation_Sortie_Collection)
                 {
                     double lRat_Bes_Gr_Ch = 0;
@@ -778,7 +778,7 @@ namespace RE2020.Services.PostProcessing
         /// </summary>
         private void Post_Traitement_Final(Object Sender, EventArgs e, RT_Data_Sortie_Projet aRT_Data_Sortie_Projet)
         {
-            int lHeure_Non_Occup = (int)Cadenceur.Htsmd.Valeur;
+            int lHeure_Non_Occup = Cadenceur.Htsmd.Valeur;
 
             double lSRef = 0;
             foreach (RT_Data_Sortie_Batiment_C lRT_Data_Sortie_Batiment in m_RT_Data_Sortie_Batiment_C_Collection)

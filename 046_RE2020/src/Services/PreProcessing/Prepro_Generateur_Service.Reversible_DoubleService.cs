@@ -72,7 +72,7 @@ namespace RE2020.Services.PreProcessing
                 {
                     for (int j = 0; j < lCOMETH_Data_Generateur_Thermodynamique.Matrice_Puissance_Absorbee_Pleine_Charge.GetLength(1); j++)
                     {
-                        lCOMETH_Data_Generateur_Thermodynamique.Matrice_Puissance_Absorbee_Pleine_Charge[i, j] = (double)aRT_Generateur_Thermodynamique.Pabs[i, j];
+                        lCOMETH_Data_Generateur_Thermodynamique.Matrice_Puissance_Absorbee_Pleine_Charge[i, j] = aRT_Generateur_Thermodynamique.Pabs[i, j];
                     }
                 }
 

@@ -175,8 +175,8 @@ namespace RE2020.Services.PreProcessing
                 {
                     // Groups are matched by position, so both zone collections must hold the same
                     // groups in the same order and count.
-                    RT_Data_Groupe aRT_Groupe = (RT_Data_Groupe)aRT_Data_Zone.Groupe_Collection[i];
-                    COMETH_Data_Groupe aCOMETH_Groupe = (COMETH_Data_Groupe)aZone.Groupe_Collection[i];
+                    RT_Data_Groupe aRT_Groupe = aRT_Data_Zone.Groupe_Collection[i];
+                    COMETH_Data_Groupe aCOMETH_Groupe = aZone.Groupe_Collection[i];
 
                     bool is_equip_entree_air = false;
                     double somme_module = 0, somme_debit_reg = 0;

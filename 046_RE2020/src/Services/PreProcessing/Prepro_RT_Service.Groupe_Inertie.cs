@@ -215,7 +215,7 @@ namespace RE2020.Services.PreProcessing
                     // are neither converted nor counted in Af or At.
                     if (lRT_Data_Paroi_Opaque is RT_Data_Paroi_Opaque)
                     {
-                        lCOMETH_Data_Groupe.Paroi_Opaque_Collection.Add((NORBEMEX_Data_Paroi_Opaque)Convert_Data_Paroi_Opaque(lRT_Data_Paroi_Opaque as RT_Data_Paroi_Opaque, aRT_Data_Simu, aCollect_COMETH_Data_Masque_Collection,
+                        lCOMETH_Data_Groupe.Paroi_Opaque_Collection.Add(Convert_Data_Paroi_Opaque(lRT_Data_Paroi_Opaque as RT_Data_Paroi_Opaque, aRT_Data_Simu, aCollect_COMETH_Data_Masque_Collection,
                             aCollect_Ori_Alpha,
                             aCollect_Ori_Beta,
                             lCOMETH_Data_Groupe.Is_Climatise));

@@ -144,11 +144,11 @@ namespace RE2020.Services.PreProcessing
                 // only stands for the repeated calls to the same source and carries no output of
                 // its own.
                 aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS = new COMETH_Data_Generateur_Electrique();
-                ((COMETH_Data_Generateur)(aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur)).Name = "BallonDecentralise_BaseFictive";
-                ((COMETH_Data_Generateur)(aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur)).Rdim = 0;
-                ((COMETH_Data_Generateur)(aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur)).Pn_Gen = 0;
-                ((COMETH_Data_Generateur)(aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur)).Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
-                ((COMETH_Data_Generateur)(aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur)).Id_En_Gen = E_Id_En_Gen.Electricite;
+                (aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Name = "BallonDecentralise_BaseFictive";
+                (aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Rdim = 0;
+                (aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Pn_Gen = 0;
+                (aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
+                (aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Id_En_Gen = E_Id_En_Gen.Electricite;
                 aData_Assemblage_Echangeur_Generateur_Ballon.Echangeur_Ballon = new COMETH_Data_Echangeur_Ballon();
                 aData_Assemblage_Echangeur_Generateur_Ballon.Echangeur_Ballon.Eech_sto = 0;
                 aData_Assemblage_Echangeur_Generateur_Ballon.Echangeur_Ballon.UA_hx_Vtot = 0; //Pas de caractéristique physique de l'objet afin d'éviter un poids non désiré. On ne compte que l'objet Source
@@ -187,11 +187,11 @@ namespace RE2020.Services.PreProcessing
                 COMETH_Data_Assemblage_Echangeur_Generateur_Ballon aData_Assemblage_Echangeur_Generateur_Ballon = new COMETH_Data_Assemblage_Echangeur_Generateur_Ballon();
 
                 aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS = new COMETH_Data_Generateur_Electrique();
-                ((COMETH_Data_Generateur)(aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur)).Name = "BallonCentralise_BaseFictive";
-                ((COMETH_Data_Generateur)(aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur)).Rdim = 0;
-                ((COMETH_Data_Generateur)(aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur)).Pn_Gen = 0;
-                ((COMETH_Data_Generateur)(aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur)).Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
-                ((COMETH_Data_Generateur)(aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur)).Id_En_Gen = E_Id_En_Gen.Electricite;
+                (aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Name = "BallonCentralise_BaseFictive";
+                (aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Rdim = 0;
+                (aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Pn_Gen = 0;
+                (aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.ECS;
+                (aData_Assemblage_Echangeur_Generateur_Ballon.Generateur_ECS as COMETH_Data_Generateur).Id_En_Gen = E_Id_En_Gen.Electricite;
                 aData_Assemblage_Echangeur_Generateur_Ballon.Echangeur_Ballon = new COMETH_Data_Echangeur_Ballon();
                 aData_Assemblage_Echangeur_Generateur_Ballon.Echangeur_Ballon.Eech_sto = 0;
                 aData_Assemblage_Echangeur_Generateur_Ballon.Echangeur_Ballon.UA_hx_Vtot = 0; //Pas de caractéristique physique de l'objet afin d'éviter un poids non désiré. On ne compte que l'objet Source

@@ -429,7 +429,7 @@ namespace RE2020.Services.PreProcessing
                                     // NotAKnownObject.
                                     if (Pool_ObjectFactory.ExtensionsManager.ObtientTypesDataVentilationMecanique().ContainsKey(v_VM_Ext.GetType()))
                                     {
-                                        result.Ventilation_Mecanique_Collection.Add(v_VM_Ext as NORBEMEX_Data_Ventilation_Mecanique);
+                                        result.Ventilation_Mecanique_Collection.Add(v_VM_Ext);
 
                                         if(v_VM_Ext is IRT_Data_Ventil_Meca_Partie_I v_VM_Ext_PartI && v_VM_Ext is IRT_Data_Double_Flux)
                                         {
@@ -550,7 +550,7 @@ namespace RE2020.Services.PreProcessing
                                 {
                                     if (Pool_ObjectFactory.ExtensionsManager.ObtientTypesDataVentilationMecanique().ContainsKey(v_VM_Ext.GetType()))
                                     {
-                                        result.Ventilation_Mecanique_Collection.Add(v_VM_Ext as NORBEMEX_Data_Ventilation_Mecanique);
+                                        result.Ventilation_Mecanique_Collection.Add(v_VM_Ext);
 
                                         if(v_VM_Ext is IRT_Data_Double_Flux v_VM_Ext_PartI)
                                         {

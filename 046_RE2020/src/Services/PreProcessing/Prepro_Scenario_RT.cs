@@ -310,7 +310,7 @@ namespace RE2020.Services.PreProcessing
             {
                 // Per local, Azone × Rat_loc × month factor × hour factor × Qmax_proc. For
                 // example, 100 × 0.5 × 1 × 0.5 × 5 = 125.
-                Consommation_autres_equipements += ((double)m_Azone * (double)RatLoc[i] * m_RT_Data_Scenario_Zone.Scenario_Local_Collection[i].Ind_Qmax_proc_MoisSemaine[m, s] * m_RT_Data_Scenario_Zone.Scenario_Local_Collection[i].Ind_Qmax_proc_JourHeure[j, h]) * m_RT_Data_Scenario_Zone.Scenario_Local_Collection[i].Qmax_proc;
+                Consommation_autres_equipements += (m_Azone * (double)RatLoc[i] * m_RT_Data_Scenario_Zone.Scenario_Local_Collection[i].Ind_Qmax_proc_MoisSemaine[m, s] * m_RT_Data_Scenario_Zone.Scenario_Local_Collection[i].Ind_Qmax_proc_JourHeure[j, h]) * m_RT_Data_Scenario_Zone.Scenario_Local_Collection[i].Qmax_proc;
             }
             Typologie.Consommation_autres_equipements[m_TSimul] = Consommation_autres_equipements;
         }

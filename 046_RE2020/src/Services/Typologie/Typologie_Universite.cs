@@ -19,39 +19,39 @@ namespace RE2020.Services.Typologie
 			// The five C1 values are read by position, using the lighting-management enum cast to
 			// int in getC1. The enum order must therefore match the array order, and an enum value
 			// of 5 or more falls outside the array. The first position is always 1.
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.90, (double)0.85, (double)0.8, (double)0.70 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.90, 0.85, 0.8, 0.70 };
 			m_EIref[_Locaux.ToString()] = (double)500;
 
 			_Locaux = E_Locaux_Universite.Acces_Hall_Circulation;
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.60, (double)0.55, (double)0.50, (double)0.40 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.60, 0.55, 0.50, 0.40 };
 			m_EIref[_Locaux.ToString()] = (double)100;
 
 			_Locaux = E_Locaux_Universite.Salle_De_Classe;
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.95, (double)0.90, (double)0.85, (double)0.75 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.95, 0.90, 0.85, 0.75 };
 			m_EIref[_Locaux.ToString()] = (double)300;
 
 			_Locaux = E_Locaux_Universite.Centre_Documentation;
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.80, (double)0.75, (double)0.70, (double)0.60 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.80, 0.75, 0.70, 0.60 };
 			m_EIref[_Locaux.ToString()] = (double)500;
 
 			_Locaux = E_Locaux_Universite.Amphi_Conference_Amphitheatre;
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.80, (double)0.75, (double)0.70, (double)0.60 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.80, 0.75, 0.70, 0.60 };
 			m_EIref[_Locaux.ToString()] = (double)300;
 
 			_Locaux = E_Locaux_Universite.Salle_Enseignement_Informatique;
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.95, (double)0.90, (double)0.85, (double)0.75 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.95, 0.90, 0.85, 0.75 };
 			m_EIref[_Locaux.ToString()] = (double)300;
 
 			_Locaux = E_Locaux_Universite.Salle_De_Reunion;
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.80, (double)0.75, (double)0.70, (double)0.60 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.80, 0.75, 0.70, 0.60 };
 			m_EIref[_Locaux.ToString()] = (double)300;
 
 			_Locaux = E_Locaux_Universite.Sanitaires_Collectifs;
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.70, (double)0.65, (double)0.6, (double)0.50 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.70, 0.65, 0.6, 0.50 };
 			m_EIref[_Locaux.ToString()] = (double)200;
 
 			_Locaux = E_Locaux_Universite.Service;
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.06, (double)0.05, (double)0.04, (double)0.02 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.06, 0.05, 0.04, 0.02 };
 			m_EIref[_Locaux.ToString()] = (double)200;
 		}
 
@@ -69,9 +69,9 @@ namespace RE2020.Services.Typologie
 		
 		public override double getEiref(RT_Data_Eclairage aRTLocal) { return (double)m_EIref[aRTLocal.Locaux_Universite.ToString()]; }
 		
-		public override double Get_Nb_Bouchon() { return (double)3; }
+		public override double Get_Nb_Bouchon() { return 3; }
 		
-		public override double Get_Rat_Douche_Bain() { return (double)0; }
+		public override double Get_Rat_Douche_Bain() { return 0; }
 		
 		public override double GetBbio_MaxMoyen(RT_Usage aRT_Usage)
 		{

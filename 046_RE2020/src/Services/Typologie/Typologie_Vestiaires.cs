@@ -17,15 +17,15 @@ namespace RE2020.Services.Typologie
 
 			// C1 values are read by position, using the lighting-management enum cast to int, so
 			// the enum order must match the array order. The first position is always 1.
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.70, (double)0.65, (double)0.60, (double)0.50 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.70, 0.65, 0.60, 0.50 };
 			m_EIref[_Locaux.ToString()] = (double)200;
 
 			_Locaux = E_Locaux_Vestiaires.Sanitaires_Vestiaires;
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.70, (double)0.65, (double)0.60, (double)0.50 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.70, 0.65, 0.60, 0.50 };
 			m_EIref[_Locaux.ToString()] = (double)200;
 			
 			_Locaux = E_Locaux_Vestiaires.Circulation_Accueil;
-			m_C1[_Locaux.ToString()] = new double[] { (double)1, (double)0.80, (double)0.75, (double)0.70, (double)0.60 };
+			m_C1[_Locaux.ToString()] = new double[] { 1, 0.80, 0.75, 0.70, 0.60 };
 			m_EIref[_Locaux.ToString()] = (double)100;
 		}
 
@@ -42,7 +42,7 @@ namespace RE2020.Services.Typologie
 		
 		public override double getEiref(RT_Data_Eclairage aRTLocal) { return (double)m_EIref[aRTLocal.Locaux_Vestiaires.ToString()]; }
 		
-		public override double Get_Nb_Bouchon() { return (double)2; }
+		public override double Get_Nb_Bouchon() { return 2; }
 		
 		public override double Get_Rat_Douche_Bain() { return (double)0.9; }
 		
