@@ -148,7 +148,7 @@ namespace COMETH
         {
             // The concrete regulation type implements this interface, so the cast returns the same
             // object. It returns null only when the field was set to null.
-            get { return m_Gestion_Regulation_Froid as NORBEMEX_Gestion_Regulation_Groupe_Froid; }
+            get { return m_Gestion_Regulation_Froid; }
         }
 
         bool m_IsConnectedToBoucheConduit;

@@ -160,7 +160,7 @@ namespace COMETH
 
         public NORBEMEX_Gestion_Regulation_Intergroupe_Froid IGes_Reg_Primaire_Froid
         {
-            get { return m_Ges_Reg_Primaire_Froid as NORBEMEX_Gestion_Regulation_Intergroupe_Froid; }
+            get { return m_Ges_Reg_Primaire_Froid; }
         }
     }
 
@@ -277,7 +277,7 @@ namespace COMETH
                     {
                         // The element type implements the engine interface, so every non-null
                         // entry is kept as it is.
-                        dist_second_froid.Add(m_Dist_Second_Froid_Collection[i] as NORBEMEX_Distribution_Groupe_Froid);
+                        dist_second_froid.Add(m_Dist_Second_Froid_Collection[i]);
                     }
                 }
                 return dist_second_froid.GetEnumerator();

@@ -169,7 +169,7 @@ namespace COMETH
         {
           for (int i = 0; i < m_Dist_Primaire_Froid_Collection.Count; i++)
           {
-            oOutput.Add((COMETH.NORBEMEX_Distribution_Intergroupe_Froid)m_Dist_Primaire_Froid_Collection[i]);
+            oOutput.Add(m_Dist_Primaire_Froid_Collection[i]);
           }
         }
         return oOutput.GetEnumerator();
@@ -189,7 +189,7 @@ namespace COMETH
         {
           for (int i = 0; i < m_Dist_CTA_Chaud_Collection.Count; i++)
           {
-            oOutput.Add((COMETH.NORBEMEX_Distribution_CTA_Chaud)m_Dist_CTA_Chaud_Collection[i]);
+            oOutput.Add(m_Dist_CTA_Chaud_Collection[i]);
           }
         }
         return oOutput.GetEnumerator();
@@ -206,7 +206,7 @@ namespace COMETH
         {
           for (int i = 0; i < m_Dist_CTA_Froid_Collection.Count; i++)
           {
-            oOutput.Add((COMETH.NORBEMEX_Distribution_CTA_Froid)m_Dist_CTA_Froid_Collection[i]);
+            oOutput.Add(m_Dist_CTA_Froid_Collection[i]);
           }
         }
         return oOutput.GetEnumerator();

@@ -222,7 +222,7 @@ namespace COMETH.ExtensionsManager
                 // type; without one it throws MissingMethodException rather than the
                 // CoreCompositionException below.
                 Production_Stockage.IMoteur_Gestion_Regulation_Thermostat_Ballon_Extension moteurGestionRegulationThermostatBallon = (Production_Stockage.IMoteur_Gestion_Regulation_Thermostat_Ballon_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteurGestionRegulationThermostatBallon.Data = (RT2012.Extensions.Interfaces_Extension.Production_Stockage.Data.COMETH.NORBEMEX_Data_Gestion_Regulation_Thermostat_Ballon)unGestionRegulationThermostatBallonExtension;
+                moteurGestionRegulationThermostatBallon.Data = unGestionRegulationThermostatBallonExtension;
                 // Data is set before Initialise, and calendar and climate inputs are injected only
                 // after it, so those injected properties are not yet set by this method when
                 // Initialise runs.
@@ -258,7 +258,7 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 IMoteur_Generateur_Extension moteurGenerateurInstantane = (IMoteur_Generateur_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteurGenerateurInstantane.Data = (NORBEMEX_Data_Generateur)unDataGenerateur;
+                moteurGenerateurInstantane.Data = unDataGenerateur;
                 moteurGenerateurInstantane.Initialise();
                 AjouteEntreesExtension(moteurGenerateurInstantane);
                 // The output record keeps a reference to the module and is flagged as backed by a
@@ -295,7 +295,7 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 IMoteur_Generateur_Extension moteurGenerateurBallon = (IMoteur_Generateur_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteurGenerateurBallon.Data = (NORBEMEX_Data_Generateur)unDataGenerateur;
+                moteurGenerateurBallon.Data = unDataGenerateur;
                 // RE2020-only part left out: the parent production-storage id (Id_Parent_Production_Stockage), absent from RT2012's generator interfaces.
                 moteurGenerateurBallon.Initialise();
                 AjouteEntreesExtension(moteurGenerateurBallon);
@@ -332,7 +332,7 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 IMoteur_Generateur_Extension moteurGenerateurBallon = (IMoteur_Generateur_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteurGenerateurBallon.Data = (NORBEMEX_Data_Generateur)unDataGenerateur;
+                moteurGenerateurBallon.Data = unDataGenerateur;
                 moteurGenerateurBallon.Initialise();
                 AjouteEntreesExtension(moteurGenerateurBallon);
                 aData_Sortie_Generateur.Generateur_Extension_Associe = moteurGenerateurBallon;
@@ -366,7 +366,7 @@ namespace COMETH.ExtensionsManager
                 IMoteur_Source_Amont_Extension moteurSourceAmont = (IMoteur_Source_Amont_Extension)Activator.CreateInstance(laValeur.GetType());
                 // The data must implement NORBEMEX_Data_Source_Amont as well as the extension
                 // interface, or this cast throws InvalidCastException.
-                moteurSourceAmont.Data = (NORBEMEX_Data_Source_Amont)unDataSourceAmont;
+                moteurSourceAmont.Data = unDataSourceAmont;
                 moteurSourceAmont.Initialise();
                 AjouteEntreesExtension(moteurSourceAmont);
                 mCadenceur.OnNewHour += moteurSourceAmont.Init_OnNewHour;
@@ -397,13 +397,13 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 IMoteur_Ventilation_Mecanique_Extension moteurVentilationMecanique = (IMoteur_Ventilation_Mecanique_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteurVentilationMecanique.Data = (NORBEMEX_Data_Ventilation_Mecanique)unDataVentilationMecanique;
+                moteurVentilationMecanique.Data = unDataVentilationMecanique;
                 // Initialise is not called on this module in this method; it receives only its
                 // data, its calendar and climate inputs and the clock hooks.
                 AjouteEntreesExtension(moteurVentilationMecanique);
                 // The output record keeps a reference to the module and is flagged as backed by a
                 // ventilation plug-in.
-                aData_Sortie_Ventilateur_Mecanique.Ventilation_Mecanique_Extension_Associe = (IMoteur_Ventilation_Mecanique_Extension)moteurVentilationMecanique;
+                aData_Sortie_Ventilateur_Mecanique.Ventilation_Mecanique_Extension_Associe = moteurVentilationMecanique;
                 aData_Sortie_Ventilateur_Mecanique.IsAssociatedToVentilationMecaniqueExtension = true;
                 mCadenceur.OnNewHour += moteurVentilationMecanique.Init_OnNewHour;
                 mCadenceur.OnFinalization += moteurVentilationMecanique.Termine;
@@ -430,7 +430,7 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 Distribution_Intergroupe_ECS.IMoteur_Distribution_Intergroupe_ECS_Extension moteurDistributionIntergroupeEcs = (Distribution_Intergroupe_ECS.IMoteur_Distribution_Intergroupe_ECS_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteurDistributionIntergroupeEcs.Data = (Distribution_Intergroupe_ECS.NORBEMEX_Data_Distribution_Intergroupe_ECS)unDataDistributionIntergroupeEcs;
+                moteurDistributionIntergroupeEcs.Data = unDataDistributionIntergroupeEcs;
                 moteurDistributionIntergroupeEcs.Index = ((Distribution_Intergroupe_ECS.IRT_Data_Distribution_Intergroupe_ECS)unDataDistributionIntergroupeEcs).Index;
                 AjouteEntreesExtension(moteurDistributionIntergroupeEcs);
                 mCadenceur.OnNewHour += moteurDistributionIntergroupeEcs.Init_OnNewHour;
@@ -458,7 +458,7 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 EspaceTampon.IMoteur_Espace_Tampon_Extension moteurEspaceTampon = (EspaceTampon.IMoteur_Espace_Tampon_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteurEspaceTampon.Data = (EspaceTampon.NORBEMEX_Data_Espace_Tampon)unDataEspaceTampon;
+                moteurEspaceTampon.Data = unDataEspaceTampon;
                 // As for ventilation, Initialise is not called on this module in this method.
                 AjouteEntreesExtension(moteurEspaceTampon);
                 mCadenceur.OnNewHour += moteurEspaceTampon.Init_OnNewHour;
@@ -486,7 +486,7 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 Distribution_Intergroupe_Chaud.IMoteur_Distribution_Intergroupe_Chaud_Extension moteurDistributionIntergroupeChaud = (Distribution_Intergroupe_Chaud.IMoteur_Distribution_Intergroupe_Chaud_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteurDistributionIntergroupeChaud.Data = (Distribution_Intergroupe_Chaud.NORBEMEX_Data_Distribution_Intergroupe_Chaud)unDataDistributionIntergroupeChaud;
+                moteurDistributionIntergroupeChaud.Data = unDataDistributionIntergroupeChaud;
                 moteurDistributionIntergroupeChaud.Index = ((Distribution_Intergroupe_Chaud.IRT_Data_Distribution_Intergroupe_Chaud)unDataDistributionIntergroupeChaud).Index;
                 AjouteEntreesExtension(moteurDistributionIntergroupeChaud);
                 mCadenceur.OnNewHour += moteurDistributionIntergroupeChaud.Init_OnNewHour;
@@ -515,7 +515,7 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 Distribution_Intergroupe_Mixte.IMoteur_Distribution_Intergroupe_Mixte_Extension moteurDistributionIntergroupeMixte = (Distribution_Intergroupe_Mixte.IMoteur_Distribution_Intergroupe_Mixte_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteurDistributionIntergroupeMixte.Data = (Distribution_Intergroupe_Mixte.NORBEMEX_Data_Distribution_Intergroupe_Mixte)unDataDistributionIntergroupeMixte;
+                moteurDistributionIntergroupeMixte.Data = unDataDistributionIntergroupeMixte;
                 // The same data object is cast to the mixed, heating and DHW data interfaces, so
                 // it must implement all three or a cast throws InvalidCastException.
                 // Distrib_Intergp_Chaud and Distrib_Intergp_ECS are not created here and must
@@ -566,7 +566,7 @@ namespace COMETH.ExtensionsManager
                 Production_Stockage.IMoteur_Production_Stockage_Extension moteurProductionStockageExtension = (Production_Stockage.IMoteur_Production_Stockage_Extension)Activator.CreateInstance(laValeur.GetType());
                 // Data is assigned through the generator data interface, so the production-storage
                 // data must also implement NORBEMEX_Data_Generateur.
-                moteurProductionStockageExtension.Data = (NORBEMEX_Data_Generateur)unDataProduction_Stockage;
+                moteurProductionStockageExtension.Data = unDataProduction_Stockage;
                 moteurProductionStockageExtension.Initialise();
                 AjouteEntreesExtension(moteurProductionStockageExtension);
                 mCadenceur.OnNewHour += moteurProductionStockageExtension.Init_OnNewHour;
@@ -600,7 +600,7 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 Boucle_Solaire.IMoteur_Boucle_Solaire_ProdCAD_Extension moteur_Boucle_Solaire = (Boucle_Solaire.IMoteur_Boucle_Solaire_ProdCAD_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteur_Boucle_Solaire.Data = (NORBEMEX_Data_Generateur)unDataBoucleSolaire;
+                moteur_Boucle_Solaire.Data = unDataBoucleSolaire;
                 // Initialise is not called on this module in this method.
                 AjouteEntreesExtension(moteur_Boucle_Solaire);
                 aData_Sortie_Boucle_Solaire.Boucle_Solaire_Extension_Associe = moteur_Boucle_Solaire;
@@ -880,7 +880,7 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 IMoteur_Distribution_Rafraichissement_Direct_Extension moteurDistributionRafDirect = (IMoteur_Distribution_Rafraichissement_Direct_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteurDistributionRafDirect.Data = (NORBEMEX_Data_Distribution_Rafraichissement_Direct)unDataDistributionRafDirect;
+                moteurDistributionRafDirect.Data = unDataDistributionRafDirect;
                 moteurDistributionRafDirect.Initialise();
                 AjouteEntreesExtension(moteurDistributionRafDirect);
                 mCadenceur.OnNewHour += moteurDistributionRafDirect.Init_OnNewHour;
@@ -908,7 +908,7 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 var moteurEmissionRafDirect = (IMoteur_Emission_Rafraichissement_Direct_Extension)Activator.CreateInstance(laValeur.GetType());
-                moteurEmissionRafDirect.Data = (NORBEMEX_Data_Emission_Rafraichissement_Direct)unDataEmissionRafDirect;
+                moteurEmissionRafDirect.Data = unDataEmissionRafDirect;
                 moteurEmissionRafDirect.Initialise();
                 AjouteEntreesExtension(moteurEmissionRafDirect);
                 mCadenceur.OnNewHour += moteurEmissionRafDirect.Init_OnNewHour;

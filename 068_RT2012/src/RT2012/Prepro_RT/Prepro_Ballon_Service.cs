@@ -264,7 +264,7 @@ namespace RT2012.Prepro_RT
                 if (a_RT_Data_Production_Stockage is Entree.Gen.RT_Data_Production_Stockage)
                     throw new InputDataException(a_RT_Data_Production_Stockage.Source_Ballon_Base_Collection.Count.ToString() + " sources de chaleur de base du ballon ont été saisies, alors qu'au plus une est autorisée", a_RT_Data_Production_Stockage as Entree.Gen.RT_Data_Production_Stockage);
                 else if (a_RT_Data_Production_Stockage is IData_Production_Stockage_Extension)
-                    throw new InputDataException("Erreur dans l'E.D de type production stockage nommé :" + ((IRT_Data_Ballon_Base)a_RT_Data_Production_Stockage).Name + ", " + a_RT_Data_Production_Stockage.Source_Ballon_Base_Collection.Count.ToString() + " sources de chaleur de base du ballon ont été saisies, alors qu'au plus une est autorisée");
+                    throw new InputDataException("Erreur dans l'E.D de type production stockage nommé :" + a_RT_Data_Production_Stockage.Name + ", " + a_RT_Data_Production_Stockage.Source_Ballon_Base_Collection.Count.ToString() + " sources de chaleur de base du ballon ont été saisies, alors qu'au plus une est autorisée");
 
 
             COMETH_Data_Assemblage_Echangeur_Generateur_Ballon l_Assemblage = new COMETH_Data_Assemblage_Echangeur_Generateur_Ballon();
@@ -329,7 +329,7 @@ namespace RT2012.Prepro_RT
 
             // The base tank is always element 0 of Ballon_Stockage_Collection. Later code indexes
             // [0] for the base and, for AS_Ballon, [1] for the top-up tank.
-            l_Assemblage_Ballon.Ballon_Stockage_Collection.Add((NORBEMEX_Data_Ballon_Stockage)Create_Ballon_Stockage_Base(a_RT_Data_Ballon, aType_Etude_Sensibilite));
+            l_Assemblage_Ballon.Ballon_Stockage_Collection.Add(Create_Ballon_Stockage_Base(a_RT_Data_Ballon, aType_Etude_Sensibilite));
 
             // ECS is injected in zone 1, and zp_ecs equals the zone count (4).
             l_Assemblage_Ballon.zinj_ecs = 1;
@@ -550,7 +550,7 @@ namespace RT2012.Prepro_RT
             // upper bound against the zone count is checked here.
             if (a_RT_Data_Ballon.z_reg_base > Get_N_zone(a_RT_Data_Ballon))
                 throw new InputDataException("Le paramètre z_reg_base est plus grand que le nombre de zones du ballon");
-            aCOMETH_Gestion_Regulation_Thermostat_Ballon.z_reg = (int)a_RT_Data_Ballon.z_reg_base - 1;
+            aCOMETH_Gestion_Regulation_Thermostat_Ballon.z_reg = a_RT_Data_Ballon.z_reg_base - 1;
             aCOMETH_Gestion_Regulation_Thermostat_Ballon.type_gest_th = (int)a_RT_Data_Ballon.type_gest_th_base;
             aCOMETH_Gestion_Regulation_Thermostat_Ballon.n_zone = Get_N_zone(a_RT_Data_Ballon);
             // v_z is allocated at the zone count and left at zero. Callers copy the tank's zone
@@ -579,11 +579,11 @@ namespace RT2012.Prepro_RT
 
             if (a_RT_Data_Ballon.z_appoint > Get_N_zone(a_RT_Data_Ballon))
                 throw new InputDataException("Le paramètre z_appoint est plus grand que le nombre de zones du ballon");
-            aCOMETH_Gestion_Regulation_Thermostat_Ballon.z = (int)a_RT_Data_Ballon.z_appoint - 1;
+            aCOMETH_Gestion_Regulation_Thermostat_Ballon.z = a_RT_Data_Ballon.z_appoint - 1;
 
             if (a_RT_Data_Ballon.z_reg_appoint > Get_N_zone(a_RT_Data_Ballon))
                 throw new InputDataException("Le paramètre z_reg_appoint est plus grand que le nombre de zones du ballon");
-            aCOMETH_Gestion_Regulation_Thermostat_Ballon.z_reg = (int)a_RT_Data_Ballon.z_reg_appoint - 1;
+            aCOMETH_Gestion_Regulation_Thermostat_Ballon.z_reg = a_RT_Data_Ballon.z_reg_appoint - 1;
             aCOMETH_Gestion_Regulation_Thermostat_Ballon.type_gest_th = (int)a_RT_Data_Ballon.type_gest_th_appoint;
             aCOMETH_Gestion_Regulation_Thermostat_Ballon.n_zone = Get_N_zone(a_RT_Data_Ballon);
             aCOMETH_Gestion_Regulation_Thermostat_Ballon.v_z = new double[Get_N_zone(a_RT_Data_Ballon)];
@@ -853,7 +853,7 @@ namespace RT2012.Prepro_RT
             l_Assemblage.Assemblage_Ballon.Nb_Source = 1;
 
             // The base exchanger coefficient uses the full tank volume: 6 × V_tot.
-            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage_ECS, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage_ECS.V_tot));
+            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add(Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage_ECS, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage_ECS.V_tot));
 
             l_Assemblage.Assemblage_Ballon.Ballon_Stockage_Collection[0].v_z = Calcul_Taille_Zone_Ballon_BaseSeule(a_RT_Data_Production_Stockage_ECS);
 
@@ -893,7 +893,7 @@ namespace RT2012.Prepro_RT
 
             l_Assemblage.Assemblage_Ballon.Nb_Source = 1;
 
-            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage.V_tot));
+            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add(Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage.V_tot));
 
             l_Assemblage.Assemblage_Ballon.Ballon_Stockage_Collection[0].v_z = Calcul_Taille_Zone_Ballon_BaseSeule(a_RT_Data_Production_Stockage);
 
@@ -934,11 +934,11 @@ namespace RT2012.Prepro_RT
             {
                 l_Assemblage.Assemblage_Ballon.Nb_Source = 2;
 
-                l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage_ECS, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage_ECS.V_tot));
+                l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add(Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage_ECS, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage_ECS.V_tot));
 
                 // Both exchangers are sized on the whole tank volume, because base and top-up
                 // share one tank.
-                l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)Create_Assemblage_Echangeur_Generateur_Appoint(a_RT_Data_Production_Stockage_ECS, a_RT_Data_Production_Stockage_ECS.V_tot));
+                l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add(Create_Assemblage_Echangeur_Generateur_Appoint(a_RT_Data_Production_Stockage_ECS, a_RT_Data_Production_Stockage_ECS.V_tot));
                 if (a_RT_Data_Production_Stockage_ECS.Statut_faux == Enums.RT_Valeur_Saisie_Defaut.Valeur_Par_Defaut)
                     l_Assemblage.Assemblage_Ballon.f_aux = 0.5;
                 else if (a_RT_Data_Production_Stockage_ECS.Statut_faux == Enums.RT_Valeur_Saisie_Defaut.Valeur_Saisie)
@@ -1013,9 +1013,9 @@ namespace RT2012.Prepro_RT
 
             l_Assemblage.Assemblage_Ballon.Nb_Source = 2;
 
-            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage_ECS, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage_ECS.V_tot));
+            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add(Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage_ECS, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage_ECS.V_tot));
 
-            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)Create_Assemblage_Echangeur_Generateur_Appoint(a_RT_Data_Production_Stockage_ECS, a_RT_Data_Production_Stockage_ECS.V_tot));
+            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add(Create_Assemblage_Echangeur_Generateur_Appoint(a_RT_Data_Production_Stockage_ECS, a_RT_Data_Production_Stockage_ECS.V_tot));
 
             l_Assemblage.Assemblage_Ballon.Ballon_Stockage_Collection[0].v_z = Calcul_Taille_Zone_Ballon_BA_Ballon_Principale(a_RT_Data_Production_Stockage_ECS, l_Assemblage.Assemblage_Ballon.f_aux);
 
@@ -1087,9 +1087,9 @@ namespace RT2012.Prepro_RT
 
             l_Assemblage.Assemblage_Ballon.Nb_Source = 2;
 
-            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage_ECS, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage_ECS.V_tot));
+            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add(Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage_ECS, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage_ECS.V_tot));
 
-            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)Create_Assemblage_Echangeur_Generateur_Appoint(a_RT_Data_Production_Stockage_ECS, a_RT_Data_Production_Stockage_ECS.V_tot));
+            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add(Create_Assemblage_Echangeur_Generateur_Appoint(a_RT_Data_Production_Stockage_ECS, a_RT_Data_Production_Stockage_ECS.V_tot));
 
             if (a_RT_Data_Production_Stockage_ECS.Statut_faux == Enums.RT_Valeur_Saisie_Defaut.Valeur_Saisie)
             {
@@ -1157,11 +1157,11 @@ namespace RT2012.Prepro_RT
 
             l_Assemblage.Assemblage_Ballon.Nb_Source = 2;
 
-            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage_ECS, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage_ECS.V_tot));
+            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add(Create_Assemblage_Echangeur_Generateur_Base(a_RT_Data_Production_Stockage_ECS, aCollectOrialpha, aCollectOribeta, aE_Mode_de_calcul, aType_Etude_Sensibilite, a_RT_Data_Production_Stockage_ECS.V_tot));
 
             // The top-up exchanger is sized on the top-up tank's volume. For example,
             // V_tot_appoint = 150 gives 900.
-            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)Create_Assemblage_Echangeur_Generateur_Appoint(a_RT_Data_Production_Stockage_ECS, a_RT_Data_Production_Stockage_ECS.V_tot_appoint));
+            l_Assemblage.Assemblage_Ballon.Assemblage_Echangeur_Generateur_Ballon_Collection.Add(Create_Assemblage_Echangeur_Generateur_Appoint(a_RT_Data_Production_Stockage_ECS, a_RT_Data_Production_Stockage_ECS.V_tot_appoint));
 
             // Both splits use a fixed share of 0.5, not the entered f_aux. For example, V_tot =
             // 300 gives four zones of 0.075.

@@ -141,13 +141,13 @@ namespace RT2012.Prepro_RT
                 if(lIRT_Data_Ballon is RT2012.Extensions.Production_Stockage.IData_Production_Stockage_Extension)
                 {
                     ((NORBEMEX_Data_Assemblage_Ballon)((RT2012.Extensions.Production_Stockage.IData_Production_Stockage_Extension)lIRT_Data_Ballon)).Assemblage_Echangeur_Generateur_Ballon_Collection = new COMETH_Data_Base_Collection<NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon>();
-                    ((NORBEMEX_Data_Assemblage_Ballon)((RT2012.Extensions.Production_Stockage.IData_Production_Stockage_Extension)lIRT_Data_Ballon)).Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)new Prepro_Ballon_Service().Create_Assemblage_Echangeur_Generateur_Base(lIRT_Data_Ballon, aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite));
+                    ((NORBEMEX_Data_Assemblage_Ballon)((RT2012.Extensions.Production_Stockage.IData_Production_Stockage_Extension)lIRT_Data_Ballon)).Assemblage_Echangeur_Generateur_Ballon_Collection.Add(new Prepro_Ballon_Service().Create_Assemblage_Echangeur_Generateur_Base(lIRT_Data_Ballon, aOri_Alpha, aOri_Beta, aE_Mode_de_calcul, aType_Etude_Sensibilite));
 
                     // A null back-up collection and an empty one both mean no back-up assembly.
                     if (lIRT_Data_Ballon.Source_Ballon_Appoint_Collection != null)
                     {
                         if (lIRT_Data_Ballon.Source_Ballon_Appoint_Collection.Count != 0)
-                            ((NORBEMEX_Data_Assemblage_Ballon)((RT2012.Extensions.Production_Stockage.IData_Production_Stockage_Extension)lIRT_Data_Ballon)).Assemblage_Echangeur_Generateur_Ballon_Collection.Add((NORBEMEX_Data_Assemblage_Echangeur_Generateur_Ballon)new Prepro_Ballon_Service().Create_Assemblage_Echangeur_Generateur_Appoint(lIRT_Data_Ballon));
+                            ((NORBEMEX_Data_Assemblage_Ballon)((RT2012.Extensions.Production_Stockage.IData_Production_Stockage_Extension)lIRT_Data_Ballon)).Assemblage_Echangeur_Generateur_Ballon_Collection.Add(new Prepro_Ballon_Service().Create_Assemblage_Echangeur_Generateur_Appoint(lIRT_Data_Ballon));
                     }
 
                     vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Add(lIRT_Data_Ballon as NORBEMEX_Data_Generateur);
@@ -171,10 +171,10 @@ namespace RT2012.Prepro_RT
 
                             // base_et_appoint sets both presence flags. A tank can therefore
                             // require both a back-up and a base generator.
-                            if (((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.ECS || ((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage_et_ECS)
+                            if (lIRT_Data_Ballon.Id_Fou_Sto == RT_Id_FouGen_Mode1.ECS || lIRT_Data_Ballon.Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage_et_ECS)
                                 Presence_Ballon_Appoint_Instantane = true;
 
-                            if (((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage || ((IRT_Data_Ballon_Base)lIRT_Data_Ballon).Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage_et_ECS)
+                            if (lIRT_Data_Ballon.Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage || lIRT_Data_Ballon.Id_Fou_Sto == RT_Id_FouGen_Mode1.Chauffage_et_ECS)
                                 Presence_Ballon_Base_Instantane = true;
 
                             // This scans only the generators converted in the loop above. The tank
@@ -365,7 +365,7 @@ namespace RT2012.Prepro_RT
                     if (lIRT_Data_Source is RT_Data_Source_Amont)
                         throw new InputDataException("Aucun générateur n'a été connecté à la source amont", (RT_Data_Source_Amont)lIRT_Data_Source);
                     else
-                        throw new InputDataException("Aucun générateur n'a été connecté à la source amont extension nommée : "+((IObjetBase)lIRT_Data_Source).Name);
+                        throw new InputDataException("Aucun générateur n'a été connecté à la source amont extension nommée : "+ lIRT_Data_Source.Name);
 
                 }
 
@@ -401,7 +401,7 @@ namespace RT2012.Prepro_RT
                         (RT_Data_Source_Amont)lIRT_Data_Source, nameof(RT_Data_Source_Amont.Id_Fl_Amont));
                     else
                         throw new InputDataException(
-                        "Les générateurs ne sont pas compatibles avec la source amont extension nommée : " + ((IObjetBase)lIRT_Data_Source).Name + ", Champ devant être modifié : Id_Fl_Amont");
+                        "Les générateurs ne sont pas compatibles avec la source amont extension nommée : " + lIRT_Data_Source.Name + ", Champ devant être modifié : Id_Fl_Amont");
                 }
 
                 // Built-in sources are converted. Extension sources are added as they are, but
@@ -457,15 +457,15 @@ namespace RT2012.Prepro_RT
                     { 
                     // An ECS-capable base source whose role is back-up is exempt from the source
                     // requirement. The thermodynamic base-tank source type is always checked.
-                    if (((NORBEMEX_Data_Generateur)(IData_Service_ECS)ln_Data_Source_Ballon_Base).Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.ECS)
+                    if (((IData_Service_ECS)ln_Data_Source_Ballon_Base).Id_Fou_Gen != RT_Types_Fonctionnements_Generateur.ECS)
                             if (!lData_Gen_with_Source_Amont.Contains((IData_Generateur_Thermodynamique)ln_Data_Source_Ballon_Base))
                                 throw new InputDataException(
-                                    "Assemblage production-stockage: le générateur thermodynamique de base " + ((IRT_Data_Generateur)ln_Data_Source_Ballon_Base).Name + " (index:" + ((IRT_Data_Generateur)ln_Data_Source_Ballon_Base).Index + ") n'est relié à aucune source amont.");
+                                    "Assemblage production-stockage: le générateur thermodynamique de base " + ln_Data_Source_Ballon_Base.Name + " (index:" + ln_Data_Source_Ballon_Base.Index + ") n'est relié à aucune source amont.");
                     }
                     if (ln_Data_Source_Ballon_Base is RT_Data_Source_Ballon_Base_Thermodynamique)
                         if (!lData_Gen_with_Source_Amont.Contains((IData_Generateur_Thermodynamique)ln_Data_Source_Ballon_Base))
                             throw new InputDataException(
-                                "Assemblage production-stockage: le générateur thermodynamique de base " + ((IRT_Data_Generateur)ln_Data_Source_Ballon_Base).Name + " (index:" + ((IRT_Data_Generateur)ln_Data_Source_Ballon_Base).Index + ") n'est relié à aucune source amont.");
+                                "Assemblage production-stockage: le générateur thermodynamique de base " + ln_Data_Source_Ballon_Base.Name + " (index:" + ln_Data_Source_Ballon_Base.Index + ") n'est relié à aucune source amont.");
 
                 }
 
@@ -543,7 +543,7 @@ namespace RT2012.Prepro_RT
                 double lw_theta_wm_prodsto_ecs = 99.0;
                 foreach (RT2012.Extensions.Production_Stockage.IRT_Data_Production_Stockage rt_prodsto in a_RTData_Generation.Production_Stockage_ECS_Collection)
                 {
-                    RT_Id_FouGen_Mode1 Id_Fou_Sto = ((IRT_Data_Ballon_Base)rt_prodsto).Id_Fou_Sto;
+                    RT_Id_FouGen_Mode1 Id_Fou_Sto = rt_prodsto.Id_Fou_Sto;
 
                     if (vGeneration.Gestion_Regulation_Generation.Generateur_Collection[vGeneration.Gestion_Regulation_Generation.Generateur_Collection.Count - 1] is COMETH_Data_Generateur)
                     {

@@ -197,9 +197,9 @@ namespace RT2012.Prepro_RT
                     aSouf.Index_Aeration = aAeration.Index;
                     #endregion
 
-                    ((List<COMETH.COMETH_Data_Aeration>)aComethData_Groupe.Aeration_Collection).Add(aCometh_Aeration);
-                    ((List<COMETH.COMETH_Data_Bouche_Conduit>)aComethData_Groupe.Bouche_Conduit_Collection).Add(aRep);
-                    ((List<COMETH.COMETH_Data_Bouche_Conduit>)aComethData_Groupe.Bouche_Conduit_Collection).Add(aSouf);
+                    aComethData_Groupe.Aeration_Collection.Add(aCometh_Aeration);
+                    aComethData_Groupe.Bouche_Conduit_Collection.Add(aRep);
+                    aComethData_Groupe.Bouche_Conduit_Collection.Add(aSouf);
                 }
             }
         }
@@ -246,8 +246,8 @@ namespace RT2012.Prepro_RT
                     aConduit_Rep.Index_Systeme_Mecanique = 1;
                     aConduit_Souf.Index_Systeme_Mecanique = 1;
 
-                    ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduit_Rep);
-                    ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduit_Souf);
+                    aData_Groupe.Bouche_Conduit_Collection.Add(aConduit_Rep);
+                    aData_Groupe.Bouche_Conduit_Collection.Add(aConduit_Souf);
                     break;
                 case E_Mode_de_calcul.CalculC:
                 case E_Mode_de_calcul.CalculE_Hiver:
@@ -362,7 +362,7 @@ namespace RT2012.Prepro_RT
                                 aConduitRep.R_rep = aBoucheConduit.R_rep;
                                 aConduitRep.Index_Systeme_Mecanique = aBoucheConduit.Id_Systeme_Mecanique;
                                 aConduitRep.Qrep_rafnoc = -aBoucheConduit.Qspec_rep_rafnoc / heureEnSecondes;
-                                ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitRep);
+                                aData_Groupe.Bouche_Conduit_Collection.Add(aConduitRep);
                             }
                             else
                             {
@@ -407,23 +407,23 @@ namespace RT2012.Prepro_RT
                                             COMETH.COMETH_Data_Emetteur_Chaud aEmetChaud_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                                             aEmetChaud_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetChaud_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
-                                            ((List<COMETH.COMETH_Data_Emetteur_Chaud>)aData_Groupe.Emetteur_Chaud_Collection).Add(aEmetChaud_ComethEntry);
+                                            aData_Groupe.Emetteur_Chaud_Collection.Add(aEmetChaud_ComethEntry);
                                         }
                                         if (aEmetteur.Is_emetteur_froid == RT_Oui_Non.Oui)
                                         {
                                             COMETH.COMETH_Data_Emetteur_Froid aEmetFroid_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Froid(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                                             aEmetFroid_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetFroid_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
-                                            ((List<COMETH.COMETH_Data_Emetteur_Froid>)aData_Groupe.Emetteur_Froid_Collection).Add(aEmetFroid_ComethEntry);
+                                            aData_Groupe.Emetteur_Froid_Collection.Add(aEmetFroid_ComethEntry);
                                         }
                                         if (aEmetteur.Gest_vcv != E_Gestion_Ventilation.Pas_De_Ventilateur)
                                         {
-                                            ((List<COMETH.COMETH_Data_Ventilateur_Local>)aData_Groupe.Ventilateur_Local_Collection).Add(Convert_Data_Ventilateur_Local(aEmetteur));
+                                            aData_Groupe.Ventilateur_Local_Collection.Add(Convert_Data_Ventilateur_Local(aEmetteur));
                                         }
                                     }
                                 }
                                 aConduitSouf_ComethEntry.Qsouf_rafnoc = aBoucheConduit.Qspec_souf_rafnoc / heureEnSecondes;
-                                ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitSouf_ComethEntry);
+                                aData_Groupe.Bouche_Conduit_Collection.Add(aConduitSouf_ComethEntry);
                             }
                         }
                     }
@@ -508,7 +508,7 @@ namespace RT2012.Prepro_RT
                                 aConduitRep.R_rep = aBoucheConduit.R_rep;
                                 aConduitRep.Index_Systeme_Mecanique = aBoucheConduit.Id_Systeme_Mecanique;
                                 aConduitRep.Qrep_rafnoc = -aBoucheConduit.Qspec_rep_rafnoc / heureEnSecondes;
-                                ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitRep);
+                                aData_Groupe.Bouche_Conduit_Collection.Add(aConduitRep);
                             }
                             else
                             {
@@ -552,23 +552,23 @@ namespace RT2012.Prepro_RT
                                             COMETH.COMETH_Data_Emetteur_Chaud aEmetChaud_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Chaud(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                                             aEmetChaud_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetChaud_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
-                                            ((List<COMETH.COMETH_Data_Emetteur_Chaud>)aData_Groupe.Emetteur_Chaud_Collection).Add(aEmetChaud_ComethEntry);
+                                            aData_Groupe.Emetteur_Chaud_Collection.Add(aEmetChaud_ComethEntry);
                                         }
                                         if (aEmetteur.Is_emetteur_froid == RT_Oui_Non.Oui)
                                         {
                                             COMETH.COMETH_Data_Emetteur_Froid aEmetFroid_ComethEntry = new Prepro_Emetteur_Service().Convert_Data_Emetteur_Froid(aEmetteur, a_Mode, E_Type_Etude_Sensibilite.Etude_Conventionnelle);
                                             aEmetFroid_ComethEntry.IsConnectedToBoucheConduit = true;
                                             aEmetFroid_ComethEntry.IdBoucheConduit = aBoucheConduit.Index;
-                                            ((List<COMETH.COMETH_Data_Emetteur_Froid>)aData_Groupe.Emetteur_Froid_Collection).Add(aEmetFroid_ComethEntry);
+                                            aData_Groupe.Emetteur_Froid_Collection.Add(aEmetFroid_ComethEntry);
                                         }
                                         if (aEmetteur.Gest_vcv != E_Gestion_Ventilation.Pas_De_Ventilateur)
                                         {
-                                            ((List<COMETH.COMETH_Data_Ventilateur_Local>)aData_Groupe.Ventilateur_Local_Collection).Add(Convert_Data_Ventilateur_Local(aEmetteur));
+                                            aData_Groupe.Ventilateur_Local_Collection.Add(Convert_Data_Ventilateur_Local(aEmetteur));
                                         }
                                     }
                                 }
                                 aConduitSouf.Qsouf_rafnoc = aBoucheConduit.Qspec_souf_rafnoc / heureEnSecondes;
-                                ((List<COMETH.COMETH_Data_Bouche_Conduit>)aData_Groupe.Bouche_Conduit_Collection).Add(aConduitSouf);
+                                aData_Groupe.Bouche_Conduit_Collection.Add(aConduitSouf);
                             }
                         }
                     }
@@ -594,7 +594,7 @@ namespace RT2012.Prepro_RT
 
             // This check runs after every outlet is converted. Emitters already in the group count
             // too, so a group whose emitters all come from elsewhere passes.
-            if (((List<COMETH.COMETH_Data_Emetteur_Froid>)aData_Groupe.Emetteur_Froid_Collection).Count == 0 && ((List<COMETH.COMETH_Data_Emetteur_Chaud>)aData_Groupe.Emetteur_Chaud_Collection).Count == 0)
+            if (aData_Groupe.Emetteur_Froid_Collection.Count == 0 && aData_Groupe.Emetteur_Chaud_Collection.Count == 0)
                 throw new InputDataException("Un groupe doit être muni d'au moins un émetteur connecté à une génération.");
         }
         #endregion

@@ -303,7 +303,7 @@ namespace RT2012.Prepro_RT
                                         if (lEmet.Is_emetteur_chaud == RT_Oui_Non.Oui && lEmet.Distribution_Groupe_Chaud != null &&
                                            lEmet.Distribution_Groupe_Chaud.Id_Ballon == lballoncentralise.Index)
                                         {
-                                            COMETH_Data_Assemblage_Ballon_Decentralise_PCAD lballonPCAD = (COMETH_Data_Assemblage_Ballon_Decentralise_PCAD)(((COMETH_Data_PCAD)lPCADProjet).Assemblage_Ballon_Decentralise_PCAD_Collection.GetElementAtIndex(lballoncentralise.Index));                                            
+                                            COMETH_Data_Assemblage_Ballon_Decentralise_PCAD lballonPCAD = (COMETH_Data_Assemblage_Ballon_Decentralise_PCAD)(lPCADProjet.Assemblage_Ballon_Decentralise_PCAD_Collection.GetElementAtIndex(lballoncentralise.Index));                                            
 
                                             COMETH_Data_Distribution_Groupe_Chaud lDistrChaud = Convert_Data_Distribution_Groupe_Chaud(
                                                 lEmet.Distribution_Groupe_Chaud, a_RT_Data_Projet.Simu.Type_Etude_Sensibilite);

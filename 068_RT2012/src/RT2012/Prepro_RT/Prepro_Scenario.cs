@@ -566,7 +566,7 @@ namespace RT2012.Prepro_RT
             Cadenceur.Init_Scenario();
             // The month counter starts from the clock's initial month and the week counter from
             // the first week, on every run.
-            m_Numero_Mois_Legal = (Extensions.RT_Mois)Cadenceur.IMOIS.Valeur;
+            m_Numero_Mois_Legal = Cadenceur.IMOIS.Valeur;
             m_Numero_Semaine_Mois = 1;
 
             while (!Cadenceur.EOF)

@@ -180,7 +180,7 @@ namespace RT2012.Typologie
         {
             // Altitude classes are matched by their integer value, 0 to 2, each step adding 0.1;
             // the category argument has no effect for this type.
-            if ((int)aE_Classe_Altitude == 0)
+            if (aE_Classe_Altitude == 0)
                 return 0.0;
             else if ((int)aE_Classe_Altitude == 1)
                 return 0.1;
@@ -312,7 +312,7 @@ namespace RT2012.Typologie
         /// <returns></returns>
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
-            if ((int)aE_Classe_Altitude == 0)
+            if (aE_Classe_Altitude == 0)
                 return 0.0;
             else if ((int)aE_Classe_Altitude == 1)
                 return 0.1;

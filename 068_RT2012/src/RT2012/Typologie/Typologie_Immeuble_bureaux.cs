@@ -199,7 +199,7 @@ namespace RT2012.Typologie
         public override double GetM_BAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             // Offices step by 0.2 per altitude class, twice the Cep step in GetM_CAlt.
-            if((int)aE_Classe_Altitude == 0)
+            if(aE_Classe_Altitude == 0)
                 return 0.0;
             else if ((int)aE_Classe_Altitude == 1)
                 return 0.2;
@@ -317,7 +317,7 @@ namespace RT2012.Typologie
         public override double GetM_CAlt(E_Classe_Altitude aE_Classe_Altitude, E_Categorie_Ce1_Ce2 aE_Categorie_Ce1_Ce2)
         {
             // Altitude class matched by integer value, 0 to 2; the category argument is ignored.
-            if((int)aE_Classe_Altitude == 0)
+            if(aE_Classe_Altitude == 0)
                 return 0.0;
             else if ((int)aE_Classe_Altitude == 1)
                 return 0.1;

@@ -23,17 +23,17 @@ namespace RT2012.Typologie
             E_Locaux_Enseignement_Primaire aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Salle_De_Classe;
             // The rows are stored as object and cast back to double[] in getC1, so each one must
             // stay a double[] of at least as many entries as there are management modes.
-            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.95, 0.9, 0.85, 0.75 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 300.0;
+            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.95, 0.9, 0.85, 0.75 }; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 300.0;
             aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Salle_De_Reunion;
-            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 500.0;
+            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.9, 0.85, 0.8, 0.7 }; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 500.0;
             aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Bureau;
-            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 300.0;
+            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 }; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 300.0;
             aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Salle_De_Repos;
-            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 300.0;
+            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.8, 0.75, 0.7, 0.6 }; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 300.0;
             aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Circulation_Accueil;
-            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.6, 0.55, 0.5, 0.4 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 100.0;
+            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.6, 0.55, 0.5, 0.4 }; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 100.0;
             aLocaux_Locaux_Enseignement_Primaire = E_Locaux_Enseignement_Primaire.Sanitaire_Vestiaire;
-            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 } as object; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 200.0;
+            m_C1[aLocaux_Locaux_Enseignement_Primaire.ToString()] = new double[] { 1, 0.7, 0.65, 0.6, 0.5 }; m_EIref[aLocaux_Locaux_Enseignement_Primaire.ToString()] = 200.0;
         }
 
         /// <summary>

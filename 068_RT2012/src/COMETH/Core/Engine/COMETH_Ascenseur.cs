@@ -153,7 +153,7 @@ namespace COMETH {
         /// </summary>
         double Calcul_Spectre_Charge(E_Direction direction, double X) {
             double a = 0;
-            if ((int)direction == 0) {
+            if (direction == 0) {
                 if (X == 0) a = 0.50;
                 else if (X == 0.25) a = 0.3;
                 else if (X == 0.50 || X == 0.75) a = 0.1;

@@ -391,7 +391,7 @@ namespace COMETH
         public COMETH_Boucle_Solaire(COMETH_Data_Boucle_Solaire aNORBEMEXBoucleSolaire,
                                     COMETH_Data_Sortie_Generateur aData_Sortie_Generateur,
                                     Int32 aPos_Gen, Int32 aId_raccord_gnr) :
-            base((COMETH_Data_Generateur)aNORBEMEXBoucleSolaire,
+            base(aNORBEMEXBoucleSolaire,
                         aData_Sortie_Generateur,
                         aPos_Gen, aId_raccord_gnr)
         {

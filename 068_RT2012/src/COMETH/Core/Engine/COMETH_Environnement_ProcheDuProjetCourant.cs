@@ -616,7 +616,7 @@ public class COMETH_Environnement_ProcheDuProjetCourant : IObjetBase, ICadenceur
             for (int k = 0; k < lineaire.Id_Mas.Length; k++)
             {
                 IMoteur_Masque Val_Mask = m_Masque_Collection[m_Masque_Collection.Get_indice(lineaire.Id_Mas[k])];
-                Val_Mask.calcul_coefficient_affaiblissement_solaire((IMoteur_Lineaire)lineaire);
+                Val_Mask.calcul_coefficient_affaiblissement_solaire(lineaire);
                 Val_Temp1 = Val_Temp1 * Val_Mask.FfDir;
             }
 
@@ -637,7 +637,7 @@ public class COMETH_Environnement_ProcheDuProjetCourant : IObjetBase, ICadenceur
             for (int k = 0; k < capteur.Data.Id_Mas.Length; k++)
             {
                 IMoteur_Masque Val_Mask = m_Masque_Collection[m_Masque_Collection.Get_indice(capteur.Data.Id_Mas[k])];
-                Val_Mask.calcul_coefficient_affaiblissement_solaire((IMoteur_Capteur_PV)capteur);
+                Val_Mask.calcul_coefficient_affaiblissement_solaire(capteur);
                 Val_Temp1 *= Val_Mask.FfDir;
                 // When several distant azimuthal masks are listed, the last one in Id_Mas order
                 // supplies Az_rel and Hs.

@@ -171,15 +171,15 @@ namespace COMETH
                     // A reversible unit is treated as a loop unit only if both its heating and
                     // cooling halves are connected to the loop source. Otherwise each half joins
                     // the matching backup list. A loop source must exist by this point.
-                    if ((m_Source_Amont_Boucle_Eau.Generateurs_Thermodynamiques_connectes.Contains((IMoteur_Generateur_Thermodynamique)(gen as COMETH_Generateur_Thermodynamique_Reversible).Generateur_Thermo_Chauffage)) &&
-                        (m_Source_Amont_Boucle_Eau.Generateurs_Thermodynamiques_connectes.Contains((IMoteur_Generateur_Thermodynamique)(gen as COMETH_Generateur_Thermodynamique_Reversible).Generateur_Thermo_Refroidissement)))
+                    if ((m_Source_Amont_Boucle_Eau.Generateurs_Thermodynamiques_connectes.Contains((gen as COMETH_Generateur_Thermodynamique_Reversible).Generateur_Thermo_Chauffage)) &&
+                        (m_Source_Amont_Boucle_Eau.Generateurs_Thermodynamiques_connectes.Contains((gen as COMETH_Generateur_Thermodynamique_Reversible).Generateur_Thermo_Refroidissement)))
                     {
                         m_Generateur_Thermodynamique_BE_Collection.Add(new COMETH_Generateur_Sur_Boucle_Eau((COMETH_Generateur_Thermodynamique_Reversible)gen));
                     }
                     else
                     {
-                        m_Generateur_Chauffage_Boucle_Eau_Collection.Add((IMoteur_Generateur)(gen as COMETH_Generateur_Thermodynamique_Reversible).Generateur_Thermo_Chauffage);
-                        m_Generateur_Refroidissement_Boucle_Eau_Collection.Add((IMoteur_Generateur)(gen as COMETH_Generateur_Thermodynamique_Reversible).Generateur_Thermo_Refroidissement);
+                        m_Generateur_Chauffage_Boucle_Eau_Collection.Add((gen as COMETH_Generateur_Thermodynamique_Reversible).Generateur_Thermo_Chauffage);
+                        m_Generateur_Refroidissement_Boucle_Eau_Collection.Add((gen as COMETH_Generateur_Thermodynamique_Reversible).Generateur_Thermo_Refroidissement);
                     }
                 }
                 else

@@ -214,7 +214,7 @@ namespace COMETH
 			int t1 = Cadenceur.Jour_annee.Valeur - 1;
 
 			// True only at hours that are multiples of 24, so the average moves once per day.
-			if ((double)Cadenceur.T_Simul.Valeur / 24 - (int)(Cadenceur.T_Simul.Valeur / 24) == 0)
+			if ((double)Cadenceur.T_Simul.Valeur / 24 - Cadenceur.T_Simul.Valeur / 24 == 0)
 			{
 
 				// The first day has no previous day, so the average starts at 0.

@@ -213,13 +213,13 @@ public abstract class COMETH_PCAD : COMETH_Objet
 		sortieBoucleSolaire.nb_assembl = 1;
 		// Only these two loop data types build a loop. The runtime type chooses between the
 		// built-in engine and an extension engine.
-		if ((object)aPCAD.IBoucle_solaire is COMETH_Data_Boucle_Solaire)
+		if (aPCAD.IBoucle_solaire is COMETH_Data_Boucle_Solaire)
 		{
 			this.m_Boucle_solaire = new COMETH_Boucle_Solaire(aPCAD.IBoucle_solaire as COMETH_Data_Boucle_Solaire, sortieGenerateur, 0, aId_raccord_gnr);
 			this.m_Boucle_solaire.Data = aPCAD.IBoucle_solaire;
 			(this.m_Boucle_solaire as COMETH_Boucle_Solaire).Data_Sortie_Boucle_Solaire = sortieBoucleSolaire;
 		}
-		else if ((object)aPCAD.IBoucle_solaire is IData_Boucle_Solaire_ProdCAD_Extension)
+		else if (aPCAD.IBoucle_solaire is IData_Boucle_Solaire_ProdCAD_Extension)
 		{
 			this.m_Boucle_solaire = ExtensionsManager.AjouteBoucleSolaireProdCADAuMoteur(aPCAD.IBoucle_solaire as IData_Boucle_Solaire_ProdCAD_Extension, sortieBoucleSolaire);
 			ExtensionsManager.AjoutMasquesBoucleSolaire(this.m_Boucle_solaire, aPCAD.IBoucle_solaire as IData_Boucle_Solaire);
@@ -423,12 +423,12 @@ public abstract class COMETH_PCAD : COMETH_Objet
 		foreach (COMETH_Ballon_Decentralise_PCAD ballon in this.m_Ballon_Decentralise_PCAD_Collection)
 		{
 			int zone = ballon.Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[0].z;
-			volumeTotal += ballon.Assemblage_Ballon_Generique.Ballon_Stockage[0].v_z[zone] * (double)ballon.nb_sto_b;
+			volumeTotal += ballon.Assemblage_Ballon_Generique.Ballon_Stockage[0].v_z[zone] * ballon.nb_sto_b;
 		}
 		foreach (COMETH_Ballon_Decentralise_PCAD ballon in this.m_Ballon_Decentralise_PCAD_Collection)
 		{
 			int zone = ballon.Assemblage_Ballon_Generique.Gestion_Regulation_Thermostat_Ballon[0].z;
-			this.m_Rat_PCAD[ballon.Index] = ballon.Assemblage_Ballon_Generique.Ballon_Stockage[0].v_z[zone] * (double)ballon.nb_sto_b / volumeTotal;
+			this.m_Rat_PCAD[ballon.Index] = ballon.Assemblage_Ballon_Generique.Ballon_Stockage[0].v_z[zone] * ballon.nb_sto_b / volumeTotal;
 		}
 	}
 
@@ -447,13 +447,13 @@ public abstract class COMETH_PCAD : COMETH_Objet
 			// Demand per unit tank is the first distribution's primary demand plus the
 			// carried-over amount, split over nb_sto_b. Example: 12 + 3 over 3 tanks gives 5. The
 			// carry-over is then cleared so it counts only once.
-			ballon.Qw_sto_unit_e = (ballon.Distribution_Intergroupe_ECS_Collection[0].Phi_Sys_Prim_Ecs + ballon.Qw_report) / (double)ballon.nb_sto_b;
+			ballon.Qw_sto_unit_e = (ballon.Distribution_Intergroupe_ECS_Collection[0].Phi_Sys_Prim_Ecs + ballon.Qw_report) / ballon.nb_sto_b;
 			ballon.Qw_report = 0.0;
 			if (ballon.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage || ballon.Id_Fou_Gen == RT_Types_Fonctionnements_Generateur.Chauffage_et_ECS)
 			{
 				ballon.Distribution_Intergroupe_Chaud_Collection.Run();
 				ballon.Send_Donnnes_Aux_Groupes_Distri_Chaud();
-				ballon.Qreq_tot_ch = ballon.Distribution_Intergroupe_Chaud_Collection[0].Phi_Sys_Prim / (double)ballon.nb_sto_b;
+				ballon.Qreq_tot_ch = ballon.Distribution_Intergroupe_Chaud_Collection[0].Phi_Sys_Prim / ballon.nb_sto_b;
 				// Heating carry-over from the previous hour is added the same way and then reset.
 				// Run stores the new one after the heating calculation.
 				ballon.Qreq_tot_ch += ballon.Q_rep_Ch_h_1;

@@ -65,7 +65,7 @@ public class COMETH_PCAD_CESCAI : COMETH_PCAD
 			}
 			ballon.Calcul_Pertes();
 			ballon.Injecte_Pertes_Data_Sortie();
-			ballon.Calcul_Energie_Fournie_Ballon_Decentralise(this.m_Rat_PCAD[ballon.Index] * energieDisponible / (double)ballon.nb_sto_b);
+			ballon.Calcul_Energie_Fournie_Ballon_Decentralise(this.m_Rat_PCAD[ballon.Index] * energieDisponible / ballon.nb_sto_b);
 			ballon.Injection_Puissance_Requise_dans_la_base();
 			// Temperature is recomputed after the solar draw and again after the backup. The
 			// backup runs with factor 1.0 once its losses are cancelled.
@@ -89,7 +89,7 @@ public class COMETH_PCAD_CESCAI : COMETH_PCAD
 			ballon.Send_Pertes_Aux_Groupes();
 			// Solar energy drawn by all tanks is removed from the central tank before the loop
 			// runs on its first layer's temperature.
-			energieSolaireFournie += ballon.Q_sol_fou_unit * (double)ballon.nb_sto_b;
+			energieSolaireFournie += ballon.Q_sol_fou_unit * ballon.nb_sto_b;
 		}
 		this.m_Ballon_Centralise_PCAD.Soustraction_Puissance(energieSolaireFournie);
 		this.m_Ballon_Centralise_PCAD.Calcul_Temperature_Apres_Puisage();

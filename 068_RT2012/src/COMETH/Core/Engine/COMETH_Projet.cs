@@ -920,7 +920,7 @@ namespace COMETH
 								{
 									if (iMoteur_Espace_Tampon is COMETH_Espace_Tampon)
 									{
-										((COMETH_Espace_Tampon)(iMoteur_Espace_Tampon as COMETH_Espace_Tampon)).Groupe_Collection.Add(cometh_Groupe5);
+										(iMoteur_Espace_Tampon as COMETH_Espace_Tampon).Groupe_Collection.Add(cometh_Groupe5);
 									}
 									espaceTamponConnecte = true;
 								}
@@ -929,7 +929,7 @@ namespace COMETH
 							// object, so it sees the groups added to the space.
 							if (iMoteur_Espace_Tampon is COMETH_Espace_Tampon_Solarise)
 							{
-								((COMETH_Espace_Tampon_Solarise)iMoteur_Espace_Tampon).Ges_Reg_Espace_Tampon_Solarise.Groupe_Collection = ((COMETH_Espace_Tampon_Solarise)(iMoteur_Espace_Tampon as COMETH_Espace_Tampon_Solarise)).Groupe_Collection;
+								((COMETH_Espace_Tampon_Solarise)iMoteur_Espace_Tampon).Ges_Reg_Espace_Tampon_Solarise.Groupe_Collection = (iMoteur_Espace_Tampon as COMETH_Espace_Tampon_Solarise).Groupe_Collection;
 							}
 							foreach (IMoteur_Ventilation_Mecanique iMoteur_Ventilation_Mecanique in cometh_Zone6.Ventilation_Mecanique_Collection)
 							{

@@ -409,7 +409,7 @@ namespace COMETH
                             // the newest 24 entries are added, and the count rises by 24. Example:
                             // average 0.5 over 168 hours, newest day 48, Agr 2 give (84 + 24) /
                             // 192 = 0.5625. The stored day sum here is the newest 24 entries.
-                            double l_m_temporaire = (double)m_nbh_total_somme;
+                            double l_m_temporaire = m_nbh_total_somme;
                             m_nbh_total_somme = m_nbh_total_somme + 24;
                             m_somme_bbchaud_sur_le_28eme_jour_precedent = 0.0;
                             for (l_i = 0; l_i < 24; l_i++)

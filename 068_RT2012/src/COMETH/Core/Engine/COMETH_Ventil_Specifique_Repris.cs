@@ -112,7 +112,7 @@ namespace COMETH
         {
             // Ivent must have an entry for every simulation step. Truncating it to int must give a
             // valid mode index, because it indexes the tables below.
-            this.m_Ven_State = (int)m_Ivent[Cadenceur.T_Simul.Valeur];
+            this.m_Ven_State = m_Ivent[Cadenceur.T_Simul.Valeur];
 
             // The boosted mode replaces both flows whatever the hourly state.
             if (m_I_rafnoc_active == 1)

@@ -40,7 +40,7 @@ public class COMETH_Ventil_Specifique_Repris_Aeration : COMETH_Ventil_Specifique
     {
         // m_Ivent at this step must be 0 (unoccupied) or 1 (occupied), since it indexes the table
         // directly.
-        m_Ven_State = (int)m_Ivent[this.Cadenceur.T_Simul.Valeur];
+        m_Ven_State = m_Ivent[this.Cadenceur.T_Simul.Valeur];
         m_Qv_rep = m_Qv_rep_dep[m_Ven_State];
         m_Qv_rep_cond = m_Qv_rep;
     }

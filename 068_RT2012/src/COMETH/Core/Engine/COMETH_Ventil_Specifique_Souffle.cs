@@ -95,7 +95,7 @@ public class COMETH_Ventil_Specifique_Souffle : COMETH_Ventil_Specifique_Base_So
         }
 
         // m_Ivent must be 0 or 1 here, since it indexes both tables.
-        m_Ven_State = (int)m_Ivent[this.Cadenceur.T_Simul.Valeur];
+        m_Ven_State = m_Ivent[this.Cadenceur.T_Simul.Valeur];
         m_Qv_souf = m_Qv_souf_tab[m_Ven_State];
         m_Qv_souf_cond = Qv_souf_cond_tab[m_Ven_State];
     }

@@ -50,7 +50,7 @@ public class COMETH_Ventil_Specifique_Souffle_Aeration : COMETH_Ventil_Specifiqu
     public void Calcul_Debits_Volumiques()
     {
         // m_Ivent must be 0 (unoccupied) or 1 (occupied), since it indexes the table directly.
-        m_Ven_State = (int)m_Ivent[this.Cadenceur.T_Simul.Valeur];
+        m_Ven_State = m_Ivent[this.Cadenceur.T_Simul.Valeur];
         m_Qv_souf = m_Qv_souf_dep[m_Ven_State];
         m_Qv_souf_cond = m_Qv_souf;
     }

@@ -152,7 +152,7 @@ namespace COMETH
         {
             m_Is_Horaire_Ven_Hyb = false;
             m_Is_Condition_Ven_Hyb = false;
-            int lH = (int)Cadenceur.Heure_Legal.Valeur;
+            int lH = Cadenceur.Heure_Legal.Valeur;
             if ((m_H_gd[0] <= lH && lH <= m_H_gd[1]) || (m_H_gd[2] <= lH && lH <= m_H_gd[3]))
             {
                 m_Is_Horaire_Ven_Hyb = true;

@@ -13,8 +13,8 @@ namespace COMETH.Moteur.Bat {
     /// <summary>
     /// Both previous-hour operative temperatures start at 18 until the caller sets them.
     /// </summary>
-    double m_Theta_op_h_1 = (double)18;
-    double m_Theta_op_h_2 = (double)18;
+    double m_Theta_op_h_1 = 18;
+    double m_Theta_op_h_2 = 18;
 
     int m_Nb;
     double m_Qv_air_h_1 = 0;
@@ -239,7 +239,7 @@ namespace COMETH.Moteur.Bat {
         if (m_Qv_air_h_1 == m_Qv_air_max) m_Qv_air = m_Qv_air_max;
         else if (m_Qv_air_h_1 == m_Qv_air_int) m_Qv_air = m_Qv_air_int;
       }
-      else m_Qv_air = (double)0;
+      else m_Qv_air = 0;
     }
     private void Calcul_Delta_theta_op_BA(double Theta_i_gr, double Theta_rm_gr)
     {

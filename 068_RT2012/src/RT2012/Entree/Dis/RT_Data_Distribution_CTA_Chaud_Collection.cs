@@ -49,7 +49,7 @@ namespace RT2012.Entree.Dis
         {
             // Only typed instances can enter through this method, which keeps the cast in the
             // indexer valid; null is not rejected.
-            List.Add((object)aDistributionCTAChaud);
+            List.Add(aDistributionCTAChaud);
         }
     }
 }

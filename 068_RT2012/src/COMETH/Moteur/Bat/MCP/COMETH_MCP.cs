@@ -348,9 +348,9 @@ namespace COMETH.Moteur.Bat.MCP
         private void Calcul_profil_de_variation()
         {
             // Calcul de la capacité thermique maxi de la phase de fusion de la MCP
-            m_Cp_maxF = m_Cp_mcp_b + 2 * ((double)m_Lv / (m_T_2F - m_T_1F));
+            m_Cp_maxF = m_Cp_mcp_b + 2 * (m_Lv / (m_T_2F - m_T_1F));
             // Calcul de la capacité thermique maxi de la phase de solidification de la MCP
-            m_Cp_maxS = m_Cp_mcp_b + 2 * ((double)m_Lv / (m_T_2S - m_T_1S));
+            m_Cp_maxS = m_Cp_mcp_b + 2 * (m_Lv / (m_T_2S - m_T_1S));
         }
 
         /// <summary>

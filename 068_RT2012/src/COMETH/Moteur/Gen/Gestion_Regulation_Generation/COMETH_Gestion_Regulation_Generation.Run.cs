@@ -91,7 +91,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 				// Switching counter: a demand under Rdim times the next entry of m_Pngen_Fr_Ecs
 				// lowers the count by one, floored at 0. Any larger demand resets it to
 				// m_Nbasculement. The generator runs only while the count stays above zero.
-				if (qReq_Fr + qReq_Ecs < (double)generateur.Data.Rdim * m_Pngen_Fr_Ecs[index + 1])
+				if (qReq_Fr + qReq_Ecs < generateur.Data.Rdim * m_Pngen_Fr_Ecs[index + 1])
 				{
 					m_Nb_Basculements_Generateurs[generateur] = Math.Max(0, --m_Nb_Basculements_Generateurs[generateur]);
 				}
@@ -225,7 +225,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 			Calcul_Conso_Rechauf_Boucle_Dist1re_ECS();
 			// Heating shortfall counts only while heating generation is authorised (factor 0 or
 			// 1), and ECS shortfall is always added. Both feed the same undersizing counter.
-			double aQrep = m_Q_rep_Ch * (double)m_Saison_Generation.Aut_eff_gen_ch + m_Q_rep_Ecs;
+			double aQrep = m_Q_rep_Ch * m_Saison_Generation.Aut_eff_gen_ch + m_Q_rep_Ecs;
 			Sous_Dimensionnement_Generation_Ch_Ecs(aQrep);
 			Sous_Dimensionnement_Generation_Fr(m_Q_rep_Fr);
 			Repartition_Conso();

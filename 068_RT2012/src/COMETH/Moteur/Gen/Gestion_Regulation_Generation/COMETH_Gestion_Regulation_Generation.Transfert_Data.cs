@@ -207,7 +207,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         // share the index, the last one is kept.
                         if (VMC is IMoteur_Ventilation_Mecanique_Extension && VMC.Index == ISource_Amont_Temp.Id_DF_SF_Extraction)
                         {
-                            ISource_Amont_Temp.VMC_DF_SF_Extraction = VMC as IMoteur_Ventilation_Mecanique;
+                            ISource_Amont_Temp.VMC_DF_SF_Extraction = VMC;
                         }
                     }
                     if (ISource_Amont_Temp.VMC_DF_SF_Extraction == null)

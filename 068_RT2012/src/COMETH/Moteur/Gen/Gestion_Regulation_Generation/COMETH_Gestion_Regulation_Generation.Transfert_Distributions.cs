@@ -200,7 +200,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 					foreach (var lData_Dist_Second_ECS
 						in lEnum_Dist_Primaire_ECS.Current.Dist_Second_ECS_Collection)
 						lDist_intergp_mixte.Distrib_Intergp_ECS.Dist_Second_ECS_Collection.Add(new COMETH_Distribution_Groupe_ECS(lData_Dist_Second_ECS as COMETH_Data_Distribution_Groupe_ECS));
-					(lDist_intergp_mixte.Distrib_Intergp_ECS as IMoteur_Extension).Initialise();
+					lDist_intergp_mixte.Distrib_Intergp_ECS.Initialise();
 
                     m_Dist_Primaire_ECS_Collection.Add(lDist_intergp_mixte.Distrib_Intergp_ECS);
                     m_Dist_Primaire_ECS_Collection.Broadcast_Pertes_vc_Prim_Collection.Add(lDist_intergp_mixte.Distrib_Intergp_ECS.Index, new List<Broadcast_Pertes>());

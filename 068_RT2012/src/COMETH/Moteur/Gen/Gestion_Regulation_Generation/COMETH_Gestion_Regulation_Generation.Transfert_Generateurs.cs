@@ -64,7 +64,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 					// constructor; Data is set after construction.
 					COMETH_Assemblage_Ballon_BaseSeule lAssemblageBallonBaseSeule = new COMETH_Assemblage_Ballon_BaseSeule(lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_BaseSeule, lAssemblageBallonAutre, aGestionRegulationGeneration.Pos_Gen, aGestionRegulationGeneration.Idraccord_Gnr);
 					lAssemblageBallonBaseSeule.Data = lEnum_Generateur.Current;
-					m_Generateur_Collection.Add(lAssemblageBallonBaseSeule as IMoteur_Generateur);
+					m_Generateur_Collection.Add(lAssemblageBallonBaseSeule);
 
 					#endregion Creation du moteur de l'objet 
 
@@ -103,7 +103,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
                     #region Creation de l'assemblage ballon general
 
-					m_Assemblage_Ballon_Collection.Add(lAssemblageBallonBaseSeule as IMoteur_Generateur);
+					m_Assemblage_Ballon_Collection.Add(lAssemblageBallonBaseSeule);
 					#endregion Creation de l'assemblage ballon general
 
 					#endregion Base seule
@@ -130,7 +130,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
 					COMETH_Assemblage_Ballon_AS_Instantane lAssemblageBaseInstantane = new COMETH_Assemblage_Ballon_AS_Instantane(lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_AS_Instantane, lAssemblageBallonASInstantane, aGestionRegulationGeneration.Pos_Gen, aGestionRegulationGeneration.Idraccord_Gnr);
 					lAssemblageBaseInstantane.Data = lEnum_Generateur.Current;
-					m_Generateur_Collection.Add(lAssemblageBaseInstantane as IMoteur_Generateur);
+					m_Generateur_Collection.Add(lAssemblageBaseInstantane);
 
 					#endregion Creation du moteur de l'objet 
 
@@ -156,7 +156,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
 					#region Creation de l'assemblage ballon general
 
-					m_Assemblage_Ballon_Collection.Add(lAssemblageBaseInstantane as IMoteur_Generateur);
+					m_Assemblage_Ballon_Collection.Add(lAssemblageBaseInstantane);
 					#endregion Creation de l'assemblage ballon general
 
 					#endregion AS instantane
@@ -181,7 +181,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
 					COMETH_Assemblage_Ballon_AS_Ballon lAssemblageBaseBallon = new COMETH_Assemblage_Ballon_AS_Ballon(lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_AS_Ballon, lAssemblageBallonASBallon, aGestionRegulationGeneration.Pos_Gen, aGestionRegulationGeneration.Idraccord_Gnr);
 					lAssemblageBaseBallon.Data = lEnum_Generateur.Current;
-					m_Generateur_Collection.Add(lAssemblageBaseBallon as IMoteur_Generateur);
+					m_Generateur_Collection.Add(lAssemblageBaseBallon);
 
 					#endregion Creation du moteur de l'objet 
 
@@ -221,7 +221,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
 					#region Creation de l'assemblage ballon general
 
-					m_Assemblage_Ballon_Collection.Add(lAssemblageBaseBallon as IMoteur_Generateur);
+					m_Assemblage_Ballon_Collection.Add(lAssemblageBaseBallon);
 					#endregion Creation de l'assemblage ballon general
 
 					#endregion AS Ballon
@@ -244,7 +244,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
 					COMETH_Assemblage_Ballon_Base_et_Appoint lAssemblageBaseEtAppoint = new COMETH_Assemblage_Ballon_Base_et_Appoint(lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_Base_et_Appoint, lAssemblageBallonBaseEtAppoint, aGestionRegulationGeneration.Pos_Gen, aGestionRegulationGeneration.Idraccord_Gnr);
 					lAssemblageBaseEtAppoint.Data = lEnum_Generateur.Current;
-					m_Generateur_Collection.Add(lAssemblageBaseEtAppoint as IMoteur_Generateur);
+					m_Generateur_Collection.Add(lAssemblageBaseEtAppoint);
 
 					#endregion Creation du moteur de l'objet 
 
@@ -297,7 +297,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
 					#region Creation de l'assemblage ballon general
 
-					m_Assemblage_Ballon_Collection.Add(lAssemblageBaseEtAppoint as IMoteur_Generateur);
+					m_Assemblage_Ballon_Collection.Add(lAssemblageBaseEtAppoint);
 					#endregion Creation de l'assemblage ballon general
 
 					#endregion Base et appoint
@@ -322,7 +322,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
 					COMETH_Assemblage_Ballon_SSC_ap_ch_Independant lAssemblageSSCAppIndependant = new COMETH_Assemblage_Ballon_SSC_ap_ch_Independant(lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Independant, lAssemblageBallonSSCAppIndependant, aGestionRegulationGeneration.Pos_Gen, aGestionRegulationGeneration.Idraccord_Gnr);
 					lAssemblageSSCAppIndependant.Data = lEnum_Generateur.Current;
-					m_Generateur_Collection.Add(lAssemblageSSCAppIndependant as IMoteur_Generateur);
+					m_Generateur_Collection.Add(lAssemblageSSCAppIndependant);
 					#endregion Creation du moteur de l'objet 
 
 					//recuperation du generateur dappoint dediée ECS
@@ -360,7 +360,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
 					COMETH_Assemblage_Ballon_SSC_ap_ch_Raccorde lAssemblageSSCAppRaccorde = new COMETH_Assemblage_Ballon_SSC_ap_ch_Raccorde(lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Raccorde, lAssemblageBallonSSCAppRaccorde, aGestionRegulationGeneration.Pos_Gen, aGestionRegulationGeneration.Idraccord_Gnr);
 					lAssemblageSSCAppRaccorde.Data = lEnum_Generateur.Current;
-					m_Generateur_Collection.Add(lAssemblageSSCAppRaccorde as IMoteur_Generateur);
+					m_Generateur_Collection.Add(lAssemblageSSCAppRaccorde);
 					#endregion Creation du moteur de l'objet 
 
 					//recuperation du generateur dappoint dediée ECS
@@ -372,7 +372,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     m_Nb_Assemblage_Generateurs_Base_Appoint.Add(lMoteurAppoint, (lEnum_Generateur.Current as COMETH_Data_Assemblage_Ballon_SSC_ap_ch_Raccorde).Assemblage_Ballon.nb_assembl);
 
                     #endregion SSC appoint CH sur ballon raccordé
-                    m_Assemblage_Ballon_Collection.Add(lAssemblageSSCAppRaccorde as IMoteur_Generateur);
+                    m_Assemblage_Ballon_Collection.Add(lAssemblageSSCAppRaccorde);
                 }
                 else if (lEnum_Generateur.Current is IData_Production_Stockage_Extension)
 				{
@@ -420,7 +420,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         }
                     }
 
-					m_Generateur_Collection.Add(lMoteurProductionStockage as IMoteur_Generateur);
+					m_Generateur_Collection.Add(lMoteurProductionStockage);
 
                     #region CreateGenerateur_App_ECS_Ajout_Boucle_Solaire
                     //recuperation du generateur de base
@@ -467,7 +467,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
 
                     #endregion CreateGenerateur_App_ECS_Ajout_Boucle_Solaire
 
-                    m_Assemblage_Ballon_Collection.Add(lMoteurProductionStockage as IMoteur_Generateur);
+                    m_Assemblage_Ballon_Collection.Add(lMoteurProductionStockage);
 					
 
 				}

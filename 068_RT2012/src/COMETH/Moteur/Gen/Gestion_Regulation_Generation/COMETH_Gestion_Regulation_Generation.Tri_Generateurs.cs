@@ -79,12 +79,12 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             {
                 if (((COMETH_Generateur_Thermodynamique_Reversible)lGene_Thermo).Generateur_Thermo_Chauffage.Id_Source_Amont == lSource_Amont.Index)
                 {
-                    lSource_Amont.Generateurs_Thermodynamiques_connectes.Add((IMoteur_Generateur_Thermodynamique)((COMETH_Generateur_Thermodynamique_Reversible)lGene_Thermo).Generateur_Thermo_Chauffage);
+                    lSource_Amont.Generateurs_Thermodynamiques_connectes.Add(((COMETH_Generateur_Thermodynamique_Reversible)lGene_Thermo).Generateur_Thermo_Chauffage);
                     ((COMETH_Generateur_Thermodynamique_Reversible)lGene_Thermo).Generateur_Thermo_Chauffage.Source_Amont = lSource_Amont;
                 }
                 if (((COMETH_Generateur_Thermodynamique_Reversible)lGene_Thermo).Generateur_Thermo_Refroidissement.Id_Source_Amont == lSource_Amont.Index)
                 {
-                    lSource_Amont.Generateurs_Thermodynamiques_connectes.Add((IMoteur_Generateur_Thermodynamique)((COMETH_Generateur_Thermodynamique_Reversible)lGene_Thermo).Generateur_Thermo_Refroidissement);
+                    lSource_Amont.Generateurs_Thermodynamiques_connectes.Add(((COMETH_Generateur_Thermodynamique_Reversible)lGene_Thermo).Generateur_Thermo_Refroidissement);
                     ((COMETH_Generateur_Thermodynamique_Reversible)lGene_Thermo).Generateur_Thermo_Refroidissement.Source_Amont = lSource_Amont;
                 }
             }
@@ -97,14 +97,14 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
             double l_A_dess_Fr = 0;
             double l_A_dess_Ecs = 0;
             foreach (IMoteur_Distribution_Intergroupe_Chaud Dist_Chaud in m_Dist_Primaire_Chaud_Collection)
-                l_A_dess_Ch += ((IMoteur_Gestion_Regulation_Intergroupe)Dist_Chaud.Ges_Reg_Primaire_Chaud).Adess;
+                l_A_dess_Ch += Dist_Chaud.Ges_Reg_Primaire_Chaud.Adess;
             foreach (COMETH_Distribution_Intergroupe_Froid Dist_Froid in m_Dist_Primaire_Froid_Collection)
                 l_A_dess_Fr += (Dist_Froid).Ges_Reg_Primaire_Froid.Adess;
             foreach (IMoteur_Distribution_Intergroupe_ECS Distr_Ecs in m_Dist_Primaire_ECS_Collection)
                 l_A_dess_Ecs += Distr_Ecs.Adess_e;
 
             foreach (IMoteur_Distribution_Intergroupe_Chaud Dist_Chaud in m_Dist_Primaire_Chaud_Collection)
-                m_Rat_Surf_Dess_Ch[((IMoteur_Distribution_Intergroupe)Dist_Chaud).Index] = ((IMoteur_Gestion_Regulation_Intergroupe)Dist_Chaud.Ges_Reg_Primaire_Chaud).Adess / l_A_dess_Ch;
+                m_Rat_Surf_Dess_Ch[Dist_Chaud.Index] = Dist_Chaud.Ges_Reg_Primaire_Chaud.Adess / l_A_dess_Ch;
             foreach (COMETH_Distribution_Intergroupe_Froid Dist_Froid in m_Dist_Primaire_Froid_Collection)
                 m_Rat_Surf_Dess_Fr[Dist_Froid.Index] = Dist_Froid.Ges_Reg_Primaire_Froid.Adess / l_A_dess_Fr;
             foreach (IMoteur_Distribution_Intergroupe_ECS Dist_Ecs in m_Dist_Primaire_ECS_Collection)

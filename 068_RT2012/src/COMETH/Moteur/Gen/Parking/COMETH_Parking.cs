@@ -130,7 +130,7 @@ namespace COMETH.Moteur.Gen.Parking
             m_PlagOse = aParking.PlagOse;
             m_PlagOwe = aParking.PlagOwe;
             m_Type_Usage = aParking.Type_Usage;
-            m_Net = (int)aParking.Net;
+            m_Net = aParking.Net;
             m_Npl = (int)aParking.Npl;
             m_Dvent1 = aParking.Dvent1;
             m_Dvent2 = aParking.Dvent2;

@@ -218,7 +218,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
 
             // The cast assumes the collection is a List; Thermostats[0] must exist, and
             // Thermostats[1] must exist whenever there is a second generator.
-            List<NORBEMEX_Gestion_Regulation_Thermostat_Ballon> Thermostats = (List<NORBEMEX_Gestion_Regulation_Thermostat_Ballon>)aAssemblage_Ballon.Gestion_Regulation_Thermostat_Ballon_Collection;
+            List<NORBEMEX_Gestion_Regulation_Thermostat_Ballon> Thermostats = aAssemblage_Ballon.Gestion_Regulation_Thermostat_Ballon_Collection;
 
             // Element [0] is the highest exchanger zone and [1] is the remaining height, both for
             // the base exchanger in the first tank; they are used later when reading the
@@ -364,7 +364,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             if (aAssemblage_Ballon.IGestion_Regulation_Boucle_Chauffage_pour_SSC.v_z != null)
             {
                 IMoteur_Gestion_Regulation_Thermostat_Ballon SSC_Extension = null;
-                List<NORBEMEX_Gestion_Regulation_Thermostat_Ballon> Thermostats = (List<NORBEMEX_Gestion_Regulation_Thermostat_Ballon>)aAssemblage_Ballon.Gestion_Regulation_Thermostat_Ballon_Collection;
+                List<NORBEMEX_Gestion_Regulation_Thermostat_Ballon> Thermostats = aAssemblage_Ballon.Gestion_Regulation_Thermostat_Ballon_Collection;
                 if (Thermostats != null && Thermostats.Count > 0)
                 {
                     NORBEMEX_Gestion_Regulation_Thermostat_Ballon Thermostat = Thermostats[0];
@@ -1076,7 +1076,7 @@ namespace COMETH.Moteur.Sto.Eau_Chaude
             {
                 mTheta_amb = aTheta_amb;
                 m_Ballon_Stockage_Collection[(int)aBallon].Calcul_pertes(aTheta_amb);
-                m_phi_perte_vc_sto += Calcul_Pertes_Stockage_Recuperable((E_Ballon)aBallon);
+                m_phi_perte_vc_sto += Calcul_Pertes_Stockage_Recuperable(aBallon);
 
                 m_Pertes_Deja_Calculees[(int)aBallon] = true;
             }
