@@ -123,7 +123,7 @@ namespace T5_MINEREL_LAHEROOF
                 {
                     // The cast to IMoteur_Paroi_Ext_Espace_Tampon throws if the wall does not
                     // implement that interface.
-                    Fs_la[i] = ((IMoteur_Paroi_Ext_Espace_Tampon)Paroi_Ext_Espace_Tampon_Collection[0]).Isr * S_f_tuiles * A_tuiles[i];
+                    Fs_la[i] = Paroi_Ext_Espace_Tampon_Collection[0].Isr * S_f_tuiles * A_tuiles[i];
                     theta_la_e[i] = theta_la_e_h0[i] = this.theta_ext.Valeur;
                 }
                 if (_Data.id_comble == T5_MINEREL_LAHEROOF_Data.E_type_comble.Combles_perdus)
@@ -261,7 +261,7 @@ namespace T5_MINEREL_LAHEROOF
             theta_la_e[1] = theta_ext.Valeur;
             for (int i = 1; i < 9; i++)
             {
-                Fs_la[i] = ((IMoteur_Paroi_Ext_Espace_Tampon)Paroi_Ext_Espace_Tampon_Collection[0]).Isr * S_f_tuiles * A_tuiles[i];
+                Fs_la[i] = Paroi_Ext_Espace_Tampon_Collection[0].Isr * S_f_tuiles * A_tuiles[i];
                 Phi_sh_paroi_tuile[i] = 0;
             }
             // For lost attics, the attic temperature is the mean of sections 1..8. It is
@@ -334,7 +334,7 @@ namespace T5_MINEREL_LAHEROOF
                 theta_la_e[i] = this.theta_ext.Valeur;
                 // The roof area Aue is split evenly into 8 sections. The heat capacity per section
                 // is 800 kJ/m2K converted to Wh by K_kj_Wh.
-                this.A_tuiles[i] = ((IMoteur_Paroi_Ext_Espace_Tampon)Paroi_Ext_Espace_Tampon_Collection[0]).Aue / 8;
+                this.A_tuiles[i] = Paroi_Ext_Espace_Tampon_Collection[0].Aue / 8;
                 this.Cm_la[i] = C_m_tuiles * A_tuiles[i] * K_kj_Wh;
             }
             // The first assignment holds a resistance. The next line turns it into the conductance

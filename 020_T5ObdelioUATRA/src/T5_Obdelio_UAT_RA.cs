@@ -1084,7 +1084,7 @@ namespace T5_Obdelio_UAT_RA
                             double m_Qm_rep_cond_GS = 0;
                             if (m_i_rafnoc_active == 1)
                             {
-                                m_Qm_rep_cond_GS = aVentil_Repris.Rho_Int * ((IMoteur_Ventil_Specifique_Repris)((IMoteur_Ventil_Specifique_Repris_DAV)aVentil_Repris)).Qv_rep_cond;
+                                m_Qm_rep_cond_GS = aVentil_Repris.Rho_Int * ((IMoteur_Ventil_Specifique_Repris_DAV)aVentil_Repris).Qv_rep_cond;
                             }
                             else
 
@@ -1136,7 +1136,7 @@ namespace T5_Obdelio_UAT_RA
                         double Qm_rep_cond_GS = 0;
                         if (m_i_rafnoc_active == 1)
                         {
-                            Qm_rep_cond_GS = aVentil_Repris.Rho_Int * ((IMoteur_Ventil_Specifique_Repris)((IMoteur_Ventil_Specifique_Repris_DAV)aVentil_Repris)).Qv_rep_cond;
+                            Qm_rep_cond_GS = aVentil_Repris.Rho_Int * ((IMoteur_Ventil_Specifique_Repris_DAV)aVentil_Repris).Qv_rep_cond;
                         }
                         else
 

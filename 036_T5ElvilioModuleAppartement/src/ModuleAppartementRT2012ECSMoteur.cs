@@ -902,8 +902,8 @@ namespace T5_Elvilio_ModuleAppartement
 
             donneesXML.Add(Debogage.CreerCelluleXML(Convert.ToString(NumMois.Valeur)));
             // The day and hour are narrowed to Int16 before being written as integer cells.
-            donneesXML.Add(Debogage.CreerCelluleXML((int)Convert.ToInt16(NumJour.Valeur)));
-            donneesXML.Add(Debogage.CreerCelluleXML((int)Convert.ToInt16(TempsSimulation.Valeur)));
+            donneesXML.Add(Debogage.CreerCelluleXML(Convert.ToInt16(NumJour.Valeur)));
+            donneesXML.Add(Debogage.CreerCelluleXML(Convert.ToInt16(TempsSimulation.Valeur)));
 
             donneesXML.Add(Debogage.CreerCelluleXML(q_ECS_Mod));
             donneesXML.Add(Debogage.CreerCelluleXML(q_ECS));

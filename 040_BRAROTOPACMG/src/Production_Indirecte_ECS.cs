@@ -109,7 +109,7 @@ namespace BRAROTO_PAC_MG
         public double Theta_amb { set; get; }
 
         //GENERIQUE
-        public RT_Types_Energies Id_En_Gen { get { return (RT_Types_Energies)0; } }
+        public RT_Types_Energies Id_En_Gen { get { return 0; } }
 
         public int IdEcs_Seul { set; get; }
 

@@ -386,14 +386,14 @@ namespace T5_Elvilio_SThG_Source_am
                 // The outlet count comes from the array width, not from each group. With 18
                 // columns the upper bound is 17, so (17 - 1) / 8 - 1 = 1 and j runs over at most
                 // two outlets, stopping at the group's own outlet count.
-                int Numberofemetteur = (int)(anArray.GetUpperBound(1) - 1) / 8 - 1;
+                int Numberofemetteur = (anArray.GetUpperBound(1) - 1) / 8 - 1;
 
                 for (int j = 0; j <= Numberofemetteur && j < connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection.Count; j++)
                 {
                     anArray[i, 8 * j + 2] = connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
                     anArray[i, 8 * j + 3] = connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection[j].Nb_lgt_gr_em_e;
                     anArray[i, 8 * j + 3] = connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection[j].Nu_gr_em_e;
-                    anArray[i, 8 * j + 4] = (int)connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection[j].Id_corr;
+                    anArray[i, 8 * j + 4] = connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection[j].Id_corr;
                     anArray[i, 8 * j + 5] = connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection[j].Part_em_e_autre;
                     anArray[i, 8 * j + 6] = connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection[j].Part_em_e_mit_thermo;
                     anArray[i, 8 * j + 7] = connectes_ECS.Groupe_Collection[i].Emetteur_ECS_Collection[j].Part_em_e_tempo;
@@ -430,7 +430,7 @@ namespace T5_Elvilio_SThG_Source_am
                 // With the 10-column minimum the upper bound is 9, so (9 - 1) / 8 - 1 = 0 and each
                 // group gets exactly one outlet. Columns left over past the last full block of 8
                 // are ignored.
-                int Numberofemetteur = (int)(anArray.GetUpperBound(1) - 1) / 8-1;
+                int Numberofemetteur = (anArray.GetUpperBound(1) - 1) / 8-1;
 
                 for (int j = 0; j <= Numberofemetteur; j++)
                 {

@@ -199,7 +199,7 @@ namespace T5_Elvilio_Boostherm
         /// </summary>
         public double Run_Ecs(double aQreq, double aTheta_aval, double aRat_puiDispo)
         {
-            double Besoin_ECS_Unitaire = aQreq / ((double)this.i_nombre_gene);
+            double Besoin_ECS_Unitaire = aQreq / i_nombre_gene;
             this.Besoin_ECS = Besoin_ECS_Unitaire;
             this.teta_aval_ECS = aTheta_aval;
             this.Puissance_dispo = 0.0;

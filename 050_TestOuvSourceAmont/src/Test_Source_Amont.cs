@@ -681,7 +681,7 @@ namespace Test_Ouv_Source_Amont
                     ecs.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo = value[i, 8 * j + 6];
                     ecs.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur = value[i, 8 * j + 7];
                     ecs.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs = (Eauxgrises.E_Type_Appareil_San)((int)value[i, 8 * j + 8]);
-                    ecs.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util = (double)value[i, 8 * j + 9];
+                    ecs.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util = value[i, 8 * j + 9];
                 }
             }
 

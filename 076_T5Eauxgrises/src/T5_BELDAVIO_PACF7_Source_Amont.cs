@@ -174,7 +174,7 @@ namespace T5_Eaux_grises
             string LigneTrace;
             // The fifth field converts the heat pump output into a water volume heated from mains
             // temperature to 55 °C; it is written to the trace only.
-            LigneTrace = (int)jour_annee.Valeur + ";" + (int)heure.Valeur + ";" + V_c_GW + ";" + T_coll_GW + ";" + _Generateurs_Thermodynamiques.Q_fou / ((55 - theta_cw.Valeur) * rho_w * c_w) + ";" + V_z_GW + ";" + V_p_GW + ";" + T_z_GW + ";" + T_c_GW + ";";
+            LigneTrace = jour_annee.Valeur + ";" + heure.Valeur + ";" + V_c_GW + ";" + T_coll_GW + ";" + _Generateurs_Thermodynamiques.Q_fou / ((55 - theta_cw.Valeur) * rho_w * c_w) + ";" + V_z_GW + ";" + V_p_GW + ";" + T_z_GW + ";" + T_c_GW + ";";
             if (Generateurs_Thermodynamiques_connectes[0] is T5_Generateur_Thermodynamique_Elec_Eaux_grises)
                 LigneTrace = LigneTrace + (Generateurs_Thermodynamiques_connectes[0] as T5_Generateur_Thermodynamique_Elec_Eaux_grises).T_aval + ";";
             else
@@ -221,7 +221,7 @@ namespace T5_Eaux_grises
                 jour_s = (int)jour.Valeur;
             }
             
-            if (jour_s == 1 && ((int)heure.Valeur == DebutJournee ))
+            if (jour_s == 1 && (heure.Valeur == DebutJournee ))
             {
                 // Months listed here roll over after four weeks; all other months roll over after
                 // five.
@@ -250,7 +250,7 @@ namespace T5_Eaux_grises
                 }                
             }
             //Calcul de l'ECS
-            V_c_GW=  _Data.ballon_ECS_EG.calcul_ECS((int)heure.Valeur, (int)jour.Valeur, m, s);
+            V_c_GW=  _Data.ballon_ECS_EG.calcul_ECS(heure.Valeur, (int)jour.Valeur, m, s);
             T_coll_GW = _Data.ballon_ECS_EG.T_hor;
             //tracer
             sw_EG.WriteLine(jour_annee.Valeur + ";" + heure.Valeur + ";" + _Data.ballon_ECS_EG.Vuw_hor_corr + ";" + _Data.ballon_ECS_EG.VLL_hor + ";" + _Data.ballon_ECS_EG.VLV_hor + ";" + _Data.ballon_ECS_EG.T_hor);

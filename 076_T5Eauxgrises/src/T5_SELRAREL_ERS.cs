@@ -252,8 +252,8 @@ namespace T5_Eaux_grises
             T_charge = Generateurs_Thermodynamiques_connectes[0].Taux_Charge;
             // Sign inverted so Q_prelev is negative when the heat pump draws heat, scaled to full
             // size by Rdim.
-            Q_prelev = 0 - Generateurs_Thermodynamiques_connectes[0].Phi_Rejet *((IMoteur_Generateur)Generateurs_Thermodynamiques_connectes[0]).Data.Rdim;
-            Q_fou = ((IMoteur_Generateur)Generateurs_Thermodynamiques_connectes[0]).Q_fou;
+            Q_prelev = 0 - Generateurs_Thermodynamiques_connectes[0].Phi_Rejet * Generateurs_Thermodynamiques_connectes[0].Data.Rdim;
+            Q_fou = Generateurs_Thermodynamiques_connectes[0].Q_fou;
         }
 
         public void Run_Temp_Amont()

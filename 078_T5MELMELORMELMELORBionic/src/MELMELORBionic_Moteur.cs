@@ -2273,10 +2273,10 @@ namespace T5_MELMELOR_MELMELORBionic
             // Ajuster la matrice temporaire en fonction des temps passés en argument
             for (int i = 0; i < ipTemps_Aval.Length; i++)
             {
-                int x = (int)Array.IndexOf(ipVal_Temp_Aval, ipTemps_Aval[i]);
+                int x = Array.IndexOf(ipVal_Temp_Aval, ipTemps_Aval[i]);
                 for (int j = 0; j < ipTemps_Amont.Length; j++)
                 {
-                    int y = (int)Array.IndexOf(ipVal_Temp_Amont, ipTemps_Amont[j]);
+                    int y = Array.IndexOf(ipVal_Temp_Amont, ipTemps_Amont[j]);
                     // Only the cells for the provided temperatures are copied. The check passes
                     // only if every other cell of the input is zero.
                     matrice_temp[x, y] = Matrice_Comp[x, y];
@@ -2549,10 +2549,10 @@ namespace T5_MELMELOR_MELMELORBionic
             // Ajuster la matrice temporaire en fonction des temps passés en argument
             for (int i = 0; i < ipTemps_Aval.Length; i++)
             {
-                int x = (int)Array.IndexOf(ipVal_Temp_Aval, ipTemps_Aval[i]);
+                int x = Array.IndexOf(ipVal_Temp_Aval, ipTemps_Aval[i]);
                 for (int j = 0; j < ipTemps_Amont.Length; j++)
                 {
-                    int y = (int)Array.IndexOf(ipVal_Temp_Amont, ipTemps_Amont[j]);
+                    int y = Array.IndexOf(ipVal_Temp_Amont, ipTemps_Amont[j]);
                     matrice_temp[x, y] = Matrice_Comp[x, y];
                 }
             }

@@ -119,9 +119,9 @@ namespace T5_VALTADOR_Radiateur_Numerique
             m_Name = pData.Name;
             // Sizes scale with the number of identical units: with defaults and Rdim 2, Pn_Gen_Ch
             // is 1580 W, Pn_CM_Ch 780 W, Wabs_0 24 W.
-            Pn_Gen_Ch = (double)pData.Rdim * pData.Pw_abs_Qrad_pc;
-            Pn_CM_Ch = (double)pData.Rdim * pData.Pw_abs_CM_pc;
-            Wabs_0 = (double)pData.Rdim * pData.Pw_abs_veille;
+            Pn_Gen_Ch = pData.Rdim * pData.Pw_abs_Qrad_pc;
+            Pn_CM_Ch = pData.Rdim * pData.Pw_abs_CM_pc;
+            Wabs_0 = pData.Rdim * pData.Pw_abs_veille;
 
 
             // Pmax se calcule sur la qté d'energie AVANT transformation. On suppose qu'il pourra aussi bien absorber cette totalité
