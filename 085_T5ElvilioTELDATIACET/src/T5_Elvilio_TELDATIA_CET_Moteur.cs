@@ -193,16 +193,16 @@ namespace T5_Elvilio_TELDATIA_CET
             {                
                 if (_Data.Statut_Fonctionnement_Continu  == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Par_Defaut)
                     {
-                        LRcontmin = 0.4;
-                        CCP_LRcontmin = 1;
+                        LRcontmin = LRContMin_Elec_Default;
+                        CCP_LRcontmin = CCP_LRContMin_Elec_Default;
                     }
                     else if (_Data.Statut_Fonctionnement_Continu  == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
                     {
                         // Justified values are penalised relative to certified ones: the minimum
                         // continuous load ratio is raised by 0.05 and its COP factor cut by 10 %,
                         // e.g. 0.3 and 1.0 become 0.35 and 0.9.
-                        LRcontmin = _Data.LRcontmin + 0.05; //[RT-17]1.12
-                        CCP_LRcontmin = _Data.CCP_LRcontmin * 0.9;
+                        LRcontmin = _Data.LRcontmin + LRContMin_Correction; //[RT-17]1.12
+                        CCP_LRcontmin = _Data.CCP_LRcontmin * CcpLRContMin_Correction;
                     }
                     else if (_Data.Statut_Fonctionnement_Continu  == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Certifiee)
                     {
@@ -225,12 +225,12 @@ namespace T5_Elvilio_TELDATIA_CET
             // Calcul du Taux
             if (_Data.Statut_Taux == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Par_Defaut)
             {
-                Taux = 0.02;
+                Taux = Taux_ChEcs_Default;
             }
             else if (_Data.Statut_Taux == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Justifiee)
             {
                 // A justified auxiliary rate is raised by 10 %, e.g. 0.03 becomes 0.033.
-                Taux = _Data.Taux * 1.1;
+                Taux = _Data.Taux * Taux_Correction;
             }
             else if (_Data.Statut_Taux == E_Valeur_Certifie_Justifiee_Defaut.Valeur_Certifiee)
             {
