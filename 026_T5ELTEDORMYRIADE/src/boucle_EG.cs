@@ -109,11 +109,11 @@ namespace T5_ELTEDOR_MYRIADE
                 if (id_EG)
                 {
                     //Ajout de T21 car l'effet de Tcuve_e à déjà été pris en compte lors du calcul de theta_eg            
-                    T_20 = Math.Min(T_21 + UA_EG * (theta_ech - T_21) / (1.163 * Vp_EG), theta_ech);
+                    T_20 = Math.Min(T_21 + UA_EG * (theta_ech - T_21) / (cw * Vp_EG), theta_ech);
                     // The tank cools by the heat taken out: water-side energy divided by the tank
-                    // heat capacity. The 1.163 factors cancel, so this equals
+                    // heat capacity. The cw factors cancel, so this equals
                     // Vp_EG·(T_20−T_21)/V_cuve.
-                    theta_ech -= (1.163 * Vp_EG * (T_20 - T_21)) / (1.163 * V_cuve);
+                    theta_ech -= (cw * Vp_EG * (T_20 - T_21)) / (cw * V_cuve);
                     W_pompeEG += P_pompe_EG / 6;
                     return;
                 }
@@ -155,10 +155,10 @@ namespace T5_ELTEDOR_MYRIADE
                 // volume. If it is larger, the tank is fully replaced by inlet water. Both
                 // branches then subtract the losses.
                 theta_ech = (theta_ech * (V_cuve - V_eauxgrises) + Tcuve_e * V_eauxgrises) / V_cuve;
-                theta_ech -= P_e_ech / (1.163d * V_cuve);
+                theta_ech -= P_e_ech / (cw * V_cuve);
             }
             else
-                theta_ech = Tcuve_e - (P_e_ech) / (1.163d * V_cuve);
+                theta_ech = Tcuve_e - (P_e_ech) / (cw * V_cuve);
         }
 
         /// <summary>
