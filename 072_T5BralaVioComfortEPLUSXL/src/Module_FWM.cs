@@ -64,7 +64,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
                     // Required flow: the part not drawn (aQreq − Qw_gr) over a 5 K loop drop, plus
                     // the drawn part heated from cold water up to aTheta_aval. Equal aTheta_aval
                     // and theta_cw divides by zero.
-                    double deb_besoin = (aQreq - Qw_gr) / (1.163 * 5) + Qw_gr / (cw * (aTheta_aval - theta_cw));
+                    double deb_besoin = (aQreq - Qw_gr) / (cw * 5) + Qw_gr / (cw * (aTheta_aval - theta_cw));
                     //calcul droite deb_seuil=f(deb_besoin)
                     double deb_seuil;
                     if (Type_module_FWM == E_Type_module_FWM.Module_FWM_15i)
@@ -169,7 +169,7 @@ namespace T5_BralaVio_Comfort_E_PLUS_XL
                 if (aQreq > 0)
                 {   
                     // As in the single-module case, the drawn part uses Qw_gr.
-                    double deb_besoin = (aQreq - Qw_gr) / (1.163 * 5) + Qw_gr / (cw * (aTheta_aval - theta_cw));
+                    double deb_besoin = (aQreq - Qw_gr) / (cw * 5) + Qw_gr / (cw * (aTheta_aval - theta_cw));
 
                     //nb de module en fonctionnement
                     Nb_modFWM_fonct= Math.Max(Math.Floor(deb_besoin/deb_seuil_cascade)+1,Nb_modFWM_boucl);
