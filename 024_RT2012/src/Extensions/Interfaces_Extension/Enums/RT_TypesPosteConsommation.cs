@@ -33,9 +33,9 @@ namespace RT2012.Extensions.Interfaces_Extension.Enums
     AUE,
 
     [XmlEnum("7")]
-    PuitHydraulique = 6,
+    PuitHydraulique = 7,
 
-    [XmlEnum("7")]
-    BrasseurAir = 6
+    [XmlEnum("8")]
+    BrasseurAir = 8
   }
 }
