@@ -133,8 +133,8 @@ namespace RE2020.Core.Engine
 
         /// <summary>
         /// Builds one group engine per input group and adds its output record to the shared output
-        /// list, in the same order. This needs the output object passed to the constructor; with
-        /// none, the access to m_Data_Sortie_Distribution_Intergroupe fails.
+        /// list, in the same order. The output records are added only when an output object was
+        /// passed to the constructor.
         /// </summary>
         public void Transfert_Data(NORBEMEX_Distribution_Intergroupe_ECS aDist_Primaire_ECS)
         {
@@ -144,7 +144,8 @@ namespace RE2020.Core.Engine
 
                 m_Dist_Second_ECS_Collection.Add(lDist_Second_ECS);
 
-                m_Data_Sortie_Distribution_Intergroupe.Data_Sortie_Gestion_Regulation_Distribution_Intergroupe.Data_Sortie_Distribution_Collection.Add(lDist_Second_ECS.Data_Sortie_Distribution_Groupe_Ecs);
+                if (m_Data_Sortie_Distribution_Intergroupe != null)
+                    m_Data_Sortie_Distribution_Intergroupe.Data_Sortie_Gestion_Regulation_Distribution_Intergroupe.Data_Sortie_Distribution_Collection.Add(lDist_Second_ECS.Data_Sortie_Distribution_Groupe_Ecs);
             }
         }
 
