@@ -1229,7 +1229,7 @@ namespace RE2020.Entree.Gen
             // Consupérateur instances objets
             m_Generateur_Thermo_MG_Avec_ECS_Chauffage = new RT_Data_Generateur_Thermodynamique_Moteur_Gaz_Avec_ECS_NonReversible();
             // Initialise l'identifiant de la fonction gérée par le DTO
-            m_Generateur_Thermo_MG_Avec_ECS_Chauffage.Id_FouGen_Mod = E_Id_FouGen_Mode14.Gen_Therm_Moteur_Gaz_Avec_ECS_Y;
+            m_Generateur_Thermo_MG_Avec_ECS_Chauffage.Id_FouGen_Mod = E_Id_FouGen_Mode14.Gen_Thermo_Moteur_Gaz_Ch_Avec_ECS_Y;
 
             // **********************************************************
             // Consupérateur instances objets internes machines HPVM MG en mode froid 
@@ -1238,7 +1238,7 @@ namespace RE2020.Entree.Gen
             // Consupérateur instances objets
             m_Generateur_Thermo_MG_Avec_ECS_Refroidissement = new RT_Data_Generateur_Thermodynamique_Moteur_Gaz_Avec_ECS_NonReversible();
             // Initialise l'identifiant de la fonction gérée par le DTO
-            m_Generateur_Thermo_MG_Avec_ECS_Refroidissement.Id_FouGen_Mod = E_Id_FouGen_Mode14.Gen_Thermo_Moteur_Gaz_Ch_Avec_ECS_Y;
+            m_Generateur_Thermo_MG_Avec_ECS_Refroidissement.Id_FouGen_Mod = E_Id_FouGen_Mode14.Gen_Therm_Moteur_Gaz_Avec_ECS_Y;
 
         }
                 
