@@ -376,7 +376,7 @@ namespace RE2020.Prepro_RT
             // applied only for the ChauffageEau and Chauffage modes; any other mode leaves Paux0
             // unchanged.
             if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mod6.ChauffageEau) aData_Generateur_Thermodynamique.Paux0 = m_Paux0_ChEcs_MG_Default * 1000;
-            if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mod6.Chauffage) aData_Generateur_Thermodynamique.Paux0 = m_Paux0_Fr_MG_Default * 1000;
+            if (aRT_Generateur_Thermodynamique.Id_FouGen_Mod == E_Id_FouGen_Mod6.Chauffage) aData_Generateur_Thermodynamique.Paux0 = m_Paux0_ChEcs_MG_Default * 1000;
          }
          else if (aRT_Generateur_Thermodynamique.Statut_Paux0 == RT_Valeur_Declaree_Defaut.Declare)
          {
