@@ -16,7 +16,7 @@ namespace RT2012.Prepro_RT
             aData_Generateur_Thermodynamique.Index = aRT_Generateur_Thermodynamique.Index;
             aData_Generateur_Thermodynamique.Name = aRT_Generateur_Thermodynamique.Name;
             aData_Generateur_Thermodynamique.Id_type = RT2012.Extensions.E_Generateur.Thermodynamique;//504
-            aData_Generateur_Thermodynamique.Id_En_Gen = RT2012.Extensions.RT_Types_Energies.Electricite;
+            aData_Generateur_Thermodynamique.Id_En_Gen = RT2012.Extensions.RT_Types_Energies.Gaz;
             aData_Generateur_Thermodynamique.Id_Fl_Amont = aRT_Generateur_Thermodynamique.Id_Fl_Amont;
             aData_Generateur_Thermodynamique.Id_Source_Amont = aRT_Generateur_Thermodynamique.Id_Source_Amont;
             aData_Generateur_Thermodynamique.LRcontmin = aRT_Generateur_Thermodynamique.LRcontmin;
