@@ -207,6 +207,7 @@ namespace RT2012.Prepro_RT2012
                 int nbepriseG_rev = 0;
                 foreach (IRT_Data_Source_Amont istemp in a_RTData_Generation.Source_Amont_Collection)
                 {
+                    nbe_b_2 = 0;
                     foreach (IRT_Data_Generateur igentemp2 in a_RTData_Generation.Generateur_Collection)
                     {
                         if (igentemp2 is RT_Data_Generateur_Thermodynamique_Elec_Autre)
