@@ -458,6 +458,8 @@ Public Class HoverButton
         If hover Then
             If Me.m_HoverImage IsNot Nothing Then
                 Me.Image = Me.m_HoverImage
+            Else
+                Me.Image = Me.m_NormalImage
             End If
         Else
             Me.Image = Me.m_NormalImage
@@ -568,7 +570,9 @@ Public Class HoverButton
         ' padding 5 on every side gives the rectangle (5, 5, 110, 30).
         Dim RectT As Rectangle = New Rectangle(Me.m_TextPadding.Left, Me.m_TextPadding.Top, Me.Image.Width - Me.m_TextPadding.Left - Me.m_TextPadding.Right, MyBase.Image.Height - Me.m_TextPadding.Top - Me.m_TextPadding.Bottom)
 
-        pe.Graphics.DrawString(MyBase.Text, MyBase.Font, New SolidBrush(Me.m_TextColor), RectT, sf)
+        Using textBrush As New SolidBrush(Me.m_TextColor)
+            pe.Graphics.DrawString(MyBase.Text, MyBase.Font, textBrush, RectT, sf)
+        End Using
 
         ' Description
 
@@ -579,7 +583,12 @@ Public Class HoverButton
         ' 10 px stays free on the right. For example, width 200 and indent 50 give a 140 px wide
         ' area over the full height.
         RectT = New Rectangle(Me.m_TextLeftIndent, 0, Me.Width - Me.m_TextLeftIndent - 10, Me.Height)
-        pe.Graphics.DrawString(Me.Description, New Font(MyBase.Font, FontStyle.Regular), New SolidBrush(Color.Black), RectT, sf)
+        Using descFont As New Font(MyBase.Font, FontStyle.Regular), descBrush As New SolidBrush(Color.Black)
+            pe.Graphics.DrawString(Me.Description, descFont, descBrush, RectT, sf)
+        End Using
+
+        ForeColor.Dispose()
+        sf.Dispose()
 
     End Sub
 
