@@ -13,6 +13,7 @@ Public Class Metrics
     Private Shared ReadOnly File = "mdata.dat"
 
     Private Shared _failedMetrics As New List(Of FanSelector.MetricsService.MetricItem)
+    Private Shared ReadOnly _failedLock As New Object
 
     ''' <summary>
     ''' Runs once before the first use of any member. Proxy set-up must come before the resend, and
@@ -89,7 +90,9 @@ Public Class Metrics
         Try
             MetricsService.SubmitMetric(metricItem)
         Catch ex As Exception
-            _failedMetrics.Add(metricItem)
+            SyncLock _failedLock
+                _failedMetrics.Add(metricItem)
+            End SyncLock
         End Try
         Return True
     End Function
@@ -106,14 +109,17 @@ Public Class Metrics
                 System.IO.File.Delete(System.IO.Path.Combine(Path, File))
             End If
 
-            Dim fs As System.IO.FileStream = System.IO.File.OpenWrite(System.IO.Path.Combine(Path, File))
-            Dim serializer As New System.Runtime.Serialization.DataContractSerializer(GetType(List(Of FanSelector.MetricsService.MetricItem)))
-            ' An empty list is still written, which replaces items already resent.
-            serializer.WriteObject(fs, _failedMetrics)
+            Using fs As System.IO.FileStream = System.IO.File.OpenWrite(System.IO.Path.Combine(Path, File))
+                Dim serializer As New System.Runtime.Serialization.DataContractSerializer(GetType(List(Of FanSelector.MetricsService.MetricItem)))
+                ' An empty list is still written, which replaces items already resent.
+                SyncLock _failedLock
+                    serializer.WriteObject(fs, _failedMetrics)
+                End SyncLock
 
-            fs.Flush()
-            fs.Close()
-            fs.Dispose()
+                fs.Flush()
+                fs.Close()
+                fs.Dispose()
+            End Using
         Catch ex As Exception
             'Don't want to interupt the end user, we'll try again at a later time
         End Try
@@ -144,10 +150,12 @@ Public Class Metrics
         Try
             ' Walking backwards keeps RemoveAt from shifting items not yet visited. Each item gets
             ' a new worker, and one that fails again is added back.
-            For i As Integer = _failedMetrics.Count - 1 To 0 Step -1
-                Record(_failedMetrics.Item(i))
-                _failedMetrics.RemoveAt(i)
-            Next
+            SyncLock _failedLock
+                For i As Integer = _failedMetrics.Count - 1 To 0 Step -1
+                    Record(_failedMetrics.Item(i))
+                    _failedMetrics.RemoveAt(i)
+                Next
+            End SyncLock
         Catch ex As Exception
             'Don't want to interupt the end user, we'll try again at a later time
         End Try
