@@ -59,7 +59,12 @@ Public Class clsLanguageEngine
     ' A file that contains a DTD is rejected with an exception instead of having the DTD
     ' processed.
     xmlReader.DtdProcessing = DtdProcessing.Prohibit
-    xmlDoc.Load(xmlReader)
+    Try
+      xmlDoc.Load(xmlReader)
+    Finally
+      xmlReader.Close()
+      xmlFile.Close()
+    End Try
 
     Dim ns As New XmlNamespaceManager(xmlDoc.NameTable)
     ns.AddNamespace("o", "urn:schemas-microsoft-com:office:office")
@@ -89,7 +94,7 @@ Public Class clsLanguageEngine
               ColumnIndex = Integer.Parse(xmlCell.Attributes("ss:Index").Value) - 1
             End If
             Dim c As Xml.XmlNode = xmlCell.SelectSingleNode("ss:Data", ns)
-            If k < dt.Columns.Count AndAlso c IsNot Nothing Then
+            If ColumnIndex < dt.Columns.Count AndAlso c IsNot Nothing Then
               dr(ColumnIndex) = c.InnerText
             End If
             ' A cell without ss:Data leaves its column DBNull but still takes up a position.
@@ -151,7 +156,7 @@ Public Class clsLanguageEngine
         dtLangLabels.AddtLexiconLabelsRow(drLabel)
         For j As Integer = 2 To ds.Tables(0).Columns.Count - 1
           If dr.IsNull(j) = False AndAlso String.IsNullOrEmpty(dr(j)) = False Then
-            Dim arr() As DataRow = dtLanguages.Select("fExportColumnName = '" & ds.Tables(0).Columns(j).ColumnName & "'")
+            Dim arr() As DataRow = dtLanguages.Select("fExportColumnName = '" & ds.Tables(0).Columns(j).ColumnName.Replace("'", "''") & "'")
             Dim CountryKey As Integer = -1
             ' A header that matches no language, or more than one, is skipped, and that column's
             ' words are not imported.
