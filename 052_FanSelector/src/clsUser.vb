@@ -52,7 +52,10 @@ Public Class clsUser
                     My.Settings.ProxyPassword = ProxyPassword
                     retry = False
                 Catch ex As ProtocolException
-                    Dim code As HttpStatusCode = CType(CType(ex.InnerException, WebException).Response, HttpWebResponse).StatusCode
+                    Dim response As HttpWebResponse = Nothing
+                    If TypeOf ex.InnerException Is WebException Then response = TryCast(CType(ex.InnerException, WebException).Response, HttpWebResponse)
+                    Dim code As HttpStatusCode = If(response IsNot Nothing, response.StatusCode, CType(0, HttpStatusCode))
+                    If code <> HttpStatusCode.ProxyAuthenticationRequired Then retry = False
                 End Try
                 first = False
             Loop
@@ -129,8 +132,10 @@ Public Class clsUser
         Using frm As New frmAccountLogin
             Dim dr As DialogResult = frm.ShowDialog
             If dr = System.Windows.Forms.DialogResult.OK Then
-                Dim provider As New MD5CryptoServiceProvider
-                Dim ds As DataSet = UserService.GetUser(frm.txtEmailAddress.Text, Convert.ToBase64String(provider.ComputeHash(System.Text.Encoding.Default.GetBytes(frm.txtPassword.Text))))
+                Dim ds As DataSet
+                Using provider As New MD5CryptoServiceProvider
+                    ds = UserService.GetUser(frm.txtEmailAddress.Text, Convert.ToBase64String(provider.ComputeHash(System.Text.Encoding.Default.GetBytes(frm.txtPassword.Text))))
+                End Using
                 If ds IsNot Nothing AndAlso ds.Tables("tUsers") IsNot Nothing AndAlso ds.Tables("tUsers").Rows.Count = 1 Then
                     UserRow = ds.Tables("tUsers").Rows(0)
                     Metrics.Record(Metrics.ElementType.LoggedIn, Nothing, UserRow.Item("fUserId"))
