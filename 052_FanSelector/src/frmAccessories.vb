@@ -146,7 +146,7 @@ Public Class frmAccessories
         End If
     End Sub
 
-    Private rowHandle As Integer
+    Private rowHandle As Integer = -1
     Private Sub gvFeatures_CustomDrawCell(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs) Handles gvFeatures.CustomDrawCell
         If e.RowHandle = rowHandle Then
             e.Appearance.BackColor = Color.LightGray
@@ -167,10 +167,13 @@ Public Class frmAccessories
             ' The picture is reloaded only when the hovered row changes.
             If rowHandle <> lastRowHandle Then
                 Dim row As ElteDorDataSet.tAccessoryRow = gvFeatures.GetDataRow(rowHandle)
+                Dim oldImage As Image = imgAccessory.Image
                 If Not row.IsfImageFileNull Then
                     Dim path As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Images/Accessories/" & row.fImageFile)
                     If IO.File.Exists(path) Then
-                        imgAccessory.Image = Image.FromFile(path)
+                        Using loaded As Image = Image.FromFile(path)
+                            imgAccessory.Image = New Bitmap(loaded)
+                        End Using
                     Else
                         imgAccessory.Image = Nothing
                         imgAccessory.Properties.NullText = dlgMissingImage.ToString & path
@@ -179,6 +182,7 @@ Public Class frmAccessories
                     imgAccessory.Image = Nothing
                     imgAccessory.Properties.NullText = dlgNoImage.ToString & row.fDescription
                 End If
+                If oldImage IsNot Nothing Then oldImage.Dispose()
             End If
         Else
             ' With no row hovered, nothing is highlighted, and entering the same row again reloads
