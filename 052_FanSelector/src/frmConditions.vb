@@ -23,6 +23,8 @@ Public Class frmConditions
         Set(ByVal Value As Conditions)
             ' Fields are copied into the existing instance, so its test and standard density
             ' defaults survive.
+            Dim temperature As Object = Value.OperatingTemperature
+            Dim altitude As Object = Value.Altitude
             _Conditions.OperatingTemperature = Value.OperatingTemperature
             _Conditions.Altitude = Value.Altitude
             ' Units are stored before the combos change, so the index-changed handlers see the
@@ -30,12 +32,19 @@ Public Class frmConditions
             _Conditions.TemperatureUnit = Value.TemperatureUnit
             _Conditions.AltitudeUnit = Value.AltitudeUnit
             _Conditions.CalculatedDensityOverride = Value.CalculatedDensityOverride
+            calcDensityOverride = CSng(_Conditions.CalculatedDensityOverride)
             ' The unit value is used as the combo index, so item order must match the unit values.
             cmbTemperature.SelectedIndex = _Conditions.TemperatureUnit
             cmbAltitude.SelectedIndex = _Conditions.AltitudeUnit
-            txtTemp.EditValue = _Conditions.OperatingTemperature
-            txtAltitude.EditValue = _Conditions.Altitude
+            txtTemp.EditValue = temperature
+            txtAltitude.EditValue = altitude
             UpdateCalculatedDensity()
+            If calcDensityOverride > 0 Then
+                txtCalculatedDensity.EditValue = _Conditions.CalculatedDensityOverride
+                lblCalculatedDensity.Font = New Font(lblCalculatedDensity.Font, FontStyle.Bold)
+            Else
+                lblCalculatedDensity.Font = New Font(lblCalculatedDensity.Font, FontStyle.Regular)
+            End If
         End Set
     End Property
 
