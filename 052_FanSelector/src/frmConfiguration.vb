@@ -220,6 +220,7 @@ Public Class frmConfiguration
                 End Try
 
                 Dim imagecoll As New DevExpress.Utils.ImageCollection()
+                AddHandler Me.Disposed, Sub(s, ev) imagecoll.Dispose()
                 imagecoll.ImageSize = New Size(48, 48)
                 Me.cmbLanguage.Properties.LargeImages = imagecoll
 
@@ -230,8 +231,10 @@ Public Class frmConfiguration
                     ' stay aligned with rows. The path is relative to the working directory, not
                     ' the executable.
                     If System.IO.File.Exists("Images/Flags/" & lexo(i).fFlag) Then
-                        ' Image.FromFile keeps the flag file open for as long as the image lives.
-                        imagecoll.AddImage(Image.FromFile("Images/Flags/" & lexo(i).fFlag))
+                        ' The flag is copied into a new bitmap so the file is closed straight away.
+                        Using flagImg As Image = Image.FromFile("Images/Flags/" & lexo(i).fFlag)
+                            imagecoll.AddImage(New Bitmap(flagImg))
+                        End Using
                     Else
                         imagecoll.AddImage(My.Resources.noimage)
                     End If
@@ -420,18 +423,21 @@ Public Class frmConfiguration
                 ' Fresh instances of each form are built so the engine can read their texts. The
                 ' one for this form is a new instance, not Me.
                 Dim forms() As Object = {New frmMain, New frmConditions, New frmConfiguration, New frmDebug, New frmFanSelection, New frmProducts, New frmInformation, New frmPrintOptions, New frmProject, New frmTechnical, New clsReportManager, New frmAccountLogin}
-                clsLanguageEngine.CreateLanguageExport(forms, ofd.FileName)
-                For i As Integer = 0 To forms.Length - 1
-                    ' Dispose errors are ignored so that one failing form does not stop the others
-                    ' from being disposed.
-                    Try
-                        forms(i).Dispose()
-                    Catch ex As Exception
+                Try
+                    clsLanguageEngine.CreateLanguageExport(forms, ofd.FileName)
+                Finally
+                    For i As Integer = 0 To forms.Length - 1
+                        ' Dispose errors are ignored so that one failing form does not stop the others
+                        ' from being disposed.
+                        Try
+                            forms(i).Dispose()
+                        Catch ex As Exception
 
-                    End Try
-                Next
+                        End Try
+                    Next
 
-                Me.Cursor = Cursors.Default
+                    Me.Cursor = Cursors.Default
+                End Try
                 MessageBox.Show("Export Complete")
             End If
         End Using
