@@ -113,9 +113,14 @@ Public Class frmMain
                     Dim file As New IO.FileInfo(document)
                     Dim extension As String = file.Extension
                     If (extension = ".fap" OrElse extension = ".fac") Then
+                        ' A project file is no RT import: the products screen goes behind the project,
+                        ' for its Back button, without starting the RT selection.
+                        My.Application.RTAutoStartup = False
+                        clsGlobal.SwitchForm(frmProducts)
                         clsGlobal.SwitchForm(frmProject)
 
                         frmProject.OpenProject(document.Replace("""", ""))
+                        Exit Sub
                     End If
                 End If
             End If
@@ -124,6 +129,7 @@ Public Class frmMain
             ' exit.
             MessageBox.Show(ex.Message)
             Application.Exit()
+            Exit Sub
         End Try
 
         clsGlobal.SwitchForm(frmProducts)
