@@ -1,6 +1,6 @@
 Public Class frmPrintOptions
 
-    Private Sub frmPrintOptions_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmPrintOptions_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         clsLanguageEngine.ProcessLanguage(Me)
         ' Sets Continue to match the starting ticks; the handler ignores both arguments.
         chkPrintTechnical_CheckedChanged(sender, Nothing)
