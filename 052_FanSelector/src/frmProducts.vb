@@ -185,6 +185,7 @@ Public Class frmProducts
         ' Picking a range discards the previous range's ticked groups and check boxes.
         webBrowser.Visible = False
         _FanGroups.Clear()
+        DisposeProductControls()
         scrollProducts.Controls.Clear()
         scrollProducts.Visible = False
 
@@ -358,6 +359,31 @@ Public Class frmProducts
             scrollProducts.Visible = True
         End Using
 
+    End Sub
+
+    Private Sub DisposeProductControls()
+        Dim resources As New System.Collections.Generic.List(Of IDisposable)
+        Dim old(scrollProducts.Controls.Count - 1) As Control
+        scrollProducts.Controls.CopyTo(old, 0)
+        For Each ctl As Control In old
+            If TypeOf ctl Is DevExpress.XtraEditors.CheckEdit Then
+                resources.Add(ctl.Font)
+            ElseIf TypeOf ctl Is Panel Then
+                For Each inner As Control In ctl.Controls
+                    If TypeOf inner Is DevExpress.XtraEditors.CheckEdit Then
+                        Dim props = CType(inner, DevExpress.XtraEditors.CheckEdit).Properties
+                        If props.PictureChecked IsNot Nothing Then resources.Add(props.PictureChecked)
+                        If props.PictureUnchecked IsNot Nothing Then resources.Add(props.PictureUnchecked)
+                    End If
+                Next
+            End If
+        Next
+        For Each ctl As Control In old
+            ctl.Dispose()
+        Next
+        For Each res As IDisposable In resources
+            If res IsNot Nothing Then res.Dispose()
+        Next
     End Sub
 
     Private Sub SelectAll_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
