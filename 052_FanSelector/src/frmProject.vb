@@ -59,7 +59,7 @@ Public Class frmProject
 #Region "View Technical Information"
 
     Private Sub GridToTechnical()
-        If Not tlProject.FocusedNode Is Nothing Then
+        If Not tlProject.FocusedNode Is Nothing AndAlso tlProject.FocusedNode.ParentNode Is Nothing Then
             Metrics.Record(Metrics.ElementType.FanView, tlProject.FocusedNode.Tag.Description, -1)
 
             ' Convert Grid Row to Technical Information
@@ -389,11 +389,12 @@ Public Class frmProject
             Application.DoEvents()
 
             ' Make the new project and deserialize to 
-            Me.Project = New Project
+            Dim LoadedProject As New Project
             ' The compressed flag comes from the extension, compared in lower case, so ".FAC" also
             ' counts.
-            Helpers.DeserializeFromPath(path, Project, New IO.FileInfo(path).Extension.ToLower = ".fac")
-            Project.UpgradeProject()
+            Helpers.DeserializeFromPath(path, LoadedProject, New IO.FileInfo(path).Extension.ToLower = ".fac")
+            LoadedProject.UpgradeProject()
+            Me.Project = LoadedProject
 
             Try
 
@@ -434,6 +435,8 @@ Public Class frmProject
             Catch ex As Exception
                 DevExpress.XtraEditors.XtraMessageBox.Show(dlgError.ToString, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
+        Catch loadEx As Exception
+            DevExpress.XtraEditors.XtraMessageBox.Show(dlgProjectFileError.Text, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Cursor = Cursors.Default
         End Try
