@@ -138,6 +138,9 @@ Partial Public Class frmTechnical
             If Not CType(myFan, Fan).BreakoutSpectrum Is Nothing Then
                 ' Controls and styles are cleared first so repeated calls rebuild the sound table
                 ' instead of stacking rows onto it.
+                While Me.tblSoundInfo.Controls.Count > 0
+                    Me.tblSoundInfo.Controls(0).Dispose()
+                End While
                 Me.tblSoundInfo.Controls.Clear()
                 Me.tblSoundInfo.RowStyles.Clear()
                 Me.tblSoundInfo.ColumnStyles.Clear()
@@ -353,6 +356,7 @@ Partial Public Class frmTechnical
         ' Reloads the drawing so ImageLocation points at the current fan's EMF before the metafile
         ' is built from it.
         ProcessDimensions()
+        If String.IsNullOrEmpty(Me.imgDrawing.ImageLocation) Then Exit Sub
         ClipboardMetafileHelper.PutEnhMetafileOnClipboard(Me.Handle, New System.Drawing.Imaging.Metafile(Me.imgDrawing.ImageLocation))
         MessageBox.Show(dlgDrawingCopied.Text)
     End Sub
