@@ -113,7 +113,7 @@ Partial Public Class frmTechnical
             Dim sb As New StringBuilder
             ' The imported fields are written back in their order. Fields 0 to 13 each end with
             ' ";". At field 14 the fan description follows field 13 directly, then a line break.
-            ' Field 18 and field 23 get no trailing separator.
+            ' Field 18 ends that second line, field 19 starts a third, and field 23 gets no separator.
             For idx As Integer = 0 To text.Count - 1
                 If idx <= 13 Then
                     sb.Append(text(idx) & ";")
@@ -124,7 +124,7 @@ Partial Public Class frmTechnical
                         sb.AppendLine("")
                     End If
 
-                    If idx <= 19 Then
+                    If idx < 19 Then
                         sb.Append(text(idx) & If(idx = 18, "", ";"))
                     Else
                         If idx = 19 Then
