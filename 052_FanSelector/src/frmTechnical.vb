@@ -109,8 +109,8 @@ Partial Public Class frmTechnical
 
     Public dlgImportFileMissing As New LangText("dlgImportFileMissing", "Cannot export to RT without import file.")
 
-    Public dlgTitleVolumeWarning As New LangText("dlgTitleVolumeWarning", "Minimum point selection volume is greater than the maximum point selection volume.")
-    Public dlgVolumeWarning As New LangText("dlgVolumeWarning", "Warning")
+    Public dlgTitleVolumeWarning As New LangText("dlgTitleVolumeWarning", "Warning")
+    Public dlgVolumeWarning As New LangText("dlgVolumeWarning", "Minimum point selection volume is greater than the maximum point selection volume.")
     Public dlgTextDocument As New LangText("dlgTextDocument", "Text Files")
     Public dlgTitleError As New LangText("dlgTitleError", "Error")
 
