@@ -243,6 +243,7 @@ Class CMollier
             Case 3
                 x2 = T
                 Tbs = StateVar
+                Humidity = StateVar
 
             Case 4
                 x2 = T
@@ -294,13 +295,13 @@ Class CMollier
         ' StateVar. Any other value returns -9999 without unit conversion.
         Select Case Situation
             Case 1, 3
-                dx = HumidRatio(T, p, Situation, StateVar)
+                dx = HumidRatio(Te, p, Situation, StateVar, iTempUnit)
                 ' Vapour pressure from humidity ratio, the inverse of x = 0.62198 Pv / (p - Pv).
                 Pv = p * dx / (0.62198 + dx)
                 Lnpv = System.Math.Log(Pv)
                 Tdp = C1 + C2 * Lnpv + C3 * (Lnpv ^ 2) + C4 * (Lnpv ^ 3) + C5 * (Pv ^ 0.1984)
             Case 2
-                Tdp = StateVar
+                Tdp = ToCelsius(StateVar, iTempUnit)
             Case 4
                 x = StateVar
                 Pv = p * x / (0.62198 + x)
@@ -338,23 +339,25 @@ Class CMollier
                 ' The wet bulb is given directly and is already converted to Celsius.
                 T_result = StateVar
             Case 2, 3, 4
-                Dim T1, T2 As Double
+                Dim T1, T2, Rh As Double
                 ' Situation 4 takes StateVar as the humidity ratio, while Situations 2 and 3
                 ' derive it from dew point or relative humidity.
                 If Situation = 4 Then
                     dx = StateVar
+                    Rh = StateVar
                     T1 = 25
                     T2 = T - 10
                 Else
                     dx = HumidRatio(T, p, Situation, StateVar)
+                    Rh = p * dx / (0.62198 + dx) / SatPressure(T)
                     T1 = T
                     T2 = T - 10
                 End If
 
-                ' This empirical estimate scales StateVar by 100, reading it as a fraction turned
+                ' This empirical estimate scales Rh by 100, reading it as a fraction turned
                 ' into percent. It only seeds the search, and T1 and T2 are then placed 5 degrees
                 ' either side of it.
-                T_result = T * System.Math.Atan(0.151977 * (StateVar * 100 + 8.313659) ^ 0.5) + System.Math.Atan(T + StateVar * 100) - System.Math.Atan(StateVar * 100 - 1.676331) + 0.00391838 * (StateVar * 100) ^ 1.5 * System.Math.Atan(0.023101 * StateVar * 100) - 4.686035
+                T_result = T * System.Math.Atan(0.151977 * (Rh * 100 + 8.313659) ^ 0.5) + System.Math.Atan(T + Rh * 100) - System.Math.Atan(Rh * 100 - 1.676331) + 0.00391838 * (Rh * 100) ^ 1.5 * System.Math.Atan(0.023101 * Rh * 100) - 4.686035
 
                 T1 = T_result + 5
                 T2 = T_result - 5
@@ -463,7 +466,7 @@ Class CMollier
         D = -0.0000000002979734
         E = 0.0000000000005240699
 
-        CP_l = A * dT ^ 4 + B * dT ^ 3 + C * dT ^ 2 + D * dT + E
+        CP_l = A + B * dT + C * dT ^ 2 + D * dT ^ 3 + E * dT ^ 4
     End Function
 
     '------------------------------------------------------------------------
@@ -476,7 +479,7 @@ Class CMollier
 
         C2 = 0.0002232598
         C3 = 0.00000008402695
-        CP_d = 1.836906 * dT ^ 2 + C2 * dT + C3
+        CP_d = 1.836906 + C2 * dT + C3 * dT ^ 2
     End Function
 
 
