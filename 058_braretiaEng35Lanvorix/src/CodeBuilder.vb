@@ -181,7 +181,7 @@ Friend Class CodeBuilder ''creation of article number for identification of lanv
         Select Case oData.IInstall
             Case "CV", "DV" ' 17
                 oCode.Append("-")
-            Case "DH", "DH"
+            Case "CH", "DH"
                 oCode.Append("L")
         End Select
 
