@@ -63,7 +63,7 @@ Friend Class GSWorker
                 oSing("PTBaseTS") = mPTB
                 oSing("PTParTS") = mPAR
 
-                oSing("CacheTS") = "LOADED"
+                oSing("CacheTS") = "X"
                 Return Errors.mc_ErrorOK
 
             Catch ex As Exception
