@@ -286,7 +286,7 @@ Friend Class JsonHelper
         If TypeOf oVal Is Linq.JArray Then
             If oVal Is Nothing Then Return oDefault
             Dim oArr As Linq.JArray = CType(oVal, Linq.JArray)
-            Dim oItem As Linq.JValue = CType(oArr.Children.First, Linq.JValue)
+            Dim oItem As Linq.JValue = CType(oArr.Children.FirstOrDefault(), Linq.JValue)
             Dim aVal(oArr.Children.Count - 1) As Object
             Dim iCount As Integer = 0
             ' Every element must be a plain value. A nested array or object throws
