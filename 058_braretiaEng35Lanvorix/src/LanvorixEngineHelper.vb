@@ -94,6 +94,7 @@ Friend Class LanvorixEngineHelper
 		Dim sSecurity As String = JsonHelper.GetJValue(oRequest.Item("RebateKey"), "")
 		Dim adRebate(9) As Double
 		Dim iret As Integer = GetRebate(sSecurity, adRebate, sMode)
+		If iret <> 0 Then Return JsonHelper.SetRSTate("ER0013", RSType.RSERR)
 
 		Dim oJH As New JsonHelper
 		With oJH.Writer
@@ -323,6 +324,7 @@ Friend Class LanvorixEngineHelper
 	End Function
 
 	Public Shared Function GetRebate(ByVal sSecurity As String, ByRef adRebate() As Double, ByVal sType As String) As Integer
+		If adRebate Is Nothing Then ReDim adRebate(9)
 		If sSecurity.StartsWith("BRARETIA:", StringComparison.InvariantCulture) Then
 			Dim asplit() As String = sSecurity.Split(":"c)
 			Dim asplit1() As String = asplit(2).Split(";"c)
@@ -517,7 +519,7 @@ Friend Class LanvorixEngineHelper
 							.RebGS = aDouble
 					End Select
 					.Zone = JsonHelper.GetJValue(oRequest.Item("Zone"), "")
-					.Expert = JsonHelper.GetJValue(oRequest.Item("Expert"), "")
+					.Expert = JsonHelper.GetJValue(oRequest.Item("Expert"), .Expert)
 					.PrsPwd = JsonHelper.GetJValue(oRequest.Item("EncryptionKey"), "")
 				Else
 					Select Case sProdType
@@ -556,6 +558,7 @@ Friend Class LanvorixEngineHelper
 					Case "GS"
 						sError = OpenCalcAndBaseWorkSheets("GS")
 				End Select
+				If sError <> "" AndAlso sError <> "OK" Then Return sError
 
 			End With
 
