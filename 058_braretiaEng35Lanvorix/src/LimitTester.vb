@@ -63,7 +63,7 @@ Friend Class LimitTester
                 If .IW11w < arr(0) Or .IW11w > arr(1) Then Messages.GetInstance().Add("ER3006", "TESTAIR2",, "IF11w", arr)
             End If
             If Not IsNothing(.IW21w) Then
-                If .IT21w > 100 Then Messages.GetInstance().Add("ER3011", "TESTAIR2",, "IF11w", arr)
+                If .IT21w > 100 Then Messages.GetInstance().Add("ER3011", "TESTAIR2",, "IF21w", arr)
                 If .IW21w < arr(0) Or .IW21w > arr(1) Then Messages.GetInstance().Add("ER3006", "TESTAIR2",, "IF21w", arr)
             End If
             ' In PT mode the pressure-drop range key is built from IProduct. For example, IProduct
