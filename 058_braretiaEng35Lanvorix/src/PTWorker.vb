@@ -639,8 +639,8 @@ Friend Class PTWorker
                             Return False
                         End If
                     End If
-                    If .IActivew = -1 Then
-                        If (dLim < .IT11w) Or (dLim < .IT21w) Then
+                    If .IActives = -1 Then
+                        If (dLim < .IT11s) Or (dLim < .IT21s) Then
                             Messages.GetInstance.Add("ER3014", "TESTAIR2", , , New Double() {dLim})
                             Return False
                         End If
@@ -666,13 +666,14 @@ Friend Class PTWorker
                         Return False
                     End If
                 End If
-                If .IActivew = -1 Then
-                    If (dLimit < .IT11w) Or (dLimit < .IT21w) Then
+                If .IActives = -1 Then
+                    If (dLimit < .IT11s) Or (dLimit < .IT21s) Then
                         If bInp Then
                             Messages.GetInstance.Add("ER3012", "TESTAIR2", , , New Object() {sExec, masSeries(.ISeries), dLimit})
                         Else
                             Messages.GetInstance.Add("ER3013", "TESTAIR2")
                         End If
+                        Return False
                     End If
                 End If
             End With
