@@ -155,10 +155,10 @@ Friend Class PriceBuilder
             myPrice.Cells(26, 3).Value = sCode.Split(" ")(1).Substring(11, 4)
 
 
-            ' Val gives 0 for a non-numeric cell, so a text or error result becomes a zero weight
-            ' or price instead of -1.
-            dWeight = Val(myPrice.Cells(30, 3).Value)
-            dPrice = Val(myPrice.Cells(31, 3).Value)
+            ' A non-numeric cell, such as a text or error result, makes the method return -1.
+            If Not IsNumeric(myPrice.Cells(30, 3).Value) OrElse Not IsNumeric(myPrice.Cells(31, 3).Value) Then Return -1
+            dWeight = CDbl(myPrice.Cells(30, 3).Value)
+            dPrice = CDbl(myPrice.Cells(31, 3).Value)
 
             exKu = Nothing
 
