@@ -110,7 +110,7 @@ Partial Friend Class RTInterface
                 oData.ORType = 1
                 oData.ORState = "CYVELIN" & dValue
                 ' Doubled braces leave a literal {0} in ORInfo; the code goes into ORArgs.
-                oData.ORInfo = String.Format("CYVELIN Error on {0}, Code: {{0}}", IIf(sMode = "W", "Winter", "Summer"), dValue)
+                oData.ORInfo = String.Format("CYVELIN Error on {0}, Code: {{0}}", IIf(sMode = "W", "Winter", IIf(sMode = "E", "ERG", "Summer")), dValue)
                 ' Trim drops the leading space Str gives non-negative numbers.
                 oData.ORArgs = Str(dValue).Trim
                 oData.OCalc = 0
@@ -121,7 +121,7 @@ Partial Friend Class RTInterface
             If (Double.IsNaN(dValue)) Then
                 oData.ORType = 1
                 oData.ORState = "CYVELIN" & 99
-                oData.ORInfo = String.Format("CYVELIN Error on {0}, Code: {{0}}", IIf(sMode = "W", "Winter", "Summer"))
+                oData.ORInfo = String.Format("CYVELIN Error on {0}, Code: {{0}}", IIf(sMode = "W", "Winter", IIf(sMode = "E", "ERG", "Summer")))
                 oData.ORArgs = Str(99).Trim
                 oData.OCalc = 0
                 Return False
