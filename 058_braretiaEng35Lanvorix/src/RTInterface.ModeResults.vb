@@ -70,7 +70,6 @@ Partial Friend Class RTInterface
                 .ODP1w = Math.Round(moResult.result.values(0), 2)
                 .OPTot2w = Math.Round(Math.Abs(moResult.result.values(12)), 0)
                 .OPTot1w = Math.Round(Math.Abs(moResult.result.values(11)), 0) * -1
-                .OPTot1w = Math.Round(Math.Abs(moResult.result.values(12)), 0) * -1
 
                 ' In this mode side-2 powers are positive and side-1 powers are negated. The s
                 ' branch uses the opposite signs.
@@ -147,7 +146,6 @@ Partial Friend Class RTInterface
                 .OPSen1s = Math.Round(Math.Abs(moResult.result.values(36)), 0)
                 .OPTot2s = Math.Round(Math.Abs(moResult.result.values(12)), 0) * -1
                 .OPTot1s = Math.Round(Math.Abs(moResult.result.values(11)), 0)
-                .OPTot1s = Math.Round(Math.Abs(moResult.result.values(12)), 0)
                 ' This uses the same magnitude rule as the w branch, with side 2 negative in this
                 ' mode.
                 .OPLat2s = (Math.Abs(.OPTot2s) - Math.Abs(.OPSen2s)) * -1
