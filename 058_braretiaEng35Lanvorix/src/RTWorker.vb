@@ -399,10 +399,15 @@ Friend Class RTWorker
 														' calculate a second CR with low profile
 														' because we start with objRow(j) and not objRow(0), here we find only the required size
 														' on the first axial pair and do not need to check the variation is the presentation of result
-														moRTInterface.Calculate(CType(oSecondClone, IDatasetRT))
-														FinalizeData1(CType(oSecondClone, IDatasetRT))
-														FinalizeData2(CType(oSecondClone, IDatasetRT))
-														pResults.Add(oSecondClone)
+														If moRTInterface.Calculate(CType(oSecondClone, IDatasetRT)) = True _
+															AndAlso TestVelocity(CType(oSecondClone, IDatasetRT)) = 0 _
+															AndAlso TestPressure(CType(oSecondClone, IDatasetRT)) = 0 _
+															AndAlso TestEta(CType(oSecondClone, IDatasetRT)) _
+															AndAlso TestEtaClass(CType(oSecondClone, IDatasetRT)) _
+															AndAlso FinalizeData1(CType(oSecondClone, IDatasetRT)) _
+															AndAlso FinalizeData2(CType(oSecondClone, IDatasetRT)) Then
+															pResults.Add(oSecondClone)
+														End If
 													End If
 												End If
 
@@ -1142,7 +1147,7 @@ Friend Class RTWorker
 					Messages.GetInstance.Add("ER1036", "TEST", "", "", Nothing)
 					Return False
 				Else
-					If .IShaftX <> 0 Then
+					If .IShaftY <> 0 Then
 						If CType(.IShaftY - .ONSize / 2, Double) < dMinRand _
 							Or CType(.OCasH - .IShaftY - .ONSize / 2, Double) < dMinRand Then
 							Messages.GetInstance.Add("ER1036", "TEST", "", "", Nothing)
