@@ -944,7 +944,7 @@ Public Class DataLayer
 
                 Fan.Motors.Add(motor)
                 'Set as active motor the first list item.
-                If i = 0 Then Fan.Motors.ActiveMotor = motor
+                If Fan.Motors.Count = 1 Then Fan.Motors.ActiveMotor = motor
             End If
         Next
 
