@@ -20,9 +20,8 @@ Public Class Text
         If (text.Length) > chars And chars > 0 Then
             ' Searching from chars - 10 ends the text at the first space at or after that index.
             ' With chars 20, text is cut at the first space from index 10, so the result may run
-            ' past chars. chars below 10 gives a negative start index, which IndexOf rejects with
-            ' an exception.
-            Dim index As Integer = text.IndexOf(" ", chars - 10)
+            ' past chars. chars below 10 starts the search at index 0.
+            Dim index As Integer = text.IndexOf(" ", Math.Max(chars - 10, 0))
 
             ' A space at index 0 or no space at all falls back to a hard cut at chars.
             If index > 0 Then
@@ -33,9 +32,9 @@ Public Class Text
         End If
 
         If text.Split(New Char() {" "c}).Length > words And words > 0 Then
-            Dim index As Integer = text.IndexOf(" ", chars - 10)
+            Dim index As Integer = String.Join(" ", text.Split(New Char() {" "c}), 0, words).Length
 
-            If index > 0 Then
+            If index >= 0 Then
                 text = text.Substring(0, index) & If(dotend, "...", "")
             Else
                 text = text.Substring(0, chars) & If(dotend, "...", "")
