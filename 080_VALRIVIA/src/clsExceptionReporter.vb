@@ -181,8 +181,8 @@ Public Class clsExceptionReporter
                 Try
                     ' Example: an untouched exception report loses the whole prompt block, leaving
                     ' only the system details and stack trace.
-                    comment = comment.Replace(Me.FormUserInput, "")
-                    comment = comment.Replace(Me.FormFeedbackUserInput, "")
+                    If Not String.IsNullOrEmpty(Me.FormUserInput) Then comment = comment.Replace(Me.FormUserInput, "")
+                    If Not String.IsNullOrEmpty(Me.FormFeedbackUserInput) Then comment = comment.Replace(Me.FormFeedbackUserInput, "")
 
                     ' Line breaks are sent as <br/> tags.
                     comment = comment.Replace(Environment.NewLine, "<br/>")
@@ -222,6 +222,7 @@ Public Class clsExceptionReporter
                             Dim ms As New System.IO.MemoryStream()
                             ' Saved as PNG to match the image/png content type.
                             bmpImage.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
+                            bmpImage.Dispose()
                             client.CreateAttachment(token, issueId, "ScreenCapture.png", "image/png", ms.ToArray)
                         End If
 
