@@ -197,7 +197,7 @@ Partial Public Class clsWU
     Private Sub _WebUpdate_OnClose()
         RaiseEvent OnComplete(_WebUpdate.UpdatedFiles.Count > 0)
 
-        If _WebUpdate IsNot Nothing Then
+        If _WebUpdate IsNot Nothing AndAlso _UpdateOnQuit = False Then
             _WebUpdate = Nothing
         End If
     End Sub
