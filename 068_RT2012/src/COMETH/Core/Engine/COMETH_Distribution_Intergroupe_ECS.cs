@@ -141,8 +141,8 @@ namespace COMETH
 
         /// <summary>
         /// Builds one group engine per input group and adds its output record to the shared output
-        /// list, in the same order. This needs the output object passed to the constructor; with
-        /// none, the access to m_Data_Sortie_Distribution_Intergroupe fails.
+        /// list, in the same order. The output records are added only when an output object was
+        /// passed to the constructor.
         /// </summary>
         public void Transfert_Data(NORBEMEX_Distribution_Intergroupe_ECS aDist_Primaire_ECS)
         {
@@ -152,7 +152,8 @@ namespace COMETH
 
                 m_Dist_Second_ECS_Collection.Add(lDist_Second_ECS);
 
-                m_Data_Sortie_Distribution_Intergroupe.Data_Sortie_Gestion_Regulation_Distribution_Intergroupe.Data_Sortie_Distribution_Collection.Add(lDist_Second_ECS.Data_Sortie_Distribution_Groupe_Ecs);
+                if (m_Data_Sortie_Distribution_Intergroupe != null)
+                    m_Data_Sortie_Distribution_Intergroupe.Data_Sortie_Gestion_Regulation_Distribution_Intergroupe.Data_Sortie_Distribution_Collection.Add(lDist_Second_ECS.Data_Sortie_Distribution_Groupe_Ecs);
             }
         }
 
