@@ -230,6 +230,37 @@ public class COMETH_Batiment : COMETH_Objet
             }
         }
 
+        // Mask types are tested in this order. An input of none of these types gets no engine
+        // mask, but its Index is still recorded in Mat_Mask_Data.
+        Masque_Collection = new COMETH_Masque_Collection();
+        if (NORBEMEX_Data_Masque != null)
+        {
+            NORBEMEX_Data_Masque.Reset();
+            while (NORBEMEX_Data_Masque.MoveNext())
+            {
+                if (NORBEMEX_Data_Masque.Current is NORBEMEX_Masque_Horizontal)
+                {
+                    Masque_Collection.Add(new COMETH_Masque_Horizontal((NORBEMEX_Masque_Horizontal)NORBEMEX_Data_Masque.Current));
+                }
+                else if (NORBEMEX_Data_Masque.Current is NORBEMEX_Masque_Vert_Droite)
+                {
+                    Masque_Collection.Add(new COMETH_Masque_Vert_Droite((NORBEMEX_Masque_Vert_Droite)NORBEMEX_Data_Masque.Current));
+                }
+                else if (NORBEMEX_Data_Masque.Current is NORBEMEX_Masque_Vert_Gauche)
+                {
+                    Masque_Collection.Add(new COMETH_Masque_Vert_Gauche((NORBEMEX_Masque_Vert_Gauche)NORBEMEX_Data_Masque.Current));
+                }
+                else if (NORBEMEX_Data_Masque.Current is NORBEMEX_Masque_Lointain_Azimutal)
+                {
+                    Masque_Collection.Add(new COMETH_Masque_Lointain_Azimutal((NORBEMEX_Masque_Lointain_Azimutal)NORBEMEX_Data_Masque.Current));
+                }
+                else if (NORBEMEX_Data_Masque.Current is NORBEMEX_Masque_Lointain_Vertical)
+                {
+                    Masque_Collection.Add(new COMETH_Masque_Lointain_Vertical((NORBEMEX_Masque_Lointain_Vertical)NORBEMEX_Data_Masque.Current));
+                }
+                Masque_Collection.Mat_Mask_Data.Add(NORBEMEX_Data_Masque.Current.Index);
+            }
+        }
         // The collection is replaced on every call. Output records are appended to
         // Data_Sortie_Batiment, which is not cleared here.
         Zone_Collection = new COMETH_Zone_Collection();
@@ -295,37 +326,6 @@ public class COMETH_Batiment : COMETH_Objet
             }
         }
         Escalator_Collection = new COMETH_Escalator_Collection();
-        // Mask types are tested in this order. An input of none of these types gets no engine
-        // mask, but its Index is still recorded in Mat_Mask_Data.
-        Masque_Collection = new COMETH_Masque_Collection();
-        NORBEMEX_Data_Masque.Reset();
-        if (NORBEMEX_Data_Masque != null)
-        {
-            while (NORBEMEX_Data_Masque.MoveNext())
-            {
-                if (NORBEMEX_Data_Masque.Current is NORBEMEX_Masque_Horizontal)
-                {
-                    Masque_Collection.Add(new COMETH_Masque_Horizontal((NORBEMEX_Masque_Horizontal)NORBEMEX_Data_Masque.Current));
-                }
-                else if (NORBEMEX_Data_Masque.Current is NORBEMEX_Masque_Vert_Droite)
-                {
-                    Masque_Collection.Add(new COMETH_Masque_Vert_Droite((NORBEMEX_Masque_Vert_Droite)NORBEMEX_Data_Masque.Current));
-                }
-                else if (NORBEMEX_Data_Masque.Current is NORBEMEX_Masque_Vert_Gauche)
-                {
-                    Masque_Collection.Add(new COMETH_Masque_Vert_Gauche((NORBEMEX_Masque_Vert_Gauche)NORBEMEX_Data_Masque.Current));
-                }
-                else if (NORBEMEX_Data_Masque.Current is NORBEMEX_Masque_Lointain_Azimutal)
-                {
-                    Masque_Collection.Add(new COMETH_Masque_Lointain_Azimutal((NORBEMEX_Masque_Lointain_Azimutal)NORBEMEX_Data_Masque.Current));
-                }
-                else if (NORBEMEX_Data_Masque.Current is NORBEMEX_Masque_Lointain_Vertical)
-                {
-                    Masque_Collection.Add(new COMETH_Masque_Lointain_Vertical((NORBEMEX_Masque_Lointain_Vertical)NORBEMEX_Data_Masque.Current));
-                }
-                Masque_Collection.Mat_Mask_Data.Add(NORBEMEX_Data_Masque.Current.Index);
-            }
-        }
         // Built depth-first. The install and inverter just added are always the last items, so
         // [Count - 1] addresses the parent of the inverters and sensors being added.
         PV_Install_Collection = new COMETH_PV_install_Collection();
