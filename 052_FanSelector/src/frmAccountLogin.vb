@@ -28,6 +28,7 @@ Public Class frmAccountLogin
                 End Try
 
                 Dim imageList As New DevExpress.Utils.ImageCollection
+                AddHandler Me.Disposed, Sub(s, ev) imageList.Dispose()
                 imageList.ImageSize = New Size(48, 48)
 
                 Try
@@ -38,7 +39,9 @@ Public Class frmAccountLogin
 
                     For x As Integer = 0 To dt.Count - 1
                         If IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory & "Images\Flags\" & dt(x).fFlag) Then
-                            imageList.AddImage(Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "Images\Flags\" & dt(x).fFlag))
+                            Using flagImg As Image = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "Images\Flags\" & dt(x).fFlag)
+                                imageList.AddImage(New Bitmap(flagImg))
+                            End Using
                         Else
                             imageList.AddImage(My.Resources.noimage)
                         End If
