@@ -45,6 +45,64 @@ Public Class LanguageTests
     End Sub
 
     <Fact>
+    Public Sub ImportSkipsACellPastTheLastLanguage()
+        ' A row that leaves its translations empty and holds a note in column G: the workbook writes that cell with ss:Index="7".
+        Dim Sheet As Xml.XmlDocument = ExportedLexicon()
+        Dim Row As Xml.XmlElement = Sheet.CreateElement("Row", SpreadsheetNs)
+        Sheet.SelectSingleNode("//*[local-name()='Table']").AppendChild(Row)
+        AddCell(Row, "langTranslatorNote")
+        AddCell(Row, "Note")
+        AddCell(Row, "Checked by the translator").Attributes.Append(Sheet.CreateAttribute("ss", "Index", SpreadsheetNs)).Value = "7"
+        ImportBack(Sheet)
+    End Sub
+
+    <Fact>
+    Public Sub ImportSkipsAHeaderWithAnApostrophe()
+        ' An extra column "Translator's notes" matches no language: its words are left out and the others imported.
+        Dim Sheet As Xml.XmlDocument = ExportedLexicon()
+        Dim Rows As Xml.XmlNodeList = Sheet.SelectNodes("//*[local-name()='Row']")
+        AddCell(Rows(0), "Translator's notes")
+        AddCell(Rows(1), "Checked")
+        ImportBack(Sheet)
+    End Sub
+
+    Private Const SpreadsheetNs As String = "urn:schemas-microsoft-com:office:spreadsheet"
+
+    Private Shared Function ExportedLexicon() As Xml.XmlDocument
+        Dim File As String = Path.GetTempFileName()
+        Try
+            clsLanguageEngine.CreateLanguageExport(New Object() {}, File)
+            Dim Sheet As New Xml.XmlDocument
+            Sheet.Load(File)
+            Return Sheet
+        Finally
+            IO.File.Delete(File)
+        End Try
+    End Function
+
+    Private Shared Function AddCell(ByVal Row As Xml.XmlNode, ByVal Text As String) As Xml.XmlElement
+        Dim Cell As Xml.XmlElement = Row.OwnerDocument.CreateElement("Cell", SpreadsheetNs)
+        Dim Data As Xml.XmlElement = Row.OwnerDocument.CreateElement("Data", SpreadsheetNs)
+        Data.InnerText = Text
+        Cell.AppendChild(Data)
+        Row.AppendChild(Cell)
+        Return Cell
+    End Function
+
+    Private Shared Sub ImportBack(ByVal Sheet As Xml.XmlDocument)
+        Dim File As String = Path.Combine(Path.GetTempPath(), "fanselector-lexicon-" & Guid.NewGuid().ToString("N") & ".xml")
+        Try
+            Sheet.Save(File)
+            clsLanguageEngine.ImportLanguages(File)
+            clsLanguageEngine.InitialiseLanguageEngine(1)
+            Assert.Equal("Pression statique", clsLanguageEngine.Lang("langChartStaticPressure"))
+        Finally
+            IO.File.Delete(File)
+            clsLanguageEngine.InitialiseLanguageEngine(3)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ConsumptionCaptionsNameThePowerUnitOfTheSelection()
         ' The demo user saved with no power unit (the service being out of reach, the program starts on it offline):
         ' the selection computes in kW, fPowerUnit's default, so the two captions say kW.
