@@ -72,7 +72,6 @@ Partial Friend Class PTInterface
             ' fan, side 2 is positive and side 1 negative. The second fan uses the opposite signs.
             odata2.OPTot2w = Round(Abs(moResult.result.values(12)), 0)
             odata2.OPTot1w = Round(Abs(moResult.result.values(11)), 0) * (-1)
-            odata2.OPTot1w = Round(Abs(moResult.result.values(12)), 0) * (-1)
             odata2.OPSen2w = Round(Abs(moResult.result.values(37)), 0)
             odata2.OPSen1w = Round(Abs(moResult.result.values(36)), 0) * (-1)
             ' Latent is total minus sensible, worked on the signed values. For example, 900 - 600
@@ -153,7 +152,6 @@ Partial Friend Class PTInterface
             odata2.OPSen1s = Round(Abs(moResult.result.values(36)), 0)
             odata2.OPTot2s = Round(Abs(moResult.result.values(12)), 0) * (-1)
             odata2.OPTot1s = Round(Abs(moResult.result.values(11)), 0)
-            odata2.OPTot1s = Round(Abs(moResult.result.values(12)), 0)
 
             odata2.OPLat2s = (Abs(odata2.OPTot2s) - Abs(odata2.OPSen2s)) * (-1)
             odata2.OPLat1s = odata2.OPTot1s - odata2.OPSen1s
