@@ -95,7 +95,7 @@ Friend MustInherit Class SharedCalculations
             If (dValue <> 0) Then
                 oData.ORType = 1
                 oData.ORState = "CYVELIN" & dValue
-                oData.ORInfo = String.Format("CYVELIN Error on {0}, Code: {{0}}", IIf(sMode = "W", "Winter", "Summer"))
+                oData.ORInfo = String.Format("CYVELIN Error on {0}, Code: {{0}}", IIf(sMode = "W", "Winter", IIf(sMode = "E", "ERG", "Summer")))
                 oData.ORArgs = Str(dValue).Trim
                 oData.OCalc = 0
                 Return False
@@ -105,7 +105,7 @@ Friend MustInherit Class SharedCalculations
             If (Double.IsNaN(dValue)) Then
                 oData.ORType = 1
                 oData.ORState = "CYVELIN" & 99
-                oData.ORInfo = String.Format("CYVELIN Error on {0}, Code: {{0}}", IIf(sMode = "W", "Winter", "Summer"))
+                oData.ORInfo = String.Format("CYVELIN Error on {0}, Code: {{0}}", IIf(sMode = "W", "Winter", IIf(sMode = "E", "ERG", "Summer")))
                 oData.ORArgs = Str(99).Trim
                 oData.OCalc = 0
                 Return False
