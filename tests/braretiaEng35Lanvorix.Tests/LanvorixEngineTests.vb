@@ -128,6 +128,28 @@ Public Class LanvorixEngineTests
     End Sub
 
     <Fact>
+    Public Sub GetPriceAndWeight_WithoutExpert_ReturnsThePrice()
+        StartedEngine()
+        Dim oRequest As New JObject From {
+            {"CMD", "GETPRICEANDWEIGHT"}, {"ProgKey", ""}, {"DataPath", DataPath}, {"ProdType", "PT"},
+            {"Zone", "01"}, {"Code", "SVK600/-3/0600/------/--,H,-/-,--,--,--/----/-"}}
+
+        Dim oResult As JToken = Execute(New LanvorixEngine, oRequest)
+
+        Assert.Equal("OK", oResult("RState").ToString())
+        Assert.Equal(1250.0, CDbl(oResult("Price")))
+    End Sub
+
+    <Fact>
+    Public Sub ReadRebate_WrongRebateKey_IsRefused()
+        Dim oRequest As New JObject From {{"CMD", "READREBATE"}, {"Mode", "PT"}, {"RebateKey", "ABCDEF"}}
+
+        Dim oResult As JToken = Execute(New LanvorixEngine, oRequest)
+
+        Assert.Equal("ER0013", oResult("RState").ToString())
+    End Sub
+
+    <Fact>
     Public Sub CalcPWT_AirflowOutOfRange_GivesLimitTesterMessage()
         Dim oRequest As JObject = WinterRequest("CALCPWT")
         oRequest("V1w") = 90000
