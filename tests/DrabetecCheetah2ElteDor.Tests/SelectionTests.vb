@@ -140,6 +140,33 @@ Public Class SelectionTests
     End Sub
 
     <Fact>
+    Public Sub FirstMotorThatPassesTheFiltersBecomesActive()
+        ' The smallest motor (180 W) is made a 60 Hz one: a 50 Hz selection skips it and takes the 370 W one.
+        Dim File = Path.GetTempFileName()
+        Try
+            IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ElteDor.db3"), File, True)
+            Using Connection As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & File)
+                Connection.Open()
+                Using Command = Connection.CreateCommand()
+                    Command.CommandText = "UPDATE tMotors SET fHz = @Hz WHERE fWatts1 = @Watts"
+                    Command.Parameters.AddWithValue("@Hz", 60)
+                    Command.Parameters.AddWithValue("@Watts", 180)
+                    Command.ExecuteNonQuery()
+                End Using
+                Dim Fan As New ElteDorFan With {.MotorID = "MOT4", .Poles = 4, .SelectionPower = 0.1}
+                Dim Info = CType(Fan.SelectionInformation, ElteDorSelectionInformation)
+                Info.PowerUnit = Units.PowerUnit.kW
+                Info.Hertz = 50
+
+                Assert.Equal(4, New DataLayer().MotorSelection(Fan, Connection))
+                Assert.Equal(0.37, Fan.Motors.ActiveMotor.RatedPower)
+            End Using
+        Finally
+            IO.File.Delete(File)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ChartDrawsTheSelectedPointOnTheSelectedCurve()
         ' A Total duty in hot air: the curves are drawn at the duty's density, in static plus dynamic pressure.
         RunSelection(5000, 150, PressureType:=Units.PressureType.Total, TemperatureC:=150)
