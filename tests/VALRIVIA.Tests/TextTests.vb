@@ -12,6 +12,16 @@ Public Class TextTests
     End Sub
 
     <Fact>
+    Public Sub CropWords_ShortLimitSearchesFromTheStart()
+        Assert.Equal("Hello...", VALRIVIA.Text.CropWords("Hello big world", 8, -1, True))
+    End Sub
+
+    <Fact>
+    Public Sub CropWords_KeepsTheGivenNumberOfWords()
+        Assert.Equal("The quick...", VALRIVIA.Text.CropWords("The quick brown fox", -1, 2, True))
+    End Sub
+
+    <Fact>
     Public Sub StripHTML_KeepsTextAndLineBreaks()
         Dim text As New VALRIVIA.Text()
 
