@@ -36,4 +36,13 @@ Public Class UpdateAndReportTests
         Assert.Equal("What happened", issue.Comments.Single())
         Assert.Equal("ScreenCapture.png", issue.Attachments.Single().Key)
     End Sub
+
+    <Fact>
+    Public Sub SubmitReport_WithAnEmptyPromptTemplate_StillReachesTheTracker()
+        Dim reporter As New clsExceptionReporter() With {.FormUserInput = ""}
+
+        reporter.SubmitReport("Exception: no prompt", "What happened")
+
+        Assert.Single(_StandIns.Tracker.Tracker.Issues.Values, Function(i) i.Title = "Exception: no prompt")
+    End Sub
 End Class
