@@ -36,7 +36,7 @@ namespace RT2012.Typologie
             m_C1[TypeLocal.ToString()] = new double[5] { 1.0, 0.7, 0.65, 0.6, 0.5 };
             m_EIref[TypeLocal.ToString()] = 200.0;
             TypeLocal = E_Locaux_Hotel_3etoile_Nuit.Service;
-            // For stairs, every position after 0 drops steeply: 0.06, 0.05, 0.04 and 0.02. All the
+            // For service rooms, every position after 0 drops steeply: 0.06, 0.05, 0.04 and 0.02. All the
             // other rooms stay at 0.4 or above.
             m_C1[TypeLocal.ToString()] = new double[5] { 1.0, 0.06, 0.05, 0.04, 0.02 };
             m_EIref[TypeLocal.ToString()] = 200.0;
