@@ -1,6 +1,8 @@
 Imports System.IO
 
+' The program's windows share one GDI+ and fontconfig, which can't draw on two test threads at once.
 ''' <summary>The language engine on the shipped lexicon (FanSelector.db3: English 3, French 1, Portuguese 2).</summary>
+<Collection("Windows")>
 Public Class LanguageTests
 
     <Fact>

@@ -2,6 +2,7 @@ Imports Drabetec.Cheetah2.ElteDor
 Imports Units = Drabetec.Cheetah2.Constants
 
 ''' <summary>The project screen on a fan of the shipped database (5000 m3/h at 150 Pa) fitted with one accessory.</summary>
+<Collection("Windows")>
 Public Class ProjectTests
 
     Private ReadOnly Selected As New List(Of ElteDorFan)
