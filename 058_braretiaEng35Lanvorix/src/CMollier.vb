@@ -18,7 +18,7 @@ Class CMollier
 
         ' StateVar depends on Situation: 1 is wet bulb and 2 is dew point, both in iTempUnit. 3 is
         ' relative humidity as a fraction and 4 is enthalpy. Any other value returns -9999. p
-        ' shares units with SatPressure, which is pascals.
+        ' shares units with SatPressure, which is kPa.
         Dim T As Double = ToCelsius(Te, iTempUnit)
 
         If Situation < 3 Then
@@ -443,7 +443,7 @@ Class CMollier
         k13 = 6.5459673
 
         ' At and below 273.15 K the coefficients k1 to k7 apply, and above it k8 to k13 apply. The
-        ' result is in pascals. Example: 20 degrees Celsius gives about 2339.
+        ' result is in kPa. Example: 20 degrees Celsius gives about 2.339.
         If dT <= 273.15 Then
             SatPressure = System.Math.Exp(k1 / dT + k2 + k3 * dT + k4 * dT * dT + k5 * dT ^ 3 + k6 * dT ^ 4 + k7 * System.Math.Log(dT))
         Else
@@ -536,7 +536,7 @@ Class CMollier
         ' dMeh = 0 that drops 0.0065 K per metre.
         Pre = 101325 * System.Math.Exp(-dPM * Ra * dMeh / R / Ts)
         ' Rounds to whole pascals before dividing by 1000, so the result is in kPa with three
-        ' decimals. The other functions take p in pascals. Example: 0 m gives 101325 and returns
+        ' decimals, the unit the other functions take p in. Example: 0 m gives 101325 and returns
         ' 101.325.
         Temp = Fix(Pre + 0.5)
 
