@@ -665,11 +665,11 @@ internal class COMETH_Batiment : COMETH_Objet
             COMETH_Zone.Data_Sortie_Zone.O_Q_Cef[i_T_Simul].AddTo(Data_Sortie_Batiment.O_Q_Cef[i_T_Simul]);
             COMETH_Zone.Data_Sortie_Zone.O_Welec_Cons[i_T_Simul].AddTo(Data_Sortie_Batiment.O_Welec_Cons[i_T_Simul]);
             Data_Sortie_Batiment.O_Welec_tous_usages[i_T_Simul] += COMETH_Zone.Data_Sortie_Zone.O_Welec_tous_usages[i_T_Simul];
-            Data_Sortie_Batiment.O_Pesc_h[i_T_Simul] = 0;
-            foreach (COMETH_Data_Sortie_Escalator COMETH_Data_Sortie_Escalator in Data_Sortie_Batiment.Data_Sortie_Escalator_Collection)
-            {
-                Data_Sortie_Batiment.O_Pesc_h[i_T_Simul] += COMETH_Data_Sortie_Escalator.O_Pesc_h[i_T_Simul];
-            }
+        }
+        Data_Sortie_Batiment.O_Pesc_h[i_T_Simul] = 0;
+        foreach (COMETH_Data_Sortie_Escalator COMETH_Data_Sortie_Escalator in Data_Sortie_Batiment.Data_Sortie_Escalator_Collection)
+        {
+            Data_Sortie_Batiment.O_Pesc_h[i_T_Simul] += COMETH_Data_Sortie_Escalator.O_Pesc_h[i_T_Simul];
         }
     }
 
