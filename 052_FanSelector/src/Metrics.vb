@@ -117,8 +117,6 @@ Public Class Metrics
                 End SyncLock
 
                 fs.Flush()
-                fs.Close()
-                fs.Dispose()
             End Using
         Catch ex As Exception
             'Don't want to interupt the end user, we'll try again at a later time
