@@ -38,13 +38,9 @@ Public Class frmConditions
             cmbAltitude.SelectedIndex = _Conditions.AltitudeUnit
             txtTemp.EditValue = temperature
             txtAltitude.EditValue = altitude
-            UpdateCalculatedDensity()
-            If calcDensityOverride > 0 Then
-                txtCalculatedDensity.EditValue = _Conditions.CalculatedDensityOverride
-                lblCalculatedDensity.Font = New Font(lblCalculatedDensity.Font, FontStyle.Bold)
-            Else
-                lblCalculatedDensity.Font = New Font(lblCalculatedDensity.Font, FontStyle.Regular)
-            End If
+            If calcDensityOverride > 0 Then txtCalculatedDensity.EditValue = _Conditions.CalculatedDensityOverride
+            ' As on leaving the density box: an override bolds the label, none recomputes the density.
+            txtCalculatedDensity_Leave(Me, EventArgs.Empty)
         End Set
     End Property
 
