@@ -34,11 +34,7 @@ Public Class Text
         If text.Split(New Char() {" "c}).Length > words And words > 0 Then
             Dim index As Integer = String.Join(" ", text.Split(New Char() {" "c}), 0, words).Length
 
-            If index >= 0 Then
-                text = text.Substring(0, index) & If(dotend, "...", "")
-            Else
-                text = text.Substring(0, chars) & If(dotend, "...", "")
-            End If
+            text = text.Substring(0, index) & If(dotend, "...", "")
         End If
 
         Return text
