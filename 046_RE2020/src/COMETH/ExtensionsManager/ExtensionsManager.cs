@@ -863,13 +863,12 @@ namespace COMETH.ExtensionsManager
             if (laValeur != null)
             {
                 IMoteur_Ballon_Decentralise_PCAD_Extension moteurBallonDecentralise = (IMoteur_Ballon_Decentralise_PCAD_Extension)Activator.CreateInstance(laValeur.GetType());
+                return moteurBallonDecentralise;
             }
             else
             {
                 throw new CoreCompositionException("L'invocation de l'objet moteur de : " + unDataBallon.GetType().ToString() + " a généré une erreur !\n");
             }
-
-            return laValeur;
         }
 
         /// <summary>
