@@ -39,7 +39,7 @@ namespace RE2020.Core
         public COMETH_Data_Generateur_Thermodynamique_Moteur_Gaz_Avec_ECS_Refroidissement() :
             base()
         {
-           
+            m_Production_Indirecte_ECS = new COMETH_Data_Generateur_Thermodynamique_Moteur_Gaz_Avec_ECS_Production_Indirecte_ECS();
          }
     }
 }
