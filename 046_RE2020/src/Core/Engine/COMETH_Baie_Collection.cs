@@ -551,6 +551,7 @@ namespace RE2020.Core.Engine
             m_M_Rprot1_Auto_SV = aCOMETH_CTRL_Gestion_Auto_PM_SV.M_Rprot1_Auto;
             m_Temp_op_limb_Auto = aCOMETH_CTRL_Gestion_Auto_PM_SV.Temp_Op_Limb;
             m_Temp_op_limh_Auto = aCOMETH_CTRL_Gestion_Auto_PM_SV.Temp_Op_Limh;
+            m_Vvent_lim_Auto = aCOMETH_CTRL_Gestion_Auto_PM_SV.Vvent_Lim_Auto;
             m_Is_Alpha_SV_Cor = aCOMETH_CTRL_Gestion_Auto_PM_SV.Is_Alpha_sv_Cor;
             Alpha_SV_Auto = aCOMETH_CTRL_Gestion_Auto_PM_SV.Alpha_sv;
         }
@@ -655,6 +656,7 @@ namespace RE2020.Core.Engine
             m_M_Rprot1_Auto = aCOMETH_CTRL_Gestion_Auto_PM_V.M_Rprot1_Auto;
             m_Temp_op_limb_Auto = aCOMETH_CTRL_Gestion_Auto_PM_V.Temp_Op_Limb;
             m_Temp_op_limh_Auto = aCOMETH_CTRL_Gestion_Auto_PM_V.Temp_Op_Limh;
+            m_Vvent_lim_Auto = aCOMETH_CTRL_Gestion_Auto_PM_V.Vvent_Lim_Auto;
         }
 
         protected override void Calcul_Rprot1_Auto(double aEtp, E_Saison aSaisonGroupe, double aTemp_op_h_1, double aTemp_op_h_2)
