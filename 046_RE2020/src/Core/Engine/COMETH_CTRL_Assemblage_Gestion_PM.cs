@@ -215,13 +215,13 @@ namespace RE2020.Core.Engine
 
             if (m_Type_GPM_SV == E_Type_GPM_SV.Automatique_45 || m_Type_GPM_SV == E_Type_GPM_SV.Sun_Tracking)
             {
-                m_Alpha_SV = m_alpha_manu;
+                m_Alpha_SV = m_alpha_sys_auto;
                 return;
             }
 
             if (m_Type_GPM_SV == E_Type_GPM_SV.Manuel_Lame_Fixe)
             {
-                m_Alpha_SV = m_alpha_sys_auto;
+                m_Alpha_SV = m_alpha_manu;
             }
 
         }
