@@ -702,9 +702,9 @@ namespace T5_Elvilio_ModuleAppartement
 				//Coefficients de la puissance fournie à l'eau froide en fonction de l'écart moyen en température entre température de l'eau et température de départ du réseau intergpe mixte indirect
 				if (data_gen.Statut_Donnees_Echangeur_CH == ModuleAppartementRT2012MixteData.E_Statut_Donnees_Echangeur_CH.Par_Defaut)
 				{
-					a_ecs = -0.000000955020;
-					b_ecs = 0.079436630;
-					c_ecs = -407.54714;
+					a_ch = -0.000000955020;
+					b_ch = 0.079436630;
+					c_ch = -407.54714;
 					//Température d'entrée du réseau tampon mixte au démarrage en chaud (chauffage ou ECS)
 					data_gen.Theta_In_Prim_Nom = Math.Max(75.0, data_gen.Theta_In_Prim_Nom);
 				}

@@ -747,9 +747,9 @@ namespace RE2020.Core
                 }
                 if (TmpData.Statut_Donnees_Echangeur_CH == E_Statut_Donnees_Echangeur_CH.Par_Defaut)
                 {
-                    a_ecs = -9.5502E-07;
-                    b_ecs = 0.07943663;
-                    c_ecs = -407.54714;
+                    a_ch = -9.5502E-07;
+                    b_ch = 0.07943663;
+                    c_ch = -407.54714;
                     TmpData.Theta_In_Prim_Nom = Math.Max(75, TmpData.Theta_In_Prim_Nom);
                 }
                 else if (TmpData.Statut_Donnees_Echangeur_ECS == E_Statut_Donnees_Echangeur_ECS.Declare)
