@@ -708,7 +708,7 @@ namespace T5_Elvilio_ModuleAppartement
 					//Température d'entrée du réseau tampon mixte au démarrage en chaud (chauffage ou ECS)
 					data_gen.Theta_In_Prim_Nom = Math.Max(75.0, data_gen.Theta_In_Prim_Nom);
 				}
-				else if (data_gen.Statut_Donnees_Echangeur_ECS == ModuleAppartementRT2012MixteData.E_Statut_Donnees_Echangeur_ECS.Declare)
+				else if (data_gen.Statut_Donnees_Echangeur_CH == ModuleAppartementRT2012MixteData.E_Statut_Donnees_Echangeur_CH.Declare)
 				{
 					a_ch = data_gen.a_CH * 0.8;
 					b_ch = data_gen.b_CH * 0.8;

@@ -752,7 +752,7 @@ namespace RE2020.Core
                     c_ch = -407.54714;
                     TmpData.Theta_In_Prim_Nom = Math.Max(75, TmpData.Theta_In_Prim_Nom);
                 }
-                else if (TmpData.Statut_Donnees_Echangeur_ECS == E_Statut_Donnees_Echangeur_ECS.Declare)
+                else if (TmpData.Statut_Donnees_Echangeur_CH == E_Statut_Donnees_Echangeur_CH.Declare)
                 {
                     a_ch = TmpData.a_CH * 0.8;
                     b_ch = TmpData.b_CH * 0.8;
