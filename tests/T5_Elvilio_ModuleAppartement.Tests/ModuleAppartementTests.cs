@@ -69,15 +69,19 @@ namespace T5_Elvilio_ModuleAppartement.Tests
             Assert.Equal(60.0, moteur.W_aux_e, 9);
         }
 
-        [Fact]
-        public void Indirect_mixed_network_with_default_exchangers_heats_through_the_heating_exchanger()
+        [Theory]
+        [InlineData("0")]
+        [InlineData("1")]
+        public void Indirect_mixed_network_heats_through_its_heating_exchanger(string statutEchangeurChauffage)
         {
-            // One module on an indirect mixed loop, both exchangers by default; 10 kW of heating
-            // asked by one group (45/35 °C, 0.86 m3/h), no hot water draw.
+            // One module on an indirect mixed loop, the hot water exchanger by default, the heating
+            // one by default (0) or declared (1) at 0.1 W/K per W; 10 kW of heating asked by
+            // one group (45/35 °C, 0.86 m3/h), no hot water draw.
             NORBEMEX_Data_Distribution_Intergroupe_Chaud data = (NORBEMEX_Data_Distribution_Intergroupe_Chaud)PluginHost.Read("ObtientTypeDataDistributionIntergroupeMixte",
                 "<T5_Elvilio_ModuleAppartement_Mixte><Index>16</Index><Name>Modules mixtes</Name><Id_Fonction>3</Id_Fonction><Id_Position>1</Id_Position>" +
                 "<Is_prod_ECS_CH>1</Is_prod_ECS_CH><Id_Regulation_Circ>1</Id_Regulation_Circ><Statut_Donnees_Echangeur_ECS>0</Statut_Donnees_Echangeur_ECS>" +
-                "<Statut_Donnees_Echangeur_CH>0</Statut_Donnees_Echangeur_CH><Theta_In_Prim_Nom>60</Theta_In_Prim_Nom><Nb_Mod>1</Nb_Mod><q_Nom>1</q_Nom>" +
+                "<Statut_Donnees_Echangeur_CH>" + statutEchangeurChauffage + "</Statut_Donnees_Echangeur_CH>" +
+                "<a_CH>0</a_CH><b_CH>0.1</b_CH><c_CH>0</c_CH><Theta_In_Prim_Nom>60</Theta_In_Prim_Nom><Nb_Mod>1</Nb_Mod><q_Nom>1</q_Nom>" +
                 "<q_Resid>0.1</q_Resid><Delta_reseau_mixte_maintien_temperature>5</Delta_reseau_mixte_maintien_temperature></T5_Elvilio_ModuleAppartement_Mixte>");
             data.Ges_Reg_Primaire_Chaud = Faux<NORBEMEX_Data_Gestion_Regulation_Intergroupe_Chaud>.Cree(new Dictionary<string, object>
             {
@@ -107,7 +111,7 @@ namespace T5_Elvilio_ModuleAppartement.Tests
 
             chaud.Init_OnNewHour(null, EventArgs.Empty);
 
-            // The default heating curve gives the exchanger a conductance, so the loop's mean
+            // The heating curve gives the exchanger a conductance, so the loop's mean
             // temperature and the energy asked of the primary are numbers, the energy at least 10 kW.
             Assert.InRange(chaud.Theta_moy, 35.0, 75.0);
             Assert.InRange(chaud.Phi_Sys_Prim, 10000.0, 20000.0);
