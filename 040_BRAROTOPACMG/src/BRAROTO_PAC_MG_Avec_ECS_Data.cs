@@ -363,13 +363,9 @@ namespace BRAROTO_PAC_MG
 
 
 
-            // Column 0 is read from column 1 before column 1 is filled in the same pass. If column
-            // 1 is still zero at that point, column 0 stays zero.
+            // Column 0 is derived last, from column 1, which is set just above in the same pass.
             for (int i = 0; i < nb_Lign; i++)
             {
-                //traitement de la 1ère colonne
-                if (Matrice_Eff_ECS[i, 0] == 0) Matrice_Eff_ECS[i, 0] = Matrice_Eff_ECS[i, 1] * RATE_R1_R2;
-
                 //traitement de la 2ème colonne
                 if (Matrice_Eff_ECS[i, 1] == 0) Matrice_Eff_ECS[i, 1] = Matrice_Eff_ECS[i, 3] * RATE_R3_C2;
 
@@ -378,6 +374,9 @@ namespace BRAROTO_PAC_MG
 
                 //traitement de la 5ème colonne
                 if (Matrice_Eff_ECS[i, 4] == 0) Matrice_Eff_ECS[i, 4] = Matrice_Eff_ECS[i, 3] * RATE_R3_R4;
+
+                //traitement de la 1ère colonne
+                if (Matrice_Eff_ECS[i, 0] == 0) Matrice_Eff_ECS[i, 0] = Matrice_Eff_ECS[i, 1] * RATE_R1_R2;
             }
         }
 
