@@ -547,7 +547,8 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv
             Calcul_Epsilon_h();
             Calcul_T_air_extrait_et_souffle_amont();
             // Antifreeze is skipped under bypass (ε = 0), which also avoids dividing by zero in
-            // the limit formula. When skipped, m_Conso_ag keeps its last computed value.
+            // the limit formula. When skipped, the hour has no antifreeze consumption.
+            m_Conso_ag = 0;
             if (pData.Is_Antigel == RT_Oui_Non.Oui && Aut_Ch == 1 && m_Epsilon_h != 0)
             {
                 Calcul_T_Antigel();
