@@ -74,6 +74,41 @@ namespace BRAROTO_VMC_Double_Flux_Ech_Indiv.Tests
         }
 
         [Fact]
+        public void Hour_without_heating_has_no_antifreeze_left_from_the_hour_before()
+        {
+            object data = PluginHost.Read("ObtientTypeDataVentilationMecanique", Projet.Replace("<Is_Antigel>0</Is_Antigel>", "<Is_Antigel>1</Is_Antigel>"));
+            IMoteur_Ventilation_Mecanique_Extension moteur = PluginHost.Moteur<IMoteur_Ventilation_Mecanique_Extension>(data);
+            moteur.Data = (NORBEMEX_Data_Ventilation_Mecanique)data;
+            Dictionary<Enum, object> horloge = new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesCalendrier.T_Simul, 0 },
+                { RT_Types_SortiesClimat.Theta_ext, -15.0 },
+                { RT_Types_SortiesClimat.Rho_ext, 0.0 },
+                { RT_Types_SortiesClimat.Wesite, 0.0 },
+                { RT_Types_SortiesClimat.Teau, 0.0 },
+            };
+            PluginHost.Entrees(moteur, horloge);
+            Bouche_Soufflage soufflage = new Bouche_Soufflage { Qv_souf = 0.1, Qv_souf_cond = 0.1, Rho_Souff = 1.2, Temp_Int = 20.0, Rho_Int = 1.2, Dugd = 42 };
+            Bouche_Reprise reprise = new Bouche_Reprise { Qv_rep = 0.1, Qv_rep_cond = 0.1, Temp_Int = 20.0, Rho_Int = 1.2, Aut_Ch_Int = 1, Dugd = 42 };
+            moteur.Ventil_Specifique_Soufflage_Collection.Add(soufflage);
+            moteur.Ventil_Specifique_Repris_Collection.Add(reprise);
+            moteur.Initialise();
+
+            // Hour 0, heating, -15 °C outside: the supply is heated to -5 °C ahead of the exchanger.
+            moteur.Init_OnNewHour(this, EventArgs.Empty);
+            moteur.Run();
+            Assert.True(moteur.Q_Chaud_Antigel > 0.0, moteur.Q_Chaud_Antigel + " <= 0");
+
+            // Hour 1, no heating: no antifreeze, and the terminal is charged the two fans only.
+            reprise.Aut_Ch_Int = 0;
+            horloge[RT_Types_SortiesCalendrier.T_Simul] = 1;
+            moteur.Init_OnNewHour(this, EventArgs.Empty);
+            moteur.Run();
+            Assert.Equal(0.0, moteur.Q_Chaud_Antigel);
+            Assert.Equal(50.0, soufflage.C_vent_Qv, 9);
+        }
+
+        [Fact]
         public void Run_of_the_example_uses_the_weekly_mean_fan_power_all_year()
         {
             // One supply and one extract terminal of the example house on the unit; manual control
