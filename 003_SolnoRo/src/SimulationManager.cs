@@ -383,11 +383,11 @@ namespace SolnoRo {
             // The notify path is always the last argument.
             sb.Append(" \"" + notifyMessageFileName + "\"");
 
-            Process.Start(progFullName, sb.ToString());
+            var viewerProcess = Process.Start(progFullName, sb.ToString());
 
-            // The UI thread waits here, checking every 200 ms, and leaves only once the viewer has
-            // created the notify file.
-            while(!File.Exists(notifyMessageFileName)) {
+            // The UI thread waits here, checking every 200 ms, and leaves once the viewer has
+            // created the notify file or has exited without it.
+            while(!File.Exists(notifyMessageFileName) && !viewerProcess.HasExited) {
                 Thread.Sleep(200);
             }
             Thread.Sleep(200);
