@@ -6,8 +6,6 @@ Imports VALRIVIA.WelmeVik
 ''' unhandled exceptions for the current AppDomain, unless a debugger is attached.
 ''' </summary>
 Public Class clsExceptionReporter
-    Private Const _username = "exceptionhandler@support.example"
-    Private Const _password = "YOUR_PASSWORD"
     Private Const _projectId = 65
 
     ''' <summary>
@@ -197,7 +195,7 @@ Public Class clsExceptionReporter
 
                     Using client As New APIClient(binding, New EndpointAddress(serviceURL))
                         ' The token is passed to every later call on this client.
-                        Dim token As String = client.GetToken(_username, _password)
+                        Dim token As String = client.GetToken(My.Settings.ER_Username, My.Settings.ER_Password)
 
                         Dim issueId As Integer = client.CreateIssue(token, _projectId, description.Trim, -1, -1, -1)
 

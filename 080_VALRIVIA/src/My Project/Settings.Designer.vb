@@ -64,6 +64,23 @@ Namespace My
             End Get
         End Property
 
+        ''' <summary>Service account of the support tracker's API (clsExceptionReporter).</summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("exceptionhandler@support.example")>
+        Public ReadOnly Property ER_Username() As String
+            Get
+                Return CType(Me("ER_Username"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("YOUR_PASSWORD")>
+        Public ReadOnly Property ER_Password() As String
+            Get
+                Return CType(Me("ER_Password"), String)
+            End Get
+        End Property
+
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),
          Global.System.Configuration.DefaultSettingValueAttribute("http://webupdate.example/")>
         Public ReadOnly Property WU_ServiceURL() As String
