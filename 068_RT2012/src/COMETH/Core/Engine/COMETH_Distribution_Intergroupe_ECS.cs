@@ -446,12 +446,12 @@ namespace COMETH
             m_theta_ext = Climat.Theta_ext.Valeur;
 
             // When temperatures were set from outside through the public properties, they are kept
-            // and only the energy terms are recomputed.
+            // and only the energy terms are recomputed. The flag holds for this hour only.
             if (!Has_Been_Set_From_PCAD)
             {
                 Calcul_Temperatures.Invoke();
-                Has_Been_Set_From_PCAD = false;
             }
+            Has_Been_Set_From_PCAD = false;
             // Runs every hour in both cases, after the temperatures are settled.
             Calcul_Energies_Pertes();
 
