@@ -255,7 +255,7 @@ namespace RE2020.Core.Engine
         }
         public override double W_air_out()
         {
-            return m_Ventil_Specifique_Repris_Collection[0].Rho_Int;
+            return m_Ventil_Specifique_Repris_Collection[0].W_Int;
         }
         /// <summary>
         /// Passes the outdoor temperature Climat.Theta_ext.Valeur to the exchanger as T_AN.

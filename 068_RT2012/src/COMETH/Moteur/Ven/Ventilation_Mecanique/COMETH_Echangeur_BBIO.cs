@@ -261,8 +261,8 @@ namespace COMETH.Moteur.Ven.Ventilation_Mecanique
 
         public override double W_air_out()
         {
-            // This returns the extract vent's Rho_Int as the outlet humidity value.
-            return m_Ventil_Specifique_Repris_Collection[0].Rho_Int;
+            // This returns the extract vent's W_Int as the outlet humidity value.
+            return m_Ventil_Specifique_Repris_Collection[0].W_Int;
         }
 
         public override void Run_System()
