@@ -147,7 +147,7 @@ namespace COMETH
             {
                 m_Taux_Charge = m_Poste_Utilise_En_Dernier.Pfou_LR / m_Poste_Utilise_En_Dernier.Pfou_pc;
             }
-            m_Pmax = m_Poste_Utilise_En_Dernier.Pfou_pc;
+            m_Pmax = m_Poste_Utilise_En_Dernier.Pmax;
             // Consumption here is absorbed electrical power, so Eta_eff is delivered over
             // absorbed: Pfou_LR 9 and Pabs_LR 3 with Rdim 2 give 18 / 6 = 3.
             m_Q_cons = Data.Rdim * m_Poste_Utilise_En_Dernier.Pabs_LR;
