@@ -49,7 +49,7 @@ namespace RE2020.Core.Engine
                     IMoteur_Distribution_Intergroupe_Chaud lEnum_Dist_Intergroupe_Extension_Prim_Chaud = ExtensionsManager.AjouteDistributionIntergroupeChaudAuMoteur(lEnum_Dist_Primaire_Chaud.Current as IData_Distribution_Intergroupe_Chaud_Extension);
 
                     // Fresh, empty containers replace whatever the extension holds. They must be
-                    // set before Initialise runs.
+                    // set, and the branches added, before Initialise runs.
                     lEnum_Dist_Intergroupe_Extension_Prim_Chaud.List_Gr = new List<int>();
 
                     lEnum_Dist_Intergroupe_Extension_Prim_Chaud.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection = new COMETH_Distribution_Groupe_Chaud_Collection();
@@ -57,10 +57,8 @@ namespace RE2020.Core.Engine
                     lEnum_Dist_Intergroupe_Extension_Prim_Chaud.Ges_Reg_Primaire_Chaud.Rat_Surf_Dess_Gr = new Dictionary<int, double>();
                     lEnum_Dist_Intergroupe_Extension_Prim_Chaud.Ges_Reg_Primaire_Chaud.Rat_Surf_Gr = new Dictionary<int, double>();
 
-                    (lEnum_Dist_Intergroupe_Extension_Prim_Chaud as IMoteur_Extension).Initialise();
-
-                    // Initialise has already run at this point. It saw an empty
-                    // Dist_Second_Chaud_Collection, and the branches are added after it.
+                    // The branches are added before Initialise, so Initialise sees the full
+                    // Dist_Second_Chaud_Collection.
                     IEnumerator<NORBEMEX_Data_Distribution_Groupe_Chaud> lEnum_Dist_Second_Chaud = lEnum_Dist_Primaire_Chaud.Current.Ges_Reg_Primaire_Chaud.IDist_Second_Chaud_iterator;
                     while (lEnum_Dist_Second_Chaud.MoveNext())
                     {
@@ -71,6 +69,7 @@ namespace RE2020.Core.Engine
                         lDist_Groupe.Gestion_Regulation_Chaud = new COMETH_Gestion_Regulation_Chaud((lEnum_Dist_Second_Chaud.Current as COMETH_Data_Distribution_Groupe_Chaud).Gestion_Regulation_Chaud);
                         lEnum_Dist_Intergroupe_Extension_Prim_Chaud.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection.Add(lDist_Groupe);
                     }
+                    (lEnum_Dist_Intergroupe_Extension_Prim_Chaud as IMoteur_Extension).Initialise();
 
                     m_Dist_Primaire_Chaud_Collection.Add(lEnum_Dist_Intergroupe_Extension_Prim_Chaud);
 

@@ -125,7 +125,6 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                     lExt_intergp_dist_chaud.Ges_Reg_Primaire_Chaud.Rat_Bes_Gr = new Dictionary<int, double>();
                     lExt_intergp_dist_chaud.Ges_Reg_Primaire_Chaud.Rat_Surf_Dess_Gr = new Dictionary<int, double>();
                     lExt_intergp_dist_chaud.Ges_Reg_Primaire_Chaud.Rat_Surf_Gr = new Dictionary<int, double>();
-                    (lExt_intergp_dist_chaud as IMoteur_Extension).Initialise();
                     var lEnum_sec_chaud = lEnum_Dist_Primaire_Chaud.Current.Ges_Reg_Primaire_Chaud.IDist_Second_Chaud_iterator;
                     while (lEnum_sec_chaud.MoveNext())
                     {
@@ -135,6 +134,7 @@ namespace COMETH.Moteur.Gen.Gestion_Regulation_Generation
                         dist_gp_chaud.Gestion_Regulation_Chaud = new COMETH_Gestion_Regulation_Chaud((lEnum_sec_chaud.Current as COMETH_Data_Distribution_Groupe_Chaud).Gestion_Regulation_Chaud);
                         lExt_intergp_dist_chaud.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection.Add(dist_gp_chaud);
                     }
+                    (lExt_intergp_dist_chaud as IMoteur_Extension).Initialise();
 
                     m_Dist_Primaire_Chaud_Collection.Add(lExt_intergp_dist_chaud);
                     m_Dist_Primaire_Chaud_Collection.Broadcast_Pertes_vc_Prim_Collection.Add(lExt_intergp_dist_chaud.Index, new List<Broadcast_Pertes>());
