@@ -994,8 +994,9 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem
 
 					Qfou_PAC_stock = Generateur_Ballon[0].Run_Ecs(Qreq_stock_PAC, (Tz_stock_i[1, i] + Tz_stock_h_moins_1[1]) / 2, Rpuis_dispo);
 					Tcharge_PAC_stock = Generateur_Ballon[0].Generateur_Pour_Stockage.Taux_Charge;
-					// Scales the stock output and consumption down to the remaining capacity.
-					Ccor = Math.Min(1, Rpuis_dispo / Tcharge_PAC_stock);
+					// Scales the stock output and consumption down to the remaining capacity, to
+					// nothing when the strat run left none.
+					Ccor = (Rpuis_dispo == 0) ? 0 : Math.Min(1, Rpuis_dispo / Tcharge_PAC_stock);
 					Qfou_PAC_stock = Qfou_PAC_stock * Ccor;
 					Qcons_PAC_stock = Generateur_Ballon[0].Generateur_Pour_Stockage.Q_cons;
 					Qcons_PAC_stock = Math.Max(Qcons_PAC_stock * Ccor - Paux_Geopac, 0);
