@@ -36,9 +36,9 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem.Tests
 
         readonly Generateur appoint = new Generateur { Puissance = 3000.0, Energie = RT_Types_Energies.Gaz, Fonction = RT_Types_Fonctionnements_Generateur.ECS };
 
-        IMoteur_Production_Stockage_Extension Moteur(IMoteur_Generateur boucle)
+        IMoteur_Production_Stockage_Extension Moteur(IMoteur_Generateur boucle, string xml = Xml)
         {
-            object data = PluginHost.Read("ObtientTypeDataProductionStockage", Xml);
+            object data = PluginHost.Read("ObtientTypeDataProductionStockage", xml);
             ((IRT_Data_Production_Stockage)data).Source_Ballon_Appoint_Collection.Add(Faux<IRT_Data_Source_Ballon_Appoint>.Cree(new Dictionary<string, object> { { "Index", 9 } }));
             IMoteur_Production_Stockage_Extension moteur = PluginHost.Moteur<IMoteur_Production_Stockage_Extension>(data);
             moteur.Data = (NORBEMEX_Data_Generateur)data;
@@ -95,6 +95,26 @@ namespace T5_JALVAVIK_Jalvaviksystem_Geopacsystem.Tests
             }
             // The solar loop warms the heat pump's source: the same heat costs less electricity.
             Assert.True(electricite[1] < electricite[0], electricite[1] + " < " + electricite[0]);
+        }
+
+        [Fact]
+        public void Geopac_hour_whose_strat_demand_takes_the_whole_heat_pump_books_its_full_load_and_nothing_for_the_stock()
+        {
+            // A 50 W electric DHW heat pump in place of the solar loop (Geopacsystem).
+            Generateur pac = new Generateur
+            {
+                Puissance = 50.0, Fonction = RT_Types_Fonctionnements_Generateur.ECS,
+                Data = Faux<NORBEMEX_Data_Generateur>.Cree(new Dictionary<string, object> { { "Name", "PAC" } }),
+            };
+            IMoteur_Production_Stockage_Extension moteur = Moteur(pac, Xml.Replace("<Type_Systeme>0<", "<Type_Systeme>1<"));
+
+            moteur.Init_OnNewHour(null, EventArgs.Empty);
+            moteur.Run_Ecs(2000.0, 45.0, 1.0);
+
+            // The strat tank's need takes the heat pump's whole hour (50 Wh at efficiency 1), so
+            // the stock run gets no capacity and adds nothing.
+            Assert.Equal(1.0, moteur.Taux_Charge, 6);
+            Assert.Equal(50.0, moteur.Q_Cef_Ecs[RT_Types_Energies.Electricite], 6);
         }
 
         [Fact]
