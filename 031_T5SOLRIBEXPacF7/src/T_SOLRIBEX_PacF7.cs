@@ -332,6 +332,14 @@ namespace T5_SOLRIBEX_PacF7
             Cnnav_Pabs_35_45 = 1.1;
             Cnnam_Pabs_16_19 = 1.05;
             Cnnam_Pabs_22_19 = 0.9;
+            // Temperatures of the table points.
+            Val_T_amont_16 = 16;
+            Val_T_amont_19 = 19;
+            Val_T_amont_22 = 22;
+            Val_T_aval_35 = 35;
+            Val_T_aval_45 = 45;
+            Val_T_aval_55 = 55;
+            Val_T_aval_65 = 65;
 
             if (_Data.Statut_donnees == T5_SOLRIBEX_PacF7_Data.E_Ex_Valeur_Certifiee.Val_Perf_Certifiee_ou_Mesuree)
             {
