@@ -583,8 +583,7 @@ namespace T5_SOLRIBEX_PacF7
                 T_s_cond = (aTheta_aval + 10);
                 T_aval = (T_e_cond + T_s_cond) / 2;
 
-                // These tests run in sequence, and each later match overwrites the bounds set by
-                // an earlier one, so the last matching test decides.
+                // The first matching test sets the bounds.
                 if (T_amont < Val_T_amont_16)
                 {
                     // T_amont < 16
@@ -593,15 +592,15 @@ namespace T5_SOLRIBEX_PacF7
                     T_am_1 = T_amont;
                     T_am_2 = Val_T_amont_16;
                 }
-                if (T_amont > Val_T_amont_22)
+                else if (T_amont > Val_T_amont_22)
                 {
-                    // T_amont > 20
+                    // T_amont > 22
                     i_T_am_1 = 3;
                     i_T_am_2 = 3;
                     T_am_1 = Val_T_amont_22;
                     T_am_2 = T_amont;
                 }
-                if (T_amont <= Val_T_amont_19)
+                else if (T_amont <= Val_T_amont_19)
                 {
                     // 16<T_amont <= 19
                     i_T_am_1 = 1;
@@ -609,9 +608,9 @@ namespace T5_SOLRIBEX_PacF7
                     T_am_1 = Val_T_amont_16;
                     T_am_2 = Val_T_amont_19;
                 }
-                if (T_amont <= Val_T_amont_22)
+                else if (T_amont <= Val_T_amont_22)
                 {
-                    // 19<T_amont <= 20
+                    // 19<T_amont <= 22
                     i_T_am_1 = 2;
                     i_T_am_2 = 3;
                     T_am_1 = Val_T_amont_19;
@@ -625,7 +624,7 @@ namespace T5_SOLRIBEX_PacF7
                     T_av_1 = T_aval;
                     T_av_2 = Val_T_aval_35;
                 }
-                if (T_aval > Val_T_aval_65)
+                else if (T_aval > Val_T_aval_65)
                 {
                     // 55 < T_aval
                     i_T_av_1 = 3;
@@ -633,7 +632,7 @@ namespace T5_SOLRIBEX_PacF7
                     T_av_1 = Val_T_aval_65;
                     T_av_2 = T_aval;
                 }
-                if (T_aval <= Val_T_aval_45)
+                else if (T_aval <= Val_T_aval_45)
                 {
                     // 35 < T_aval <= 45
                     i_T_av_1 = 1;
@@ -641,7 +640,7 @@ namespace T5_SOLRIBEX_PacF7
                     T_av_1 = Val_T_aval_35;
                     T_av_2 = Val_T_aval_45;
                 }
-                if (T_aval <= Val_T_aval_55)
+                else if (T_aval <= Val_T_aval_55)
                 {
                     // 45 < T_aval <= 55
                     i_T_av_1 = 1;
@@ -649,7 +648,7 @@ namespace T5_SOLRIBEX_PacF7
                     T_av_1 = Val_T_aval_45;
                     T_av_2 = Val_T_aval_55;
                 }
-                if (T_aval <= Val_T_aval_65)
+                else if (T_aval <= Val_T_aval_65)
                 {
                     // 55 < T_aval <= 65
                     i_T_av_1 = 2;
