@@ -626,9 +626,9 @@ namespace T5_SOLRIBEX_PacF7
                 }
                 else if (T_aval > Val_T_aval_65)
                 {
-                    // 55 < T_aval
-                    i_T_av_1 = 3;
-                    i_T_av_2 = 3;
+                    // 65 < T_aval
+                    i_T_av_1 = 4;
+                    i_T_av_2 = 4;
                     T_av_1 = Val_T_aval_65;
                     T_av_2 = T_aval;
                 }
@@ -643,16 +643,16 @@ namespace T5_SOLRIBEX_PacF7
                 else if (T_aval <= Val_T_aval_55)
                 {
                     // 45 < T_aval <= 55
-                    i_T_av_1 = 1;
-                    i_T_av_2 = 2;
+                    i_T_av_1 = 2;
+                    i_T_av_2 = 3;
                     T_av_1 = Val_T_aval_45;
                     T_av_2 = Val_T_aval_55;
                 }
                 else if (T_aval <= Val_T_aval_65)
                 {
                     // 55 < T_aval <= 65
-                    i_T_av_1 = 2;
-                    i_T_av_2 = 3;
+                    i_T_av_1 = 3;
+                    i_T_av_2 = 4;
                     T_av_1 = Val_T_aval_55;
                     T_av_2 = Val_T_aval_65;
                 }
