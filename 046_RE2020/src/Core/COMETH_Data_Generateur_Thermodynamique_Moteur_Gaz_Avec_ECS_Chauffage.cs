@@ -11,7 +11,7 @@ namespace RE2020.Core
         /// This is a distinct field, because the base field of the same name is private. The
         /// IProduction_Indirecte_ECS declared here hides the base property.
         /// </summary>
-        private COMETH_Data_Generateur_Thermodynamique_Moteur_Gaz_Avec_ECS_Production_Indirecte_ECS m_Production_Indirecte_ECS;
+        private COMETH_Data_Generateur_Thermodynamique_Moteur_Gaz_Avec_ECS_Production_Indirecte_ECS m_Production_Indirecte_ECS = new COMETH_Data_Generateur_Thermodynamique_Moteur_Gaz_Avec_ECS_Production_Indirecte_ECS();
 
         #region debut
 
