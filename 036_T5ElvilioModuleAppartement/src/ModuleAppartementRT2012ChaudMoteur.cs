@@ -1073,9 +1073,10 @@ namespace T5_Elvilio_ModuleAppartement
 				if (data_gen.Id_Regulation_Circ == ModuleAppartementRT2012MixteData.E_Mode_Regulation_Circulateur.Regulation_Circulateur_Vitesse_Var_Res_Press_Diff_Var) (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_circ = (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Mod_pertes_mixte * Math.Pow((0.5 * q_moyen / data_gen.q_Nom + 0.5 * Math.Pow(q_moyen / data_gen.q_Nom, 2)), 0.66);
 			}
 
-			// Duct losses are zeroed when there is no mean flow. Otherwise they use Theta_moy,
-			// which at this point still holds the previous hour's value, since it is reassigned
-			// just below.
+			//Température moyenne de l'eau local
+			Theta_moy = (data_gen.Theta_In_Prim_Nom + (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Theta_out_prim) / 2;
+			// Duct losses are zeroed when there is no mean flow. Otherwise they use this hour's
+			// Theta_moy.
 			if (q_moyen == 0)
 			{
 				phi_pertes_vc_gaines_MTA = 0;
@@ -1089,8 +1090,6 @@ namespace T5_Elvilio_ModuleAppartement
 			#endregion
 			#region Finalisation des différentes variables utiles en sortie du module Appartement RT2012 Intergpe chaud mixte
 
-			//Température moyenne de l'eau local
-			Theta_moy = (data_gen.Theta_In_Prim_Nom + (MonObjetParent as ModuleAppartementRT2012MixteMoteur).Theta_out_prim) / 2;
 
 
 			Theta_vc = 20;

@@ -1208,6 +1208,9 @@ namespace RE2020.Core
 
 
             // Calcul des températures moyennes 
+            // The mean primary temperature averages the nominal supply and the mixed return.
+            // Example: 75 and 45 °C give 60 °C.
+            Theta_moy = (TmpData.Theta_In_Prim_Nom + ((ModuleAppartementRE2020MixteMoteur)MonObjetParent).Theta_out_prim) / 2;
             if (q_moyen == 0)
             {
                 // Sheath losses count only when there is primary flow over the hour.
@@ -1220,9 +1223,6 @@ namespace RE2020.Core
                 phi_pertes_hvc_gaines_MTA = TmpData.U_Moy_H_Vc * TmpData.L_H_Vc_gaine_MTA * Math.Max(0.0, Theta_moy - Theta_hvc);
             }
 
-            // The mean primary temperature averages the nominal supply and the mixed return.
-            // Example: 75 and 45 °C give 60 °C.
-            Theta_moy = (TmpData.Theta_In_Prim_Nom + ((ModuleAppartementRE2020MixteMoteur)MonObjetParent).Theta_out_prim) / 2;
             Theta_vc = 20;
             // The heated-volume loss is Mod_pertes_mixte × U × L × the excess over 20 °C, never
             // negative. Example: U 0.3, L 20 and a 60 °C mean give 240 W, before the sheath term
