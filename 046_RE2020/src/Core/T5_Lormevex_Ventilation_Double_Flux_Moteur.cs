@@ -730,7 +730,7 @@ internal partial class T5_Lormevex_Ventilation_Double_Flux_Moteur : COMETH_Objet
         // Time-weighted mean of peak and base fan power over 168 hours. Example: peak 100 W, base
         // 40 W and 84 peak hours give (8400 + 3360) / 168 = 70 W.
         m_Pvent_rep_occ = (pData.Pvent_pointe_rep * Type_Durée_Max + pData.Pvent_base_rep * (Nbre_h - Type_Durée_Max)) / Nbre_h;
-        m_Pvent_souf_occ = (pData.Pvent_pointe_rep * Type_Durée_Max + pData.Pvent_base_rep * (Nbre_h - Type_Durée_Max)) / Nbre_h;
+        m_Pvent_souf_occ = (pData.Pvent_pointe_souf * Type_Durée_Max + pData.Pvent_base_souf * (Nbre_h - Type_Durée_Max)) / Nbre_h;
 
         // Densities start at the reference value so that the previous-hour densities read in the
         // first simulated hour are defined.

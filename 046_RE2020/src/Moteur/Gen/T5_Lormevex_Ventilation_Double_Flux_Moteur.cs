@@ -443,7 +443,7 @@ namespace RE2020.Moteur.Gen
             // Peak power applies for the longest terminal operating time out of the 168 h week,
             // base power for the rest. Example: 50 h gives (P_pointe·50 + P_base·118)/168.
             m_Pvent_rep_occ = (pData.Pvent_pointe_rep * aTemps_Fonct_Souf + pData.Pvent_base_rep * (aTemps_Fonct_Rep - aTemps_Fonct_Souf)) / aTemps_Fonct_Rep;
-            m_Pvent_souf_occ = (pData.Pvent_pointe_rep * aTemps_Fonct_Souf + pData.Pvent_base_rep * (aTemps_Fonct_Rep - aTemps_Fonct_Souf)) / aTemps_Fonct_Rep;
+            m_Pvent_souf_occ = (pData.Pvent_pointe_souf * aTemps_Fonct_Souf + pData.Pvent_base_souf * (aTemps_Fonct_Rep - aTemps_Fonct_Souf)) / aTemps_Fonct_Rep;
 
             // Densiter de l'air souffle
             m_Rho_air_souffle = m_Rho_ref;
