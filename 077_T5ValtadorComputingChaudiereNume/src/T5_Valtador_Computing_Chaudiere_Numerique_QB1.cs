@@ -139,7 +139,7 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1
                 // Fonction de fourniture de la puissance maximale d'une chaudiere numerique QB-1
                 //  - Hypothèse, la puissance max décroit avec la température aval de manière linéaire
                 // Puissance utile max de la chaudiere
-                Pn_Gen_Ecs = (pData.Alpha_Pfou * aTheta_aval) + pData.Beta_Pfou;
+                Pn_Gen_Ecs = ((pData.Alpha_Pfou * aTheta_aval) + pData.Beta_Pfou) * pData.Rdim;
 
             }
             else

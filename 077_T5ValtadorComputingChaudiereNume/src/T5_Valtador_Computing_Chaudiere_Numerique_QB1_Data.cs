@@ -21,8 +21,8 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1
         #region IData_Service_Ebase à rajouter
 
         /// <summary>
-        /// Multiplies the nominal power below the Theta_max_Pmax threshold only; the linear
-        /// Alpha/Beta branch does not scale by it.
+        /// Multiplies one boiler's power: the nominal power below the Theta_max_Pmax threshold
+        /// and the linear Alpha/Beta branch above it.
         /// </summary>
         [RentaRo_Property(Title = "Nombre de radiateurs numériques identiques", Value = "1", Min = "1")]
         public int Rdim { get; set; }

@@ -106,15 +106,15 @@ namespace RE2020.Core
         {
             Pn_Gen_Ecs = 0;
             // Power limit by downstream temperature: Pnom_chaudiere × Rdim × 1000 up to
-            // Theta_max_Pmax, then Alpha_Pfou × θ + Beta_Pfou up to Theta_max, and zero above
-            // that.
+            // Theta_max_Pmax, then (Alpha_Pfou × θ + Beta_Pfou) × Rdim up to Theta_max, and zero
+            // above that.
             if (aTheta_aval <= pData.Theta_max_Pmax)
             {
                 Pn_Gen_Ecs = pData.Pnom_chaudiere * pData.Rdim * 1000;
             }
             else if (pData.Theta_max_Pmax < aTheta_aval && aTheta_aval <= pData.Theta_max)
             {
-                Pn_Gen_Ecs = pData.Alpha_Pfou * aTheta_aval + pData.Beta_Pfou;
+                Pn_Gen_Ecs = (pData.Alpha_Pfou * aTheta_aval + pData.Beta_Pfou) * pData.Rdim;
             }
             else
             {

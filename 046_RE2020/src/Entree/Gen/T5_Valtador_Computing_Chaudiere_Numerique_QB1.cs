@@ -148,7 +148,7 @@ namespace RE2020.Entree.Gen
             if (aTheta_aval <= pData.Theta_max_Pmax)
             { Pn_Gen_Ecs = pData.Pnom_chaudiere * pData.Rdim * 1000; }
             else if (pData.Theta_max_Pmax < aTheta_aval && aTheta_aval <= pData.Theta_max)
-            { Pn_Gen_Ecs = pData.Alpha_Pfou * aTheta_aval + pData.Beta_Pfou; }
+            { Pn_Gen_Ecs = (pData.Alpha_Pfou * aTheta_aval + pData.Beta_Pfou) * pData.Rdim; }
             else
             { Pn_Gen_Ecs = 0; }
 
