@@ -13,12 +13,12 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1.Tests
 {
     public class T5_Valtador_Computing_Chaudiere_Numerique_QB1Tests
     {
-        // Two boilers of 3 kW, 30 W auxiliaries; full power up to 50 °C, -600 W/°C × θ + 36000 W up to 60 °C.
+        // Two boilers of 3 kW, 30 W auxiliaries; each at full power up to 50 °C, then -300 W/°C × θ + 18000 W up to 60 °C.
         const string Projet =
             "<Data_Source_Ballon_Base_Collection>" +
             "<T5_Valtador_Computing_Chaudiere_Numerique_QB1><Index>5</Index><Name>QB1</Name><Rdim>2</Rdim>" +
             "<Pnom_chaudiere>3</Pnom_chaudiere><Paux_chaudiere>30</Paux_chaudiere><Theta_max_Pmax>50</Theta_max_Pmax>" +
-            "<Theta_max>60</Theta_max><Alpha_Pfou>-600</Alpha_Pfou><Beta_Pfou>36000</Beta_Pfou>" +
+            "<Theta_max>60</Theta_max><Alpha_Pfou>-300</Alpha_Pfou><Beta_Pfou>18000</Beta_Pfou>" +
             "</T5_Valtador_Computing_Chaudiere_Numerique_QB1>" +
             "</Data_Source_Ballon_Base_Collection>";
 
@@ -58,7 +58,7 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_QB1.Tests
             Assert.Equal(30.0, moteur.Waux_Pro);
             Assert.Equal(0.0, ecs.Q_Cef_Ecs[moteur.Id_En_Gen]);
 
-            // 55 °C: -600 × 55 + 36000 = 3000 W.
+            // 55 °C: both boilers at -300 × 55 + 18000 = 1500 W, 3000 W.
             moteur.Init_OnNewHour(this, EventArgs.Empty);
             Assert.Equal(3000.0, ecs.Run_Ecs(4000.0, 55.0, 1.0), 9);
             Assert.Equal(1000.0, moteur.Qrest, 9);
