@@ -179,8 +179,9 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_Distribution
             }
             else if (pData.Theta_max_Pmax < theta_moy_prim_e && theta_moy_prim_e <= pData.Theta_max)
             {
-                // This fit is not multiplied by Rdim, unlike the nominal-power band.
-                c_Phi_rec_e = pData.Alpha_Pfou * theta_moy_prim_e + pData.Beta_Pfou;
+                // This fit gives one boiler's power, so it is multiplied by Rdim like the
+                // nominal-power band.
+                c_Phi_rec_e = (pData.Alpha_Pfou * theta_moy_prim_e + pData.Beta_Pfou) * pData.Rdim;
             }
             else
             {

@@ -116,7 +116,7 @@ namespace RE2020.Core
             }
             else if (pData.Theta_max_Pmax < theta_moy_prim_e && theta_moy_prim_e <= pData.Theta_max)
             {
-                Pfou = pData.Alpha_Pfou * theta_moy_prim_e + pData.Beta_Pfou;
+                Pfou = (pData.Alpha_Pfou * theta_moy_prim_e + pData.Beta_Pfou) * pData.Rdim;
             }
             else
             {

@@ -152,7 +152,7 @@ namespace RE2020.Entree.Gen
             if (this.theta_moy_prim_e <= pData.Theta_max_Pmax)
             { lPn_Gen_Ecs_delivree = pData.Pnom_chaudiere * pData.Rdim * 1000; }
             else if (pData.Theta_max_Pmax < this.theta_moy_prim_e && this.theta_moy_prim_e <= pData.Theta_max)
-            { lPn_Gen_Ecs_delivree = pData.Alpha_Pfou * this.theta_moy_prim_e + pData.Beta_Pfou; }
+            { lPn_Gen_Ecs_delivree = (pData.Alpha_Pfou * this.theta_moy_prim_e + pData.Beta_Pfou) * pData.Rdim; }
             else
             { lPn_Gen_Ecs_delivree = 0; }
 
