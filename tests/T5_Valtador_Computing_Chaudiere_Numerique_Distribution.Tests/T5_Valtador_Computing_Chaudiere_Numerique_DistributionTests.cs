@@ -15,13 +15,13 @@ namespace T5_Valtador_Computing_Chaudiere_Numerique_Distribution.Tests
     public class T5_Valtador_Computing_Chaudiere_Numerique_DistributionTests
     {
         // Loop of 100 m in and 50 m out of the heated volume at 0.2 W/m.K, 40 W pump stopped in holidays,
-        // boilers giving back -50 W/°C × θ + 3500 W between 50 and 70 °C.
+        // two boilers each giving back -25 W/°C × θ + 1750 W between 50 and 70 °C.
         const string Projet =
             "<T5_Valtador_Computing_Chaudiere_Numerique_Distribution><Index>1</Index><Name>Boucle QB1</Name><Id_Gen>5</Id_Gen>" +
             "<L_vc_prim_bcl_e>100</L_vc_prim_bcl_e><L_hvc_prim_bcl_e>50</L_hvc_prim_bcl_e><U_prim_e>0.2</U_prim_e>" +
             "<Type_gest_circ_e>1</Type_gest_circ_e><P_circ_prim_e>40</P_circ_prim_e><Rdim>2</Rdim><Paux_chaudiere>30</Paux_chaudiere>" +
             "<Pnom_chaudiere>3</Pnom_chaudiere><Theta_max_Pmax>50</Theta_max_Pmax><Theta_max>70</Theta_max>" +
-            "<Alpha_Pfou>-50</Alpha_Pfou><Beta_Pfou>3500</Beta_Pfou></T5_Valtador_Computing_Chaudiere_Numerique_Distribution>";
+            "<Alpha_Pfou>-25</Alpha_Pfou><Beta_Pfou>1750</Beta_Pfou></T5_Valtador_Computing_Chaudiere_Numerique_Distribution>";
 
         /// <summary>A group's DHW distribution (stand-in for the engine's) asking for 60 °C.</summary>
         class Distribution_Groupe : IMoteur_Distribution_Groupe_ECS
