@@ -572,6 +572,9 @@ namespace T5_Elvilio_ModuleAppartement
             
             // Calcul au niveau de l'intergroupe
 
+            // Primary mean temperature is the average of the nominal inlet and the mixed outlet.
+            // Negative differences to ambient are floored at zero in the losses below.
+            theta_moy_prim_e = (Theta_Out_Prim + _ModuleAppartementRT2012ECSData.Theta_In_Prim_Nom) / 2;
             if (q_Moyen == 0)
             {
                 phi_pertes_vc_gaines_MTA = 0;
@@ -579,16 +582,10 @@ namespace T5_Elvilio_ModuleAppartement
             }
             else
             {
-                // theta_moy_prim_e is recomputed only below, so these riser losses use the value
-                // from the previous call. Moving that line above this block would change the
-                // results.
                 phi_pertes_vc_gaines_MTA = Mod_Pertes * _ModuleAppartementRT2012ECSData.U_Moy_Vc * _ModuleAppartementRT2012ECSData.L_Vc_gaine_MTA * Math.Max(0, theta_moy_prim_e - Theta_Vc);
                 phi_pertes_hvc_gaines_MTA = Mod_Pertes * _ModuleAppartementRT2012ECSData.U_Moy_H_Vc * _ModuleAppartementRT2012ECSData.L_H_Vc_gaine_MTA * Math.Max(0, theta_moy_prim_e - Theta_H_Vc);
             }
 
-            // Primary mean temperature is the average of the nominal inlet and the mixed outlet.
-            // Negative differences to ambient are floored at zero in the losses below.
-            theta_moy_prim_e = (Theta_Out_Prim + _ModuleAppartementRT2012ECSData.Theta_In_Prim_Nom) / 2;
             phi_pertes_vc_prim_e = phi_pertes_vc_gaines_MTA + Mod_Pertes * _ModuleAppartementRT2012ECSData.U_Moy_Vc * _ModuleAppartementRT2012ECSData.L_Vc * Math.Max(0, theta_moy_prim_e - Theta_Vc);
             phi_pertes_hvc_prim_e = phi_pertes_hvc_gaines_MTA + Mod_Pertes * _ModuleAppartementRT2012ECSData.U_Moy_H_Vc * _ModuleAppartementRT2012ECSData.L_H_Vc * Math.Max(0, theta_moy_prim_e - Theta_H_Vc);
 

@@ -603,6 +603,9 @@ namespace RE2020.Core
                 i += 1;
             };
 
+            // Mean primary temperature for this hour. It feeds the sheath losses and the two pipe
+            // losses below. Example: Theta_Out_Prim 54.5 with nominal 75 gives 64.75.
+            theta_moy_prim_e = (Theta_Out_Prim + _ModuleAppartementRE2020ECSData.Theta_In_Prim_Nom) / 2d;
             if (q_Moyen == 0d)
             {
                 phi_pertes_vc_gaines_MTA = 0d;
@@ -610,18 +613,10 @@ namespace RE2020.Core
             }
             else
             {
-                // These two losses use theta_moy_prim_e before it is recomputed below. They
-                // therefore carry the primary mean temperature of the previous call. On the first
-                // call the property is still 0 and Math.Max brings both to 0. Moving the
-                // recomputation above this block would change every hourly result.
                 phi_pertes_vc_gaines_MTA = Mod_Pertes * _ModuleAppartementRE2020ECSData.U_Moy_Vc * _ModuleAppartementRE2020ECSData.L_Vc_gaine_MTA * Math.Max(0d, theta_moy_prim_e - Theta_Vc);
                 phi_pertes_hvc_gaines_MTA = Mod_Pertes * _ModuleAppartementRE2020ECSData.U_Moy_H_Vc * _ModuleAppartementRE2020ECSData.L_H_Vc_gaine_MTA * Math.Max(0d, theta_moy_prim_e - Theta_H_Vc);
             }
 
-            // Mean primary temperature for this hour. It feeds the two pipe losses right away, but
-            // the sheath losses above only on the next call. Example: Theta_Out_Prim 54.5 with
-            // nominal 75 gives 64.75.
-            theta_moy_prim_e = (Theta_Out_Prim + _ModuleAppartementRE2020ECSData.Theta_In_Prim_Nom) / 2d;
             phi_pertes_vc_prim_e = phi_pertes_vc_gaines_MTA + Mod_Pertes * _ModuleAppartementRE2020ECSData.U_Moy_Vc * _ModuleAppartementRE2020ECSData.L_Vc * Math.Max(0d, theta_moy_prim_e - Theta_Vc);
             phi_pertes_hvc_prim_e = phi_pertes_hvc_gaines_MTA + Mod_Pertes * _ModuleAppartementRE2020ECSData.U_Moy_H_Vc * _ModuleAppartementRE2020ECSData.L_H_Vc * Math.Max(0d, theta_moy_prim_e - Theta_H_Vc);
 

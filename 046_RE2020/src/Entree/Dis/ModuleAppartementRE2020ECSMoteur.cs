@@ -742,10 +742,11 @@ namespace RE2020.Entree.Dis
             }
             #endregion //Calcul du service de l’hydraulique
 
-            // The duct terms use theta_moy_prim_e before Eq. 76 below updates it, so they see the
-            // previous hour's mean primary temperature. On the first hour that value is 0, and
-            // Math.Max makes both terms 0. With no mean flow they are 0 too, while the Eq. 75 and
-            // Eq. 74 network terms are still computed.
+            /*Eq 76*/
+            theta_moy_prim_e = (Theta_Out_Prim + _ModuleAppartementRE2020ECSData.Theta_In_Prim_Nom) / 2.0;
+
+            // The duct terms use this hour's mean primary temperature from Eq. 76. With no mean
+            // flow they are 0, while the Eq. 75 and Eq. 74 network terms are still computed.
             if (q_Moyen == 0)
             {
                 phi_pertes_vc_gaines_MTA = 0;
@@ -762,9 +763,6 @@ namespace RE2020.Entree.Dis
             }
             
 
-
-            /*Eq 76*/
-            theta_moy_prim_e = (Theta_Out_Prim + _ModuleAppartementRE2020ECSData.Theta_In_Prim_Nom) / 2.0;
 
             /*Eq 75*/
             phi_pertes_vc_prim_e = phi_pertes_vc_gaines_MTA + Mod_Pertes * _ModuleAppartementRE2020ECSData.U_Moy_Vc * _ModuleAppartementRE2020ECSData.L_Vc * Math.Max(0, theta_moy_prim_e - Theta_Vc);

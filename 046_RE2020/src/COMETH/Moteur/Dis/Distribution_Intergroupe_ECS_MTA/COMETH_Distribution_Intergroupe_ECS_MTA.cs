@@ -570,6 +570,8 @@ namespace COMETH.Moteur.Dis.Distribution_Intergroupe_ECS_MTA
                 default:
                     break;
             }
+            // Mean of the nominal supply and the mixed return. For example, (70 + 60) / 2 = 65 °C.
+            theta_moy_prim_e = (Theta_Out_Prim + lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.Theta_In_Prim_Nom) / 2.0;
             //  Pertes en ligne des gaines du réseau primaire
             if (q_Moyen == 0)
             {
@@ -578,15 +580,11 @@ namespace COMETH.Moteur.Dis.Distribution_Intergroupe_ECS_MTA
             }
             else
             {
-                // This reads theta_moy_prim_e before it is updated below, so the duct losses use
-                // the previous call's mean temperature. Losses are floored at 0 when the network
-                // is colder than its surroundings.
+                // Losses are floored at 0 when the network is colder than its surroundings.
                 phi_pertes_vc_gaines_MTA = Mod_Pertes * lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.U_Moy_Vc * lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.L_Vc_gaine_MTA * Math.Max(0, theta_moy_prim_e - Theta_Vc);
                 phi_pertes_hvc_gaines_MTA = Mod_Pertes * lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.U_Moy_H_Vc * lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.L_H_Vc_gaine_MTA * Math.Max(0, theta_moy_prim_e - Theta_H_Vc);
             }
 
-            // Mean of the nominal supply and the mixed return. For example, (70 + 60) / 2 = 65 °C.
-            theta_moy_prim_e = (Theta_Out_Prim + lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.Theta_In_Prim_Nom) / 2.0;
             phi_pertes_vc_prim_e = phi_pertes_vc_gaines_MTA + Mod_Pertes * lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.U_Moy_Vc * lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.L_Vc * Math.Max(0, theta_moy_prim_e - Theta_Vc);
             phi_pertes_hvc_prim_e = phi_pertes_hvc_gaines_MTA + Mod_Pertes * lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.U_Moy_H_Vc * lCOMETH_Data_Distribution_Intergroupe_ECS_MTA.L_H_Vc * Math.Max(0, theta_moy_prim_e - Theta_H_Vc);
 
