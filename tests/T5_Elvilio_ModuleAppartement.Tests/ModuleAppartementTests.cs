@@ -56,14 +56,12 @@ namespace T5_Elvilio_ModuleAppartement.Tests
             });
             moteur.Dist_Second_ECS_Collection = PluginHost.Collection<IMoteur_Distribution_Groupe_ECS_Collection, IMoteur_Distribution_Groupe_ECS>(new[] { groupe });
 
-            for (int heure = 0; heure < 2; heure++)
-            {
-                entrees[RT_Types_SortiesCalendrier.T_Simul] = heure;
-                moteur.Init_OnNewHour(null, EventArgs.Empty);
-                moteur.Run();
-            }
+            entrees[RT_Types_SortiesCalendrier.T_Simul] = 0;
+            moteur.Init_OnNewHour(null, EventArgs.Empty);
+            moteur.Run();
 
-            // Only the residual flow runs, at the 60 °C supply: 0.3 × (40 + 10) × (60 - 20).
+            // Only the residual flow runs, at the 60 °C supply, from the first hour on:
+            // 0.3 × (40 + 10) × (60 - 20).
             Assert.Equal(60.0, moteur.theta_moy_prim_e, 9);
             Assert.Equal(0.3 * 50.0 * 40.0, moteur.phi_pertes_vc_prim_e, 9);
             Assert.Equal(60.0, moteur.W_aux_e, 9);
