@@ -497,6 +497,7 @@ namespace T5_Elvilio_ModuleAppartement
 					//True à false : neutralise le maintien du réseau en température, mais maintient le q résiduel du réseau à l'arrêt
 					q_prim_statique_ECS = data_gen.q_Resid;
 				}
+				Theta_in_prim_statique_ECS = data_gen.Theta_In_Prim_Nom;
 				//Température de sortie du réseau tampon mixte du réseau de distribution intergroupe ECS
 				if (data_gen.Is_Maintenir_Temp_ECS == ModuleAppartementRT2012MixteData.E_Maintenir_Reseau_En_Temperature_ECS.Maintien_En_Temperature_Reseau_ECS)
 				{
@@ -504,12 +505,8 @@ namespace T5_Elvilio_ModuleAppartement
 				}
 				else
 				{
-					// This branch reads Theta_in_prim_statique_ECS before the line below refreshes
-					// it, so it uses the previous hour's value (zero on the first hour).
 					Theta_out_prim_statique_ECS = Theta_in_prim_statique_ECS - data_gen.Delta_reseau_mixte_maintien_temperature;
 				}
-
-				Theta_in_prim_statique_ECS = data_gen.Theta_In_Prim_Nom;
 
 				Q_prim_statique_ECS = 0;
 
@@ -897,6 +894,7 @@ namespace T5_Elvilio_ModuleAppartement
 					//True à false : neutralise le maintien du réseau en température, mais maintient le q résiduel du réseau à l'arrêt
 					q_prim_statique_ECS = data_gen.q_Resid;
 				}
+				Theta_in_prim_statique_ECS = data_gen.Theta_In_Prim_Nom;
 				//Température de sortie du réseau tampon mixte du réseau de distribution intergroupe ECS
 				if (data_gen.Is_Maintenir_Temp_ECS == ModuleAppartementRT2012MixteData.E_Maintenir_Reseau_En_Temperature_ECS.Maintien_En_Temperature_Reseau_ECS)
 				{
@@ -906,8 +904,6 @@ namespace T5_Elvilio_ModuleAppartement
 				{
 					Theta_out_prim_statique_ECS = Theta_in_prim_statique_ECS - data_gen.Delta_reseau_mixte_maintien_temperature;
 				}
-
-				Theta_in_prim_statique_ECS = data_gen.Theta_In_Prim_Nom;
 
 				Q_prim_statique_ECS = 0;
 
@@ -925,6 +921,7 @@ namespace T5_Elvilio_ModuleAppartement
 					//True à false : neutralise le maintien du réseau en température, mais maintient le q résiduel du réseau à l'arrêt
 					q_prim_statique_CH = data_gen.q_Resid;
 				}
+				Theta_in_prim_statique_CH = data_gen.Theta_In_Prim_Nom;
 				//Température de sortie du réseau tampon mixte du réseau de distribution intergroupe chauffage
 				if (data_gen.Is_Maintenir_Temp_CH == ModuleAppartementRT2012MixteData.E_Maintenir_Reseau_En_Temperature_CH.Maintien_En_Temperature_Reseau_CH)
 				{
@@ -934,8 +931,6 @@ namespace T5_Elvilio_ModuleAppartement
 				{
 					Theta_out_prim_statique_CH = Theta_in_prim_statique_CH - data_gen.Delta_reseau_mixte_maintien_temperature;
 				}
-
-				Theta_in_prim_statique_CH = data_gen.Theta_In_Prim_Nom;
 
 				Q_prim_statique_CH = 0;
 

@@ -477,6 +477,7 @@ namespace RE2020.Core
                 // requested energy. It is not derived from flow times temperature drop, so it does
                 // not depend on q_prim_chauffage.
                 Q_prim_CH = TmpGesReg.Phi_ds_req;
+                Theta_in_prim_statique_ECS = TmpData.Theta_In_Prim_Nom;
                 if (TmpData.Is_Maintenir_Temp_ECS == E_Maintenir_Reseau_En_Temperature_ECS.Maintien_En_Temperature_Reseau_ECS)
                 {
                     // With holding in temperature, the standby flow is the per-module holding flow
@@ -498,7 +499,6 @@ namespace RE2020.Core
                     Theta_out_prim_statique_ECS = Theta_in_prim_statique_ECS - TmpData.Delta_reseau_mixte_maintien_temperature;
                 }
 
-                Theta_in_prim_statique_ECS = TmpData.Theta_In_Prim_Nom;
                 Q_prim_statique_ECS = 0;
                 // Standby ECS covers the rest of the hour. Temps_ECS is not clamped, so this goes
                 // negative when Temps_ECS exceeds 1.
@@ -964,6 +964,7 @@ namespace RE2020.Core
 
 
                     // Valeurs statiques
+                    Theta_in_prim_statique_ECS = TmpData.Theta_In_Prim_Nom;
                     if (TmpData.Is_Maintenir_Temp_ECS == E_Maintenir_Reseau_En_Temperature_ECS.Maintien_En_Temperature_Reseau_ECS)
                     {
                         // Normalement supérieur à 0 seulement quand on maintient les gaines en T°C
@@ -981,10 +982,10 @@ namespace RE2020.Core
                     {
                         Theta_out_prim_statique_ECS = Theta_in_prim_statique_ECS - TmpData.Delta_reseau_mixte_maintien_temperature;
                     }
-                    Theta_in_prim_statique_ECS = TmpData.Theta_In_Prim_Nom;
                     Q_prim_statique_ECS = 0;
                     Temps_statique_ECS = 1 - Temps_ECS;
 
+                    Theta_in_prim_statique_CH = TmpData.Theta_In_Prim_Nom;
                     if (TmpData.Is_Maintenir_Temp_CH == E_Maintenir_Reseau_En_Temperature_CH.Maintien_En_Temperature_Reseau_CH)
                     {
                         // Heating standby flow follows the same rule as ECS: per-module holding
@@ -1003,7 +1004,6 @@ namespace RE2020.Core
                     {
                         Theta_out_prim_statique_CH = Theta_in_prim_statique_CH - TmpData.Delta_reseau_mixte_maintien_temperature;
                     }
-                    Theta_in_prim_statique_CH = TmpData.Theta_In_Prim_Nom;
 
                     Q_prim_statique_CH = 0;
                     // Standby heating covers the rest of the hour and is not clamped.
