@@ -161,6 +161,52 @@ namespace T5_Elvilio_ModuleAppartement.Tests
         }
 
         [Fact]
+        public void First_hour_returns_the_standby_flow_at_the_supply_less_the_drop_as_later_hours_do()
+        {
+            // One module on an indirect mixed loop not held in temperature, so its 0.1 m3/h
+            // residual flow returns 5 °C under the supply; 10 kW of heating asked by one group
+            // (45/35 °C, 0.86 m3/h), no hot water draw, the same over two hours.
+            NORBEMEX_Data_Distribution_Intergroupe_Chaud data = (NORBEMEX_Data_Distribution_Intergroupe_Chaud)PluginHost.Read("ObtientTypeDataDistributionIntergroupeMixte",
+                "<T5_Elvilio_ModuleAppartement_Mixte><Index>16</Index><Name>Modules mixtes</Name><Id_Fonction>3</Id_Fonction><Id_Position>1</Id_Position>" +
+                "<Is_prod_ECS_CH>1</Is_prod_ECS_CH><Id_Regulation_Circ>1</Id_Regulation_Circ><Statut_Donnees_Echangeur_ECS>0</Statut_Donnees_Echangeur_ECS>" +
+                "<Statut_Donnees_Echangeur_CH>0</Statut_Donnees_Echangeur_CH><Theta_In_Prim_Nom>60</Theta_In_Prim_Nom><Nb_Mod>1</Nb_Mod><q_Nom>1</q_Nom>" +
+                "<q_Resid>0.1</q_Resid><Delta_reseau_mixte_maintien_temperature>5</Delta_reseau_mixte_maintien_temperature></T5_Elvilio_ModuleAppartement_Mixte>");
+            data.Ges_Reg_Primaire_Chaud = Faux<NORBEMEX_Data_Gestion_Regulation_Intergroupe_Chaud>.Cree(new Dictionary<string, object>
+            {
+                { "Dist_Second_Chaud_Collection", new List<NORBEMEX_Data_Distribution_Groupe_Chaud> { Faux<NORBEMEX_Data_Distribution_Groupe_Chaud>.Cree(new Dictionary<string, object>()) } },
+            });
+            IMoteur_Distribution_Intergroupe_Mixte_Extension moteur = PluginHost.Moteur<IMoteur_Distribution_Intergroupe_Mixte_Extension>(data);
+            moteur.Data = (NORBEMEX_Data_Distribution_Intergroupe_Mixte)data;
+            Dictionary<Enum, object> entrees = new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesClimat.Teau, 10.0 }, { RT_Types_SortiesClimat.Theta_ext, 0.0 }, { RT_Types_SortiesCalendrier.T_Simul, 0 },
+            };
+            PluginHost.Entrees(moteur, entrees);
+            IMoteur_Distribution_Intergroupe_Chaud_Extension chaud = moteur.Distrib_Intergp_Chaud;
+            chaud.Data = data;
+            chaud.List_Gr = new List<int> { 1 };
+            chaud.Ges_Reg_Primaire_Chaud.Phi_ds_req = 10000.0;
+            IMoteur_Gestion_Regulation_Groupe_Chaud regulation = Faux<IMoteur_Gestion_Regulation_Groupe_Chaud>.Cree(new Dictionary<string, object>
+            {
+                { "Qeff", 0.86 }, { "Theta_Depart_2nd", 45.0 }, { "Theta_Retour_2nd", 35.0 }, { "Mod_pertes", 1.0 },
+            });
+            IMoteur_Distribution_Groupe_Chaud groupe = Faux<IMoteur_Distribution_Groupe_Chaud>.Cree(new Dictionary<string, object> { { "Gestion_Regulation_Chaud", regulation } });
+            chaud.Ges_Reg_Primaire_Chaud.Dist_Second_Chaud_Collection = PluginHost.Collection<IMoteur_Distribution_Groupe_Chaud_Collection, IMoteur_Distribution_Groupe_Chaud>(new[] { groupe });
+            IMoteur_Distribution_Groupe_ECS ecs = Faux<IMoteur_Distribution_Groupe_ECS>.Cree(new Dictionary<string, object>
+            {
+                { "theta_2nd_e", 55.0 }, { "Phi_Sys_2nd_Ecs", 0.0 }, { "i_ecs", new double[24] },
+            });
+            moteur.Distrib_Intergp_ECS.Dist_Second_ECS_Collection = PluginHost.Collection<IMoteur_Distribution_Groupe_ECS_Collection, IMoteur_Distribution_Groupe_ECS>(new[] { ecs });
+
+            chaud.Init_OnNewHour(null, EventArgs.Empty);
+            double premiere = chaud.Theta_moy;
+            entrees[RT_Types_SortiesCalendrier.T_Simul] = 1;
+            chaud.Init_OnNewHour(null, EventArgs.Empty);
+
+            Assert.Equal(chaud.Theta_moy, premiere, 9);
+        }
+
+        [Fact]
         public void Run_of_the_example_charges_the_loop_and_its_circulator_to_the_house()
         {
             // The house's hot water comes from an electric heater, which uses no more than the
