@@ -459,8 +459,8 @@ namespace RE2020.Core
 
                 foreach (IMoteur_Distribution_Groupe_Chaud TmpDistSec in TmpGesReg.Dist_Second_Chaud_Collection)
                 {
-                    num1 = TmpDistSec.Gestion_Regulation_Chaud.Qeff * TmpDistSec.Gestion_Regulation_Chaud.Theta_Retour_2nd;
-                    den1 = TmpDistSec.Gestion_Regulation_Chaud.Qeff;
+                    num1 += TmpDistSec.Gestion_Regulation_Chaud.Qeff * TmpDistSec.Gestion_Regulation_Chaud.Theta_Retour_2nd;
+                    den1 += TmpDistSec.Gestion_Regulation_Chaud.Qeff;
                 }
 
                 if (den1 > 0)
@@ -540,9 +540,9 @@ namespace RE2020.Core
                 // ===========================================================================
                 if (TmpData.Is_prod_ECS_CH == E_Production_ECS_Et_CH.Production_ECS_Et_CH)
                 {
+                    Temps_CH = 0;
                     foreach (IMoteur_Distribution_Groupe_Chaud TmpDistSec in TmpGesReg.Dist_Second_Chaud_Collection)
                     {
-                        Temps_CH = 0;
                         Temps_CH = Temps_CH + TmpDistSec.Gestion_Regulation_Chaud.Mod_pertes;
                     }
 
@@ -569,9 +569,9 @@ namespace RE2020.Core
                 // ===========================================================================
                 if (TmpData.Is_prod_ECS_CH == E_Production_ECS_Et_CH.Pas_De_Production_ECS_Et_CH)
                 {
+                    Temps_CH = 0;
                     foreach (IMoteur_Distribution_Groupe_Chaud TmpDistSec in TmpGesReg.Dist_Second_Chaud_Collection)
                     {
-                        Temps_CH = 0;
                         Temps_CH = Temps_CH + TmpDistSec.Gestion_Regulation_Chaud.Mod_pertes;
                     }
 
@@ -1063,9 +1063,9 @@ namespace RE2020.Core
                     // ===========================================================================
                     if (TmpData.Is_prod_ECS_CH == E_Production_ECS_Et_CH.Production_ECS_Et_CH)
                     {
+                        Temps_CH = 0;
                         foreach (IMoteur_Distribution_Groupe_Chaud TmpDistSec in TmpGesReg.Dist_Second_Chaud_Collection)
                         {
-                            Temps_CH = 0;
                             Temps_CH = Temps_CH + TmpDistSec.Gestion_Regulation_Chaud.Mod_pertes;
                         }
 
@@ -1087,9 +1087,9 @@ namespace RE2020.Core
                     // ===========================================================================
                     if (TmpData.Is_prod_ECS_CH == E_Production_ECS_Et_CH.Pas_De_Production_ECS_Et_CH)
                     {
+                        Temps_CH = 0;
                         foreach (IMoteur_Distribution_Groupe_Chaud TmpDistSec in TmpGesReg.Dist_Second_Chaud_Collection)
                         {
-                            Temps_CH = 0;
                             Temps_CH = Temps_CH + TmpDistSec.Gestion_Regulation_Chaud.Mod_pertes;
                         }
 
