@@ -576,7 +576,7 @@ namespace RE2020.Core
         /// </summary>
         private double Get_P_Qp_g(E_Ventilation_Generateur_Combustion aVentilation)
         {
-            if (aVentilation == E_Ventilation_Generateur_Combustion.Clapet)
+            if (aVentilation == E_Ventilation_Generateur_Combustion.Absence_de_ventilateur)
             {
                 return 0.5;
             }
