@@ -231,12 +231,12 @@ namespace RE2020.Entree.Gen
                 }
                 else if (m_Sys_Thermo == E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_eau_glycolee_eau_haute_temperature)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_haute_temperature;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_glycolee_eau_haute_temperature;
                     m_Generateur_Thermo_ECS.Sys_Thermo_Abso_Ecs = E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_eau_glycolee_eau_haute_temperature;
                 }
                 else if (m_Sys_Thermo == E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_air_eau_haute_temperature)
                 {
-                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_eau_glycolee_eau_haute_temperature;
+                    m_Generateur_Thermo_Chauffage.Sys_Thermo_Abso_Ch = E_Systeme_Thermodynamique_Absorption_Chauffage.GAHP_air_eau_haute_temperature;
                     m_Generateur_Thermo_ECS.Sys_Thermo_Abso_Ecs = E_Systeme_Thermodynamique_Absorption_Ecs.GAHP_air_eau_haute_temperature;
                 }
                 else
