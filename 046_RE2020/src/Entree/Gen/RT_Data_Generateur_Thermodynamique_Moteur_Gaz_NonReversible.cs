@@ -827,9 +827,9 @@ namespace RE2020.Entree.Gen
         [XmlIgnore ]
         public override RT_Id_Fl_Amont Id_Fl_Amont
         {
-            // Always returns EauExtGly, whatever Id_Source_Amont holds. It has no setter and is
-            // not serialized.
-            get { return RT_Id_Fl_Amont.Eau; }
+            // Always returns Air, whatever Id_Source_Amont holds: every machine type of this
+            // class draws on outdoor air. It has no setter and is not serialized.
+            get { return RT_Id_Fl_Amont.Air; }
         }
 
 
