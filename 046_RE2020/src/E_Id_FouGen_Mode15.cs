@@ -13,6 +13,6 @@ namespace RE2020 {
         /// </summary>
         [XmlEnum("0")] Sans_objet = 0,
         [XmlEnum("1"), RentaRo_Enum("Chauffage")] Chauffage = 1,
-        [XmlEnum("2"), RentaRo_Enum("Chauffage_et_ECS")] Chauffage_et_ECS = 4,
+        [XmlEnum("4"), RentaRo_Enum("Chauffage_et_ECS")] Chauffage_et_ECS = 4,
     }
 }

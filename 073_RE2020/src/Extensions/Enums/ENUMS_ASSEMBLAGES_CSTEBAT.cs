@@ -208,7 +208,7 @@ namespace RE2020.Extensions.Enums
         Sans_objet = 0,
         [XmlEnum("1"), RentaRo_Enum("Chauffage")]
         Chauffage = 1,
-        [XmlEnum("2"), RentaRo_Enum("Chauffage_et_ECS")]
+        [XmlEnum("4"), RentaRo_Enum("Chauffage_et_ECS")]
         Chauffage_et_ECS = 4,
     }
     public enum E_Id_FouGen_Mode16
@@ -239,7 +239,7 @@ namespace RE2020.Extensions.Enums
     {
         [XmlEnum("0")]
         Sans_objet = 0,
-        [XmlEnum("2"), RentaRo_Enum("Chauffage_et_ECS")]
+        [XmlEnum("4"), RentaRo_Enum("Chauffage_et_ECS")]
         Chauffage_et_ECS = 4,
     }
     public enum E_Id_FouGen_Mode19
