@@ -353,32 +353,21 @@ namespace RE2020.Entree.Gen
         public RT_Data_Generateur_Thermodynamique_Hybride_Sans_Stockage()
         {
 
-            // m_Id_FouGen is never assigned before this test, so it still holds the default of
-            // E_Id_FouGen_Mode13, the member whose underlying value is zero. Which machine layout
-            // gets built therefore depends on how that enum is defined, not on any entered data.
-            // The heating-only branch leaves the reversible and cooling machines null, so every
-            // member that reaches them needs the Chauffage_Refroidissement branch to have run.
-            if (m_Id_FouGen == E_Id_FouGen_Mode13.Chauffage_seul)
-            {
-                //on crée le générateur thermo nonReversible
-                m_Generateur_Thermo_Chauffage = new RT_Data_Generateur_Thermodynamique_Elec_NonReversible();
-            }
-            else if (m_Id_FouGen == E_Id_FouGen_Mode13.Chauffage_Refroidissement)
-            {
-                //on créé et on assigne à  m_Generateur_Thermo_Chauffage le générateur thermo reversible
-                m_Generateur_Thermo_Reversible = new RT_Data_Generateur_Thermodynamique_Elec_Autre();
-                // On the reversible path the heating and cooling references are the objects the
-                // reversible generator returned at this point. They are not reassigned outside the
-                // finalizer, so every heating or cooling setting written through this class lands
-                // in those objects. Replacing the reversible generator later would not re-link
-                // them.
-                m_Generateur_Thermo_Chauffage = m_Generateur_Thermo_Reversible.Generateur_Thermo_Chauffage;
-                //on crée et on assigne à  m_Generateur_Thermo_Refroidissement le générateur thermo reversible
-                m_Generateur_Thermo_Refroidissement = m_Generateur_Thermo_Reversible.Generateur_Thermo_Refroidissement;
+            // The heat-pump mode is entered only after construction, so the reversible layout is
+            // built whatever mode follows: its heating machine also serves the heating-only mode,
+            // and the cooling machine exists for every member that reaches it.
+            //on créé et on assigne à  m_Generateur_Thermo_Chauffage le générateur thermo reversible
+            m_Generateur_Thermo_Reversible = new RT_Data_Generateur_Thermodynamique_Elec_Autre();
+            // On the reversible path the heating and cooling references are the objects the
+            // reversible generator returned at this point. They are not reassigned outside the
+            // finalizer, so every heating or cooling setting written through this class lands
+            // in those objects. Replacing the reversible generator later would not re-link
+            // them.
+            m_Generateur_Thermo_Chauffage = m_Generateur_Thermo_Reversible.Generateur_Thermo_Chauffage;
+            //on crée et on assigne à  m_Generateur_Thermo_Refroidissement le générateur thermo reversible
+            m_Generateur_Thermo_Refroidissement = m_Generateur_Thermo_Reversible.Generateur_Thermo_Refroidissement;
 
-            }
-            else throw new InputDataException("Le type de fonctionnement de la machine thermodynamique" + m_Id_FouGen_Thermo.ToString() + "n'est pas reconnu", this, "Id_FouGen_Thermo");
-            // Created after the thermodynamic branch, in every accepted mode. All combustion
+            // Created after the heat-pump machines, in every mode. All combustion
             // properties below dereference it without a check.
             m_Generateur_Combustion = new RT_Data_Generateur_Combustion();
         }
@@ -1305,9 +1294,8 @@ namespace RE2020.Entree.Gen
         [XmlIgnore]
         public RT_Id_Fl_Amont Id_Fl_Amont_Fr
         {
-            // Read-only view of the cooling machine's upstream fluid identifier. On the
-            // heating-only construction path the cooling machine is null, so reading this needs
-            // the reversible path.
+            // Read-only view of the cooling machine's upstream fluid identifier. The constructor
+            // always builds the cooling machine, so this reads it in every mode.
             get { return m_Generateur_Thermo_Refroidissement.Id_Fl_Amont; }
         }
 
@@ -1886,7 +1874,7 @@ namespace RE2020.Entree.Gen
         {
             get
             {
-                // Null when the constructor took the heating-only path. Internal, so only code in
+                // Always built by the constructor. Internal, so only code in
                 // this assembly reaches the sub-generators directly.
                 return m_Generateur_Thermo_Reversible;
             }
@@ -1914,8 +1902,8 @@ namespace RE2020.Entree.Gen
         {
             get
             {
-                // Null when the constructor took the heating-only path. On the reversible path it
-                // is the same object the reversible generator returned for cooling.
+                // Always built by the constructor: the same object the reversible generator
+                // returned for cooling.
                 return m_Generateur_Thermo_Refroidissement;
             }
         }
