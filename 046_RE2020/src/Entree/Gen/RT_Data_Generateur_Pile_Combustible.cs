@@ -32,7 +32,7 @@ namespace RE2020.Entree.Gen
 
         /// <summary>
         /// These three values are fixed by their getters and are carried by neither serializer.
-        /// Whatever a file holds, reading them always returns PAC, LIQUIDE and COMBUSTIBLE_BOIS.
+        /// Whatever a file holds, reading them always returns PAC, LIQUIDE and Gaz.
         /// </summary>
         [XmlIgnore]
         public RT_Types_Fonctionnements_Generateur Id_Fou_Gen { get { return RT_Types_Fonctionnements_Generateur.PAC; } }
@@ -41,7 +41,7 @@ namespace RE2020.Entree.Gen
         public E_Id_Fluide Id_Fl_Aval { get { return E_Id_Fluide.LIQUIDE; } }
 
         [XmlIgnore]
-        public E_Id_En_Gen Id_En_Gen { get { return E_Id_En_Gen.COMBUSTIBLE_BOIS; } }
+        public E_Id_En_Gen Id_En_Gen { get { return E_Id_En_Gen.Gaz; } }
 
         // Implémentation interface 'IRT_Data_Generateur'
         [XmlIgnore]
