@@ -186,13 +186,13 @@ namespace RE2020.Entree.Gen
                 // This is derived only from m_Sys_Thermo. It has no setter and is XmlIgnore, so it
                 // is never read from a file. Before Sys_Thermo_ds is set, the field holds the
                 // enum's default value, and the result is NONE unless that default is one of the
-                // three cases. The two FrEauChExt systems give Air_Exterieur and
-                // AbsoDsGazExtEauDsECSEauChFr gives Eau_de_nappe.
+                // three cases. The outdoor-air system gives Air; the groundwater and glycol-water
+                // systems give Eau, as their heating and hot-water parts do.
                 switch (m_Sys_Thermo)
                 {
                     case E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_eau_eau: return RT_Id_Fl_Amont.Eau;
                     case E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_air_eau_haute_temperature: return RT_Id_Fl_Amont.Air;
-                    case E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_eau_glycolee_eau_haute_temperature: return RT_Id_Fl_Amont.Air;
+                    case E_Systeme_Thermodynamique_AbsoGaz_Double_Service.GAHP_eau_glycolee_eau_haute_temperature: return RT_Id_Fl_Amont.Eau;
                     default: return RT_Id_Fl_Amont.Sans_objet;
                 }
             }
