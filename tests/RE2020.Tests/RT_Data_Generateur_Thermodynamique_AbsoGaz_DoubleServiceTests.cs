@@ -1,5 +1,7 @@
 using System;
+using System.IO;
 using System.Reflection;
+using System.Xml.Serialization;
 using RE2020;
 using RE2020.Entree.Gen;
 using Xunit;
@@ -34,5 +36,21 @@ public class RT_Data_Generateur_Thermodynamique_AbsoGaz_DoubleServiceTests
         object chauffage = result.GetType().GetProperty("Generateur_Thermo_Chauffage").GetValue(result);
         Assert.Equal(-15.0, ((double[])chauffage.GetType().GetProperty("Val_Temp_Amont").GetValue(chauffage))[0]);
         Assert.Equal(RT_Id_Fl_Amont.Air, chauffage.GetType().GetProperty("Id_Fl_Amont").GetValue(chauffage));
+    }
+
+    // A glycol-water double-service machine, as a tank base source read from a project file,
+    // draws on water upstream, like its heating and hot-water parts.
+    [Fact]
+    public void A_Glycol_Water_Double_Service_Tank_Source_Draws_On_Water_Upstream()
+    {
+        const string xml =
+            "<Source_Ballon_Base_Thermodynamique_AbsoGaz_DoubleService>" +
+            "<Sys_Thermo_ds>2</Sys_Thermo_ds>" +
+            "</Source_Ballon_Base_Thermodynamique_AbsoGaz_DoubleService>";
+
+        var source = (RT_Data_Source_Ballon_Base_Thermodynamique_AbsoGaz_DoubleService)
+            new XmlSerializer(typeof(RT_Data_Source_Ballon_Base_Thermodynamique_AbsoGaz_DoubleService)).Deserialize(new StringReader(xml));
+
+        Assert.Equal(RT_Id_Fl_Amont.Eau, source.Id_Fl_Amont);
     }
 }
