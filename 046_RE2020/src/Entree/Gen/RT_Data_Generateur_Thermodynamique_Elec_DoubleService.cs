@@ -1021,7 +1021,7 @@ namespace RE2020.Entree.Gen
                     case E_Systeme_Thermodynamique_Electrique_DoubleService.Ballon_sur_air_extrait_de_logements_thermodynamique_à_compression_électrique: return RT_Id_Fl_Amont.Extracteur_Air; //Détermination de l'indice de flux amont 
                     case E_Systeme_Thermodynamique_Electrique_DoubleService.Ballon_sur_eau_de_nappe_thermodynamique_à_compression_électrique: return RT_Id_Fl_Amont.Nappe_Eau; 
                     case E_Systeme_Thermodynamique_Electrique_DoubleService.Ballon_sur_air_ambiant_à_compression_électrique: return RT_Id_Fl_Amont.Air; 
-                    case E_Systeme_Thermodynamique_Electrique_DoubleService.Ballon_sur_air_extérieur_à_compression_électrique: return RT_Id_Fl_Amont.Eau_Glycolee;
+                    case E_Systeme_Thermodynamique_Electrique_DoubleService.Ballon_sur_air_extérieur_à_compression_électrique: return RT_Id_Fl_Amont.Air;
                     case E_Systeme_Thermodynamique_Electrique_DoubleService.Pac_à_compression_multi_service_air_extérieur_air_extrait_double_service_et_eau_glycolée: return RT_Id_Fl_Amont.Extracteur_Air;
                     // An unlisted system type gives the zero value of RT_Id_Fl_Amont instead of an
                     // exception, unlike the Sys_Thermo_ds setter.
