@@ -161,13 +161,13 @@ namespace RE2020
             // Températures aval ECS
             for (int j = 0; j < lLigne_T; j++)
             {
-                // Température amont = 5°C
-                if (Matrice_Eff_ECS[j, 0] == 0)
-                    Matrice_Eff_ECS[j, 0] = Matrice_Eff_ECS[j, 1] * lFactNapR_API15;
-
                 // Température amont = 15°C
                 if (Matrice_Eff_ECS[j, 1] == 0)
                     Matrice_Eff_ECS[j, 1] = Matrice_Eff_ECS[j, 3] * lFactApi15;
+
+                // Température amont = 5°C
+                if (Matrice_Eff_ECS[j, 0] == 0)
+                    Matrice_Eff_ECS[j, 0] = Matrice_Eff_ECS[j, 1] * lFactNapR_API15;
 
                 // Température amont = 25°C
                 if (Matrice_Eff_ECS[j, 2] == 0)
