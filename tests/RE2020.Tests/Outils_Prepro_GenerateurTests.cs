@@ -23,4 +23,20 @@ public class Outils_Prepro_GenerateurTests
             for (int j = 0; j < auxi.GetLength(1); j++)
                 Assert.True(auxi[i, j] > 0, "Paux[" + i + "," + j + "] = " + auxi[i, j]);
     }
+
+    // A gas engine air-to-air unit in cooling with its hot-water pivot only: every fill factor is 1,
+    // so each cell of the hot-water efficiency table, the 5 °C upstream column included, holds the pivot.
+    [Fact]
+    public void Cooling_Hot_Water_Table_Of_An_Air_To_Air_Gas_Engine_Unit_Carries_The_Pivot_Into_Every_Upstream_Column()
+    {
+        var outils = typeof(RT_Data_Projet).Assembly.GetType("RE2020.Outils_Prepro_Generateur");
+        object instance = outils.GetProperty("InstancePartagee", BindingFlags.Public | BindingFlags.Static).GetValue(null);
+        object[] args = { "GHP", 3, 0.4, 0.5, null, null, null, null, 0, 0 };
+        outils.GetMethod("Create_Matrice_Eff_ECS_air_exterieur_air_recycle_Fr").Invoke(instance, args);
+
+        var eff = (double[,])args[7];
+        for (int i = 0; i < eff.GetLength(0); i++)
+            for (int j = 0; j < eff.GetLength(1); j++)
+                Assert.True(eff[i, j] == 0.4, "Eff_ECS[" + i + "," + j + "] = " + eff[i, j]);
+    }
 }
