@@ -136,11 +136,10 @@ namespace RE2020.Prepro_RT
                     if (Ventilation_Naturelle_Hybride.Id_Systeme_Mecanique == a_RT_Data_Ventilation_Mecanique.Index)
                     {
                         retValue.Conduit_Ventilation_Naturelle_Hybride_Collection.Add(Convert_Dat_Ventilation_Naturelle_Hybridea(Ventilation_Naturelle_Hybride, a_RT_Data_Ventilation_Mecanique, aTypologie_Base, Groupe.Index, aHauteurZone));
+                        // The type is collected only for the vents linked to this mechanical
+                        // system, so the check below rejects a mix on this system alone.
+                        local_Id_type_vent.Add(Ventilation_Naturelle_Hybride.id_type_vent);
                     }
-                    // The type is collected for every natural or hybrid vent in the zone, not only
-                    // those linked to this mechanical system. The check below therefore rejects
-                    // any mix within the zone.
-                    local_Id_type_vent.Add(Ventilation_Naturelle_Hybride.id_type_vent);
                 }
             }
 
@@ -149,9 +148,9 @@ namespace RE2020.Prepro_RT
                 if ((int)value != (int)local_Id_type_vent[0])
                     throw new InputDataException("Des ventilations naturelles assistées et non assistée sont raccordées à la même ventilation mécanique. Ceci est impossible, elles doivent toutes être du même type", a_RT_Data_Ventilation_Mecanique);
             }
-            // This throws when the zone holds no natural or hybrid vent, because the list is then
-            // empty.
-            retValue.id_type_vent = local_Id_type_vent[0];
+            // Element 0 is read only when at least one vent is linked to this system.
+            if (local_Id_type_vent.Count > 0)
+                retValue.id_type_vent = local_Id_type_vent[0];
 
             // Sizes the destination arrays from the input vectors before the copies, which need
             // destinations at least as long as their sources.

@@ -109,10 +109,10 @@ namespace RT2012.Prepro_RT
 					{
 						// Only ducts whose Id_Systeme_Mecanique matches this system are converted.
 						aCOMETH_Data_Ventilation_Naturelle_Hybride.Conduit_Ventilation_Naturelle_Hybride_Collection.Add(Convert_Data(a_RT_Data_Ventilation_Naturelle_Hybride, a_RT_Data_Ventilation_Mecanique, aTypologie_Base, groupe.Index, aHauteurZone));
+						// Only the vents linked to this system give their type, so the single-type
+						// rule below covers this system alone.
+						list_type_vent_nathyb.Add((COMETH.Moteur.Ven.Ventilation_Naturelle_Hybride.E_Type_Ventilation_NatHyb)a_RT_Data_Ventilation_Naturelle_Hybride.id_type_vent);
 					}
-					// This runs for every vent of the zone, linked or not, so the single-type rule
-					// below covers the whole zone.
-					list_type_vent_nathyb.Add((COMETH.Moteur.Ven.Ventilation_Naturelle_Hybride.E_Type_Ventilation_NatHyb)a_RT_Data_Ventilation_Naturelle_Hybride.id_type_vent);
 				}
 			}
 			foreach (COMETH.Moteur.Ven.Ventilation_Naturelle_Hybride.E_Type_Ventilation_NatHyb aType in list_type_vent_nathyb)
@@ -124,8 +124,9 @@ namespace RT2012.Prepro_RT
 					throw new RT_Data_Exception("Des ventilations naturelles assistées et non assistée sont raccordées à la même ventilation mécanique. Ceci est impossible, elles doivent toutes être du même type", a_RT_Data_Ventilation_Mecanique);
 				}
 			}
-			// Indexing [0] throws if the zone has no natural or hybrid vent at all.
-			aCOMETH_Data_Ventilation_Naturelle_Hybride.id_type_vent = list_type_vent_nathyb[0];
+			// Element 0 is read only when at least one vent is linked to this system.
+			if (list_type_vent_nathyb.Count > 0)
+				aCOMETH_Data_Ventilation_Naturelle_Hybride.id_type_vent = list_type_vent_nathyb[0];
 			// The arrays must be sized before the CopyTo and Array.Copy calls below, which need
 			// room for the full source.
 			aCOMETH_Data_Ventilation_Naturelle_Hybride.DimArrays(a_RT_Data_Ventilation_Mecanique.V_vent_reg.Length, a_RT_Data_Ventilation_Mecanique.Theta_ext_reg.Length);

@@ -112,28 +112,31 @@ namespace RT2012.Prepro_RT
 
             List<E_Type_Ventilation_NatHyb> lTypes_Ventilation_Naturelle_Hybride = new List<E_Type_Ventilation_NatHyb>(0);
             // Every hybrid vent in every group of the zone is scanned. Only vents whose
-            // Id_Systeme_Mecanique matches this mechanical system get a converted conduit.
-            // However, the type list collects the type of every vent in the zone, linked or not.
+            // Id_Systeme_Mecanique matches this mechanical system get a converted conduit, and
+            // only their types are collected.
             foreach (RT2012.Entree.Bat.RT_Data_Groupe aGroupe in aRT_Data_Zone.Groupe_Collection)
             {
                 foreach (RT_Data_Ventilation_Naturelle_Hybride lVHybride in aGroupe.Ventilation_Naturelle_Hybride_Collection)
                 {
                     if(lVHybride.Id_Systeme_Mecanique == a_RT_Data_Ventilation_Mecanique.Index)
+                    {
                         lData_Ventilation_Naturelle_Hybride.Conduit_Ventilation_Naturelle_Hybride_Collection.Add(Convert_Dat_Ventilation_Naturelle_Hybridea(lVHybride, a_RT_Data_Ventilation_Mecanique, aTypologie_Base, aGroupe.Index, aHauteurZone));
-                    lTypes_Ventilation_Naturelle_Hybride.Add(lVHybride.id_type_vent);
+                        lTypes_Ventilation_Naturelle_Hybride.Add(lVHybride.id_type_vent);
+                    }
                 }
             }
 
             // All collected types must equal the first one. One assisted vent and one non-assisted
-            // vent anywhere in the zone make the conversion throw.
+            // vent linked to this system make the conversion throw.
             foreach (var lType in lTypes_Ventilation_Naturelle_Hybride) 
             {
                 if (lType != lTypes_Ventilation_Naturelle_Hybride[0])
                     throw new InputDataException("Des ventilations naturelles assistées et non assistée sont raccordées à la même ventilation mécanique. Ceci est impossible, elles doivent toutes être du même type", a_RT_Data_Ventilation_Mecanique);
             }
 
-            // If the zone holds no hybrid vent, the list is empty and this index throws.
-            lData_Ventilation_Naturelle_Hybride.id_type_vent = lTypes_Ventilation_Naturelle_Hybride[0];
+            // Element 0 is read only when at least one vent is linked to this system.
+            if (lTypes_Ventilation_Naturelle_Hybride.Count > 0)
+                lData_Ventilation_Naturelle_Hybride.id_type_vent = lTypes_Ventilation_Naturelle_Hybride[0];
 
             #region Paramètres de gestion de la ventilation hybride
             // Arrays are sized from the mechanical system's vectors before copying. Pvent is

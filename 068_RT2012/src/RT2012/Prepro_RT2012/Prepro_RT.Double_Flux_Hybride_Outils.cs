@@ -168,12 +168,11 @@ namespace RT2012.Prepro_RT2012
                                                                                                                               aTypologie_Base,
                                                                                                                               aRT_Data_Groupe.Index,
                                                                                                                               aHauteurZone));
-                    }
 
-                    // The type of every natural or hybrid ventilation in every group of the zone
-                    // is collected, including those not linked to this mechanical system, so the
-                    // mixing check below covers the whole zone.
-                    aNat_Ventilee_List.Add((COMETH.Moteur.Ven.Ventilation_Naturelle_Hybride.E_Type_Ventilation_NatHyb)aRT_Data_Ventilation_Naturelle_Hybride.id_type_vent);
+                        // Only the ventilations linked to this mechanical system give their type,
+                        // so the mixing check below covers this system alone.
+                        aNat_Ventilee_List.Add((COMETH.Moteur.Ven.Ventilation_Naturelle_Hybride.E_Type_Ventilation_NatHyb)aRT_Data_Ventilation_Naturelle_Hybride.id_type_vent);
+                    }
                 }
 
             }
@@ -181,7 +180,7 @@ namespace RT2012.Prepro_RT2012
             //On vérifie qu'il n'y a pas de melanges entres les ventilations hybrides assistée et non assitée -> pour les besoins de cometh
             foreach (COMETH.Moteur.Ven.Ventilation_Naturelle_Hybride.E_Type_Ventilation_NatHyb aELe_Type_Ventilation_NatHyb in aNat_Ventilee_List)
             {
-                // All types must equal the first entry, so a single mismatch anywhere in the zone
+                // All types must equal the first entry, so a single mismatch on this system
                 // throws.
                 if (aELe_Type_Ventilation_NatHyb != aNat_Ventilee_List[0])
                 {
@@ -189,9 +188,9 @@ namespace RT2012.Prepro_RT2012
                                                 a_RT_Data_Ventilation_Mecanique);
                 }
             }
-            // If the zone holds no natural or hybrid ventilation, the list is empty and this index
-            // throws ArgumentOutOfRangeException before any array is sized.
-            aData_Ventilation_Naturelle_Hybride.id_type_vent = aNat_Ventilee_List[0];
+            // Element 0 is read only when at least one ventilation is linked to this system.
+            if (aNat_Ventilee_List.Count > 0)
+                aData_Ventilation_Naturelle_Hybride.id_type_vent = aNat_Ventilee_List[0];
 
             //On dimensionne les variables
             aData_Ventilation_Naturelle_Hybride.DimArrays(a_RT_Data_Ventilation_Mecanique.V_vent_reg.Length, a_RT_Data_Ventilation_Mecanique.Theta_ext_reg.Length);
