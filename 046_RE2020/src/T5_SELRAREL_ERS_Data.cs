@@ -111,17 +111,17 @@ namespace RE2020
 
         /// <summary>
         /// Rebuilds the engine object from the matrix, with one group per row. Columns 0 and 1 hold
-        /// usage and surface, and emitters follow in blocks of 8 starting at column 2. The emitter
-        /// count is (last column index - 1) / 8 in integer division, so 11 columns give 1 emitter
-        /// and 19 columns give 2. A null matrix throws NullReferenceException, and zero rows give
+        /// usage and surface, and emitters follow in blocks of 9 starting at column 2. The emitter
+        /// count is (last column index - 1) / 9 in integer division, so 11 columns give 1 emitter
+        /// and 20 columns give 2. A null matrix throws NullReferenceException, and zero rows give
         /// an object with no groups.
         /// </summary>
         internal static T5_Eauxgrises_Moteur ConvertDouble2DArrayToEauxGrises(double[,] value)
         {
             T5_Eauxgrises_Moteur ballon_ECS_EG = new T5_Eauxgrises_Moteur();
-            // Fewer than 10 columns cannot hold the group fields plus one emitter block, so such a
+            // Fewer than 11 columns cannot hold the group fields plus one emitter block, so such a
             // matrix is rejected with an ArgumentException naming ECS_EG.
-            if (value.GetUpperBound(1) < 9)
+            if (value.GetUpperBound(1) < 10)
             {
                 throw new ArgumentException("L'émetteur d'ECS pour l'eaux grises n'a pas été saisi correctement. ", "ECS_EG");
             }
@@ -136,29 +136,29 @@ namespace RE2020
                 // The single surface column feeds both SHAB and SURT.
                 ballon_ECS_EG.Groupe_Collection[i].SURT = value[i, 1];
 
-                for (int c = (value.GetUpperBound(1) - 1) / 8 - 1, j = 0; j <= c; j++)
+                for (int c = (value.GetUpperBound(1) - 1) / 9 - 1, j = 0; j <= c; j++)
                 {
                     ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Add(new T5_Emetteur_ECS());
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e = value[i, 8 * j + 2];
-                    // Column 8j+3 feeds both the integer count (truncated) and the double value on
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e = value[i, 9 * j + 2];
+                    // Column 9j+3 feeds both the integer count (truncated) and the double value on
                     // the next line.
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e = (int)value[i, 8 * j + 3];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e = value[i, 8 * j + 3];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e = (int)value[i, 8 * j + 4];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs = value[i, 8 * j + 5];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo = value[i, 8 * j + 6];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur = value[i, 8 * j + 7];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs = (E_Type_Appareil_Sanitaire)((int)value[i, 8 * j + 8]);
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util = value[i, 8 * j + 9];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV = (int)value[i, 8 * j + 10];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e = (int)value[i, 9 * j + 3];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e = value[i, 9 * j + 3];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e = (int)value[i, 9 * j + 4];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs = value[i, 9 * j + 5];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo = value[i, 9 * j + 6];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur = value[i, 9 * j + 7];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs = (E_Type_Appareil_Sanitaire)((int)value[i, 9 * j + 8]);
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util = value[i, 9 * j + 9];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV = (int)value[i, 9 * j + 10];
                 }
             }
             return ballon_ECS_EG;
         }
 
         /// <summary>
-        /// This is the inverse of the reader. Width is 3 + 8 × the largest emitter count among the
-        /// groups: 1 emitter gives 11 columns and 2 give 19, which the reader maps back to the same
+        /// This is the inverse of the reader. Width is 2 + 9 × the largest emitter count among the
+        /// groups: 1 emitter gives 11 columns and 2 give 20, which the reader maps back to the same
         /// counts.
         /// </summary>
         internal static double[,] ConvertEauxgrisesToDouble2DArray(T5_Eauxgrises_Moteur ballon_ECS_EG)
@@ -172,7 +172,7 @@ namespace RE2020
                 }
             }
 
-            double[,] decoupeZones = new double[ballon_ECS_EG.Groupe_Collection.Count, 3 + (nombredemetteur * 8)];
+            double[,] decoupeZones = new double[ballon_ECS_EG.Groupe_Collection.Count, 2 + (nombredemetteur * 9)];
             for (int i = 0; i <= decoupeZones.GetUpperBound(0); i++)
             {
                 decoupeZones[i, 0] = (int)ballon_ECS_EG.Groupe_Collection[i].Usage;
@@ -180,25 +180,25 @@ namespace RE2020
                 // This overwrites column 1, so the stored surface is SURT and SHAB is not kept
                 // separately.
                 decoupeZones[i, 1] = ballon_ECS_EG.Groupe_Collection[i].SURT;
-                // With width 3 + 8n the upper bound is 8n + 2, and (8n + 1) / 8 - 1 reduces to n -
+                // With width 2 + 9n the upper bound is 9n + 1, and 9n / 9 - 1 reduces to n -
                 // 1. So j visits every emitter slot of the widest group; a group with fewer
                 // emitters stops at its own last one.
-                for (int c = (decoupeZones.GetUpperBound(1) - 1) / 8 - 1, j = 0; j <= c; j++)
+                for (int c = (decoupeZones.GetUpperBound(1) - 1) / 9 - 1, j = 0; j <= c; j++)
                 {
                     if (j >= ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count)
                         break;
-                    decoupeZones[i, 8 * j + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
-                    decoupeZones[i, 8 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e;
-                    // Column 8j+3 ends up holding nu_gr_em_e, because it is written after the
+                    decoupeZones[i, 9 * j + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
+                    decoupeZones[i, 9 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e;
+                    // Column 9j+3 ends up holding nu_gr_em_e, because it is written after the
                     // integer count.
-                    decoupeZones[i, 8 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e;
-                    decoupeZones[i, 8 * j + 4] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e;
-                    decoupeZones[i, 8 * j + 5] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs;
-                    decoupeZones[i, 8 * j + 6] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo;
-                    decoupeZones[i, 8 * j + 7] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur;
-                    decoupeZones[i, 8 * j + 8] = (int)ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs;
-                    decoupeZones[i, 8 * j + 9] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util;
-                    decoupeZones[i, 8 * j + 10] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV;
+                    decoupeZones[i, 9 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e;
+                    decoupeZones[i, 9 * j + 4] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e;
+                    decoupeZones[i, 9 * j + 5] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs;
+                    decoupeZones[i, 9 * j + 6] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo;
+                    decoupeZones[i, 9 * j + 7] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur;
+                    decoupeZones[i, 9 * j + 8] = (int)ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs;
+                    decoupeZones[i, 9 * j + 9] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util;
+                    decoupeZones[i, 9 * j + 10] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV;
                 }
             }
             return decoupeZones;

@@ -99,14 +99,14 @@ namespace T5_Eaux_grises
         public RT_Source_Amont_Eau Source_Amont_Eau => RT_Source_Amont_Eau.Boucle_Eau;
 
         /// <summary>
-        /// Row layout: column 0 is usage, column 1 is the area, and each emitter then takes 8
-        /// columns starting at 8j + 2.
+        /// Row layout: column 0 is usage, column 1 is the area, and each emitter then takes 9
+        /// columns starting at 9j + 2.
         /// </summary>
         internal static Eauxgrises ConvertDouble2DArrayToEauxGrises(double[,] value)
         {
             Eauxgrises ballon_ECS_EG = new Eauxgrises();
-            // Rows must reach at least column 9, meaning 10 columns.
-            if (value.GetUpperBound(1) < 9)
+            // Rows must reach at least column 10, meaning 11 columns.
+            if (value.GetUpperBound(1) < 10)
             {
                 throw new ArgumentException("L'émetteur d'ECS pour l'eaux grises n'a pas été saisi correctement. ", "ECS_EG");
                
@@ -121,32 +121,30 @@ namespace T5_Eaux_grises
                 ballon_ECS_EG.Groupe_Collection[i].SHAB = value[i, 1];
                 ballon_ECS_EG.Groupe_Collection[i].SURT = value[i, 1];
                 // Emitter count derived from the width; for example 11 columns (upper bound 10)
-                // gives (10 - 1) / 8 - 1 = 0, meaning one emitter at index 0. Every group gets the
+                // gives (10 - 1) / 9 - 1 = 0, meaning one emitter at index 0. Every group gets the
                 // same number of emitters.
-                int nb_em = (value.GetUpperBound(1) - 1) / 8 - 1;
+                int nb_em = (value.GetUpperBound(1) - 1) / 9 - 1;
                 // initialisation des émetteurs pour chaque groupe
                 for (int j = 0; j <= nb_em; j++)
                 {
                     ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Add(new emetteur_ECS());
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e = value[i, 8 * j + 2];
-                    // Column 8j + 3 is read both as an integer count and as a double.
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e = (int)value[i, 8 * j + 3];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e = value[i, 8 * j + 3];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e = (int)value[i, 8 * j + 4];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs = value[i, 8 * j + 5];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo = value[i, 8 * j + 6];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur = value[i, 8 * j + 7];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs = (Eauxgrises.E_Type_Appareil_San)value[i, 8 * j + 8];
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util = value[i, 8 * j + 9];
-                    // Column 8j + 10 is the first column of the next emitter's block; for the last
-                    // emitter it must lie within the array.
-                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV = (int)value[i, 8 * j + 10];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e = value[i, 9 * j + 2];
+                    // Column 9j + 3 is read both as an integer count and as a double.
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e = (int)value[i, 9 * j + 3];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e = value[i, 9 * j + 3];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e = (int)value[i, 9 * j + 4];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs = value[i, 9 * j + 5];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo = value[i, 9 * j + 6];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur = value[i, 9 * j + 7];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs = (Eauxgrises.E_Type_Appareil_San)value[i, 9 * j + 8];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util = value[i, 9 * j + 9];
+                    ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV = (int)value[i, 9 * j + 10];
                 }
             }
             return ballon_ECS_EG;
         }
         /// <summary>
-        /// Builds the matrix as wide as the group with the most emitters: 3 + 8 × cols columns.
+        /// Builds the matrix as wide as the group with the most emitters: 2 + 9 × cols columns.
         /// </summary>
         internal static double[,] ConvertEauxgrisesToDouble2DArray(Eauxgrises ballon_ECS_EG)
         {
@@ -157,9 +155,9 @@ namespace T5_Eaux_grises
                 if (cols < ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count)
                     cols = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count;
             }
-            // Example: with 2 emitters the width is 3 + 16 = 19 columns, an upper bound of 18,
+            // Example: with 2 emitters the width is 2 + 18 = 20 columns, an upper bound of 19,
             // which gives nb_em = 1, so both emitters are written.
-            double[,] value = new double[ballon_ECS_EG.Groupe_Collection.Count, (2 + 1 + (cols) * (2 + 6))];
+            double[,] value = new double[ballon_ECS_EG.Groupe_Collection.Count, (2 + (cols) * 9)];
             for (int i = 0; i <= value.GetUpperBound(0); i++)            
             {
                  value[i, 0] = (int)ballon_ECS_EG.Groupe_Collection[i].Usage;
@@ -167,26 +165,24 @@ namespace T5_Eaux_grises
                 value[i, 1] = ballon_ECS_EG.Groupe_Collection[i].SURT;
                 // The matrix is as wide as the widest emitter count; a group with fewer emitters
                 // writes only its own emitters and leaves the remaining columns at zero.
-                int nb_em = (value.GetUpperBound(1) - 1) / 8 - 1;
+                int nb_em = (value.GetUpperBound(1) - 1) / 9 - 1;
                  
                 for (int j = 0; j <= nb_em; j++)                
                 {
                     if (j >= ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count)
                         break;
-                    value[i, 8 * j + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
-                    value[i, 8 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e;
+                    value[i, 9 * j + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
+                    value[i, 9 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e;
                     // This overwrites the column written by the line above, so only nu_gr_em_e is
                     // kept, matching the reader.
-                    value[i, 8 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e;
-                    value[i, 8 * j + 4] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e;
-                    value[i, 8 * j + 5] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs;
-                    value[i, 8 * j + 6] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo;
-                    value[i, 8 * j + 7] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur;
-                    value[i, 8 * j + 8] = (int)ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs;
-                    value[i, 8 * j + 9]= ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util;
-                    // This shares its column with the next emitter's Rat_em_e; because writing
-                    // goes in order, the next emitter's value ends up stored there.
-                    value[i, 8 * j + 10] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV;
+                    value[i, 9 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e;
+                    value[i, 9 * j + 4] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e;
+                    value[i, 9 * j + 5] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs;
+                    value[i, 9 * j + 6] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo;
+                    value[i, 9 * j + 7] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur;
+                    value[i, 9 * j + 8] = (int)ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs;
+                    value[i, 9 * j + 9]= ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util;
+                    value[i, 9 * j + 10] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV;
                 }
             }
             return value;

@@ -130,15 +130,15 @@ namespace RE2020.Entree.Gen
 
         /// <summary>
         /// Each row is one group. Column 0 holds the usage code, column 1 the area, and emitter j
-        /// starts at column 8 * j + 2.
+        /// starts at column 9 * j + 2.
         /// </summary>
         internal static T5_Eauxgrises_Moteur ConvertDouble2DArrayToEauxGrises(double[,] value)
         {
             T5_Eauxgrises_Moteur _eauxgrises = new T5_Eauxgrises_Moteur();
 
-            // A null array throws NullReferenceException here. An array with fewer than 10 columns
+            // A null array throws NullReferenceException here. An array with fewer than 11 columns
             // is rejected with an ArgumentException naming ECS_EG.
-            if (value.GetUpperBound(1) < 9)
+            if (value.GetUpperBound(1) < 10)
             {
                 throw new ArgumentException("L'émetteur d'ECS pour l'eaux grises n'a pas été saisi correctement. ", nameof(ECS_EG));
             }
@@ -154,21 +154,21 @@ namespace RE2020.Entree.Gen
                 _eauxgrises.Groupe_Collection[i].SURT = value[i, 1];
 
                 // Every row gets the same emitter count, taken from the column count. For example,
-                // 19 columns give an upper bound of 18, and (18 - 1) / 8 = 2 emitters.
-                int _nb_emetteurs = (value.GetUpperBound(1) - 1) / 8; // 8 caractéristiques par émetteur (-1 car emetteur obligatoire)
+                // 20 columns give an upper bound of 19, and (19 - 1) / 9 = 2 emitters.
+                int _nb_emetteurs = (value.GetUpperBound(1) - 1) / 9; // 9 caractéristiques par émetteur (-1 car emetteur obligatoire)
                 for (int j = 0; j <= _nb_emetteurs - 1; j++)
                 {
                     _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection.Add(new T5_Emetteur_ECS());
-                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e = value[i, 8 * j + 2];
-                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e = (int)value[i, 8 * j + 3];
-                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e = value[i, 8 * j + 3];
-                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e = (int)value[i, 8 * j + 4];
-                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs = value[i, 8 * j + 5];
-                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo = value[i, 8 * j + 6];
-                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur = value[i, 8 * j + 7];
-                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs = (E_Type_Appareil_Sanitaire)value[i, 8 * j + 8];
-                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util = value[i, 8 * j + 9];
-                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV = (int)value[i, 8 * j + 10];
+                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e = value[i, 9 * j + 2];
+                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e = (int)value[i, 9 * j + 3];
+                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e = value[i, 9 * j + 3];
+                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e = (int)value[i, 9 * j + 4];
+                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs = value[i, 9 * j + 5];
+                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo = value[i, 9 * j + 6];
+                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur = value[i, 9 * j + 7];
+                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs = (E_Type_Appareil_Sanitaire)value[i, 9 * j + 8];
+                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util = value[i, 9 * j + 9];
+                    _eauxgrises.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV = (int)value[i, 9 * j + 10];
                 }
 
             }
@@ -183,16 +183,16 @@ namespace RE2020.Entree.Gen
             double[,] ecs_eg;
 
             // The group with the most emitters sets the column count. With no groups the result is
-            // a 0 x 3 array and the fill loop does not run.
+            // a 0 x 2 array and the fill loop does not run.
             for (int i = 0; i < ballon_ECS_EG.Groupe_Collection.Count; i++)
             {
                 if (aux < ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count) 
                     aux = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count;
             }          
 
-            // For example, if the largest group has 2 emitters, the array has 3 + 2 * 8 = 19
+            // For example, if the largest group has 2 emitters, the array has 2 + 2 * 9 = 20
             // columns.
-            ecs_eg = new double[ballon_ECS_EG.Groupe_Collection.Count, (3 + (aux * 8))];//8 colones parm caractérisques d'un emetteur et 3 pour les identifiants de groupe
+            ecs_eg = new double[ballon_ECS_EG.Groupe_Collection.Count, (2 + (aux * 9))];//9 colones parm caractérisques d'un emetteur et 2 pour les identifiants de groupe
 
             for (int i = 0; i <= ecs_eg.GetUpperBound(0); i++)
             {
@@ -202,21 +202,21 @@ namespace RE2020.Entree.Gen
                 ecs_eg[i, 1] = ballon_ECS_EG.Groupe_Collection[i].SHAB;
                 ecs_eg[i, 1] = ballon_ECS_EG.Groupe_Collection[i].SURT;
 
-                int _nb_emetteurs = (ecs_eg.GetUpperBound(1) - 1) / 8; // 8 caractéristiques par émetteur (-1 car emetteur obligatoire)
+                int _nb_emetteurs = (ecs_eg.GetUpperBound(1) - 1) / 9; // 9 caractéristiques par émetteur (-1 car emetteur obligatoire)
                 for (int j = 0; j <= _nb_emetteurs - 1; j++)
                 {
                     if (j >= ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection.Count)
                         break;
-                    ecs_eg[i, 8 * j + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
-                    ecs_eg[i, 8 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e;
-                    ecs_eg[i, 8 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e;
-                    ecs_eg[i, 8 * j + 4] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e;
-                    ecs_eg[i, 8 * j + 5] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs;
-                    ecs_eg[i, 8 * j + 6] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo;
-                    ecs_eg[i, 8 * j + 7] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur;
-                    ecs_eg[i, 8 * j + 8] = (int)ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs;
-                    ecs_eg[i, 8 * j + 9] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util;
-                    ecs_eg[i, 8 * j + 10] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV;
+                    ecs_eg[i, 9 * j + 2] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Rat_em_e;
+                    ecs_eg[i, 9 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nb_lgt_gr_em_e;
+                    ecs_eg[i, 9 * j + 3] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].nu_gr_em_e;
+                    ecs_eg[i, 9 * j + 4] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].id_corr_em_e;
+                    ecs_eg[i, 9 * j + 5] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_melangeurs;
+                    ecs_eg[i, 9 * j + 6] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_mitigeur_thermo;
+                    ecs_eg[i, 9 * j + 7] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].part_em_e_temporisateur;
+                    ecs_eg[i, 9 * j + 8] = (int)ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].app_ecs;
+                    ecs_eg[i, 9 * j + 9] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].corr_util;
+                    ecs_eg[i, 9 * j + 10] = ballon_ECS_EG.Groupe_Collection[i].Emetteur_ECS_Collection[j].Is_LL_LV;
                 }
             }
 
