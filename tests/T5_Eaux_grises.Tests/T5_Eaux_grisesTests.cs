@@ -54,6 +54,19 @@ namespace T5_Eaux_grises.Tests
         }
 
         [Fact]
+        public void Two_emitters_of_a_group_keep_all_their_columns_through_the_matrix()
+        {
+            // Usage, surface, then nine columns per emitter: Rat_em_e, nu, id_corr, mixer,
+            // thermostatic mixer, timer, appliance, corr_util and Is_LL_LV.
+            object ers = PluginHost.Read("ObtientTypeDataSourceAmont",
+                "<T5_SELRAREL_ERS_Source_Amont><Index>4</Index><ECS_EG>2 110,4 1 3 1 0,2 0,3 0,5 1 1 1 0,5 2 0 0,1 0,2 0,7 2 0,9 0</ECS_EG></T5_SELRAREL_ERS_Source_Amont>");
+
+            double[,] ecs_eg = (double[,])ers.GetType().GetProperty("ECS_EG").GetValue(ers);
+
+            Assert.Equal(new double[,] { { 2, 110.4, 1, 3, 1, 0.2, 0.3, 0.5, 1, 1, 1, 0.5, 2, 0, 0.1, 0.2, 0.7, 2, 0.9, 0 } }, ecs_eg);
+        }
+
+        [Fact]
         public void Tank_temperature_sets_the_heat_pump_inlet_through_the_exchanger()
         {
             // A 1000 l recovery tank, default losses, fed by no group (no grey water this hour).
