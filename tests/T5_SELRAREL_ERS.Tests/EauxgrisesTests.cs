@@ -50,6 +50,29 @@ namespace T5_SELRAREL_ERS.Tests
         }
 
         [Fact]
+        public void A_house_draws_the_weekly_volume_derived_from_its_living_area()
+        {
+            // One house (usage 1) of 120 m² living area, one dwelling: 120 m² per dwelling gives
+            // 0.025 × 120 = 3, so 1.75 + 0.3 × 1.25 = 2.125 units, and min(500, 40 × 120 / 2.125) = 500.
+            Eauxgrises ecs = (Eauxgrises)Cree(typeof(Eauxgrises));
+            groupe groupe = (groupe)Cree(typeof(groupe));
+            Ecrit(groupe, "Usage", Eauxgrises.E_Usage_zone.Maison_individuelle);
+            Ecrit(groupe, "SHAB", 120.0);
+            emetteur_ECS emetteur = new emetteur_ECS { Rat_em_e = 1, nb_lgt_gr_em_e = 1 };
+            ((System.Collections.IList)groupe.GetType().GetProperty("Emetteur_ECS_Collection", Interne).GetValue(groupe, null)).Add(emetteur);
+            ecs.Groupe_Collection.Add(groupe);
+
+            // Wednesday (3), 7 h, first week of January.
+            double volume = (double)typeof(Eauxgrises).GetMethod("calcul_ECS", Interne).Invoke(ecs, new object[] { 7, 3, 1, 1 });
+
+            double[,,] ah = (double[,,])Champ(ecs, "ah");
+            double[,,] f_cor_sem = (double[,,])Champ(ecs, "f_cor_sem");
+            double attendu = 500 * 2.125 * ah[1, 3, 8] * f_cor_sem[1, 1, 1];
+            Assert.True(attendu > 0);
+            Assert.Equal(attendu, volume, 9);
+        }
+
+        [Fact]
         public void RunRT2012_reversible_heat_pump_of_the_example_draws_on_the_ERS_grey_water_tank()
         {
             XDocument sortie = PluginHost.Calcule("Titre_V/T5_SELRAREL_ERS.xml");
