@@ -74,9 +74,9 @@ namespace T5_Minerel_Gestion_PAC_Jour
         public int Calcul_de_f_p()
         {
             int f_p;
-            // Both bounds are inclusive, so hours 10 through 19 return 1, which is ten hours;
-            // hour 19 counts even though the summary places it in off-peak hours.
-            if(Heure_Legal.Valeur >= 10 && Heure_Legal.Valeur <= 19 )
+            // Hours 10 through 18 return 1, which is nine hours; hour 19 starts the off-peak
+            // hours of the summary.
+            if(Heure_Legal.Valeur >= 10 && Heure_Legal.Valeur < 19 )
             {
                 f_p = 1;
             }
