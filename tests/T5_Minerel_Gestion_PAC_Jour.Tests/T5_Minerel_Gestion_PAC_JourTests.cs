@@ -52,7 +52,7 @@ namespace T5_Minerel_Gestion_PAC_Jour.Tests
                 if (moteur.Calcul_de_f_p() == 1) autorisees.Add(h);
             }
 
-            Assert.Equal(Enumerable.Range(10, 10), autorisees);
+            Assert.Equal(Enumerable.Range(10, 9), autorisees);
         }
 
         [Fact]
@@ -72,18 +72,18 @@ namespace T5_Minerel_Gestion_PAC_Jour.Tests
         }
 
         [Fact]
-        public void Run_of_the_example_lets_the_tanks_base_heat_ten_hours_a_day_at_most()
+        public void Run_of_the_example_lets_the_tanks_base_heat_nine_hours_a_day_at_most()
         {
             // The example's 200 l tank has the digital boiler as its base, managed by this
             // thermostat (10 h to 19 h), and a permanent electric back-up: the base gives heat in
-            // at most 10 × 365 hours of the year (without the thermostat: about 8340), the
+            // at most 9 × 365 hours of the year (without the thermostat: about 8340), the
             // back-up covers the rest.
             XElement sortie = PluginHost.Calcule("Titre_V/T5_Minerel_Gestion_PAC_Jour.xml").Root;
             XElement chaudiere = sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Chaudière numérique");
             double heures = chaudiere.Elements().Where(e => e.Name.LocalName.StartsWith("Nbhcharge_") && e.Name.LocalName.EndsWith("_ECS")
                 && e.Name.LocalName != "Nbhcharge_0_ECS" && e.Name.LocalName != "Nbhcharge_HF_ECS").Sum(e => (double)e);
 
-            Assert.InRange(heures, 1.0, 3650.0);
+            Assert.InRange(heures, 1.0, 3285.0);
             Assert.True((double)sortie.Descendants("Sortie_Generateur").Single(g => (string)g.Element("Name") == "Résistance d'appoint").Element("Q_fou_3_postes") > 0.0);
         }
     }
