@@ -29,9 +29,13 @@ namespace DalsaTia.ViewModels
             this.Etude = etude;
             this._luaService = luaService;
 
-            // The collection is a copy, so rows added or removed here leave etude.Logements
-            // unchanged until validation.
-            this.Logements = new ObservableCollection<Logement>(etude.Logements.ToList());
+            // The collection and its dwellings are copies, so rows added, removed or edited here
+            // leave etude.Logements unchanged until validation.
+            this.Logements = new ObservableCollection<Logement>(etude.Logements.Select(x => new Logement
+            {
+                TypeLogement = x.TypeLogement, NbSalleDeBainWc = x.NbSalleDeBainWc, NbSalleDeBain = x.NbSalleDeBain, NbWc = x.NbWc,
+                NbSalleEau = x.NbSalleEau, TypeAquacosy = x.TypeAquacosy, TypeAquacosys = x.TypeAquacosys, Quantite = x.Quantite
+            }));
 
             if (etude.Aquacosy)
             {
