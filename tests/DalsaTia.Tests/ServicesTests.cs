@@ -1,9 +1,13 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using DalsaTia.Models;
+using DalsaTia.Models.Data;
 using DalsaTia.Services;
+using DalsaTia.ViewModels;
 using LandaNia;
+using SoltaRix;
 using Xunit;
 
 namespace DalsaTia.Tests
@@ -48,6 +52,19 @@ namespace DalsaTia.Tests
             File.WriteAllText(fichier, "HYGROB;3;11;5;2;120;0;0;0;0\nT2;0;1;1;0;4\nT3;0;un;1;0;6\n");
             Assert.Null(new InputOutputService().LireDonneesEntrees(fichier));
             File.Delete(fichier);
+        }
+
+        [Fact]
+        public void DwellingEditedInTheWindow_ThenClosedWithoutValidating_LeavesTheStudyUnchanged()
+        {
+            var etude = new Etude { Logements = new List<Logement> { new Logement { TypeLogement = TypeLogement.T2, NbSalleDeBain = 1, NbWc = 1, Quantite = 1 } } };
+            var vm = new LogementWindowViewModel(lua, etude);
+            vm.Logements[0].TypeLogement = TypeLogement.T4;
+            vm.Logements[0].NbWc = 2;
+            vm.OnExit();
+
+            Assert.Equal(TypeLogement.T2, etude.Logements[0].TypeLogement);
+            Assert.Equal(1, etude.Logements[0].NbWc);
         }
     }
 }
