@@ -230,9 +230,7 @@ namespace RE2020.Core
 		/// </summary>
 		public COMETH_Data_Centrale_Double_Flux_DAV()
 		{
-			// The name string is the same one the DAC class uses. Code must tell the two units
-			// apart by type, not by name.
-			m_Name = "centrale_double_flux_dac";
+			m_Name = "centrale_double_flux_dav";
 		}
 
 	}

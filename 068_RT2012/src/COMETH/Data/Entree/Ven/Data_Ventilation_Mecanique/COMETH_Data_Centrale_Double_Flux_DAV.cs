@@ -114,12 +114,9 @@ namespace COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique
 
         #region Hacks
 
-        /// <summary>
-        /// The name set here is the same as the DAC unit's name.
-        /// </summary>
         public COMETH_Data_Centrale_Double_Flux_DAV()
         {
-            m_Name = "centrale_double_flux_dac";
+            m_Name = "centrale_double_flux_dav";
         }
 
         #endregion
