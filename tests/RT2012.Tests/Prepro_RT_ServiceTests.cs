@@ -1,5 +1,6 @@
 using System;
 using System.Reflection;
+using COMETH.Data.Entree.Ven.Data_Ventilation_Mecanique;
 using RT2012.Entree.Bat;
 using RT2012.Entree.Ven;
 using RT2012.Extensions;
@@ -50,6 +51,12 @@ namespace RT2012.Tests
             object lRes = lConvert.Invoke(lService, new object[] { lSysteme2, lZone, lMaison, 2.5 });
 
             Assert.Equal(E_Type_Ventilation_NatHyb.Ventilation_Naturelle, lRes.GetType().GetProperty("id_type_vent").GetValue(lRes));
+        }
+
+        [Fact]
+        public void A_variable_volume_air_handler_is_not_named_as_a_constant_volume_one()
+        {
+            Assert.NotEqual(new COMETH_Data_Centrale_Double_Flux_DAC().Name, new COMETH_Data_Centrale_Double_Flux_DAV().Name);
         }
     }
 }
