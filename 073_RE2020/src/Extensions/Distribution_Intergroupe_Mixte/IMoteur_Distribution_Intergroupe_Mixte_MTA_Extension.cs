@@ -3,7 +3,7 @@ namespace RE2020.Extensions.Distribution_Intergroupe_Mixte
     /// <summary>
     /// Extension du répartiteur mixte MTA
     /// </summary>
-    public interface IMoteur_Distribution_Intergroupe_Mixte_MTA_Extension : IMoteur_Distribution_Intergroupe_Mixte, IMoteur_Extension
+    public interface IMoteur_Distribution_Intergroupe_Mixte_MTA_Extension : IMoteur_Distribution_Intergroupe_Mixte_MTA, IMoteur_Extension
     {
         /// <summary>
         /// COMETH_Data
