@@ -230,7 +230,7 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         }
                 
         /// <summary>
-        /// Rows come in blocks of four per manual type: summer, mid-season, then winter split on
+        /// Rows come in blocks of four per manual type: winter, mid-season, then summer split on
         /// whether yesterday's maximum stayed below the limit temperature. Returns -1 for an
         /// unmatched season or type.
         /// </summary>
@@ -239,11 +239,11 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
             switch (m_Type_GPM_Manu)
             {
                 case E_Type_GPM_Manu_SE_V.Auto_Avec_Derogaion_et_Detecteur_Presence:
-                    if (m_Saison == E_Saison.Refroidissement)
+                    if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
                         return 12;
-                    else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
+                    else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison)
                         return 13;
-                    else if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
+                    else if (m_Saison == E_Saison.Refroidissement)
                     {
                         if (m_Topj_1_max < m_Temp_Op_Lim_Manu)
                             return 14;
@@ -253,11 +253,11 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                     break;
 
                 case E_Type_GPM_Manu_SE_V.Auto_Avec_Derogation_Sans_Detecteur_Presence:
-                    if (m_Saison == E_Saison.Refroidissement)
+                    if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
                         return 8;
-                    else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
+                    else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison)
                         return 9;
-                    else if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
+                    else if (m_Saison == E_Saison.Refroidissement)
                     {
                         if (m_Topj_1_max < m_Temp_Op_Lim_Manu)
                             return 10;
@@ -267,11 +267,11 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                     break;
 
                 case E_Type_GPM_Manu_SE_V.Manuelle_non_Motorise:
-                    if (m_Saison == E_Saison.Refroidissement)
+                    if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
                         return 0;
-                    else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
+                    else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison)
                         return 1;
-                    else if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
+                    else if (m_Saison == E_Saison.Refroidissement)
                     {
                         if (m_Topj_1_max < m_Temp_Op_Lim_Manu)
                             return 2;
@@ -281,11 +281,11 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
                     break;
 
                 case E_Type_GPM_Manu_SE_V.Manuelle_Motorisee:
-                    if (m_Saison == E_Saison.Refroidissement)
+                    if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
                         return 4;
-                    else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
+                    else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison)
                         return 5;
-                    else if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
+                    else if (m_Saison == E_Saison.Refroidissement)
                     {
                         if (m_Topj_1_max < m_Temp_Op_Lim_Manu)
                             return 6;
@@ -331,19 +331,19 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
             if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Manuel_Non_Motorisee)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 0; }
-                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 1; }
+                if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 1; }
                 if (m_Saison == E_Saison.Refroidissement) { return 2; }
             }
             if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Manuel_Motorisee)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 3; }
-                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 4; }
+                if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 4; }
                 if (m_Saison == E_Saison.Refroidissement) { return 5; }
             }
             if (m_Type_GPM_SE_V == E_Type_GPM_SE_V.Automatique)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 6; }
-                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 7; }
+                if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 7; }
                 if (m_Saison == E_Saison.Refroidissement) { return 8; }
             }
             throw new COMETH.SimulationException("Gestion Protection mobile PM2 :Cas non prévu");
