@@ -1,0 +1,40 @@
+using System.Threading;
+using COMETH;
+using COMETH.Moteur.Bat.Baie.Gestion;
+using COMETH.Moteur.Eex.Meteo.Climat;
+using RT2012.Extensions;
+using RT2012.Extensions.Enums;
+using Xunit;
+
+namespace RT2012.Tests
+{
+    public class COMETH_CTRL_Gestion_Manu_PM_VTests
+    {
+        // A manual shutter at an occupied night hour, after a mild day, reads the row of its
+        // season: heating 0, heating with cooling 1, cooling below the limit 2.
+        [Theory]
+        [InlineData(E_Saison.Chauffage_Sans_Refroidissement, 0)]
+        [InlineData(E_Saison.Chauffage_Avec_Refroidissement, 1)]
+        [InlineData(E_Saison.Refroidissement, 2)]
+        public void Manual_shutter_reads_the_row_of_its_season(E_Saison saison, int row)
+        {
+            int thread = Thread.CurrentThread.ManagedThreadId;
+            var cadenceur = new COMETH_CadenceurDuProjetCourant(E_Mode_de_calcul.CalculB) { Index = thread };
+            COMETH_PoolDeCadenceur.AddCadenceur(cadenceur);
+            var climat = new COMETH_ClimatDuProjetCourant(cadenceur.Duree_Simul.Valeur, false) { Index = thread };
+            COMETH_PoolDeClimat.AddClimat(climat);
+            cadenceur.Init();
+
+            var volet = new COMETH_Data_Protection_Mobile_Autre { Type_GPM_SE_V = E_Type_GPM_SE_V.Manuel_Non_Motorisee, Temp_Op_Lim_Manu = 26.5 };
+            for (int i = 0; i < 16; i++)
+                volet.M_Rprot1_Man_Occ[i, 3] = i / 10.0;
+            var occupation = new double[cadenceur.Duree_Simul.Valeur];
+            occupation[cadenceur.T_Simul.Valeur] = 1;
+            var gestion = new COMETH_CTRL_Gestion_Manu_PM_V(volet, true, occupation, 1, 1, false, new double[9], 0);
+
+            gestion.Calcul_Position_Protection_Mobile(0, saison, 20);
+
+            Assert.Equal(row / 10.0, gestion.Rprot1_manu_b, 9);
+        }
+    }
+}
