@@ -427,7 +427,7 @@ namespace COMETH.Moteur.Gen.Generateur
 				}
 				else if (this is IMoteur_Generateur_Thermodynamique_Reversible)
 				{
-					m_Data_Sortie_Generateur.O_Waux_Am[valeur] = (this as RT2012.Extensions.IMoteur_Generateur_Thermodynamique_Double_service).Generateur_Thermo_ECS.Waux_Am + (this as RT2012.Extensions.IMoteur_Generateur_Thermodynamique_Double_service).Generateur_Thermo_Chauffage.Waux_Am;
+					m_Data_Sortie_Generateur.O_Waux_Am[valeur] = (this as IMoteur_Generateur_Thermodynamique_Reversible).Generateur_Thermo_Refroidissement.Waux_Am + (this as IMoteur_Generateur_Thermodynamique_Reversible).Generateur_Thermo_Chauffage.Waux_Am;
 				}
 				else if (this is RT2012.Extensions.IMoteur_Generateur_Thermodynamique_Triple_service)
 				{
