@@ -315,12 +315,13 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
             return -1;
         }
         /// <summary>
-        /// ThE only recomputes the share each hour; rates stay as fixed by the constructor.
+        /// ThE recomputes the occupied share each hour and blends the rates fixed by the constructor.
         /// </summary>
         protected void Calcul_Position_Protection_Mobile_ThE(double aEtp, RT2012.Extensions.E_Saison aSaisonGroupe, double aTemp_op_h_1)
         {
             //Cas ThE
             Calcul_Part_GPM_Manu_ThE();
+            Calcul_Rprot1_Manu_b();
         }
         /// <summary>
         /// Row of the PM2 daylight threshold array, three per type ordered winter, mid-season,
