@@ -36,5 +36,28 @@ namespace RT2012.Tests
 
             Assert.Equal(row / 10.0, gestion.Rprot1_manu_b, 9);
         }
+
+        // In summer comfort, an opaque manual shutter half occupied blends its occupied rate
+        // 0.9 with the unoccupied 1: 0.95.
+        [Fact]
+        public void Opaque_shutter_in_summer_comfort_blends_its_occupied_rate()
+        {
+            int thread = Thread.CurrentThread.ManagedThreadId;
+            var cadenceur = new COMETH_CadenceurDuProjetCourant(E_Mode_de_calcul.CalculE_Hiver) { Index = thread };
+            COMETH_PoolDeCadenceur.AddCadenceur(cadenceur);
+            var climat = new COMETH_ClimatDuProjetCourant(cadenceur.Duree_Simul.Valeur, false) { Index = thread };
+            COMETH_PoolDeClimat.AddClimat(climat);
+            cadenceur.Init();
+            typeof(SortieMoteur<E_Mode_de_calcul>).GetProperty("Valeur").SetValue(climat.Mode, E_Mode_de_calcul.CalculE_Hiver);
+
+            var volet = new COMETH_Data_Protection_Mobile_Autre { Type_GPM_SE_V = E_Type_GPM_SE_V.Manuel_Non_Motorisee, Tli = 0.05 };
+            var occupation = new double[cadenceur.Duree_Simul.Valeur];
+            occupation[cadenceur.T_Simul.Valeur] = 1;
+            var gestion = new COMETH_CTRL_Gestion_Manu_PM_V(volet, true, occupation, 0.5, 1, false, new double[9], 0);
+
+            gestion.Calcul_Position_Protection_Mobile(0, E_Saison.Refroidissement, 20);
+
+            Assert.Equal(0.95, gestion.Rprot1_manu_b, 9);
+        }
     }
 }
