@@ -150,10 +150,7 @@ namespace RT2012.Entree.Gen
                 else if (m_Sys_Thermo == E_Systeme_Thermodynamique_Electrique_Reversible.Machine_eau_de_nappe_eau)
                 {
                     m_Generateur_Thermo_Chauffage.Sys_Thermo_Ch = E_Systeme_Thermodynamique_Chauffage.Pac_eau_de_nappe_eau;
-                    // In this branch the heating unit takes Eau_De_Nappe_Eau while the cooling
-                    // unit takes PAC_Air_Eau_Collectif, so the two sub-types differ here, unlike
-                    // every other branch.
-                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Refroidisseurs_air_eau;
+                    m_Generateur_Thermo_Refroidissement.Sys_Thermo_Fr = E_Systeme_Thermodynamique_Refroidissement.Refroidisseur_eau_de_nappe_eau;
                 }
                 else
                     throw new InputDataException("Le type de machine thermodynamique reversible" + m_Sys_Thermo.ToString() + "n'est pas reconnu", this, "Sys_Thermo");
