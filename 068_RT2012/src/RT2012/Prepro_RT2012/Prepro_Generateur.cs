@@ -154,7 +154,7 @@ namespace RT2012.Prepro_RT2012
             {
             	Index = aRT_Data_Generateur_Poele_Insert.Index,
             	Rdim = aRT_Data_Generateur_Poele_Insert.Rdim,
-            	Id_En_Gen = RT_Types_Energies.Electricite,
+            	Id_En_Gen = RT_Types_Energies.Bois,
             	Pn_Gen = aRT_Data_Generateur_Poele_Insert.Pngen * 1000.0,
             	Id_Fou_Gen = RT_Types_Fonctionnements_Generateur.Feu_Continu,
             	Id_type = E_Generateur.Poele_a_bois,
