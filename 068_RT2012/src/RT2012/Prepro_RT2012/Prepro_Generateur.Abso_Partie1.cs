@@ -25,7 +25,7 @@ namespace RT2012.Prepro_RT2012
             aData_Generateur_Thermodynamique.Index = aRT_Generateur_Thermodynamique.Index;
             // The engine type is fixed to the absorption heat pump, whatever was declared.
             aData_Generateur_Thermodynamique.Id_type = COMETH.Moteur.Gen.Generateur.E_Generateur.PAC_A_Absorption;
-            aData_Generateur_Thermodynamique.Id_En_Gen = RT_Types_Energies.RIEN;
+            aData_Generateur_Thermodynamique.Id_En_Gen = RT_Types_Energies.Gaz;
             aData_Generateur_Thermodynamique.Id_Fl_Amont = aRT_Generateur_Thermodynamique.Id_Fl_Amont;
             aData_Generateur_Thermodynamique.Id_Source_Amont = aRT_Generateur_Thermodynamique.Id_Source_Amont;
 
