@@ -104,6 +104,7 @@ namespace RT2012.Prepro_RT2012
             int[] lId_Mas = null;
 
             // Masques - Traitement de l'Id_Mas grâce à l'ancienne méthode passée par les Orientations
+            if (aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection != null)
             foreach (RT_Data_Masque lMask_RT in aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection)
             {
                 // Near masks (vertical right, vertical left, horizontal) are rejected for solar
@@ -118,9 +119,7 @@ namespace RT2012.Prepro_RT2012
 
             if (aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection != null)
             {
-                // The collection was already iterated above, so a null Masque_Collection throws
-                // there before this check is reached. When the guard is false, Id_Mas stays null
-                // rather than an empty array.
+                // When the guard is false, Id_Mas stays null rather than an empty array.
                 lId_Mas = Prepro_RT.Convert_Data(lData_Boucle_Solaire.COMETH_Masque_Collection, aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection,
                     aCollect_Ori_Alpha, aCollect_Ori_Beta,
                     aRT_Data_Base_Generateur_Boucle_Solaire.Alpha, aRT_Data_Base_Generateur_Boucle_Solaire.Beta,
@@ -236,6 +235,7 @@ namespace RT2012.Prepro_RT2012
             int[] lId_Mas = null;
 
             // Masques - Traitement de l'Id_Mas grâce à l'ancienne méthode passée par les Orientations
+            if (aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection != null)
             foreach (RT_Data_Masque lMask_RT in aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection)
             {
                 // Near masks (vertical right, vertical left, horizontal) are rejected for solar
@@ -250,9 +250,7 @@ namespace RT2012.Prepro_RT2012
 
             if (aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection != null)
             {
-                // The collection was already iterated above, so a null Masque_Collection throws
-                // there before this check is reached. When the guard is false, Id_Mas stays null
-                // rather than an empty array.
+                // When the guard is false, Id_Mas stays null rather than an empty array.
                 lId_Mas = Prepro_RT.Convert_Data(lData_Boucle_Solaire.COMETH_Masque_Collection, aRT_Data_Base_Generateur_Boucle_Solaire.Masque_Collection,
                     aCollect_Ori_Alpha, aCollect_Ori_Beta,
                     aRT_Data_Base_Generateur_Boucle_Solaire.Alpha, aRT_Data_Base_Generateur_Boucle_Solaire.Beta,
