@@ -295,10 +295,9 @@ namespace RT2012.PostPro_RT
 
                 double lCalcul_Q4Pa_par_surf;
 
-                // Residential usages and groups whose permeability is entered as default take the
-                // group's own Q4PaSurf. Only other usages with an entered value take the typology
-                // default.
-                if (lRT_Data_Groupe.Permeabilite.Valeur_Saisie_Defaut_Q4PaSurf == RT_Valeur_Saisie_Defaut.Valeur_Par_Defaut ||
+                // Residential usages and groups whose permeability is entered take the group's own
+                // Q4PaSurf. Only other usages left at the default take the typology default.
+                if (lRT_Data_Groupe.Permeabilite.Valeur_Saisie_Defaut_Q4PaSurf == RT_Valeur_Saisie_Defaut.Valeur_Saisie ||
                      lTypologie_Base.Usage == RT_Usage.Maison_individuelle || lTypologie_Base.Usage == RT_Usage.Residentiel_collectif)
                 {
                     lCalcul_Q4Pa_par_surf = lRT_Data_Groupe.Permeabilite.Q4PaSurf;
