@@ -27,10 +27,10 @@ namespace RT2012.Prepro_RT
             Math_GARTARA.COMETH_Math_GARTARA aMath = new Math_GARTARA.COMETH_Math_GARTARA();
             //calcul de la puissance de l'onduleur
             double aPnom_Capteur_Sum = 0;
-            // When Pac is the default value, the declared Pac is used. Otherwise the power is 80 %
+            // When Pac is a declared value, the declared Pac is used. Otherwise the power is 80 %
             // of the summed rated power of all panels. Example: 10 panels of 300 W give 0.8 * 10 *
             // 300 = 2400 W. An empty panel list gives 0.
-            if (aRT_Data_Onduleur.Valeur_Declaree_Defaut_Pac_Onduleur == RT_Valeur_Declaree_Defaut.Valeur_Par_Defaut)
+            if (aRT_Data_Onduleur.Valeur_Declaree_Defaut_Pac_Onduleur == RT_Valeur_Declaree_Defaut.Valeur_Declaree)
             {
                 aOnduleur.Pac_Onduleur = aRT_Data_Onduleur.Pac_Onduleur;
             }
