@@ -58,5 +58,24 @@ namespace RT2012.Tests
         {
             Assert.NotEqual(new COMETH_Data_Centrale_Double_Flux_DAC().Name, new COMETH_Data_Centrale_Double_Flux_DAV().Name);
         }
+
+        [Fact]
+        public void An_inverter_with_a_declared_power_keeps_that_power_instead_of_the_panel_default()
+        {
+            // 10 panels of 300 W would give the default 0.8 * 3000 = 2400 W.
+            var lOnduleur = new RT2012.Entree.Pv.RT_Data_Onduleur_PV
+            {
+                Valeur_Declaree_Defaut_Pac_Onduleur = RT2012.Extensions.Enums.RT_Valeur_Declaree_Defaut.Valeur_Declaree,
+                Pac_Onduleur = 5000,
+            };
+            lOnduleur.Capteur_PV_Collection.Add(new RT2012.Entree.Pv.RT_Data_Capteur_PV { Nb_capteurs_PV = 10, Pc = 300 });
+
+            Type lType = typeof(RT_Data_Projet).Assembly.GetType("RT2012.Prepro_RT.Prepro_RT_Service", true);
+            object lService = Activator.CreateInstance(lType, true);
+            MethodInfo lConvert = lType.GetMethod("Convert_Data_Onduleur_PV", BindingFlags.Instance | BindingFlags.NonPublic);
+            object lRes = lConvert.Invoke(lService, new object[] { lOnduleur });
+
+            Assert.Equal(5000.0, (double)lRes.GetType().GetProperty("Pac_Onduleur").GetValue(lRes));
+        }
     }
 }
