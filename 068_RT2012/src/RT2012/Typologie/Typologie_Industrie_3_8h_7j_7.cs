@@ -43,13 +43,13 @@ namespace RT2012.Typologie
 			m_EIref[E.ToString()] = 200.0;
 
 			E = E_Locaux_Industrie_3_8.Service;
-			m_C1[E.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.60, 0.50 };
+			// The service-room factors drop far lower than the other room types, down to 0.02 at
+			// the last mode.
+			m_C1[E.ToString()] = new double[] { 1.0, 0.06, 0.05, 0.04, 0.02 };
 			m_EIref[E.ToString()] = 200.0;
 
 			E = E_Locaux_Industrie_3_8.Sanitaires_Vestaires;
-			// The sanitary factors drop far lower than the other room types, down to 0.02 at the
-			// last mode.
-			m_C1[E.ToString()] = new double[] { 1.0, 0.06, 0.05, 0.04, 0.02 };
+			m_C1[E.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.60, 0.50 };
 			m_EIref[E.ToString()] = 200.0;
 
 			#endregion

@@ -38,11 +38,11 @@ namespace RT2012.Typologie
 			m_EIref[E.ToString()] = 200.0;
 
 			E = E_Locaux_Industrie_8h_18.Service;
-			m_C1[E.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.60,0.50 };
+			m_C1[E.ToString()] = new double[] { 1.0, 0.06, 0.05, 0.04, 0.02 };
 			m_EIref[E.ToString()] = 200.0;
 
 			E = E_Locaux_Industrie_8h_18.Sanitaires_Vestaires;
-			m_C1[E.ToString()] = new double[] { 1.0, 0.06, 0.05, 0.04, 0.02 };
+			m_C1[E.ToString()] = new double[] { 1.0, 0.7, 0.65, 0.60, 0.50 };
 			m_EIref[E.ToString()] = 200.0;
 
 			#endregion
