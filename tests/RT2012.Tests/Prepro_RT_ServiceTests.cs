@@ -77,5 +77,20 @@ namespace RT2012.Tests
 
             Assert.Equal(5000.0, (double)lRes.GetType().GetProperty("Pac_Onduleur").GetValue(lRes));
         }
+
+        [Fact]
+        public void A_sanitary_room_of_a_three_shift_plant_takes_the_sanitary_lighting_factor_not_the_service_room_one()
+        {
+            var lLocal = new RT2012.Entree.Ecl.RT_Data_Eclairage
+            {
+                Locaux_Industrie_3_8 = RT2012.Entree.Ecl.E_Locaux_Industrie_3_8.Sanitaires_Vestaires,
+                Gest_Ecl = E_Gest_Ecl.Interrupteur_manuel_marche_arret,
+            };
+
+            object lTypologie = Activator.CreateInstance(typeof(RT_Data_Projet).Assembly.GetType("RT2012.Typologie.Typologie_Industrie_3_8h_7j_7", true), true);
+            object lC1 = lTypologie.GetType().GetMethod("getC1").Invoke(lTypologie, new object[] { lLocal });
+
+            Assert.Equal(0.7, (double)lC1);
+        }
     }
 }
