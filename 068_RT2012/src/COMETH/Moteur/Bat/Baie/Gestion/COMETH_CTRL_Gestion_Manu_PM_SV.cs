@@ -241,11 +241,11 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
         }
         private int getLineInocc()
         {
-            if (m_Saison == E_Saison.Refroidissement)
+            if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
             {
                 return 3;
             }
-            else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
+            else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison)
             {
                 return 4;
             }
@@ -262,16 +262,16 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
             Calcul_Rprot1_Manu_b();
         }
         /// <summary>
-        /// Winter row is 5 in the simplified shutter modes and 2 otherwise; any season that is not
-        /// summer or mid-season counts as winter.
+        /// Summer row is 5 in the simplified shutter modes and 2 otherwise; any season that is not
+        /// winter or mid-season counts as summer.
         /// </summary>
         private int getLineOcc()
         {
-            if (m_Saison == E_Saison.Refroidissement)
+            if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement)
             {
                 return 0;
             }
-            else if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison)
+            else if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison)
             {
                 return 1;
             }
@@ -295,19 +295,19 @@ namespace COMETH.Moteur.Bat.Baie.Gestion
             if (m_Type_GPM_SV == E_Type_GPM_SV.Automatique_45)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 6; }
-                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 7; }
+                if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 7; }
                 if (m_Saison == E_Saison.Refroidissement) { return 8; }
             }
             if (m_Type_GPM_SV == E_Type_GPM_SV.Manuel_Lame_Fixe)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 3; }
-                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 4; }
+                if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 4; }
                 if (m_Saison == E_Saison.Refroidissement) { return 5; }
             }
             if (m_Type_GPM_SV == E_Type_GPM_SV.Sun_Tracking)
             {
                 if (m_Saison == E_Saison.Chauffage_Sans_Refroidissement) { return 0; }
-                if (m_Saison == E_Saison.MiSaison || m_Saison == E_Saison.MiSaison) { return 1; }
+                if (m_Saison == E_Saison.Chauffage_Avec_Refroidissement || m_Saison == E_Saison.MiSaison) { return 1; }
                 if (m_Saison == E_Saison.Refroidissement) { return 2; }
             }
             throw new COMETH.SimulationException("Gestion Protection mobile PM2 :Cas non prévu");
