@@ -37,6 +37,33 @@ namespace RT2012.Tests
             Assert.Equal(row / 10.0, gestion.Rprot1_manu_b, 9);
         }
 
+        // A fixed-slat venetian blind at an occupied night hour reads the row of its season too.
+        [Theory]
+        [InlineData(E_Saison.Chauffage_Sans_Refroidissement, 0)]
+        [InlineData(E_Saison.Chauffage_Avec_Refroidissement, 1)]
+        [InlineData(E_Saison.Refroidissement, 2)]
+        public void Manual_venetian_blind_reads_the_row_of_its_season(E_Saison saison, int row)
+        {
+            int thread = Thread.CurrentThread.ManagedThreadId;
+            var cadenceur = new COMETH_CadenceurDuProjetCourant(E_Mode_de_calcul.CalculB) { Index = thread };
+            COMETH_PoolDeCadenceur.AddCadenceur(cadenceur);
+            var climat = new COMETH_ClimatDuProjetCourant(cadenceur.Duree_Simul.Valeur, false) { Index = thread };
+            COMETH_PoolDeClimat.AddClimat(climat);
+            cadenceur.Init();
+
+            var store = new COMETH_Data_Protection_Mobile_Venitien { Type_GPM_SV = E_Type_GPM_SV.Manuel_Lame_Fixe };
+            for (int i = 0; i < 6; i++)
+                store.M_Rprot1_Manu[i, 2] = i / 10.0;
+            var occupation = new double[cadenceur.Duree_Simul.Valeur];
+            occupation[cadenceur.T_Simul.Valeur] = 1;
+            var gestion = (COMETH_CTRL_Gestion_Manu_PM)System.Activator.CreateInstance(typeof(COMETH_CTRL_Gestion_Manu_PM).Assembly.GetType("COMETH.Moteur.Bat.Baie.Gestion.COMETH_CTRL_Gestion_Manu_PM_SV"),
+                store, false, null, null, null, occupation, 1.0, 1.0, 0, false, new double[9], 0.0);
+
+            gestion.Calcul_Position_Protection_Mobile(0, saison, 20);
+
+            Assert.Equal(row / 10.0, gestion.Rprot1_manu_b, 9);
+        }
+
         // In summer comfort, an opaque manual shutter half occupied blends its occupied rate
         // 0.9 with the unoccupied 1: 0.95.
         [Fact]
