@@ -10,6 +10,18 @@ namespace RT2012.Tests
 {
     public class COMETH_CTRL_Gestion_Manu_PM_VTests
     {
+        // This thread's clock and climate, at the first hour of a run in the given mode.
+        private static COMETH_CadenceurDuProjetCourant Cadenceur(E_Mode_de_calcul mode, out COMETH_ClimatDuProjetCourant climat)
+        {
+            int thread = Thread.CurrentThread.ManagedThreadId;
+            var cadenceur = new COMETH_CadenceurDuProjetCourant(mode) { Index = thread };
+            COMETH_PoolDeCadenceur.AddCadenceur(cadenceur);
+            climat = new COMETH_ClimatDuProjetCourant(cadenceur.Duree_Simul.Valeur, false) { Index = thread };
+            COMETH_PoolDeClimat.AddClimat(climat);
+            cadenceur.Init();
+            return cadenceur;
+        }
+
         // A manual shutter at an occupied night hour, after a mild day, reads the row of its
         // season: heating 0, heating with cooling 1, cooling below the limit 2.
         [Theory]
@@ -18,12 +30,7 @@ namespace RT2012.Tests
         [InlineData(E_Saison.Refroidissement, 2)]
         public void Manual_shutter_reads_the_row_of_its_season(E_Saison saison, int row)
         {
-            int thread = Thread.CurrentThread.ManagedThreadId;
-            var cadenceur = new COMETH_CadenceurDuProjetCourant(E_Mode_de_calcul.CalculB) { Index = thread };
-            COMETH_PoolDeCadenceur.AddCadenceur(cadenceur);
-            var climat = new COMETH_ClimatDuProjetCourant(cadenceur.Duree_Simul.Valeur, false) { Index = thread };
-            COMETH_PoolDeClimat.AddClimat(climat);
-            cadenceur.Init();
+            var cadenceur = Cadenceur(E_Mode_de_calcul.CalculB, out _);
 
             var volet = new COMETH_Data_Protection_Mobile_Autre { Type_GPM_SE_V = E_Type_GPM_SE_V.Manuel_Non_Motorisee, Temp_Op_Lim_Manu = 26.5 };
             for (int i = 0; i < 16; i++)
@@ -44,12 +51,7 @@ namespace RT2012.Tests
         [InlineData(E_Saison.Refroidissement, 2)]
         public void Manual_venetian_blind_reads_the_row_of_its_season(E_Saison saison, int row)
         {
-            int thread = Thread.CurrentThread.ManagedThreadId;
-            var cadenceur = new COMETH_CadenceurDuProjetCourant(E_Mode_de_calcul.CalculB) { Index = thread };
-            COMETH_PoolDeCadenceur.AddCadenceur(cadenceur);
-            var climat = new COMETH_ClimatDuProjetCourant(cadenceur.Duree_Simul.Valeur, false) { Index = thread };
-            COMETH_PoolDeClimat.AddClimat(climat);
-            cadenceur.Init();
+            var cadenceur = Cadenceur(E_Mode_de_calcul.CalculB, out _);
 
             var store = new COMETH_Data_Protection_Mobile_Venitien { Type_GPM_SV = E_Type_GPM_SV.Manuel_Lame_Fixe };
             for (int i = 0; i < 6; i++)
@@ -69,12 +71,7 @@ namespace RT2012.Tests
         [Fact]
         public void Opaque_shutter_in_summer_comfort_blends_its_occupied_rate()
         {
-            int thread = Thread.CurrentThread.ManagedThreadId;
-            var cadenceur = new COMETH_CadenceurDuProjetCourant(E_Mode_de_calcul.CalculE_Hiver) { Index = thread };
-            COMETH_PoolDeCadenceur.AddCadenceur(cadenceur);
-            var climat = new COMETH_ClimatDuProjetCourant(cadenceur.Duree_Simul.Valeur, false) { Index = thread };
-            COMETH_PoolDeClimat.AddClimat(climat);
-            cadenceur.Init();
+            var cadenceur = Cadenceur(E_Mode_de_calcul.CalculE_Hiver, out var climat);
             typeof(SortieMoteur<E_Mode_de_calcul>).GetProperty("Valeur").SetValue(climat.Mode, E_Mode_de_calcul.CalculE_Hiver);
 
             var volet = new COMETH_Data_Protection_Mobile_Autre { Type_GPM_SE_V = E_Type_GPM_SE_V.Manuel_Non_Motorisee, Tli = 0.05 };
