@@ -324,13 +324,16 @@ namespace SolnoRo {
 
         /// <summary>
         /// The wait cursor marks the form busy while RunResultsViewer blocks, and EnableDisable
-        /// afterwards restores the buttons.
+        /// afterwards restores the buttons, also when RunResultsViewer throws.
         /// </summary>
         private void toolStripButtonStartRV_Click(object sender, EventArgs e) {
             UseWaitCursor = true;
-            RunResultsViewer();
-            UseWaitCursor = false;
-            EnableDisable();
+            try {
+                RunResultsViewer();
+            } finally {
+                UseWaitCursor = false;
+                EnableDisable();
+            }
         }
 
 
