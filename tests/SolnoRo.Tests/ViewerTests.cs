@@ -95,5 +95,35 @@ namespace SolnoRo.Tests
                 Assert.False(Directory.Exists(Path.Combine(Root, "deleting_8001", "jobs", ids[1].ToString())));
             }
         }
+
+        [Fact]
+        public void ResultsViewerFailingOnAnUnreachableServerLeavesTheManagerUsable()
+        {
+            // The results viewer registered for .eso files, in a registry of the test's own.
+            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Root, "registry"));
+            Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(".eso").SetValue(null, "DBResults.eso");
+            Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(@"DBResults.eso\shell\open\command").SetValue(null, "\"/opt/DBResults.exe\" \"%1\"");
+            int[] ids;
+            ViewerOverServer("unreachable", out ids).Dispose();
+            using (var manager = new SimulationManager(ViewType.All, ""))
+            {
+                var flags = System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance;
+                var viewer = (Viewer)typeof(SimulationManager).GetField("viewer1", flags).GetValue(manager);
+                var exit = (System.Windows.Forms.ToolStripMenuItem)typeof(SimulationManager).GetField("toolStripMenuItemExitProgram", flags).GetValue(manager);
+                viewer.JobServerFile = Path.Combine(Root, "unreachable_JobServers.txt");
+                viewer.ViewJobs(ViewType.All, "");
+                WaitFor(() => viewer.JobStatus(1) != null);
+                viewer.SetSelection(true);
+                // The server now refuses the password, so fetching the job files fails.
+                File.WriteAllText(Path.Combine(Root, "unreachable_8001", "users.txt"), "simuser,changed\n");
+
+                var click = typeof(SimulationManager).GetMethod("toolStripButtonStartRV_Click", flags);
+                Assert.Throws<System.Reflection.TargetInvocationException>(() => click.Invoke(manager, new object[] { null, EventArgs.Empty }));
+                viewer.SetSelection(false);
+
+                Assert.True(exit.Enabled);
+                Assert.False(manager.UseWaitCursor);
+            }
+        }
     }
 }
