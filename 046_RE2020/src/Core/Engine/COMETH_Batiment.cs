@@ -536,10 +536,7 @@ internal class COMETH_Batiment : COMETH_Objet
     /// </summary>
     public double Calcul_Surface_Baies_Sud_Batiment()
     {
-        // Needs at least one zone: with an empty Zone_Collection the index is -1. Transfert_Data
-        // therefore needs at least one input zone, since it calls this method through
-        // Calcul_Surfaces_Batiment.
-        m_O_Abaies_sud_Bat = Zone_Collection[Zone_Collection.Count - 1].Calcul_Surface_Baies_Sud_Zone();
+        m_O_Abaies_sud_Bat = Zone_Collection.Sum(lZone => lZone.Calcul_Surface_Baies_Sud_Zone());
         return m_O_Abaies_sud_Bat;
     }
 
@@ -548,7 +545,7 @@ internal class COMETH_Batiment : COMETH_Objet
     /// </summary>
     public double Calcul_Total_Surface_Baies_Vitree_Batiment()
     {
-        m_O_Abaies_Bat = Zone_Collection[Zone_Collection.Count - 1].Calcul_Total_Surface_Baies_Vitree_Zone();
+        m_O_Abaies_Bat = Zone_Collection.Sum(lZone => lZone.Calcul_Total_Surface_Baies_Vitree_Zone());
         return m_O_Abaies_Bat;
     }
 
@@ -557,7 +554,7 @@ internal class COMETH_Batiment : COMETH_Objet
     /// </summary>
     public double Calcul_Total_Surface_Parois_Batiment()
     {
-        m_O_Aparoi_Bat = Zone_Collection[Zone_Collection.Count - 1].Calcul_Total_Surface_Parois_Zone();
+        m_O_Aparoi_Bat = Zone_Collection.Sum(lZone => lZone.Calcul_Total_Surface_Parois_Zone());
         return m_O_Aparoi_Bat;
     }
 
@@ -566,7 +563,7 @@ internal class COMETH_Batiment : COMETH_Objet
     /// </summary>
     public double Calcul_Longueur_Total_Batiment()
     {
-        m_O_Ll_Bat = Zone_Collection[Zone_Collection.Count - 1].Calcul_Longueur_Total_Zone();
+        m_O_Ll_Bat = Zone_Collection.Sum(lZone => lZone.Calcul_Longueur_Total_Zone());
         return m_O_Ll_Bat;
     }
 
