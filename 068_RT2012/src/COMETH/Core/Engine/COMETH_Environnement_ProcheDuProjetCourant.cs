@@ -535,6 +535,7 @@ public class COMETH_Environnement_ProcheDuProjetCourant : IObjetBase, ICadenceur
         double Val_Temp1 = 1.0;
         double Val_Temp2 = 1.0;
         m_Isr_Paroi_Espace_Tampon = 0.0;
+        m_Etp_Paroi_Espace_Tampon = 0.0;
         foreach (COMETH_Paroi_Ext_Espace_Tampon item in m_Paroi_Ext_Espace_Tampon_Collection)
         {
             Val_Temp1 = 1.0;
