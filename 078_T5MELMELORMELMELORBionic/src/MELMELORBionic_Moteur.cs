@@ -664,15 +664,19 @@ namespace T5_MELMELOR_MELMELORBionic
 
             Tz_i = Calcul_melange_zones(Tz_i, Vz);
 
-            // Nbh_report counts every hour that starts with more than 0.1 of carried energy. In
-            // this class it is reset only in Initialise_Ballon_Stockage.
+            // Nbh_report counts consecutive hours that start with more than 0.1 of carried
+            // energy. An hour that starts without it resets the count.
             if (Qw_sto_unit_report_h_moins_1 > .1)
 
             {
                 Nbh_report++;
             }
-            // Once more than 24 such hours have been counted, the calculation is stopped with an
-            // error instead of carrying the deficit any further.
+            else
+            {
+                Nbh_report = 0;
+            }
+            // Once more than 24 such hours in a row have been counted, the calculation is stopped
+            // with an error instead of carrying the deficit any further.
             if (Nbh_report > 24)
             {
                 throw new Exception(string.Format("La production ECS {0} ne peut pas fournir l'énergie requise. Vérifiez la saisie générale ainsi que le dimensionnement du système.", _Data.Name));

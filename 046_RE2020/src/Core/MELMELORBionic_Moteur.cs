@@ -436,11 +436,12 @@ namespace RE2020.Core {
 
 
             Tz_i = Calcul_melange_zones(Tz_i, Vz);
-            // Counts hours that began with a leftover above 0.1. The count is set to zero only in
-            // Initialise_Ballon_Stockage, so the 24-hour limit applies to the total of such hours
-            // since initialisation.
+            // Counts consecutive hours that began with a leftover above 0.1. An hour without one
+            // sets the count back to zero, so the 24-hour limit applies to hours in a row.
             if (Qw_sto_unit_report_h_moins_1 > 0.1) {
                 this.Nbh_report++;
+            } else {
+                this.Nbh_report = 0;
             }
             if (Nbh_report > 24) {
                 throw new Exception($"La production ECS {_Data.Name} ne peut pas fournir l'énergie requise. Vérifiez la saisie générale ainsi que le dimensionnement du système.");

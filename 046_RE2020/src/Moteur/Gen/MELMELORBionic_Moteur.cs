@@ -524,10 +524,14 @@ namespace RE2020.Moteur.Gen
             {
                 Nbh_report = Nbh_report + 1;
             }
+            else
+            {
+                Nbh_report = 0;
+            }
 
-            // Nbh_report is reset only in Initialise. The limit therefore counts hours with
-            // carried-over demand over the whole run, consecutive or not, and the 25th such hour
-            // raises the exception.
+            // An hour without carried-over demand resets Nbh_report. The limit therefore counts
+            // consecutive hours with carried-over demand, and the 25th in a row raises the
+            // exception.
             if (Nbh_report > 24)
             {
                 throw new Exception(string.Format("La production ECS {0} ne peut pas fournir l'énergie requise. Vérifiez la saisie générale ainsi que le dimensionnement du système.", _Data.Name));
