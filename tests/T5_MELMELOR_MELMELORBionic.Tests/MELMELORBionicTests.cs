@@ -59,6 +59,38 @@ namespace T5_MELMELOR_MELMELORBionic.Tests
         }
 
         [Fact]
+        public void Scattered_hours_with_a_carried_over_draw_off_do_not_stop_the_calculation()
+        {
+            // Twenty-five times, an hour begins with 1 Wh of draw-off carried over, which the full
+            // tank covers at once, and the next hour begins with none.
+            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)PluginHost.Read("ObtientTypeDataGenerateurInstantane", Xml);
+            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
+            moteur.Data = data;
+            moteur.Theta_amb = 20.0;
+            moteur.Initialise();
+            Dictionary<Enum, object> entrees = new Dictionary<Enum, object>
+            {
+                { RT_Types_SortiesCalendrier.Heure_Legal, 0 }, { RT_Types_SortiesCalendrier.IMOIS, RT_Mois.Janvier }, { RT_Types_SortiesCalendrier.Jsem, RT_Jour.Lundi },
+                { RT_Types_SortiesCalendrier.Jour_Mois, 1 }, { RT_Types_SortiesCalendrier.T_Simul, 0 },
+                { RT_Types_SortiesClimat.Theta_ext, 5.0 }, { RT_Types_SortiesClimat.Teau, 10.0 },
+            };
+            PluginHost.Entrees(moteur, entrees);
+            IMoteur_Service_ECS ecs = (IMoteur_Service_ECS)moteur;
+            ecs.IdEcs_Seul = 1;
+            System.Reflection.FieldInfo report = moteur.GetType().GetField("Qw_sto_unit_report", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
+
+            for (int heure = 0; heure < 50; heure++)
+            {
+                if (heure % 2 == 0)
+                {
+                    report.SetValue(moteur, 1.0);
+                }
+                moteur.Init_OnNewHour(null, EventArgs.Empty);
+                ecs.Run_Ecs(0.0, 50.0, 1.0);
+            }
+        }
+
+        [Fact]
         public void Initialise_refuses_an_unknown_tank_loss_status()
         {
             NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)PluginHost.Read("ObtientTypeDataGenerateurInstantane", Xml);
