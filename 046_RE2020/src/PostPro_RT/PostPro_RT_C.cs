@@ -1478,16 +1478,28 @@ namespace RE2020.PostPro_RT
                 )
                 return E_PEBN_Energie_Principale.Electricite;
 
-            if (gen is RT_Data_Source_Ballon_Appoint_Combustion || gen is RT_Data_Source_Ballon_Base_Combustion || gen is RT_Data_Generateur_Combustion)
+            // Combustion: wood boilers go by wood type, the three oil modes give Fioul and every other
+            // mode burns gas, GPL included, as the gas column of the main vector does. Wood entries
+            // follow lIndex_Energie: boiler pellets BoisGranule, stove pellets Granule.
+            E_Mode_Generateur_Combustion? lMode = null;
+            RT_TypesCombustiblesBois lBois = default(RT_TypesCombustiblesBois);
+            if (gen is RT_Data_Generateur_Combustion)
+            { lMode = ((RT_Data_Generateur_Combustion)gen).Generateur; lBois = ((RT_Data_Generateur_Combustion)gen).TypeCombustibleBois; }
+            if (gen is RT_Data_Source_Ballon_Base_Combustion)
+            { lMode = ((RT_Data_Source_Ballon_Base_Combustion)gen).Generateur; lBois = ((RT_Data_Source_Ballon_Base_Combustion)gen).TypeCombustibleBois; }
+            if (gen is RT_Data_Source_Ballon_Appoint_Combustion)
+            { lMode = ((RT_Data_Source_Ballon_Appoint_Combustion)gen).Generateur; lBois = ((RT_Data_Source_Ballon_Appoint_Combustion)gen).TypeCombustibleBois; }
+            if (lMode == E_Mode_Generateur_Combustion.Chaudiere_bois)
+                return lBois == RT_TypesCombustiblesBois.BoisGranules ? E_PEBN_Energie_Principale.BoisGranule : lBois == RT_TypesCombustiblesBois.BoisPlaquettes ? E_PEBN_Energie_Principale.BoisPlaquette : E_PEBN_Energie_Principale.BoisBuche;
+            if (lMode == E_Mode_Generateur_Combustion.Chaudiere_fioul_standard || lMode == E_Mode_Generateur_Combustion.Chaudiere_fioul_basse_temperature || lMode == E_Mode_Generateur_Combustion.Chaudiere_fioul_condensation)
+                return E_PEBN_Energie_Principale.Fioul;
+            if (lMode != null)
                 return E_PEBN_Energie_Principale.Gaz;
-            if (gen is RT_Data_Source_Ballon_Appoint_Combustion || gen is RT_Data_Source_Ballon_Base_Combustion || gen is RT_Data_Generateur_Combustion)
-                return E_PEBN_Energie_Principale.GPL;
-            if (gen is RT_Data_Source_Ballon_Appoint_Combustion || gen is RT_Data_Source_Ballon_Base_Combustion || gen is RT_Data_Generateur_Combustion || gen is RT_Data_Generateur_Poele_Insert)
-                return E_PEBN_Energie_Principale.Charbon;
-            if (gen is RT_Data_Source_Ballon_Appoint_Combustion || gen is RT_Data_Source_Ballon_Base_Combustion || gen is RT_Data_Generateur_Combustion || gen is RT_Data_Generateur_Poele_Insert)
-                return E_PEBN_Energie_Principale.Bois;
-            if (gen is RT_Data_Source_Ballon_Appoint_Combustion || gen is RT_Data_Source_Ballon_Base_Combustion || gen is RT_Data_Generateur_Combustion || gen is RT_Data_Generateur_Poele_Insert)
-                return E_PEBN_Energie_Principale.Granule;
+            if (gen is RT_Data_Generateur_Poele_Insert)
+            {
+                lBois = ((RT_Data_Generateur_Poele_Insert)gen).TypeCombustibleBois;
+                return lBois == RT_TypesCombustiblesBois.BoisGranules ? E_PEBN_Energie_Principale.Granule : lBois == RT_TypesCombustiblesBois.BoisPlaquettes ? E_PEBN_Energie_Principale.BoisPlaquette : E_PEBN_Energie_Principale.BoisBuche;
+            }
             if (gen is RT_Data_Generateur_Reseau_Fourniture || gen is RT_Data_Source_Ballon_Base_Reseau_Fourniture)
                 return E_PEBN_Energie_Principale.Reseau;
             if (gen is RT_Data_Source_Ballon_Base_Boucle_Solaire)
