@@ -655,12 +655,7 @@ namespace RE2020.Services.PostProcessing
                                                                 lRat_Bes_Gr_Fr,
                                                                 lRat_Bes_Gr_Ecs,
                                                                 lRat_Bes_Gr_Ch_Ecs);
-                        }
-                        // This call is not filtered by generation, unlike the one above. Each
-                        // generator therefore receives it once for every generation in the
-                        // enclosing loop, each time with that generation's ratios for this
-                        // building.
-                        m_PostPro_RT_Calcul_Generateur.Attribution_Sorties_Generateur_BOIS_Par_Batiment(lRT_Data_Sortie_Batiment_C,
+                            m_PostPro_RT_Calcul_Generateur.Attribution_Sorties_Generateur_BOIS_Par_Batiment(lRT_Data_Sortie_Batiment_C,
                                                                 m_RT_Data_Sortie_Generateur_Collection[gen],
                                                                 m_Data_Generateur_Sortie_Collection[gen],
                                                                 lRT_Data_Sortie_Batiment_C.Index,
@@ -668,6 +663,7 @@ namespace RE2020.Services.PostProcessing
                                                                 lRat_Bes_Gr_Fr,
                                                                 lRat_Bes_Gr_Ecs,
                                                                 lRat_Bes_Gr_Ch_Ecs);
+                        }
                     }
                 }
 
