@@ -31,8 +31,8 @@ namespace T5_MELMELOR_MELMELORBionic.Tests
             Assert.Equal(200.0, (double)PluginHost.Lit(data, "Vtot"));
         }
 
-        [Fact]
-        public void Tank_losses_follow_its_initial_stratification_and_consumption_is_electric()
+        // The tank's engine, initialised in a room at 20 °C, on a January Monday at 0 h (5 °C outside, mains water 10 °C).
+        static IMoteur_Generateur_Extension Moteur_Initialise()
         {
             NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)PluginHost.Read("ObtientTypeDataGenerateurInstantane", Xml);
             IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
@@ -46,6 +46,13 @@ namespace T5_MELMELOR_MELMELORBionic.Tests
                 { RT_Types_SortiesClimat.Theta_ext, 5.0 }, { RT_Types_SortiesClimat.Teau, 10.0 },
             };
             PluginHost.Entrees(moteur, entrees);
+            return moteur;
+        }
+
+        [Fact]
+        public void Tank_losses_follow_its_initial_stratification_and_consumption_is_electric()
+        {
+            IMoteur_Generateur_Extension moteur = Moteur_Initialise();
             IMoteur_Service_ECS ecs = (IMoteur_Service_ECS)moteur;
 
             moteur.Init_OnNewHour(null, EventArgs.Empty);
@@ -63,18 +70,7 @@ namespace T5_MELMELOR_MELMELORBionic.Tests
         {
             // Twenty-five times, an hour begins with 1 Wh of draw-off carried over, which the full
             // tank covers at once, and the next hour begins with none.
-            NORBEMEX_Data_Generateur data = (NORBEMEX_Data_Generateur)PluginHost.Read("ObtientTypeDataGenerateurInstantane", Xml);
-            IMoteur_Generateur_Extension moteur = PluginHost.Moteur<IMoteur_Generateur_Extension>(data);
-            moteur.Data = data;
-            moteur.Theta_amb = 20.0;
-            moteur.Initialise();
-            Dictionary<Enum, object> entrees = new Dictionary<Enum, object>
-            {
-                { RT_Types_SortiesCalendrier.Heure_Legal, 0 }, { RT_Types_SortiesCalendrier.IMOIS, RT_Mois.Janvier }, { RT_Types_SortiesCalendrier.Jsem, RT_Jour.Lundi },
-                { RT_Types_SortiesCalendrier.Jour_Mois, 1 }, { RT_Types_SortiesCalendrier.T_Simul, 0 },
-                { RT_Types_SortiesClimat.Theta_ext, 5.0 }, { RT_Types_SortiesClimat.Teau, 10.0 },
-            };
-            PluginHost.Entrees(moteur, entrees);
+            IMoteur_Generateur_Extension moteur = Moteur_Initialise();
             IMoteur_Service_ECS ecs = (IMoteur_Service_ECS)moteur;
             ecs.IdEcs_Seul = 1;
             System.Reflection.FieldInfo report = moteur.GetType().GetField("Qw_sto_unit_report", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
